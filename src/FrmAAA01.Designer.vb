@@ -1,0 +1,482 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmAAA01
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmAAA01))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.P01 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P02 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P11 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator10 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P03 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P04 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P05 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P06 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator9 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P10 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P09 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator11 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P08 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P07 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator13 = New System.Windows.Forms.ToolStripSeparator()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.CheckBox3 = New System.Windows.Forms.CheckBox()
+        Me.CheckBox2 = New System.Windows.Forms.CheckBox()
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.Kind = New System.Windows.Forms.ComboBox()
+        Me.SNoNameE = New System.Windows.Forms.ComboBox()
+        Me.SName = New System.Windows.Forms.TextBox()
+        Me.SCode = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.DG = New System.Windows.Forms.DataGridView()
+        Me.SubTotal = New System.Windows.Forms.StatusStrip()
+        Me.TQty = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Maden = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Daen = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Tree1 = New System.Windows.Forms.TreeView()
+        Me.PopMnu = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.NewAC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.EditAC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DeleteAC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator()
+        Me.MoveAC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStrip1.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SubTotal.SuspendLayout()
+        Me.PopMnu.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P01, Me.ToolStripSeparator1, Me.P02, Me.ToolStripSeparator2, Me.P11, Me.ToolStripSeparator10, Me.P03, Me.ToolStripSeparator3, Me.P04, Me.ToolStripSeparator4, Me.P05, Me.ToolStripSeparator5, Me.P06, Me.ToolStripSeparator9, Me.P10, Me.ToolStripSeparator6, Me.P09, Me.ToolStripSeparator11, Me.P08, Me.ToolStripSeparator8, Me.P07, Me.ToolStripSeparator13})
+        resources.ApplyResources(Me.ToolStrip1, "ToolStrip1")
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
+        '
+        'P01
+        '
+        resources.ApplyResources(Me.P01, "P01")
+        Me.P01.ForeColor = System.Drawing.Color.Purple
+        Me.P01.Name = "P01"
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        resources.ApplyResources(Me.ToolStripSeparator1, "ToolStripSeparator1")
+        '
+        'P02
+        '
+        resources.ApplyResources(Me.P02, "P02")
+        Me.P02.ForeColor = System.Drawing.Color.Purple
+        Me.P02.Name = "P02"
+        '
+        'ToolStripSeparator2
+        '
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
+        resources.ApplyResources(Me.ToolStripSeparator2, "ToolStripSeparator2")
+        '
+        'P11
+        '
+        resources.ApplyResources(Me.P11, "P11")
+        Me.P11.ForeColor = System.Drawing.Color.Purple
+        Me.P11.Name = "P11"
+        '
+        'ToolStripSeparator10
+        '
+        Me.ToolStripSeparator10.Name = "ToolStripSeparator10"
+        resources.ApplyResources(Me.ToolStripSeparator10, "ToolStripSeparator10")
+        '
+        'P03
+        '
+        resources.ApplyResources(Me.P03, "P03")
+        Me.P03.ForeColor = System.Drawing.Color.Purple
+        Me.P03.Name = "P03"
+        '
+        'ToolStripSeparator3
+        '
+        Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
+        resources.ApplyResources(Me.ToolStripSeparator3, "ToolStripSeparator3")
+        '
+        'P04
+        '
+        resources.ApplyResources(Me.P04, "P04")
+        Me.P04.ForeColor = System.Drawing.Color.Purple
+        Me.P04.Name = "P04"
+        '
+        'ToolStripSeparator4
+        '
+        Me.ToolStripSeparator4.Name = "ToolStripSeparator4"
+        resources.ApplyResources(Me.ToolStripSeparator4, "ToolStripSeparator4")
+        '
+        'P05
+        '
+        resources.ApplyResources(Me.P05, "P05")
+        Me.P05.ForeColor = System.Drawing.Color.Purple
+        Me.P05.Name = "P05"
+        '
+        'ToolStripSeparator5
+        '
+        Me.ToolStripSeparator5.Name = "ToolStripSeparator5"
+        resources.ApplyResources(Me.ToolStripSeparator5, "ToolStripSeparator5")
+        '
+        'P06
+        '
+        resources.ApplyResources(Me.P06, "P06")
+        Me.P06.ForeColor = System.Drawing.Color.Purple
+        Me.P06.Name = "P06"
+        '
+        'ToolStripSeparator9
+        '
+        Me.ToolStripSeparator9.Name = "ToolStripSeparator9"
+        resources.ApplyResources(Me.ToolStripSeparator9, "ToolStripSeparator9")
+        '
+        'P10
+        '
+        resources.ApplyResources(Me.P10, "P10")
+        Me.P10.ForeColor = System.Drawing.Color.Purple
+        Me.P10.Name = "P10"
+        '
+        'ToolStripSeparator6
+        '
+        Me.ToolStripSeparator6.Name = "ToolStripSeparator6"
+        resources.ApplyResources(Me.ToolStripSeparator6, "ToolStripSeparator6")
+        '
+        'P09
+        '
+        resources.ApplyResources(Me.P09, "P09")
+        Me.P09.ForeColor = System.Drawing.Color.Purple
+        Me.P09.Name = "P09"
+        '
+        'ToolStripSeparator11
+        '
+        Me.ToolStripSeparator11.Name = "ToolStripSeparator11"
+        resources.ApplyResources(Me.ToolStripSeparator11, "ToolStripSeparator11")
+        '
+        'P08
+        '
+        resources.ApplyResources(Me.P08, "P08")
+        Me.P08.ForeColor = System.Drawing.Color.Purple
+        Me.P08.Name = "P08"
+        '
+        'ToolStripSeparator8
+        '
+        Me.ToolStripSeparator8.Name = "ToolStripSeparator8"
+        resources.ApplyResources(Me.ToolStripSeparator8, "ToolStripSeparator8")
+        '
+        'P07
+        '
+        resources.ApplyResources(Me.P07, "P07")
+        Me.P07.ForeColor = System.Drawing.Color.Purple
+        Me.P07.Name = "P07"
+        '
+        'ToolStripSeparator13
+        '
+        Me.ToolStripSeparator13.Name = "ToolStripSeparator13"
+        resources.ApplyResources(Me.ToolStripSeparator13, "ToolStripSeparator13")
+        '
+        'GroupBox1
+        '
+        resources.ApplyResources(Me.GroupBox1, "GroupBox1")
+        Me.GroupBox1.Controls.Add(Me.CheckBox3)
+        Me.GroupBox1.Controls.Add(Me.CheckBox2)
+        Me.GroupBox1.Controls.Add(Me.CheckBox1)
+        Me.GroupBox1.Controls.Add(Me.Label6)
+        Me.GroupBox1.Controls.Add(Me.Kind)
+        Me.GroupBox1.Controls.Add(Me.SNoNameE)
+        Me.GroupBox1.Controls.Add(Me.SName)
+        Me.GroupBox1.Controls.Add(Me.SCode)
+        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.Controls.Add(Me.Label2)
+        Me.GroupBox1.Controls.Add(Me.Label1)
+        Me.GroupBox1.ForeColor = System.Drawing.Color.Purple
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.TabStop = False
+        '
+        'CheckBox3
+        '
+        resources.ApplyResources(Me.CheckBox3, "CheckBox3")
+        Me.CheckBox3.Name = "CheckBox3"
+        Me.CheckBox3.UseVisualStyleBackColor = True
+        '
+        'CheckBox2
+        '
+        resources.ApplyResources(Me.CheckBox2, "CheckBox2")
+        Me.CheckBox2.Name = "CheckBox2"
+        Me.CheckBox2.UseVisualStyleBackColor = True
+        '
+        'CheckBox1
+        '
+        resources.ApplyResources(Me.CheckBox1, "CheckBox1")
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.UseVisualStyleBackColor = True
+        '
+        'Label6
+        '
+        resources.ApplyResources(Me.Label6, "Label6")
+        Me.Label6.ForeColor = System.Drawing.Color.Navy
+        Me.Label6.Name = "Label6"
+        '
+        'Kind
+        '
+        Me.Kind.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.Kind.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        resources.ApplyResources(Me.Kind, "Kind")
+        Me.Kind.FormattingEnabled = True
+        Me.Kind.Name = "Kind"
+        Me.Kind.Sorted = True
+        '
+        'SNoNameE
+        '
+        Me.SNoNameE.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.SNoNameE.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        resources.ApplyResources(Me.SNoNameE, "SNoNameE")
+        Me.SNoNameE.FormattingEnabled = True
+        Me.SNoNameE.Name = "SNoNameE"
+        '
+        'SName
+        '
+        resources.ApplyResources(Me.SName, "SName")
+        Me.SName.BackColor = System.Drawing.Color.White
+        Me.SName.Name = "SName"
+        '
+        'SCode
+        '
+        resources.ApplyResources(Me.SCode, "SCode")
+        Me.SCode.Name = "SCode"
+        '
+        'Label5
+        '
+        resources.ApplyResources(Me.Label5, "Label5")
+        Me.Label5.ForeColor = System.Drawing.Color.Navy
+        Me.Label5.Name = "Label5"
+        '
+        'Label2
+        '
+        resources.ApplyResources(Me.Label2, "Label2")
+        Me.Label2.ForeColor = System.Drawing.Color.Navy
+        Me.Label2.Name = "Label2"
+        '
+        'Label1
+        '
+        resources.ApplyResources(Me.Label1, "Label1")
+        Me.Label1.ForeColor = System.Drawing.Color.Navy
+        Me.Label1.Name = "Label1"
+        '
+        'DG
+        '
+        Me.DG.AllowUserToAddRows = False
+        Me.DG.AllowUserToDeleteRows = False
+        DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
+        resources.ApplyResources(Me.DG, "DG")
+        Me.DG.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle2.BackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle2.ForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
+        Me.DG.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle3.Font = New System.Drawing.Font("Tahoma", 9.0!)
+        DataGridViewCellStyle3.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.DefaultCellStyle = DataGridViewCellStyle3
+        Me.DG.EnableHeadersVisualStyles = False
+        Me.DG.Name = "DG"
+        Me.DG.ReadOnly = True
+        DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle4.BackColor = System.Drawing.SystemColors.Control
+        DataGridViewCellStyle4.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        DataGridViewCellStyle4.ForeColor = System.Drawing.SystemColors.WindowText
+        DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Control
+        DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.WindowText
+        DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.RowHeadersDefaultCellStyle = DataGridViewCellStyle4
+        Me.DG.RowHeadersVisible = False
+        Me.DG.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.RowTemplate.ReadOnly = True
+        Me.DG.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DG.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.DG.StandardTab = True
+        '
+        'SubTotal
+        '
+        Me.SubTotal.BackColor = System.Drawing.Color.Black
+        Me.SubTotal.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TQty, Me.Maden, Me.Daen})
+        resources.ApplyResources(Me.SubTotal, "SubTotal")
+        Me.SubTotal.Name = "SubTotal"
+        Me.SubTotal.ShowItemToolTips = True
+        Me.SubTotal.SizingGrip = False
+        '
+        'TQty
+        '
+        resources.ApplyResources(Me.TQty, "TQty")
+        Me.TQty.AutoToolTip = True
+        Me.TQty.ForeColor = System.Drawing.Color.Yellow
+        Me.TQty.Name = "TQty"
+        '
+        'Maden
+        '
+        resources.ApplyResources(Me.Maden, "Maden")
+        Me.Maden.AutoToolTip = True
+        Me.Maden.ForeColor = System.Drawing.Color.Yellow
+        Me.Maden.Name = "Maden"
+        '
+        'Daen
+        '
+        resources.ApplyResources(Me.Daen, "Daen")
+        Me.Daen.AutoToolTip = True
+        Me.Daen.ForeColor = System.Drawing.Color.Yellow
+        Me.Daen.Name = "Daen"
+        '
+        'Tree1
+        '
+        resources.ApplyResources(Me.Tree1, "Tree1")
+        Me.Tree1.Name = "Tree1"
+        '
+        'PopMnu
+        '
+        Me.PopMnu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewAC, Me.EditAC, Me.DeleteAC, Me.ToolStripSeparator12, Me.MoveAC})
+        Me.PopMnu.Name = "ContextMenuStrip1"
+        resources.ApplyResources(Me.PopMnu, "PopMnu")
+        '
+        'NewAC
+        '
+        Me.NewAC.Name = "NewAC"
+        resources.ApplyResources(Me.NewAC, "NewAC")
+        '
+        'EditAC
+        '
+        Me.EditAC.Name = "EditAC"
+        resources.ApplyResources(Me.EditAC, "EditAC")
+        '
+        'DeleteAC
+        '
+        Me.DeleteAC.Name = "DeleteAC"
+        resources.ApplyResources(Me.DeleteAC, "DeleteAC")
+        '
+        'ToolStripSeparator12
+        '
+        Me.ToolStripSeparator12.Name = "ToolStripSeparator12"
+        resources.ApplyResources(Me.ToolStripSeparator12, "ToolStripSeparator12")
+        '
+        'MoveAC
+        '
+        Me.MoveAC.Name = "MoveAC"
+        resources.ApplyResources(Me.MoveAC, "MoveAC")
+        '
+        'FrmAAA01
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.Controls.Add(Me.Tree1)
+        Me.Controls.Add(Me.SubTotal)
+        Me.Controls.Add(Me.DG)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.ToolStrip1)
+        Me.KeyPreview = True
+        Me.Name = "FrmAAA01"
+        Me.ShowInTaskbar = False
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SubTotal.ResumeLayout(False)
+        Me.SubTotal.PerformLayout()
+        Me.PopMnu.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P01 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P02 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents SNoNameE As System.Windows.Forms.ComboBox
+    Friend WithEvents SName As System.Windows.Forms.TextBox
+    Friend WithEvents SCode As System.Windows.Forms.TextBox
+    Friend WithEvents DG As System.Windows.Forms.DataGridView
+    Friend WithEvents SubTotal As System.Windows.Forms.StatusStrip
+    Friend WithEvents TQty As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Maden As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Daen As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents P03 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P04 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P05 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P06 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P07 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents P08 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P09 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Kind As System.Windows.Forms.ComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Tree1 As System.Windows.Forms.TreeView
+    Friend WithEvents P11 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PopMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents NewAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckBox3 As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents ToolStripSeparator13 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+End Class

@@ -1,0 +1,534 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmAAA42
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmAAA42))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.P01 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P02 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P11 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator10 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P04 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P06 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator9 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P10 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P09 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P08 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P07 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator13 = New System.Windows.Forms.ToolStripSeparator()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.SDate = New System.Windows.Forms.DateTimePicker()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Kind = New System.Windows.Forms.ComboBox()
+        Me.CheckBox2 = New System.Windows.Forms.CheckBox()
+        Me.Label29 = New System.Windows.Forms.Label()
+        Me.NameKh = New System.Windows.Forms.ComboBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.RMoney = New System.Windows.Forms.ComboBox()
+        Me.Label18 = New System.Windows.Forms.Label()
+        Me.Identity = New System.Windows.Forms.TextBox()
+        Me.Label26 = New System.Windows.Forms.Label()
+        Me.NameKhE = New System.Windows.Forms.TextBox()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.Addr6 = New System.Windows.Forms.TextBox()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.Phones = New System.Windows.Forms.TextBox()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Address = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.KindR = New System.Windows.Forms.ComboBox()
+        Me.SName = New System.Windows.Forms.TextBox()
+        Me.SCode = New System.Windows.Forms.TextBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.DG = New System.Windows.Forms.DataGridView()
+        Me.SubTotal = New System.Windows.Forms.StatusStrip()
+        Me.TQty = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Maden = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Daen = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Balance1 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Balance2 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.ToolStrip1.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SubTotal.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P01, Me.ToolStripSeparator1, Me.P02, Me.ToolStripSeparator2, Me.P11, Me.ToolStripSeparator10, Me.P04, Me.ToolStripSeparator5, Me.P06, Me.ToolStripSeparator9, Me.P10, Me.ToolStripSeparator6, Me.P09, Me.ToolStripSeparator7, Me.P08, Me.ToolStripSeparator8, Me.P07, Me.ToolStripSeparator13})
+        resources.ApplyResources(Me.ToolStrip1, "ToolStrip1")
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
+        '
+        'P01
+        '
+        resources.ApplyResources(Me.P01, "P01")
+        Me.P01.ForeColor = System.Drawing.Color.Purple
+        Me.P01.Name = "P01"
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        resources.ApplyResources(Me.ToolStripSeparator1, "ToolStripSeparator1")
+        '
+        'P02
+        '
+        resources.ApplyResources(Me.P02, "P02")
+        Me.P02.ForeColor = System.Drawing.Color.Purple
+        Me.P02.Name = "P02"
+        '
+        'ToolStripSeparator2
+        '
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
+        resources.ApplyResources(Me.ToolStripSeparator2, "ToolStripSeparator2")
+        '
+        'P11
+        '
+        resources.ApplyResources(Me.P11, "P11")
+        Me.P11.ForeColor = System.Drawing.Color.Purple
+        Me.P11.Name = "P11"
+        '
+        'ToolStripSeparator10
+        '
+        Me.ToolStripSeparator10.Name = "ToolStripSeparator10"
+        resources.ApplyResources(Me.ToolStripSeparator10, "ToolStripSeparator10")
+        '
+        'P04
+        '
+        resources.ApplyResources(Me.P04, "P04")
+        Me.P04.ForeColor = System.Drawing.Color.Purple
+        Me.P04.Name = "P04"
+        '
+        'ToolStripSeparator5
+        '
+        Me.ToolStripSeparator5.Name = "ToolStripSeparator5"
+        resources.ApplyResources(Me.ToolStripSeparator5, "ToolStripSeparator5")
+        '
+        'P06
+        '
+        resources.ApplyResources(Me.P06, "P06")
+        Me.P06.ForeColor = System.Drawing.Color.Purple
+        Me.P06.Name = "P06"
+        '
+        'ToolStripSeparator9
+        '
+        Me.ToolStripSeparator9.Name = "ToolStripSeparator9"
+        resources.ApplyResources(Me.ToolStripSeparator9, "ToolStripSeparator9")
+        '
+        'P10
+        '
+        resources.ApplyResources(Me.P10, "P10")
+        Me.P10.ForeColor = System.Drawing.Color.Purple
+        Me.P10.Name = "P10"
+        '
+        'ToolStripSeparator6
+        '
+        Me.ToolStripSeparator6.Name = "ToolStripSeparator6"
+        resources.ApplyResources(Me.ToolStripSeparator6, "ToolStripSeparator6")
+        '
+        'P09
+        '
+        resources.ApplyResources(Me.P09, "P09")
+        Me.P09.ForeColor = System.Drawing.Color.Purple
+        Me.P09.Name = "P09"
+        '
+        'ToolStripSeparator7
+        '
+        Me.ToolStripSeparator7.Name = "ToolStripSeparator7"
+        resources.ApplyResources(Me.ToolStripSeparator7, "ToolStripSeparator7")
+        '
+        'P08
+        '
+        resources.ApplyResources(Me.P08, "P08")
+        Me.P08.ForeColor = System.Drawing.Color.Purple
+        Me.P08.Name = "P08"
+        '
+        'ToolStripSeparator8
+        '
+        Me.ToolStripSeparator8.Name = "ToolStripSeparator8"
+        resources.ApplyResources(Me.ToolStripSeparator8, "ToolStripSeparator8")
+        '
+        'P07
+        '
+        resources.ApplyResources(Me.P07, "P07")
+        Me.P07.ForeColor = System.Drawing.Color.Purple
+        Me.P07.Name = "P07"
+        '
+        'ToolStripSeparator13
+        '
+        Me.ToolStripSeparator13.Name = "ToolStripSeparator13"
+        resources.ApplyResources(Me.ToolStripSeparator13, "ToolStripSeparator13")
+        '
+        'GroupBox1
+        '
+        resources.ApplyResources(Me.GroupBox1, "GroupBox1")
+        Me.GroupBox1.Controls.Add(Me.SDate)
+        Me.GroupBox1.Controls.Add(Me.Label4)
+        Me.GroupBox1.Controls.Add(Me.Kind)
+        Me.GroupBox1.Controls.Add(Me.CheckBox2)
+        Me.GroupBox1.Controls.Add(Me.Label29)
+        Me.GroupBox1.Controls.Add(Me.NameKh)
+        Me.GroupBox1.Controls.Add(Me.Label3)
+        Me.GroupBox1.Controls.Add(Me.RMoney)
+        Me.GroupBox1.Controls.Add(Me.Label18)
+        Me.GroupBox1.Controls.Add(Me.Identity)
+        Me.GroupBox1.Controls.Add(Me.Label26)
+        Me.GroupBox1.Controls.Add(Me.NameKhE)
+        Me.GroupBox1.Controls.Add(Me.Label9)
+        Me.GroupBox1.Controls.Add(Me.Addr6)
+        Me.GroupBox1.Controls.Add(Me.Label8)
+        Me.GroupBox1.Controls.Add(Me.Phones)
+        Me.GroupBox1.Controls.Add(Me.Label7)
+        Me.GroupBox1.Controls.Add(Me.Address)
+        Me.GroupBox1.Controls.Add(Me.Label1)
+        Me.GroupBox1.Controls.Add(Me.Label6)
+        Me.GroupBox1.Controls.Add(Me.KindR)
+        Me.GroupBox1.Controls.Add(Me.SName)
+        Me.GroupBox1.Controls.Add(Me.SCode)
+        Me.GroupBox1.Controls.Add(Me.Label2)
+        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.ForeColor = System.Drawing.Color.Purple
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.TabStop = False
+        '
+        'SDate
+        '
+        resources.ApplyResources(Me.SDate, "SDate")
+        Me.SDate.CalendarForeColor = System.Drawing.Color.Navy
+        Me.SDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.SDate.Name = "SDate"
+        '
+        'Label4
+        '
+        resources.ApplyResources(Me.Label4, "Label4")
+        Me.Label4.ForeColor = System.Drawing.Color.Navy
+        Me.Label4.Name = "Label4"
+        '
+        'Kind
+        '
+        Me.Kind.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.Kind.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        resources.ApplyResources(Me.Kind, "Kind")
+        Me.Kind.FormattingEnabled = True
+        Me.Kind.Name = "Kind"
+        Me.Kind.Sorted = True
+        '
+        'CheckBox2
+        '
+        resources.ApplyResources(Me.CheckBox2, "CheckBox2")
+        Me.CheckBox2.Name = "CheckBox2"
+        Me.CheckBox2.UseVisualStyleBackColor = True
+        '
+        'Label29
+        '
+        resources.ApplyResources(Me.Label29, "Label29")
+        Me.Label29.ForeColor = System.Drawing.Color.Navy
+        Me.Label29.Name = "Label29"
+        '
+        'NameKh
+        '
+        Me.NameKh.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.NameKh.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        resources.ApplyResources(Me.NameKh, "NameKh")
+        Me.NameKh.FormattingEnabled = True
+        Me.NameKh.Name = "NameKh"
+        Me.NameKh.Sorted = True
+        '
+        'Label3
+        '
+        resources.ApplyResources(Me.Label3, "Label3")
+        Me.Label3.ForeColor = System.Drawing.Color.Navy
+        Me.Label3.Name = "Label3"
+        '
+        'RMoney
+        '
+        Me.RMoney.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        resources.ApplyResources(Me.RMoney, "RMoney")
+        Me.RMoney.FormattingEnabled = True
+        Me.RMoney.Name = "RMoney"
+        '
+        'Label18
+        '
+        resources.ApplyResources(Me.Label18, "Label18")
+        Me.Label18.ForeColor = System.Drawing.Color.Navy
+        Me.Label18.Name = "Label18"
+        '
+        'Identity
+        '
+        resources.ApplyResources(Me.Identity, "Identity")
+        Me.Identity.Name = "Identity"
+        '
+        'Label26
+        '
+        resources.ApplyResources(Me.Label26, "Label26")
+        Me.Label26.ForeColor = System.Drawing.Color.Navy
+        Me.Label26.Name = "Label26"
+        '
+        'NameKhE
+        '
+        resources.ApplyResources(Me.NameKhE, "NameKhE")
+        Me.NameKhE.Name = "NameKhE"
+        '
+        'Label9
+        '
+        resources.ApplyResources(Me.Label9, "Label9")
+        Me.Label9.ForeColor = System.Drawing.Color.Navy
+        Me.Label9.Name = "Label9"
+        '
+        'Addr6
+        '
+        resources.ApplyResources(Me.Addr6, "Addr6")
+        Me.Addr6.Name = "Addr6"
+        '
+        'Label8
+        '
+        resources.ApplyResources(Me.Label8, "Label8")
+        Me.Label8.ForeColor = System.Drawing.Color.Navy
+        Me.Label8.Name = "Label8"
+        '
+        'Phones
+        '
+        resources.ApplyResources(Me.Phones, "Phones")
+        Me.Phones.Name = "Phones"
+        '
+        'Label7
+        '
+        resources.ApplyResources(Me.Label7, "Label7")
+        Me.Label7.ForeColor = System.Drawing.Color.Navy
+        Me.Label7.Name = "Label7"
+        '
+        'Address
+        '
+        resources.ApplyResources(Me.Address, "Address")
+        Me.Address.Name = "Address"
+        '
+        'Label1
+        '
+        resources.ApplyResources(Me.Label1, "Label1")
+        Me.Label1.ForeColor = System.Drawing.Color.Navy
+        Me.Label1.Name = "Label1"
+        '
+        'Label6
+        '
+        resources.ApplyResources(Me.Label6, "Label6")
+        Me.Label6.ForeColor = System.Drawing.Color.Navy
+        Me.Label6.Name = "Label6"
+        '
+        'KindR
+        '
+        Me.KindR.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.KindR.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        resources.ApplyResources(Me.KindR, "KindR")
+        Me.KindR.FormattingEnabled = True
+        Me.KindR.Name = "KindR"
+        Me.KindR.Sorted = True
+        '
+        'SName
+        '
+        resources.ApplyResources(Me.SName, "SName")
+        Me.SName.BackColor = System.Drawing.Color.White
+        Me.SName.Name = "SName"
+        '
+        'SCode
+        '
+        resources.ApplyResources(Me.SCode, "SCode")
+        Me.SCode.Name = "SCode"
+        '
+        'Label2
+        '
+        resources.ApplyResources(Me.Label2, "Label2")
+        Me.Label2.ForeColor = System.Drawing.Color.Navy
+        Me.Label2.Name = "Label2"
+        '
+        'Label5
+        '
+        resources.ApplyResources(Me.Label5, "Label5")
+        Me.Label5.ForeColor = System.Drawing.Color.Navy
+        Me.Label5.Name = "Label5"
+        '
+        'DG
+        '
+        Me.DG.AllowUserToAddRows = False
+        Me.DG.AllowUserToDeleteRows = False
+        DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
+        resources.ApplyResources(Me.DG, "DG")
+        Me.DG.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle2.BackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle2.ForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
+        Me.DG.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle3.Font = New System.Drawing.Font("Tahoma", 9.0!)
+        DataGridViewCellStyle3.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.DefaultCellStyle = DataGridViewCellStyle3
+        Me.DG.EnableHeadersVisualStyles = False
+        Me.DG.Name = "DG"
+        Me.DG.ReadOnly = True
+        Me.DG.RowHeadersVisible = False
+        Me.DG.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.RowTemplate.ReadOnly = True
+        Me.DG.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DG.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.DG.StandardTab = True
+        '
+        'SubTotal
+        '
+        Me.SubTotal.BackColor = System.Drawing.Color.Black
+        Me.SubTotal.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TQty, Me.Maden, Me.Daen, Me.Balance1, Me.Balance2})
+        resources.ApplyResources(Me.SubTotal, "SubTotal")
+        Me.SubTotal.Name = "SubTotal"
+        Me.SubTotal.ShowItemToolTips = True
+        Me.SubTotal.SizingGrip = False
+        '
+        'TQty
+        '
+        resources.ApplyResources(Me.TQty, "TQty")
+        Me.TQty.AutoToolTip = True
+        Me.TQty.ForeColor = System.Drawing.Color.Yellow
+        Me.TQty.Name = "TQty"
+        '
+        'Maden
+        '
+        resources.ApplyResources(Me.Maden, "Maden")
+        Me.Maden.AutoToolTip = True
+        Me.Maden.ForeColor = System.Drawing.Color.Yellow
+        Me.Maden.Name = "Maden"
+        '
+        'Daen
+        '
+        resources.ApplyResources(Me.Daen, "Daen")
+        Me.Daen.AutoToolTip = True
+        Me.Daen.ForeColor = System.Drawing.Color.Yellow
+        Me.Daen.Name = "Daen"
+        '
+        'Balance1
+        '
+        resources.ApplyResources(Me.Balance1, "Balance1")
+        Me.Balance1.AutoToolTip = True
+        Me.Balance1.ForeColor = System.Drawing.Color.Yellow
+        Me.Balance1.Name = "Balance1"
+        '
+        'Balance2
+        '
+        resources.ApplyResources(Me.Balance2, "Balance2")
+        Me.Balance2.AutoToolTip = True
+        Me.Balance2.ForeColor = System.Drawing.Color.Yellow
+        Me.Balance2.Name = "Balance2"
+        '
+        'FrmAAA42
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.Controls.Add(Me.SubTotal)
+        Me.Controls.Add(Me.DG)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.ToolStrip1)
+        Me.KeyPreview = True
+        Me.Name = "FrmAAA42"
+        Me.ShowInTaskbar = False
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SubTotal.ResumeLayout(False)
+        Me.SubTotal.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P01 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P02 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents DG As System.Windows.Forms.DataGridView
+    Friend WithEvents SubTotal As System.Windows.Forms.StatusStrip
+    Friend WithEvents TQty As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Maden As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Daen As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents P04 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P06 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P07 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P08 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P09 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P11 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Balance1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Balance2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Kind As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents NameKh As System.Windows.Forms.ComboBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents RMoney As System.Windows.Forms.ComboBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Identity As System.Windows.Forms.TextBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents NameKhE As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Addr6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Phones As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Address As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents KindR As System.Windows.Forms.ComboBox
+    Friend WithEvents SName As System.Windows.Forms.TextBox
+    Friend WithEvents SCode As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents SDate As System.Windows.Forms.DateTimePicker
+End Class

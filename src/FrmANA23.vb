@@ -1,0 +1,404 @@
+Imports ADODB
+
+Public Class FrmANA23
+    Dim DS As New DataSet
+    Dim DT1 As New DataTable
+    Dim TableName As String = ""
+    Dim Width_List As New ListBox
+    Dim Field_List As New ListBox
+    Dim Serial_List As New ListBox
+    Dim TSFilter As String
+    Dim STable As String
+    Dim Caption1_List As New ListBox
+    Dim Caption2_List As New ListBox
+    Private AAdapt As New OleDb.OleDbDataAdapter
+
+    Private Sub C_Labels()
+        SetDoubleBuffered(DG)
+
+        Me.Text = TAccounts08(32) & " - " & TAccounts08(16) & " " & F_Date & " " & TAccounts08(17) & " " & T_Date & " ..."
+
+        SMoney.Text = TAccounts08(18) & " : " & tCodeR
+        Maden.ToolTipText = TAccounts08(19)
+        Daen.ToolTipText = TAccounts08(20)
+        RMaden.ToolTipText = TAccounts08(21)
+        RDaen.ToolTipText = TAccounts08(22)
+        RMaden1.ToolTipText = TAccounts08(33)
+        RDaen1.ToolTipText = TAccounts08(34)
+        RMaden2.ToolTipText = TAccounts08(35)
+        RDaen2.ToolTipText = TAccounts08(36)
+
+        P01.Text = LCommand(1)
+        P01.ToolTipText = LCommand(1)
+        P02.Text = LCommand(11)
+        P02.ToolTipText = LCommand(12)
+        P03.Text = LCommand(128)
+        P03.ToolTipText = LCommand(129)
+        P04.Text = LCommand(73)
+        P04.ToolTipText = LCommand(74)
+        P06.Text = LCommand(16)
+        P06.ToolTipText = LCommand(16)
+        P07.Text = LCommand(23)
+        P07.ToolTipText = LCommand(23)
+        P08.Text = LCommand(21)
+        P08.ToolTipText = LCommand(22)
+        P09.Text = LCommand(19)
+        P09.ToolTipText = LCommand(20)
+        P10.Text = LCommand(13)
+        P10.ToolTipText = LCommand(14)
+    End Sub
+
+    Private Sub Get_Fields()
+        On Error Resume Next
+        Serial_List.Items.Clear()
+        Serial_List.Items.Add("0")
+
+        Field_List.Items.Clear()
+        Width_List.Items.Clear()
+        Caption1_List.Items.Clear()
+        Caption2_List.Items.Clear()
+
+        ' UUID is always added first, with width 0, so it becomes the hidden column 0 that P04 and
+        ' Enter read as T_UUID.
+        Field_List.Items.Add("UUID")
+        Width_List.Items.Add("0")
+        Caption1_List.Items.Add("")
+        Caption2_List.Items.Add("")
+
+        ' Me.Tag selects the mode: field set 80 for detail rows, 81 for grouped rows.
+        If Not Me.Tag Then
+            Read_Records(STable, Serial_List, Field_List, Caption1_List, Caption2_List, Width_List, 80)
+        Else
+            Read_Records(STable, Serial_List, Field_List, Caption1_List, Caption2_List, Width_List, 81)
+        End If
+    End Sub
+
+    Private Sub Auto_Size()
+        On Error Resume Next
+        ' Get_Fields must run before Flex_Ref, which places STable in the SELECT list.
+        Get_Fields()
+        Me.Top = 20
+        Me.Left = 20
+        ' This leaves a 20-pixel margin inside the main window on each side.
+        Me.Width = FrmMain.ToolStrip1.Width - 40
+        Me.Height = FrmMain.Height - 40
+
+        C_Labels()
+    End Sub
+
+    Private Sub Me_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+        ' The eight total labels share the status strip equally. For example, a width of 1000
+        ' gives 125 each.
+        Maden.Width = CInt(SubTotal.Width / 8)
+        Daen.Width = CInt(SubTotal.Width / 8)
+        RMaden.Width = CInt(SubTotal.Width / 8)
+        RDaen.Width = CInt(SubTotal.Width / 8)
+        RMaden1.Width = CInt(SubTotal.Width / 8)
+        RDaen1.Width = CInt(SubTotal.Width / 8)
+        RMaden2.Width = CInt(SubTotal.Width / 8)
+        RDaen2.Width = CInt(SubTotal.Width / 8)
+    End Sub
+
+    Private Sub S_Enabled()
+        On Error Resume Next
+        If DG.RowCount > 0 Then
+            P04.Enabled = Users_CheckL(2)
+            P06.Enabled = Users_CheckL(158)
+            P09.Enabled = Users_CheckL(158)
+            P10.Enabled = Users_CheckL(153)
+        Else
+            P04.Enabled = False
+            P06.Enabled = False
+            P08.Enabled = False
+            P09.Enabled = False
+            P10.Enabled = False
+        End If
+        ' Grouped rows do not map to a single entry, so the open-entry and ledger buttons are
+        ' turned off.
+        If Me.Tag Then
+            P04.Enabled = False
+            P10.Enabled = False
+        End If
+
+        ' These two are set after the row-count branch and depend only on permission.
+        P03.Enabled = Users_CheckL(0)
+        P08.Enabled = Users_CheckL(0)
+
+        ' Copying to the clipboard follows the print permission.
+        If P06.Enabled Then
+            DG.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableWithAutoHeaderText
+        Else
+            DG.ClipboardCopyMode = DataGridViewClipboardCopyMode.Disable
+        End If
+    End Sub
+
+    Private Sub Flex_Ref()
+        On Error Resume Next
+        Me.Cursor = Cursors.WaitCursor
+
+        TempCon.Open()
+
+        ' Unbinding before DT1 is cleared and refilled stops the grid from tracking the table
+        ' while it changes.
+        DG.DataBindings.Clear()
+        DG.DataMember = ""
+        DG.ClearSelection()
+        DG.DataSource = Nothing
+
+        If Not Me.Tag Then
+            ' In detail mode TSFilter is appended after the WHERE condition, so it must be empty
+            ' or begin with its own connector. Only rows with [Number] > 0 are listed.
+            AAdapt = New OleDb.OleDbDataAdapter("SELECT [UUID], " & STable & " FROM [" & TableName & "] Where [Number] > 0" & TSFilter & " Order By [Code]", TempCon)
+        Else
+            ' In grouped mode one row is shown per [Money] and [NameR] pair, and TSFilter follows
+            ' Group By, so it must be empty or a HAVING clause. Column 0 then holds Max([SolM]),
+            ' not a UUID.
+            AAdapt = New OleDb.OleDbDataAdapter("SELECT Max([SolM]) AS SSolM, " & STable & " FROM [" & TableName & "] Where [NoName] = False Group By [Money], [NameR]" & TSFilter & " Order By Max([Code])", TempCon)
+
+        End If
+
+        ' Clearing keeps the columns but drops old rows, so Fill replaces the rows instead of
+        ' adding to them.
+        DT1.Clear()
+        AAdapt.Fill(DT1)
+
+        DG.DataSource = DT1
+        S_Enabled()
+        Flex_Size_Caption(DG, Serial_List, Caption2_List, Width_List, Caption1_List)
+
+        If DG.RowCount > 0 Then
+
+            If Not Me.Tag Then
+                If Users_Check(33) Then
+                    ' The Users_Check(33) setting decides whether amounts are multiplied or
+                    ' divided by [SolM]. For Maden 100 and SolM 3.75, the total is 375 when
+                    ' multiplied and 26.67 when divided, with Users_Digits = 2.
+                    AAdapt = New OleDb.OleDbDataAdapter("Select Sum([Maden] * [SolM]) AS SSMaden, Sum([Daen] * [SolM]) AS SSDaen, Sum([RMaden] * [SolM]) AS SSRMaden, Sum([RDaen] * [SolM]) AS SSRDaen, Sum([RMaden1] * [SolM]) AS SSRMaden1, Sum([RDaen1] * [SolM]) AS SSRDaen1, Sum([RMaden2] * [SolM]) AS SSRMaden2, Sum([RDaen2] * [SolM]) AS SSRDaen2 FROM [" & TableName & "] Where [NoName] = False" & TSFilter, TempCon)
+                    AAdapt.Fill(DS, TableName)
+                Else
+                    AAdapt = New OleDb.OleDbDataAdapter("Select Sum([Maden] / [SolM]) AS SSMaden, Sum([Daen] / [SolM]) AS SSDaen, Sum([RMaden] / [SolM]) AS SSRMaden, Sum([RDaen] / [SolM]) AS SSRDaen, Sum([RMaden1] / [SolM]) AS SSRMaden1, Sum([RDaen1] / [SolM]) AS SSRDaen1, Sum([RMaden2] / [SolM]) AS SSRMaden2, Sum([RDaen2] / [SolM]) AS SSRDaen2 FROM [" & TableName & "] Where [NoName] = False" & TSFilter, TempCon)
+                    AAdapt.Fill(DS, TableName)
+                End If
+            Else
+                If Users_Check(33) Then
+                    ' This wraps the grid query as a subquery and sums its S-prefixed columns, so
+                    ' STable for field set 81 must produce those aliases. Each group is converted
+                    ' by its Max([SolM]).
+                    AAdapt = New OleDb.OleDbDataAdapter("Select Sum([SMaden] * [SSolM]) AS SSMaden, Sum([SDaen] * [SSolM]) AS SSDaen, Sum([SRMaden] * [SSolM]) AS SSRMaden, Sum([SRDaen] * [SSolM]) AS SSRDaen, Sum([SRMaden1] * [SSolM]) AS SSRMaden1, Sum([SRDaen1] * [SSolM]) AS SSRDaen1, Sum([SRMaden2] * [SSolM]) AS SSRMaden2, Sum([SRDaen2] * [SSolM]) AS SSRDaen2 FROM (SELECT Max([SolM]) AS SSolM, " & STable & " FROM [" & TableName & "] Where [NoName] = False Group By [Money], [NameR]" & TSFilter & ")", TempCon)
+                    AAdapt.Fill(DS, TableName)
+                Else
+                    AAdapt = New OleDb.OleDbDataAdapter("Select Sum([SMaden] / [SSolM]) AS SSMaden, Sum([SDaen] / [SSolM]) AS SSDaen, Sum([SRMaden] / [SSolM]) AS SSRMaden, Sum([SRDaen] / [SSolM]) AS SSRDaen, Sum([SRMaden1] / [SSolM]) AS SSRMaden1, Sum([SRDaen1] / [SSolM]) AS SSRDaen1, Sum([SRMaden2] / [SSolM]) AS SSRMaden2, Sum([SRDaen2] / [SSolM]) AS SSRDaen2 FROM (SELECT Max([SolM]) AS SSolM, " & STable & " FROM [" & TableName & "] Where [NoName] = False Group By [Money], [NameR]" & TSFilter & ")", TempCon)
+                    AAdapt.Fill(DS, TableName)
+                End If
+            End If
+
+            ' Val turns an empty or DBNull sum into 0.
+            Maden.Text = TAccounts08(19) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0)("SSMaden").ToString), Users_Digits), Users_Format)
+            Daen.Text = TAccounts08(20) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0)("SSDaen").ToString), Users_Digits), Users_Format)
+            RMaden.Text = TAccounts08(21) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0)("SSRMaden").ToString), Users_Digits), Users_Format)
+            RDaen.Text = TAccounts08(22) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0)("SSRDaen").ToString), Users_Digits), Users_Format)
+            RMaden1.Text = TAccounts08(33) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0)("SSRMaden1").ToString), Users_Digits), Users_Format)
+            RDaen1.Text = TAccounts08(34) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0)("SSRDaen1").ToString), Users_Digits), Users_Format)
+            RMaden2.Text = TAccounts08(35) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0)("SSRMaden2").ToString), Users_Digits), Users_Format)
+            RDaen2.Text = TAccounts08(36) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0)("SSRDaen2").ToString), Users_Digits), Users_Format)
+            ' Without this, the next Fill into the same table would add a row, and Rows(0) would
+            ' still return the old totals.
+            DS.Clear()
+        Else
+            Maden.Text = TAccounts08(19) & " : 0"
+            Daen.Text = TAccounts08(20) & " : 0"
+            RMaden.Text = TAccounts08(21) & " : 0"
+            RDaen.Text = TAccounts08(22) & " : 0"
+            RMaden1.Text = TAccounts08(33) & " : 0"
+            RDaen1.Text = TAccounts08(34) & " : 0"
+            RMaden2.Text = TAccounts08(35) & " : 0"
+            RDaen2.Text = TAccounts08(36) & " : 0"
+        End If
+
+        TempCon.Close()
+
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub Me_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.Escape Then
+            Me.Close()
+        ElseIf e.KeyCode = Keys.F5 Then
+            Flex_Ref()
+        End If
+    End Sub
+
+    Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        ' The temp table name is read from TTi once, at load. FormClosing drops this same table.
+        TableName = TTi
+        Auto_Size()
+
+        TSFilter = ""
+        Flex_Ref()
+    End Sub
+
+    Private Sub Me_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        ' The connection is closed first, because opening an ADODB connection that is already open
+        ' raises an error.
+        If dbTemp.State = ADODB.ObjectStateEnum.adStateOpen Then dbTemp.Close()
+        dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Temp\Temp.mdb")
+        dbTemp.Execute("Drop table [" & TableName & "]")
+
+        dbTemp.Close()
+        DT1.Clear()
+    End Sub
+
+    Private Sub P01_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P01.Click
+        Me.Close()
+    End Sub
+
+    Private Sub P02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P02.Click
+        If Not Me.Tag Then
+            T_NumRec = 80
+            FrmFilterA.ShowDialog(Me)
+            If PassGo Then
+                TSFilter = SFilter
+                Flex_Ref()
+            End If
+        Else
+            T_NumRec = 81
+            FrmFilterA.ShowDialog(Me)
+            If PassGo Then
+                ' The first five characters of the filter are replaced with " HAVING ", because in
+                ' grouped mode the condition follows Group By.
+                If SFilter <> "" Then SFilter = " HAVING " & Mid(SFilter, 6, Len(SFilter))
+                ' SHaving gets its own HAVING only when SFilter is empty. Otherwise it is appended
+                ' after SFilter's HAVING.
+                If SFilter = "" And SHaving <> "" Then SHaving = " HAVING " & Mid(SHaving, 6, Len(SHaving))
+
+                TSFilter = SFilter & SHaving
+                Flex_Ref()
+            End If
+        End If
+
+    End Sub
+
+    Private Sub P03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P03.Click
+        If Not MsgBox(LMessage(234), MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then Exit Sub
+
+        ' Nothing is saved when Check_Sync(True) returns True.
+        If Check_Sync(True) Then Exit Sub
+
+        Open_Net()
+
+        History_Check(66, "", "", "")
+        ' T_Date is stored as three integers in the ACC_T row whose T_UUID is '-110': day in Num,
+        ' month in NumK, year in Amount.
+        DataUpDate("ACC_T", "[Num] = " & T_Date.Day & ", [NumK] = " & T_Date.Month & ", [Amount] = " & T_Date.Year, " Where [T_UUID] = '-110'", "", "", 0, False)
+
+        ' The in-memory quarter marker is updated to match the stored row.
+        Quarter1 = T_Date.Day
+        Quarter2 = T_Date.Month
+        Quarter3 = T_Date.Year
+
+        Close_Net()
+    End Sub
+
+    Private Sub P04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P04.Click, DG.MouseDoubleClick
+        On Error Resume Next
+        If Not Me.Tag Then
+            Dim Edit As New FrmANA01
+            DG.Focus()
+
+            ' Double-click also runs this handler even when P04 is disabled, so the editor
+            ' receives the permission as a flag.
+            New_Edit(0) = P04.Enabled
+            tCodeR = ""
+            T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
+            Is_Save(0) = False
+            GSearch(0) = ""
+            ' Users_Check(10) decides whether the editor opens modeless or modal.
+            If Users_Check(10) Then
+                Edit.Show(Me)
+            Else
+                Edit.ShowDialog(Me)
+            End If
+        End If
+    End Sub
+
+    Private Sub P06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P06.Click
+        Header = TAccounts08(32) & " - " & TAccounts08(16) & " " & F_Date & " " & TAccounts08(17) & " " & T_Date
+        ' Only the first four totals are printed in the footer.
+        Footer = Maden.Text & "    " & Daen.Text & "    " & RMaden.Text & "    " & RDaen.Text
+
+        ClassPrinterA.Print_DataGridView(DG)
+    End Sub
+
+    Private Sub P07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P07.Click
+        Flex_Ref()
+    End Sub
+
+    Private Sub P08_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P08.Click
+        If Not Me.Tag Then
+            T_NumRec = 80
+            FrmFixedA.ShowDialog(Me)
+        Else
+            T_NumRec = 81
+            FrmFixedA.ShowDialog(Me)
+        End If
+
+        If PassGo Then
+            ' The column choice may have changed, so the field lists are reloaded before the query
+            ' is rebuilt.
+            Get_Fields()
+            Flex_Ref()
+        End If
+    End Sub
+
+    Private Sub P09_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P09.Click
+        ExpExcelA.DG = DG
+        ExpExcelA.ViewHide = True
+
+        ExpExcelA.ShowDialog(Me)
+    End Sub
+
+    Private Sub P10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P10.Click
+        On Error Resume Next
+        If DG.RowCount > 0 Then
+            Dim Book As New FrmAAA11
+            DG.Focus()
+
+            ' Column 1 is the first field after the hidden UUID, and its value is passed on as
+            ' tCode.
+            tCode = DG.Item(1, DG.CurrentRow.Index).Value
+            If Users_Check(10) Then
+                Book.Show(Me)
+            Else
+                Book.ShowDialog(Me)
+            End If
+        End If
+    End Sub
+
+    Private Sub DG_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DG.KeyDown
+        On Error Resume Next
+        If e.KeyCode = Keys.Enter And DG.RowCount > 0 Then
+            e.SuppressKeyPress = True
+
+            If Not Me.Tag Then
+                Dim Edit As New FrmANA01
+
+                New_Edit(0) = P04.Enabled
+                tCodeR = ""
+                T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
+                Is_Save(0) = False
+                GSearch(0) = ""
+                If Users_Check(10) Then
+                    Edit.Show(Me)
+                Else
+                    Edit.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub DG_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting
+        DG.DefaultCellStyle.BackColor = Color.Yellow
+        DG.AlternatingRowsDefaultCellStyle.BackColor = Color.White
+    End Sub
+End Class

@@ -1,0 +1,373 @@
+Imports System.Data.OleDb
+Imports System.Drawing.Image
+Imports System.Drawing
+Imports System.Data.SqlClient
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class FrmANE4
+    Inherits System.Windows.Forms.Form
+
+    Dim Ok As Boolean
+    Dim i, Xi As Integer
+    Dim DataSet1 As New DataSet
+    Dim DataSet2 As New DataSet
+    Dim TableName As String = ""
+    Dim Width_List As New ListBox
+    Dim Field_List As New ListBox
+    Dim Caption1_List As New ListBox
+    Dim Caption2_List As New ListBox
+    Dim RMoney1 As String
+    Dim TMoney1 As String
+
+    Dim TSFilter As String
+    Dim STable As String
+
+
+    ''' <summary>
+    ''' These start at 0, so any running total must be reset before reuse or it adds onto earlier
+    ''' figures.
+    ''' </summary>
+    Dim SolM1, SolM, SumJ As Double
+    Dim LastCol As Integer 'Nama' a'khar soton marai dade sheodmi khali nah zarb shavad
+    Dim LastRow As Integer 'Nama' a'khar radife marai dade sheodmi khali nah zarb shavad
+    ''' <summary>
+    ''' This one adapter is created with the form and kept for its whole lifetime.
+    ''' </summary>
+    Dim DataRc As New OleDbDataAdapter
+    Dim NameKh, TMoney, RMoney, TSale As String
+
+    ''' <summary>
+    ''' InitializeComponent must run first. Until it does, every control field is Nothing and any
+    ''' code touching them would fail.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' Try/Finally makes sure the base form releases its handle even if disposing the component
+        ' container throws.
+        Try
+            ' InitializeComponent never creates a component container, so components stays Nothing
+            ' here and the check is what prevents a null reference.
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmANE4))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.P01 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P02 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P03 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator13 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P10 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator10 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P04 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P06 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P12 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P09 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P08 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator()
+        Me.P07 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.SMoney = New System.Windows.Forms.Label()
+        Me.DG = New System.Windows.Forms.DataGridView()
+        Me.SubTotal = New System.Windows.Forms.StatusStrip()
+        Me.Maden = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Daen = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Betwen = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Bar1 = New System.Windows.Forms.ToolStripProgressBar()
+        Me.ToolText = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.ToolStrip1.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SubTotal.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P01, Me.ToolStripSeparator1, Me.P02, Me.ToolStripSeparator2, Me.P03, Me.ToolStripSeparator13, Me.P10, Me.ToolStripSeparator10, Me.P04, Me.ToolStripSeparator5, Me.P06, Me.ToolStripSeparator6, Me.P12, Me.ToolStripSeparator12, Me.P09, Me.ToolStripSeparator7, Me.P08, Me.ToolStripSeparator8, Me.P07, Me.ToolStripSeparator3})
+        resources.ApplyResources(Me.ToolStrip1, "ToolStrip1")
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
+        '
+        'P01
+        '
+        resources.ApplyResources(Me.P01, "P01")
+        Me.P01.ForeColor = System.Drawing.Color.Purple
+        Me.P01.Name = "P01"
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        resources.ApplyResources(Me.ToolStripSeparator1, "ToolStripSeparator1")
+        '
+        'P02
+        '
+        resources.ApplyResources(Me.P02, "P02")
+        Me.P02.ForeColor = System.Drawing.Color.Purple
+        Me.P02.Name = "P02"
+        '
+        'ToolStripSeparator2
+        '
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
+        resources.ApplyResources(Me.ToolStripSeparator2, "ToolStripSeparator2")
+        '
+        'P03
+        '
+        resources.ApplyResources(Me.P03, "P03")
+        Me.P03.ForeColor = System.Drawing.Color.Purple
+        Me.P03.Name = "P03"
+        '
+        'ToolStripSeparator13
+        '
+        Me.ToolStripSeparator13.Name = "ToolStripSeparator13"
+        resources.ApplyResources(Me.ToolStripSeparator13, "ToolStripSeparator13")
+        '
+        'P10
+        '
+        resources.ApplyResources(Me.P10, "P10")
+        Me.P10.ForeColor = System.Drawing.Color.Purple
+        Me.P10.Name = "P10"
+        '
+        'ToolStripSeparator10
+        '
+        Me.ToolStripSeparator10.Name = "ToolStripSeparator10"
+        resources.ApplyResources(Me.ToolStripSeparator10, "ToolStripSeparator10")
+        '
+        'P04
+        '
+        resources.ApplyResources(Me.P04, "P04")
+        Me.P04.ForeColor = System.Drawing.Color.Purple
+        Me.P04.Name = "P04"
+        '
+        'ToolStripSeparator5
+        '
+        Me.ToolStripSeparator5.Name = "ToolStripSeparator5"
+        resources.ApplyResources(Me.ToolStripSeparator5, "ToolStripSeparator5")
+        '
+        'P06
+        '
+        resources.ApplyResources(Me.P06, "P06")
+        Me.P06.ForeColor = System.Drawing.Color.Purple
+        Me.P06.Name = "P06"
+        '
+        'ToolStripSeparator6
+        '
+        Me.ToolStripSeparator6.Name = "ToolStripSeparator6"
+        resources.ApplyResources(Me.ToolStripSeparator6, "ToolStripSeparator6")
+        '
+        'P12
+        '
+        resources.ApplyResources(Me.P12, "P12")
+        Me.P12.ForeColor = System.Drawing.Color.Purple
+        Me.P12.Name = "P12"
+        '
+        'ToolStripSeparator12
+        '
+        Me.ToolStripSeparator12.Name = "ToolStripSeparator12"
+        resources.ApplyResources(Me.ToolStripSeparator12, "ToolStripSeparator12")
+        '
+        'P09
+        '
+        resources.ApplyResources(Me.P09, "P09")
+        Me.P09.ForeColor = System.Drawing.Color.Purple
+        Me.P09.Name = "P09"
+        '
+        'ToolStripSeparator7
+        '
+        Me.ToolStripSeparator7.Name = "ToolStripSeparator7"
+        resources.ApplyResources(Me.ToolStripSeparator7, "ToolStripSeparator7")
+        '
+        'P08
+        '
+        resources.ApplyResources(Me.P08, "P08")
+        Me.P08.ForeColor = System.Drawing.Color.Purple
+        Me.P08.Name = "P08"
+        '
+        'ToolStripSeparator8
+        '
+        Me.ToolStripSeparator8.Name = "ToolStripSeparator8"
+        resources.ApplyResources(Me.ToolStripSeparator8, "ToolStripSeparator8")
+        '
+        'P07
+        '
+        resources.ApplyResources(Me.P07, "P07")
+        Me.P07.ForeColor = System.Drawing.Color.Purple
+        Me.P07.Name = "P07"
+        '
+        'ToolStripSeparator3
+        '
+        Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
+        resources.ApplyResources(Me.ToolStripSeparator3, "ToolStripSeparator3")
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.SMoney)
+        Me.GroupBox1.ForeColor = System.Drawing.Color.Purple
+        resources.ApplyResources(Me.GroupBox1, "GroupBox1")
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.TabStop = False
+        '
+        'SMoney
+        '
+        resources.ApplyResources(Me.SMoney, "SMoney")
+        Me.SMoney.ForeColor = System.Drawing.Color.Purple
+        Me.SMoney.Name = "SMoney"
+        '
+        'DG
+        '
+        Me.DG.AllowUserToAddRows = False
+        Me.DG.AllowUserToDeleteRows = False
+        DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
+        Me.DG.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle2.BackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle2.ForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
+        Me.DG.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle3.Font = New System.Drawing.Font("Tahoma", 9.0!)
+        DataGridViewCellStyle3.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.DefaultCellStyle = DataGridViewCellStyle3
+        Me.DG.EnableHeadersVisualStyles = False
+        resources.ApplyResources(Me.DG, "DG")
+        Me.DG.Name = "DG"
+        Me.DG.ReadOnly = True
+        Me.DG.RowHeadersVisible = False
+        Me.DG.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.RowTemplate.ReadOnly = True
+        Me.DG.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DG.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.DG.StandardTab = True
+        '
+        'SubTotal
+        '
+        Me.SubTotal.BackColor = System.Drawing.Color.Black
+        Me.SubTotal.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Maden, Me.Daen, Me.Betwen, Me.Bar1, Me.ToolText})
+        resources.ApplyResources(Me.SubTotal, "SubTotal")
+        Me.SubTotal.Name = "SubTotal"
+        Me.SubTotal.ShowItemToolTips = True
+        Me.SubTotal.SizingGrip = False
+        '
+        'Maden
+        '
+        resources.ApplyResources(Me.Maden, "Maden")
+        Me.Maden.AutoToolTip = True
+        Me.Maden.ForeColor = System.Drawing.Color.Yellow
+        Me.Maden.Name = "Maden"
+        '
+        'Daen
+        '
+        resources.ApplyResources(Me.Daen, "Daen")
+        Me.Daen.AutoToolTip = True
+        Me.Daen.ForeColor = System.Drawing.Color.Yellow
+        Me.Daen.Name = "Daen"
+        '
+        'Betwen
+        '
+        resources.ApplyResources(Me.Betwen, "Betwen")
+        Me.Betwen.ForeColor = System.Drawing.Color.White
+        Me.Betwen.Name = "Betwen"
+        '
+        'Bar1
+        '
+        Me.Bar1.Name = "Bar1"
+        resources.ApplyResources(Me.Bar1, "Bar1")
+        '
+        'ToolText
+        '
+        resources.ApplyResources(Me.ToolText, "ToolText")
+        Me.ToolText.ForeColor = System.Drawing.Color.White
+        Me.ToolText.Name = "ToolText"
+        '
+        'FrmANE4
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.Controls.Add(Me.SubTotal)
+        Me.Controls.Add(Me.DG)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.ToolStrip1)
+        Me.KeyPreview = True
+        Me.Name = "FrmANE4"
+        Me.ShowInTaskbar = False
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        Me.GroupBox1.ResumeLayout(False)
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SubTotal.ResumeLayout(False)
+        Me.SubTotal.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    ''' <summary>
+    ''' Assigning a new object to a WithEvents field moves any Handles-bound event handlers to that
+    ''' object.
+    ''' </summary>
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P01 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P02 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents SMoney As System.Windows.Forms.Label
+    Friend WithEvents DG As System.Windows.Forms.DataGridView
+    Friend WithEvents SubTotal As System.Windows.Forms.StatusStrip
+    Friend WithEvents Maden As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents P04 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P06 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P07 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P08 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P09 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents P10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents P12 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Daen As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents P03 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Betwen As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Bar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents ToolText As System.Windows.Forms.ToolStripStatusLabel
+End Class

@@ -1,0 +1,71 @@
+Partial Class FrmBNA1
+
+    Inherits System.Windows.Forms.Form
+
+
+    Friend WithEvents Label25 As Label
+    Friend WithEvents TypeG2 As ComboBox
+    Friend WithEvents Label27 As Label
+    Friend WithEvents TypeG1 As ComboBox
+    Friend WithEvents Label26 As Label
+    Friend WithEvents Gather As CheckBox
+    Friend WithEvents DG2 As DataGridView
+    Friend WithEvents Text2 As TextBox
+    Friend WithEvents ACombo2 As ComboBox
+    Friend WithEvents FNum2 As TextBox
+    Friend WithEvents NumNow2 As TextBox
+    Friend WithEvents NumIn2 As TextBox
+    Friend WithEvents NumOut2 As TextBox
+    Friend WithEvents Rased2 As TextBox
+    Friend WithEvents Rased1 As TextBox
+    Friend WithEvents NumNow1 As TextBox
+    Friend WithEvents NumIn1 As TextBox
+    Friend WithEvents NumOut1 As TextBox
+    Friend WithEvents CHK As CheckBox
+    Friend WithEvents SolRet As Label
+    Friend WithEvents Label84 As Label
+    Friend WithEvents Label83 As Label
+    Friend WithEvents Label82 As Label
+    Friend WithEvents Label81 As Label
+    Friend WithEvents CmdMove As Button
+    Friend WithEvents CmdPrice As Button
+    Friend WithEvents Cmd_Del As Button
+    Friend WithEvents Cmd_Photo As Button
+    Friend WithEvents CmdBarCode As Button
+    Friend WithEvents FlowLayoutPanel1 As FlowLayoutPanel
+    Friend WithEvents MoveLast As Button
+    Friend WithEvents MoveNext As Button
+    Friend WithEvents SFindText As TextBox
+    Friend WithEvents MovePrevious As Button
+    Friend WithEvents MoveFirst As Button
+    Friend WithEvents LColor As Label
+    Friend WithEvents ColorDialog1 As ColorDialog
+    Friend WithEvents Label85 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents CmdXls1 As Button
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents TabPage6 As TabPage
+    Friend WithEvents Text4 As TextBox
+    Friend WithEvents ACombo4 As ComboBox
+    Friend WithEvents DG4 As DataGridView
+    Friend WithEvents DefType As CheckBox
+    Friend WithEvents NoTK As ComboBox
+    Friend WithEvents Label88 As Label
+    Friend WithEvents Label89 As Label
+    Friend WithEvents Note As TextBox
+    Friend WithEvents Column1 As DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As DataGridViewTextBoxColumn
+    Friend WithEvents Column5 As DataGridViewTextBoxColumn
+    Friend WithEvents Column6 As DataGridViewTextBoxColumn
+    Friend WithEvents Column7 As DataGridViewTextBoxColumn
+    Friend WithEvents Column8 As DataGridViewTextBoxColumn
+    Friend WithEvents Column9 As DataGridViewTextBoxColumn
+    Friend WithEvents Column10 As DataGridViewTextBoxColumn
+    Friend WithEvents Column11 As DataGridViewTextBoxColumn
+    Friend WithEvents Column12 As DataGridViewTextBoxColumn
+    Friend WithEvents Column13 As DataGridViewTextBoxColumn
+    Friend WithEvents Column14 As DataGridViewTextBoxColumn
+    Friend WithEvents Column15 As DataGridViewTextBoxColumn
+End Class

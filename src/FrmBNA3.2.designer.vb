@@ -1,0 +1,56 @@
+Partial Class FrmBNA3
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents SDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Text1 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo1 As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdInsert As System.Windows.Forms.Button
+    Friend WithEvents CmdCopy As System.Windows.Forms.Button
+    Friend WithEvents CmdCut As System.Windows.Forms.Button
+    Friend WithEvents CmdPast As System.Windows.Forms.Button
+    Friend WithEvents CmdDel As System.Windows.Forms.Button
+    Friend WithEvents CmdFind As System.Windows.Forms.Button
+    Friend WithEvents Total As System.Windows.Forms.TextBox
+    Friend WithEvents SumNum As System.Windows.Forms.TextBox
+    Friend WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents NumInv As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents SName As System.Windows.Forms.TextBox
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents Note As System.Windows.Forms.TextBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Text2 As System.Windows.Forms.TextBox
+    Friend WithEvents SCode As System.Windows.Forms.TextBox
+    Friend WithEvents SolM As System.Windows.Forms.TextBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents SMoney As System.Windows.Forms.ComboBox
+    Friend WithEvents Label40 As Windows.Forms.Label
+    Friend WithEvents CmdMaster As Windows.Forms.Button
+    Friend WithEvents Label5 As Windows.Forms.Label
+    Friend WithEvents TDate1 As Windows.Forms.DateTimePicker
+    Friend WithEvents ACombo2 As Windows.Forms.ComboBox
+    Friend WithEvents Daen As Windows.Forms.TextBox
+    Friend WithEvents Betwen As Windows.Forms.TextBox
+    Friend WithEvents Maden As Windows.Forms.TextBox
+    Friend WithEvents CmdXls1 As Windows.Forms.Button
+    Friend WithEvents CmdQty As Windows.Forms.Button
+    Friend WithEvents CmdCMoney As Windows.Forms.Button
+    Friend WithEvents CmdXls As Windows.Forms.Button
+    Friend WithEvents CmdFields As Windows.Forms.Button
+    Friend WithEvents CmdRef As Windows.Forms.Button
+    Friend WithEvents SumKg As Windows.Forms.TextBox
+    Friend WithEvents DG1 As Windows.Forms.DataGridView
+    Friend WithEvents CmdNew As Windows.Forms.Button
+    Friend WithEvents DG2 As Windows.Forms.DataGridView
+    Friend WithEvents FlowLayoutPanel1 As Windows.Forms.FlowLayoutPanel
+    Friend WithEvents MoveLast As Windows.Forms.Button
+End Class

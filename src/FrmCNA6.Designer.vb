@@ -1,0 +1,190 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmCNA6
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmCNA6))
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.Note = New System.Windows.Forms.TextBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.SName = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.SCode = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.CmdExit = New System.Windows.Forms.Button()
+        Me.CmdSave = New System.Windows.Forms.Button()
+        Me.CmdNew = New System.Windows.Forms.Button()
+        Me.GroupBox1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.Note)
+        Me.GroupBox1.Controls.Add(Me.Label2)
+        Me.GroupBox1.Controls.Add(Me.SName)
+        Me.GroupBox1.Controls.Add(Me.Label1)
+        Me.GroupBox1.Controls.Add(Me.SCode)
+        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.Location = New System.Drawing.Point(11, 4)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(439, 118)
+        Me.GroupBox1.TabIndex = 0
+        Me.GroupBox1.TabStop = False
+        '
+        'Note
+        '
+        Me.Note.AccessibleDescription = "S"
+        Me.Note.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note.Location = New System.Drawing.Point(11, 80)
+        Me.Note.MaxLength = 80
+        Me.Note.Name = "Note"
+        Me.Note.Size = New System.Drawing.Size(330, 23)
+        Me.Note.TabIndex = 2
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.ForeColor = System.Drawing.Color.Navy
+        Me.Label2.Location = New System.Drawing.Point(344, 84)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(58, 13)
+        Me.Label2.TabIndex = 8
+        Me.Label2.Text = "ملاحظات : "
+        '
+        'SName
+        '
+        Me.SName.AccessibleDescription = "S"
+        Me.SName.AccessibleName = "K"
+        Me.SName.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SName.Location = New System.Drawing.Point(11, 51)
+        Me.SName.MaxLength = 50
+        Me.SName.Name = "SName"
+        Me.SName.Size = New System.Drawing.Size(330, 23)
+        Me.SName.TabIndex = 1
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.Navy
+        Me.Label1.Location = New System.Drawing.Point(344, 55)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(88, 13)
+        Me.Label1.TabIndex = 6
+        Me.Label1.Text = "إسم المستودع : "
+        '
+        'SCode
+        '
+        Me.SCode.AccessibleDescription = "S"
+        Me.SCode.AccessibleName = "K"
+        Me.SCode.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SCode.Location = New System.Drawing.Point(235, 22)
+        Me.SCode.MaxLength = 10
+        Me.SCode.Name = "SCode"
+        Me.SCode.Size = New System.Drawing.Size(106, 23)
+        Me.SCode.TabIndex = 0
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.ForeColor = System.Drawing.Color.Navy
+        Me.Label5.Location = New System.Drawing.Point(344, 26)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(81, 13)
+        Me.Label5.TabIndex = 4
+        Me.Label5.Text = "رمز المستودع : "
+        '
+        'CmdExit
+        '
+        Me.CmdExit.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdExit.Image = CType(resources.GetObject("CmdExit.Image"), System.Drawing.Image)
+        Me.CmdExit.Location = New System.Drawing.Point(11, 131)
+        Me.CmdExit.Name = "CmdExit"
+        Me.CmdExit.Size = New System.Drawing.Size(104, 28)
+        Me.CmdExit.TabIndex = 3
+        Me.CmdExit.Text = "إغلاق"
+        Me.CmdExit.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdExit.UseVisualStyleBackColor = True
+        '
+        'CmdSave
+        '
+        Me.CmdSave.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdSave.Image = CType(resources.GetObject("CmdSave.Image"), System.Drawing.Image)
+        Me.CmdSave.Location = New System.Drawing.Point(236, 131)
+        Me.CmdSave.Name = "CmdSave"
+        Me.CmdSave.Size = New System.Drawing.Size(104, 28)
+        Me.CmdSave.TabIndex = 2
+        Me.CmdSave.Text = "حفظ"
+        Me.CmdSave.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdSave.UseVisualStyleBackColor = True
+        '
+        'CmdNew
+        '
+        Me.CmdNew.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdNew.Image = CType(resources.GetObject("CmdNew.Image"), System.Drawing.Image)
+        Me.CmdNew.Location = New System.Drawing.Point(346, 131)
+        Me.CmdNew.Name = "CmdNew"
+        Me.CmdNew.Size = New System.Drawing.Size(104, 28)
+        Me.CmdNew.TabIndex = 1
+        Me.CmdNew.Text = "جديد"
+        Me.CmdNew.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdNew.UseVisualStyleBackColor = True
+        '
+        'FrmCNA6
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.ClientSize = New System.Drawing.Size(462, 169)
+        Me.Controls.Add(Me.CmdNew)
+        Me.Controls.Add(Me.CmdSave)
+        Me.Controls.Add(Me.CmdExit)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FrmCNA6"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.RightToLeftLayout = True
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "بطاقة المستودع ..."
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents SCode As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents CmdNew As System.Windows.Forms.Button
+    Friend WithEvents Note As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents SName As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,275 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmEAA2
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmEAA2))
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.SMoney = New System.Windows.Forms.ComboBox()
+        Me.SolM = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.FDate = New System.Windows.Forms.DateTimePicker()
+        Me.TDate = New System.Windows.Forms.DateTimePicker()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.SName = New System.Windows.Forms.Label()
+        Me.SCode = New System.Windows.Forms.TextBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.CmdOk = New System.Windows.Forms.Button()
+        Me.CmdCancel = New System.Windows.Forms.Button()
+        Me.GroupBox3 = New System.Windows.Forms.GroupBox()
+        Me.List2 = New System.Windows.Forms.CheckedListBox()
+        Me.List1 = New System.Windows.Forms.CheckedListBox()
+        Me.Check07 = New System.Windows.Forms.CheckBox()
+        Me.Check05 = New System.Windows.Forms.CheckBox()
+        Me.Check06 = New System.Windows.Forms.CheckBox()
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox()
+        Me.Check02 = New System.Windows.Forms.CheckBox()
+        Me.Check09 = New System.Windows.Forms.CheckBox()
+        Me.GroupBox1.SuspendLayout()
+        Me.GroupBox3.SuspendLayout()
+        Me.GroupBox2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.SMoney)
+        Me.GroupBox1.Controls.Add(Me.SolM)
+        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.Controls.Add(Me.Label4)
+        Me.GroupBox1.Controls.Add(Me.FDate)
+        Me.GroupBox1.Controls.Add(Me.TDate)
+        Me.GroupBox1.Controls.Add(Me.Label7)
+        Me.GroupBox1.Controls.Add(Me.Label8)
+        Me.GroupBox1.Controls.Add(Me.SName)
+        Me.GroupBox1.Controls.Add(Me.SCode)
+        Me.GroupBox1.Controls.Add(Me.Label3)
+        Me.GroupBox1.ForeColor = System.Drawing.Color.Purple
+        resources.ApplyResources(Me.GroupBox1, "GroupBox1")
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.TabStop = False
+        '
+        'SMoney
+        '
+        Me.SMoney.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        resources.ApplyResources(Me.SMoney, "SMoney")
+        Me.SMoney.FormattingEnabled = True
+        Me.SMoney.Name = "SMoney"
+        '
+        'SolM
+        '
+        resources.ApplyResources(Me.SolM, "SolM")
+        Me.SolM.Name = "SolM"
+        Me.SolM.TabStop = False
+        '
+        'Label5
+        '
+        resources.ApplyResources(Me.Label5, "Label5")
+        Me.Label5.ForeColor = System.Drawing.Color.Navy
+        Me.Label5.Name = "Label5"
+        '
+        'Label4
+        '
+        resources.ApplyResources(Me.Label4, "Label4")
+        Me.Label4.ForeColor = System.Drawing.Color.Navy
+        Me.Label4.Name = "Label4"
+        '
+        'FDate
+        '
+        resources.ApplyResources(Me.FDate, "FDate")
+        Me.FDate.CalendarForeColor = System.Drawing.Color.Navy
+        Me.FDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.FDate.Name = "FDate"
+        '
+        'TDate
+        '
+        resources.ApplyResources(Me.TDate, "TDate")
+        Me.TDate.CalendarForeColor = System.Drawing.Color.Navy
+        Me.TDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.TDate.Name = "TDate"
+        '
+        'Label7
+        '
+        resources.ApplyResources(Me.Label7, "Label7")
+        Me.Label7.ForeColor = System.Drawing.Color.Navy
+        Me.Label7.Name = "Label7"
+        '
+        'Label8
+        '
+        resources.ApplyResources(Me.Label8, "Label8")
+        Me.Label8.ForeColor = System.Drawing.Color.Navy
+        Me.Label8.Name = "Label8"
+        '
+        'SName
+        '
+        Me.SName.BackColor = System.Drawing.Color.Lavender
+        Me.SName.FlatStyle = System.Windows.Forms.FlatStyle.System
+        resources.ApplyResources(Me.SName, "SName")
+        Me.SName.ForeColor = System.Drawing.Color.Purple
+        Me.SName.Name = "SName"
+        '
+        'SCode
+        '
+        resources.ApplyResources(Me.SCode, "SCode")
+        Me.SCode.Name = "SCode"
+        '
+        'Label3
+        '
+        resources.ApplyResources(Me.Label3, "Label3")
+        Me.Label3.ForeColor = System.Drawing.Color.Navy
+        Me.Label3.Name = "Label3"
+        '
+        'CmdOk
+        '
+        resources.ApplyResources(Me.CmdOk, "CmdOk")
+        Me.CmdOk.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdOk.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.CmdOk.Name = "CmdOk"
+        Me.CmdOk.UseVisualStyleBackColor = True
+        '
+        'CmdCancel
+        '
+        resources.ApplyResources(Me.CmdCancel, "CmdCancel")
+        Me.CmdCancel.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.CmdCancel.Name = "CmdCancel"
+        Me.CmdCancel.UseVisualStyleBackColor = True
+        '
+        'GroupBox3
+        '
+        Me.GroupBox3.Controls.Add(Me.List2)
+        Me.GroupBox3.Controls.Add(Me.List1)
+        resources.ApplyResources(Me.GroupBox3, "GroupBox3")
+        Me.GroupBox3.Name = "GroupBox3"
+        Me.GroupBox3.TabStop = False
+        '
+        'List2
+        '
+        resources.ApplyResources(Me.List2, "List2")
+        Me.List2.ForeColor = System.Drawing.Color.Navy
+        Me.List2.FormattingEnabled = True
+        Me.List2.Name = "List2"
+        '
+        'List1
+        '
+        resources.ApplyResources(Me.List1, "List1")
+        Me.List1.ForeColor = System.Drawing.Color.Navy
+        Me.List1.FormattingEnabled = True
+        Me.List1.Name = "List1"
+        '
+        'Check07
+        '
+        resources.ApplyResources(Me.Check07, "Check07")
+        Me.Check07.ForeColor = System.Drawing.Color.Green
+        Me.Check07.Name = "Check07"
+        Me.Check07.UseVisualStyleBackColor = True
+        '
+        'Check05
+        '
+        resources.ApplyResources(Me.Check05, "Check05")
+        Me.Check05.ForeColor = System.Drawing.Color.Green
+        Me.Check05.Name = "Check05"
+        Me.Check05.UseVisualStyleBackColor = True
+        '
+        'Check06
+        '
+        resources.ApplyResources(Me.Check06, "Check06")
+        Me.Check06.ForeColor = System.Drawing.Color.Green
+        Me.Check06.Name = "Check06"
+        Me.Check06.UseVisualStyleBackColor = True
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.Controls.Add(Me.Check09)
+        Me.GroupBox2.Controls.Add(Me.Check07)
+        Me.GroupBox2.Controls.Add(Me.Check02)
+        Me.GroupBox2.Controls.Add(Me.Check05)
+        Me.GroupBox2.Controls.Add(Me.Check06)
+        resources.ApplyResources(Me.GroupBox2, "GroupBox2")
+        Me.GroupBox2.Name = "GroupBox2"
+        Me.GroupBox2.TabStop = False
+        '
+        'Check02
+        '
+        resources.ApplyResources(Me.Check02, "Check02")
+        Me.Check02.ForeColor = System.Drawing.Color.Green
+        Me.Check02.Name = "Check02"
+        Me.Check02.UseVisualStyleBackColor = True
+        '
+        'Check09
+        '
+        resources.ApplyResources(Me.Check09, "Check09")
+        Me.Check09.ForeColor = System.Drawing.Color.Green
+        Me.Check09.Name = "Check09"
+        Me.Check09.UseVisualStyleBackColor = True
+        '
+        'FrmEAA2
+        '
+        Me.AcceptButton = Me.CmdOk
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.CancelButton = Me.CmdCancel
+        Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.GroupBox3)
+        Me.Controls.Add(Me.CmdCancel)
+        Me.Controls.Add(Me.CmdOk)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.DoubleBuffered = True
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FrmEAA2"
+        Me.ShowInTaskbar = False
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.GroupBox3.ResumeLayout(False)
+        Me.GroupBox2.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents CmdOk As Button
+    Friend WithEvents CmdCancel As Button
+    Friend WithEvents SName As Label
+    Friend WithEvents SCode As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents FDate As DateTimePicker
+    Friend WithEvents TDate As DateTimePicker
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents SMoney As ComboBox
+    Friend WithEvents SolM As TextBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents List1 As CheckedListBox
+    Friend WithEvents Check02 As CheckBox
+    Friend WithEvents List2 As CheckedListBox
+    Friend WithEvents Check07 As CheckBox
+    Friend WithEvents Check05 As CheckBox
+    Friend WithEvents Check06 As CheckBox
+    Friend WithEvents Check09 As CheckBox
+End Class

@@ -1,0 +1,61 @@
+Partial Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents xLangMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuF8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HMenu7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuE1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator701 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuE2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator702 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuE3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator703 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuE4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuE5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator704 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuE6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator705 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuE7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ60 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ70 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI61 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI62 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI63 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI64 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI70 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI71 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI72 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ80 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ90 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator804 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuA45 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuB63 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuB64 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem40 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuB65 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuB66 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ50 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator802 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuZ501 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ503 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem42 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuZ504 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ505 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem43 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuZ502 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ506 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZ507 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem44 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuZ508 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem45 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuZ509 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA02 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA03 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA11 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA12 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA21 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA22 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator504 As System.Windows.Forms.ToolStripSeparator
+
+End Class

@@ -1,0 +1,977 @@
+Partial Class FrmQNA1
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmQNA1))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.NameD = New System.Windows.Forms.ComboBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Send = New System.Windows.Forms.CheckBox()
+        Me.SolM = New System.Windows.Forms.TextBox()
+        Me.SMoney = New System.Windows.Forms.ComboBox()
+        Me.SDate = New System.Windows.Forms.DateTimePicker()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.SNumRec = New System.Windows.Forms.TextBox()
+        Me.NumB = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.SP = New System.Windows.Forms.CheckBox()
+        Me.Audit = New System.Windows.Forms.CheckBox()
+        Me.CmdExit = New System.Windows.Forms.Button()
+        Me.CmdSave = New System.Windows.Forms.Button()
+        Me.CmdNew = New System.Windows.Forms.Button()
+        Me.DG = New System.Windows.Forms.DataGridView()
+        Me.Text1 = New System.Windows.Forms.TextBox()
+        Me.ACombo1 = New System.Windows.Forms.ComboBox()
+        Me.CmdInsert = New System.Windows.Forms.Button()
+        Me.CmdCopy = New System.Windows.Forms.Button()
+        Me.CmdCut = New System.Windows.Forms.Button()
+        Me.CmdPast = New System.Windows.Forms.Button()
+        Me.CmdDel = New System.Windows.Forms.Button()
+        Me.CmdFind = New System.Windows.Forms.Button()
+        Me.CmdXls = New System.Windows.Forms.Button()
+        Me.Maden = New System.Windows.Forms.TextBox()
+        Me.Daen = New System.Windows.Forms.TextBox()
+        Me.Betwen = New System.Windows.Forms.TextBox()
+        Me.GroupBox3 = New System.Windows.Forms.GroupBox()
+        Me.Note = New System.Windows.Forms.TextBox()
+        Me.Label24 = New System.Windows.Forms.Label()
+        Me.CmdPrint = New System.Windows.Forms.Button()
+        Me.CmdMaster = New System.Windows.Forms.Button()
+        Me.CmdRef = New System.Windows.Forms.Button()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.CmdXls1 = New System.Windows.Forms.Button()
+        Me.CmdFields = New System.Windows.Forms.Button()
+        Me.TDate = New System.Windows.Forms.DateTimePicker()
+        Me.PopMnu = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.EditAC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator()
+        Me.MoveAC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FlowLayoutPanel1 = New System.Windows.Forms.FlowLayoutPanel()
+        Me.MoveLast = New System.Windows.Forms.Button()
+        Me.MoveNext = New System.Windows.Forms.Button()
+        Me.SFindText = New System.Windows.Forms.TextBox()
+        Me.MovePrevious = New System.Windows.Forms.Button()
+        Me.MoveFirst = New System.Windows.Forms.Button()
+        Me.CMnu = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.EditLabel = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CmdImage = New System.Windows.Forms.Button()
+        Me.DGMaden = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGDaen = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGCode = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGName = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGCCode = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGCustomer = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.SGNote = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGMoney = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGSolM = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGType = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGSNumDoc = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGRMoney = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGDate = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGNumInv = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGNumDoc = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox3.SuspendLayout()
+        Me.PopMnu.SuspendLayout()
+        Me.FlowLayoutPanel1.SuspendLayout()
+        Me.CMnu.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox1.Controls.Add(Me.NameD)
+        Me.GroupBox1.Controls.Add(Me.Label3)
+        Me.GroupBox1.Controls.Add(Me.Send)
+        Me.GroupBox1.Controls.Add(Me.SolM)
+        Me.GroupBox1.Controls.Add(Me.SMoney)
+        Me.GroupBox1.Controls.Add(Me.SDate)
+        Me.GroupBox1.Controls.Add(Me.Label6)
+        Me.GroupBox1.Controls.Add(Me.SNumRec)
+        Me.GroupBox1.Controls.Add(Me.NumB)
+        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.Controls.Add(Me.Label4)
+        Me.GroupBox1.Controls.Add(Me.Label2)
+        Me.GroupBox1.Controls.Add(Me.Label1)
+        Me.GroupBox1.Controls.Add(Me.SP)
+        Me.GroupBox1.Controls.Add(Me.Audit)
+        Me.GroupBox1.Location = New System.Drawing.Point(11, 4)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(817, 82)
+        Me.GroupBox1.TabIndex = 0
+        Me.GroupBox1.TabStop = False
+        '
+        'NameD
+        '
+        Me.NameD.AccessibleDescription = "S"
+        Me.NameD.AccessibleName = "K"
+        Me.NameD.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.NameD.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.NameD.FormattingEnabled = True
+        Me.NameD.Location = New System.Drawing.Point(157, 47)
+        Me.NameD.MaxLength = 20
+        Me.NameD.Name = "NameD"
+        Me.NameD.Size = New System.Drawing.Size(106, 24)
+        Me.NameD.Sorted = True
+        Me.NameD.TabIndex = 5
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.ForeColor = System.Drawing.Color.Navy
+        Me.Label3.Location = New System.Drawing.Point(266, 51)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(66, 13)
+        Me.Label3.TabIndex = 70
+        Me.Label3.Text = "إسم الفرع : "
+        '
+        'Send
+        '
+        Me.Send.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Send.ForeColor = System.Drawing.Color.Purple
+        Me.Send.Location = New System.Drawing.Point(6, 59)
+        Me.Send.Name = "Send"
+        Me.Send.Size = New System.Drawing.Size(85, 17)
+        Me.Send.TabIndex = 8
+        Me.Send.TabStop = False
+        Me.Send.Text = "ترحيل السند"
+        Me.Send.UseVisualStyleBackColor = True
+        '
+        'SolM
+        '
+        Me.SolM.AccessibleDescription = "R"
+        Me.SolM.AccessibleName = "K"
+        Me.SolM.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SolM.Location = New System.Drawing.Point(391, 47)
+        Me.SolM.MaxLength = 12
+        Me.SolM.Name = "SolM"
+        Me.SolM.Size = New System.Drawing.Size(110, 23)
+        Me.SolM.TabIndex = 3
+        '
+        'SMoney
+        '
+        Me.SMoney.AccessibleDescription = "S"
+        Me.SMoney.AccessibleName = "K"
+        Me.SMoney.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.SMoney.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SMoney.FormattingEnabled = True
+        Me.SMoney.Location = New System.Drawing.Point(391, 18)
+        Me.SMoney.Name = "SMoney"
+        Me.SMoney.Size = New System.Drawing.Size(110, 24)
+        Me.SMoney.TabIndex = 2
+        '
+        'SDate
+        '
+        Me.SDate.AccessibleName = "K"
+        Me.SDate.CalendarFont = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.SDate.CalendarForeColor = System.Drawing.Color.Navy
+        Me.SDate.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.SDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.SDate.Location = New System.Drawing.Point(157, 18)
+        Me.SDate.Name = "SDate"
+        Me.SDate.Size = New System.Drawing.Size(106, 23)
+        Me.SDate.TabIndex = 4
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.ForeColor = System.Drawing.Color.Navy
+        Me.Label6.Location = New System.Drawing.Point(266, 22)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(69, 13)
+        Me.Label6.TabIndex = 11
+        Me.Label6.Text = "تاريخ السند : "
+        '
+        'SNumRec
+        '
+        Me.SNumRec.AccessibleDescription = "S"
+        Me.SNumRec.AccessibleName = "K"
+        Me.SNumRec.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.SNumRec.BackColor = System.Drawing.Color.White
+        Me.SNumRec.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SNumRec.ForeColor = System.Drawing.Color.Red
+        Me.SNumRec.Location = New System.Drawing.Point(632, 47)
+        Me.SNumRec.MaxLength = 15
+        Me.SNumRec.Name = "SNumRec"
+        Me.SNumRec.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.SNumRec.Size = New System.Drawing.Size(110, 23)
+        Me.SNumRec.TabIndex = 1
+        Me.SNumRec.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'NumB
+        '
+        Me.NumB.AccessibleDescription = "N"
+        Me.NumB.AccessibleName = ""
+        Me.NumB.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumB.BackColor = System.Drawing.Color.White
+        Me.NumB.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.NumB.ForeColor = System.Drawing.Color.Teal
+        Me.NumB.Location = New System.Drawing.Point(632, 18)
+        Me.NumB.MaxLength = 10
+        Me.NumB.Name = "NumB"
+        Me.NumB.ReadOnly = True
+        Me.NumB.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.NumB.Size = New System.Drawing.Size(110, 23)
+        Me.NumB.TabIndex = 0
+        Me.NumB.TabStop = False
+        Me.NumB.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.Label5.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.ForeColor = System.Drawing.Color.Navy
+        Me.Label5.Location = New System.Drawing.Point(504, 22)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(69, 13)
+        Me.Label5.TabIndex = 4
+        Me.Label5.Text = "نوع العملة : "
+        Me.ToolTip1.SetToolTip(Me.Label5, "قائمة العملات")
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.ForeColor = System.Drawing.Color.Navy
+        Me.Label4.Location = New System.Drawing.Point(504, 51)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(73, 13)
+        Me.Label4.TabIndex = 3
+        Me.Label4.Text = "سعر التعادل : "
+        '
+        'Label2
+        '
+        Me.Label2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label2.AutoSize = True
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.ForeColor = System.Drawing.Color.Navy
+        Me.Label2.Location = New System.Drawing.Point(745, 51)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(63, 13)
+        Me.Label2.TabIndex = 1
+        Me.Label2.Tag = "16"
+        Me.Label2.Text = "رقم كيفي : "
+        '
+        'Label1
+        '
+        Me.Label1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label1.AutoSize = True
+        Me.Label1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.Navy
+        Me.Label1.Location = New System.Drawing.Point(745, 22)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(65, 13)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "رقم السند : "
+        '
+        'SP
+        '
+        Me.SP.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.SP.ForeColor = System.Drawing.Color.Purple
+        Me.SP.Location = New System.Drawing.Point(6, 13)
+        Me.SP.Name = "SP"
+        Me.SP.Size = New System.Drawing.Size(85, 17)
+        Me.SP.TabIndex = 6
+        Me.SP.TabStop = False
+        Me.SP.Text = "سند خاص"
+        Me.SP.UseVisualStyleBackColor = True
+        '
+        'Audit
+        '
+        Me.Audit.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Audit.ForeColor = System.Drawing.Color.Purple
+        Me.Audit.Location = New System.Drawing.Point(6, 36)
+        Me.Audit.Name = "Audit"
+        Me.Audit.Size = New System.Drawing.Size(85, 17)
+        Me.Audit.TabIndex = 7
+        Me.Audit.TabStop = False
+        Me.Audit.Text = "سند مدقق"
+        Me.Audit.UseVisualStyleBackColor = True
+        '
+        'CmdExit
+        '
+        Me.CmdExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.CmdExit.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdExit.Image = CType(resources.GetObject("CmdExit.Image"), System.Drawing.Image)
+        Me.CmdExit.Location = New System.Drawing.Point(11, 460)
+        Me.CmdExit.Name = "CmdExit"
+        Me.CmdExit.Size = New System.Drawing.Size(104, 28)
+        Me.CmdExit.TabIndex = 22
+        Me.CmdExit.Text = "إغلاق"
+        Me.CmdExit.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdExit.UseVisualStyleBackColor = True
+        '
+        'CmdSave
+        '
+        Me.CmdSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdSave.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdSave.Image = CType(resources.GetObject("CmdSave.Image"), System.Drawing.Image)
+        Me.CmdSave.Location = New System.Drawing.Point(504, 460)
+        Me.CmdSave.Name = "CmdSave"
+        Me.CmdSave.Size = New System.Drawing.Size(104, 28)
+        Me.CmdSave.TabIndex = 19
+        Me.CmdSave.Text = "حفظ"
+        Me.CmdSave.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdSave.UseVisualStyleBackColor = True
+        '
+        'CmdNew
+        '
+        Me.CmdNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdNew.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdNew.Image = CType(resources.GetObject("CmdNew.Image"), System.Drawing.Image)
+        Me.CmdNew.Location = New System.Drawing.Point(614, 460)
+        Me.CmdNew.Name = "CmdNew"
+        Me.CmdNew.Size = New System.Drawing.Size(104, 28)
+        Me.CmdNew.TabIndex = 18
+        Me.CmdNew.Text = "جديد"
+        Me.CmdNew.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdNew.UseVisualStyleBackColor = True
+        '
+        'DG
+        '
+        Me.DG.AllowUserToAddRows = False
+        Me.DG.AllowUserToDeleteRows = False
+        Me.DG.AllowUserToOrderColumns = True
+        DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
+        Me.DG.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.DG.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle2.BackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle2.ForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
+        Me.DG.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DG.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DGMaden, Me.DGDaen, Me.DGCode, Me.DGName, Me.DGCCode, Me.DGCustomer, Me.SGNote, Me.DGMoney, Me.DGSolM, Me.DGType, Me.DGSNumDoc, Me.DGRMoney, Me.DGDate, Me.DGNumInv, Me.DGNumDoc, Me.Column1, Me.Column2, Me.Column3})
+        DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle3.Font = New System.Drawing.Font("Tahoma", 9.0!)
+        DataGridViewCellStyle3.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.DefaultCellStyle = DataGridViewCellStyle3
+        Me.DG.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.DG.EnableHeadersVisualStyles = False
+        Me.DG.Location = New System.Drawing.Point(11, 117)
+        Me.DG.MultiSelect = False
+        Me.DG.Name = "DG"
+        DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle4.BackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle4.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        DataGridViewCellStyle4.ForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.RowHeadersDefaultCellStyle = DataGridViewCellStyle4
+        Me.DG.RowHeadersWidth = 50
+        Me.DG.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.RowTemplate.ReadOnly = True
+        Me.DG.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DG.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect
+        Me.DG.Size = New System.Drawing.Size(817, 244)
+        Me.DG.StandardTab = True
+        Me.DG.TabIndex = 1
+        '
+        'Text1
+        '
+        Me.Text1.AccessibleDescription = "S"
+        Me.Text1.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Text1.Location = New System.Drawing.Point(24, 177)
+        Me.Text1.MaxLength = 50
+        Me.Text1.Name = "Text1"
+        Me.Text1.Size = New System.Drawing.Size(106, 22)
+        Me.Text1.TabIndex = 3
+        Me.Text1.Visible = False
+        '
+        'ACombo1
+        '
+        Me.ACombo1.AccessibleDescription = "S"
+        Me.ACombo1.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.ACombo1.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        Me.ACombo1.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ACombo1.FormattingEnabled = True
+        Me.ACombo1.Location = New System.Drawing.Point(24, 149)
+        Me.ACombo1.Name = "ACombo1"
+        Me.ACombo1.Size = New System.Drawing.Size(106, 22)
+        Me.ACombo1.Sorted = True
+        Me.ACombo1.TabIndex = 2
+        Me.ACombo1.Visible = False
+        '
+        'CmdInsert
+        '
+        Me.CmdInsert.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdInsert.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdInsert.Image = CType(resources.GetObject("CmdInsert.Image"), System.Drawing.Image)
+        Me.CmdInsert.Location = New System.Drawing.Point(787, 368)
+        Me.CmdInsert.Name = "CmdInsert"
+        Me.CmdInsert.Size = New System.Drawing.Size(41, 28)
+        Me.CmdInsert.TabIndex = 4
+        Me.ToolTip1.SetToolTip(Me.CmdInsert, "إدراج سطر جديد")
+        Me.CmdInsert.UseVisualStyleBackColor = True
+        '
+        'CmdCopy
+        '
+        Me.CmdCopy.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdCopy.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdCopy.Image = CType(resources.GetObject("CmdCopy.Image"), System.Drawing.Image)
+        Me.CmdCopy.Location = New System.Drawing.Point(740, 368)
+        Me.CmdCopy.Name = "CmdCopy"
+        Me.CmdCopy.Size = New System.Drawing.Size(41, 28)
+        Me.CmdCopy.TabIndex = 5
+        Me.ToolTip1.SetToolTip(Me.CmdCopy, "نسخ سطر - F5")
+        Me.CmdCopy.UseVisualStyleBackColor = True
+        '
+        'CmdCut
+        '
+        Me.CmdCut.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdCut.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdCut.Image = CType(resources.GetObject("CmdCut.Image"), System.Drawing.Image)
+        Me.CmdCut.Location = New System.Drawing.Point(693, 368)
+        Me.CmdCut.Name = "CmdCut"
+        Me.CmdCut.Size = New System.Drawing.Size(41, 28)
+        Me.CmdCut.TabIndex = 6
+        Me.ToolTip1.SetToolTip(Me.CmdCut, "قص سطر - F6")
+        Me.CmdCut.UseVisualStyleBackColor = True
+        '
+        'CmdPast
+        '
+        Me.CmdPast.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdPast.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdPast.Image = CType(resources.GetObject("CmdPast.Image"), System.Drawing.Image)
+        Me.CmdPast.Location = New System.Drawing.Point(646, 368)
+        Me.CmdPast.Name = "CmdPast"
+        Me.CmdPast.Size = New System.Drawing.Size(41, 28)
+        Me.CmdPast.TabIndex = 7
+        Me.ToolTip1.SetToolTip(Me.CmdPast, "لصق سطر - F7")
+        Me.CmdPast.UseVisualStyleBackColor = True
+        '
+        'CmdDel
+        '
+        Me.CmdDel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdDel.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdDel.Image = CType(resources.GetObject("CmdDel.Image"), System.Drawing.Image)
+        Me.CmdDel.Location = New System.Drawing.Point(599, 368)
+        Me.CmdDel.Name = "CmdDel"
+        Me.CmdDel.Size = New System.Drawing.Size(41, 28)
+        Me.CmdDel.TabIndex = 8
+        Me.ToolTip1.SetToolTip(Me.CmdDel, "حذف سطر - F8")
+        Me.CmdDel.UseVisualStyleBackColor = True
+        '
+        'CmdFind
+        '
+        Me.CmdFind.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdFind.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdFind.Image = CType(resources.GetObject("CmdFind.Image"), System.Drawing.Image)
+        Me.CmdFind.Location = New System.Drawing.Point(552, 368)
+        Me.CmdFind.Name = "CmdFind"
+        Me.CmdFind.Size = New System.Drawing.Size(41, 28)
+        Me.CmdFind.TabIndex = 9
+        Me.ToolTip1.SetToolTip(Me.CmdFind, "بحث - بحث عن التالي - F11")
+        Me.CmdFind.UseVisualStyleBackColor = True
+        '
+        'CmdXls
+        '
+        Me.CmdXls.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdXls.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdXls.Image = CType(resources.GetObject("CmdXls.Image"), System.Drawing.Image)
+        Me.CmdXls.Location = New System.Drawing.Point(505, 368)
+        Me.CmdXls.Name = "CmdXls"
+        Me.CmdXls.Size = New System.Drawing.Size(41, 28)
+        Me.CmdXls.TabIndex = 10
+        Me.ToolTip1.SetToolTip(Me.CmdXls, "استيراد من إكسيل")
+        Me.CmdXls.UseVisualStyleBackColor = True
+        '
+        'Maden
+        '
+        Me.Maden.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.Maden.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Maden.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Maden.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Maden.ForeColor = System.Drawing.Color.Purple
+        Me.Maden.Location = New System.Drawing.Point(11, 371)
+        Me.Maden.MaxLength = 12
+        Me.Maden.Name = "Maden"
+        Me.Maden.ReadOnly = True
+        Me.Maden.Size = New System.Drawing.Size(139, 23)
+        Me.Maden.TabIndex = 15
+        Me.Maden.TabStop = False
+        Me.Maden.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ToolTip1.SetToolTip(Me.Maden, "مجموع مدين")
+        '
+        'Daen
+        '
+        Me.Daen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.Daen.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Daen.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Daen.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Daen.ForeColor = System.Drawing.Color.Purple
+        Me.Daen.Location = New System.Drawing.Point(156, 371)
+        Me.Daen.MaxLength = 12
+        Me.Daen.Name = "Daen"
+        Me.Daen.ReadOnly = True
+        Me.Daen.Size = New System.Drawing.Size(139, 23)
+        Me.Daen.TabIndex = 14
+        Me.Daen.TabStop = False
+        Me.Daen.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ToolTip1.SetToolTip(Me.Daen, "مجموع دائن")
+        '
+        'Betwen
+        '
+        Me.Betwen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.Betwen.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Betwen.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Betwen.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Betwen.ForeColor = System.Drawing.Color.Purple
+        Me.Betwen.Location = New System.Drawing.Point(301, 371)
+        Me.Betwen.MaxLength = 12
+        Me.Betwen.Name = "Betwen"
+        Me.Betwen.ReadOnly = True
+        Me.Betwen.Size = New System.Drawing.Size(139, 23)
+        Me.Betwen.TabIndex = 13
+        Me.Betwen.TabStop = False
+        Me.Betwen.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ToolTip1.SetToolTip(Me.Betwen, "الفرق")
+        '
+        'GroupBox3
+        '
+        Me.GroupBox3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox3.Controls.Add(Me.Note)
+        Me.GroupBox3.Controls.Add(Me.Label24)
+        Me.GroupBox3.Location = New System.Drawing.Point(11, 399)
+        Me.GroupBox3.Name = "GroupBox3"
+        Me.GroupBox3.Size = New System.Drawing.Size(817, 52)
+        Me.GroupBox3.TabIndex = 16
+        Me.GroupBox3.TabStop = False
+        '
+        'Note
+        '
+        Me.Note.AccessibleDescription = "S"
+        Me.Note.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Note.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note.Location = New System.Drawing.Point(11, 18)
+        Me.Note.MaxLength = 255
+        Me.Note.Name = "Note"
+        Me.Note.Size = New System.Drawing.Size(737, 23)
+        Me.Note.TabIndex = 0
+        '
+        'Label24
+        '
+        Me.Label24.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label24.AutoSize = True
+        Me.Label24.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label24.ForeColor = System.Drawing.Color.Navy
+        Me.Label24.Location = New System.Drawing.Point(751, 22)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(58, 13)
+        Me.Label24.TabIndex = 12
+        Me.Label24.Tag = "28"
+        Me.Label24.Text = "ملاحظات : "
+        '
+        'CmdPrint
+        '
+        Me.CmdPrint.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdPrint.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdPrint.Image = CType(resources.GetObject("CmdPrint.Image"), System.Drawing.Image)
+        Me.CmdPrint.Location = New System.Drawing.Point(724, 460)
+        Me.CmdPrint.Name = "CmdPrint"
+        Me.CmdPrint.Size = New System.Drawing.Size(104, 28)
+        Me.CmdPrint.TabIndex = 17
+        Me.CmdPrint.Text = "طباعة"
+        Me.CmdPrint.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdPrint.UseVisualStyleBackColor = True
+        '
+        'CmdMaster
+        '
+        Me.CmdMaster.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdMaster.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdMaster.Location = New System.Drawing.Point(504, 460)
+        Me.CmdMaster.Name = "CmdMaster"
+        Me.CmdMaster.Size = New System.Drawing.Size(104, 28)
+        Me.CmdMaster.TabIndex = 19
+        Me.CmdMaster.Text = "أساس السند"
+        Me.CmdMaster.UseVisualStyleBackColor = True
+        '
+        'CmdRef
+        '
+        Me.CmdRef.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdRef.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdRef.Image = CType(resources.GetObject("CmdRef.Image"), System.Drawing.Image)
+        Me.CmdRef.Location = New System.Drawing.Point(394, 460)
+        Me.CmdRef.Name = "CmdRef"
+        Me.CmdRef.Size = New System.Drawing.Size(104, 28)
+        Me.CmdRef.TabIndex = 20
+        Me.CmdRef.Text = "تحديث"
+        Me.CmdRef.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdRef.UseVisualStyleBackColor = True
+        '
+        'ToolTip1
+        '
+        Me.ToolTip1.IsBalloon = True
+        Me.ToolTip1.OwnerDraw = True
+        Me.ToolTip1.ShowAlways = True
+        Me.ToolTip1.StripAmpersands = True
+        '
+        'CmdXls1
+        '
+        Me.CmdXls1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdXls1.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdXls1.Image = CType(resources.GetObject("CmdXls1.Image"), System.Drawing.Image)
+        Me.CmdXls1.Location = New System.Drawing.Point(458, 368)
+        Me.CmdXls1.Name = "CmdXls1"
+        Me.CmdXls1.Size = New System.Drawing.Size(41, 28)
+        Me.CmdXls1.TabIndex = 11
+        Me.ToolTip1.SetToolTip(Me.CmdXls1, "تصدير إلى إكسيل")
+        Me.CmdXls1.UseVisualStyleBackColor = True
+        '
+        'CmdFields
+        '
+        Me.CmdFields.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdFields.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdFields.Image = CType(resources.GetObject("CmdFields.Image"), System.Drawing.Image)
+        Me.CmdFields.Location = New System.Drawing.Point(411, 368)
+        Me.CmdFields.Name = "CmdFields"
+        Me.CmdFields.Size = New System.Drawing.Size(41, 28)
+        Me.CmdFields.TabIndex = 12
+        Me.ToolTip1.SetToolTip(Me.CmdFields, "ضبط الحقول")
+        Me.CmdFields.UseVisualStyleBackColor = True
+        '
+        'TDate
+        '
+        Me.TDate.CalendarFont = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.TDate.CalendarForeColor = System.Drawing.Color.Navy
+        Me.TDate.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.TDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.TDate.Location = New System.Drawing.Point(24, 205)
+        Me.TDate.Name = "TDate"
+        Me.TDate.Size = New System.Drawing.Size(106, 23)
+        Me.TDate.TabIndex = 3
+        Me.TDate.Visible = False
+        '
+        'PopMnu
+        '
+        Me.PopMnu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditAC, Me.ToolStripSeparator12, Me.MoveAC})
+        Me.PopMnu.Name = "ContextMenuStrip1"
+        Me.PopMnu.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.PopMnu.Size = New System.Drawing.Size(165, 54)
+        '
+        'EditAC
+        '
+        Me.EditAC.Name = "EditAC"
+        Me.EditAC.Size = New System.Drawing.Size(164, 22)
+        Me.EditAC.Text = "فتح بطاقة الحساب"
+        '
+        'ToolStripSeparator12
+        '
+        Me.ToolStripSeparator12.Name = "ToolStripSeparator12"
+        Me.ToolStripSeparator12.Size = New System.Drawing.Size(161, 6)
+        '
+        'MoveAC
+        '
+        Me.MoveAC.Name = "MoveAC"
+        Me.MoveAC.Size = New System.Drawing.Size(164, 22)
+        Me.MoveAC.Text = "حركة حساب محدد"
+        '
+        'FlowLayoutPanel1
+        '
+        Me.FlowLayoutPanel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveLast)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveNext)
+        Me.FlowLayoutPanel1.Controls.Add(Me.SFindText)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MovePrevious)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveFirst)
+        Me.FlowLayoutPanel1.Location = New System.Drawing.Point(550, 88)
+        Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
+        Me.FlowLayoutPanel1.Size = New System.Drawing.Size(281, 25)
+        Me.FlowLayoutPanel1.TabIndex = 101
+        '
+        'MoveLast
+        '
+        Me.MoveLast.BackgroundImage = CType(resources.GetObject("MoveLast.BackgroundImage"), System.Drawing.Image)
+        Me.MoveLast.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.MoveLast.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.MoveLast.Location = New System.Drawing.Point(238, 3)
+        Me.MoveLast.Name = "MoveLast"
+        Me.MoveLast.Size = New System.Drawing.Size(40, 22)
+        Me.MoveLast.TabIndex = 3
+        Me.MoveLast.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveLast.UseVisualStyleBackColor = True
+        '
+        'MoveNext
+        '
+        Me.MoveNext.BackgroundImage = CType(resources.GetObject("MoveNext.BackgroundImage"), System.Drawing.Image)
+        Me.MoveNext.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.MoveNext.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.MoveNext.Location = New System.Drawing.Point(192, 3)
+        Me.MoveNext.Name = "MoveNext"
+        Me.MoveNext.Size = New System.Drawing.Size(40, 22)
+        Me.MoveNext.TabIndex = 2
+        Me.MoveNext.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveNext.UseVisualStyleBackColor = True
+        '
+        'SFindText
+        '
+        Me.SFindText.BackColor = System.Drawing.SystemColors.Window
+        Me.SFindText.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.SFindText.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SFindText.Location = New System.Drawing.Point(95, 3)
+        Me.SFindText.MaxLength = 0
+        Me.SFindText.Name = "SFindText"
+        Me.SFindText.ReadOnly = True
+        Me.SFindText.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.SFindText.Size = New System.Drawing.Size(91, 20)
+        Me.SFindText.TabIndex = 4
+        Me.SFindText.TabStop = False
+        Me.SFindText.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'MovePrevious
+        '
+        Me.MovePrevious.BackgroundImage = CType(resources.GetObject("MovePrevious.BackgroundImage"), System.Drawing.Image)
+        Me.MovePrevious.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.MovePrevious.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.MovePrevious.Location = New System.Drawing.Point(49, 3)
+        Me.MovePrevious.Name = "MovePrevious"
+        Me.MovePrevious.Size = New System.Drawing.Size(40, 22)
+        Me.MovePrevious.TabIndex = 1
+        Me.MovePrevious.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MovePrevious.UseVisualStyleBackColor = True
+        '
+        'MoveFirst
+        '
+        Me.MoveFirst.BackgroundImage = CType(resources.GetObject("MoveFirst.BackgroundImage"), System.Drawing.Image)
+        Me.MoveFirst.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.MoveFirst.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.MoveFirst.Location = New System.Drawing.Point(3, 3)
+        Me.MoveFirst.Name = "MoveFirst"
+        Me.MoveFirst.Size = New System.Drawing.Size(40, 22)
+        Me.MoveFirst.TabIndex = 0
+        Me.MoveFirst.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveFirst.UseVisualStyleBackColor = True
+        '
+        'CMnu
+        '
+        Me.CMnu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditLabel})
+        Me.CMnu.Name = "ContextMenuStrip1"
+        Me.CMnu.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.CMnu.Size = New System.Drawing.Size(153, 26)
+        '
+        'EditLabel
+        '
+        Me.EditLabel.Name = "EditLabel"
+        Me.EditLabel.Size = New System.Drawing.Size(152, 22)
+        Me.EditLabel.Text = "تغيير إسم الحقل"
+        '
+        'CmdImage
+        '
+        Me.CmdImage.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.CmdImage.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdImage.Location = New System.Drawing.Point(121, 460)
+        Me.CmdImage.Name = "CmdImage"
+        Me.CmdImage.Size = New System.Drawing.Size(100, 28)
+        Me.CmdImage.TabIndex = 21
+        Me.CmdImage.Text = "مستندات مرفقة"
+        Me.CmdImage.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdImage.UseVisualStyleBackColor = True
+        '
+        'DGMaden
+        '
+        DataGridViewCellStyle5.NullValue = Nothing
+        Me.DGMaden.DefaultCellStyle = DataGridViewCellStyle5
+        Me.DGMaden.HeaderText = "مدين"
+        Me.DGMaden.Name = "DGMaden"
+        Me.DGMaden.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGDaen
+        '
+        DataGridViewCellStyle6.NullValue = Nothing
+        Me.DGDaen.DefaultCellStyle = DataGridViewCellStyle6
+        Me.DGDaen.HeaderText = "دائن"
+        Me.DGDaen.Name = "DGDaen"
+        Me.DGDaen.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGCode
+        '
+        Me.DGCode.HeaderText = "رمز الحساب"
+        Me.DGCode.Name = "DGCode"
+        Me.DGCode.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGName
+        '
+        Me.DGName.HeaderText = "إسم الحساب"
+        Me.DGName.Name = "DGName"
+        Me.DGName.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGCCode
+        '
+        Me.DGCCode.HeaderText = "رمز المركز"
+        Me.DGCCode.Name = "DGCCode"
+        Me.DGCCode.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGCustomer
+        '
+        Me.DGCustomer.HeaderText = "إسم المركز"
+        Me.DGCustomer.Name = "DGCustomer"
+        Me.DGCustomer.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'SGNote
+        '
+        Me.SGNote.HeaderText = "البيــــــــان"
+        Me.SGNote.Name = "SGNote"
+        Me.SGNote.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGMoney
+        '
+        Me.DGMoney.HeaderText = "نوع العملة"
+        Me.DGMoney.Name = "DGMoney"
+        Me.DGMoney.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGSolM
+        '
+        Me.DGSolM.HeaderText = "سعر التعادل"
+        Me.DGSolM.Name = "DGSolM"
+        Me.DGSolM.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGType
+        '
+        Me.DGType.HeaderText = "نوع المستند"
+        Me.DGType.Name = "DGType"
+        Me.DGType.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGSNumDoc
+        '
+        Me.DGSNumDoc.HeaderText = "رقم المستند"
+        Me.DGSNumDoc.Name = "DGSNumDoc"
+        Me.DGSNumDoc.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGRMoney
+        '
+        Me.DGRMoney.HeaderText = "الفئة"
+        Me.DGRMoney.Name = "DGRMoney"
+        Me.DGRMoney.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGRMoney.Visible = False
+        '
+        'DGDate
+        '
+        Me.DGDate.HeaderText = "التاريخ"
+        Me.DGDate.Name = "DGDate"
+        Me.DGDate.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGNumInv
+        '
+        Me.DGNumInv.HeaderText = "NumInv"
+        Me.DGNumInv.Name = "DGNumInv"
+        Me.DGNumInv.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGNumInv.Visible = False
+        '
+        'DGNumDoc
+        '
+        Me.DGNumDoc.HeaderText = "NumDoc"
+        Me.DGNumDoc.Name = "DGNumDoc"
+        Me.DGNumDoc.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGNumDoc.Visible = False
+        '
+        'Column1
+        '
+        Me.Column1.HeaderText = "SNumInv"
+        Me.Column1.Name = "Column1"
+        Me.Column1.Visible = False
+        '
+        'Column2
+        '
+        Me.Column2.HeaderText = "SType"
+        Me.Column2.Name = "Column2"
+        Me.Column2.Visible = False
+        '
+        'Column3
+        '
+        Me.Column3.HeaderText = "NumCode"
+        Me.Column3.Name = "Column3"
+        Me.Column3.Visible = False
+        '
+        'FrmQNA1
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScroll = True
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.ClientSize = New System.Drawing.Size(840, 498)
+        Me.Controls.Add(Me.CmdImage)
+        Me.Controls.Add(Me.FlowLayoutPanel1)
+        Me.Controls.Add(Me.CmdFields)
+        Me.Controls.Add(Me.CmdXls1)
+        Me.Controls.Add(Me.TDate)
+        Me.Controls.Add(Me.CmdMaster)
+        Me.Controls.Add(Me.CmdPrint)
+        Me.Controls.Add(Me.CmdRef)
+        Me.Controls.Add(Me.GroupBox3)
+        Me.Controls.Add(Me.Betwen)
+        Me.Controls.Add(Me.Daen)
+        Me.Controls.Add(Me.Maden)
+        Me.Controls.Add(Me.CmdInsert)
+        Me.Controls.Add(Me.CmdCopy)
+        Me.Controls.Add(Me.CmdCut)
+        Me.Controls.Add(Me.CmdPast)
+        Me.Controls.Add(Me.CmdDel)
+        Me.Controls.Add(Me.CmdFind)
+        Me.Controls.Add(Me.CmdXls)
+        Me.Controls.Add(Me.Text1)
+        Me.Controls.Add(Me.ACombo1)
+        Me.Controls.Add(Me.CmdNew)
+        Me.Controls.Add(Me.CmdSave)
+        Me.Controls.Add(Me.CmdExit)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.DG)
+        Me.DoubleBuffered = True
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.MinimumSize = New System.Drawing.Size(856, 537)
+        Me.Name = "FrmQNA1"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.RightToLeftLayout = True
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "سند القيد ..."
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox3.ResumeLayout(False)
+        Me.GroupBox3.PerformLayout()
+        Me.PopMnu.ResumeLayout(False)
+        Me.FlowLayoutPanel1.ResumeLayout(False)
+        Me.FlowLayoutPanel1.PerformLayout()
+        Me.CMnu.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class

@@ -1,0 +1,62 @@
+Partial Class FrmQNE1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents SNumRec As System.Windows.Forms.TextBox
+    Friend WithEvents NumB As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents CmdNew As System.Windows.Forms.Button
+    Friend WithEvents SDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents SMoney As System.Windows.Forms.ComboBox
+    Friend WithEvents SP As System.Windows.Forms.CheckBox
+    Friend WithEvents SolM As System.Windows.Forms.TextBox
+    Friend WithEvents DG As System.Windows.Forms.DataGridView
+
+    Friend WithEvents Text1 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo1 As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdInsert As System.Windows.Forms.Button
+    Friend WithEvents CmdCopy As System.Windows.Forms.Button
+    Friend WithEvents CmdCut As System.Windows.Forms.Button
+    Friend WithEvents CmdPast As System.Windows.Forms.Button
+    Friend WithEvents CmdDel As System.Windows.Forms.Button
+    Friend WithEvents CmdFind As System.Windows.Forms.Button
+    Friend WithEvents CmdXls As System.Windows.Forms.Button
+    Friend WithEvents Maden As System.Windows.Forms.TextBox
+    Friend WithEvents Daen As System.Windows.Forms.TextBox
+    Friend WithEvents Betwen As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label24 As Label
+    Friend WithEvents CmdPrint As Button
+    Friend WithEvents CmdMaster As Button
+    Friend WithEvents CmdRef As Button
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents TDate As DateTimePicker
+    Friend WithEvents PopMnu As ContextMenuStrip
+    Friend WithEvents EditAC As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents MoveAC As ToolStripMenuItem
+    Friend WithEvents Audit As CheckBox
+    Friend WithEvents CmdXls1 As Button
+    Friend WithEvents CmdFields As Button
+    Friend WithEvents Note As TextBox
+    Friend WithEvents Send As CheckBox
+    Friend WithEvents NameD As ComboBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents FlowLayoutPanel1 As FlowLayoutPanel
+    Friend WithEvents MoveFirst As Button
+    Friend WithEvents MovePrevious As Button
+    Friend WithEvents SFindText As TextBox
+    Friend WithEvents MoveNext As Button
+    Friend WithEvents MoveLast As Button
+    Friend WithEvents CMnu As ContextMenuStrip
+    Friend WithEvents EditLabel As ToolStripMenuItem
+    Friend WithEvents CmdImage As Button
+    Friend WithEvents DGMaden As DataGridViewTextBoxColumn
+    Friend WithEvents DGDaen As DataGridViewTextBoxColumn
+End Class

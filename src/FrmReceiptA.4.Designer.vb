@@ -1,0 +1,4 @@
+Partial Class FrmReceiptA
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FrmReceiptE
+    Inherits System.Windows.Forms.Form
+
+End Class

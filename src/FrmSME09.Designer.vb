@@ -1,0 +1,757 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmSME09
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmSME09))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.Name2 = New System.Windows.Forms.Label()
+        Me.Total = New System.Windows.Forms.Label()
+        Me.Code2 = New System.Windows.Forms.TextBox()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.Payment = New System.Windows.Forms.TextBox()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.Soler = New System.Windows.Forms.TextBox()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Balance = New System.Windows.Forms.TextBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Pay = New System.Windows.Forms.ComboBox()
+        Me.FPay = New System.Windows.Forms.DateTimePicker()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.CPay = New System.Windows.Forms.TextBox()
+        Me.SolPay = New System.Windows.Forms.TextBox()
+        Me.SolNet = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.CmdExit = New System.Windows.Forms.Button()
+        Me.CmdSave = New System.Windows.Forms.Button()
+        Me.DG = New System.Windows.Forms.DataGridView()
+        Me.DGPayment = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGDate = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGNote = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGNumDoc = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGType = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGCode2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGName2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGSPay = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGNumDoc1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGSolPay = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Text1 = New System.Windows.Forms.TextBox()
+        Me.ACombo1 = New System.Windows.Forms.ComboBox()
+        Me.Sum1 = New System.Windows.Forms.TextBox()
+        Me.Sum2 = New System.Windows.Forms.TextBox()
+        Me.Sum3 = New System.Windows.Forms.TextBox()
+        Me.CmdPrint = New System.Windows.Forms.Button()
+        Me.CmdRef = New System.Windows.Forms.Button()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.TDate1 = New System.Windows.Forms.DateTimePicker()
+        Me.PopMnu = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.EditAC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator()
+        Me.MoveAC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.PopMnu.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox1.Controls.Add(Me.Name2)
+        Me.GroupBox1.Controls.Add(Me.Total)
+        Me.GroupBox1.Controls.Add(Me.Code2)
+        Me.GroupBox1.Controls.Add(Me.Label9)
+        Me.GroupBox1.Controls.Add(Me.Payment)
+        Me.GroupBox1.Controls.Add(Me.Label8)
+        Me.GroupBox1.Controls.Add(Me.Soler)
+        Me.GroupBox1.Controls.Add(Me.Label7)
+        Me.GroupBox1.Controls.Add(Me.Balance)
+        Me.GroupBox1.Controls.Add(Me.Label3)
+        Me.GroupBox1.Controls.Add(Me.Pay)
+        Me.GroupBox1.Controls.Add(Me.FPay)
+        Me.GroupBox1.Controls.Add(Me.Label6)
+        Me.GroupBox1.Controls.Add(Me.CPay)
+        Me.GroupBox1.Controls.Add(Me.SolPay)
+        Me.GroupBox1.Controls.Add(Me.SolNet)
+        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.Controls.Add(Me.Label4)
+        Me.GroupBox1.Controls.Add(Me.Label2)
+        Me.GroupBox1.Controls.Add(Me.Label1)
+        Me.GroupBox1.Location = New System.Drawing.Point(11, 4)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(891, 140)
+        Me.GroupBox1.TabIndex = 0
+        Me.GroupBox1.TabStop = False
+        '
+        'Name2
+        '
+        Me.Name2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Name2.BackColor = System.Drawing.Color.Lavender
+        Me.Name2.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.Name2.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name2.ForeColor = System.Drawing.Color.Purple
+        Me.Name2.Location = New System.Drawing.Point(507, 109)
+        Me.Name2.Name = "Name2"
+        Me.Name2.Size = New System.Drawing.Size(226, 17)
+        Me.Name2.TabIndex = 69
+        Me.Name2.Text = "Account Name"
+        Me.Name2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Total
+        '
+        Me.Total.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Total.BackColor = System.Drawing.Color.Black
+        Me.Total.Font = New System.Drawing.Font("Tahoma", 26.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Total.ForeColor = System.Drawing.Color.Lime
+        Me.Total.Location = New System.Drawing.Point(692, 47)
+        Me.Total.Name = "Total"
+        Me.Total.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Total.Size = New System.Drawing.Size(190, 62)
+        Me.Total.TabIndex = 68
+        Me.Total.Text = "0.00"
+        Me.Total.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.ToolTip1.SetToolTip(Me.Total, "Total Amount")
+        '
+        'Code2
+        '
+        Me.Code2.AccessibleDescription = "N"
+        Me.Code2.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Code2.Location = New System.Drawing.Point(391, 105)
+        Me.Code2.MaxLength = 9
+        Me.Code2.Name = "Code2"
+        Me.Code2.Size = New System.Drawing.Size(110, 23)
+        Me.Code2.TabIndex = 7
+        '
+        'Label9
+        '
+        Me.Label9.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label9.ForeColor = System.Drawing.Color.Navy
+        Me.Label9.Location = New System.Drawing.Point(269, 109)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(120, 13)
+        Me.Label9.TabIndex = 19
+        Me.Label9.Text = "Document Account : "
+        Me.Label9.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Payment
+        '
+        Me.Payment.AccessibleDescription = "R"
+        Me.Payment.AccessibleName = "K"
+        Me.Payment.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Payment.Location = New System.Drawing.Point(391, 76)
+        Me.Payment.MaxLength = 14
+        Me.Payment.Name = "Payment"
+        Me.Payment.Size = New System.Drawing.Size(110, 23)
+        Me.Payment.TabIndex = 6
+        '
+        'Label8
+        '
+        Me.Label8.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label8.ForeColor = System.Drawing.Color.Navy
+        Me.Label8.Location = New System.Drawing.Point(269, 80)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(120, 13)
+        Me.Label8.TabIndex = 17
+        Me.Label8.Text = "Installment Value : "
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Soler
+        '
+        Me.Soler.AccessibleDescription = "R"
+        Me.Soler.AccessibleName = "K"
+        Me.Soler.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Soler.Location = New System.Drawing.Point(123, 105)
+        Me.Soler.MaxLength = 14
+        Me.Soler.Name = "Soler"
+        Me.Soler.Size = New System.Drawing.Size(110, 23)
+        Me.Soler.TabIndex = 3
+        '
+        'Label7
+        '
+        Me.Label7.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label7.ForeColor = System.Drawing.Color.Navy
+        Me.Label7.Location = New System.Drawing.Point(6, 109)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(115, 13)
+        Me.Label7.TabIndex = 15
+        Me.Label7.Text = "Installment Amount : "
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Balance
+        '
+        Me.Balance.AccessibleDescription = "R"
+        Me.Balance.AccessibleName = "K"
+        Me.Balance.BackColor = System.Drawing.SystemColors.Window
+        Me.Balance.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Balance.Location = New System.Drawing.Point(123, 76)
+        Me.Balance.MaxLength = 14
+        Me.Balance.Name = "Balance"
+        Me.Balance.ReadOnly = True
+        Me.Balance.Size = New System.Drawing.Size(110, 23)
+        Me.Balance.TabIndex = 2
+        Me.Balance.TabStop = False
+        '
+        'Label3
+        '
+        Me.Label3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.ForeColor = System.Drawing.Color.Navy
+        Me.Label3.Location = New System.Drawing.Point(6, 80)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(115, 13)
+        Me.Label3.TabIndex = 13
+        Me.Label3.Text = "Balance Value : "
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Pay
+        '
+        Me.Pay.AccessibleDescription = "S"
+        Me.Pay.AccessibleName = "K"
+        Me.Pay.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Pay.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Pay.FormattingEnabled = True
+        Me.Pay.Items.AddRange(New Object() {"Weekly", "Monthly"})
+        Me.Pay.Location = New System.Drawing.Point(391, 18)
+        Me.Pay.Name = "Pay"
+        Me.Pay.Size = New System.Drawing.Size(110, 24)
+        Me.Pay.TabIndex = 4
+        '
+        'FPay
+        '
+        Me.FPay.AccessibleName = "K"
+        Me.FPay.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.FPay.CalendarFont = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.FPay.CalendarForeColor = System.Drawing.Color.Navy
+        Me.FPay.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.FPay.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.FPay.Location = New System.Drawing.Point(776, 18)
+        Me.FPay.Name = "FPay"
+        Me.FPay.Size = New System.Drawing.Size(106, 23)
+        Me.FPay.TabIndex = 8
+        '
+        'Label6
+        '
+        Me.Label6.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label6.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.ForeColor = System.Drawing.Color.Navy
+        Me.Label6.Location = New System.Drawing.Point(690, 22)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(84, 13)
+        Me.Label6.TabIndex = 11
+        Me.Label6.Text = "First Date : "
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'CPay
+        '
+        Me.CPay.AccessibleDescription = "N"
+        Me.CPay.AccessibleName = "K"
+        Me.CPay.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.CPay.Location = New System.Drawing.Point(391, 47)
+        Me.CPay.MaxLength = 14
+        Me.CPay.Name = "CPay"
+        Me.CPay.Size = New System.Drawing.Size(110, 23)
+        Me.CPay.TabIndex = 5
+        '
+        'SolPay
+        '
+        Me.SolPay.AccessibleDescription = "R"
+        Me.SolPay.AccessibleName = "K"
+        Me.SolPay.BackColor = System.Drawing.SystemColors.Window
+        Me.SolPay.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SolPay.Location = New System.Drawing.Point(123, 47)
+        Me.SolPay.MaxLength = 14
+        Me.SolPay.Name = "SolPay"
+        Me.SolPay.ReadOnly = True
+        Me.SolPay.Size = New System.Drawing.Size(110, 23)
+        Me.SolPay.TabIndex = 1
+        Me.SolPay.TabStop = False
+        '
+        'SolNet
+        '
+        Me.SolNet.AccessibleDescription = "R"
+        Me.SolNet.AccessibleName = "K"
+        Me.SolNet.BackColor = System.Drawing.SystemColors.Window
+        Me.SolNet.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SolNet.Location = New System.Drawing.Point(123, 18)
+        Me.SolNet.MaxLength = 14
+        Me.SolNet.Name = "SolNet"
+        Me.SolNet.ReadOnly = True
+        Me.SolNet.Size = New System.Drawing.Size(110, 23)
+        Me.SolNet.TabIndex = 0
+        Me.SolNet.TabStop = False
+        '
+        'Label5
+        '
+        Me.Label5.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.ForeColor = System.Drawing.Color.Navy
+        Me.Label5.Location = New System.Drawing.Point(6, 51)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(115, 13)
+        Me.Label5.TabIndex = 4
+        Me.Label5.Text = "Paid Amount : "
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label4
+        '
+        Me.Label4.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.ForeColor = System.Drawing.Color.Navy
+        Me.Label4.Location = New System.Drawing.Point(269, 51)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(120, 13)
+        Me.Label4.TabIndex = 3
+        Me.Label4.Text = "Installments Qty : "
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label2
+        '
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.ForeColor = System.Drawing.Color.Navy
+        Me.Label2.Location = New System.Drawing.Point(269, 22)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(120, 13)
+        Me.Label2.TabIndex = 1
+        Me.Label2.Text = "Method Of Pay : "
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label1
+        '
+        Me.Label1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.Navy
+        Me.Label1.Location = New System.Drawing.Point(6, 22)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(115, 13)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "Net Amount : "
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'CmdExit
+        '
+        Me.CmdExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.CmdExit.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdExit.Image = CType(resources.GetObject("CmdExit.Image"), System.Drawing.Image)
+        Me.CmdExit.Location = New System.Drawing.Point(11, 461)
+        Me.CmdExit.Name = "CmdExit"
+        Me.CmdExit.Size = New System.Drawing.Size(104, 28)
+        Me.CmdExit.TabIndex = 21
+        Me.CmdExit.Text = "Close"
+        Me.CmdExit.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
+        Me.CmdExit.UseVisualStyleBackColor = True
+        '
+        'CmdSave
+        '
+        Me.CmdSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdSave.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdSave.Image = CType(resources.GetObject("CmdSave.Image"), System.Drawing.Image)
+        Me.CmdSave.Location = New System.Drawing.Point(688, 461)
+        Me.CmdSave.Name = "CmdSave"
+        Me.CmdSave.Size = New System.Drawing.Size(104, 28)
+        Me.CmdSave.TabIndex = 19
+        Me.CmdSave.Text = "Save"
+        Me.CmdSave.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
+        Me.CmdSave.UseVisualStyleBackColor = True
+        '
+        'DG
+        '
+        Me.DG.AllowUserToAddRows = False
+        Me.DG.AllowUserToDeleteRows = False
+        Me.DG.AllowUserToOrderColumns = True
+        DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
+        Me.DG.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.DG.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle2.BackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle2.ForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
+        Me.DG.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DG.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DGPayment, Me.DGDate, Me.DGNote, Me.DGNumDoc, Me.DGType, Me.DGCode2, Me.DGName2, Me.DGSPay, Me.DGNumDoc1, Me.Column1, Me.DGSolPay, Me.Column2, Me.Column3, Me.Column4})
+        DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle3.Font = New System.Drawing.Font("Tahoma", 9.0!)
+        DataGridViewCellStyle3.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.DefaultCellStyle = DataGridViewCellStyle3
+        Me.DG.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.DG.EnableHeadersVisualStyles = False
+        Me.DG.Location = New System.Drawing.Point(11, 152)
+        Me.DG.MultiSelect = False
+        Me.DG.Name = "DG"
+        DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle4.BackColor = System.Drawing.Color.Lavender
+        DataGridViewCellStyle4.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        DataGridViewCellStyle4.ForeColor = System.Drawing.Color.Navy
+        DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.RowHeadersDefaultCellStyle = DataGridViewCellStyle4
+        Me.DG.RowHeadersWidth = 50
+        Me.DG.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DG.RowTemplate.ReadOnly = True
+        Me.DG.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DG.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect
+        Me.DG.Size = New System.Drawing.Size(891, 271)
+        Me.DG.StandardTab = True
+        Me.DG.TabIndex = 1
+        '
+        'DGPayment
+        '
+        DataGridViewCellStyle5.NullValue = Nothing
+        Me.DGPayment.DefaultCellStyle = DataGridViewCellStyle5
+        Me.DGPayment.HeaderText = "Payment"
+        Me.DGPayment.Name = "DGPayment"
+        Me.DGPayment.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGDate
+        '
+        DataGridViewCellStyle6.NullValue = Nothing
+        Me.DGDate.DefaultCellStyle = DataGridViewCellStyle6
+        Me.DGDate.HeaderText = "Due To Date"
+        Me.DGDate.Name = "DGDate"
+        Me.DGDate.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGNote
+        '
+        Me.DGNote.HeaderText = "Notes"
+        Me.DGNote.Name = "DGNote"
+        Me.DGNote.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGNumDoc
+        '
+        Me.DGNumDoc.HeaderText = "Document No"
+        Me.DGNumDoc.Name = "DGNumDoc"
+        Me.DGNumDoc.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGType
+        '
+        Me.DGType.HeaderText = "Type"
+        Me.DGType.Name = "DGType"
+        Me.DGType.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGCode2
+        '
+        Me.DGCode2.HeaderText = "Account Code"
+        Me.DGCode2.Name = "DGCode2"
+        Me.DGCode2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGName2
+        '
+        Me.DGName2.HeaderText = "Document Account"
+        Me.DGName2.Name = "DGName2"
+        Me.DGName2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGSPay
+        '
+        Me.DGSPay.HeaderText = "Document Case"
+        Me.DGSPay.Name = "DGSPay"
+        Me.DGSPay.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DGNumDoc1
+        '
+        Me.DGNumDoc1.HeaderText = "Number"
+        Me.DGNumDoc1.Name = "DGNumDoc1"
+        Me.DGNumDoc1.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGNumDoc1.Visible = False
+        '
+        'Column1
+        '
+        Me.Column1.HeaderText = "NumRec2345"
+        Me.Column1.Name = "Column1"
+        Me.Column1.Visible = False
+        '
+        'DGSolPay
+        '
+        Me.DGSolPay.HeaderText = "Paid Amount"
+        Me.DGSolPay.Name = "DGSolPay"
+        Me.DGSolPay.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGSolPay.Visible = False
+        '
+        'Column2
+        '
+        Me.Column2.HeaderText = "NumCode3"
+        Me.Column2.Name = "Column2"
+        Me.Column2.Visible = False
+        '
+        'Column3
+        '
+        Me.Column3.HeaderText = "NoInv"
+        Me.Column3.Name = "Column3"
+        Me.Column3.Visible = False
+        '
+        'Column4
+        '
+        Me.Column4.HeaderText = "NumDoc"
+        Me.Column4.Name = "Column4"
+        Me.Column4.Visible = False
+        '
+        'Text1
+        '
+        Me.Text1.AccessibleDescription = "S"
+        Me.Text1.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Text1.Location = New System.Drawing.Point(24, 247)
+        Me.Text1.MaxLength = 50
+        Me.Text1.Name = "Text1"
+        Me.Text1.Size = New System.Drawing.Size(106, 22)
+        Me.Text1.TabIndex = 3
+        Me.Text1.Visible = False
+        '
+        'ACombo1
+        '
+        Me.ACombo1.AccessibleDescription = "S"
+        Me.ACombo1.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.ACombo1.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        Me.ACombo1.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ACombo1.FormattingEnabled = True
+        Me.ACombo1.Location = New System.Drawing.Point(24, 219)
+        Me.ACombo1.Name = "ACombo1"
+        Me.ACombo1.Size = New System.Drawing.Size(106, 22)
+        Me.ACombo1.TabIndex = 2
+        Me.ACombo1.Visible = False
+        '
+        'Sum1
+        '
+        Me.Sum1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.Sum1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Sum1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Sum1.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Sum1.ForeColor = System.Drawing.Color.Purple
+        Me.Sum1.Location = New System.Drawing.Point(11, 431)
+        Me.Sum1.MaxLength = 12
+        Me.Sum1.Name = "Sum1"
+        Me.Sum1.ReadOnly = True
+        Me.Sum1.Size = New System.Drawing.Size(139, 23)
+        Me.Sum1.TabIndex = 15
+        Me.Sum1.TabStop = False
+        Me.Sum1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ToolTip1.SetToolTip(Me.Sum1, "Total Amount")
+        '
+        'Sum2
+        '
+        Me.Sum2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.Sum2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Sum2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Sum2.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Sum2.ForeColor = System.Drawing.Color.Purple
+        Me.Sum2.Location = New System.Drawing.Point(156, 431)
+        Me.Sum2.MaxLength = 12
+        Me.Sum2.Name = "Sum2"
+        Me.Sum2.ReadOnly = True
+        Me.Sum2.Size = New System.Drawing.Size(139, 23)
+        Me.Sum2.TabIndex = 14
+        Me.Sum2.TabStop = False
+        Me.Sum2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ToolTip1.SetToolTip(Me.Sum2, "Paid")
+        '
+        'Sum3
+        '
+        Me.Sum3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.Sum3.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Sum3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Sum3.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Sum3.ForeColor = System.Drawing.Color.Purple
+        Me.Sum3.Location = New System.Drawing.Point(301, 431)
+        Me.Sum3.MaxLength = 12
+        Me.Sum3.Name = "Sum3"
+        Me.Sum3.ReadOnly = True
+        Me.Sum3.Size = New System.Drawing.Size(139, 23)
+        Me.Sum3.TabIndex = 13
+        Me.Sum3.TabStop = False
+        Me.Sum3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ToolTip1.SetToolTip(Me.Sum3, "Balance")
+        '
+        'CmdPrint
+        '
+        Me.CmdPrint.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdPrint.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdPrint.Image = CType(resources.GetObject("CmdPrint.Image"), System.Drawing.Image)
+        Me.CmdPrint.Location = New System.Drawing.Point(798, 461)
+        Me.CmdPrint.Name = "CmdPrint"
+        Me.CmdPrint.Size = New System.Drawing.Size(104, 28)
+        Me.CmdPrint.TabIndex = 17
+        Me.CmdPrint.Text = "Print"
+        Me.CmdPrint.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
+        Me.CmdPrint.UseVisualStyleBackColor = True
+        '
+        'CmdRef
+        '
+        Me.CmdRef.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CmdRef.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdRef.Image = CType(resources.GetObject("CmdRef.Image"), System.Drawing.Image)
+        Me.CmdRef.Location = New System.Drawing.Point(578, 461)
+        Me.CmdRef.Name = "CmdRef"
+        Me.CmdRef.Size = New System.Drawing.Size(104, 28)
+        Me.CmdRef.TabIndex = 20
+        Me.CmdRef.Text = "Dates Insert"
+        Me.CmdRef.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
+        Me.CmdRef.UseVisualStyleBackColor = True
+        '
+        'ToolTip1
+        '
+        Me.ToolTip1.IsBalloon = True
+        Me.ToolTip1.OwnerDraw = True
+        Me.ToolTip1.ShowAlways = True
+        Me.ToolTip1.StripAmpersands = True
+        '
+        'TDate1
+        '
+        Me.TDate1.CalendarFont = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.TDate1.CalendarForeColor = System.Drawing.Color.Navy
+        Me.TDate1.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.TDate1.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.TDate1.Location = New System.Drawing.Point(24, 275)
+        Me.TDate1.Name = "TDate1"
+        Me.TDate1.Size = New System.Drawing.Size(106, 23)
+        Me.TDate1.TabIndex = 3
+        Me.TDate1.Visible = False
+        '
+        'PopMnu
+        '
+        Me.PopMnu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditAC, Me.ToolStripSeparator12, Me.MoveAC})
+        Me.PopMnu.Name = "ContextMenuStrip1"
+        Me.PopMnu.Size = New System.Drawing.Size(148, 54)
+        '
+        'EditAC
+        '
+        Me.EditAC.Name = "EditAC"
+        Me.EditAC.Size = New System.Drawing.Size(147, 22)
+        Me.EditAC.Text = "Account Card"
+        '
+        'ToolStripSeparator12
+        '
+        Me.ToolStripSeparator12.Name = "ToolStripSeparator12"
+        Me.ToolStripSeparator12.Size = New System.Drawing.Size(144, 6)
+        '
+        'MoveAC
+        '
+        Me.MoveAC.Name = "MoveAC"
+        Me.MoveAC.Size = New System.Drawing.Size(147, 22)
+        Me.MoveAC.Text = "Statement"
+        '
+        'FrmSME09
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScroll = True
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.ClientSize = New System.Drawing.Size(914, 498)
+        Me.Controls.Add(Me.TDate1)
+        Me.Controls.Add(Me.CmdPrint)
+        Me.Controls.Add(Me.CmdRef)
+        Me.Controls.Add(Me.Sum3)
+        Me.Controls.Add(Me.Sum2)
+        Me.Controls.Add(Me.Sum1)
+        Me.Controls.Add(Me.Text1)
+        Me.Controls.Add(Me.ACombo1)
+        Me.Controls.Add(Me.CmdExit)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.CmdSave)
+        Me.Controls.Add(Me.DG)
+        Me.DoubleBuffered = True
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimumSize = New System.Drawing.Size(930, 537)
+        Me.Name = "FrmSME09"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Invoice Installments ..."
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        CType(Me.DG, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PopMnu.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents CPay As System.Windows.Forms.TextBox
+    Friend WithEvents SolPay As System.Windows.Forms.TextBox
+    Friend WithEvents SolNet As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents FPay As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Pay As System.Windows.Forms.ComboBox
+    Friend WithEvents DG As System.Windows.Forms.DataGridView
+    Friend WithEvents Text1 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Sum1 As System.Windows.Forms.TextBox
+    Friend WithEvents Sum2 As System.Windows.Forms.TextBox
+    Friend WithEvents Sum3 As System.Windows.Forms.TextBox
+    Friend WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents CmdRef As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents TDate1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents PopMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Code2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Payment As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Soler As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Balance As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Total As System.Windows.Forms.Label
+    Friend WithEvents Name2 As System.Windows.Forms.Label
+    Friend WithEvents DGPayment As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGNote As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGNumDoc As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGCode2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGName2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGSPay As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGNumDoc1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGSolPay As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,57 @@
+Partial Class FrmSN1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DG2 As System.Windows.Forms.DataGridView
+    Friend WithEvents ACombo2 As System.Windows.Forms.ComboBox
+    Friend WithEvents Daen As System.Windows.Forms.TextBox
+    Friend WithEvents Betwen As System.Windows.Forms.TextBox
+    Friend WithEvents Maden As System.Windows.Forms.TextBox
+    Friend WithEvents CmdXls1 As System.Windows.Forms.Button
+    Friend WithEvents CmdQty As System.Windows.Forms.Button
+    Friend WithEvents CmdCMoney As System.Windows.Forms.Button
+    Friend WithEvents CmdXls As System.Windows.Forms.Button
+    Friend WithEvents Audit As System.Windows.Forms.CheckBox
+    Friend WithEvents SP As System.Windows.Forms.CheckBox
+    Friend WithEvents CmdFields As System.Windows.Forms.Button
+    Friend WithEvents NoInv As System.Windows.Forms.ComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents NumOrder As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TPay As System.Windows.Forms.ComboBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents CCode As System.Windows.Forms.TextBox
+    Friend WithEvents Customer As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents PayTime As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Discount As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents SolH As System.Windows.Forms.TextBox
+    Friend WithEvents SolOther As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents SolD As System.Windows.Forms.TextBox
+    Friend WithEvents SolPay As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents SalesMan As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdCDiscount As System.Windows.Forms.Button
+    Friend WithEvents CmdNew As System.Windows.Forms.Button
+    Friend WithEvents CmdExp As System.Windows.Forms.Button
+    Friend WithEvents CmdPart As System.Windows.Forms.Button
+    Friend WithEvents DGStock As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGGroup As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGCode As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGBarCode As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGSerial As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGMensure As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGColor As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGQty As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

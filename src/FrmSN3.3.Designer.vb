@@ -1,0 +1,56 @@
+Partial Class FrmSN3
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DGNote As DataGridViewTextBoxColumn
+    Friend WithEvents DGDate1 As DataGridViewTextBoxColumn
+    Friend WithEvents DGDate2 As DataGridViewTextBoxColumn
+    Friend WithEvents Column1 As DataGridViewTextBoxColumn
+    Friend WithEvents CmdFields2 As System.Windows.Forms.Button
+    Friend WithEvents CmdXls2 As System.Windows.Forms.Button
+    Friend WithEvents CmdXls2_1 As System.Windows.Forms.Button
+    Friend WithEvents CmdQty2 As System.Windows.Forms.Button
+    Friend WithEvents TDate2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Text2 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo2 As System.Windows.Forms.ComboBox
+    Friend WithEvents DG2 As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn1 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn6 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn8 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn9 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn10 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn11 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn12 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn13 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn14 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn15 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn16 As DataGridViewTextBoxColumn
+    Friend WithEvents CmdInsert2 As System.Windows.Forms.Button
+    Friend WithEvents CmdCopy2 As System.Windows.Forms.Button
+    Friend WithEvents CmdCut2 As System.Windows.Forms.Button
+    Friend WithEvents CmdPast2 As System.Windows.Forms.Button
+    Friend WithEvents CmdDel2 As System.Windows.Forms.Button
+    Friend WithEvents CmdFind2 As System.Windows.Forms.Button
+    Friend WithEvents Total2 As System.Windows.Forms.TextBox
+    Friend WithEvents SumNum2 As System.Windows.Forms.TextBox
+    Friend WithEvents CmdFields3 As System.Windows.Forms.Button
+    Friend WithEvents CmdXls3 As System.Windows.Forms.Button
+    Friend WithEvents CmdXls3_1 As System.Windows.Forms.Button
+    Friend WithEvents CmdQty3 As System.Windows.Forms.Button
+    Friend WithEvents TDate3 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Text3 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo3 As System.Windows.Forms.ComboBox
+    Friend WithEvents DG3 As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn17 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn18 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn19 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn20 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn21 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn22 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn23 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn24 As DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,54 @@
+Partial Class FrmSN5
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents SDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DG As System.Windows.Forms.DataGridView
+    Friend WithEvents Text1 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo1 As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdInsert As System.Windows.Forms.Button
+    Friend WithEvents CmdCopy As System.Windows.Forms.Button
+    Friend WithEvents CmdCut As System.Windows.Forms.Button
+    Friend WithEvents CmdPast As System.Windows.Forms.Button
+    Friend WithEvents CmdDel As System.Windows.Forms.Button
+    Friend WithEvents CmdFind As System.Windows.Forms.Button
+    Friend WithEvents Total As System.Windows.Forms.TextBox
+    Friend WithEvents SumNum As System.Windows.Forms.TextBox
+    Friend WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents PopMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NumInv As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TSale As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents SName As System.Windows.Forms.TextBox
+    Friend WithEvents Note As System.Windows.Forms.TextBox
+    Friend WithEvents SCode As System.Windows.Forms.TextBox
+    Friend WithEvents SolM As System.Windows.Forms.TextBox
+    Friend WithEvents RMoney As System.Windows.Forms.TextBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents SMoney As System.Windows.Forms.ComboBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents CmdInv As System.Windows.Forms.Button
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Edit_E As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Move_E As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents TDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CmdXls1 As System.Windows.Forms.Button
+    Friend WithEvents CmdQty As System.Windows.Forms.Button
+    Friend WithEvents CmdCMoney As System.Windows.Forms.Button
+    Friend WithEvents CmdXls As System.Windows.Forms.Button
+    Friend WithEvents Audit As System.Windows.Forms.CheckBox
+    Friend WithEvents SP As System.Windows.Forms.CheckBox
+    Friend WithEvents CmdFields As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,54 @@
+Partial Class FrmSNA30
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents SDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DG1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Text1 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo1 As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdInsert1 As System.Windows.Forms.Button
+    Friend WithEvents CmdCopy1 As System.Windows.Forms.Button
+    Friend WithEvents CmdCut1 As System.Windows.Forms.Button
+    Friend WithEvents CmdPast1 As System.Windows.Forms.Button
+    Friend WithEvents CmdDel1 As System.Windows.Forms.Button
+    Friend WithEvents CmdFind1 As System.Windows.Forms.Button
+    Friend WithEvents Total1 As System.Windows.Forms.TextBox
+    Friend WithEvents SumNum1 As System.Windows.Forms.TextBox
+    Friend WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents PopMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents NumInv As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TSale As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents Note As System.Windows.Forms.TextBox
+    Friend WithEvents CmdCorrection As System.Windows.Forms.Button
+    Friend WithEvents EditAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TDate1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CmdXls1_1 As System.Windows.Forms.Button
+    Friend WithEvents CmdQty1 As System.Windows.Forms.Button
+    Friend WithEvents CmdXls1 As System.Windows.Forms.Button
+    Friend WithEvents Audit As System.Windows.Forms.CheckBox
+    Friend WithEvents SP As System.Windows.Forms.CheckBox
+    Friend WithEvents CmdFields1 As System.Windows.Forms.Button
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents SolOther As System.Windows.Forms.TextBox
+    Friend WithEvents CmdNew As System.Windows.Forms.Button
+    Friend WithEvents CmdFields2 As System.Windows.Forms.Button
+    Friend WithEvents CmdXls2 As System.Windows.Forms.Button
+    Friend WithEvents CmdXls2_1 As System.Windows.Forms.Button
+    Friend WithEvents CmdQty2 As System.Windows.Forms.Button
+    Friend WithEvents Text2 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo2 As System.Windows.Forms.ComboBox
+    Friend WithEvents DG2 As System.Windows.Forms.DataGridView
+End Class

@@ -1,0 +1,56 @@
+Partial Class FrmSNA50
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents SDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DG1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Text1 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo1 As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdInsert As System.Windows.Forms.Button
+    Friend WithEvents CmdCopy As System.Windows.Forms.Button
+    Friend WithEvents CmdCut As System.Windows.Forms.Button
+    Friend WithEvents CmdPast As System.Windows.Forms.Button
+    Friend WithEvents CmdDel As System.Windows.Forms.Button
+    Friend WithEvents CmdFind As System.Windows.Forms.Button
+    Friend WithEvents Total As System.Windows.Forms.TextBox
+    Friend WithEvents SumNum As System.Windows.Forms.TextBox
+    Friend WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents PopMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NumInv As System.Windows.Forms.TextBox
+    Friend WithEvents TSale As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents SName As System.Windows.Forms.TextBox
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents Note As System.Windows.Forms.TextBox
+    Friend WithEvents SCode As System.Windows.Forms.TextBox
+    Friend WithEvents SolM As System.Windows.Forms.TextBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents SMoney As System.Windows.Forms.ComboBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents CmdChange As System.Windows.Forms.Button
+    Friend WithEvents DG2 As System.Windows.Forms.DataGridView
+    Friend WithEvents CmdXls1 As System.Windows.Forms.Button
+    Friend WithEvents CmdQty As System.Windows.Forms.Button
+    Friend WithEvents CmdCMoney As System.Windows.Forms.Button
+    Friend WithEvents CmdXls As System.Windows.Forms.Button
+    Friend WithEvents Audit As System.Windows.Forms.CheckBox
+    Friend WithEvents SP As System.Windows.Forms.CheckBox
+    Friend WithEvents CmdFields As System.Windows.Forms.Button
+    Friend WithEvents SSend As System.Windows.Forms.ComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TPay As System.Windows.Forms.ComboBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents CCode As TextBox
+    Friend WithEvents Customer As TextBox
+    Friend WithEvents Label9 As Label
+End Class

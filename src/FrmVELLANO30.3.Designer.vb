@@ -1,0 +1,57 @@
+Partial Class FrmVELLANO30
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CmdInsert2 As Button
+    Friend WithEvents CmdCopy2 As Button
+    Friend WithEvents CmdCut2 As Button
+    Friend WithEvents CmdPast2 As Button
+    Friend WithEvents CmdDel2 As Button
+    Friend WithEvents CmdFind2 As Button
+    Friend WithEvents Total2 As TextBox
+    Friend WithEvents SumNum2 As TextBox
+    Friend WithEvents CmdFields3 As Button
+    Friend WithEvents CmdXls3 As Button
+    Friend WithEvents CmdXls3_1 As Button
+    Friend WithEvents CmdQty3 As Button
+    Friend WithEvents Text3 As TextBox
+    Friend WithEvents DG3 As DataGridView
+    Friend WithEvents CmdInsert3 As Button
+    Friend WithEvents CmdCopy3 As Button
+    Friend WithEvents CmdCut3 As Button
+    Friend WithEvents CmdPast3 As Button
+    Friend WithEvents CmdDel3 As Button
+    Friend WithEvents CmdFind3 As Button
+    Friend WithEvents Total3 As TextBox
+    Friend WithEvents SumNum3 As TextBox
+    Friend WithEvents CmdMake As Button
+    Friend WithEvents CmdRef1 As Button
+    Friend WithEvents CmdRef2 As Button
+    Friend WithEvents SumLines1 As TextBox
+    Friend WithEvents SumLines2 As TextBox
+    Friend WithEvents TabPage3 As TabPage
+    Friend WithEvents TabPage4 As TabPage
+    Friend WithEvents TPayE As ComboBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents RMoney10 As CheckBox
+    Friend WithEvents Send As CheckBox
+    Friend WithEvents CCode As TextBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Customer As TextBox
+    Friend WithEvents SCode As TextBox
+    Friend WithEvents Label11 As Label
+    Friend WithEvents SName As TextBox
+    Friend WithEvents FlowLayoutPanel1 As FlowLayoutPanel
+    Friend WithEvents MoveFirst As Button
+    Friend WithEvents MovePrevious As Button
+    Friend WithEvents SFindText As TextBox
+    Friend WithEvents MoveNext As Button
+    Friend WithEvents MoveLast As Button
+    Friend WithEvents SMoney As ComboBox
+    Friend WithEvents Label40 As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents SolM As TextBox
+    Friend WithEvents CMnu As ContextMenuStrip
+    Friend WithEvents EditLabel As ToolStripMenuItem
+    Friend WithEvents Timer1 As Timer
+    Friend WithEvents SalesMan As ComboBox
+End Class

@@ -1,0 +1,56 @@
+Partial Class FrmVELLANO50
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents CmdExit As Button
+    Friend WithEvents CmdSave As Button
+    Friend WithEvents SDate As DateTimePicker
+    Friend WithEvents DG1 As DataGridView
+    Friend WithEvents Text1 As TextBox
+    Friend WithEvents ACombo1 As ComboBox
+    Friend WithEvents CmdInsert As Button
+    Friend WithEvents CmdCopy As Button
+    Friend WithEvents CmdCut As Button
+    Friend WithEvents CmdPast As Button
+    Friend WithEvents CmdDel As Button
+    Friend WithEvents CmdFind As Button
+    Friend WithEvents Total As TextBox
+    Friend WithEvents SumNum As TextBox
+    Friend WithEvents CmdPrint As Button
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents PopMnu As ContextMenuStrip
+    Friend WithEvents EditAC As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents MoveAC As ToolStripMenuItem
+    Friend WithEvents NumInv As TextBox
+    Friend WithEvents TSale As ComboBox
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents Label11 As Label
+    Friend WithEvents SName As TextBox
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents Note As TextBox
+    Friend WithEvents SCode As TextBox
+    Friend WithEvents SolM As TextBox
+    Friend WithEvents Label39 As Label
+    Friend WithEvents SMoney As ComboBox
+    Friend WithEvents Label40 As Label
+    Friend WithEvents CmdChange As Button
+    Friend WithEvents DG2 As DataGridView
+    Friend WithEvents CmdXls1 As Button
+    Friend WithEvents CmdQty As Button
+    Friend WithEvents CmdCMoney As Button
+    Friend WithEvents CmdXls As Button
+    Friend WithEvents Audit As CheckBox
+    Friend WithEvents SP As CheckBox
+    Friend WithEvents CmdFields As Button
+    Friend WithEvents SSend As ComboBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents TPay As ComboBox
+    Friend WithEvents Label7 As Label
+    Friend WithEvents CCode As TextBox
+    Friend WithEvents Customer As TextBox
+    Friend WithEvents Label9 As Label
+End Class

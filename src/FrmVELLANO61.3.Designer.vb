@@ -1,0 +1,63 @@
+Partial Class FrmVELLANO61
+    Inherits System.Windows.Forms.Form
+
+
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents CCode As System.Windows.Forms.TextBox
+    Friend WithEvents Customer As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents PayTime As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Discount As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents SolH As System.Windows.Forms.TextBox
+    Friend WithEvents SolOther As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents SolD As System.Windows.Forms.TextBox
+    Friend WithEvents SolPay As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents SalesMan As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdCDiscount As System.Windows.Forms.Button
+    Friend WithEvents CmdNew As System.Windows.Forms.Button
+    Friend WithEvents CmdExp As System.Windows.Forms.Button
+    Friend WithEvents CmdPart As System.Windows.Forms.Button
+    Friend WithEvents SolNet As System.Windows.Forms.Label
+    Friend WithEvents FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents MoveFirst As System.Windows.Forms.Button
+    Friend WithEvents MovePrevious As System.Windows.Forms.Button
+    Friend WithEvents SFindText As System.Windows.Forms.TextBox
+    Friend WithEvents MoveNext As System.Windows.Forms.Button
+    Friend WithEvents MoveLast As System.Windows.Forms.Button
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Balance As System.Windows.Forms.TextBox
+    Friend WithEvents CmdRef As System.Windows.Forms.Button
+    Friend WithEvents SumLines As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents CmdImage As System.Windows.Forms.Button
+    Friend WithEvents TPayE As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents RMoney10 As System.Windows.Forms.CheckBox
+    Friend WithEvents MVAT As System.Windows.Forms.TextBox
+    Friend WithEvents TDate2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditLabel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CmdExp1 As System.Windows.Forms.Button
+    Friend WithEvents ContType As System.Windows.Forms.ComboBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents ContractNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents DGName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGMensure As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGColor As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGQty As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGUPrice As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

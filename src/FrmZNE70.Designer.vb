@@ -1,0 +1,600 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmZNE70
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmZNE70))
+        Me.CmdExit = New System.Windows.Forms.Button()
+        Me.CmdSave = New System.Windows.Forms.Button()
+        Me.CmdNew = New System.Windows.Forms.Button()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.SText05 = New System.Windows.Forms.Label()
+        Me.SText04 = New System.Windows.Forms.Label()
+        Me.Text05 = New System.Windows.Forms.TextBox()
+        Me.Label16 = New System.Windows.Forms.Label()
+        Me.Text04 = New System.Windows.Forms.TextBox()
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.Notes = New System.Windows.Forms.TextBox()
+        Me.Label21 = New System.Windows.Forms.Label()
+        Me.Text03 = New System.Windows.Forms.TextBox()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.Text02 = New System.Windows.Forms.TextBox()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.Text01 = New System.Windows.Forms.TextBox()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Nationality = New System.Windows.Forms.ComboBox()
+        Me.JoiningDate = New System.Windows.Forms.DateTimePicker()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.Salary = New System.Windows.Forms.TextBox()
+        Me.PassportNo = New System.Windows.Forms.ComboBox()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.NameA = New System.Windows.Forms.TextBox()
+        Me.SCode = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.FlowLayoutPanel1 = New System.Windows.Forms.FlowLayoutPanel()
+        Me.MoveFirst = New System.Windows.Forms.Button()
+        Me.MovePrevious = New System.Windows.Forms.Button()
+        Me.SFindText = New System.Windows.Forms.TextBox()
+        Me.MoveNext = New System.Windows.Forms.Button()
+        Me.MoveLast = New System.Windows.Forms.Button()
+        Me.Label18 = New System.Windows.Forms.Label()
+        Me.IDNumber = New System.Windows.Forms.ComboBox()
+        Me.GroupBox1.SuspendLayout()
+        Me.FlowLayoutPanel1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'CmdExit
+        '
+        Me.CmdExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.CmdExit.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdExit.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CmdExit.Image = CType(resources.GetObject("CmdExit.Image"), System.Drawing.Image)
+        Me.CmdExit.Location = New System.Drawing.Point(11, 255)
+        Me.CmdExit.Name = "CmdExit"
+        Me.CmdExit.Size = New System.Drawing.Size(115, 28)
+        Me.CmdExit.TabIndex = 3
+        Me.CmdExit.Text = "Close"
+        Me.CmdExit.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
+        Me.CmdExit.UseVisualStyleBackColor = True
+        '
+        'CmdSave
+        '
+        Me.CmdSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.CmdSave.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdSave.Image = CType(resources.GetObject("CmdSave.Image"), System.Drawing.Image)
+        Me.CmdSave.Location = New System.Drawing.Point(426, 255)
+        Me.CmdSave.Name = "CmdSave"
+        Me.CmdSave.Size = New System.Drawing.Size(115, 28)
+        Me.CmdSave.TabIndex = 2
+        Me.CmdSave.Text = "Save"
+        Me.CmdSave.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
+        Me.CmdSave.UseVisualStyleBackColor = True
+        '
+        'CmdNew
+        '
+        Me.CmdNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.CmdNew.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CmdNew.Image = CType(resources.GetObject("CmdNew.Image"), System.Drawing.Image)
+        Me.CmdNew.Location = New System.Drawing.Point(547, 255)
+        Me.CmdNew.Name = "CmdNew"
+        Me.CmdNew.Size = New System.Drawing.Size(115, 28)
+        Me.CmdNew.TabIndex = 1
+        Me.CmdNew.Text = "New"
+        Me.CmdNew.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
+        Me.CmdNew.UseVisualStyleBackColor = True
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.Label18)
+        Me.GroupBox1.Controls.Add(Me.IDNumber)
+        Me.GroupBox1.Controls.Add(Me.SText05)
+        Me.GroupBox1.Controls.Add(Me.SText04)
+        Me.GroupBox1.Controls.Add(Me.Text05)
+        Me.GroupBox1.Controls.Add(Me.Label16)
+        Me.GroupBox1.Controls.Add(Me.Text04)
+        Me.GroupBox1.Controls.Add(Me.Label10)
+        Me.GroupBox1.Controls.Add(Me.Notes)
+        Me.GroupBox1.Controls.Add(Me.Label21)
+        Me.GroupBox1.Controls.Add(Me.Text03)
+        Me.GroupBox1.Controls.Add(Me.Label9)
+        Me.GroupBox1.Controls.Add(Me.Text02)
+        Me.GroupBox1.Controls.Add(Me.Label8)
+        Me.GroupBox1.Controls.Add(Me.Text01)
+        Me.GroupBox1.Controls.Add(Me.Label7)
+        Me.GroupBox1.Controls.Add(Me.Nationality)
+        Me.GroupBox1.Controls.Add(Me.JoiningDate)
+        Me.GroupBox1.Controls.Add(Me.Label2)
+        Me.GroupBox1.Controls.Add(Me.Label6)
+        Me.GroupBox1.Controls.Add(Me.Salary)
+        Me.GroupBox1.Controls.Add(Me.PassportNo)
+        Me.GroupBox1.Controls.Add(Me.Label11)
+        Me.GroupBox1.Controls.Add(Me.NameA)
+        Me.GroupBox1.Controls.Add(Me.SCode)
+        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.Controls.Add(Me.Label1)
+        Me.GroupBox1.Controls.Add(Me.Label3)
+        Me.GroupBox1.Location = New System.Drawing.Point(11, 4)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(648, 241)
+        Me.GroupBox1.TabIndex = 0
+        Me.GroupBox1.TabStop = False
+        '
+        'SText05
+        '
+        Me.SText05.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.SText05.ForeColor = System.Drawing.Color.Purple
+        Me.SText05.Location = New System.Drawing.Point(442, 165)
+        Me.SText05.Name = "SText05"
+        Me.SText05.Size = New System.Drawing.Size(197, 13)
+        Me.SText05.TabIndex = 133
+        Me.SText05.Text = "Depreciation AC"
+        '
+        'SText04
+        '
+        Me.SText04.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.SText04.ForeColor = System.Drawing.Color.Purple
+        Me.SText04.Location = New System.Drawing.Point(123, 165)
+        Me.SText04.Name = "SText04"
+        Me.SText04.Size = New System.Drawing.Size(197, 13)
+        Me.SText04.TabIndex = 132
+        Me.SText04.Text = "Fixed Assets AC"
+        '
+        'Text05
+        '
+        Me.Text05.AccessibleDescription = "N"
+        Me.Text05.AccessibleName = ""
+        Me.Text05.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Text05.Location = New System.Drawing.Point(330, 161)
+        Me.Text05.MaxLength = 9
+        Me.Text05.Name = "Text05"
+        Me.Text05.Size = New System.Drawing.Size(106, 23)
+        Me.Text05.TabIndex = 10
+        '
+        'Label16
+        '
+        Me.Label16.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label16.ForeColor = System.Drawing.Color.Navy
+        Me.Label16.Location = New System.Drawing.Point(330, 145)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(243, 13)
+        Me.Label16.TabIndex = 131
+        Me.Label16.Text = "Depreciation AC : "
+        '
+        'Text04
+        '
+        Me.Text04.AccessibleDescription = "N"
+        Me.Text04.AccessibleName = ""
+        Me.Text04.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Text04.Location = New System.Drawing.Point(11, 161)
+        Me.Text04.MaxLength = 9
+        Me.Text04.Name = "Text04"
+        Me.Text04.Size = New System.Drawing.Size(106, 23)
+        Me.Text04.TabIndex = 9
+        '
+        'Label10
+        '
+        Me.Label10.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label10.ForeColor = System.Drawing.Color.Navy
+        Me.Label10.Location = New System.Drawing.Point(11, 145)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(243, 13)
+        Me.Label10.TabIndex = 130
+        Me.Label10.Text = "Fixed Assets AC : "
+        '
+        'Notes
+        '
+        Me.Notes.AccessibleDescription = "S"
+        Me.Notes.AccessibleName = "K"
+        Me.Notes.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Notes.Location = New System.Drawing.Point(11, 204)
+        Me.Notes.MaxLength = 255
+        Me.Notes.Name = "Notes"
+        Me.Notes.Size = New System.Drawing.Size(469, 23)
+        Me.Notes.TabIndex = 11
+        '
+        'Label21
+        '
+        Me.Label21.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label21.ForeColor = System.Drawing.Color.Navy
+        Me.Label21.Location = New System.Drawing.Point(11, 188)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(623, 13)
+        Me.Label21.TabIndex = 34
+        Me.Label21.Text = "Notes : "
+        '
+        'Text03
+        '
+        Me.Text03.AccessibleDescription = "N"
+        Me.Text03.AccessibleName = "K"
+        Me.Text03.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Text03.Location = New System.Drawing.Point(508, 118)
+        Me.Text03.MaxLength = 12
+        Me.Text03.Name = "Text03"
+        Me.Text03.Size = New System.Drawing.Size(129, 23)
+        Me.Text03.TabIndex = 8
+        '
+        'Label9
+        '
+        Me.Label9.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label9.ForeColor = System.Drawing.Color.Navy
+        Me.Label9.Location = New System.Drawing.Point(508, 102)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(126, 13)
+        Me.Label9.TabIndex = 29
+        Me.Label9.Text = "Residual Value : "
+        '
+        'Text02
+        '
+        Me.Text02.AccessibleDescription = "N"
+        Me.Text02.AccessibleName = "K"
+        Me.Text02.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Text02.Location = New System.Drawing.Point(146, 118)
+        Me.Text02.MaxLength = 12
+        Me.Text02.Name = "Text02"
+        Me.Text02.Size = New System.Drawing.Size(334, 23)
+        Me.Text02.TabIndex = 7
+        '
+        'Label8
+        '
+        Me.Label8.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label8.ForeColor = System.Drawing.Color.Navy
+        Me.Label8.Location = New System.Drawing.Point(149, 102)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(328, 13)
+        Me.Label8.TabIndex = 28
+        Me.Label8.Text = "Depreciation Value : "
+        '
+        'Text01
+        '
+        Me.Text01.AccessibleDescription = "N"
+        Me.Text01.AccessibleName = "K"
+        Me.Text01.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Text01.Location = New System.Drawing.Point(11, 118)
+        Me.Text01.MaxLength = 10
+        Me.Text01.Name = "Text01"
+        Me.Text01.Size = New System.Drawing.Size(106, 23)
+        Me.Text01.TabIndex = 6
+        '
+        'Label7
+        '
+        Me.Label7.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label7.ForeColor = System.Drawing.Color.Navy
+        Me.Label7.Location = New System.Drawing.Point(11, 102)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(103, 13)
+        Me.Label7.TabIndex = 27
+        Me.Label7.Text = "Depreciation Rate : "
+        '
+        'Nationality
+        '
+        Me.Nationality.AccessibleDescription = "S"
+        Me.Nationality.AccessibleName = "K"
+        Me.Nationality.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.Nationality.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        Me.Nationality.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Nationality.FormattingEnabled = True
+        Me.Nationality.Location = New System.Drawing.Point(146, 75)
+        Me.Nationality.MaxLength = 50
+        Me.Nationality.Name = "Nationality"
+        Me.Nationality.Size = New System.Drawing.Size(334, 24)
+        Me.Nationality.Sorted = True
+        Me.Nationality.TabIndex = 4
+        '
+        'JoiningDate
+        '
+        Me.JoiningDate.AccessibleName = "K"
+        Me.JoiningDate.CalendarFont = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.JoiningDate.CalendarForeColor = System.Drawing.Color.Navy
+        Me.JoiningDate.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.JoiningDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.JoiningDate.Location = New System.Drawing.Point(11, 75)
+        Me.JoiningDate.Name = "JoiningDate"
+        Me.JoiningDate.Size = New System.Drawing.Size(106, 23)
+        Me.JoiningDate.TabIndex = 3
+        '
+        'Label2
+        '
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.25!)
+        Me.Label2.ForeColor = System.Drawing.Color.Navy
+        Me.Label2.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label2.Location = New System.Drawing.Point(508, 16)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(126, 13)
+        Me.Label2.TabIndex = 26
+        Me.Label2.Text = "Department : "
+        '
+        'Label6
+        '
+        Me.Label6.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.ForeColor = System.Drawing.Color.Navy
+        Me.Label6.Location = New System.Drawing.Point(11, 59)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(103, 14)
+        Me.Label6.TabIndex = 11
+        Me.Label6.Text = "Purchase Date : "
+        '
+        'Salary
+        '
+        Me.Salary.AccessibleDescription = "N"
+        Me.Salary.AccessibleName = "K"
+        Me.Salary.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Salary.Location = New System.Drawing.Point(508, 75)
+        Me.Salary.MaxLength = 10
+        Me.Salary.Name = "Salary"
+        Me.Salary.Size = New System.Drawing.Size(129, 23)
+        Me.Salary.TabIndex = 5
+        '
+        'PassportNo
+        '
+        Me.PassportNo.AccessibleDescription = "S"
+        Me.PassportNo.AccessibleName = "K"
+        Me.PassportNo.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.PassportNo.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        Me.PassportNo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.PassportNo.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.PassportNo.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.PassportNo.FormattingEnabled = True
+        Me.PassportNo.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.PassportNo.Location = New System.Drawing.Point(508, 32)
+        Me.PassportNo.MaxLength = 50
+        Me.PassportNo.Name = "PassportNo"
+        Me.PassportNo.Size = New System.Drawing.Size(129, 24)
+        Me.PassportNo.Sorted = True
+        Me.PassportNo.TabIndex = 2
+        '
+        'Label11
+        '
+        Me.Label11.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label11.ForeColor = System.Drawing.Color.Navy
+        Me.Label11.Location = New System.Drawing.Point(508, 59)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(126, 14)
+        Me.Label11.TabIndex = 6
+        Me.Label11.Text = "Purchase Value : "
+        '
+        'NameA
+        '
+        Me.NameA.AccessibleDescription = "S"
+        Me.NameA.AccessibleName = "K"
+        Me.NameA.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.NameA.Location = New System.Drawing.Point(146, 32)
+        Me.NameA.MaxLength = 200
+        Me.NameA.Name = "NameA"
+        Me.NameA.Size = New System.Drawing.Size(334, 23)
+        Me.NameA.TabIndex = 1
+        '
+        'SCode
+        '
+        Me.SCode.AccessibleDescription = "S"
+        Me.SCode.AccessibleName = "K"
+        Me.SCode.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SCode.Location = New System.Drawing.Point(11, 32)
+        Me.SCode.MaxLength = 20
+        Me.SCode.Name = "SCode"
+        Me.SCode.Size = New System.Drawing.Size(106, 23)
+        Me.SCode.TabIndex = 0
+        '
+        'Label5
+        '
+        Me.Label5.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.ForeColor = System.Drawing.Color.Navy
+        Me.Label5.Location = New System.Drawing.Point(146, 16)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(331, 14)
+        Me.Label5.TabIndex = 4
+        Me.Label5.Text = "Assets Name : "
+        '
+        'Label1
+        '
+        Me.Label1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.Navy
+        Me.Label1.Location = New System.Drawing.Point(11, 16)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(103, 14)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "Assets Code : "
+        '
+        'Label3
+        '
+        Me.Label3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.ForeColor = System.Drawing.Color.Navy
+        Me.Label3.Location = New System.Drawing.Point(146, 59)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(331, 14)
+        Me.Label3.TabIndex = 12
+        Me.Label3.Text = "Estimation Of Old : "
+        '
+        'FlowLayoutPanel1
+        '
+        Me.FlowLayoutPanel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveFirst)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MovePrevious)
+        Me.FlowLayoutPanel1.Controls.Add(Me.SFindText)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveNext)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveLast)
+        Me.FlowLayoutPanel1.Location = New System.Drawing.Point(135, 256)
+        Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
+        Me.FlowLayoutPanel1.Size = New System.Drawing.Size(281, 25)
+        Me.FlowLayoutPanel1.TabIndex = 103
+        '
+        'MoveFirst
+        '
+        Me.MoveFirst.BackgroundImage = CType(resources.GetObject("MoveFirst.BackgroundImage"), System.Drawing.Image)
+        Me.MoveFirst.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.MoveFirst.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.MoveFirst.Location = New System.Drawing.Point(3, 3)
+        Me.MoveFirst.Name = "MoveFirst"
+        Me.MoveFirst.Size = New System.Drawing.Size(40, 22)
+        Me.MoveFirst.TabIndex = 3
+        Me.MoveFirst.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveFirst.UseVisualStyleBackColor = True
+        '
+        'MovePrevious
+        '
+        Me.MovePrevious.BackgroundImage = CType(resources.GetObject("MovePrevious.BackgroundImage"), System.Drawing.Image)
+        Me.MovePrevious.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.MovePrevious.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.MovePrevious.Location = New System.Drawing.Point(49, 3)
+        Me.MovePrevious.Name = "MovePrevious"
+        Me.MovePrevious.Size = New System.Drawing.Size(40, 22)
+        Me.MovePrevious.TabIndex = 2
+        Me.MovePrevious.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MovePrevious.UseVisualStyleBackColor = True
+        '
+        'SFindText
+        '
+        Me.SFindText.BackColor = System.Drawing.SystemColors.Window
+        Me.SFindText.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.SFindText.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SFindText.Location = New System.Drawing.Point(95, 3)
+        Me.SFindText.MaxLength = 0
+        Me.SFindText.Name = "SFindText"
+        Me.SFindText.ReadOnly = True
+        Me.SFindText.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.SFindText.Size = New System.Drawing.Size(91, 20)
+        Me.SFindText.TabIndex = 4
+        Me.SFindText.TabStop = False
+        Me.SFindText.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'MoveNext
+        '
+        Me.MoveNext.BackgroundImage = CType(resources.GetObject("MoveNext.BackgroundImage"), System.Drawing.Image)
+        Me.MoveNext.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.MoveNext.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.MoveNext.Location = New System.Drawing.Point(192, 3)
+        Me.MoveNext.Name = "MoveNext"
+        Me.MoveNext.Size = New System.Drawing.Size(40, 22)
+        Me.MoveNext.TabIndex = 1
+        Me.MoveNext.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveNext.UseVisualStyleBackColor = True
+        '
+        'MoveLast
+        '
+        Me.MoveLast.BackgroundImage = CType(resources.GetObject("MoveLast.BackgroundImage"), System.Drawing.Image)
+        Me.MoveLast.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.MoveLast.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.MoveLast.Location = New System.Drawing.Point(238, 3)
+        Me.MoveLast.Name = "MoveLast"
+        Me.MoveLast.Size = New System.Drawing.Size(40, 22)
+        Me.MoveLast.TabIndex = 0
+        Me.MoveLast.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveLast.UseVisualStyleBackColor = True
+        '
+        'Label18
+        '
+        Me.Label18.Font = New System.Drawing.Font("Tahoma", 8.25!)
+        Me.Label18.ForeColor = System.Drawing.Color.Navy
+        Me.Label18.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label18.Location = New System.Drawing.Point(508, 188)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(126, 13)
+        Me.Label18.TabIndex = 135
+        Me.Label18.Text = "Currency Type : "
+        '
+        'IDNumber
+        '
+        Me.IDNumber.AccessibleDescription = "S"
+        Me.IDNumber.AccessibleName = ""
+        Me.IDNumber.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.IDNumber.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        Me.IDNumber.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.IDNumber.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.IDNumber.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.IDNumber.FormattingEnabled = True
+        Me.IDNumber.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.IDNumber.Location = New System.Drawing.Point(508, 204)
+        Me.IDNumber.MaxLength = 50
+        Me.IDNumber.Name = "IDNumber"
+        Me.IDNumber.Size = New System.Drawing.Size(129, 24)
+        Me.IDNumber.TabIndex = 12
+        '
+        'FrmZNE70
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScroll = True
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.ClientSize = New System.Drawing.Size(672, 294)
+        Me.Controls.Add(Me.FlowLayoutPanel1)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.CmdNew)
+        Me.Controls.Add(Me.CmdSave)
+        Me.Controls.Add(Me.CmdExit)
+        Me.DoubleBuffered = True
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MaximumSize = New System.Drawing.Size(688, 333)
+        Me.MinimumSize = New System.Drawing.Size(688, 333)
+        Me.Name = "FrmZNE70"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Assets Card ..."
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.FlowLayoutPanel1.ResumeLayout(False)
+        Me.FlowLayoutPanel1.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents CmdNew As System.Windows.Forms.Button
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Notes As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Text03 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Text02 As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Text01 As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Nationality As System.Windows.Forms.ComboBox
+    Friend WithEvents JoiningDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Salary As System.Windows.Forms.TextBox
+    Friend WithEvents PassportNo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents NameA As System.Windows.Forms.TextBox
+    Friend WithEvents SCode As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents MoveFirst As System.Windows.Forms.Button
+    Friend WithEvents MovePrevious As System.Windows.Forms.Button
+    Friend WithEvents SFindText As System.Windows.Forms.TextBox
+    Friend WithEvents MoveNext As System.Windows.Forms.Button
+    Friend WithEvents MoveLast As System.Windows.Forms.Button
+    Friend WithEvents SText05 As System.Windows.Forms.Label
+    Friend WithEvents SText04 As System.Windows.Forms.Label
+    Friend WithEvents Text05 As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Text04 As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents IDNumber As System.Windows.Forms.ComboBox
+End Class

@@ -1,11 +1,11 @@
 Partial Public Class FrmFilterE
     Inherits System.Windows.Forms.Form
 
-    Dim DS As DataSet
-    Dim Types_List As ListBox
-    Dim Value_List As ListBox
-    Dim Field_List As ListBox
-    Dim Equality_List As ListBox
+    Dim DS As New DataSet
+    Dim Types_List As New ListBox
+    Dim Value_List As New ListBox
+    Dim Field_List As New ListBox
+    Dim Equality_List As New ListBox
     Friend WithEvents List1 As CheckedListBox
     Friend WithEvents List2 As ListBox
     Friend WithEvents ComboBox1 As ComboBox

@@ -540,4 +540,255 @@ Partial Public Class FrmMain
         End If
     End Sub
 
+    Private Sub MenuI50_Click(sender As Object, e As EventArgs)
+        If Click_Type = True Then
+            gStr = sender.ToolTipText
+        Else
+            gStr = sender.Text
+        End If
+        tNoInv = sender.Tag.NoInv
+        tColor = sender.Tag.tColor
+        tCodeInv = sender.Tag.CodeInv
+
+        If xLang = 0 Then
+            ' MenuI51 and MenuI52 both land here; Tag carries the document code. Right 119 picks the
+            ' list and right 113 goes into New_Edit(17).
+            If Users_CheckL(119) = True Then
+                Dim frm = New FrmSAA50
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmSNA50
+                T_UUID = ""
+                New_Edit(17) = Users_CheckL(113)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_CheckL(119) = True Then
+                Dim frm = New FrmSAE50
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmVELLANO50
+                T_UUID = ""
+                New_Edit(17) = Users_CheckL(113)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+    Private Sub MenuI61_Click(sender As Object, e As EventArgs)
+        If Click_Type = True Then
+            gStr = sender.ToolTipText
+        Else
+            gStr = sender.Text
+        End If
+        tNoInv = sender.Tag.NoInv
+        tColor = sender.Tag.tColor
+        tCodeInv = sender.Tag.CodeInv
+
+        If xLang = 0 Then
+            ' MenuI61 and MenuI62 both land here. Right 129 picks the list and right 123 goes into
+            ' New_Edit(13); MenuI63 and MenuI70 share the same rights.
+            If Users_CheckL(129) = True Then
+                Dim frm = New FrmSAA61
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmSNA61
+                T_UUID = ""
+                New_Edit(13) = Users_CheckL(123)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_CheckL(129) = True Then
+                Dim frm = New FrmSAE61
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmVELLANO61
+                T_UUID = ""
+                New_Edit(13) = Users_CheckL(123)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+    Private Sub MenuI63_Click(sender As Object, e As EventArgs)
+        If Click_Type = True Then
+            gStr = sender.ToolTipText
+        Else
+            gStr = sender.Text
+        End If
+        tNoInv = sender.Tag.NoInv
+        tColor = sender.Tag.tColor
+        tCodeInv = sender.Tag.CodeInv
+
+        If xLang = 0 Then
+            ' MenuI63 and MenuI64 both land here. Right 129 picks the list and right 123 goes into
+            ' New_Edit(19).
+            If Users_CheckL(129) = True Then
+                Dim frm = New FrmSAA63
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmSNA63
+                T_UUID = ""
+                New_Edit(19) = Users_CheckL(123)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_CheckL(129) = True Then
+                Dim frm = New FrmSAE63
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmVELLANO63
+                T_UUID = ""
+                New_Edit(19) = Users_CheckL(123)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+    Private Sub MenuI70_Click(sender As Object, e As EventArgs)
+        If Click_Type = True Then
+            gStr = sender.ToolTipText
+        Else
+            gStr = sender.Text
+        End If
+        tNoInv = sender.Tag.NoInv
+        tColor = sender.Tag.tColor
+        tCodeInv = sender.Tag.CodeInv
+
+        If xLang = 0 Then
+            ' MenuI71 and MenuI72 both land here. Right 129 picks the list and right 123 goes into
+            ' New_Edit(31).
+            If Users_CheckL(129) = True Then
+                Dim frm = New FrmSAA70
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmSNA70
+                T_UUID = ""
+                New_Edit(31) = Users_CheckL(123)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_CheckL(129) = True Then
+                Dim frm = New FrmSAE70
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmVELLANO70
+                T_UUID = ""
+                New_Edit(31) = Users_CheckL(123)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+    Private Sub MenuI80_Click(sender As Object, e As EventArgs)
+        If Click_Type = True Then
+            gStr = sender.ToolTipText
+        Else
+            gStr = sender.Text
+        End If
+        tNoInv = sender.Tag.NoInv
+        tColor = sender.Tag.tColor
+        tCodeInv = sender.Tag.CodeInv
+
+        If xLang = 0 Then
+            ' Contracts use the employee-right table: right 89 picks the list and right 83 goes into
+            ' New_Edit(33).
+            If Users_EmpChk(89) = True Then
+                Dim frm = New FrmSAA80
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmSNA80
+                T_UUID = ""
+                New_Edit(33) = Users_EmpChk(83)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_EmpChk(89) = True Then
+                Dim frm = New FrmSAE80
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            Else
+                Dim frm = New FrmVELLANO80
+                T_UUID = ""
+                New_Edit(33) = Users_EmpChk(83)
+                If Users_Check(10) = True Then
+                    frm.Show(Me)
+                Else
+                    frm.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+
 End Class

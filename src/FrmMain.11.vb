@@ -7,6 +7,221 @@ Partial Public Class FrmMain
     Inherits Form
 
 
+    Private Sub MenuQ1_Click(sender As Object, e As EventArgs) Handles MenuQ1.Click
+        If xLang = 0 Then
+            ' Users_CheckL(29) picks the list FrmQAA1; otherwise a new journal voucher opens with
+            ' right 23 in New_Edit(10), the same pairing as the invoice handlers.
+            If Users_CheckL(29) Then
+                Dim x As New FrmQAA1
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            Else
+                Dim x As New FrmQNA1
+                T_UUID = ""
+                New_Edit(10) = Users_CheckL(23)
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_CheckL(29) Then
+                Dim x As New FrmQAE1
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            Else
+                Dim x As New FrmQNE1
+                T_UUID = ""
+                New_Edit(10) = Users_CheckL(23)
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub MenuQ2_Click(sender As Object, e As EventArgs)
+        If Click_Type Then
+            gStr = sender.ToolTipText
+        Else
+            gStr = sender.Text
+        End If
+
+        tNoInv = sender.Tag.NoInv
+        tColor = sender.Tag.tColor
+        tCodeInv = sender.Tag.CodeInv
+
+        If xLang = 0 Then
+            ' Right 39 picks the list FrmQAA2 and right 33 goes into New_Edit(11).
+            If Users_CheckL(39) Then
+                Dim x As New FrmQAA2
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            Else
+                Dim x As New FrmQNA2
+                T_UUID = ""
+                New_Edit(11) = Users_CheckL(33)
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_CheckL(39) Then
+                Dim x As New FrmQAE2
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            Else
+                Dim x As New FrmQNE2
+                T_UUID = ""
+                New_Edit(11) = Users_CheckL(33)
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub MenuQ3_Click(sender As Object, e As EventArgs)
+        If Click_Type Then
+            gStr = sender.ToolTipText
+        Else
+            gStr = sender.Text
+        End If
+
+        tNoInv = sender.Tag.NoInv
+        tColor = sender.Tag.tColor
+        tCodeInv = sender.Tag.CodeInv
+
+        If xLang = 0 Then
+            ' Receipts share rights 31 to 40 with the cash vouchers: right 39 picks the list
+            ' FrmQAA3 and right 33 goes into New_Edit(12).
+            If Users_CheckL(39) Then
+                Dim x As New FrmQAA3
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            Else
+                Dim x As New FrmQNA3
+                T_UUID = ""
+                New_Edit(12) = Users_CheckL(33)
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_CheckL(39) Then
+                Dim x As New FrmQAE3
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            Else
+                Dim x As New FrmQNE3
+                T_UUID = ""
+                New_Edit(12) = Users_CheckL(33)
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub MenuQ4_Click(sender As Object, e As EventArgs) Handles MenuQ4.Click
+        ' The daily movement of accounts is a report with no card of its own.
+        If xLang = 0 Then
+            Dim x As New FrmQAA4
+            If Users_Check(10) Then
+                x.Show(Me)
+            Else
+                x.ShowDialog(Me)
+            End If
+        Else
+            Dim x As New FrmQAE4
+            If Users_Check(10) Then
+                x.Show(Me)
+            Else
+                x.ShowDialog(Me)
+            End If
+        End If
+    End Sub
+
+    Private Sub MenuQ5_Click(sender As Object, e As EventArgs)
+        If Click_Type Then
+            gStr = sender.ToolTipText
+        Else
+            gStr = sender.Text
+        End If
+
+        tNoInv = sender.Tag.NoInv
+        tColor = sender.Tag.tColor
+        tCodeInv = sender.Tag.CodeInv
+
+        If xLang = 0 Then
+            ' Right 49 picks the list FrmQAA5 and right 43 goes into New_Edit(14).
+            If Users_CheckL(49) Then
+                Dim x As New FrmQAA5
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            Else
+                Dim x As New FrmQNA5
+                T_UUID = ""
+                New_Edit(14) = Users_CheckL(43)
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            End If
+        Else
+            If Users_CheckL(49) Then
+                Dim x As New FrmQAE5
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            Else
+                Dim x As New FrmQNE5
+                T_UUID = ""
+                New_Edit(14) = Users_CheckL(43)
+                If Users_Check(10) Then
+                    x.Show(Me)
+                Else
+                    x.ShowDialog(Me)
+                End If
+            End If
+        End If
+    End Sub
+
     Private Sub MenuQ6_Click(sender As Object, e As EventArgs)
         ' Click_Type picks the caption source: the tooltip text when set, otherwise the visible
         ' item text.

@@ -71,4 +71,16 @@ Partial Public Class FrmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Puts the menus and the toolbar back in the state they have with no database open, the
+    ''' reverse of UnMajeda: the document-type submenus that UnMajeda fills from ACC_T are emptied,
+    ''' then Dorrivia hides the menus again and rebuilds the toolbar.
+    ''' </summary>
+    Private Sub Majeda()
+        For Each Itm As ToolStripMenuItem In {MenuQ2, MenuQ3, MenuQ5, MenuQ6, MenuQ8, MenuI11, MenuI12, MenuI13, MenuI20, MenuI30, MenuI40, MenuI51, MenuI52, MenuI61, MenuI62, MenuI63, MenuI64, MenuI71, MenuI72, MenuI80}
+            Itm.DropDownItems.Clear()
+        Next
+        Dorrivia()
+    End Sub
+
 End Class

@@ -228,7 +228,7 @@ Public Class FrmQAA1
         '------------------------------------------------------------
         If MsgBox(LMessage(19), MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1 + MsgBoxStyle.ApplicationModal, STitle) = MsgBoxResult.Yes Then
             Dim Num As Integer = 0
-            History_Check(39)
+            History_Check(39, "", "", "")
             Cursor = Cursors.WaitCursor
             Open_Net()
             '-----------------------------------------------------------------------
@@ -250,10 +250,10 @@ Public Class FrmQAA1
                         D1 = Users_PartCode & Num.ToString("000000")
                     End If
                     Last_UUID_History = T_UUID
-                    DataUpDate("ACC_D", "[NumB] = " & I + 1 & ", [NumCodeD] = " & Num & ", [NumRec] = '" & D1 & "'", " Where [UUID] = '" & T_UUID & "'", N1, tNoInv)
+                    DataUpDate("ACC_D", "[NumB] = " & I + 1 & ", [NumCodeD] = " & Num & ", [NumRec] = '" & D1 & "'", " Where [UUID] = '" & T_UUID & "'", N1, tNoInv, 0, False)
                 Else
                     Last_UUID_History = T_UUID
-                    DataUpDate("ACC_D", "[NumB] = " & I + 1, " Where [UUID] = '" & T_UUID & "'", N1, tNoInv)
+                    DataUpDate("ACC_D", "[NumB] = " & I + 1, " Where [UUID] = '" & T_UUID & "'", N1, tNoInv, 0, False)
                 End If
                 Application.DoEvents()
             Next
@@ -285,7 +285,7 @@ Public Class FrmQAA1
                 ' with a message. Other selected rows are still processed.
                 If Check_For_Quarter(CDate(DG.Item(8, rw.Index).Value)) Then
                     MsgBox(LMessage(235), MsgBoxStyle.Exclamation, STitle)
-                ElseIf Not Check_For_PartName(DG.Item(12, rw.Index).Value) Then
+                ElseIf Not Check_For_PartName(DG.Item(12, rw.Index).Value, True) Then
                     MsgBox(LMessage(229), MsgBoxStyle.Exclamation, STitle)
                 Else
                     ' Only rows whose Code is 0 may be deleted, unless SAMER22 is set.
@@ -300,12 +300,12 @@ Public Class FrmQAA1
                         ' values can still be read from the grid.
                         History_Check(38, tTPay, tNoInv, DG.Item(3, rw.Index).Value & " " & DG.Item(5, rw.Index).Value)
                         '------------------------------------------------------
-                        RemoveVouchersAccountsBalance(T_UUID)
+                        RemoveVouchersAccountsBalance(T_UUID, 0, "")
                         '------------------------------------------------------
-                        DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv)
+                        DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
                         '-----------------------------------------------------
-                        DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv)
-                        DataDelete("Stock_I", " Where I_UUID = '" & T_UUID & "'", tTPay, tNoInv)
+                        DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                        DataDelete("Stock_I", " Where I_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
                         '------------------------------
                         DG.Rows.RemoveAt(rw.Index)
                         '------------------------------

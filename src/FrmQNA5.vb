@@ -57,8 +57,6 @@ Partial Public Class FrmQNA5
 
     Dim Doc_Rec As MdlConnection.Doc_Recs
 
-    Dim bDoNotEdit As Boolean
-
     Dim ACC_D_NumB As Integer
 
     ''' <summary>

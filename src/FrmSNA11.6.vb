@@ -235,7 +235,7 @@ Partial Public Class FrmSNA11
         NewEdit = Check_For_Edit("Stock_F", NumRec, NewEdit, True, SDate.Value, Tag, 5, RMoney10.Checked, TPayE.Text, True)
         ' Reset after loading so that filling the fields is not counted as a user change.
         IsChanged = False
-        Garsarex()
+        Majed()
     End Sub
 
     ''' <summary>

@@ -188,7 +188,7 @@ Partial Public Class FrmSNA12
         NewEdit = Check_For_Edit("Stock_F", NumRec, NewEdit, True, SDate.Value, Tag, 4, RMoney10.Checked, TPayE.Text, True)
         ' Cleared after loading, so the values filled in here are not counted as user edits.
         IsChanged = False
-        Majed()
+        Garsarex()
     End Sub
 
     ''' <summary>

@@ -287,10 +287,10 @@ Partial Public Class FrmSNA12
     End Sub
 
     Private Sub SomethingChanged()
-        ' Majed runs only on the first change until IsChanged is cleared again.
+        ' Garsarex runs only on the first change until IsChanged is cleared again.
         If Not IsChanged Then
             IsChanged = True
-            Majed()
+            Garsarex()
         End If
     End Sub
 
@@ -298,7 +298,7 @@ Partial Public Class FrmSNA12
         ' Saving is allowed only for a date outside a closed quarter, and only when NewEdit is
         ' set.
         CmdSave.Enabled = Not Check_For_Quarter(SDate.Value) And NewEdit
-        ' This sets IsChanged directly, so a later SomethingChanged will not call Majed.
+        ' This sets IsChanged directly, so a later SomethingChanged will not call Garsarex.
         IsChanged = True
     End Sub
 
@@ -322,7 +322,7 @@ Partial Public Class FrmSNA12
         ' The grid is resized first, because the recalculation below works on the new column
         ' layout.
         DG_Size(1)
-        Majed()
+        Garsarex()
         For I = 0 To DG1.RowCount - 1
             Collect_Numbers(DG1, Audit.Checked, 0, I, Not TSaleE2.Checked, Inv_Rec.Check(30), 1)
         Next I

@@ -465,8 +465,8 @@ Partial Public Class FrmSNA13
     Private Sub SomethingChanged()
         If IsChanged = False Then
             IsChanged = True
-            ' Garsarex runs only on the first change, until IsChanged is reset.
-            Garsarex()
+            ' Majed runs only on the first change, until IsChanged is reset.
+            Majed()
         End If
     End Sub
 

@@ -369,7 +369,7 @@ Partial Public Class FrmSNA20
         End If
         ' All tables are cleared only after every value has been copied out.
         DS.Clear()
-        Garsarex()
+        Majed()
         ' dano stays False while fields are filled and is set True only here.
         dano = True
         Label0.Visible = False

@@ -58,8 +58,6 @@ Partial Public Class FrmSNA20
     ''' </summary>
     Private New_Inv_Rec As Inv_Recs
     Private Ok, dano, IsNum As Boolean
-    Private Caption_List As ListBox
-    Private bDoNotEdit As Boolean
     Private CodeACC, CodeInv As Integer
     Private LastNCustomer As Integer
     ''' <summary>

@@ -653,4 +653,27 @@ Partial Public Class FrmSNA30
 
     End Sub
 
+    Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown, Customer.KeyDown
+        On Error Resume Next
+
+        If e.KeyCode = Keys.Enter Then
+            SendKeys.Send("{TAB}")
+        ElseIf e.KeyCode = Keys.F4 Then
+            If Users_EmpChk(71) And OpenHistory = False Then
+                Dim MyForm As New FrmALA04
+                tCode = CCode.Text
+                tName = Customer.Text
+                I = MyForm.ShowDialog(Me)
+                ' The chosen cost centre's code goes to CCode, whose lookup fills Customer.
+                If I = 1 Or I = 6 Then CCode.Text = MyForm.DG.Item(1, MyForm.DG.CurrentRow.Index).Value
+            End If
+        End If
+
+    End Sub
+
+    Private Sub TSale_KeyDown(sender As Object, e As KeyEventArgs) Handles TSale.KeyDown
+        ' TSale is the last field of the header; Enter moves on as in the other fields.
+        If e.KeyCode = Keys.Enter Then SendKeys.Send("{TAB}")
+    End Sub
+
 End Class

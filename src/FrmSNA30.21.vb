@@ -18,11 +18,11 @@ Partial Public Class FrmSNA30
         ' Keys do nothing on an empty grid.
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F1 And DG.CurrentCell.ColumnIndex = 2 Then
-                Activation_FrmBL1(Val(sender.Tag), DG.Item(2, DG.CurrentRow.Index).Value, "", DG.Item(1, DG.CurrentRow.Index).Value)
+                Activation_FrmBL1(Val(sender.Tag), DG.Item(2, DG.CurrentRow.Index).Value, "", DG.Item(1, DG.CurrentRow.Index).Value, 0, 1)
             ElseIf e.KeyCode = Keys.F1 And DG.CurrentCell.ColumnIndex = 3 Then
-                Activation_FrmBL1(Val(sender.Tag), "", DG.Item(3, DG.CurrentRow.Index).Value, DG.Item(1, DG.CurrentRow.Index).Value)
+                Activation_FrmBL1(Val(sender.Tag), "", DG.Item(3, DG.CurrentRow.Index).Value, DG.Item(1, DG.CurrentRow.Index).Value, 0, 1)
             ElseIf e.KeyCode = Keys.F1 And DG.CurrentCell.ColumnIndex = 4 Then
-                Activation_FrmBL1(Val(sender.Tag), "", "", DG.Item(1, DG.CurrentRow.Index).Value)
+                Activation_FrmBL1(Val(sender.Tag), "", "", DG.Item(1, DG.CurrentRow.Index).Value, 0, 1)
             ElseIf e.KeyCode = Keys.F2 Then
                 pEditGrid(Val(sender.Tag), Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
@@ -31,11 +31,11 @@ Partial Public Class FrmSNA30
                 Call SomethingChanged()
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 0 Then
                 Call Read_Stock(ACombo)
-                Call Activation_Item(Val(sender.Tag))
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(0, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 1 Then
                 Call Read_SGroup(ACombo)
-                Call Activation_Item(Val(sender.Tag))
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(1, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 2 Then
                 Activation_FrmBL1(Val(sender.Tag), DG.Item(2, DG.CurrentRow.Index).Value, "",
@@ -47,15 +47,15 @@ Partial Public Class FrmSNA30
                 Activation_FrmBL1(Val(sender.Tag), "", "", DG.Item(1, DG.CurrentRow.Index).Value, 0, 0)
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 5 And Users_Check(35) = True Then
                 Call Read_Text(ACombo, "Stock_G", "Mensure")
-                Call Activation_Item(Val(sender.Tag))
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(5, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 6 And Users_Check(35) = True Then
                 Call Read_Text(ACombo, "Stock_G", "Color")
-                Call Activation_Item(Val(sender.Tag))
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(6, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 7 And Users_Check(11) = True And Users_Check(35) = True Then
-                Call Read_Special(ACombo, DG.Item(2, DG.CurrentRow.Index).Value)
-                Call Activation_Item(Val(sender.Tag))
+                Call Read_Special(ACombo, DG.Item(2, DG.CurrentRow.Index).Value, "Serial")
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(7, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 7 And Users_Check(11) = True And Users_Check(35) = False Then
                 Dim A1 As String = DG.Columns(7).HeaderText
@@ -69,7 +69,7 @@ Partial Public Class FrmSNA30
                 DG.CurrentCell = DG.Rows(DG.CurrentRow.Index).Cells(i)
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 9 Then
                 Call Read_Type(ACombo, DG.Item(2, DG.CurrentRow.Index).Value)
-                Call Activation_Item(Val(sender.Tag))
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(9, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.Item(2, DG.CurrentRow.Index).Value <> "" And DG.CurrentCell.ColumnIndex = 10 Then
                 Dim FF As New FrmPriceA
@@ -88,8 +88,8 @@ Partial Public Class FrmSNA30
                     Call SomethingChanged()
                 End If
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 13 Then
-                Call Read_ProductStatus(ACombo)
-                Call Activation_Item(Val(sender.Tag))
+                Call Read_ProductStatus(ACombo, False)
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(13, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 14 And (Val(sender.Tag) = 1 And CodeInv = 16 Or Val(sender.Tag) = 2 And CodeInv = 17) Then
                 Call Activation_Item(Val(sender.Tag), 3)
@@ -108,39 +108,39 @@ Partial Public Class FrmSNA30
                 End If
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 14 And Users_Check(35) = True Then
                 Call Read_Special(ACombo, DG.Item(2, DG.CurrentRow.Index).Value, "Date1")
-                Call Activation_Item(Val(sender.Tag))
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(14, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 15 And Users_Check(35) = True Then
                 Call Read_Special(ACombo, DG.Item(2, DG.CurrentRow.Index).Value, "Date2")
-                Call Activation_Item(Val(sender.Tag))
+                Call Activation_Item(Val(sender.Tag), 1)
                 ACombo.Text = DG.Item(15, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F5 Then
                 Call Cmd_Copy_S3(DG, SDate)
             ElseIf e.KeyCode = Keys.F6 Then
                 ' This is called for the current row before the cut changes the rows.
-                Call Add_Remove_Gather(sender.Tag, DG, 8, DG.CurrentRow.Index)
+                Call Add_Remove_Gather(sender.Tag, DG, 8, DG.CurrentRow.Index, True)
                 If Cmd_Cut_S3(DG, SDate) = True Then
-                    ' The grid total is computed first, then the parameterless SumNumbers.
+                    ' The grid total is computed first, then SumNumbers(0).
                     Call SumNumbers(Val(sender.Tag))
-                    Call SumNumbers
+                    Call SumNumbers(0)
                     Call SomethingChanged()
                 End If
             ElseIf e.KeyCode = Keys.F7 Then
-                Call Add_Remove_Gather(sender.Tag, DG, 8, DG.CurrentRow.Index)
+                Call Add_Remove_Gather(sender.Tag, DG, 8, DG.CurrentRow.Index, True)
                 If Cmd_Past_S3(DG, False) = True Then
                     ' This is called again with False only after the paste succeeds.
                     Call Add_Remove_Gather(sender.Tag, DG, 8, DG.CurrentRow.Index, False)
                     Call SumNumbers(Val(sender.Tag))
-                    Call SumNumbers
+                    Call SumNumbers(0)
                     Call SomethingChanged()
                 End If
             ElseIf e.KeyCode = Keys.F8 Then
                 ' This must run before RemoveAt, while CurrentRow is still the row being deleted.
-                Call Add_Remove_Gather(sender.Tag, DG, 8, DG.CurrentRow.Index)
+                Call Add_Remove_Gather(sender.Tag, DG, 8, DG.CurrentRow.Index, True)
                 DG.Rows.RemoveAt(DG.CurrentRow.Index)
                 Call SomethingChanged()
                 Call SumNumbers(Val(sender.Tag))
-                Call SumNumbers
+                Call SumNumbers(0)
 
             ElseIf e.KeyCode = Keys.Enter Then
                 ' This stops the grid's own Enter move, so the handler alone picks the next cell.
@@ -149,7 +149,7 @@ Partial Public Class FrmSNA30
                 ' -1 means no input cell follows in this row, so focus goes to the first input
                 ' cell of the next row.
                 If i = -1 Then
-                    DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(CCell(DG))
+                    DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(CCell(DG, -1))
                     ' An empty column 0 inherits the value from the row above.
                     If DG.Item(0, DG.CurrentRow.Index).Value = "" Then
                         DG.Item(0, DG.CurrentRow.Index).Value = DG.Item(0, DG.CurrentRow.Index - 1).Value

@@ -92,6 +92,56 @@ Partial Public Class FrmSNA30
                 SendKeys.Send("{Down}")
         End Select
     End Sub
+    Private Sub Text_KeyDown(sender As Object, e As KeyEventArgs) Handles Text1.KeyDown, Text2.KeyDown, Text3.KeyDown
+        On Error Resume Next
+        ' Each editor finds its grid by Tag, as the drop-downs and date pickers do: Text2 serves DG2.
+        Dim DG As Object = Me.Controls.Find("DG" & sender.Tag, True).FirstOrDefault
+        Select Case e.KeyCode
+            Case Keys.Enter
+                PSetCellValue(Val(sender.Tag), LastCol, LastRow)
+                DG.Focus()
+                i = CCell(DG, DG.CurrentCell.ColumnIndex)
+                If i = -1 Then
+                    DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(CCell(DG, -1))
+                    If DG.Item(0, DG.CurrentRow.Index).Value = "" Then DG.Item(0, DG.CurrentRow.Index).Value = DG.Item(0, DG.CurrentRow.Index - 1).Value
+                    If Val(sender.Tag) = 2 Then
+                        If DG.Item(1, DG.CurrentRow.Index).Value = "" And Coll_Rec.Group1 <> "" Then DG.Item(1, DG.CurrentRow.Index).Value = DG.Item(1, DG.CurrentRow.Index - 1).Value
+                    Else
+                        If DG.Item(1, DG.CurrentRow.Index).Value = "" And Coll_Rec.Group2 <> "" Then DG.Item(1, DG.CurrentRow.Index).Value = DG.Item(1, DG.CurrentRow.Index - 1).Value
+                    End If
+                Else
+                    DG.CurrentCell = DG.Rows(DG.CurrentRow.Index).Cells(i)
+                End If
+            Case Keys.Escape
+                bDoNotEdit = False
+                sender.Visible = False
+                DG.Focus()
+            Case Keys.Up
+                PSetCellValue(Val(sender.Tag), LastCol, LastRow)
+                DG.Focus()
+                SendKeys.Send("{Up}")
+            Case Keys.Down
+                PSetCellValue(Val(sender.Tag), LastCol, LastRow)
+                DG.Focus()
+                SendKeys.Send("{Down}")
+        End Select
+    End Sub
+    Private Sub Text_TextChanged(sender As Object, e As EventArgs) Handles Text1.TextChanged, Text2.TextChanged, Text3.TextChanged
+        On Error Resume Next
+        Dim DG As Object = Me.Controls.Find("DG" & sender.Tag, True).FirstOrDefault
+        ' A barcode typed in column 4 is looked up once, when Timer1 fires after the first
+        ' character; Timer1.Tag keeps the number of the grid that started it.
+        If DG.CurrentCell.ColumnIndex = 4 And Users_Check(23) = False And sender.Text <> "" Then
+            If sender.Text.Length = 1 Then Timer1.Tag = sender.Tag : Timer1.Enabled = True
+        End If
+    End Sub
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        On Error Resume Next
+        Timer1.Enabled = False
+        Dim DG As Object = Me.Controls.Find("DG" & Timer1.Tag, True).FirstOrDefault
+        Dim Txt As Object = Me.Controls.Find("Text" & Timer1.Tag, True).FirstOrDefault
+        Check_Wafa(Val(Timer1.Tag), Txt.Text, 4, DG.CurrentRow.Index)
+    End Sub
     Private Sub ACombo0_KeyDown(sender As Object, e As KeyEventArgs) Handles ACombo0.KeyDown
         On Error Resume Next
         Select Case e.KeyCode

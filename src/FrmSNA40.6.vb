@@ -83,8 +83,8 @@ Partial Public Class FrmSNA40
 
     End Sub
     Private Sub SomethingChanged()
-        ' Garsarex runs only on the first change after IsChanged was cleared.
-        If Not IsChanged Then IsChanged = True : Garsarex()
+        ' Majed runs only on the first change after IsChanged was cleared.
+        If Not IsChanged Then IsChanged = True : Majed()
     End Sub
     Private Sub SDate_ValueChanged(sender As Object, e As EventArgs) Handles SDate.ValueChanged
         ' Save stays disabled when the date falls in a locked period, or when NewEdit is False.
@@ -184,14 +184,14 @@ Partial Public Class FrmSNA40
     Private Sub Text1_TextChanged(sender As Object, e As EventArgs) Handles Text1.TextChanged
         On Error Resume Next
         If DG1.CurrentCell.ColumnIndex = 4 And Not Users_Check(23) AndAlso Text1.Text <> "" Then
-            ' The timer starts on the first character only, so Check_Evdario runs once, after the
+            ' The timer starts on the first character only, so Check_Wafa runs once, after the
             ' interval, with whatever has been typed by then.
             If Text1.Text.Length = 1 Then Timer1.Enabled = True
         End If
     End Sub
     Private Sub Timer1_Tick(sender As Object, e As System.EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
-        Check_Evdario(Text1.Text, 4, DG1.CurrentRow.Index)
+        Check_Wafa(Text1.Text, 4, DG1.CurrentRow.Index)
     End Sub
     Private Sub Text1_KeyDown(sender As Object, e As KeyEventArgs) Handles Text1.KeyDown
         On Error Resume Next

@@ -21,7 +21,7 @@ Partial Public Class FrmSNA61
                 PayTime.Text = 90
             End If
         End If
-        Garsarex()
+        Majed()
         ' These are reset before the lookup so values from an earlier selection cannot outlive an
         ' empty or failed lookup.
         CodeD = ""

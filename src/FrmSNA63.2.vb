@@ -458,7 +458,7 @@ Partial Public Class FrmSNA63
         NewEdit = Check_For_Edit("Stock_F", NumRec, NewEdit, True, SDate.Value, Tag, 11, False, TPayE.Text, True)
         ' IsChanged is cleared after every field assignment above.
         IsChanged = False
-        Majed()
+        Garsarex()
 
     End Sub
     Private Sub Is_Older()

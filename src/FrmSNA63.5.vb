@@ -95,12 +95,12 @@ Partial Public Class FrmSNA63
     End Sub
     ''' <summary>
     ''' This takes no parameters so VB relaxed delegates let it handle several event types and still
-    ''' be called directly. Majed runs only on the first change, until IsChanged is reset.
+    ''' be called directly. Garsarex runs only on the first change, until IsChanged is reset.
     ''' </summary>
     Private Sub SomethingChanged()
         If Not IsChanged Then
             IsChanged = True 'لمعرفة حدوث اي تغيير في الاستمارة
-            Majed()
+            Garsarex()
         End If
     End Sub
 
@@ -118,7 +118,7 @@ Partial Public Class FrmSNA63
     Private Sub TSaleE2_CheckedChanged(sender As Object, e As EventArgs) Handles TSaleE2.CheckedChanged
         If dano = True Then
             DG_Size()
-            Majed()
+            Garsarex()
             For R = 0 To DG1.RowCount - 1
                 Collect_Numbers(DG1, Audit.Checked, 0, R, Not TSaleE2.Checked, False, 5)
             Next

@@ -4,8 +4,7 @@ Partial Public Class FrmSNA80
 
 #Disable Warning IDE1006 ' Naming Styles
 
-    Private NewEdit As Boolean, UUID As String, Ok As Boolean, Con_Rec As Con_Recs, Inv_Rec As Inv_Recs, Sum_Rec As Sum_Recs, DG1_Type As Byte,
-        IsChanged As Boolean, NoInv As String, NCustomer As String, tNumCode As String, F_UUID As String
+    Private NewEdit As Boolean
 
     Private Sub CmdQty_Click(sender As Object, e As EventArgs) Handles CmdQty.Click
         On Error Resume Next
@@ -274,7 +273,7 @@ Partial Public Class FrmSNA80
                "[UserName] = '" & Users_UserName & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'",
                " Where [UUID] = '" & UUID & "'", NumInv.Text, NoInv, 0, False)
 
-        Is_Save(33) = True : IsChanged = False : IsClose = 1 : NumInv.Focus() : Garsarex() : Close_Net() : Cursor = Cursors.Default
+        Is_Save(33) = True : IsChanged = False : IsClose = 1 : NumInv.Focus() : Majed() : Close_Net() : Cursor = Cursors.Default
 
     End Sub
 

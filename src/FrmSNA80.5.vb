@@ -2,7 +2,6 @@ Imports Newtonsoft.Json
 Partial Public Class FrmSNA80
     Inherits System.Windows.Forms.Form
 
-    Private UUID$
     Private Sub Check_Wafa(Index As Integer, TextValue As String, ByVal Col As Integer, ByVal Row As Integer)
         ' Any failing statement is skipped and execution continues. For example, text that CDate
         ' cannot parse leaves columns 17 and 18 unchanged.

@@ -55,8 +55,8 @@ Partial Public Class FrmVELLANO11
     End Sub
 
     Private Sub SomethingChanged()
-        ' Garsarex runs only on the first change after IsChanged was cleared.
-        If Not IsChanged Then IsChanged = True : Garsarex()
+        ' Majed runs only on the first change after IsChanged was cleared.
+        If Not IsChanged Then IsChanged = True : Majed()
     End Sub
     Private Sub SDate_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SDate.ValueChanged
         ' Save is enabled only for an editable record whose date passes Check_For_Quarter.
@@ -77,7 +77,7 @@ Partial Public Class FrmVELLANO11
     Private Sub TSaleE2_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TSaleE2.CheckedChanged
         If dano Then
             ' The grid is resized before the rows are recollected with the new TSaleE2 state.
-            DG_Size(1) : Garsarex() : For i2 = 0 To DG1.RowCount - 1 : Collect_Numbers(DG1, Audit.Checked, 0, i2, Not TSaleE2.Checked, Inv_Rec.Check(30), 1) : Next : SumNumbers(1, False) : SumNumbers(2, False)
+            DG_Size(1) : Majed() : For i2 = 0 To DG1.RowCount - 1 : Collect_Numbers(DG1, Audit.Checked, 0, i2, Not TSaleE2.Checked, Inv_Rec.Check(30), 1) : Next : SumNumbers(1, False) : SumNumbers(2, False)
         End If
     End Sub
 
@@ -189,7 +189,7 @@ Partial Public Class FrmVELLANO11
             ElseIf TPay.SelectedIndex = 10 Then
                 PayTime.Text = 90
             End If
-        End If : Garsarex() : CodeD = "" : NameD = ""
+        End If : Majed() : CodeD = "" : NameD = ""
         ' CodeD and NameD were cleared just before this, so a numeric payment text that
         ' matches no account leaves them empty.
         If Val(TPay.Text) <> 0 Then
@@ -325,14 +325,14 @@ Partial Public Class FrmVELLANO11
     Private Sub Text1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Text1.TextChanged
         On Error Resume Next
         If DG1.CurrentCell.ColumnIndex = 4 And Not Users_Check(23) And Text1.Text <> "" Then
-            ' The timer starts only on the first character, so Check_Evdario runs once after
+            ' The timer starts only on the first character, so Check_Wafa runs once after
             ' the delay rather than on every keystroke.
             If Text1.Text.Length = 1 Then Timer1.Enabled = True
         End If
     End Sub
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
         ' The timer is disabled first, so each start gives exactly one tick.
-        Timer1.Enabled = False : Check_Evdario(1, Text1.Text, 4, DG1.CurrentRow.Index)
+        Timer1.Enabled = False : Check_Wafa(1, Text1.Text, 4, DG1.CurrentRow.Index)
     End Sub
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Text1.KeyDown
         On Error Resume Next

@@ -206,7 +206,7 @@ Partial Public Class FrmVELLANO11
         ' ELVIZA22 is set. The order matters because Check_For_Edit receives NewEdit as input.
         If Is_Upload = True And ELVIZA22 = False Then NewEdit = False
         ' IsChanged is reset last, so values set during the load do not count as edits.
-        NewEdit = Check_For_Edit("Stock_F", NumRec, NewEdit, True, SDate.Value, Tag, 5, RMoney10.Checked, TPayE.Text, True) : IsChanged = False : Garsarex()
+        NewEdit = Check_For_Edit("Stock_F", NumRec, NewEdit, True, SDate.Value, Tag, 5, RMoney10.Checked, TPayE.Text, True) : IsChanged = False : Majed()
     End Sub
 #End Region
 #Region "Sal7"

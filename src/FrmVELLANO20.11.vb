@@ -336,7 +336,7 @@ PrintO:
 
         If EmailTo = "" Then EmailTo = DS.Tables("ACC_A").Rows(0)("EMail").ToString
         If NumbersTo(0) = "" Then NumbersTo = {DS.Tables("ACC_A").Rows(0)("Phone3").ToString}
-        Print_Crystal(DS, 276, True)
+        ClassReportE.Print_Crystal(DS, 276, True)
         ' All tables loaded for the report are emptied, including ACC_Y and StockAB.
         DS.Clear()
     End Sub

@@ -22,8 +22,6 @@ Imports System.Security.Policy
 Partial Public Class FrmVELLANO20
     Inherits System.Windows.Forms.Form
 
-    Private UUID$
-
     '===================================================
     Private Sub DG1_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG1.CellFormatting
         ' Runs on every cell format event. Color1 and Color2 must hold three 3-digit parts at

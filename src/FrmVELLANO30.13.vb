@@ -29,11 +29,11 @@ Partial Public Class FrmVELLANO30
 
         If RMoney10.Checked = True Then M_Rec = M_Rec + "1" Else M_Rec = M_Rec + "0"
 
-        RemoveItemsAndAccountsBalance(UUID, ACC_D_NumB)
+        RemoveItemsAndAccountsBalance(UUID, ACC_D_NumB, 0, False)
 
         If NumRec = 0 Then
             If NumInv.ReadOnly = False Then
-                Read_NumB_StockF(CodeInv, NoInv, Coll_Rec.NumInv, Coll_Rec.SInvQty, NumB)
+                Read_NumB_StockF(CodeInv, NoInv, Coll_Rec.NumInv, Coll_Rec.SInvQty, NumB, "")
             Else
                 Read_NumB_StockF(CodeInv, NoInv, Coll_Rec.NumInv, Coll_Rec.SInvQty, NumB, NumInv.Text)
             End If
@@ -49,7 +49,7 @@ Partial Public Class FrmVELLANO30
         If (NumQ = 0 Or ACC_D_NumB = -1) And (CodeInv = 16 Or CodeInv = 17) Then
 
 
-            Read_NumB_ACC_D(20, "", "", "", ACC_D_NumB)
+            Read_NumB_ACC_D(20, "", "", "", ACC_D_NumB, 0, "")
 
 
             NumQ = Add_Empty_Rec(25, "ACC_D", 20, NumInv.Text, NoInv, UUID)
@@ -169,9 +169,4 @@ Partial Public Class FrmVELLANO30
         If MeTag = "FrmSN40" Then MeTag = NumInv.Text
 
     End Sub
-
-    Private Shared Function SqlText(ByVal value As String) As String
-        If value Is Nothing Then Return ""
-        Return value.Replace("'", "''")
-    End Function
 End Class

@@ -415,10 +415,10 @@ Partial Public Class FrmVELLANO30
         End If
     End Sub
     Private Sub SomethingChanged()
-        ' Garsarex runs only when IsChanged goes from False to True.
+        ' Majed runs only when IsChanged goes from False to True.
         If Not IsChanged Then
             IsChanged = True
-            Garsarex()
+            Majed()
         End If
     End Sub
     Private Sub SDate_ValueChanged(sender As Object, e As EventArgs) Handles SDate.ValueChanged
@@ -454,7 +454,7 @@ Partial Public Class FrmVELLANO30
             SName.Text = ""
             NumCode = ""
         End If
-        If Coll_Rec.Check.Item(6) Then
+        If Coll_Rec.Check(6) Then
             Ins_To_Flex2()
         End If
     End Sub
@@ -504,7 +504,7 @@ Partial Public Class FrmVELLANO30
             Customer.Text = ""
             NCustomer = ""
         End If
-        If Coll_Rec.Check.Item(6) Then
+        If Coll_Rec.Check(6) Then
             Ins_To_Flex2()
         End If
     End Sub
@@ -597,5 +597,24 @@ Partial Public Class FrmVELLANO30
                 SCode.Text = My_Form.DG.Item(1, My_Form.DG.CurrentRow.Index).Value
             End If
         End If
+    End Sub
+    Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown, Customer.KeyDown
+        On Error Resume Next
+        If e.KeyCode = Keys.Enter Then
+            SendKeys.Send("{TAB}")
+        ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(71) And Not OpenHistory Then
+            Dim My_Form As New FrmALE04
+            tCode = CCode.Text
+            tName = Customer.Text
+            ' The chosen cost centre's code goes to CCode, whose lookup fills Customer.
+            i = My_Form.ShowDialog(Me)
+            If i = DialogResult.OK Or i = DialogResult.Yes Then
+                CCode.Text = My_Form.DG.Item(1, My_Form.DG.CurrentRow.Index).Value
+            End If
+        End If
+    End Sub
+    Private Sub TSale_KeyDown(sender As Object, e As KeyEventArgs) Handles TSale.KeyDown
+        ' TSale is the last field of the header; Enter moves on as in the other fields.
+        If e.KeyCode = Keys.Enter Then SendKeys.Send("{TAB}")
     End Sub
 End Class

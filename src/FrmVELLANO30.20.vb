@@ -10,8 +10,8 @@ Partial Public Class FrmVELLANO30
         ' and the handler carries on.
         On Error Resume Next
         ' The sender's Tag picks the pair, so TDate1 works with DG1 and TDate2 with DG2.
-        Dim DG = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
-        Dim TDat = Controls.Find("TDate" & sender.Tag, True).FirstOrDefault
+        Dim DG As Object = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
+        Dim TDat As Object = Controls.Find("TDate" & sender.Tag, True).FirstOrDefault
         Select Case e.KeyCode
             Case Keys.Enter
                 PSetCellValue(Val(sender.Tag), LastCol, LastRow)

@@ -352,13 +352,13 @@ Partial Public Class FrmVELLANO40
 
         'Print Report 
         If CodeInv = 20 Then
-            Call Print_Crystal(DataReportSet, 281, False)
+            Call ClassReportE.Print_Crystal(DataReportSet, 281, False)
             DataReportSet.Clear()
         ElseIf CodeInv = 21 Then
-            Call Print_Crystal(DataReportSet, 282, False)
+            Call ClassReportE.Print_Crystal(DataReportSet, 282, False)
             DataReportSet.Clear()
         ElseIf CodeInv = 22 Then
-            Call Print_Crystal(DataReportSet, 283, False)
+            Call ClassReportE.Print_Crystal(DataReportSet, 283, False)
             DataReportSet.Clear()
         End If
     End Sub

@@ -370,7 +370,7 @@ Partial Public Class FrmVELLANO50
         NewEdit = Check_For_Edit("Stock_F", NumRec, NewEdit, True, SDate.Value, Me.Tag, 10, False, TPayE.Text, True)
         ' Cleared last, after every field was filled by code, so the card starts out unchanged.
         IsChanged = False
-        Garsarex()
+        Majed()
     End Sub
     Private Sub Is_Older()
         On Error Resume Next

@@ -221,7 +221,7 @@ Partial Public Class FrmVELLANO61
         NewEdit = Check_For_Edit("Stock_F", NumRec, NewEdit, True, SDate.Value, Tag, 11, RMoney10.Checked, TPayE.Text, True)
         IsChanged = False
 
-        Garsarex()
+        Majed()
 
     End Sub
 

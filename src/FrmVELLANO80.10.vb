@@ -217,29 +217,29 @@ Partial Public Class FrmVELLANO80
         ' The report number depends on CodeInv (0 or 1) and DG1_Type (0 to 2). Any other
         ' combination prints nothing.
         If CodeInv = 1 And DG1_Type = 0 Then
-            Print_Crystal(DS, 303, True)
+            ClassReportE.Print_Crystal(DS, 303, True)
             ' The DataSet is cleared after printing so the next print does not add rows to these
             ' tables.
             DS.Clear()
             Exit Sub
         ElseIf CodeInv = 1 And DG1_Type = 1 Then
-            Print_Crystal(DS, 304, True)
+            ClassReportE.Print_Crystal(DS, 304, True)
             DS.Clear()
             Exit Sub
         ElseIf CodeInv = 1 And DG1_Type = 2 Then
-            Print_Crystal(DS, 305, True)
+            ClassReportE.Print_Crystal(DS, 305, True)
             DS.Clear()
             Exit Sub
         ElseIf CodeInv = 0 And DG1_Type = 0 Then
-            Print_Crystal(DS, 307, True)
+            ClassReportE.Print_Crystal(DS, 307, True)
             DS.Clear()
             Exit Sub
         ElseIf CodeInv = 0 And DG1_Type = 1 Then
-            Print_Crystal(DS, 308, True)
+            ClassReportE.Print_Crystal(DS, 308, True)
             DS.Clear()
             Exit Sub
         ElseIf CodeInv = 0 And DG1_Type = 2 Then
-            Print_Crystal(DS, 309, True)
+            ClassReportE.Print_Crystal(DS, 309, True)
             DS.Clear()
             Exit Sub
         End If

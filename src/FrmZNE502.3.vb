@@ -2,9 +2,6 @@ Imports ACCOUNT.MdlConnection
 Partial Public Class FrmZNE502
     Inherits System.Windows.Forms.Form
 
-    Dim Oky As Boolean
-    Dim NumRec As Long
-
     Private Sub Fill_Card(Oky As Boolean)
 
         ' Any failing statement here is skipped silently, so a bad index or a short array leaves

@@ -401,7 +401,7 @@ Partial Module MdlConnection
 
     Public ReadOnly LPass As Boolean = False
 
-    Public ReadOnly IsDemo As Boolean = False
+    Public IsDemo As Boolean = False
 
     Public TempDG As New DataGridView
 
@@ -452,15 +452,15 @@ Partial Module MdlConnection
     ''' are ReadOnly, the objects can't be replaced, only opened and closed.
     ''' </summary>
     Public ReadOnly ReportCon As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb")
-    Public ReadOnly OleCmd As OleDbCommand = ReportCon.CreateCommand()
+    Public OleCmd As OleDbCommand = ReportCon.CreateCommand()
     Public ReadOnly DataReportSet As DataSet = New DataSet
 
     Public ReadOnly TempCon As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Temp\Temp.mdb")
-    Public ReadOnly TempOleCmd As OleDbCommand = TempCon.CreateCommand()
+    Public TempOleCmd As OleDbCommand = TempCon.CreateCommand()
     Public ReadOnly DataTempSet As DataSet = New DataSet
 
     Public ReadOnly POSCon As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\POS.dat")
-    Public ReadOnly POSOleCmd As OleDbCommand = POSCon.CreateCommand()
+    Public POSOleCmd As OleDbCommand = POSCon.CreateCommand()
     Public ReadOnly DataPOSSet As DataSet = New DataSet
 
     Public ReadOnly dbTemp As ADODB.Connection = New ADODB.Connection

@@ -12,8 +12,6 @@ Imports System.Drawing.Drawing2D
 
 Partial Module MdlConnection
 
-    Const SPI_SETNLS = &H15
-
     Public Sub Read_Inv_Rec(NumRec As Integer, NoInv As String, ByRef CodeInv As Integer, ByRef Inv_Rec As Inv_Recs)
         ' Under On Error Resume Next a failing statement is skipped and the next one runs. If no
         ' invoice matches, Rows(0) fails and NumRec keeps the value passed in. If a Note has no

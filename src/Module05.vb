@@ -14,7 +14,7 @@ Partial Module Module05
     ''' converts it to the field's own type. Only the columns listed in the case are copied; any
     ''' other target field keeps its default.
     ''' </summary>
-    Public Sub Add_To_Other_File(ByVal S As String, ByVal X As Integer, ByVal tDS As DataSet, ByVal DataRc As ADODB.Recordset, ByVal Number As Integer)
+    Public Sub Add_To_Other_File(ByVal S As String, ByVal X As Integer, ByVal tDS As DataSet, ByVal DataRc As ADODB.Recordset, Optional ByVal Number As Integer = 0)
         ' Every statement below this line runs under On Error Resume Next. A failing assignment is
         ' skipped and the next statement still runs. Failures include a column missing from the
         ' source table or the recordset, a row index out of range, or a value the target field

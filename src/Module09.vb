@@ -271,9 +271,9 @@ Module Module09
                 .Item(10, Row).Value = Get_UPrice(.Item(2, Row).Value, SCode, .Item(9, Row).Value, TSale, SolM, SMoney, True, F_UUID)  'Cost
                 If Not SingleStock Then .Item(16, Row).Value = Read_Balance(.Item(2, Row).Value, .Item(0, Row).Value, .Item(9, Row).Value, Pay)                'Balance
                 If xLang = 0 Then
-                    .Item(13, Row).Value = ProductStatus1.Item(0)  '"جيدة"
+                    .Item(13, Row).Value = ProductStatus1(0)  '"جيدة"
                 Else
-                    .Item(13, Row).Value = ProductStatus2.Item(0)  'Good
+                    .Item(13, Row).Value = ProductStatus2(0)  'Good
                 End If
                 If VAT = 2 And (CodeInv = 16 Or CodeInv = 19) Then
                     .Item(15, Row).Value = Read_Expiry_Date(.Item(2, Row).Value)    'Expire date
@@ -297,9 +297,9 @@ Module Module09
                 .Item(10, Row).Value = Get_UPrice(.Item(2, Row).Value, "", .Item(9, Row).Value, TSale, SolM, SMoney, True, F_UUID)  'Cost
                 If Not SingleStock Then .Item(17, Row).Value = Read_Balance(.Item(2, Row).Value, .Item(0, Row).Value, .Item(9, Row).Value, Pay)            'Balance
                 If xLang = 0 Then
-                    .Item(13, Row).Value = ProductStatus1.Item(0)  '"جيدة"
+                    .Item(13, Row).Value = ProductStatus1(0)  '"جيدة"
                 Else
-                    .Item(13, Row).Value = ProductStatus2.Item(0)    'Good
+                    .Item(13, Row).Value = ProductStatus2(0)    'Good
                 End If
                 .Item(15, Row).Value = Read_Expiry_Date(.Item(2, Row).Value)    'Expire date
                 If .Item(16, Row).Value = "" Then .Item(16, Row).Value = SCode  'Secondary Code   
@@ -569,12 +569,12 @@ Module Module09
                 DG.Item(7, Row).Value = tDS.Tables(Table).Rows(X)("SolM").ToString    'Currency Price
                 If xLang = 0 Then
                     If DG.Item(9, Row).Value = "" Then
-                        DG.Item(9, Row).Value = MethodOfPay1.Item(0)
+                        DG.Item(9, Row).Value = MethodOfPay1(0)
                     End If
                     DG.Item(11, Row).Value = Format(CDate(tDS.Tables(Table).Rows(X)("Date").ToString), "yyyy/MM/dd")   'Date
                 Else
                     If DG.Item(9, Row).Value = "" Then
-                        DG.Item(9, Row).Value = MethodOfPay2.Item(0)
+                        DG.Item(9, Row).Value = MethodOfPay2(0)
                     End If
                     DG.Item(11, Row).Value = Format(CDate(tDS.Tables(Table).Rows(X)("Date").ToString), "dd/MM/yyyy")   'Date
                 End If
@@ -608,7 +608,7 @@ Module Module09
             ElseIf Table = "Stock_F" And Index = 2 Then
                 DG.Item(8, Row).Value = Math.Round((Val(tDS.Tables(Table).Rows(X)("SolNet").ToString) - Val(tDS.Tables(Table).Rows(X)("SolPay").ToString)) * JolM, Users_Digits) 'New Money A1
                 DG.Item(13, Row).Value = tDS.Tables(Table).Rows(X)("UUID").ToString   'UUID
-                DG.Item(12, Row).Value = LMessage.Item(75)  'اشعار \ اشعار   
+                DG.Item(12, Row).Value = LMessage(75)  'اشعار \ اشعار   
             End If
         End If
     End Sub
@@ -712,9 +712,9 @@ Module Module09
                             .Item(9, K).Value = SType2  'SType
                             .Item(10, K).Value = UPrice
                             If xLang = 0 Then
-                                .Item(13, K).Value = ProductStatus1.Item(Pay)
+                                .Item(13, K).Value = ProductStatus1(Pay)
                             Else
-                                .Item(13, K).Value = ProductStatus2.Item(Pay)
+                                .Item(13, K).Value = ProductStatus2(Pay)
                             End If
                             .Item(15, K).Value = Read_Expiry_Date(.Item(2, K).Value)
                             If Not SingleStock Then .Item(16, K).Value = Read_Balance(.Item(2, K).Value, .Item(0, K).Value, .Item(9, K).Value, Pay)                'Balance
@@ -939,7 +939,7 @@ Module Module09
                             Dim Last_UUID_History2 As String = Last_UUID_History
                             SName = Mid(SName, 1, 50)
                             Add_To_ACC_A = Add_Empty_Rec(10, "ACC_A", 0, SCode, "", UUID5)
-                            DataUpDate("ACC_A", "[TPay] = '" & PaymentType1.Item(5) & "', [TPayE] = '" & PaymentType2.Item(5) & "', [NoName] = " & Change_To_String(False) & ", [TSale] = '" & UnitPrice1.Item(Users_CusPrice + 1) & "', [TSaleE] = '" & UnitPrice2.Item(Users_CusPrice + 1) & "', [SNoNameE] = '0', [Kind] = '" & Users_PartName & "', [Name] = '" & SName.Trim & "', [Money] = '" & Money & "', [CodeR] = '" & DS.Tables("ACC_A").Rows(X)("Code").ToString & "', [Mos] = " & DS.Tables("ACC_A").Rows(X)("Mos").ToString + 1 & ", [SNoName] = '" & DS.Tables("ACC_A").Rows(X)("SNoName").ToString & "'", " Where [UUID] = '" & UUID5 & "'", SCode, "", 0, False)
+                            DataUpDate("ACC_A", "[TPay] = '" & PaymentType1(5) & "', [TPayE] = '" & PaymentType2(5) & "', [NoName] = " & Change_To_String(False) & ", [TSale] = '" & UnitPrice1(Users_CusPrice + 1) & "', [TSaleE] = '" & UnitPrice2(Users_CusPrice + 1) & "', [SNoNameE] = '0', [Kind] = '" & Users_PartName & "', [Name] = '" & SName.Trim & "', [Money] = '" & Money & "', [CodeR] = '" & DS.Tables("ACC_A").Rows(X)("Code").ToString & "', [Mos] = " & DS.Tables("ACC_A").Rows(X)("Mos").ToString + 1 & ", [SNoName] = '" & DS.Tables("ACC_A").Rows(X)("SNoName").ToString & "'", " Where [UUID] = '" & UUID5 & "'", SCode, "", 0, False)
                             Last_UUID_History = Last_UUID_History2
                             If SycVer And LastHistoryNumber > 0 Then
                                 OpenHistory = True
@@ -1122,7 +1122,7 @@ Module Module09
                     End If
                     If Maden <> 0 Then
                         If Make_HR(Maden, E_SolM, E_Money, True, SCode, UUID, E_Date) < 0 Then   'A1 string quantity 
-                            MsgBox(LMessage.Item(76) & " " & SCode & " - " & SName & " " & LMessage.Item(77), MsgBoxStyle.Exclamation, STitle)
+                            MsgBox(LMessage(76) & " " & SCode & " - " & SName & " " & LMessage(77), MsgBoxStyle.Exclamation, STitle)
                         End If
                         If CodeD <> "" Then
                             Make_HR(Maden, E_SolM, E_Money, False, CodeD, UUID, E_Date)
@@ -1133,7 +1133,7 @@ Module Module09
                         If ACCD_Code <> 7 And E_Rmoney <> "ReturnDoc" Then Ins_To_Pay(Maden, SType, NumDoc, False, E_SolM, INumCode, UUID, E_Date, 1)
                     Else 'You can modify it later
                         If Make_HR(Daen, E_SolM, E_Money, False, SCode, UUID, E_Date) < 0 Then
-                            MsgBox(LMessage.Item(76) & " " & SCode & " - " & SName & " " & LMessage.Item(77), MsgBoxStyle.Exclamation, STitle)
+                            MsgBox(LMessage(76) & " " & SCode & " - " & SName & " " & LMessage(77), MsgBoxStyle.Exclamation, STitle)
                         End If
                         If CodeD <> "" Then
                             Make_HR(Daen, E_SolM, E_Money, True, CodeD, UUID, E_Date)

@@ -10,8 +10,6 @@ Imports ADODB
 Imports MySql.Data.MySqlClient
 Partial Module MdlConnection
     '-----------------------------------------------------------------------------------------------
-    Public Property OCn As OleDbConnection
-    Public Property Cmd As OleDbCommand
 
     '-----------------------------------------------------------------------------------------------
     '------------------------------------------ Old_DataBase ----------------------------------------

@@ -1,0 +1,1264 @@
+Partial Class FrmZNE501
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        ' The English twin of FrmZNA501's layout, laid out left to right; the captions and the
+        ' option lists come from C_Labels. The images are FrmZNA501's.
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmZNA501))
+        CmdExit = New Windows.Forms.Button
+        CmdSave = New Windows.Forms.Button
+        NumDoc01 = New Windows.Forms.TextBox
+        Label22 = New Windows.Forms.Label
+        NoInv = New Windows.Forms.ComboBox
+        GroupBox01 = New Windows.Forms.GroupBox
+        CmdFields = New Windows.Forms.Button
+        Note20_39 = New Windows.Forms.CheckedListBox
+        FlowLayoutPanel1 = New Windows.Forms.FlowLayoutPanel
+        MoveLast = New Windows.Forms.Button
+        MoveNext = New Windows.Forms.Button
+        SFindText = New Windows.Forms.TextBox
+        MovePrevious = New Windows.Forms.Button
+        MoveFirst = New Windows.Forms.Button
+        GroupBox06 = New Windows.Forms.GroupBox
+        Label71 = New Windows.Forms.Label
+        Note04 = New Windows.Forms.Label
+        Note03 = New Windows.Forms.Label
+        Label08 = New Windows.Forms.Label
+        Label68 = New Windows.Forms.Label
+        Note02 = New Windows.Forms.TextBox
+        Label69 = New Windows.Forms.Label
+        NumDoc02 = New Windows.Forms.TextBox
+        Label67 = New Windows.Forms.Label
+        Note01 = New Windows.Forms.TextBox
+        ColorDialog1 = New Windows.Forms.ColorDialog
+        GroupBox02 = New Windows.Forms.GroupBox
+        Name11 = New Windows.Forms.Label
+        Note11 = New Windows.Forms.TextBox
+        Label14 = New Windows.Forms.Label
+        Name10 = New Windows.Forms.Label
+        Note10 = New Windows.Forms.TextBox
+        Label12 = New Windows.Forms.Label
+        Name09 = New Windows.Forms.Label
+        Note09 = New Windows.Forms.TextBox
+        Label10 = New Windows.Forms.Label
+        Name08 = New Windows.Forms.Label
+        Note08 = New Windows.Forms.TextBox
+        Label06 = New Windows.Forms.Label
+        Name07 = New Windows.Forms.Label
+        Note07 = New Windows.Forms.TextBox
+        Label04 = New Windows.Forms.Label
+        Name06 = New Windows.Forms.Label
+        Note06 = New Windows.Forms.TextBox
+        Label02 = New Windows.Forms.Label
+        Name05 = New Windows.Forms.Label
+        Note05 = New Windows.Forms.TextBox
+        Label09 = New Windows.Forms.Label
+        GroupBox03 = New Windows.Forms.GroupBox
+        Label05 = New Windows.Forms.Label
+        Note79 = New Windows.Forms.ComboBox
+        Note18 = New Windows.Forms.ComboBox
+        Label03 = New Windows.Forms.Label
+        Note78 = New Windows.Forms.ComboBox
+        Note17 = New Windows.Forms.TextBox
+        Label25 = New Windows.Forms.Label
+        Label23 = New Windows.Forms.Label
+        Note19 = New Windows.Forms.TextBox
+        Label24 = New Windows.Forms.Label
+        Label19 = New Windows.Forms.Label
+        Note16 = New Windows.Forms.ComboBox
+        Label18 = New Windows.Forms.Label
+        Note15 = New Windows.Forms.ComboBox
+        Label17 = New Windows.Forms.Label
+        Note14 = New Windows.Forms.ComboBox
+        Label16 = New Windows.Forms.Label
+        Note13 = New Windows.Forms.ComboBox
+        Label15 = New Windows.Forms.Label
+        Note12 = New Windows.Forms.ComboBox
+        Name40 = New Windows.Forms.Label
+        Note40 = New Windows.Forms.TextBox
+        GroupBox04 = New Windows.Forms.GroupBox
+        Option3 = New Windows.Forms.RadioButton
+        Option2 = New Windows.Forms.RadioButton
+        Option1 = New Windows.Forms.RadioButton
+        Label01 = New Windows.Forms.Label
+        Note41_52 = New Windows.Forms.CheckedListBox
+        GroupBox05 = New Windows.Forms.GroupBox
+        GroupBox07 = New Windows.Forms.GroupBox
+        Note54_58 = New Windows.Forms.CheckedListBox
+        GroupBox08 = New Windows.Forms.GroupBox
+        Note59_61 = New Windows.Forms.CheckedListBox
+        GroupBox09 = New Windows.Forms.GroupBox
+        Note62_66 = New Windows.Forms.CheckedListBox
+        GroupBox10 = New Windows.Forms.GroupBox
+        Note67 = New Windows.Forms.CheckedListBox
+        GroupBox11 = New Windows.Forms.GroupBox
+        Note68_71 = New Windows.Forms.CheckedListBox
+        GroupBox12 = New Windows.Forms.GroupBox
+        Note72_77 = New Windows.Forms.CheckedListBox
+        CmdNew = New Windows.Forms.Button
+        CmdRestore = New Windows.Forms.Button
+        CmdBackup = New Windows.Forms.Button
+        GroupBox01.SuspendLayout()
+        FlowLayoutPanel1.SuspendLayout()
+        GroupBox06.SuspendLayout()
+        GroupBox02.SuspendLayout()
+        GroupBox03.SuspendLayout()
+        GroupBox04.SuspendLayout()
+        GroupBox05.SuspendLayout()
+        GroupBox07.SuspendLayout()
+        GroupBox08.SuspendLayout()
+        GroupBox09.SuspendLayout()
+        GroupBox10.SuspendLayout()
+        GroupBox11.SuspendLayout()
+        GroupBox12.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'CmdExit
+        '
+        Me.CmdExit.Anchor = CType((Windows.Forms.AnchorStyles.Bottom Or Windows.Forms.AnchorStyles.Left), Windows.Forms.AnchorStyles)
+        Me.CmdExit.Cursor = Windows.Forms.Cursors.Hand
+        Me.CmdExit.Image = CType(resources.GetObject("CmdExit.Image"), System.Drawing.Image)
+        Me.CmdExit.Location = New System.Drawing.Point(12, 565)
+        Me.CmdExit.Name = "CmdExit"
+        Me.CmdExit.Size = New System.Drawing.Size(104, 28)
+        Me.CmdExit.TabIndex = 16
+        Me.CmdExit.Text = ""
+        Me.CmdExit.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdExit.UseVisualStyleBackColor = True
+        '
+        'CmdSave
+        '
+        Me.CmdSave.Anchor = CType((Windows.Forms.AnchorStyles.Bottom Or Windows.Forms.AnchorStyles.Left), Windows.Forms.AnchorStyles)
+        Me.CmdSave.Cursor = Windows.Forms.Cursors.Hand
+        Me.CmdSave.Image = CType(resources.GetObject("CmdSave.Image"), System.Drawing.Image)
+        Me.CmdSave.Location = New System.Drawing.Point(709, 565)
+        Me.CmdSave.Name = "CmdSave"
+        Me.CmdSave.Size = New System.Drawing.Size(104, 28)
+        Me.CmdSave.TabIndex = 12
+        Me.CmdSave.Text = ""
+        Me.CmdSave.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdSave.UseVisualStyleBackColor = True
+        '
+        'NumDoc01
+        '
+        Me.NumDoc01.AccessibleDescription = "S"
+        Me.NumDoc01.AccessibleName = "K"
+        Me.NumDoc01.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.NumDoc01.Location = New System.Drawing.Point(74, 12)
+        Me.NumDoc01.MaxLength = 15
+        Me.NumDoc01.Name = "NumDoc01"
+        Me.NumDoc01.Size = New System.Drawing.Size(120, 23)
+        Me.NumDoc01.TabIndex = 0
+        '
+        'Label22
+        '
+        Me.Label22.AutoSize = True
+        Me.Label22.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label22.ForeColor = System.Drawing.Color.Navy
+        Me.Label22.Location = New System.Drawing.Point(17, 16)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(54, 13)
+        Me.Label22.TabIndex = 52
+        Me.Label22.Text = ""
+        '
+        'NoInv
+        '
+        Me.NoInv.AccessibleDescription = "S"
+        Me.NoInv.AccessibleName = "K"
+        Me.NoInv.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.NoInv.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.NoInv.FormattingEnabled = True
+        Me.NoInv.Location = New System.Drawing.Point(74, 60)
+        Me.NoInv.Name = "NoInv"
+        Me.NoInv.Size = New System.Drawing.Size(120, 24)
+        Me.NoInv.TabIndex = 4
+        '
+        'GroupBox01
+        '
+        Me.GroupBox01.Controls.Add(Me.CmdFields)
+        Me.GroupBox01.Controls.Add(Me.Note20_39)
+        Me.GroupBox01.Location = New System.Drawing.Point(369, 94)
+        Me.GroupBox01.Name = "GroupBox01"
+        Me.GroupBox01.Size = New System.Drawing.Size(168, 185)
+        Me.GroupBox01.TabIndex = 2
+        Me.GroupBox01.TabStop = False
+        Me.GroupBox01.Text = ""
+        '
+        'CmdFields
+        '
+        Me.CmdFields.Cursor = Windows.Forms.Cursors.Hand
+        Me.CmdFields.Location = New System.Drawing.Point(8, 147)
+        Me.CmdFields.Name = "CmdFields"
+        Me.CmdFields.Size = New System.Drawing.Size(152, 28)
+        Me.CmdFields.TabIndex = 1
+        Me.CmdFields.Text = ""
+        Me.CmdFields.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdFields.UseVisualStyleBackColor = True
+        '
+        'Note20_39
+        '
+        Me.Note20_39.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note20_39.ForeColor = System.Drawing.Color.Black
+        Me.Note20_39.FormattingEnabled = True
+        Me.Note20_39.Location = New System.Drawing.Point(8, 18)
+        Me.Note20_39.Name = "Note20_39"
+        Me.Note20_39.Size = New System.Drawing.Size(152, 123)
+        Me.Note20_39.TabIndex = 0
+        '
+        'FlowLayoutPanel1
+        '
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveLast)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveNext)
+        Me.FlowLayoutPanel1.Controls.Add(Me.SFindText)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MovePrevious)
+        Me.FlowLayoutPanel1.Controls.Add(Me.MoveFirst)
+        Me.FlowLayoutPanel1.Location = New System.Drawing.Point(540, 4)
+        Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
+        Me.FlowLayoutPanel1.Size = New System.Drawing.Size(281, 25)
+        Me.FlowLayoutPanel1.TabIndex = 19
+        '
+        'MoveLast
+        '
+        Me.MoveLast.BackgroundImage = CType(resources.GetObject("MoveLast.BackgroundImage"), System.Drawing.Image)
+        Me.MoveLast.BackgroundImageLayout = Windows.Forms.ImageLayout.Stretch
+        Me.MoveLast.Cursor = Windows.Forms.Cursors.Hand
+        Me.MoveLast.Location = New System.Drawing.Point(238, 3)
+        Me.MoveLast.Name = "MoveLast"
+        Me.MoveLast.Size = New System.Drawing.Size(40, 22)
+        Me.MoveLast.TabIndex = 3
+        Me.MoveLast.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveLast.UseVisualStyleBackColor = True
+        '
+        'MoveNext
+        '
+        Me.MoveNext.BackgroundImage = CType(resources.GetObject("MoveNext.BackgroundImage"), System.Drawing.Image)
+        Me.MoveNext.BackgroundImageLayout = Windows.Forms.ImageLayout.Stretch
+        Me.MoveNext.Cursor = Windows.Forms.Cursors.Hand
+        Me.MoveNext.Location = New System.Drawing.Point(192, 3)
+        Me.MoveNext.Name = "MoveNext"
+        Me.MoveNext.Size = New System.Drawing.Size(40, 22)
+        Me.MoveNext.TabIndex = 2
+        Me.MoveNext.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveNext.UseVisualStyleBackColor = True
+        '
+        'SFindText
+        '
+        Me.SFindText.BackColor = System.Drawing.SystemColors.Window
+        Me.SFindText.BorderStyle = Windows.Forms.BorderStyle.None
+        Me.SFindText.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.SFindText.Location = New System.Drawing.Point(95, 3)
+        Me.SFindText.MaxLength = 0
+        Me.SFindText.Name = "SFindText"
+        Me.SFindText.ReadOnly = True
+        Me.SFindText.RightToLeft = Windows.Forms.RightToLeft.No
+        Me.SFindText.Size = New System.Drawing.Size(91, 20)
+        Me.SFindText.TabIndex = 4
+        Me.SFindText.TabStop = False
+        Me.SFindText.TextAlign = Windows.Forms.HorizontalAlignment.Center
+        '
+        'MovePrevious
+        '
+        Me.MovePrevious.BackgroundImage = CType(resources.GetObject("MovePrevious.BackgroundImage"), System.Drawing.Image)
+        Me.MovePrevious.BackgroundImageLayout = Windows.Forms.ImageLayout.Stretch
+        Me.MovePrevious.Cursor = Windows.Forms.Cursors.Hand
+        Me.MovePrevious.Location = New System.Drawing.Point(49, 3)
+        Me.MovePrevious.Name = "MovePrevious"
+        Me.MovePrevious.Size = New System.Drawing.Size(40, 22)
+        Me.MovePrevious.TabIndex = 1
+        Me.MovePrevious.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MovePrevious.UseVisualStyleBackColor = True
+        '
+        'MoveFirst
+        '
+        Me.MoveFirst.BackgroundImage = CType(resources.GetObject("MoveFirst.BackgroundImage"), System.Drawing.Image)
+        Me.MoveFirst.BackgroundImageLayout = Windows.Forms.ImageLayout.Stretch
+        Me.MoveFirst.Cursor = Windows.Forms.Cursors.Hand
+        Me.MoveFirst.Location = New System.Drawing.Point(3, 3)
+        Me.MoveFirst.Name = "MoveFirst"
+        Me.MoveFirst.Size = New System.Drawing.Size(40, 22)
+        Me.MoveFirst.TabIndex = 0
+        Me.MoveFirst.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.MoveFirst.UseVisualStyleBackColor = True
+        '
+        'GroupBox06
+        '
+        Me.GroupBox06.Controls.Add(Me.Label71)
+        Me.GroupBox06.Controls.Add(Me.Note04)
+        Me.GroupBox06.Controls.Add(Me.Note03)
+        Me.GroupBox06.Controls.Add(Me.Label08)
+        Me.GroupBox06.Controls.Add(Me.Label68)
+        Me.GroupBox06.Controls.Add(Me.Note02)
+        Me.GroupBox06.Controls.Add(Me.Label69)
+        Me.GroupBox06.Controls.Add(Me.NumDoc02)
+        Me.GroupBox06.Controls.Add(Me.Label67)
+        Me.GroupBox06.Controls.Add(Me.Note01)
+        Me.GroupBox06.Controls.Add(Me.Label22)
+        Me.GroupBox06.Controls.Add(Me.NumDoc01)
+        Me.GroupBox06.Controls.Add(Me.NoInv)
+        Me.GroupBox06.Location = New System.Drawing.Point(8, 2)
+        Me.GroupBox06.Name = "GroupBox06"
+        Me.GroupBox06.Size = New System.Drawing.Size(529, 90)
+        Me.GroupBox06.TabIndex = 0
+        Me.GroupBox06.TabStop = False
+        '
+        'Label71
+        '
+        Me.Label71.AutoSize = True
+        Me.Label71.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label71.ForeColor = System.Drawing.Color.Navy
+        Me.Label71.Location = New System.Drawing.Point(297, 67)
+        Me.Label71.Name = "Label71"
+        Me.Label71.Size = New System.Drawing.Size(72, 13)
+        Me.Label71.TabIndex = 104
+        Me.Label71.Text = ""
+        '
+        'Note04
+        '
+        Me.Note04.BackColor = System.Drawing.Color.Cyan
+        Me.Note04.Cursor = Windows.Forms.Cursors.Hand
+        Me.Note04.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note04.ForeColor = System.Drawing.Color.DarkGreen
+        Me.Note04.Location = New System.Drawing.Point(460, 67)
+        Me.Note04.Name = "Note04"
+        Me.Note04.Size = New System.Drawing.Size(60, 13)
+        Me.Note04.TabIndex = 103
+        Me.Note04.Tag = "128; 255; 255"
+        Me.Note04.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Note03
+        '
+        Me.Note03.BackColor = System.Drawing.Color.White
+        Me.Note03.Cursor = Windows.Forms.Cursors.Hand
+        Me.Note03.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note03.ForeColor = System.Drawing.Color.DarkGreen
+        Me.Note03.Location = New System.Drawing.Point(381, 67)
+        Me.Note03.Name = "Note03"
+        Me.Note03.Size = New System.Drawing.Size(60, 13)
+        Me.Note03.TabIndex = 102
+        Me.Note03.Tag = "255; 255; 255"
+        Me.Note03.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label08
+        '
+        Me.Label08.AutoSize = True
+        Me.Label08.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label08.ForeColor = System.Drawing.Color.Navy
+        Me.Label08.Location = New System.Drawing.Point(3, 64)
+        Me.Label08.Name = "Label08"
+        Me.Label08.Size = New System.Drawing.Size(68, 13)
+        Me.Label08.TabIndex = 59
+        Me.Label08.Text = ""
+        '
+        'Label68
+        '
+        Me.Label68.AutoSize = True
+        Me.Label68.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label68.ForeColor = System.Drawing.Color.Navy
+        Me.Label68.Location = New System.Drawing.Point(247, 40)
+        Me.Label68.Name = "Label68"
+        Me.Label68.Size = New System.Drawing.Size(44, 13)
+        Me.Label68.TabIndex = 58
+        Me.Label68.Text = "Name : "
+        '
+        'Note02
+        '
+        Me.Note02.AccessibleDescription = "S"
+        Me.Note02.AccessibleName = "K"
+        Me.Note02.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note02.Location = New System.Drawing.Point(294, 36)
+        Me.Note02.MaxLength = 255
+        Me.Note02.Name = "Note02"
+        Me.Note02.RightToLeft = Windows.Forms.RightToLeft.No
+        Me.Note02.Size = New System.Drawing.Size(227, 23)
+        Me.Note02.TabIndex = 3
+        '
+        'Label69
+        '
+        Me.Label69.AutoSize = True
+        Me.Label69.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label69.ForeColor = System.Drawing.Color.Navy
+        Me.Label69.Location = New System.Drawing.Point(13, 40)
+        Me.Label69.Name = "Label69"
+        Me.Label69.Size = New System.Drawing.Size(58, 13)
+        Me.Label69.TabIndex = 56
+        Me.Label69.Text = "Shortcut : "
+        '
+        'NumDoc02
+        '
+        Me.NumDoc02.AccessibleDescription = "S"
+        Me.NumDoc02.AccessibleName = "K"
+        Me.NumDoc02.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.NumDoc02.Location = New System.Drawing.Point(74, 36)
+        Me.NumDoc02.MaxLength = 15
+        Me.NumDoc02.Name = "NumDoc02"
+        Me.NumDoc02.RightToLeft = Windows.Forms.RightToLeft.No
+        Me.NumDoc02.Size = New System.Drawing.Size(120, 23)
+        Me.NumDoc02.TabIndex = 2
+        '
+        'Label67
+        '
+        Me.Label67.AutoSize = True
+        Me.Label67.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label67.ForeColor = System.Drawing.Color.Navy
+        Me.Label67.Location = New System.Drawing.Point(245, 16)
+        Me.Label67.Name = "Label67"
+        Me.Label67.Size = New System.Drawing.Size(46, 13)
+        Me.Label67.TabIndex = 54
+        Me.Label67.Text = ""
+        '
+        'Note01
+        '
+        Me.Note01.AccessibleDescription = "S"
+        Me.Note01.AccessibleName = "K"
+        Me.Note01.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note01.Location = New System.Drawing.Point(294, 12)
+        Me.Note01.MaxLength = 255
+        Me.Note01.Name = "Note01"
+        Me.Note01.Size = New System.Drawing.Size(227, 23)
+        Me.Note01.TabIndex = 1
+        '
+        'GroupBox02
+        '
+        Me.GroupBox02.Controls.Add(Me.Name11)
+        Me.GroupBox02.Controls.Add(Me.Note11)
+        Me.GroupBox02.Controls.Add(Me.Label14)
+        Me.GroupBox02.Controls.Add(Me.Name10)
+        Me.GroupBox02.Controls.Add(Me.Note10)
+        Me.GroupBox02.Controls.Add(Me.Label12)
+        Me.GroupBox02.Controls.Add(Me.Name09)
+        Me.GroupBox02.Controls.Add(Me.Note09)
+        Me.GroupBox02.Controls.Add(Me.Label10)
+        Me.GroupBox02.Controls.Add(Me.Name08)
+        Me.GroupBox02.Controls.Add(Me.Note08)
+        Me.GroupBox02.Controls.Add(Me.Label06)
+        Me.GroupBox02.Controls.Add(Me.Name07)
+        Me.GroupBox02.Controls.Add(Me.Note07)
+        Me.GroupBox02.Controls.Add(Me.Label04)
+        Me.GroupBox02.Controls.Add(Me.Name06)
+        Me.GroupBox02.Controls.Add(Me.Note06)
+        Me.GroupBox02.Controls.Add(Me.Label02)
+        Me.GroupBox02.Controls.Add(Me.Name05)
+        Me.GroupBox02.Controls.Add(Me.Note05)
+        Me.GroupBox02.Controls.Add(Me.Label09)
+        Me.GroupBox02.Location = New System.Drawing.Point(8, 94)
+        Me.GroupBox02.Name = "GroupBox02"
+        Me.GroupBox02.Size = New System.Drawing.Size(355, 185)
+        Me.GroupBox02.TabIndex = 1
+        Me.GroupBox02.TabStop = False
+        Me.GroupBox02.Text = ""
+        '
+        'Name11
+        '
+        Me.Name11.BackColor = System.Drawing.Color.Lavender
+        Me.Name11.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Name11.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name11.Location = New System.Drawing.Point(196, 160)
+        Me.Name11.Name = "Name11"
+        Me.Name11.Size = New System.Drawing.Size(151, 17)
+        Me.Name11.TabIndex = 69
+        Me.Name11.Text = ""
+        Me.Name11.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Note11
+        '
+        Me.Note11.AccessibleDescription = "N"
+        Me.Note11.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note11.Location = New System.Drawing.Point(98, 156)
+        Me.Note11.MaxLength = 9
+        Me.Note11.Name = "Note11"
+        Me.Note11.Size = New System.Drawing.Size(92, 23)
+        Me.Note11.TabIndex = 6
+        '
+        'Label14
+        '
+        Me.Label14.AutoSize = True
+        Me.Label14.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label14.ForeColor = System.Drawing.Color.Navy
+        Me.Label14.Location = New System.Drawing.Point(11, 160)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(84, 13)
+        Me.Label14.TabIndex = 68
+        Me.Label14.Text = ""
+        '
+        'Name10
+        '
+        Me.Name10.BackColor = System.Drawing.Color.Lavender
+        Me.Name10.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Name10.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name10.Location = New System.Drawing.Point(196, 136)
+        Me.Name10.Name = "Name10"
+        Me.Name10.Size = New System.Drawing.Size(151, 17)
+        Me.Name10.TabIndex = 66
+        Me.Name10.Text = ""
+        Me.Name10.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Note10
+        '
+        Me.Note10.AccessibleDescription = "N"
+        Me.Note10.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note10.Location = New System.Drawing.Point(98, 132)
+        Me.Note10.MaxLength = 9
+        Me.Note10.Name = "Note10"
+        Me.Note10.Size = New System.Drawing.Size(92, 23)
+        Me.Note10.TabIndex = 5
+        '
+        'Label12
+        '
+        Me.Label12.AutoSize = True
+        Me.Label12.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label12.ForeColor = System.Drawing.Color.Navy
+        Me.Label12.Location = New System.Drawing.Point(23, 136)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(72, 13)
+        Me.Label12.TabIndex = 65
+        Me.Label12.Text = ""
+        '
+        'Name09
+        '
+        Me.Name09.BackColor = System.Drawing.Color.Lavender
+        Me.Name09.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Name09.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name09.Location = New System.Drawing.Point(196, 112)
+        Me.Name09.Name = "Name09"
+        Me.Name09.Size = New System.Drawing.Size(151, 17)
+        Me.Name09.TabIndex = 63
+        Me.Name09.Text = ""
+        Me.Name09.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Note09
+        '
+        Me.Note09.AccessibleDescription = "N"
+        Me.Note09.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note09.Location = New System.Drawing.Point(98, 108)
+        Me.Note09.MaxLength = 9
+        Me.Note09.Name = "Note09"
+        Me.Note09.Size = New System.Drawing.Size(92, 23)
+        Me.Note09.TabIndex = 4
+        '
+        'Label10
+        '
+        Me.Label10.AutoSize = True
+        Me.Label10.Cursor = Windows.Forms.Cursors.Hand
+        Me.Label10.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label10.ForeColor = System.Drawing.Color.Navy
+        Me.Label10.Location = New System.Drawing.Point(10, 112)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(85, 13)
+        Me.Label10.TabIndex = 62
+        Me.Label10.Text = ""
+        '
+        'Name08
+        '
+        Me.Name08.BackColor = System.Drawing.Color.Lavender
+        Me.Name08.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Name08.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name08.Location = New System.Drawing.Point(196, 88)
+        Me.Name08.Name = "Name08"
+        Me.Name08.Size = New System.Drawing.Size(151, 17)
+        Me.Name08.TabIndex = 60
+        Me.Name08.Text = ""
+        Me.Name08.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Note08
+        '
+        Me.Note08.AccessibleDescription = "N"
+        Me.Note08.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note08.Location = New System.Drawing.Point(98, 84)
+        Me.Note08.MaxLength = 9
+        Me.Note08.Name = "Note08"
+        Me.Note08.Size = New System.Drawing.Size(92, 23)
+        Me.Note08.TabIndex = 3
+        '
+        'Label06
+        '
+        Me.Label06.AutoSize = True
+        Me.Label06.Cursor = Windows.Forms.Cursors.Hand
+        Me.Label06.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label06.ForeColor = System.Drawing.Color.Navy
+        Me.Label06.Location = New System.Drawing.Point(21, 88)
+        Me.Label06.Name = "Label06"
+        Me.Label06.Size = New System.Drawing.Size(74, 13)
+        Me.Label06.TabIndex = 59
+        Me.Label06.Text = ""
+        '
+        'Name07
+        '
+        Me.Name07.BackColor = System.Drawing.Color.Lavender
+        Me.Name07.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Name07.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name07.Location = New System.Drawing.Point(196, 64)
+        Me.Name07.Name = "Name07"
+        Me.Name07.Size = New System.Drawing.Size(151, 17)
+        Me.Name07.TabIndex = 57
+        Me.Name07.Text = ""
+        Me.Name07.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Note07
+        '
+        Me.Note07.AccessibleDescription = "N"
+        Me.Note07.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note07.Location = New System.Drawing.Point(98, 60)
+        Me.Note07.MaxLength = 9
+        Me.Note07.Name = "Note07"
+        Me.Note07.Size = New System.Drawing.Size(92, 23)
+        Me.Note07.TabIndex = 2
+        '
+        'Label04
+        '
+        Me.Label04.AutoSize = True
+        Me.Label04.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label04.ForeColor = System.Drawing.Color.Navy
+        Me.Label04.Location = New System.Drawing.Point(19, 64)
+        Me.Label04.Name = "Label04"
+        Me.Label04.Size = New System.Drawing.Size(76, 13)
+        Me.Label04.TabIndex = 56
+        Me.Label04.Text = ""
+        '
+        'Name06
+        '
+        Me.Name06.BackColor = System.Drawing.Color.Lavender
+        Me.Name06.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Name06.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name06.Location = New System.Drawing.Point(196, 40)
+        Me.Name06.Name = "Name06"
+        Me.Name06.Size = New System.Drawing.Size(151, 17)
+        Me.Name06.TabIndex = 54
+        Me.Name06.Text = ""
+        Me.Name06.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Note06
+        '
+        Me.Note06.AccessibleDescription = "N"
+        Me.Note06.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note06.Location = New System.Drawing.Point(98, 36)
+        Me.Note06.MaxLength = 9
+        Me.Note06.Name = "Note06"
+        Me.Note06.Size = New System.Drawing.Size(92, 23)
+        Me.Note06.TabIndex = 1
+        '
+        'Label02
+        '
+        Me.Label02.AutoSize = True
+        Me.Label02.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label02.ForeColor = System.Drawing.Color.Navy
+        Me.Label02.Location = New System.Drawing.Point(10, 40)
+        Me.Label02.Name = "Label02"
+        Me.Label02.Size = New System.Drawing.Size(85, 13)
+        Me.Label02.TabIndex = 53
+        Me.Label02.Text = ""
+        '
+        'Name05
+        '
+        Me.Name05.BackColor = System.Drawing.Color.Lavender
+        Me.Name05.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Name05.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name05.Location = New System.Drawing.Point(196, 16)
+        Me.Name05.Name = "Name05"
+        Me.Name05.Size = New System.Drawing.Size(151, 17)
+        Me.Name05.TabIndex = 51
+        Me.Name05.Text = ""
+        Me.Name05.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Note05
+        '
+        Me.Note05.AccessibleDescription = "N"
+        Me.Note05.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note05.Location = New System.Drawing.Point(98, 12)
+        Me.Note05.MaxLength = 9
+        Me.Note05.Name = "Note05"
+        Me.Note05.Size = New System.Drawing.Size(92, 23)
+        Me.Note05.TabIndex = 0
+        '
+        'Label09
+        '
+        Me.Label09.AutoSize = True
+        Me.Label09.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label09.ForeColor = System.Drawing.Color.Navy
+        Me.Label09.Location = New System.Drawing.Point(32, 16)
+        Me.Label09.Name = "Label09"
+        Me.Label09.Size = New System.Drawing.Size(63, 13)
+        Me.Label09.TabIndex = 50
+        Me.Label09.Text = ""
+        '
+        'GroupBox03
+        '
+        Me.GroupBox03.Controls.Add(Me.Label05)
+        Me.GroupBox03.Controls.Add(Me.Note79)
+        Me.GroupBox03.Controls.Add(Me.Note18)
+        Me.GroupBox03.Controls.Add(Me.Label03)
+        Me.GroupBox03.Controls.Add(Me.Note78)
+        Me.GroupBox03.Controls.Add(Me.Note17)
+        Me.GroupBox03.Controls.Add(Me.Label25)
+        Me.GroupBox03.Controls.Add(Me.Label23)
+        Me.GroupBox03.Controls.Add(Me.Note19)
+        Me.GroupBox03.Controls.Add(Me.Label24)
+        Me.GroupBox03.Controls.Add(Me.Label19)
+        Me.GroupBox03.Controls.Add(Me.Note16)
+        Me.GroupBox03.Controls.Add(Me.Label18)
+        Me.GroupBox03.Controls.Add(Me.Note15)
+        Me.GroupBox03.Controls.Add(Me.Label17)
+        Me.GroupBox03.Controls.Add(Me.Note14)
+        Me.GroupBox03.Controls.Add(Me.Label16)
+        Me.GroupBox03.Controls.Add(Me.Note13)
+        Me.GroupBox03.Controls.Add(Me.Label15)
+        Me.GroupBox03.Controls.Add(Me.Note12)
+        Me.GroupBox03.Location = New System.Drawing.Point(543, 31)
+        Me.GroupBox03.Name = "GroupBox03"
+        Me.GroupBox03.Size = New System.Drawing.Size(275, 254)
+        Me.GroupBox03.TabIndex = 3
+        Me.GroupBox03.TabStop = False
+        Me.GroupBox03.Text = ""
+        '
+        'Label05
+        '
+        Me.Label05.AutoSize = True
+        Me.Label05.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label05.ForeColor = System.Drawing.Color.Navy
+        Me.Label05.Location = New System.Drawing.Point(19, 174)
+        Me.Label05.Name = "Label05"
+        Me.Label05.Size = New System.Drawing.Size(118, 13)
+        Me.Label05.TabIndex = 81
+        Me.Label05.Text = ""
+        '
+        'Note79
+        '
+        Me.Note79.AccessibleDescription = "S"
+        Me.Note79.AccessibleName = "K"
+        Me.Note79.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Note79.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note79.FormattingEnabled = True
+        Me.Note79.Location = New System.Drawing.Point(140, 170)
+        Me.Note79.Name = "Note79"
+        Me.Note79.Size = New System.Drawing.Size(127, 24)
+        Me.Note79.TabIndex = 6
+        '
+        'Note18
+        '
+        Me.Note18.AccessibleDescription = "S"
+        Me.Note18.AccessibleName = "K"
+        Me.Note18.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Note18.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note18.FormattingEnabled = True
+        Me.Note18.Items.AddRange(New Object() {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"})
+        Me.Note18.Location = New System.Drawing.Point(205, 196)
+        Me.Note18.Name = "Note18"
+        Me.Note18.Size = New System.Drawing.Size(62, 24)
+        Me.Note18.TabIndex = 8
+        '
+        'Label03
+        '
+        Me.Label03.AutoSize = True
+        Me.Label03.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label03.ForeColor = System.Drawing.Color.Navy
+        Me.Label03.Location = New System.Drawing.Point(28, 70)
+        Me.Label03.Name = "Label03"
+        Me.Label03.Size = New System.Drawing.Size(109, 13)
+        Me.Label03.TabIndex = 79
+        Me.Label03.Text = ""
+        '
+        'Note78
+        '
+        Me.Note78.AccessibleDescription = "S"
+        Me.Note78.AccessibleName = "K"
+        Me.Note78.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Note78.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note78.FormattingEnabled = True
+        Me.Note78.Location = New System.Drawing.Point(140, 66)
+        Me.Note78.Name = "Note78"
+        Me.Note78.Size = New System.Drawing.Size(127, 24)
+        Me.Note78.TabIndex = 2
+        '
+        'Note17
+        '
+        Me.Note17.AccessibleDescription = "S"
+        Me.Note17.AccessibleName = "K"
+        Me.Note17.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note17.Location = New System.Drawing.Point(140, 196)
+        Me.Note17.MaxLength = 3
+        Me.Note17.Name = "Note17"
+        Me.Note17.Size = New System.Drawing.Size(62, 23)
+        Me.Note17.TabIndex = 7
+        '
+        'Label25
+        '
+        Me.Label25.AutoSize = True
+        Me.Label25.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label25.ForeColor = System.Drawing.Color.Navy
+        Me.Label25.Location = New System.Drawing.Point(2, 200)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(135, 13)
+        Me.Label25.TabIndex = 77
+        Me.Label25.Text = ""
+        '
+        'Label23
+        '
+        Me.Label23.BackColor = System.Drawing.Color.Lavender
+        Me.Label23.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Label23.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Label23.Location = New System.Drawing.Point(247, 226)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(20, 17)
+        Me.Label23.TabIndex = 75
+        Me.Label23.Text = "%"
+        Me.Label23.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Note19
+        '
+        Me.Note19.AccessibleDescription = "R"
+        Me.Note19.AccessibleName = "K"
+        Me.Note19.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note19.Location = New System.Drawing.Point(140, 222)
+        Me.Note19.MaxLength = 9
+        Me.Note19.Name = "Note19"
+        Me.Note19.Size = New System.Drawing.Size(101, 23)
+        Me.Note19.TabIndex = 9
+        '
+        'Label24
+        '
+        Me.Label24.AutoSize = True
+        Me.Label24.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label24.ForeColor = System.Drawing.Color.Navy
+        Me.Label24.Location = New System.Drawing.Point(22, 226)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(115, 13)
+        Me.Label24.TabIndex = 74
+        Me.Label24.Text = ""
+        '
+        'Label19
+        '
+        Me.Label19.AutoSize = True
+        Me.Label19.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label19.ForeColor = System.Drawing.Color.Navy
+        Me.Label19.Location = New System.Drawing.Point(24, 148)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(113, 13)
+        Me.Label19.TabIndex = 69
+        Me.Label19.Text = ""
+        '
+        'Note16
+        '
+        Me.Note16.AccessibleDescription = "S"
+        Me.Note16.AccessibleName = "K"
+        Me.Note16.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Note16.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note16.FormattingEnabled = True
+        Me.Note16.Location = New System.Drawing.Point(140, 144)
+        Me.Note16.Name = "Note16"
+        Me.Note16.Size = New System.Drawing.Size(127, 24)
+        Me.Note16.TabIndex = 5
+        '
+        'Label18
+        '
+        Me.Label18.AutoSize = True
+        Me.Label18.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label18.ForeColor = System.Drawing.Color.Navy
+        Me.Label18.Location = New System.Drawing.Point(26, 122)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(111, 13)
+        Me.Label18.TabIndex = 67
+        Me.Label18.Text = ""
+        '
+        'Note15
+        '
+        Me.Note15.AccessibleDescription = "S"
+        Me.Note15.AccessibleName = "K"
+        Me.Note15.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Note15.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note15.FormattingEnabled = True
+        Me.Note15.Location = New System.Drawing.Point(140, 118)
+        Me.Note15.Name = "Note15"
+        Me.Note15.Size = New System.Drawing.Size(127, 24)
+        Me.Note15.Sorted = True
+        Me.Note15.TabIndex = 4
+        '
+        'Label17
+        '
+        Me.Label17.AutoSize = True
+        Me.Label17.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label17.ForeColor = System.Drawing.Color.Navy
+        Me.Label17.Location = New System.Drawing.Point(24, 96)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(113, 13)
+        Me.Label17.TabIndex = 65
+        Me.Label17.Text = ""
+        '
+        'Note14
+        '
+        Me.Note14.AccessibleDescription = "S"
+        Me.Note14.AccessibleName = "K"
+        Me.Note14.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Note14.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note14.FormattingEnabled = True
+        Me.Note14.Location = New System.Drawing.Point(140, 92)
+        Me.Note14.Name = "Note14"
+        Me.Note14.Size = New System.Drawing.Size(127, 24)
+        Me.Note14.Sorted = True
+        Me.Note14.TabIndex = 3
+        '
+        'Label16
+        '
+        Me.Label16.AutoSize = True
+        Me.Label16.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label16.ForeColor = System.Drawing.Color.Navy
+        Me.Label16.Location = New System.Drawing.Point(2, 44)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(135, 13)
+        Me.Label16.TabIndex = 63
+        Me.Label16.Text = ""
+        '
+        'Note13
+        '
+        Me.Note13.AccessibleDescription = "S"
+        Me.Note13.AccessibleName = "K"
+        Me.Note13.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Note13.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note13.FormattingEnabled = True
+        Me.Note13.Location = New System.Drawing.Point(140, 40)
+        Me.Note13.Name = "Note13"
+        Me.Note13.Size = New System.Drawing.Size(127, 24)
+        Me.Note13.TabIndex = 1
+        '
+        'Label15
+        '
+        Me.Label15.AutoSize = True
+        Me.Label15.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label15.ForeColor = System.Drawing.Color.Navy
+        Me.Label15.Location = New System.Drawing.Point(5, 18)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(132, 13)
+        Me.Label15.TabIndex = 61
+        Me.Label15.Text = ""
+        '
+        'Note12
+        '
+        Me.Note12.AccessibleDescription = "S"
+        Me.Note12.AccessibleName = "K"
+        Me.Note12.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Note12.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note12.FormattingEnabled = True
+        Me.Note12.Location = New System.Drawing.Point(140, 14)
+        Me.Note12.Name = "Note12"
+        Me.Note12.Size = New System.Drawing.Size(127, 24)
+        Me.Note12.TabIndex = 0
+        '
+        'Name40
+        '
+        Me.Name40.BackColor = System.Drawing.Color.Lavender
+        Me.Name40.FlatStyle = Windows.Forms.FlatStyle.System
+        Me.Name40.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Name40.Location = New System.Drawing.Point(107, 19)
+        Me.Name40.Name = "Name40"
+        Me.Name40.Size = New System.Drawing.Size(158, 17)
+        Me.Name40.TabIndex = 72
+        Me.Name40.Text = ""
+        Me.Name40.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Note40
+        '
+        Me.Note40.AccessibleDescription = "S"
+        Me.Note40.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Note40.Location = New System.Drawing.Point(5, 15)
+        Me.Note40.MaxLength = 20
+        Me.Note40.Name = "Note40"
+        Me.Note40.Size = New System.Drawing.Size(96, 23)
+        Me.Note40.TabIndex = 0
+        '
+        'GroupBox04
+        '
+        Me.GroupBox04.Controls.Add(Me.Option3)
+        Me.GroupBox04.Controls.Add(Me.Option2)
+        Me.GroupBox04.Controls.Add(Me.Option1)
+        Me.GroupBox04.Controls.Add(Me.Label01)
+        Me.GroupBox04.Controls.Add(Me.Note41_52)
+        Me.GroupBox04.Location = New System.Drawing.Point(8, 281)
+        Me.GroupBox04.Name = "GroupBox04"
+        Me.GroupBox04.Size = New System.Drawing.Size(275, 275)
+        Me.GroupBox04.TabIndex = 5
+        Me.GroupBox04.TabStop = False
+        Me.GroupBox04.Text = ""
+        '
+        'Option3
+        '
+        Me.Option3.AutoSize = True
+        Me.Option3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Option3.Location = New System.Drawing.Point(197, 242)
+        Me.Option3.Name = "Option3"
+        Me.Option3.Size = New System.Drawing.Size(57, 17)
+        Me.Option3.TabIndex = 3
+        Me.Option3.Text = ""
+        Me.Option3.UseVisualStyleBackColor = True
+        '
+        'Option2
+        '
+        Me.Option2.AutoSize = True
+        Me.Option2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Option2.Location = New System.Drawing.Point(145, 242)
+        Me.Option2.Name = "Option2"
+        Me.Option2.Size = New System.Drawing.Size(46, 17)
+        Me.Option2.TabIndex = 2
+        Me.Option2.Text = ""
+        Me.Option2.UseVisualStyleBackColor = True
+        '
+        'Option1
+        '
+        Me.Option1.AutoSize = True
+        Me.Option1.Checked = True
+        Me.Option1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Option1.Location = New System.Drawing.Point(77, 242)
+        Me.Option1.Name = "Option1"
+        Me.Option1.Size = New System.Drawing.Size(62, 17)
+        Me.Option1.TabIndex = 1
+        Me.Option1.TabStop = True
+        Me.Option1.Text = ""
+        Me.Option1.UseVisualStyleBackColor = True
+        '
+        'Label01
+        '
+        Me.Label01.AutoSize = True
+        Me.Label01.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label01.ForeColor = System.Drawing.Color.Navy
+        Me.Label01.Location = New System.Drawing.Point(19, 244)
+        Me.Label01.Name = "Label01"
+        Me.Label01.Size = New System.Drawing.Size(48, 13)
+        Me.Label01.TabIndex = 5
+        Me.Label01.Text = ""
+        '
+        'Note41_52
+        '
+        Me.Note41_52.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note41_52.ForeColor = System.Drawing.Color.Black
+        Me.Note41_52.FormattingEnabled = True
+        Me.Note41_52.Location = New System.Drawing.Point(8, 21)
+        Me.Note41_52.Name = "Note41_52"
+        Me.Note41_52.Size = New System.Drawing.Size(259, 208)
+        Me.Note41_52.TabIndex = 0
+        '
+        'GroupBox05
+        '
+        Me.GroupBox05.Controls.Add(Me.Note40)
+        Me.GroupBox05.Controls.Add(Me.Name40)
+        Me.GroupBox05.Location = New System.Drawing.Point(543, 287)
+        Me.GroupBox05.Name = "GroupBox05"
+        Me.GroupBox05.Size = New System.Drawing.Size(275, 45)
+        Me.GroupBox05.TabIndex = 4
+        Me.GroupBox05.TabStop = False
+        Me.GroupBox05.Text = ""
+        '
+        'GroupBox07
+        '
+        Me.GroupBox07.Controls.Add(Me.Note54_58)
+        Me.GroupBox07.Location = New System.Drawing.Point(289, 281)
+        Me.GroupBox07.Name = "GroupBox07"
+        Me.GroupBox07.Size = New System.Drawing.Size(248, 84)
+        Me.GroupBox07.TabIndex = 6
+        Me.GroupBox07.TabStop = False
+        Me.GroupBox07.Text = ""
+        '
+        'Note54_58
+        '
+        Me.Note54_58.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note54_58.ForeColor = System.Drawing.Color.Black
+        Me.Note54_58.FormattingEnabled = True
+        Me.Note54_58.Location = New System.Drawing.Point(8, 18)
+        Me.Note54_58.Name = "Note54_58"
+        Me.Note54_58.Size = New System.Drawing.Size(232, 55)
+        Me.Note54_58.TabIndex = 0
+        '
+        'GroupBox08
+        '
+        Me.GroupBox08.Controls.Add(Me.Note59_61)
+        Me.GroupBox08.Location = New System.Drawing.Point(289, 367)
+        Me.GroupBox08.Name = "GroupBox08"
+        Me.GroupBox08.Size = New System.Drawing.Size(248, 84)
+        Me.GroupBox08.TabIndex = 7
+        Me.GroupBox08.TabStop = False
+        Me.GroupBox08.Text = ""
+        '
+        'Note59_61
+        '
+        Me.Note59_61.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note59_61.ForeColor = System.Drawing.Color.Black
+        Me.Note59_61.FormattingEnabled = True
+        Me.Note59_61.Location = New System.Drawing.Point(8, 18)
+        Me.Note59_61.Name = "Note59_61"
+        Me.Note59_61.Size = New System.Drawing.Size(232, 55)
+        Me.Note59_61.TabIndex = 0
+        '
+        'GroupBox09
+        '
+        Me.GroupBox09.Controls.Add(Me.Note62_66)
+        Me.GroupBox09.Location = New System.Drawing.Point(289, 453)
+        Me.GroupBox09.Name = "GroupBox09"
+        Me.GroupBox09.Size = New System.Drawing.Size(248, 103)
+        Me.GroupBox09.TabIndex = 8
+        Me.GroupBox09.TabStop = False
+        Me.GroupBox09.Text = ""
+        '
+        'Note62_66
+        '
+        Me.Note62_66.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note62_66.ForeColor = System.Drawing.Color.Black
+        Me.Note62_66.FormattingEnabled = True
+        Me.Note62_66.Location = New System.Drawing.Point(8, 19)
+        Me.Note62_66.Name = "Note62_66"
+        Me.Note62_66.Size = New System.Drawing.Size(232, 72)
+        Me.Note62_66.TabIndex = 1
+        '
+        'GroupBox10
+        '
+        Me.GroupBox10.Controls.Add(Me.Note67)
+        Me.GroupBox10.Location = New System.Drawing.Point(543, 334)
+        Me.GroupBox10.Name = "GroupBox10"
+        Me.GroupBox10.Size = New System.Drawing.Size(275, 44)
+        Me.GroupBox10.TabIndex = 9
+        Me.GroupBox10.TabStop = False
+        Me.GroupBox10.Text = ""
+        '
+        'Note67
+        '
+        Me.Note67.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note67.ForeColor = System.Drawing.Color.Black
+        Me.Note67.FormattingEnabled = True
+        Me.Note67.Location = New System.Drawing.Point(8, 16)
+        Me.Note67.Name = "Note67"
+        Me.Note67.Size = New System.Drawing.Size(259, 21)
+        Me.Note67.TabIndex = 0
+        '
+        'GroupBox11
+        '
+        Me.GroupBox11.Controls.Add(Me.Note68_71)
+        Me.GroupBox11.Location = New System.Drawing.Point(543, 380)
+        Me.GroupBox11.Name = "GroupBox11"
+        Me.GroupBox11.Size = New System.Drawing.Size(275, 78)
+        Me.GroupBox11.TabIndex = 10
+        Me.GroupBox11.TabStop = False
+        Me.GroupBox11.Text = ""
+        '
+        'Note68_71
+        '
+        Me.Note68_71.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note68_71.ForeColor = System.Drawing.Color.Black
+        Me.Note68_71.FormattingEnabled = True
+        Me.Note68_71.Location = New System.Drawing.Point(8, 16)
+        Me.Note68_71.Name = "Note68_71"
+        Me.Note68_71.Size = New System.Drawing.Size(259, 55)
+        Me.Note68_71.TabIndex = 0
+        '
+        'GroupBox12
+        '
+        Me.GroupBox12.Controls.Add(Me.Note72_77)
+        Me.GroupBox12.Location = New System.Drawing.Point(543, 460)
+        Me.GroupBox12.Name = "GroupBox12"
+        Me.GroupBox12.Size = New System.Drawing.Size(275, 96)
+        Me.GroupBox12.TabIndex = 11
+        Me.GroupBox12.TabStop = False
+        Me.GroupBox12.Text = ""
+        '
+        'Note72_77
+        '
+        Me.Note72_77.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Note72_77.ForeColor = System.Drawing.Color.Black
+        Me.Note72_77.FormattingEnabled = True
+        Me.Note72_77.Location = New System.Drawing.Point(8, 16)
+        Me.Note72_77.Name = "Note72_77"
+        Me.Note72_77.Size = New System.Drawing.Size(259, 72)
+        Me.Note72_77.TabIndex = 0
+        '
+        'CmdNew
+        '
+        Me.CmdNew.Anchor = CType((Windows.Forms.AnchorStyles.Bottom Or Windows.Forms.AnchorStyles.Left), Windows.Forms.AnchorStyles)
+        Me.CmdNew.Cursor = Windows.Forms.Cursors.Hand
+        Me.CmdNew.Image = CType(resources.GetObject("CmdNew.Image"), System.Drawing.Image)
+        Me.CmdNew.Location = New System.Drawing.Point(599, 565)
+        Me.CmdNew.Name = "CmdNew"
+        Me.CmdNew.Size = New System.Drawing.Size(104, 28)
+        Me.CmdNew.TabIndex = 13
+        Me.CmdNew.Text = ""
+        Me.CmdNew.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdNew.UseVisualStyleBackColor = True
+        '
+        'CmdRestore
+        '
+        Me.CmdRestore.Anchor = CType((Windows.Forms.AnchorStyles.Bottom Or Windows.Forms.AnchorStyles.Left), Windows.Forms.AnchorStyles)
+        Me.CmdRestore.Cursor = Windows.Forms.Cursors.Hand
+        Me.CmdRestore.Location = New System.Drawing.Point(379, 565)
+        Me.CmdRestore.Name = "CmdRestore"
+        Me.CmdRestore.Size = New System.Drawing.Size(104, 28)
+        Me.CmdRestore.TabIndex = 15
+        Me.CmdRestore.Text = "Restore"
+        Me.CmdRestore.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdRestore.UseVisualStyleBackColor = True
+        '
+        'CmdBackup
+        '
+        Me.CmdBackup.Anchor = CType((Windows.Forms.AnchorStyles.Bottom Or Windows.Forms.AnchorStyles.Left), Windows.Forms.AnchorStyles)
+        Me.CmdBackup.Cursor = Windows.Forms.Cursors.Hand
+        Me.CmdBackup.Location = New System.Drawing.Point(489, 565)
+        Me.CmdBackup.Name = "CmdBackup"
+        Me.CmdBackup.Size = New System.Drawing.Size(104, 28)
+        Me.CmdBackup.TabIndex = 14
+        Me.CmdBackup.Text = "Backup"
+        Me.CmdBackup.TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.CmdBackup.UseVisualStyleBackColor = True
+        '
+        'FrmZNE501
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Lavender
+        Me.ClientSize = New System.Drawing.Size(825, 602)
+        Me.Controls.Add(Me.CmdRestore)
+        Me.Controls.Add(Me.CmdBackup)
+        Me.Controls.Add(Me.CmdNew)
+        Me.Controls.Add(Me.GroupBox12)
+        Me.Controls.Add(Me.GroupBox11)
+        Me.Controls.Add(Me.GroupBox10)
+        Me.Controls.Add(Me.GroupBox09)
+        Me.Controls.Add(Me.GroupBox08)
+        Me.Controls.Add(Me.GroupBox07)
+        Me.Controls.Add(Me.GroupBox05)
+        Me.Controls.Add(Me.GroupBox04)
+        Me.Controls.Add(Me.GroupBox03)
+        Me.Controls.Add(Me.GroupBox02)
+        Me.Controls.Add(Me.GroupBox06)
+        Me.Controls.Add(Me.FlowLayoutPanel1)
+        Me.Controls.Add(Me.GroupBox01)
+        Me.Controls.Add(Me.CmdSave)
+        Me.Controls.Add(Me.CmdExit)
+        Me.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FrmZNE501"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = ""
+        GroupBox01.ResumeLayout(False)
+        FlowLayoutPanel1.ResumeLayout(False)
+        FlowLayoutPanel1.PerformLayout()
+        GroupBox06.ResumeLayout(False)
+        GroupBox06.PerformLayout()
+        GroupBox02.ResumeLayout(False)
+        GroupBox02.PerformLayout()
+        GroupBox03.ResumeLayout(False)
+        GroupBox03.PerformLayout()
+        GroupBox04.ResumeLayout(False)
+        GroupBox04.PerformLayout()
+        GroupBox05.ResumeLayout(False)
+        GroupBox05.PerformLayout()
+        GroupBox07.ResumeLayout(False)
+        GroupBox08.ResumeLayout(False)
+        GroupBox09.ResumeLayout(False)
+        GroupBox10.ResumeLayout(False)
+        GroupBox11.ResumeLayout(False)
+        GroupBox12.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

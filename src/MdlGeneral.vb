@@ -1,0 +1,287 @@
+Imports System.Data.OleDb
+Imports System.Data.SqlClient
+
+''' <summary>
+''' Shared record helpers that the forms call by their older names: empty records that a form
+''' fills afterwards by UUID or Number, and plain insert/update/delete on the open company
+''' database.
+''' </summary>
+Module MdlGeneral
+
+    ''' <summary>
+    ''' Table layouts that Add_Empty_Rec and Add_Rec_Empty are told to create. Users, Constants (the
+    ''' Others table), CST_constants (the Constants table) and Emp_Users are named by the settings
+    ''' screen; the others follow the numbers the forms pass.
+    ''' </summary>
+    Public Enum Tables
+        Stock_A = 1
+        Users = 2
+        ACC_K = 3
+        CST_constants = 4
+        ACC_S = 5
+        Constants = 6
+        Emp_A = 7
+        Phones = 8
+        ACC_Z = 9
+        ACC_A = 10
+        Emp_S = 11
+        ACC_D = 12
+        Stock_F = 13
+        Stock_L = 14
+        Emp_Users = 15
+        ACC_Y = 16
+        Stock_W = 17
+        ACC_X = 18
+        ACC_B = 19
+        Emp_B = 20
+        Employee = 21
+        ACC_D_Doc = 25
+        Stock_F_Doc = 26
+        Employee_Card = 27
+    End Enum
+
+    ''' <summary>
+    ''' DatabaseType codes as MdlConnection lists them (0 SQL Server by name or IP, 1 Access, 2 SQL
+    ''' Server by file).
+    ''' </summary>
+    Public Enum ENM
+        SqlServer = 0
+        Access = 1
+        SqlServerFile = 2
+    End Enum
+
+    Public Enum DatabaseTypeEnum
+        SqlServer = 0
+        Access = 1
+        SqlServerFile = 2
+    End Enum
+
+    ''' <summary>
+    ''' The list screen that uses this writes Jet's bare True when DatabaseType = MsSql and the
+    ''' quoted 'True' with N'' literals otherwise, so MsSql stands for the Access code 1.
+    ''' </summary>
+    Public Enum DatabaseTypes
+        MsSql = 1
+    End Enum
+
+    ''' <summary>
+    ''' Doc_Rec.TableType: the card kind a document line points to (0 account, 1 salary, 2
+    ''' passport), the same numbers the document screen tests directly.
+    ''' </summary>
+    Public Enum TableEnum
+        Sanad = 0
+        Salary = 1
+        Passport = 2
+    End Enum
+
+    ' VB6 key and message-box constants the older screens still use.
+    Public Const vbKeyReturn As Integer = Keys.Return
+    Public Const vbKeyEscape As Integer = Keys.Escape
+    Public Const vbKeyUp As Integer = Keys.Up
+    Public Const vbKeyDown As Integer = Keys.Down
+    Public Const vbKeyF2 As Integer = Keys.F2
+    Public Const vbKeyF3 As Integer = Keys.F3
+    Public Const vbKeyF4 As Integer = Keys.F4
+    Public Const vbKeyF8 As Integer = Keys.F8
+    Public Const vbRightAlign As MsgBoxStyle = MsgBoxStyle.MsgBoxRight
+
+    ' ADODB ObjectStateEnum: the connection is open.
+    Public Const adStateOpen As Integer = 1
+
+    ''' <summary>
+    ''' Edition flag like ELVIZA22: this edition does not unlock the synchronisation delete/new
+    ''' buttons or the zero-amount override that test it.
+    ''' </summary>
+    Public ReadOnly SAMER22 As Boolean = False
+
+#Region "Empty records"
+    ''' <summary>
+    ''' The NOT NULL flag columns (bit, no default) of a company table, from the CREATE TABLE
+    ''' statements of Module03. An inserted row must give each of them a value.
+    ''' </summary>
+    Private Function Required_Flags(ByVal STable As String) As String()
+        Dim L As New List(Of String)
+        Select Case STable.ToUpperInvariant()
+            Case "ACC_A" : L.AddRange({"NoName", "Gift", "SP", "Tools"})
+            Case "ACC_B" : L.AddRange({"NoName", "SP"})
+            Case "ACC_D" : L.AddRange({"Abeer", "SP", "Audit", "Send"})
+            Case "ACC_E" : L.Add("Abeer")
+            Case "ACC_K" : L.AddRange({"Part1", "Audit", "SP", "Send"})
+            Case "ACC_S" : L.AddRange({"Audit", "SP", "Send"})
+            Case "CONSTANTS"
+                For I As Integer = 0 To 39
+                    L.Add("Check" & I)
+                Next
+            Case "EMP_A" : L.Add("Audit")
+            Case "EMP_USERS"
+                For I As Integer = 1 To 100
+                    L.Add("U" & I)
+                Next
+            Case "STOCK_A" : L.AddRange({"Gather", "DefType", "SP"})
+            Case "STOCK_F", "STOCK_L" : L.AddRange({"Audit", "SP", "Send"})
+            Case "STOCK_G" : L.Add("Gather")
+            Case "USERS"
+                L.AddRange({"Net", "Code"})
+                For I As Integer = 1 To 169
+                    L.Add("U" & I)
+                Next
+        End Select
+        Return L.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Adds one empty row to STable (a table of the kind TableCode names) on the open company
+    ''' database, or on the history database while OpenHistory is set, and returns its Number. The
+    ''' row carries UUID and False in every required flag column; the caller then fills it with
+    ''' DataUpDate/Data_UpDate by UUID or Number. An empty UUID gets a new one (New_UUID), a given
+    ''' UUID is kept, so an invoice and its voucher header can share one. With HistoryVer the insert
+    ''' is written to the history under MasterKey1, MasterKey2 and CodeInv, as DataInsert does.
+    ''' </summary>
+    Public Function Add_Empty_Rec(ByVal TableCode As Integer, ByVal STable As String, ByVal CodeInv As Integer, ByVal MasterKey1 As String, Optional ByVal MasterKey2 As String = "", Optional ByRef UUID As String = "") As Integer
+        If UUID = "" Then UUID = New_UUID(STable)
+
+        Dim Fields() As String = Required_Flags(STable)
+        Dim Fields_Name As String = "[UUID]"
+        Dim Fields_Value As String = "'" & Replace(UUID, "'", "''") & "'"
+        For Each F As String In Fields
+            Fields_Name &= ", [" & F & "]"
+            Fields_Value &= ", " & Change_To_String(False)
+        Next
+
+        Dim ID As Integer = Insert_Empty_Row(STable, UUID, Fields)
+
+        If HistoryVer = True And OpenHistory = False Then Save_To_History(STable, "Insert Into " & STable & " (" & Fields_Name & ") Values (" & Fields_Value & ")", "Insert", MasterKey1, MasterKey2, CodeInv, False)
+
+        Return ID
+    End Function
+
+    ''' <summary>
+    ''' The older form of Add_Empty_Rec: adds an empty row with a new UUID and returns its Number,
+    ''' which the caller then updates with Data_UpDate ... Where [Number] = ...
+    ''' </summary>
+    Public Function Add_Rec_Empty(ByVal TableCode As Integer, ByVal STable As String) As Integer
+        Dim UUID As String = ""
+        Return Add_Empty_Rec(TableCode, STable, 0, "", "", UUID)
+    End Function
+
+    ''' <summary>
+    ''' Inserts the empty row with its values as parameters and returns the new identity, retrying
+    ''' once on a broken connection like DataInsert.
+    ''' </summary>
+    Private Function Insert_Empty_Row(ByVal STable As String, ByVal UUID As String, ByVal Fields() As String) As Integer
+        Dim Fields_Name As String = "[UUID]"
+        For Each F As String In Fields
+            Fields_Name &= ", [" & F & "]"
+        Next
+
+        Dim RunLoop As Boolean = True
+        Dim ID As Integer = 0
+        Count_Check_Connection = 0
+        While (RunLoop)
+            Try
+                If DatabaseType = 1 Then
+                    Dim Cn As OleDbConnection = If(OpenHistory, His_AccessConnection, AccessConnection)
+                    Dim Marks As String = "?"
+                    For I As Integer = 1 To Fields.Length
+                        Marks &= ", ?"
+                    Next
+                    Using C As New OleDbCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Marks & ")", Cn)
+                        C.CommandTimeout = 1000
+                        C.Parameters.AddWithValue("?", UUID)
+                        For I As Integer = 0 To Fields.Length - 1
+                            C.Parameters.AddWithValue("?", False)
+                        Next
+                        C.ExecuteNonQuery()
+                    End Using
+                    Using C As New OleDbCommand("SELECT @@IDENTITY", Cn)
+                        ID = CInt(C.ExecuteScalar)
+                    End Using
+                Else
+                    Dim Cn As SqlConnection = If(OpenHistory, His_GSQLConnection, GSQLConnection)
+                    Dim Marks As String = "@P0"
+                    For I As Integer = 1 To Fields.Length
+                        Marks &= ", @P" & I
+                    Next
+                    Using C As New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Marks & "); SELECT SCOPE_IDENTITY()", Cn)
+                        C.CommandTimeout = 1000
+                        C.Parameters.AddWithValue("@P0", UUID)
+                        For I As Integer = 0 To Fields.Length - 1
+                            C.Parameters.AddWithValue("@P" & (I + 1), False)
+                        Next
+                        ID = CInt(C.ExecuteScalar)
+                    End Using
+                End If
+                RunLoop = False
+            Catch ex As Exception
+                If OpenHistory = True Then RunLoop = Check_His_Connection() Else RunLoop = Check_Connection()
+                If RunLoop = False Or Count_Check_Connection = 2 Then
+                    MsgBox(ex.Message, , STitle)
+                    Close_All_Forms_And_Return()
+                    RunLoop = False
+                End If
+            End Try
+        End While
+        Return ID
+    End Function
+#End Region
+
+#Region "Data_Insert / Data_UpDate / Data_Delete"
+    ''' <summary>
+    ''' Inserts the row the caller prepared (column list and value list as SQL text) into STable of
+    ''' the open company database and returns its identity: the older name of InsertData.
+    ''' </summary>
+    Public Function Data_Insert(ByVal STable As String, ByVal Fields_Name As String, ByVal Fields_Value As String) As Integer
+        Return InsertData(STable, Fields_Name, Fields_Value)
+    End Function
+
+    ''' <summary>
+    ''' Sets Fields_Value ("[A] = 1, [B] = 'x'") on the rows of STable that SWhare (" Where ..." or
+    ''' empty for all rows) selects: the older name of UpDateData.
+    ''' </summary>
+    Public Sub Data_UpDate(ByVal STable As String, ByVal Fields_Value As String, ByVal SWhare As String)
+        UpDateData(STable, Fields_Value, SWhare)
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the rows of STable that SWhare (" Where ..." or empty for all rows) selects: the
+    ''' older name of DeleteData.
+    ''' </summary>
+    Public Sub Data_Delete(ByVal STable As String, ByVal SWhare As String)
+        DeleteData(STable, SWhare)
+    End Sub
+#End Region
+
+
+#Region "Small helpers"
+    ''' <summary>
+    ''' 1 when the text reads as a ticked flag ("True", "-1", "1", "X"), else 0.
+    ''' </summary>
+    Public Function CheckBox_Value(ByVal Value As String) As Integer
+        Select Case Value.Trim.ToUpperInvariant()
+            Case "TRUE", "-1", "1", "X", "YES"
+                Return 1
+            Case Else
+                Return 0
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Turns the bracketed names of the program's SQL into MySQL's back-quoted form:
+    ''' "[Code] = 'A'" becomes "`Code` = 'A'". Text inside quotes is left as it is.
+    ''' </summary>
+    Public Function Replace_MySql(ByVal SString As String) As String
+        Dim SB As New System.Text.StringBuilder(SString.Length)
+        Dim InText As Boolean = False
+        For Each Ch As Char In SString
+            If Ch = "'"c Then InText = Not InText
+            If Not InText And (Ch = "["c Or Ch = "]"c) Then
+                SB.Append("`"c)
+            Else
+                SB.Append(Ch)
+            End If
+        Next
+        Return SB.ToString
+    End Function
+#End Region
+
+End Module

@@ -1,0 +1,411 @@
+' Stand-in for the Microsoft Jet 4.0 engine (Access .mdb files) behind System.Data.OleDb, ADODB and JRO:
+' opens the connection string's Data Source file as a SQLite database (Mono.Data.Sqlite) and carries
+' the Jet SQL forms that the program sends into SQLite. Shared by stubs/OleDb, stubs/ADODB and stubs/JRO.
+Imports System.Globalization
+Imports System.IO
+Imports System.Text
+Imports Mono.Data.Sqlite
+
+Namespace Global.System.Data.OleDb
+
+    ''' <summary>One Jet statement carried into SQLite: the text, the number of parameter markers, and an
+    ''' outside file that INSERT INTO t IN 'file' names (attached as "jetin" while it runs).</summary>
+    Friend Class JetStatement
+        Public Text As String
+        Public ParameterCount As Integer
+        Public AttachFile As String
+    End Class
+
+    Friend NotInheritable Class JetSql
+
+        Private Shared ReadOnly Sync As New Object
+        Private Shared Registered As Boolean
+
+        ''' <summary>The value of one key of a connection string ("Data Source", "Jet OLEDB:Database Password" ...).</summary>
+        Public Shared Function ConnectionValue(ByVal ConnStr As String, ByVal Key As String) As String
+            For Each Part As String In If(ConnStr, "").Split(";"c)
+                Dim EqAt As Integer = Part.IndexOf("="c)
+                If EqAt > 0 AndAlso String.Equals(Part.Substring(0, EqAt).Trim(), Key, StringComparison.OrdinalIgnoreCase) Then
+                    Return Part.Substring(EqAt + 1).Trim().Trim(""""c, "'"c)
+                End If
+            Next
+            Return ""
+        End Function
+
+        ''' <summary>The Data Source file of a connection string (or a bare path), with '\' made '/' and a
+        ''' relative path taken from the current folder.</summary>
+        Public Shared Function DataFile(ByVal ConnStr As String) As String
+            Dim F As String = If(If(ConnStr, "").Contains("="), ConnectionValue(ConnStr, "Data Source"), ConnStr)
+            Return NormalizePath(F)
+        End Function
+
+        Public Shared Function NormalizePath(ByVal F As String) As String
+            F = If(F, "").Trim()
+            If F = "" Then Return F
+            If Path.DirectorySeparatorChar = "/"c Then
+                F = F.Replace("\"c, "/"c)
+                ' a drive letter has no meaning here: C:/x becomes /x
+                If F.Length > 2 AndAlso F(1) = ":"c AndAlso Char.IsLetter(F(0)) Then F = F.Substring(2)
+                F = F.Replace("//", "/")
+            End If
+            If Not Path.IsPathRooted(F) Then F = Path.GetFullPath(F)
+            Return F
+        End Function
+
+        ''' <summary>Opens the file of a Jet connection string as SQLite. A missing or unreadable file fails
+        ''' with an OleDbException, as Jet does.</summary>
+        Public Shared Function OpenFile(ByVal ConnStr As String) As SqliteConnection
+            Register()
+            Dim F As String = DataFile(ConnStr)
+            If F = "" OrElse Not File.Exists(F) Then
+                Throw New OleDbException("Could not find file '" & F & "'.", -2147467259)
+            End If
+            Dim Cn As New SqliteConnection("Data Source=" & F & ";Version=3;")
+            Try
+                Cn.Open()
+                Using Cm As SqliteCommand = Cn.CreateCommand()
+                    Cm.CommandText = "PRAGMA schema_version"
+                    Cm.ExecuteScalar()
+                End Using
+            Catch Ex As Exception
+                Cn.Dispose()
+                Throw New OleDbException("Unrecognized database format '" & F & "'.", -2147467259, Ex)
+            End Try
+            Return Cn
+        End Function
+
+        Private Shared Sub Register()
+            SyncLock Sync
+                If Registered Then Exit Sub
+                Registered = True
+                For Each T As Type In GetType(JetSql).Assembly.GetTypes()
+                    If T.IsSubclassOf(GetType(SqliteFunction)) AndAlso T.IsDefined(GetType(SqliteFunctionAttribute), False) Then
+                        SqliteFunction.RegisterFunction(T)
+                    End If
+                Next
+            End SyncLock
+        End Sub
+
+        ''' <summary>Jet stores dates as dates; here they are text in one sortable form.</summary>
+        Public Const DateForm As String = "yyyy-MM-dd HH:mm:ss"
+
+        Public Shared Function DateText(ByVal D As Date) As String
+            Return D.ToString(DateForm, CultureInfo.InvariantCulture)
+        End Function
+
+        ''' <summary>Reads a date the way Jet reads #literals# (month first), then other usual forms.
+        ''' A text put into a date column is read day first (the program writes such text with S_Date
+        ''' "dd/MM/yyyy" on Jet).</summary>
+        Public Shared Function TryDate(ByVal S As String, ByRef D As Date, Optional ByVal DayFirst As Boolean = False) As Boolean
+            S = If(S, "").Trim()
+            If S = "" Then Return False
+            Dim MonthFirst() As String = {"M/d/yyyy", "M/d/yyyy H:mm:ss", "M/d/yyyy h:mm:ss tt", "M/d/yyyy H:mm", "M-d-yyyy"}
+            Dim DayFirstForms() As String = {"d/M/yyyy", "d/M/yyyy H:mm:ss", "d/M/yyyy h:mm:ss tt", "d/M/yyyy H:mm", "d-M-yyyy"}
+            Dim Forms As New List(Of String) From {DateForm, "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss.FFFFFFF", "yyyy-MM-ddTHH:mm:ss", "yyyy-MM-ddTHH:mm:ss.FFFFFFFK", "yyyy/M/d", "yyyy/M/d H:mm:ss"}
+            Forms.AddRange(If(DayFirst, DayFirstForms, MonthFirst))
+            Forms.AddRange(If(DayFirst, MonthFirst, DayFirstForms))
+            Forms.AddRange({"H:mm:ss", "H:mm", "h:mm:ss tt", "h:mm tt"})
+            If Date.TryParseExact(S, Forms.ToArray(), CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, D) Then Return True
+            Return Date.TryParse(S, CultureInfo.CurrentCulture, DateTimeStyles.AllowWhiteSpaces, D) OrElse
+                   Date.TryParse(S, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, D)
+        End Function
+
+        ''' <summary>A value handed to SQLite: dates become text in DateForm, other values stay.</summary>
+        Public Shared Function ToSqlite(ByVal V As Object) As Object
+            If V Is Nothing Then Return DBNull.Value
+            If TypeOf V Is Date Then Return DateText(CDate(V))
+            If TypeOf V Is Boolean Then Return If(CBool(V), 1, 0)
+            Return V
+        End Function
+
+        ''' <summary>A value put into a column whose values Jet gives as type Want, in the form SQLite keeps
+        ''' it: dates as DateForm text, Yes/No as 1/0, numbers from text.</summary>
+        Public Shared Function ForColumn(ByVal V As Object, ByVal Want As Type) As Object
+            If V Is Nothing OrElse TypeOf V Is DBNull Then Return DBNull.Value
+            Try
+                If Want Is GetType(Date) Then
+                    Dim D As Date
+                    If TypeOf V Is Date Then Return DateText(CDate(V))
+                    If TypeOf V Is String Then Return If(TryDate(CStr(V), D, True), DateText(D), V)
+                    If IsNumeric(V) Then Return DateText(Date.FromOADate(CDbl(V)))
+                ElseIf Want Is GetType(Boolean) Then
+                    Return If(CBool(V), 1, 0)
+                ElseIf Want Is GetType(String) Then
+                    If TypeOf V Is Boolean OrElse TypeOf V Is Date Then Return CStr(V)
+                ElseIf Want IsNot Nothing AndAlso Want IsNot GetType(Object) AndAlso Want IsNot GetType(Byte()) Then
+                    If TypeOf V Is Boolean Then Return If(CBool(V), -1, 0)
+                    If TypeOf V Is String Then
+                        If CStr(V).Trim() = "" Then Return DBNull.Value
+                        If IsNumeric(V) Then Return CDbl(V)
+                    End If
+                End If
+            Catch
+            End Try
+            Return ToSqlite(V)
+        End Function
+
+        Private Shared Function IsWordChar(ByVal C As Char) As Boolean
+            Return Char.IsLetterOrDigit(C) OrElse C = "_"c
+        End Function
+
+        ''' <summary>Splits Jet SQL into tokens: 'strings', "strings", #dates#, [names], words, numbers, and
+        ''' single characters (two for &lt;&gt; &lt;= &gt;=).</summary>
+        Private Shared Function Tokens(ByVal Sql As String) As List(Of String)
+            Dim L As New List(Of String)
+            Dim I As Integer = 0, N As Integer = Sql.Length
+            While I < N
+                Dim C As Char = Sql(I)
+                Dim J As Integer = I + 1
+                If Char.IsWhiteSpace(C) Then
+                    While J < N AndAlso Char.IsWhiteSpace(Sql(J)) : J += 1 : End While
+                    L.Add(" ")
+                    I = J
+                    Continue While
+                ElseIf C = "'"c OrElse C = """"c Then
+                    While J < N
+                        If Sql(J) = C Then
+                            If J + 1 < N AndAlso Sql(J + 1) = C Then J += 2 : Continue While
+                            J += 1 : Exit While
+                        End If
+                        J += 1
+                    End While
+                ElseIf C = "["c Then
+                    While J < N AndAlso Sql(J) <> "]"c : J += 1 : End While
+                    J = Math.Min(J + 1, N)
+                ElseIf C = "#"c Then
+                    Dim K As Integer = Sql.IndexOf("#"c, J)
+                    If K > J AndAlso K - J < 40 AndAlso Not Sql.Substring(J, K - J).Contains(vbLf) Then J = K + 1
+                ElseIf C = "@"c Then
+                    While J < N AndAlso (IsWordChar(Sql(J)) OrElse Sql(J) = "@"c) : J += 1 : End While
+                ElseIf IsWordChar(C) OrElse C = "$"c Then
+                    While J < N AndAlso (IsWordChar(Sql(J)) OrElse Sql(J) = "$"c OrElse (Sql(J) = "."c AndAlso Char.IsDigit(C) AndAlso J + 1 < N AndAlso Char.IsDigit(Sql(J + 1)))) : J += 1 : End While
+                ElseIf (C = "<"c OrElse C = ">"c OrElse C = "!"c) AndAlso J < N AndAlso (Sql(J) = "="c OrElse Sql(J) = ">"c) Then
+                    J += 1
+                End If
+                L.Add(Sql.Substring(I, J - I))
+                I = J
+            End While
+            Return L
+        End Function
+
+        Private Shared Function Word(ByVal T As String, ByVal W As String) As Boolean
+            Return String.Equals(T, W, StringComparison.OrdinalIgnoreCase)
+        End Function
+
+        ''' <summary>The next token after index I that is not a space, or -1.</summary>
+        Private Shared Function NextToken(ByVal L As List(Of String), ByVal I As Integer) As Integer
+            For K As Integer = I + 1 To L.Count - 1
+                If L(K) <> " " Then Return K
+            Next
+            Return -1
+        End Function
+
+        Private Shared Function PrevToken(ByVal L As List(Of String), ByVal I As Integer) As Integer
+            For K As Integer = I - 1 To 0 Step -1
+                If L(K) <> " " Then Return K
+            Next
+            Return -1
+        End Function
+
+        ''' <summary>Carries one Jet statement into SQLite (see the README for the list of forms).</summary>
+        Public Shared Function Translate(ByVal Sql As String) As JetStatement
+            Dim R As New JetStatement
+            Dim L As List(Of String) = Tokens(If(Sql, "").Trim().TrimEnd(";"c))
+            ' LIMIT clauses owed at a bracket depth (TOP n)
+            Dim Limits As New Dictionary(Of Integer, String)
+            Dim Depth As Integer = 0
+            Dim Sb As New StringBuilder
+            Dim I As Integer = 0
+            While I < L.Count
+                Dim T As String = L(I)
+                Dim C As Char = T(0)
+                If T = "(" Then
+                    Depth += 1
+                ElseIf T = ")" Then
+                    If Limits.ContainsKey(Depth) Then Sb.Append(" LIMIT " & Limits(Depth)) : Limits.Remove(Depth)
+                    Depth -= 1
+                ElseIf C = "'"c Then
+                    ' stays
+                ElseIf C = """"c Then
+                    T = "'" & T.Substring(1, Math.Max(0, T.Length - 2)).Replace("""""", """").Replace("'", "''") & "'"
+                ElseIf C = "#"c AndAlso T.Length > 2 AndAlso T.EndsWith("#") Then
+                    Dim D As Date
+                    If TryDate(T.Substring(1, T.Length - 2), D) Then T = "'" & DateText(D) & "'"
+                ElseIf T = "?" Then
+                    T = "@p" & R.ParameterCount : R.ParameterCount += 1
+                ElseIf C = "@"c Then
+                    If Word(T, "@@IDENTITY") Then
+                        T = "last_insert_rowid()"
+                    ElseIf T.Length > 1 Then
+                        T = "@p" & R.ParameterCount : R.ParameterCount += 1
+                    End If
+                ElseIf T = "&" Then
+                    T = "||"
+                ElseIf T = "/" Then
+                    T = "* 1.0 /"
+                ElseIf T = "!=" Then
+                    T = "<>"
+                ElseIf Word(T, "True") Then
+                    T = "1"
+                ElseIf Word(T, "False") Then
+                    T = "0"
+                ElseIf Word(T, "Mod") Then
+                    T = "%"
+                ElseIf Word(T, "Top") Then
+                    Dim P As Integer = PrevToken(L, I), Nx As Integer = NextToken(L, I)
+                    If P >= 0 AndAlso Nx > 0 AndAlso (Word(L(P), "Select") OrElse Word(L(P), "Distinct")) AndAlso IsNumeric(L(Nx)) Then
+                        Limits(Depth) = L(Nx)
+                        I = Nx + 1
+                        Dim Nn As Integer = NextToken(L, Nx)
+                        If Nn > 0 AndAlso Word(L(Nn), "Percent") Then I = Nn + 1
+                        Continue While
+                    End If
+                ElseIf Word(T, "Delete") Then
+                    ' DELETE * FROM t, DELETE t.* FROM t
+                    Dim Nx As Integer = NextToken(L, I)
+                    If Nx > 0 AndAlso Not Word(L(Nx), "From") Then
+                        Dim F As Integer = Nx
+                        While F >= 0 AndAlso F < L.Count AndAlso Not Word(L(F), "From") : F = NextToken(L, F) : End While
+                        If F > 0 Then Sb.Append("DELETE ") : I = F : Continue While
+                    End If
+                ElseIf Word(T, "In") Then
+                    ' INSERT INTO t IN 'file' SELECT ...: the file is attached as jetin
+                    Dim Nx As Integer = NextToken(L, I), P As Integer = PrevToken(L, I)
+                    Dim PP As Integer = If(P > 0, PrevToken(L, P), -1)
+                    If Nx > 0 AndAlso L(Nx).StartsWith("'") AndAlso PP >= 0 AndAlso Word(L(PP), "Into") Then
+                        R.AttachFile = L(Nx).Substring(1, L(Nx).Length - 2).Replace("''", "'")
+                        ' the table name already written: put jetin. before it
+                        Dim Txt As String = Sb.ToString().TrimEnd()
+                        Dim NameAt As Integer = Txt.Length - L(P).Length
+                        Sb.Length = 0
+                        Sb.Append(Txt.Substring(0, NameAt) & "jetin." & L(P) & " ")
+                        I = Nx + 1
+                        Continue While
+                    End If
+                End If
+                Sb.Append(T)
+                I += 1
+            End While
+            For Each D As Integer In Limits.Keys.OrderByDescending(Function(K) K)
+                Sb.Append(" LIMIT " & Limits(D))
+            Next
+            R.Text = Sb.ToString()
+            Return R
+        End Function
+
+        ''' <summary>The table name of "SELECT ... FROM t ..." (for the command builder and ADODB updates).</summary>
+        Public Shared Function FromTable(ByVal Sql As String) As String
+            Dim L As List(Of String) = Tokens(If(Sql, ""))
+            For I As Integer = 0 To L.Count - 1
+                If Word(L(I), "From") Then
+                    Dim Nx As Integer = NextToken(L, I)
+                    If Nx > 0 Then Return L(Nx).Trim("["c, "]"c)
+                End If
+            Next
+            ' a bare table name
+            Return If(Sql, "").Trim().Trim("["c, "]"c)
+        End Function
+
+        ''' <summary>Runs one Jet statement on an open SQLite connection with positional values.</summary>
+        Public Shared Function Command(ByVal Cn As SqliteConnection, ByVal Sql As String, ByVal Values As IList(Of Object)) As SqliteCommand
+            Dim St As JetStatement = Translate(Sql)
+            Dim Cm As SqliteCommand = Cn.CreateCommand()
+            Cm.CommandText = St.Text
+            For P As Integer = 0 To St.ParameterCount - 1
+                If Values Is Nothing OrElse P >= Values.Count Then
+                    Throw New OleDbException("No value given for one or more required parameters.", -2147217904)
+                End If
+                Cm.Parameters.Add(New SqliteParameter("@p" & P, ToSqlite(Values(P))))
+            Next
+            If St.AttachFile <> "" Then
+                Detach(Cn)
+                Using A As SqliteCommand = Cn.CreateCommand()
+                    A.CommandText = "ATTACH DATABASE @f AS jetin"
+                    A.Parameters.Add(New SqliteParameter("@f", NormalizePath(St.AttachFile)))
+                    Try : A.ExecuteNonQuery() : Catch : End Try
+                End Using
+                AddHandler Cm.Disposed, Sub(S As Object, E As EventArgs) Detach(Cn)
+            End If
+            Return Cm
+        End Function
+
+        Private Shared Sub Detach(ByVal Cn As SqliteConnection)
+            Try
+                Using A As SqliteCommand = Cn.CreateCommand()
+                    A.CommandText = "DETACH DATABASE jetin"
+                    A.ExecuteNonQuery()
+                End Using
+            Catch
+            End Try
+        End Sub
+
+        ''' <summary>Runs a statement that returns no rows; the number of rows it changed.</summary>
+        Public Shared Function Execute(ByVal Cn As SqliteConnection, ByVal Sql As String, ByVal Values As IList(Of Object)) As Integer
+            Try
+                Using Cm As SqliteCommand = Command(Cn, Sql, Values)
+                    Return Cm.ExecuteNonQuery()
+                End Using
+            Catch Ex As SqliteException
+                Throw Wrap(Ex, Sql)
+            End Try
+        End Function
+
+        Public Shared Function Wrap(ByVal Ex As Exception, ByVal Sql As String) As OleDbException
+            Return New OleDbException(Ex.Message & " [" & Sql & "]", -2147217900, Ex)
+        End Function
+
+        ''' <summary>A value read from SQLite given the type Jet would give the column (declared type),
+        ''' whatever SQLite holds: 'True' in a bit column, a dd/MM/yyyy date in a datetime column.</summary>
+        Public Shared Function FromSqlite(ByVal Raw As Object, ByVal Want As Type) As Object
+            If Raw Is Nothing OrElse TypeOf Raw Is DBNull Then Return DBNull.Value
+            If Want Is Nothing OrElse Want Is GetType(Object) OrElse Raw.GetType() Is Want Then Return Raw
+            Try
+                If Want Is GetType(Boolean) Then
+                    If TypeOf Raw Is String Then
+                        Dim S As String = CStr(Raw).Trim()
+                        If S = "" Then Return DBNull.Value
+                        If IsNumeric(S) Then Return Val(S) <> 0
+                        Return Boolean.Parse(S)
+                    End If
+                    Return Convert.ToDouble(Raw, CultureInfo.InvariantCulture) <> 0
+                ElseIf Want Is GetType(Date) Then
+                    Dim D As Date
+                    If TypeOf Raw Is String Then
+                        If TryDate(CStr(Raw), D, True) Then Return D
+                        Return DBNull.Value
+                    End If
+                    Return Date.FromOADate(Convert.ToDouble(Raw, CultureInfo.InvariantCulture))
+                ElseIf Want Is GetType(String) Then
+                    Return Convert.ToString(Raw, CultureInfo.InvariantCulture)
+                Else
+                    If TypeOf Raw Is String AndAlso CStr(Raw).Trim() = "" Then Return DBNull.Value
+                    Return Convert.ChangeType(Raw, Want, CultureInfo.InvariantCulture)
+                End If
+            Catch
+                Return DBNull.Value
+            End Try
+        End Function
+
+        ''' <summary>The .NET type Jet gives a column of this declared type.</summary>
+        Public Shared Function TypeOfDeclared(ByVal Declared As String) As Type
+            Dim D As String = If(Declared, "").ToUpperInvariant()
+            Dim Paren As Integer = D.IndexOf("("c)
+            If Paren >= 0 Then D = D.Substring(0, Paren)
+            D = D.Trim()
+            Select Case D
+                Case "" : Return GetType(Object)
+                Case "BIT", "BOOL", "BOOLEAN", "YESNO", "LOGICAL" : Return GetType(Boolean)
+                Case "DATETIME", "SMALLDATETIME", "DATE", "TIME", "TIMESTAMP", "DATETIME2" : Return GetType(Date)
+                Case "TINYINT", "BYTE" : Return GetType(Byte)
+                Case "SMALLINT", "SHORT", "INTEGER2" : Return GetType(Short)
+                Case "INT", "LONG", "INTEGER4", "MEDIUMINT" : Return GetType(Integer)
+                Case "INTEGER", "BIGINT", "COUNTER", "AUTOINCREMENT", "IDENTITY" : Return GetType(Long)
+                Case "REAL", "FLOAT", "DOUBLE", "SINGLE", "NUMBER" : Return GetType(Double)
+                Case "MONEY", "CURRENCY", "SMALLMONEY", "DECIMAL", "NUMERIC" : Return GetType(Decimal)
+                Case "BLOB", "IMAGE", "BINARY", "VARBINARY", "LONGBINARY", "OLEOBJECT" : Return GetType(Byte())
+                Case Else : Return GetType(String)
+            End Select
+        End Function
+    End Class
+
+End Namespace

@@ -443,7 +443,7 @@ Public Class FrmQAA3
         Header = "* " & MeText & " *"
         Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text
 
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P07.Click
@@ -474,7 +474,7 @@ Public Class FrmQAA3
         F_Date = FDate.Value
         T_Date = TDate.Value
         Read_To_DataSet("SELECT *, Stock_D.NumInv AS D_NumInv, Stock_D.CodeA, Stock_D.CodeB, Stock_D.Date AS D_Date, Stock_D.UPrice AS D_UPrice, Stock_D.Money AS D_Money, Stock_D.SolM AS D_SolM, Stock_D.Type AS D_Type FROM ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere & TSFilter & " Order By E_Date, [NumB]", "ACC_D_E_Stock_D", DS)
-        Print_Crystal(DS, 9, True)
+        ClassReportA.Print_Crystal(DS, 9, True)
         DS.Clear()
     End Sub
 

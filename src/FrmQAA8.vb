@@ -473,7 +473,7 @@ Public Class FrmQAA8
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " & TVoucher07(0) & " - " & MeText & " *"
         Footer = TQty.Text & "    " & STotal.Text & "    " & SPaid.Text
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
@@ -527,7 +527,7 @@ Public Class FrmQAA8
                         "FROM (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) " & _
                         "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter & " Order By ACC_D_E.E_Date, ACC_D_E.UUID", _
                         "ACC_D_E_Stock_D_F", DS)
-        Print_Crystal(DS, 15, True)
+        ClassReportA.Print_Crystal(DS, 15, True)
         DS.Clear()
     End Sub
 

@@ -1,4 +1,3 @@
-Imports System.Windows.Forms.ComboBox
 Imports System.Windows.Forms.DataGridView
 
 Public Class FrmQAE3
@@ -604,7 +603,7 @@ Public Class FrmQAE3
         Header = "* " & MeText & " *"
         Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text
 
-        Print_DataGridView(DG)
+        ClassPrinterE.Print_DataGridView(DG)
 
     End Sub
 
@@ -649,7 +648,7 @@ Public Class FrmQAE3
                         SWhere & TSFilter &
                         " Order By E_Date, [NumB]", "ACC_D_E_Stock_D", DS)
 
-        Print_Crystal(DS, 209, True)
+        ClassReportE.Print_Crystal(DS, 209, True)
         DS.Clear()
 
     End Sub

@@ -323,7 +323,7 @@ Public Class FrmQAE6
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " & MeText & " *"
         Footer = TQty.Text & "    " & STotal.Text & "    " & Qty.Text
-        Print_DataGridView(DG)
+        ClassPrinterE.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click

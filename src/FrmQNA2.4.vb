@@ -427,7 +427,7 @@ Partial Public Class FrmQNA2
         If SFind <> "" Then
 
             Dim chI As Integer = DG.CurrentCell.ColumnIndex + 1
-            For X = DG.CurrentRow.Index To DG.RowCount - 1
+            For X As Integer = DG.CurrentRow.Index To DG.RowCount - 1
                 For C = chI To DG.ColumnCount - 1
                     If DG.Columns(C).Visible = True Then
                         Ok = CBool(InStr(DG.Rows(X).Cells(C).FormattedValue, SFind))

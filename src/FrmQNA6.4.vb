@@ -423,7 +423,7 @@ Partial Public Class FrmQNA6
         NewEdit = Check_For_Edit("ACC_S", NumRec, NewEdit, True, SDate.Value, Me.Tag, 2, Send.Checked, Name1.Text, True)
         ' Cleared after loading so that filling the form is not counted as a user change.
         IsChanged = False
-        Garsarex()
+        Majed()
     End Sub
     ''' <summary>
     ''' Sets Ok to say whether NumInv.Text may be used for this document. The number is unique per

@@ -95,28 +95,26 @@ Partial Public Class FrmQNA6
         ' current grids.
         SumNumbers(1, True)
         SumNumbers(2, True)
-        With MdlConnection
-            If NumInv.Text = "" Then
-                MsgBox(.LMessage(144), MsgBoxStyle.Exclamation, .STitle)
-                NumInv.Focus()
-                Ok = False : GoTo Y
-            ElseIf NumCode1 = "" Then
-                MsgBox(.LMessage(141), MsgBoxStyle.Exclamation, .STitle)
-                Ok = False
-                Code1.Focus()
-                GoTo Y
-            ElseIf NumCode2 = "" And CodeInv <> 3 Then
-                MsgBox(.LMessage(145), MsgBoxStyle.Exclamation, .STitle)
-                Ok = False
-                Code2.Focus()
-                GoTo Y
-            ElseIf Val(Betwen.Text) <> 0 Then
-                MsgBox(.LMessage(128), MsgBoxStyle.Exclamation, .STitle)
-                Ok = False
-                DG2.Focus()
-                GoTo Y
-            End If
-        End With
+        If NumInv.Text = "" Then
+            MsgBox(LMessage(144), MsgBoxStyle.Exclamation, STitle)
+            NumInv.Focus()
+            Ok = False : GoTo Y
+        ElseIf NumCode1 = "" Then
+            MsgBox(LMessage(141), MsgBoxStyle.Exclamation, STitle)
+            Ok = False
+            Code1.Focus()
+            GoTo Y
+        ElseIf NumCode2 = "" And CodeInv <> 3 Then
+            MsgBox(LMessage(145), MsgBoxStyle.Exclamation, STitle)
+            Ok = False
+            Code2.Focus()
+            GoTo Y
+        ElseIf Val(Betwen.Text) <> 0 Then
+            MsgBox(LMessage(128), MsgBoxStyle.Exclamation, STitle)
+            Ok = False
+            DG2.Focus()
+            GoTo Y
+        End If
         ' S_Save does not set Ok on this path itself. The value tested below comes from Is_Older
         ' or an earlier assignment.
         Is_Older()
@@ -166,10 +164,8 @@ Y:      Close_Net()
         If NumQ = 0 Then CmdMaster.Enabled = False
         If NumRec = 0 Then CmdImage.Enabled = False
         If NumRec = 0 Then CmdPrint.Enabled = False
-        With MdlConnection
-            ' The Freeze tag blocks new vouchers only when Val of the tag is 0.
-            If Val(Me.Tag) = 0 Then If Me.Tag = "Freeze" Then CmdNew.Enabled = False
-        End With
+        ' The Freeze tag blocks new vouchers only when Val of the tag is 0.
+        If Val(Me.Tag) = 0 Then If Me.Tag = "Freeze" Then CmdNew.Enabled = False
     End Sub
 #End Region
 

@@ -88,7 +88,7 @@ Partial Public Class FrmQNA6
 
         ReportCon.Close()
 
-        Print_Crystal(DataReportSet, 14, False)
+        ClassReportA.Print_Crystal(DataReportSet, 14, False)
 
         '················································· Close
         DataReportSet.Clear()

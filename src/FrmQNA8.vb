@@ -30,6 +30,22 @@ Public Class FrmQNA8
         InitializeComponent()
         AddHandler Load, AddressOf Me_Load
     End Sub
+    ''' <summary>
+    ''' Takes the voucher type from tNoInv and tCodeInv, set by the caller, reads its settings and
+    ''' opens with 50 empty rows.
+    ''' </summary>
+    Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        Read_TVoucher(7)
+        C_Labels()
+        NoInv = tNoInv
+        CodeInv = tCodeInv
+        ' Cash_Rec must be read before Get_Fields and Ref, which use its columns and defaults.
+        Read_Cash_Rec(0, NoInv, CodeInv, Cash_Rec)
+        Read_PartName(NameD, "ACC_D", "NameD")
+        Read_Money(SMoney, LSolM)
+        Get_Fields()
+        Ref()
+    End Sub
 
     Private Function SqlText(ByVal Value As Object) As String
         ' Doubles single quotes for SQL text literals. Concatenating with "" turns Nothing into an

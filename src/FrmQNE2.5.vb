@@ -74,7 +74,7 @@ Partial Public Class FrmQNE2
         Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(CodeD.Text, "'", "''") & "'", "ACC_A", DS)
         ' The report number is 205 + CodeInv, for example 207 for CodeInv 2. DS is cleared
         ' afterwards because CodeD_TextChanged reuses its ACC_A table.
-        Print_Crystal(DS, 205 + CodeInv, True)
+        ClassReportE.Print_Crystal(DS, 205 + CodeInv, True)
         DS.Clear()
     End Sub
     Private Sub CmdNew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdNew.Click
@@ -211,11 +211,11 @@ Partial Public Class FrmQNE2
         If SExit Then Check_For_Edit("ACC_D", NumRec, NewEdit, False, SDate.Value, Me.Tag, 1, True, NameD.Text, True)
     End Sub
     Private Sub SomethingChanged()
-        ' Garsarex runs only on the first change until IsChanged is cleared.
-        If Not IsChanged Then IsChanged = True : Me.Garsarex()
+        ' Majed runs only on the first change until IsChanged is cleared.
+        If Not IsChanged Then IsChanged = True : Me.Majed()
     End Sub
     Private Sub SDate_ValueChanged(sender As Object, e As EventArgs) Handles SDate.ValueChanged
-        ' Setting IsChanged directly here skips Garsarex. Save stays enabled only while
+        ' Setting IsChanged directly here skips Majed. Save stays enabled only while
         ' Check_For_Quarter is false and NewEdit is true.
         CmdSave.Enabled = Not Check_For_Quarter(SDate.Value) And NewEdit : IsChanged = True
     End Sub

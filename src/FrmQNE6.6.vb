@@ -69,7 +69,7 @@ Partial Public Class FrmQNE6
         DataReportAdapter = New OleDbDataAdapter("SELECT * FROM [ACC_T]", ReportCon)
         DataReportAdapter.Fill(DataReportSet, "ACC_T")
         ReportCon.Close()
-        Print_Crystal(DataReportSet, 214, False)
+        ClassReportE.Print_Crystal(DataReportSet, 214, False)
         ' The report set is cleared after printing, so the next print does not add to these rows.
         DataReportSet.Clear()
     End Sub

@@ -35,6 +35,22 @@ Public Class FrmQNE8
         AddHandler Me.Load, AddressOf Me_Load
     End Sub
     ''' <summary>
+    ''' Takes the voucher type from tNoInv and tCodeInv, set by the caller, reads its settings and
+    ''' opens with 50 empty rows.
+    ''' </summary>
+    Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        Read_TVoucher(7)
+        C_Labels()
+        NoInv = tNoInv
+        CodeInv = tCodeInv
+        ' Cash_Rec must be read before Get_Fields and Ref, which use its columns and defaults.
+        Read_Cash_Rec(0, NoInv, CodeInv, Cash_Rec)
+        Read_PartName(NameD, "ACC_D", "NameD")
+        Read_Money(SMoney, LSolM)
+        Get_Fields()
+        Ref()
+    End Sub
+    ''' <summary>
     ''' Doubles single quotes for use inside a SQL string literal. Nothing becomes an empty string.
     ''' </summary>
     Private Function Quote_Value(ByVal Value As Object) As String

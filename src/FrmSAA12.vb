@@ -333,7 +333,7 @@ Public Class FrmSAA12
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " + MeText + " *"
         Footer = TQty.Text + "    " + STotal.Text + "    " + SPaid.Text + "    " + SBalance.Text
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
         Get_Dates(FDate.Value, TDate.Value, "Stock_F", 0)
@@ -356,7 +356,7 @@ Public Class FrmSAA12
         F_Date = FDate.Value
         T_Date = TDate.Value
         Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
-        Print_Crystal(DS, 69, True)
+        ClassReportA.Print_Crystal(DS, 69, True)
         DS.Clear()
     End Sub
     Private Sub P11_Click(sender As Object, e As EventArgs) Handles P11.Click

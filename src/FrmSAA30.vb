@@ -262,7 +262,7 @@ Public Class FrmSAA30
     Private Sub P06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P06.Click
         Header = "* " & MeText & " *"
         Footer = TQty.Text & "    " & STotal1.Text & "    " & STotal2.Text
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
     '--------------------------------------- «ÊÊÂÂÂÂÂÂÂ ---------------------------------------
     Private Sub P07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P07.Click

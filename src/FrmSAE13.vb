@@ -1,4 +1,3 @@
-Imports System.Windows.Forms.DataGridViewContentAlignment
 Imports System.Data
 Imports ACCOUNT.MdlConnection
 
@@ -327,7 +326,7 @@ Public Class FrmSAE13
         End If
     End Sub
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
-        Header = "* " & MeText & " *" : Footer = TQty.Text & "    " & STotal.Text & "    " & SPaid.Text & "    " & SBalance.Text : Print_DataGridView(DG)
+        Header = "* " & MeText & " *" : Footer = TQty.Text & "    " & STotal.Text & "    " & SPaid.Text & "    " & SBalance.Text : ClassPrinterE.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
         Get_Dates(FDate.Value, TDate.Value, "Stock_F", 0)
@@ -347,9 +346,9 @@ Public Class FrmSAE13
         F_Date = FDate.Value : T_Date = TDate.Value
         Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
         If CodeInv = 4 Then
-            Print_Crystal(DS, 271, True) : DS.Clear()
+            ClassReportE.Print_Crystal(DS, 271, True) : DS.Clear()
         Else
-            Print_Crystal(DS, 273, True) : DS.Clear()
+            ClassReportE.Print_Crystal(DS, 273, True) : DS.Clear()
         End If
     End Sub
     Private Sub P11_Click(sender As Object, e As EventArgs) Handles P11.Click

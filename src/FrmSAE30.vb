@@ -508,7 +508,7 @@ Public Class FrmSAE30
         ' the call.
         Header = "* " & MeText & " *"
         Footer = TQty.Text & "    " & STotal1.Text & "    " & STotal2.Text
-        Print_DataGridView(DG)
+        ClassPrinterE.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click

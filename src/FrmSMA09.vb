@@ -157,7 +157,7 @@ Public Class FrmSMA09
 
                     ' Column 7 shows the status text for NumCode3. Column 11 keeps the raw code
                     ' for saving.
-                    .Item(7, j).Value = DocumentStatus1.Item(Val(DS.Tables("Stock_J").Rows(j)("NumCode3").ToString))
+                    .Item(7, j).Value = DocumentStatus1(Val(DS.Tables("Stock_J").Rows(j)("NumCode3").ToString))
                     ' The Tag holds the document's ACC_K UUID. A non-zero Value marks the row as a
                     ' saved document for SS_Save, F8 and CmdRef.
                     .Item(8, j).Tag = DS.Tables("Stock_J").Rows(j)("UUID").ToString
@@ -186,7 +186,7 @@ Public Class FrmSMA09
                     .Item(6, j).Value = ""
                     ' In schedule mode the Stock_J NumDoc field holds the status code, not a
                     ' document number.
-                    .Item(7, j).Value = DocumentStatus1.Item(Val(DS.Tables("Stock_J").Rows(j)("NumDoc").ToString))
+                    .Item(7, j).Value = DocumentStatus1(Val(DS.Tables("Stock_J").Rows(j)("NumDoc").ToString))
 
                     .Item(8, j).Tag = ""
                     ' A zero in column 8 marks every schedule row as unsaved, so F8 and CmdRef may
@@ -611,7 +611,7 @@ Public Class FrmSMA09
 
                                 Send = Doc_Rec.Check(0)
 
-                                .Item(7, i).Value = DocumentStatus1.Item(Val(.Item(11, i).Value))
+                                .Item(7, i).Value = DocumentStatus1(Val(.Item(11, i).Value))
                                 .Item(12, i).Value = Doc_Rec.Shortcut1
                                 .Item(13, i).Value = NumDoc
                             End If

@@ -20,6 +20,25 @@ Public Class FrmSME08
         InitializeComponent()
         AddHandler Load, AddressOf Me_Load
     End Sub
+    ''' <summary>
+    ''' Takes the invoice type from tNoInv and tCodeInv, set by the caller, reads its settings and
+    ''' opens with 50 empty rows.
+    ''' </summary>
+    Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        NoInv = tNoInv
+        CodeInv = tCodeInv
+        ' Hor_Rec must be read first: C_Labels, Get_Fields and Ref use its settings.
+        Read_Hor_Rec(0, NoInv, CodeInv, Hor_Rec)
+        ' Rows saved without their own account (columns 17 and 18) take the type's default one.
+        Code1 = Hor_Rec.Code1
+        Name1 = Hor_Rec.Name1
+        Read_TInvoices(10)
+        C_Labels()
+        Read_PartName(TPayE, "Stock_F", "TPayE")
+        Read_Money(SMoney, LSolM)
+        Get_Fields()
+        Ref()
+    End Sub
     Private Sub C_Labels()
         ' NoInv is the invoice series from Hor_Rec.Shortcut1, used by every Stock_F lookup and
         ' save.

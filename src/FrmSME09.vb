@@ -709,7 +709,7 @@ Public Class FrmSME09
         DataReportAdapter = New OleDbDataAdapter("SELECT * FROM [ACC_Y]", ReportCon)
         DataReportAdapter.Fill(DataReportSet, "ACC_Y")
         ReportCon.Close()
-        Print_Crystal(DataReportSet, 312, False)
+        ClassReportE.Print_Crystal(DataReportSet, 312, False)
         ' Cleared so the next print starts from empty tables.
         DataReportSet.Clear()
     End Sub

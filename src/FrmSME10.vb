@@ -582,7 +582,7 @@ Public Class FrmSME10
         DataReportAdapter = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_Y]", ReportCon)
         DataReportAdapter.Fill(DataReportSet, "ACC_Y")
         ReportCon.Close()
-        Print_Crystal(DataReportSet, 313, False)
+        ClassReportE.Print_Crystal(DataReportSet, 313, False)
         DataReportSet.Clear()
     End Sub
     Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdSave.Click

@@ -1,3 +1,4 @@
+Imports ACCOUNT.ClassPrinterA
 Imports System.Data.OleDb
 Imports System.Data.SqlClient
 Imports System.Resources

@@ -1,3 +1,4 @@
+Imports ACCOUNT.ClassPrinterE
 Imports System.ComponentModel
 Imports System.Data.SqlClient
 Imports Microsoft

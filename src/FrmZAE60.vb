@@ -1,3 +1,4 @@
+Imports ACCOUNT.ClassPrinterE
 Public Class FrmZAE60
     Dim DT As New DataTable
     Dim Is_SP As Boolean = False

@@ -246,6 +246,6 @@ Partial Public Class FrmZNA501
         ShowPosition()
         IsChanged = False
 
-        Garsarex()
+        Majed()
     End Sub
 End Class

@@ -334,7 +334,7 @@ Partial Public Class FrmZNA502
         ShowPosition()
         ' Marks the form as matching the stored profile.
         IsChanged = False
-        Majed()
+        Garsarex()
 
     End Sub
 

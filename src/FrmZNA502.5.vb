@@ -225,11 +225,11 @@ Partial Public Class FrmZNA502
     End Sub
 
     Private Sub SomethingChanged()
-        ' Majed runs only on the first change; later edits do nothing until IsChanged is cleared
+        ' Garsarex runs only on the first change; later edits do nothing until IsChanged is cleared
         ' again.
         If Not IsChanged Then
             IsChanged = True
-            Call Majed()
+            Call Garsarex()
         End If
     End Sub
 

@@ -161,11 +161,11 @@ Public Class FrmZNA60
         Else
             Is_Older()
             If Ok Then
-                History_Check(173, SCode.Text, , JobType.Text)
+                History_Check(173, SCode.Text, "", JobType.Text)
                 ' NumRec = 0 marks a card that has never been saved. An empty row is added first,
                 ' and the UPDATE below fills it by UUID.
                 If NumRec = 0 Then
-                    History_Check(172, SCode.Text, , JobType.Text)
+                    History_Check(172, SCode.Text, "", JobType.Text)
                     NumRec = Add_Empty_Rec(21, "Employee", 1, SCode.Text, , UUID)
                 End If
                 ' Text01 to Text03 go through Val, so "12abc" is stored as 12 and blank text as 0.

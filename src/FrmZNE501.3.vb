@@ -280,7 +280,7 @@ Partial Public Class FrmZNE501
 
             ' IsChanged is cleared only at the end, so any exit above leaves the form marked as
             ' changed.
-            ShowPosition() : IsChanged = False : Garsarex()
+            ShowPosition() : IsChanged = False : Majed()
         End If
 
     End Sub

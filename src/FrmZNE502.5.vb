@@ -207,14 +207,14 @@ Partial Public Class FrmZNE502
     End Sub
 
     ''' <summary>
-    ''' Majed runs only on the first change; later edits do nothing until IsChanged is cleared
+    ''' Garsarex runs only on the first change; later edits do nothing until IsChanged is cleared
     ''' again. Relaxed delegate conversion lets this parameterless method handle every event type
     ''' wired in Me_Load.
     ''' </summary>
     Private Sub SomethingChanged()
         If Not IsChanged Then
             IsChanged = True
-            Majed()
+            Garsarex()
         End If
     End Sub
 

@@ -220,10 +220,12 @@ Partial Module MdlConnection
     End Function
     Public Function Check_For_Edit(ByVal TableName As String, ByVal Id As Integer, _
                                    ByVal NewEdit As Boolean, _
-                                    ByVal IsBegin As Boolean, ByVal SDate As Date, _
-                                    ByVal Tag As String, ByVal EditDay As Byte, ByVal IsSend As Boolean, _
-                                    ByVal PartName As String, ByVal IsPartName As Boolean) As Boolean
+                                    Optional ByVal IsBegin As Boolean = False, Optional ByVal SDate As Date = Nothing, _
+                                    Optional ByVal Tag As String = "", Optional ByVal EditDay As Byte = 0, Optional ByVal IsSend As Boolean = False, _
+                                    Optional ByVal PartName As String = "", Optional ByVal IsPartName As Boolean = False) As Boolean
         On Error Resume Next
+        ' A card that gives no date is checked as of today, as the callers that pass one do.
+        If SDate = Nothing Then SDate = Now.Date
         Dim Datatable As New DataSet
         Check_For_Edit = NewEdit
         ' Id 0 skips every check. With IsBegin the checks run in order quarter (only when IsSend),

@@ -74,6 +74,74 @@ Module MdlGeneral
         Passport = 2
     End Enum
 
+    ''' <summary>
+    ''' Slots of POS_Rec.Check (the point-of-sale template flags) by meaning, as the English screen
+    ''' indexes them.
+    ''' </summary>
+    Public Enum PSCheck
+        GMony = 2
+        Open = 4
+        Price = 8
+        Qty = 9
+        Past = 10
+        Copy = 11
+        RMoney = 13
+        Free_Item = 14
+        Shift3 = 18
+        Shift5 = 20
+        Bar = 23
+        Def_RMoney = 28
+        Send = 30
+        Def_Qty = 35
+        Check_Qty = 37
+        Save_Qty = 38
+        Shift4 = 39
+        Shift6 = 40
+        Shift7 = 41
+        Shift8 = 42
+        Shift9 = 43
+        Shift10 = 44
+        Shift11 = 45
+        Shift12 = 46
+        MVAT = 47
+        Shift13 = 48
+        Shift14 = 49
+    End Enum
+
+    ''' <summary>Slots of New_Inv_Rec.Check (the invoice template flags).</summary>
+    Public Enum NCheck
+        Def_RMoney = 13
+        RMoney = 14
+        Send = 15
+        Def_Send = 26
+        Def_Qty = 27
+        Shift5 = 29
+        Save_Qty = 30
+    End Enum
+
+    ''' <summary>Slots of Users_CheckL (the user's rights) used by the point-of-sale screen.</summary>
+    Public Enum LCheck
+        Permission_Field_Status = 0
+        NEW_SALES_INVOICE = 103
+        CANCEL_OPEN_OPERATION = 104
+        PRINT_TO_PDF = 105
+        SHOW_IMPORT_TOOL = 106
+        OPEN_DRAWER_CASH_PAYMENT = 110
+    End Enum
+
+    ''' <summary>Slots of Users_Check (the general settings) used by the point-of-sale screen.</summary>
+    Public Enum UCheck
+        GQty = 11
+        Open = 29
+        DPole = 37
+    End Enum
+
+    ''' <summary>Slots of Users_EmpChk used by the point-of-sale screen.</summary>
+    Public Enum PSEmp
+        IsAccounts = 53
+        SalesAdminstrator = 73
+    End Enum
+
     ' VB6 key and message-box constants the older screens still use.
     Public Const vbKeyReturn As Integer = Keys.Return
     Public Const vbKeyEscape As Integer = Keys.Escape
@@ -249,10 +317,29 @@ Module MdlGeneral
     Public Sub Data_Delete(ByVal STable As String, ByVal SWhare As String)
         DeleteData(STable, SWhare)
     End Sub
+
+    ''' <summary>
+    ''' Data_UpDate on the export database (the t* connection): the older name of tUpDateData.
+    ''' </summary>
+    Public Sub tData_UpDate(ByVal STable As String, ByVal Fields_Value As String, ByVal SWhare As String)
+        tUpDateData(STable, Fields_Value, SWhare)
+    End Sub
 #End Region
 
 
 #Region "Small helpers"
+    ''' <summary>
+    ''' Makes sure the company database (DataName) is open on its connection before a screen reads
+    ''' it, reopening it silently when it was closed.
+    ''' </summary>
+    Public Sub Connect_Database()
+        If DatabaseType = 1 Then
+            If AccessConnection.State <> ConnectionState.Open Then GeneralConnection(DataName, False)
+        Else
+            If GSQLConnection.State <> ConnectionState.Open Then GeneralConnection(DataName, False)
+        End If
+    End Sub
+
     ''' <summary>
     ''' 1 when the text reads as a ticked flag ("True", "-1", "1", "X"), else 0.
     ''' </summary>
@@ -285,3 +372,17 @@ Module MdlGeneral
 #End Region
 
 End Module
+
+''' <summary>
+''' Named slots of POS_Rec.Check that the point-of-sale posting reads: the VAT flags 30, 37, 38.
+''' </summary>
+Public NotInheritable Class Diagram
+    Private Sub New()
+    End Sub
+
+    Public Enum FormT
+        CheckTax30 = 30
+        CheckTax37 = 37
+        CheckTax38 = 38
+    End Enum
+End Class

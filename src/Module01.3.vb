@@ -132,7 +132,7 @@ Partial Module Module01
     End Function
 #End Region
 #Region "DataUpDate"
-    Public Sub DataUpDate(ByVal STable As String, ByVal Fields_Value As String, ByVal SWhare As String, ByVal MasterKey1 As String, ByVal MasterKey2 As String, ByVal CodeInv As Integer, ByVal Send As Boolean)
+    Public Sub DataUpDate(ByVal STable As String, ByVal Fields_Value As String, ByVal SWhare As String, Optional ByVal MasterKey1 As String = "", Optional ByVal MasterKey2 As String = "", Optional ByVal CodeInv As Integer = 0, Optional ByVal Send As Boolean = False)
         Dim RunLoop As Boolean = True
         Count_Check_Connection = 0
         While (RunLoop)

@@ -6,7 +6,7 @@ Partial Module Module02
     ''' action codes are shared with every caller, so changing the category or type of an existing
     ''' case changes what those callers record. A new action needs a number no case uses yet.
     ''' </summary>
-    Public Sub History_Check(ByVal SCode As Integer, ByVal MasterKey1 As String, ByVal MasterKey2 As String, ByVal Desc As String)
+    Public Sub History_Check(ByVal SCode As Integer, ByVal MasterKey1 As String, Optional ByVal MasterKey2 As String = "", Optional ByVal Desc As String = "")
         ' When HistoryVer is False the call returns before writing anything. Master_Key1,
         ' Master_Key2, Last_UUID_History and the three History fields keep the values left by the
         ' last call made while it was True.

@@ -1322,7 +1322,7 @@ Module Module14
         Else
             DS.Clear()
             If Not Directory.Exists(Application.StartupPath & "\DATA\E-Invoice\Data") Then Directory.CreateDirectory(Application.StartupPath & "\DATA\E-Invoice\Data")
-            If Not Directory.Exists(Application.StartupPath & "\DATA\E-Invoice\Inv") Then Directory.CreateDirectory(Application.StartupPath & "\DATA\E-Invoice\Inv")
+            If Not Directory.Exists(Application.StartupPath & "\DATA\E-Invoice\inv") Then Directory.CreateDirectory(Application.StartupPath & "\DATA\E-Invoice\inv")
 
             Dim InvRes As InvoiceResultClass = FillInv1(UUID)
             Dim Inv As InvoiceType = PopulateInvoiceWithSampleData_Invoice(InvRes)
@@ -1713,9 +1713,7 @@ Module Module14
                     End If
 
                     If System.IO.File.Exists(Application.StartupPath & "\DATA\E-Invoice\Data\Certificate.txt") Then
-                        ' The file name's case does not matter on Windows, so the Exists check and
-                        ' the read find the same file.
-                        CertificateContent = File.ReadAllText(Application.StartupPath & "\DATA\E-Invoice\Data\certificate.txt")
+                        CertificateContent = File.ReadAllText(Application.StartupPath & "\DATA\E-Invoice\Data\Certificate.txt")
                     End If
 
                     If System.IO.File.Exists(Application.StartupPath & "\DATA\E-Invoice\Data\Crypto.txt") Then

@@ -295,6 +295,7 @@ Namespace Global.ADODB
 
         Friend Sub SetValue(ByVal I As Integer, ByVal V As Object)
             CheckCurrent()
+            If TypeOf V Is Field Then V = CType(V, Field).Value
             If Buffer Is Nothing Then Buffer = CType(Rows(Pos).Clone(), Object())
             Buffer(I) = If(V, DBNull.Value)
         End Sub

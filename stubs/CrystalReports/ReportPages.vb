@@ -36,9 +36,10 @@ Namespace CrystalDecisions.ReportSource
         Public Sub New(report As ReportDocument, g As Graphics, bounds As RectangleF)
             _Report = report
             _Bounds = bounds
-            _Body = New Font(FontFamily.GenericSansSerif, 8.5F)
-            _Bold = New Font(FontFamily.GenericSansSerif, 8.5F, FontStyle.Bold)
-            _TitleFont = New Font(FontFamily.GenericSansSerif, 13.0F, FontStyle.Bold)
+            ' Font sizes in hundredths of an inch (8.5 and 13 points), drawn through the page scale below.
+            _Body = New Font(FontFamily.GenericSansSerif, 8.5F * 100 / 72, FontStyle.Regular, GraphicsUnit.Pixel)
+            _Bold = New Font(FontFamily.GenericSansSerif, 8.5F * 100 / 72, FontStyle.Bold, GraphicsUnit.Pixel)
+            _TitleFont = New Font(FontFamily.GenericSansSerif, 13.0F * 100 / 72, FontStyle.Bold, GraphicsUnit.Pixel)
             SetUnits(g)
             Paginate(g)
         End Sub
@@ -49,10 +50,12 @@ Namespace CrystalDecisions.ReportSource
             End Get
         End Property
 
-        ''' <summary>Measures and draws in hundredths of an inch on screens, bitmaps and printers alike.</summary>
+        ''' <summary>Measures and draws in hundredths of an inch on bitmaps and printers alike (a scale
+        ''' on device pixels: libgdiplus draws nothing with PageUnit Inch and a PageScale).</summary>
         Private Shared Sub SetUnits(g As Graphics)
-            g.PageUnit = GraphicsUnit.Inch
-            g.PageScale = 0.01F
+            g.PageUnit = GraphicsUnit.Pixel
+            g.ResetTransform()
+            g.ScaleTransform(g.DpiX / 100.0F, g.DpiY / 100.0F)
         End Sub
 
         Private Function LineHeight(k As Kind) As Single
@@ -162,8 +165,6 @@ Namespace CrystalDecisions.ReportSource
                 Using G As Graphics = Graphics.FromImage(Bmp)
                     Dim Pages As New ReportPages(report, G, New RectangleF(50, 50, 727, 1039))
                     For I As Integer = 0 To Pages.PageCount - 1
-                        G.ResetTransform()
-                        G.PageUnit = GraphicsUnit.Pixel
                         G.Clear(Color.White)
                         G.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
                         Pages.DrawPage(G, I)

@@ -27,11 +27,22 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>No Excel window exists here; the value is only kept.</summary>
+        ''' <summary>No Excel window exists here. A visible application asks on Quit, as Excel does,
+        ''' whether to save each new workbook that holds data.</summary>
         Public Property Visible As Boolean
 
-        ''' <summary>Ends this application: its open workbooks are dropped without saving.</summary>
+        ''' <summary>Ends this application. Its open workbooks are dropped; when it is visible, each
+        ''' new workbook with data is first offered for saving (Yes asks for the file name).</summary>
         Public Sub Quit()
+            If Visible Then
+                For Each Book As Workbook In _Workbooks.Cast(Of Workbook).ToList()
+                    If Book.FullName <> "" OrElse Not Book.HasData Then Continue For
+                    If MessageBox.Show("Do you want to save the changes you made to this workbook?", "Microsoft Excel", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Continue For
+                    Using Dlg As New SaveFileDialog With {.Filter = "Excel Workbook (*.xlsx)|*.xlsx|XML Spreadsheet 2003 (*.xls)|*.xls|CSV (*.csv)|*.csv", .FileName = "Book1.xlsx"}
+                        If Dlg.ShowDialog() = DialogResult.OK Then Book.SaveAs(Dlg.FileName)
+                    End Using
+                Next
+            End If
             _Workbooks.Clear()
         End Sub
     End Class
@@ -110,6 +121,16 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Public Property FullName As String
+
+        ''' <summary>True when a cell of a sheet holds a value.</summary>
+        Friend ReadOnly Property HasData As Boolean
+            Get
+                For Each Sheet As Worksheet In _Sheets
+                    If Sheet.CellsData.Values.Any(Function(c) Not c.IsEmpty) Then Return True
+                Next
+                Return False
+            End Get
+        End Property
 
         Public ReadOnly Property Worksheets As Sheets
             Get

@@ -14,6 +14,9 @@ Namespace Global.System.Data.OleDb
         Public Text As String
         Public ParameterCount As Integer
         Public AttachFile As String
+        ''' <summary>The Jet type of the column each parameter is compared with or put into (Date or
+        ''' Boolean), so that text such as "14/12/2026" or "True" is stored as Jet would store it.</summary>
+        Public ParameterTypes As New Dictionary(Of Integer, Type)
     End Class
 
     Friend NotInheritable Class JetSql
@@ -49,7 +52,28 @@ Namespace Global.System.Data.OleDb
                 F = F.Replace("//", "/")
             End If
             If Not Path.IsPathRooted(F) Then F = Path.GetFullPath(F)
-            Return F
+            Return If(Path.DirectorySeparatorChar = "/"c, ActualCase(F), F)
+        End Function
+
+        ''' <summary>The path as the file system spells it (the program writes POS.DAT for POS.dat):
+        ''' SQLite opens files by their exact name.</summary>
+        Private Shared Function ActualCase(ByVal F As String) As String
+            Dim Cur As String = "/"
+            For Each Part As String In F.Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim Found As String = Nothing
+                Try
+                    If Directory.Exists(Cur) Then
+                        For Each E As String In Directory.GetFileSystemEntries(Cur)
+                            Dim N As String = Path.GetFileName(E)
+                            If N = Part Then Found = N : Exit For
+                            If Found Is Nothing AndAlso String.Equals(N, Part, StringComparison.OrdinalIgnoreCase) Then Found = N
+                        Next
+                    End If
+                Catch
+                End Try
+                Cur = Path.Combine(Cur, If(Found, Part))
+            Next
+            Return Cur
         End Function
 
         ''' <summary>Opens the file of a Jet connection string as SQLite. A missing or unreadable file fails
@@ -66,6 +90,9 @@ Namespace Global.System.Data.OleDb
                 Using Cm As SqliteCommand = Cn.CreateCommand()
                     Cm.CommandText = "PRAGMA schema_version"
                     Cm.ExecuteScalar()
+                    ' Jet writes row after row without waiting for the disk each time
+                    Cm.CommandText = "PRAGMA synchronous = OFF"
+                    Cm.ExecuteNonQuery()
                 End Using
             Catch Ex As Exception
                 Cn.Dispose()
@@ -78,10 +105,8 @@ Namespace Global.System.Data.OleDb
             SyncLock Sync
                 If Registered Then Exit Sub
                 Registered = True
-                For Each T As Type In GetType(JetSql).Assembly.GetTypes()
-                    If T.IsSubclassOf(GetType(SqliteFunction)) AndAlso T.IsDefined(GetType(SqliteFunctionAttribute), False) Then
-                        SqliteFunction.RegisterFunction(T)
-                    End If
+                For Each T As Type In {GetType(JetDateAdd), GetType(JetYear), GetType(JetMonth), GetType(JetDay), GetType(JetToday), GetType(JetNowTime)}
+                    SqliteFunction.RegisterFunction(T)
                 Next
             End SyncLock
         End Sub
@@ -112,6 +137,7 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>A value handed to SQLite: dates become text in DateForm, other values stay.</summary>
         Public Shared Function ToSqlite(ByVal V As Object) As Object
+            If TypeOf V Is ADODB.Field Then V = CType(V, ADODB.Field).Value
             If V Is Nothing Then Return DBNull.Value
             If TypeOf V Is Date Then Return DateText(CDate(V))
             If TypeOf V Is Boolean Then Return If(CBool(V), 1, 0)
@@ -121,6 +147,7 @@ Namespace Global.System.Data.OleDb
         ''' <summary>A value put into a column whose values Jet gives as type Want, in the form SQLite keeps
         ''' it: dates as DateForm text, Yes/No as 1/0, numbers from text.</summary>
         Public Shared Function ForColumn(ByVal V As Object, ByVal Want As Type) As Object
+            If TypeOf V Is ADODB.Field Then V = CType(V, ADODB.Field).Value
             If V Is Nothing OrElse TypeOf V Is DBNull Then Return DBNull.Value
             Try
                 If Want Is GetType(Date) Then
@@ -207,10 +234,98 @@ Namespace Global.System.Data.OleDb
             Return -1
         End Function
 
-        ''' <summary>Carries one Jet statement into SQLite (see the README for the list of forms).</summary>
-        Public Shared Function Translate(ByVal Sql As String) As JetStatement
+        Private Shared ReadOnly Schemas As New Dictionary(Of String, KeyValuePair(Of Long, Dictionary(Of String, Dictionary(Of String, Type))))
+
+        ''' <summary>Table (lower case) to column (lower case) to Jet type, read again when the schema changes.</summary>
+        Private Shared Function Schema(ByVal Cn As SqliteConnection) As Dictionary(Of String, Dictionary(Of String, Type))
+            Dim Version As Long
+            Using Cm As SqliteCommand = Cn.CreateCommand()
+                Cm.CommandText = "PRAGMA schema_version"
+                Version = Convert.ToInt64(Cm.ExecuteScalar())
+            End Using
+            Dim Key As String = Cn.DataSource & "|" & Cn.ConnectionString
+            SyncLock Schemas
+                If Schemas.ContainsKey(Key) AndAlso Schemas(Key).Key = Version Then Return Schemas(Key).Value
+            End SyncLock
+            Dim D As New Dictionary(Of String, Dictionary(Of String, Type))
+            Using Cm As SqliteCommand = Cn.CreateCommand()
+                Cm.CommandText = "SELECT m.name, p.name, p.type FROM sqlite_master m, pragma_table_info(m.name) p WHERE m.type IN ('table', 'view')"
+                Using Rd As SqliteDataReader = Cm.ExecuteReader()
+                    While Rd.Read()
+                        Dim T As String = Convert.ToString(Rd.GetValue(0)).ToLowerInvariant()
+                        If Not D.ContainsKey(T) Then D(T) = New Dictionary(Of String, Type)
+                        D(T)(Convert.ToString(Rd.GetValue(1)).ToLowerInvariant()) = TypeOfDeclared(Convert.ToString(Rd.GetValue(2)))
+                    End While
+                End Using
+            End Using
+            SyncLock Schemas
+                Schemas(Key) = New KeyValuePair(Of Long, Dictionary(Of String, Dictionary(Of String, Type)))(Version, D)
+            End SyncLock
+            Return D
+        End Function
+
+        Private Shared Function IsName(ByVal T As String) As Boolean
+            If T.StartsWith("[") Then Return True
+            If Not (Char.IsLetter(T(0)) OrElse T(0) = "_"c) Then Return False
+            Return Not {"and", "or", "not", "where", "set", "values", "select", "on", "between", "like", "is", "null", "in"}.Contains(T.ToLowerInvariant())
+        End Function
+
+        Private Shared Function Bare(ByVal T As String) As String
+            Return T.Trim("["c, "]"c).ToLowerInvariant()
+        End Function
+
+        ''' <summary>Carries one Jet statement into SQLite (the forms are listed in the README). With the
+        ''' connection, text and parameters put into or compared with a column are given that column's
+        ''' Jet type (dates, Yes/No) and text comparisons ignore case.</summary>
+        Public Shared Function Translate(ByVal Sql As String, Optional ByVal Cn As SqliteConnection = Nothing) As JetStatement
             Dim R As New JetStatement
             Dim L As List(Of String) = Tokens(If(Sql, "").Trim().TrimEnd(";"c))
+            ' the tables the statement names, and the columns of INSERT INTO t (columns)
+            Dim Tables As New List(Of String), InsertCols As New List(Of String)
+            For K As Integer = 0 To L.Count - 1
+                If Word(L(K), "From") OrElse Word(L(K), "Join") OrElse Word(L(K), "Into") OrElse Word(L(K), "Update") Then
+                    Dim Nx As Integer = NextToken(L, K)
+                    While Nx > 0 AndAlso L(Nx) = "(" : Nx = NextToken(L, Nx) : End While
+                    If Nx > 0 AndAlso IsName(L(Nx)) Then Tables.Add(Bare(L(Nx)))
+                    If Word(L(K), "Into") AndAlso Nx > 0 Then
+                        Dim Op As Integer = NextToken(L, Nx)
+                        If Op > 0 AndAlso Word(L(Op), "In") Then Op = NextToken(L, NextToken(L, Op))
+                        If Op > 0 AndAlso L(Op) = "(" Then
+                            Dim Q As Integer = NextToken(L, Op)
+                            While Q > 0 AndAlso L(Q) <> ")"
+                                If L(Q) <> "," Then InsertCols.Add(Bare(L(Q)))
+                                Q = NextToken(L, Q)
+                            End While
+                        End If
+                    End If
+                End If
+            Next
+            Dim Types As Dictionary(Of String, Dictionary(Of String, Type)) = Nothing
+            Dim TypeOfName = Function(Name As String) As Type
+                                 If Cn Is Nothing OrElse Name Is Nothing Then Return Nothing
+                                 If Types Is Nothing Then Types = Schema(Cn)
+                                 For Each Tb As String In Tables
+                                     If Types.ContainsKey(Tb) AndAlso Types(Tb).ContainsKey(Name) Then Return Types(Tb)(Name)
+                                 Next
+                                 Return Nothing
+                             End Function
+            Dim InValues As Boolean, ValuesDepth As Integer, ValueIndex As Integer
+            ' the column a value at token K is compared with or put into
+            Dim TargetOf = Function(K As Integer) As String
+                               If InValues Then Return If(ValueIndex < InsertCols.Count, InsertCols(ValueIndex), Nothing)
+                               Dim P As Integer = PrevToken(L, K)
+                               If P < 0 Then Return Nothing
+                               If Word(L(P), "And") Then
+                                   ' Between a And b
+                                   Dim P2 As Integer = PrevToken(L, P), P3 As Integer = If(P2 > 0, PrevToken(L, P2), -1)
+                                   If P3 > 0 AndAlso Word(L(P3), "Between") Then P = P3 Else Return Nothing
+                               End If
+                               If {"=", "<>", "<", ">", "<=", ">=", "Between"}.Any(Function(Op) Word(L(P), Op)) Then
+                                   Dim Nm As Integer = PrevToken(L, P)
+                                   If Nm >= 0 AndAlso IsName(L(Nm)) Then Return Bare(L(Nm))
+                               End If
+                               Return Nothing
+                           End Function
             ' LIMIT clauses owed at a bracket depth (TOP n)
             Dim Limits As New Dictionary(Of Integer, String)
             Dim Depth As Integer = 0
@@ -219,32 +334,61 @@ Namespace Global.System.Data.OleDb
             While I < L.Count
                 Dim T As String = L(I)
                 Dim C As Char = T(0)
+                If C = """"c Then
+                    T = "'" & T.Substring(1, Math.Max(0, T.Length - 2)).Replace("""""", """").Replace("'", "''") & "'"
+                    C = "'"c
+                End If
                 If T = "(" Then
                     Depth += 1
                 ElseIf T = ")" Then
                     If Limits.ContainsKey(Depth) Then Sb.Append(" LIMIT " & Limits(Depth)) : Limits.Remove(Depth)
+                    If InValues AndAlso Depth = ValuesDepth Then InValues = False
                     Depth -= 1
+                ElseIf T = "," Then
+                    If InValues AndAlso Depth = ValuesDepth Then ValueIndex += 1
+                ElseIf Word(T, "Values") Then
+                    InValues = True : ValuesDepth = Depth + 1 : ValueIndex = 0
                 ElseIf C = "'"c Then
-                    ' stays
-                ElseIf C = """"c Then
-                    T = "'" & T.Substring(1, Math.Max(0, T.Length - 2)).Replace("""""", """").Replace("'", "''") & "'"
+                    ' text put into or compared with a date or Yes/No column is stored as Jet would
+                    Dim Want As Type = If(Cn Is Nothing, Nothing, TypeOfName(TargetOf(I)))
+                    Dim Inner As String = T.Substring(1, Math.Max(0, T.Length - 2)).Replace("''", "'")
+                    Dim D As Date
+                    If Want Is GetType(Date) AndAlso TryDate(Inner, D, True) Then
+                        T = "'" & DateText(D) & "'"
+                    ElseIf Want Is GetType(Boolean) AndAlso (Word(Inner, "True") OrElse Word(Inner, "False")) Then
+                        T = If(Word(Inner, "True"), "1", "0")
+                    ElseIf Want Is GetType(String) AndAlso Not InValues Then
+                        ' Jet compares text without regard to case
+                        T &= " COLLATE NOCASE"
+                    End If
                 ElseIf C = "#"c AndAlso T.Length > 2 AndAlso T.EndsWith("#") Then
                     Dim D As Date
                     If TryDate(T.Substring(1, T.Length - 2), D) Then T = "'" & DateText(D) & "'"
-                ElseIf T = "?" Then
-                    T = "@p" & R.ParameterCount : R.ParameterCount += 1
-                ElseIf C = "@"c Then
-                    If Word(T, "@@IDENTITY") Then
-                        T = "last_insert_rowid()"
-                    ElseIf T.Length > 1 Then
-                        T = "@p" & R.ParameterCount : R.ParameterCount += 1
-                    End If
+                ElseIf T = "?" OrElse (C = "@"c AndAlso T.Length > 1 AndAlso Not T.StartsWith("@@")) Then
+                    Dim Want As Type = If(Cn Is Nothing, Nothing, TypeOfName(TargetOf(I)))
+                    If Want Is GetType(Date) OrElse Want Is GetType(Boolean) Then R.ParameterTypes(R.ParameterCount) = Want
+                    T = "@p" & R.ParameterCount & If(Want Is GetType(String) AndAlso Not InValues, " COLLATE NOCASE", "")
+                    R.ParameterCount += 1
+                ElseIf Word(T, "@@IDENTITY") Then
+                    T = "last_insert_rowid()"
                 ElseIf T = "&" Then
                     T = "||"
                 ElseIf T = "/" Then
                     T = "* 1.0 /"
                 ElseIf T = "!=" Then
                     T = "<>"
+                ElseIf (Word(T, "Date") OrElse Word(T, "Now")) AndAlso NextToken(L, I) > 0 AndAlso L(NextToken(L, I)) = "(" Then
+                    ' Date(), Now(): the Jet forms of today and now
+                    T = "Jet" & T
+                ElseIf IsName(T) AndAlso Cn IsNot Nothing AndAlso NextToken(L, I) > 0 AndAlso L(NextToken(L, I)) = "+" AndAlso
+                       TypeOfName(Bare(T)) Is GetType(Date) AndAlso (PrevToken(L, I) < 0 OrElse L(PrevToken(L, I)) <> ".") Then
+                    ' a date column plus a number of days
+                    Dim Nn As Integer = NextToken(L, NextToken(L, I))
+                    If Nn > 0 AndAlso (IsName(L(Nn)) OrElse IsNumeric(L(Nn))) AndAlso (NextToken(L, Nn) < 0 OrElse L(NextToken(L, Nn)) <> ".") Then
+                        Sb.Append("DateAdd('d', " & L(Nn) & ", " & T & ")")
+                        I = Nn + 1
+                        Continue While
+                    End If
                 ElseIf Word(T, "True") Then
                     T = "1"
                 ElseIf Word(T, "False") Then
@@ -272,7 +416,7 @@ Namespace Global.System.Data.OleDb
                     ' INSERT INTO t IN 'file' SELECT ...: the file is attached as jetin
                     Dim Nx As Integer = NextToken(L, I), P As Integer = PrevToken(L, I)
                     Dim PP As Integer = If(P > 0, PrevToken(L, P), -1)
-                    If Nx > 0 AndAlso L(Nx).StartsWith("'") AndAlso PP >= 0 AndAlso Word(L(PP), "Into") Then
+                    If Nx > 0 AndAlso L(Nx).Length > 1 AndAlso L(Nx).StartsWith("'") AndAlso PP >= 0 AndAlso Word(L(PP), "Into") Then
                         R.AttachFile = L(Nx).Substring(1, L(Nx).Length - 2).Replace("''", "'")
                         ' the table name already written: put jetin. before it
                         Dim Txt As String = Sb.ToString().TrimEnd()
@@ -308,14 +452,15 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>Runs one Jet statement on an open SQLite connection with positional values.</summary>
         Public Shared Function Command(ByVal Cn As SqliteConnection, ByVal Sql As String, ByVal Values As IList(Of Object)) As SqliteCommand
-            Dim St As JetStatement = Translate(Sql)
+            Dim St As JetStatement = Translate(Sql, Cn)
             Dim Cm As SqliteCommand = Cn.CreateCommand()
             Cm.CommandText = St.Text
             For P As Integer = 0 To St.ParameterCount - 1
                 If Values Is Nothing OrElse P >= Values.Count Then
                     Throw New OleDbException("No value given for one or more required parameters.", -2147217904)
                 End If
-                Cm.Parameters.Add(New SqliteParameter("@p" & P, ToSqlite(Values(P))))
+                Dim V As Object = If(St.ParameterTypes.ContainsKey(P), ForColumn(Values(P), St.ParameterTypes(P)), ToSqlite(Values(P)))
+                Cm.Parameters.Add(New SqliteParameter("@p" & P, V))
             Next
             If St.AttachFile <> "" Then
                 Detach(Cn)

@@ -889,7 +889,6 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>" WHERE key = ?" on the table's primary key (else every column) with the row's original values.</summary>
         Private Shared Function KeyWhere(ByVal Cn As OleDbConnection, ByVal Table As String, ByVal Row As DataRow, ByVal Values As List(Of Object)) As String
-            Dim Keys As DataTable = Cn.GetOleDbSchemaTable(OleDbSchemaGuid.Columns, {Nothing, Nothing, Table})
             Dim Names As New List(Of String)
             Using Cm As SqliteCommand = Cn.Sqlite.CreateCommand()
                 Cm.CommandText = "SELECT name FROM pragma_table_info(@t) WHERE pk > 0 ORDER BY pk"
@@ -899,7 +898,7 @@ Namespace Global.System.Data.OleDb
                 End Using
             End Using
             If Names.Count = 0 Then
-                For Each K As DataRow In Keys.Rows
+                For Each K As DataRow In Cn.GetOleDbSchemaTable(OleDbSchemaGuid.Columns, {Nothing, Nothing, Table}).Rows
                     Names.Add(CStr(K("COLUMN_NAME")))
                 Next
             End If

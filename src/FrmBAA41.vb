@@ -425,7 +425,7 @@ Public Class FrmBAA41
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = TWarehouses05(0) & " - " & TWarehouses05(21) & " " & FDate.Value & " " & TWarehouses05(22) & " " & TDate.Value
         Footer = Sum1.Text & "    " & Sum2.Text & "    " & Sum3.Text & "    " & Sum4.Text & "    " & SumRet.Text & "    " & NH.Text
-        Call Print_DataGridView(DG)
+        Call ClassPrinterA.Print_DataGridView(DG)
     End Sub
 #End Region
 #Region "5- Refresh"
@@ -501,7 +501,7 @@ Public Class FrmBAA41
         ' The report reuses SWhere and TSFilter from the last refresh. It prints what the grid
         ' last loaded, not filter edits made since then.
         Call Read_To_DataSet("SELECT * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [Number], [Num], [TypeE]", "Stock_F_G", DS)
-        Call Print_Crystal(DS, 38, True)
+        Call ClassReportA.Print_Crystal(DS, 38, True)
         DS.Clear()
     End Sub
 #End Region

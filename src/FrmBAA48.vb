@@ -369,7 +369,7 @@ Public Class FrmBAA48
         ' status totals.
         Header = TWarehouses09(23) & " - " & TWarehouses09(21) & " " & FDate.Value & " " & TWarehouses09(22) & " " & TDate.Value
         Footer = SFQty.Text & "    " & SumIn1.Text & "    " & SumIn2.Text & "    " & SumOut.Text & "    " & SumIn3.Text & "    " & Profit.Text
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
         Get_Dates(FDate.Value, TDate.Value, "Stock_F", 0)
@@ -410,7 +410,7 @@ Public Class FrmBAA48
         F_Date = FDate.Value
         T_Date = TDate.Value
         ' F_Date and T_Date are set before the report is printed, so it uses the on-screen range.
-        Print_Crystal(DS, 45, True)
+        ClassReportA.Print_Crystal(DS, 45, True)
     End Sub
     Private Sub Label8_CheckedChanged(sender As Object, e As EventArgs) Handles Label8.CheckedChanged
         If Is_SP Then

@@ -433,7 +433,7 @@ Public Class FrmBAA4A
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = TWarehouses09(25) & " - " & TWarehouses09(21) & " " & Me.FDate.Value & " " & TWarehouses09(22) & " " & Me.TDate.Value
         Footer = SFQty.Text & "    " & SumIn1.Text & "    " & SumIn2.Text & "    " & SumOut.Text & "    " & SumIn3.Text & "    " & Profit.Text
-        Call Print_DataGridView(DG)
+        Call ClassPrinterA.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
         Call Get_Dates(FDate.Value, TDate.Value, "Stock_F", False)
@@ -468,7 +468,7 @@ Public Class FrmBAA4A
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click
         F_Date = FDate.Value
         T_Date = TDate.Value
-        Call Print_Crystal(DS, 51, True)
+        Call ClassReportA.Print_Crystal(DS, 51, True)
     End Sub
     ''' <summary>
     ''' The four option boxes share one handler. Get_Fields runs first because the column widths

@@ -264,7 +264,7 @@ Public Class FrmBAA51
         'Print Flex
         Header = "* " + TWarehouses01(113) + " *"
         Footer = TQty.Text + "    " + SolRet.Text
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
@@ -308,7 +308,7 @@ Public Class FrmBAA51
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click
         ' Uses SWhere and TSFilter from the last refresh, not unrefreshed box contents.
         Read_To_DataSet("SELECT * FROM StockAB" + SWhere + TSFilter + " Order By [SGroup], [Code]", "StockAB", DS)
-        Print_Crystal(DS, 47, True)
+        ClassReportA.Print_Crystal(DS, 47, True)
         DS.Clear()
     End Sub
 

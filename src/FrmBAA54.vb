@@ -268,7 +268,7 @@ Public Class FrmBAA54
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = TWarehouses15(0) & " - " & TWarehouses15(17) & " " & FDate.Value & " " & TWarehouses15(18) & " " & TDate.Value
         Footer = TQty.Text & "    " & STotal.Text & "    " & SolRet.Text
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
         Get_Dates(FDate.Value, TDate.Value, "Stock_F", 0)
@@ -291,7 +291,7 @@ Public Class FrmBAA54
         F_Date = FDate.Value : T_Date = TDate.Value
         ' SWhere holds the clause built by the last Flex_Ref, not the current control values.
         Read_To_DataSet("SELECT * FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F", DS)
-        Print_Crystal(DS, 50, True)
+        ClassReportA.Print_Crystal(DS, 50, True)
         DS.Clear()
     End Sub
     Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged

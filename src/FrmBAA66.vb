@@ -358,7 +358,7 @@ Public Class FrmBAA66
         Header = TWarehouses10(24) & " - " & TWarehouses10(20) & " " & FDate.Value & " " & TWarehouses10(21) & " " & TDate.Value
 
         Footer = SQtyOut.Text & "    " & SSumOut.Text & "    " & SSumCost.Text & "    " & SSolRet.Text & "    " & PSolRet.Text
-        Call Print_DataGridView(DG)
+        Call ClassPrinterA.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As System.Object, e As System.EventArgs) Handles P07.Click
         Call Get_Dates(FDate.Value, TDate.Value, "Stock_F", 0) : Call Flex_Ref()
@@ -372,7 +372,7 @@ Public Class FrmBAA66
     End Sub
     Private Sub P12_Click(sender As System.Object, e As System.EventArgs) Handles P12.Click
         ' F_Date and T_Date must be set before Print_Crystal reads DS.
-        F_Date = FDate.Value : T_Date = TDate.Value : Print_Crystal(DS, 56, True)
+        F_Date = FDate.Value : T_Date = TDate.Value : ClassReportA.Print_Crystal(DS, 56, True)
     End Sub
     Private Sub P11_Click(sender As System.Object, e As System.EventArgs) Handles P11.Click
         On Error Resume Next

@@ -226,7 +226,7 @@ Public Class FrmBAA67
         Header = TWarehouses10(25) & " - " & TWarehouses10(20) & " " & FDate.Value & " " & TWarehouses10(21) & " " & TDate.Value
         Footer = SLines.Text & "    " & SSum.Text
 
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
@@ -247,7 +247,7 @@ Public Class FrmBAA67
 
         Read_To_DataSet("SELECT * FROM ACC_C" & SWhere & " Order By [Date]", "ACC_C", DS)
 
-        Print_Crystal(DS, 26, True)
+        ClassReportA.Print_Crystal(DS, 26, True)
 
         DS.Clear()
     End Sub

@@ -388,7 +388,7 @@ Public Class FrmBAA71
         Header = TWarehouses12(0) & " - " & SDate.Value
         ' The footer is built from the status label texts, including hidden zero labels.
         Footer = TCash.Text & "    " & TCredit.Text & "    " & TDebit.Text & "    " & TDiscount.Text & "    " & TVAT.Text & "    " & TOther.Text & "    " & TTotal.Text
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
 '------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
     Private Sub P07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P07.Click
@@ -452,7 +452,7 @@ Public Class FrmBAA71
         CardG_Mensure = TVAT.Text
         CardG_Color = TOther.Text
         CardG_Note = TTotal.Text
-        Print_Crystal(DS, 114, True)
+        ClassReportA.Print_Crystal(DS, 114, True)
         DS.Clear()
     End Sub
 '------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------

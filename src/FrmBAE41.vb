@@ -534,7 +534,7 @@ Public Class FrmBAE41
             TWarehouses05(22) & " " & TDate.Value
         Footer = Sum1.Text & "    " & Sum2.Text & "    " & _
             Sum3.Text & "    " & Sum4.Text & "    " & SumRet.Text & "    " & NH.Text
-        Call Print_DataGridView(DG)
+        Call ClassPrinterE.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(ByVal sender As Object, ByVal e As EventArgs) Handles P07.Click
@@ -607,7 +607,7 @@ Public Class FrmBAE41
         ' the report until the grid is refreshed.
         Call Read_To_DataSet("SELECT * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [Number], [Num], [TypeE]", "Stock_F_G", DS)
 
-        Call Print_Crystal(DS, 238, True)
+        Call ClassReportE.Print_Crystal(DS, 238, True)
         DS.Clear()
     End Sub
 

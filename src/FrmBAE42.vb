@@ -324,7 +324,7 @@ Public Class FrmBAE42
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = TWarehouses05(26) & " - " & TWarehouses05(21) & " " & FDate.Value & " " & TWarehouses05(22) & " " & TDate.Value
         Footer = Sum1.Text & "    " & Sum2.Text & "    " & Sum3.Text & "    " & Sum4.Text & "    " & SumRet.Text & "    " & NH.Text
-        Print_DataGridView(DG)
+        ClassPrinterE.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
@@ -366,7 +366,7 @@ Public Class FrmBAE42
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click
         F_Date = FDate.Value : T_Date = TDate.Value
         ' F_Date and T_Date are set first so the report receives the current date range.
-        Print_Crystal(DS, 239, True)
+        ClassReportE.Print_Crystal(DS, 239, True)
     End Sub
 
     Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged

@@ -423,7 +423,7 @@ Public Class FrmBAE47
     Private Sub P06_Click(ByVal sender As Object, ByVal e As EventArgs) Handles P06.Click
         Header = TWarehouses09(0) + " - " + TWarehouses09(21) + " " + FDate.Value + " " + TWarehouses09(22) + " " + TDate.Value
         Footer = SFQty.Text + "    " + SumIn1.Text + "    " + SumIn2.Text + "    " + SumOut.Text + "    " + SumIn3.Text + "    " + Profit.Text
-        Call Print_DataGridView(DG)
+        Call ClassPrinterE.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
@@ -457,7 +457,7 @@ Public Class FrmBAE47
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click
         F_Date = FDate.Value : T_Date = TDate.Value
         ' F_Date and T_Date must be set before the report is printed from DS.
-        Call Print_Crystal(DS, 244, True)
+        Call ClassReportE.Print_Crystal(DS, 244, True)
     End Sub
     ''' <summary>
     ''' Shared by the four grouping checkboxes. Get_Fields runs first so the hidden columns match

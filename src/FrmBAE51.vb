@@ -294,7 +294,7 @@ Public Class FrmBAE51
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " + TWarehouses01(113) + " *"
         Footer = TQty.Text + "    " + SolRet.Text
-        Print_DataGridView(DG)
+        ClassPrinterE.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
@@ -340,7 +340,7 @@ Public Class FrmBAE51
         ' This uses SWhere from the last refresh, so it prints what the grid last loaded, not any
         ' search text typed since.
         Read_To_DataSet("SELECT * FROM StockAB" + SWhere + TSFilter + " Order By [SGroup], [Code]", "StockAB", DS)
-        Print_Crystal(DS, 247, True)
+        ClassReportE.Print_Crystal(DS, 247, True)
         DS.Clear()
     End Sub
 

@@ -1,4 +1,3 @@
-Imports System.Windows.Forms.ListBox
 Imports System.Windows.Forms.ListBox.ObjectCollection
 Public Class FrmBAE52
     Private Sub C_Labels()
@@ -285,7 +284,7 @@ Public Class FrmBAE52
         ' The dates are converted to text in the current culture's format.
         Header = TWarehouses14(0) + " - " + TWarehouses14(18) + " " + FDate.Value + " " + TWarehouses14(19) + " " + TDate.Value
         Footer = Maden.Text + "    " + Daen.Text + "    " + SumRet.Text
-        Print_DataGridView(DG)
+        ClassPrinterE.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P07.Click
         Get_Dates(FDate.Value, TDate.Value, "Stock_F", 0)
@@ -307,7 +306,7 @@ Public Class FrmBAE52
     Private Sub P10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P10.Click
         ' The report reads these dates, so they are set before it is printed.
         F_Date = FDate.Value : T_Date = TDate.Value
-        Print_Crystal(DS, 248, True)
+        ClassReportE.Print_Crystal(DS, 248, True)
     End Sub
     Private Sub P11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P11.Click
         'On Error Resume Next

@@ -338,7 +338,7 @@ Public Class FrmBAE53
         ' match what is on screen.
         Header = TWarehouses14(20) & " - " & TWarehouses14(18) & " " & FDate.Value & " " & TWarehouses14(19) & " " & TDate.Value
         Footer = Maden.Text & "    " & Daen.Text & "    " & SumRet.Text
-        Print_DataGridView(DG)
+        ClassPrinterE.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles P07.Click
@@ -364,7 +364,7 @@ Public Class FrmBAE53
         ' The report takes its dates from these shared values, so they are set before printing.
         F_Date = FDate.Value
         T_Date = TDate.Value
-        Print_Crystal(DS, 249, True)
+        ClassReportE.Print_Crystal(DS, 249, True)
     End Sub
 
     Private Sub P11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles P11.Click

@@ -531,7 +531,7 @@ Public Class FrmBAE61
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = TWarehouses11(0) & " - " & TWarehouses11(22) & " " & FDate.Value & " " & TWarehouses11(23) & " " & TDate.Value
         Footer = SQtyOut1.Text & "    " & SQtyOut2.Text & "    " & SQtyOut3.Text & "    " & SSumOut.Text & "    " & SSumPaid.Text & "    " & SSolRet.Text
-        Call Print_DataGridView(DG)
+        Call ClassPrinterE.Print_DataGridView(DG)
     End Sub
 
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
@@ -559,7 +559,7 @@ Public Class FrmBAE61
         T_Date = TDate.Value
         ' Option1 selects report 257 and otherwise 258. The DataSet passed is the one the grid is
         ' bound to.
-        If Option1.Checked Then Call Print_Crystal(DS, 257, True) Else Call Print_Crystal(DS, 258, True)
+        If Option1.Checked Then Call ClassReportE.Print_Crystal(DS, 257, True) Else Call ClassReportE.Print_Crystal(DS, 258, True)
     End Sub
 
     Private Sub P11_Click(sender As Object, e As EventArgs) Handles P11.Click

@@ -195,7 +195,7 @@ Public Class FrmBAE67
         ' Header and Footer are set before Print_DataGridView is called.
         Header = TWarehouses10(25) & " - " & TWarehouses10(20) & " " & FDate.Value & " " & TWarehouses10(21) & " " & TDate.Value
         Footer = SLines.Text & "    " & SSum.Text
-        Call Print_DataGridView(DG)
+        Call ClassPrinterE.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
         Get_Dates(FDate.Value, TDate.Value, "ACC_C", 0)
@@ -209,7 +209,7 @@ Public Class FrmBAE67
         ' unapplied edits in the boxes.
         F_Date = FDate.Value : T_Date = TDate.Value
         Read_To_DataSet("SELECT * FROM ACC_C" & SWhere & " Order By [Date]", "ACC_C", DS)
-        Call Print_Crystal(DS, 226, True)
+        Call ClassReportE.Print_Crystal(DS, 226, True)
         DS.Clear()
     End Sub
     Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged

@@ -190,7 +190,7 @@ Partial Public Class FrmBNA1
     ''' Item(Y1, X1) and Rows(X1).Cells(Y1) address the same cell. Index selects the grid: 1 is DG1,
     ''' 3 is DG3 and 6 is DG6. Any other value changes nothing.
     ''' </summary>
-    Private Sub Add_To_DG(Index As Integer, ByVal X1 As Integer, ByVal Y1 As Integer, Z1 As Double, Z2 As Double, Z3 As Double)
+    Private Sub Add_To_DG(Index As Integer, ByVal X1 As Integer, ByVal Y1 As Integer, Z1 As Double, Optional Z2 As Double = 0, Optional Z3 As Double = 0)
         ' A failing statement is skipped and the next one runs. An out-of-range X1 or Y1 therefore
         ' leaves that cell as it was instead of raising an error.
         On Error Resume Next

@@ -457,10 +457,10 @@ Public Class FrmBNA44
 
         If Index = 0 Then
             Footer = TQtyIn.Text & "    " & SumIn.Text & "    " & TQtyOut.Text & "    " & SumOut.Text & "    " & SumRet.Text & "    " & NH.Text
-            Print_DataGridView(DG)
+            ClassPrinterA.Print_DataGridView(DG)
         ElseIf Index = 1 Then
             Footer = ""
-            Print_DataGridView(OldDG)
+            ClassPrinterA.Print_DataGridView(OldDG)
         End If
 
     End Sub
@@ -576,7 +576,7 @@ Public Class FrmBNA44
 
         ReportCon.Close()
 
-        Print_Crystal(DataReportSet, 41, False)
+        ClassReportA.Print_Crystal(DataReportSet, 41, False)
 
         DataReportSet.Clear()
 

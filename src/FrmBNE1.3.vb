@@ -164,7 +164,7 @@ Partial Public Class FrmBNE1
         End If
     End Sub
 
-    Private Sub Add_To_DG(ByVal Index As Integer, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal Z1 As Double, ByVal Z2 As Double, ByVal Z3 As Double)
+    Private Sub Add_To_DG(ByVal Index As Integer, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal Z1 As Double, Optional ByVal Z2 As Double = 0, Optional ByVal Z3 As Double = 0)
         ' A row or column index out of range is skipped silently, as is any other error. An Index
         ' other than 1, 3 or 6 does nothing.
         On Error Resume Next

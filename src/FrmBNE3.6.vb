@@ -85,7 +85,7 @@ Partial Public Class FrmBNE3
         If PassGo Then
             Get_Fields()
             DG_Size(1)
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1))
+            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 
@@ -271,17 +271,17 @@ Partial Public Class FrmBNE3
     End Sub
 
     Private Sub SomethingChanged()
-        ' Garsarex runs only when IsChanged goes from False to True.
+        ' Majed runs only when IsChanged goes from False to True.
         If Not IsChanged Then
             IsChanged = True
-            Garsarex()
+            Majed()
         End If
     End Sub
 
     Private Sub SDate_ValueChanged(sender As Object, e As EventArgs) Handles SDate.ValueChanged
         ' Saving is allowed only for an editable card whose date passes Check_For_Quarter.
         CmdSave.Enabled = (Not Check_For_Quarter(SDate.Value)) And NewEdit
-        ' Setting the flag directly skips Garsarex, and later SomethingChanged calls will not run
+        ' Setting the flag directly skips Majed, and later SomethingChanged calls will not run
         ' it while IsChanged stays True.
         IsChanged = True
     End Sub
@@ -409,7 +409,7 @@ Partial Public Class FrmBNE3
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' The timer is disabled before the lookup, so each start produces exactly one lookup.
         Timer1.Enabled = False
-        Check_Evdario(1, Text1.Text, 4, DG1.CurrentRow.Index)
+        Check_Wafa(1, Text1.Text, 4, DG1.CurrentRow.Index)
     End Sub
 
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
@@ -422,7 +422,7 @@ Partial Public Class FrmBNE3
                 ' -1 means there is no further cell in this row. Focus moves to the next row's
                 ' first cell, and column 0 is copied from the row above if it is empty.
                 If i = -1 Then
-                    DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(CCell(DG1))
+                    DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(CCell(DG1, -1))
                     If DG1.Item(0, DG1.CurrentRow.Index).Value = "" Then DG1.Item(0, DG1.CurrentRow.Index).Value = DG1.Item(0, DG1.CurrentRow.Index - 1).Value
                 Else
                     DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index).Cells(i)
@@ -457,7 +457,7 @@ Partial Public Class FrmBNE3
                 DG1.Focus()
                 i = CCell(DG1, DG1.CurrentCell.ColumnIndex)
                 If i = -1 Then
-                    DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(CCell(DG1))
+                    DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(CCell(DG1, -1))
                     If DG1.Item(0, DG1.CurrentRow.Index).Value = "" Then DG1.Item(0, DG1.CurrentRow.Index).Value = DG1.Item(0, DG1.CurrentRow.Index - 1).Value
                 Else
                     DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index).Cells(i)
@@ -478,7 +478,7 @@ Partial Public Class FrmBNE3
                 DG1.Focus()
                 i = CCell(DG1, DG1.CurrentCell.ColumnIndex)
                 If i = -1 Then
-                    DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(CCell(DG1))
+                    DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(CCell(DG1, -1))
                     If DG1.Item(0, DG1.CurrentRow.Index).Value = "" Then DG1.Item(0, DG1.CurrentRow.Index).Value = DG1.Item(0, DG1.CurrentRow.Index - 1).Value
                 Else
                     DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index).Cells(i)

@@ -359,7 +359,7 @@ Public Class FrmEAA1
     End Sub
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " & TEmployees01(51) & " *" : Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text
-        Print_DataGridView(DG)
+        ClassPrinterA.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click
         Flex_Ref()
@@ -379,7 +379,7 @@ Public Class FrmEAA1
         ' unapplied filter edits. Employee.Code and Employee.Nationality are also returned under
         ' E_ names.
         Read_To_DataSet("SELECT *, Employee.Code AS E_Code, Employee.Nationality AS E_Nationality FROM ACC_B INNER JOIN Employee ON ACC_B.Code = Employee.Code" & SWhere & TSFilter & " Order By ACC_B.Code", "Employees", DS)
-        Print_Crystal(DS, 191, True) : DS.Clear()
+        ClassReportA.Print_Crystal(DS, 191, True) : DS.Clear()
     End Sub
     Private Sub P11_Click(sender As Object, e As EventArgs) Handles P11.Click
         On Error Resume Next

@@ -167,10 +167,10 @@ Public Class FrmENA2
         Header = TEmployees02(22) & " " & SName.Text & " - " & TEmployees02(15) & " " & F_Date & " " & TEmployees02(16) & " " & T_Date
         If Index = 0 Then
             Footer = Maden.Text & "   " & Daen.Text & "   " & Rased.Text
-            Print_DataGridView(DG)
+            ClassPrinterA.Print_DataGridView(DG)
         ElseIf Index = 1 Then
             Footer = ""
-            Print_DataGridView(OldDG)
+            ClassPrinterA.Print_DataGridView(OldDG)
         End If
 
     End Sub
@@ -229,7 +229,7 @@ Public Class FrmENA2
         DataReportAdapter = New OleDbDataAdapter("SELECT * FROM [FrmAN11]", ReportCon) : DataReportAdapter.Fill(DataReportSet, "FrmAN11") : DataReportAdapter = New OleDbDataAdapter("SELECT * FROM [Save]", ReportCon)
         DataReportAdapter.Fill(DataReportSet, "Save") : ReportCon.Close()
         ' DataReportSet is cleared after printing so the next report fills empty tables.
-        Print_Crystal(DataReportSet, 192, False) : DataReportSet.Clear()
+        ClassReportA.Print_Crystal(DataReportSet, 192, False) : DataReportSet.Clear()
     End Sub
     Private Sub DG_KeyDown(sender As Object, e As KeyEventArgs) Handles DG.KeyDown
         ' Suppressing the key keeps the grid from moving to the next row before Open_Form reads

@@ -493,6 +493,6 @@ Partial Public Class FrmENA4
         SumNumbers()
         ' The load itself is not counted as a change.
         IsChanged = False
-        Garsarex()
+        Majed()
     End Sub
 End Class

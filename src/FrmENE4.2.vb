@@ -502,6 +502,6 @@ Partial Public Class FrmENE4
         ' reset after both.
         IsChanged = False
 
-        Garsarex()
+        Majed()
     End Sub
 End Class

@@ -125,7 +125,7 @@ Partial Public Class FrmENE4
         ' Header and lines are both read by the sheet's UUID before printing.
         Read_To_DataSet("SELECT * FROM [Emp_B] Where [UUID] = '" & UUID & "'", "Emp_B", DS)
         Read_To_DataSet("SELECT * FROM [Emp_C] Where C_UUID = '" & UUID & "'", "Emp_C", DS)
-        Print_Crystal(DS, 394, True)
+        ClassReportE.Print_Crystal(DS, 394, True)
         ' Cleared so a later print or load starts without these rows.
         DS.Clear()
     End Sub

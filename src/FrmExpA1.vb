@@ -27,10 +27,10 @@ Public Class FrmExpA1
     ''' It leaves tSrvrConnectionString built for CmdOk_Click, which reuses it for the target.
     ''' </summary>
     Private Sub Check_Connection()
-        PassGo = Open_DatabaseAccess(Cn, Application.StartupPath & "\DataBase.Mdb")
+        PassGo = Open_DatabaseAccess(OCn, Application.StartupPath & "\DataBase.Mdb")
         Cmd.CommandText = "SELECT * FROM ConnectionExport Where Lang = 1"
         ' Only the first row with Lang = 1 is used.
-        Cmd.Connection = Cn : DR = Cmd.ExecuteReader() : DR.Read()
+        Cmd.Connection = OCn : DR = Cmd.ExecuteReader() : DR.Read()
         tDatabaseType = DR.Item("SType")
         Try
             ' SType 0, 1 and 2 select the SQL Server, Access and MySQL branches. Any other value
@@ -90,7 +90,7 @@ Public Class FrmExpA1
         End If
         ' The test connections are closed again. CmdOk_Click reopens the target with the roles
         ' swapped.
-        DR.Close() : Cn.Close() : tGSQLConnection.Close() : tAccessConnection.Close() : tMySQLConnection.Close()
+        DR.Close() : OCn.Close() : tGSQLConnection.Close() : tAccessConnection.Close() : tMySQLConnection.Close()
     End Sub
     Private Sub CmdServer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdServer.Click
         ' Cleared first, so Ok stays disabled unless the newly chosen target opens.

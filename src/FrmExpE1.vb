@@ -38,11 +38,11 @@ Public Class FrmExpE1
 
     Private Sub Check_Connection()
         Dim ex As Exception
-        PassGo = Open_DatabaseAccess(Cn, Application.StartupPath & "\DataBase.Mdb")
+        PassGo = Open_DatabaseAccess(OCn, Application.StartupPath & "\DataBase.Mdb")
         ' Reads the export settings from DataBase.Mdb in the program folder; only the Lang = 1 row
         ' is used.
         Cmd.CommandText = "SELECT * FROM ConnectionExport Where Lang = 1"
-        Cmd.Connection = Cn
+        Cmd.Connection = OCn
         DR = Cmd.ExecuteReader : DR.Read()
         tDatabaseType = DR("SType")
         Try
@@ -99,7 +99,7 @@ Public Class FrmExpE1
         End If
         ' The connections are only tested here; CmdOk_Click opens them again.
         DR.Close()
-        Cn.Close()
+        OCn.Close()
         tGSQLConnection.Close()
         tAccessConnection.Close()
         tMySQLConnection.Close()

@@ -45,8 +45,9 @@ Partial Module Module07
                 For I As Integer = 0 To Names.Count - 1
                     SQL &= If(I = 0, "", ", ") & "[" & Names(I) & "] = " & Memory_Mark(I)
                 Next
-                Vals.Add(UUID)
-                Memory_Execute("Update [" & S & "] Set " & SQL & " Where [UUID] = " & Memory_Mark(Names.Count), Vals)
+                ' The newest row of this UUID: the one Add_Empty_Rec has just made when several share it.
+                Vals.Add(UUID) : Vals.Add(UUID)
+                Memory_Execute("Update [" & S & "] Set " & SQL & " Where [UUID] = " & Memory_Mark(Names.Count) & " And [Number] = (Select Max([Number]) From [" & S & "] Where [UUID] = " & Memory_Mark(Names.Count + 1) & ")", Vals)
                 Exit Sub
             End If
             Names.Add("UUID") : Vals.Add(UUID)

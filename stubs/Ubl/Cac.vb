@@ -9,14 +9,13 @@ Namespace UblLarsen.Ubl2.Cac
     <XmlType([Namespace]:=UblNamespaces.Cac)>
     Public Class AddressType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=1)> Public Property StreetName As NameType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property AdditionalStreetName As NameType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=3)> Public Property BuildingNumber As TextType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=4)> Public Property PlotIdentification As TextType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=5)> Public Property CitySubdivisionName As NameType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=6)> Public Property CityName As NameType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=7)> Public Property PostalZone As TextType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=8)> Public Property CountrySubentity As TextType
-        <XmlElement([Namespace]:=UblNamespaces.Cac, Order:=9)> Public Property Country As CountryType
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property BuildingNumber As TextType
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=3)> Public Property PlotIdentification As TextType
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=4)> Public Property CitySubdivisionName As NameType
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=5)> Public Property CityName As NameType
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=6)> Public Property PostalZone As TextType
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=7)> Public Property CountrySubentity As TextType
+        <XmlElement([Namespace]:=UblNamespaces.Cac, Order:=8)> Public Property Country As CountryType
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Cac)>
@@ -33,9 +32,7 @@ Namespace UblLarsen.Ubl2.Cac
     Public Class TaxCategoryType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=1)> Public Property ID As IdentifierType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property Percent As PercentType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=3)> Public Property TaxExemptionReasonCode As CodeType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=4)> Public Property TaxExemptionReason As TextType
-        <XmlElement([Namespace]:=UblNamespaces.Cac, Order:=5)> Public Property TaxScheme As TaxSchemeType
+        <XmlElement([Namespace]:=UblNamespaces.Cac, Order:=3)> Public Property TaxScheme As TaxSchemeType
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Cac)>
@@ -81,8 +78,7 @@ Namespace UblLarsen.Ubl2.Cac
     Public Class DocumentReferenceType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=1)> Public Property ID As IdentifierType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property UUID As IdentifierType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=3)> Public Property IssueDate As DateType
-        <XmlElement([Namespace]:=UblNamespaces.Cac, Order:=4)> Public Property Attachment As AttachmentType
+        <XmlElement([Namespace]:=UblNamespaces.Cac, Order:=3)> Public Property Attachment As AttachmentType
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Cac)>
@@ -93,7 +89,6 @@ Namespace UblLarsen.Ubl2.Cac
     <XmlType([Namespace]:=UblNamespaces.Cac)>
     Public Class DeliveryType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=1)> Public Property ActualDeliveryDate As DateType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property LatestDeliveryDate As DateType
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Cac)>
@@ -105,11 +100,9 @@ Namespace UblLarsen.Ubl2.Cac
     <XmlType([Namespace]:=UblNamespaces.Cac)>
     Public Class AllowanceChargeType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=1)> Public Property ChargeIndicator As IndicatorType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property AllowanceChargeReasonCode As CodeType
-        <XmlElement("AllowanceChargeReason", [Namespace]:=UblNamespaces.Cbc, Order:=3)> Public Property AllowanceChargeReason As TextType()
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=4)> Public Property Amount As AmountType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=5)> Public Property BaseAmount As AmountType
-        <XmlElement("TaxCategory", [Namespace]:=UblNamespaces.Cac, Order:=6)> Public Property TaxCategory As TaxCategoryType()
+        <XmlElement("AllowanceChargeReason", [Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property AllowanceChargeReason As TextType()
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=3)> Public Property Amount As AmountType
+        <XmlElement("TaxCategory", [Namespace]:=UblNamespaces.Cac, Order:=4)> Public Property TaxCategory As TaxCategoryType()
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Cac)>
@@ -132,10 +125,8 @@ Namespace UblLarsen.Ubl2.Cac
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property TaxExclusiveAmount As AmountType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=3)> Public Property TaxInclusiveAmount As AmountType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=4)> Public Property AllowanceTotalAmount As AmountType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=5)> Public Property ChargeTotalAmount As AmountType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=6)> Public Property PrepaidAmount As AmountType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=7)> Public Property PayableRoundingAmount As AmountType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=8)> Public Property PayableAmount As AmountType
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=5)> Public Property PrepaidAmount As AmountType
+        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=6)> Public Property PayableAmount As AmountType
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Cac)>
@@ -147,8 +138,7 @@ Namespace UblLarsen.Ubl2.Cac
     <XmlType([Namespace]:=UblNamespaces.Cac)>
     Public Class PriceType
         <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=1)> Public Property PriceAmount As AmountType
-        <XmlElement([Namespace]:=UblNamespaces.Cbc, Order:=2)> Public Property BaseQuantity As QuantityType
-        <XmlElement("AllowanceCharge", [Namespace]:=UblNamespaces.Cac, Order:=3)> Public Property AllowanceCharge As AllowanceChargeType()
+        <XmlElement("AllowanceCharge", [Namespace]:=UblNamespaces.Cac, Order:=2)> Public Property AllowanceCharge As AllowanceChargeType()
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Cac)>

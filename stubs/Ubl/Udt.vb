@@ -61,19 +61,6 @@ Namespace UblLarsen.Ubl2.Udt
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Udt)>
-    Public Class NumericType
-        <XmlText()> Public Property Value As Decimal
-
-        Public Shared Widening Operator CType(ByVal v As Decimal) As NumericType
-            Return New NumericType With {.Value = v}
-        End Operator
-        Public Shared Widening Operator CType(ByVal v As String) As NumericType
-            If v Is Nothing Then Return Nothing
-            Return New NumericType With {.Value = UblNamespaces.ToDecimal(v)}
-        End Operator
-    End Class
-
-    <XmlType([Namespace]:=UblNamespaces.Udt)>
     Public Class PercentType
         <XmlText()> Public Property Value As Decimal
 
@@ -89,14 +76,11 @@ Namespace UblLarsen.Ubl2.Udt
     <XmlType([Namespace]:=UblNamespaces.Udt)>
     Public Class BinaryObjectType
         <XmlAttribute()> Public Property mimeCode As String
-        <XmlAttribute()> Public Property filename As String
         <XmlText()> Public Property Value As Byte()
     End Class
 
     <XmlType([Namespace]:=UblNamespaces.Udt)>
     Public Class CodeType
-        <XmlAttribute()> Public Property listID As String
-        <XmlAttribute()> Public Property listAgencyID As String
         <XmlAttribute()> Public Property name As String
         <XmlText()> Public Property Value As String
 

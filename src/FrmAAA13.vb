@@ -1,5 +1,6 @@
 Imports ADODB
 Imports System.Data.OleDb
+Imports ACCOUNT.ClassReportA
 Public Class FrmAAA13
     Dim R1 As Double = 0, DS As New DataSet, LastPass As Boolean, ArNoInv As New ComboBox, DT As New DataTable, DT1 As New DataTable, Is_SP As Boolean = False, Width_List As New ListBox, Field_List As New ListBox, CN As Integer, i As Integer, CodeInv As Integer, Serial_List As New ListBox, LastDatabase As String = ""
     Dim List1 As New CheckedListBox, List2 As New CheckedListBox, Caption1_List As New ListBox, Caption2_List As New ListBox, TDataRc As New ADODB.Recordset, TSFilter As String, SWhere As String, STable As String

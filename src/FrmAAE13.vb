@@ -1,6 +1,7 @@
 Imports ADODB
 Imports Microsoft.VisualBasic.DateAndTime
 Imports System.Data.OleDb
+Imports ACCOUNT.ClassReportE
 
 ''' <summary>
 ''' Account list with search filters and balance totals, per-account tagging in SSelect, and three

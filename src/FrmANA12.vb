@@ -1,4 +1,6 @@
 Imports System.Data.OleDb
+Imports ACCOUNT.ClassPrinterA
+Imports ACCOUNT.ClassReportA
 Public Class FrmANA12
     Dim DS As New DataSet
     Dim Index As Byte = 0

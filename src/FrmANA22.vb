@@ -1,5 +1,6 @@
 Imports ADODB
 Imports System.Data.OleDb
+Imports ACCOUNT.ClassPrinterA
 
 Public Class FrmANA22
     Dim DS As New DataSet

@@ -5,6 +5,7 @@ Imports ADODB
 Imports CrystalDecisions.CrystalReports.Engine
 
 Imports System.Runtime.InteropServices
+Imports ACCOUNT.ClassPrinterA
 
 Public Class FrmANA30
   Dim DS As New DataSet

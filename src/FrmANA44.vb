@@ -1,4 +1,5 @@
 Imports System.Data.OleDb
+Imports ACCOUNT.ClassPrinterA
 
 ''' <summary>
 ''' Shows one temporary balance table for the date range F_Date to T_Date. The table is dropped from

@@ -2,6 +2,7 @@ Option Explicit On
 Imports System.Data.OleDb
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
+Imports ACCOUNT.ClassPrinterE
 Public Class FrmANE21
     Dim DS As New DataSet
     Dim DT1 As New DataTable

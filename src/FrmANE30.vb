@@ -1,4 +1,5 @@
 Imports System.Data.OleDb
+Imports ACCOUNT.ClassPrinterE
 Public Class FrmANE30
     ReadOnly DS As New DataSet
     ReadOnly DT1 As New DataTable

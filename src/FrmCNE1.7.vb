@@ -56,17 +56,17 @@ Partial Public Class FrmCNE1
         'Change Labels Language
         Call C_Labels()
         'Read 
-        PartCode.Read_Text_Where("ACC_T", "NumDoc", " Where T_UUID = '-111'")
-        PartName.Read_Text_Where("ACC_T", "Note", " Where T_UUID = '-111'")
-        WeekEnd.Read_DaysName
-        Money.Read_SMoney
-        CusPrice.Read_TSale(True)
-        LMoney.Read_SMoney
-        SupPrice.Read_TSale(True)
-        CItPrice.Read_NoTK
-        ItmPrice.Read_TSale(True)
-        Stock.Read_Stock
-        Shift.Read_ShiftType(True, True)
+        Read_Text_Where(PartCode, "ACC_T", "NumDoc", " Where T_UUID = '-111'")
+        Read_Text_Where(PartName, "ACC_T", "Note", " Where T_UUID = '-111'")
+        Read_DaysName(WeekEnd)
+        Read_SMoney(Money)
+        Read_TSale(CusPrice, True)
+        Read_SMoney(LMoney)
+        Read_TSale(SupPrice, True)
+        Read_NoTK(CItPrice)
+        Read_TSale(ItmPrice, True)
+        Read_Stock(Stock)
+        Read_ShiftType(Shift, True, True)
         Call Read_Users()
         ' Read_Users must leave at least one item, because index 0 on an empty list throws.
         Users_List.SelectedIndex = 0
@@ -342,7 +342,7 @@ Partial Public Class FrmCNE1
         Dim Dlg As New FrmCME1
         Dlg.ShowDialog(Me)
         ' The lists are reloaded after FrmCME1 closes so that part changes made there show here.
-        PartCode.Read_Text_Where("ACC_T", "NumDoc", " Where T_UUID = '-111'")
-        PartName.Read_Text_Where("ACC_T", "Note", " Where T_UUID = '-111'")
+        Read_Text_Where(PartCode, "ACC_T", "NumDoc", " Where T_UUID = '-111'")
+        Read_Text_Where(PartName, "ACC_T", "Note", " Where T_UUID = '-111'")
     End Sub
 End Class

@@ -52,6 +52,54 @@ Partial Public Class FrmCNE2
 
     End Sub
 
+    ''' <summary>
+    ''' Shows the rights of the List1 category in Check1 to Check12. Box K shows the slot that its
+    ''' CheckedChanged handler writes for that category: Slots lists them in box order, "C" for
+    ''' CheckList and "E" for ChkEmpList, "first*count" for a run of slots. Boxes past the
+    ''' category's slots are hidden. Setting Checked runs those handlers, which write the same
+    ''' value back. DaysEdit shows the category's EditDays entry, the EditDay that its cards pass
+    ''' to Check_For_Edit (categories 6 to 18 give 0 to 12, categories 25 to 28 give 13 to 16);
+    ''' for the other categories it is hidden.
+    ''' </summary>
+    Private Sub Checks()
+        On Error Resume Next
+        Dim Slots() As String = {"C1*10", "E51*10", "E61*10", "E71*10", "E1*10", "C11*10 E19 E20", "C21*10", "C31*10", "C41*10", "E91*10",
+                                 "C51*10", "C61*10", "C71*10", "C81*10", "C91*10", "C101*10 E18", "C111*10", "C121*10 C120", "E81*10",
+                                 "C131*4", "C135*4", "C139*4", "E46*4", "C143*4", "C147*4", "E21*10", "E31*5", "E36*5", "E41*5",
+                                 "C151*2", "C153*2", "E11*2", "C155*2", "C157*2", "C159*2", "C161*2", "C163*2", "C165*2", "E13*2", "E15*2",
+                                 "C167", "C169", "C168", "E17"}
+        Dim Boxes() As CheckBox = {Check1, Check2, Check3, Check4, Check5, Check6, Check7, Check8, Check9, Check10, Check11, Check12}
+        Dim Index As Integer = List1.SelectedIndex
+        Dim K As Integer = 0
+        If Index >= 0 And Index <= UBound(Slots) Then
+            For Each Part As String In Slots(Index).Split(" ")
+                Dim First As Integer = Val(Mid(Part, 2))
+                Dim Count As Integer = 1
+                If Part.Contains("*") Then Count = Val(Part.Substring(Part.IndexOf("*") + 1))
+                For J As Integer = First To First + Count - 1
+                    Boxes(K).Visible = True
+                    If Part.StartsWith("C") Then Boxes(K).Checked = CheckList(J) Else Boxes(K).Checked = ChkEmpList(J)
+                    K += 1
+                Next J
+            Next
+        End If
+        For J As Integer = K To 11
+            Boxes(J).Visible = False
+        Next J
+        '=================================================================================
+        Dim Day As Integer = -1
+        If Index >= 6 And Index <= 18 Then
+            Day = Index - 6
+        ElseIf Index >= 25 And Index <= 28 Then
+            Day = Index - 12
+        End If
+        Label22.Visible = Day > -1 : DaysEdit.Visible = Day > -1
+        If Day > -1 Then
+            DaysEdit.Tag = Day
+            DaysEdit.Text = Val(EditDays(Day))
+        End If
+    End Sub
+
     Private Sub Read_Card(Change As Boolean)
 
         On Error Resume Next

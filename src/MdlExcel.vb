@@ -194,7 +194,7 @@ Module MdlExcel
     ''' <summary>
     ''' Releases the runtime wrapper of a COM object, then forces a collection so Excel can exit.
     ''' </summary>
-    Private Sub ReleaseObject(ByVal obj As Object)
+    Public Sub ReleaseObject(ByVal obj As Object)
         Try
             System.Runtime.InteropServices.Marshal.ReleaseComObject(obj)
             obj = Nothing

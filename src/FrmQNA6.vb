@@ -50,10 +50,9 @@ Partial Public Class FrmQNA6
     ''' </summary>
     Private SExit As Boolean
     ''' <summary>
-    ''' Dim at class level declares a Private field. DS stays Nothing until assigned, so reading its
-    ''' tables before then throws NullReferenceException.
+    ''' Dim at class level declares a Private field. DS is created with the form.
     ''' </summary>
-    Dim DS As DataSet
+    Dim DS As New DataSet
     Private NewEdit As Boolean
     Private CodeInv As Integer
     Private UUID As String
@@ -68,12 +67,13 @@ Partial Public Class FrmQNA6
     ''' LSolM and ArNoInv are declared without WithEvents, so no Handles clause can attach to their
     ''' events; only AddHandler can.
     ''' </summary>
-    Private LSolM As ListBox
-    Private ArNoInv As ComboBox
+    Private LSolM As New ListBox
+    Private ArNoInv As New ComboBox
     ''' <summary>
-    ''' All four fields are ListBox, because one As clause types every name listed before it.
+    ''' All four fields are ListBox, each its own instance, because one As New clause serves every
+    ''' name listed before it.
     ''' </summary>
-    Private Id_Number, Width_List, Serial_List, Caption_List As ListBox
+    Private Id_Number, Width_List, Serial_List, Caption_List As New ListBox
     Private IsChanged As Boolean
     Private bDoNotEdit As Boolean
     ''' <summary>

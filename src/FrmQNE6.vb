@@ -58,10 +58,10 @@ Partial Public Class FrmQNE6
   ''' </summary>
   Dim SExit As Boolean
   ''' <summary>
-  ''' DS and the ListBox and ComboBox fields below stay Nothing until code creates them, so each
-  ''' must be created before its first use.
+  ''' DS and the ListBox and ComboBox fields below are created with the form; the list controls
+  ''' are never placed on it.
   ''' </summary>
-  Dim DS As DataSet
+  Dim DS As New DataSet
   Dim NewEdit As Boolean
   Dim CodeInv As Integer
   Dim UUID As String
@@ -70,15 +70,15 @@ Partial Public Class FrmQNE6
   ''' These list controls are held only in fields and never appear in the designer field list above,
   ''' so they are not placed on the form by the designer.
   ''' </summary>
-  Dim LSolM As ListBox
+  Dim LSolM As New ListBox
   Dim Ok As Boolean
   Dim dano As Boolean
   Dim Doc_Rec As MdlConnection.Doc_Recs
-  Dim ArNoInv As ComboBox
-  Dim Id_Number As ListBox
-  Dim Width_List As ListBox
-  Dim Serial_List As ListBox
-  Dim Caption_List As ListBox
+  Dim ArNoInv As New ComboBox
+  Dim Id_Number As New ListBox
+  Dim Width_List As New ListBox
+  Dim Serial_List As New ListBox
+  Dim Caption_List As New ListBox
   ''' <summary>
   ''' IsChanged, bDoNotEdit, NewEdit and the other flags live for the whole life of the form, so
   ''' they keep their value between events until code resets them.

@@ -269,7 +269,8 @@ CREATE TABLE [Tools] (
     [ToolType] bit NOT NULL DEFAULT 0
 );
 
--- List: the columns of the program's grids (Table_Number per grid, FrmFixedE edits them).
+-- List: the columns of the list screens (Module01.Read_Records, Table_Number per screen; FrmFixedE
+-- edits them). No rows: each screen's column set is not derived yet.
 CREATE TABLE [List] (
     [Id] INTEGER PRIMARY KEY AUTOINCREMENT,
     [Table_Number] int NULL,
@@ -452,8 +453,8 @@ INSERT INTO [0Constants] ([Number], [Stock], [SGroup], [Kind], [Money], [SalePri
   VALUES (0, '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 'AL MOTAWAR.NET FOR ACCOUNTING 2021', '', '', '', 2, ''),
          (1, '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 'AL MOTAWAR.NET FOR ACCOUNTING 2021', '', '', '', 2, '');
 
--- 0ACC_T1/0ACC_T2 (plain and VAT templates): -3/-4 the price levels (Arabic/English) that new
--- accounts get, -5/-6 the item states, 0 the defaults of voucher fields.
+-- 0ACC_T1/0ACC_T2 (0ACC_T2 when Option2 is chosen): -3/-4 the price levels (Arabic/English) that
+-- new accounts get; -5/-6 (item states) and 0 (defaults of voucher fields) have no rows.
 
 CREATE TABLE [0ACC_T1] (
     [Number] int NULL,

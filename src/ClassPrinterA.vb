@@ -110,7 +110,7 @@ Public Class ClassPrinterA
                         Else
                             ColWidth = dgv.Columns(i).Width
                         End If
-                        HeaderHeight = e.Graphics.MeasureString(dgv.Columns(i).HeaderText, dgv.Columns(i).InheritedStyle.Font, ColWidth).Height() + 11
+                        HeaderHeight = e.Graphics.MeasureString(dgv.Columns(i).HeaderText, HeaderFont(dgv.Columns(i)), ColWidth).Height() + 11
                         Right -= ColWidth
                         ColumnLefts.Add(Right)
                         ColumnWidths.Add(ColWidth)
@@ -162,7 +162,7 @@ Public Class ClassPrinterA
                             e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.LightGray), New Rectangle(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight))
                             e.Graphics.DrawRectangle(Pens.Black, New Rectangle(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight))
                             StrFormat.Alignment = StringAlignment.Center
-                            e.Graphics.DrawString(dgv.Columns(i).HeaderText, dgv.Columns(i).InheritedStyle.Font, New SolidBrush(dgv.Columns(i).InheritedStyle.ForeColor), New RectangleF(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight), StrFormat)
+                            e.Graphics.DrawString(dgv.Columns(i).HeaderText, HeaderFont(dgv.Columns(i)), New SolidBrush(HeaderColor(dgv.Columns(i))), New RectangleF(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight), StrFormat)
                             ColIndex += 1
                             Exit For
                         End If
@@ -229,6 +229,20 @@ Public Class ClassPrinterA
         End If
         StrFormat.LineAlignment = StringAlignment.Center
     End Sub
+
+    ''' <summary>The column's header font and colour; where the column's style leaves them unset (as Mono's
+    ''' grid does), the grid's header style, else the grid's font and black.</summary>
+    Private Shared Function HeaderFont(ByVal Col As DataGridViewColumn) As Font
+        If Col.InheritedStyle.Font IsNot Nothing Then Return Col.InheritedStyle.Font
+        If dgv.ColumnHeadersDefaultCellStyle.Font IsNot Nothing Then Return dgv.ColumnHeadersDefaultCellStyle.Font
+        Return dgv.Font
+    End Function
+
+    Private Shared Function HeaderColor(ByVal Col As DataGridViewColumn) As Color
+        If Not Col.InheritedStyle.ForeColor.IsEmpty Then Return Col.InheritedStyle.ForeColor
+        If Not dgv.ColumnHeadersDefaultCellStyle.ForeColor.IsEmpty Then Return dgv.ColumnHeadersDefaultCellStyle.ForeColor
+        Return Color.Black
+    End Function
 
     Private Shared Sub PrintDoc_QueryPageSettings(sender As Object, e As Printing.QueryPageSettingsEventArgs) Handles PrintDoc.QueryPageSettings
         e.PageSettings.Landscape = ViewLandscape

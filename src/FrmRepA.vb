@@ -22,7 +22,10 @@ Public Class FrmRepA
     Public Sub New(ByVal SType As Integer)
         InitializeComponent()
         Me.SType = SType
-        If Form.ActiveForm IsNot Nothing Then Caller_Title = Form.ActiveForm.Text
+        ' The screen in front is the one whose print button was pressed.
+        Dim Caller As Form = Form.ActiveForm
+        If Caller Is Nothing AndAlso Application.OpenForms.Count > 0 Then Caller = Application.OpenForms(Application.OpenForms.Count - 1)
+        If Caller IsNot Nothing Then Caller_Title = Caller.Text
     End Sub
 
     Private Sub C_Labels()
@@ -65,7 +68,7 @@ Public Class FrmRepA
         For Each C As Char In "\/:*?""<>|"
             Report_Name = Report_Name.Replace(C, " ")
         Next
-        Report_Name = Trim(Report_Name)
+        Report_Name = Report_Name.Trim().TrimEnd("."c).Trim()
         If Report_Name = "" Then Report_Name = IO.Path.GetFileNameWithoutExtension(Report_File)
         Preview_Header = Header.Text
         Print_To_Printer = Option2.Checked

@@ -500,7 +500,7 @@ Public Class FrmZNA503
             ' taken from the selected key.
             FillDataSetAndView()
             ShowPosition()
-            NumRec = CLng(Id_Number.Text)
+            NumRec = CLng(Val(Id_Number.Text))
             Fill_Card(True)
         End If
     End Sub
@@ -561,7 +561,7 @@ Public Class FrmZNA503
         Read_TSale(Note51, True)
         FillDataSetAndView()
         ShowPosition()
-        NumRec = CLng(Id_Number.Text)
+        NumRec = CLng(Val(Id_Number.Text))
         Fill_Card(True)
         For Each Ctrl As Control In GetAllControls(Me.Controls)
             If TypeOf Ctrl Is TextBox Then
@@ -697,29 +697,31 @@ Public Class FrmZNA503
     ''' at the ends of the list.
     ''' </summary>
     Private Sub MoveFirst_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
+        ' A company without templates has nothing to move to.
+        If Id_Number.Items.Count = 0 Then Exit Sub
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0
             ShowPosition()
-            NumRec = CLng(Id_Number.Text)
+            NumRec = CLng(Val(Id_Number.Text))
             Fill_Card(True)
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1
                 ShowPosition()
-                NumRec = CLng(Id_Number.Text)
+                NumRec = CLng(Val(Id_Number.Text))
                 Fill_Card(True)
             End If
         ElseIf sender.Name = "MoveNext" Then
             If Id_Number.SelectedIndex < Id_Number.Items.Count - 1 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex + 1
                 ShowPosition()
-                NumRec = CLng(Id_Number.Text)
+                NumRec = CLng(Val(Id_Number.Text))
                 Fill_Card(True)
             End If
         ElseIf sender.Name = "MoveLast" Then
             Id_Number.SelectedIndex = Id_Number.Items.Count - 1
             ShowPosition()
-            NumRec = CLng(Id_Number.Text)
+            NumRec = CLng(Val(Id_Number.Text))
             Fill_Card(True)
         End If
     End Sub

@@ -23,6 +23,21 @@ Partial Module Module07
                 Names.Add(Cols(I)) : Vals.Add(Memory_Value(S, Cols(I), Values(I)))
             End If
         Next
+        ' A document's kind and numbers are not in the array: the Import_ routine keeps them in this
+        ' module's fields (NoInv, NoInvE, NumInv, InvCode, CodeInv, NCustomer) and NumQ holds the
+        ' Number of the document's voucher in ACC_D.
+        Select Case S
+            Case "ACC_D"
+                Names.AddRange({"Code", "NoInv", "NoInvE"}) : Vals.AddRange(New Object() {InvCode, NoInv, NoInvE})
+            Case "ACC_K"
+                Names.AddRange({"NumDoc", "NoInv", "NoInvE"}) : Vals.AddRange(New Object() {NumInv, NoInv, NoInvE})
+            Case "ACC_S"
+                Names.AddRange({"NumInv", "NumRec", "NoInv", "NoInvE"}) : Vals.AddRange(New Object() {NumInv, NumQ, NoInv, NoInvE})
+            Case "Stock_F"
+                Names.AddRange({"NumInv", "NumRec", "CodeInv", "NoInv", "NoInvE"}) : Vals.AddRange(New Object() {NumInv, NumQ, CodeInv, NoInv, NoInvE})
+            Case "Stock_L"
+                Names.AddRange({"NumInv", "NumRec", "NoInv", "NoInvE", "NCustomer"}) : Vals.AddRange(New Object() {NumInv, NumQ, NoInv, NoInvE, NCustomer})
+        End Select
         ' With Checks(12) slot 8 of ACC_B holds the source Rased, followed for a non-zero balance by
         ' the SRased/SRasedE labels: the amount goes to FRased, the labels to their columns.
         If S = "ACC_B" And Checks(12) = True Then
@@ -112,7 +127,7 @@ Partial Module Module07
             Using C As New OleDbCommand(SQL, AccessConnection)
                 C.CommandTimeout = 1000
                 For I As Integer = 0 To Vals.Count - 1
-                    C.Parameters.AddWithValue("?", Vals(I))
+                    C.Parameters.AddWithValue("?", If(Vals(I), DBNull.Value))
                 Next
                 C.ExecuteNonQuery()
             End Using
@@ -120,7 +135,7 @@ Partial Module Module07
             Using C As New SqlCommand(SQL, GSQLConnection)
                 C.CommandTimeout = 1000
                 For I As Integer = 0 To Vals.Count - 1
-                    C.Parameters.AddWithValue("@P" & I, Vals(I))
+                    C.Parameters.AddWithValue("@P" & I, If(Vals(I), DBNull.Value))
                 Next
                 C.ExecuteNonQuery()
             End Using

@@ -61,7 +61,7 @@ Partial Class FrmAMA01
         Me.CmdExit.Name = "CmdExit"
         Me.CmdExit.Size = New System.Drawing.Size(104, 28)
         Me.CmdExit.TabIndex = 4
-        Me.CmdExit.Text = "Close"
+        Me.CmdExit.Text = "إغلاق"
         Me.CmdExit.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
         Me.CmdExit.UseVisualStyleBackColor = true
         '
@@ -73,7 +73,7 @@ Partial Class FrmAMA01
         Me.CmdSave.Name = "CmdSave"
         Me.CmdSave.Size = New System.Drawing.Size(104, 28)
         Me.CmdSave.TabIndex = 5
-        Me.CmdSave.Text = "Save"
+        Me.CmdSave.Text = "حفظ"
         Me.CmdSave.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
         Me.CmdSave.UseVisualStyleBackColor = true
         '
@@ -129,7 +129,7 @@ Partial Class FrmAMA01
         Me.Label78.Name = "Label78"
         Me.Label78.Size = New System.Drawing.Size(245, 13)
         Me.Label78.TabIndex = 122
-        Me.Label78.Text = "Registration Name : "
+        Me.Label78.Text = "اسم التسجيل : "
         '
         'CountrySubentity
         '
@@ -184,7 +184,7 @@ Partial Class FrmAMA01
         Me.Label77.Name = "Label77"
         Me.Label77.Size = New System.Drawing.Size(245, 13)
         Me.Label77.TabIndex = 120
-        Me.Label77.Text = "State Name : "
+        Me.Label77.Text = "اسم المنطقة : "
         '
         'Label76
         '
@@ -194,7 +194,7 @@ Partial Class FrmAMA01
         Me.Label76.Name = "Label76"
         Me.Label76.Size = New System.Drawing.Size(245, 13)
         Me.Label76.TabIndex = 118
-        Me.Label76.Text = "Code && Reason For Tax Exemption : "
+        Me.Label76.Text = "رمز وسبب الإعفاء الضريبي : "
         '
         'CitySubdivisionName
         '
@@ -215,7 +215,7 @@ Partial Class FrmAMA01
         Me.Label75.Name = "Label75"
         Me.Label75.Size = New System.Drawing.Size(245, 13)
         Me.Label75.TabIndex = 116
-        Me.Label75.Text = "City Name : "
+        Me.Label75.Text = "اسم المدينة : "
         '
         'CityName
         '
@@ -236,7 +236,7 @@ Partial Class FrmAMA01
         Me.Label74.Name = "Label74"
         Me.Label74.Size = New System.Drawing.Size(245, 13)
         Me.Label74.TabIndex = 114
-        Me.Label74.Text = "City Subdivision Name : "
+        Me.Label74.Text = "اسم الحي : "
         '
         'AdditionalStreetName
         '
@@ -257,7 +257,7 @@ Partial Class FrmAMA01
         Me.Label73.Name = "Label73"
         Me.Label73.Size = New System.Drawing.Size(245, 13)
         Me.Label73.TabIndex = 112
-        Me.Label73.Text = "Street Name : "
+        Me.Label73.Text = "اسم الشارع : "
         '
         'StreetName
         '
@@ -278,7 +278,7 @@ Partial Class FrmAMA01
         Me.Label72.Name = "Label72"
         Me.Label72.Size = New System.Drawing.Size(245, 13)
         Me.Label72.TabIndex = 110
-        Me.Label72.Text = "Additional Street Name : "
+        Me.Label72.Text = "اسم الشارع الإضافي : "
         '
         'BuildingNumber
         '
@@ -299,7 +299,7 @@ Partial Class FrmAMA01
         Me.Label71.Name = "Label71"
         Me.Label71.Size = New System.Drawing.Size(245, 13)
         Me.Label71.TabIndex = 108
-        Me.Label71.Text = "Postal Zone : "
+        Me.Label71.Text = "الرمز البريدي : "
         '
         'PostalZone
         '
@@ -320,7 +320,7 @@ Partial Class FrmAMA01
         Me.Label47.Name = "Label47"
         Me.Label47.Size = New System.Drawing.Size(245, 13)
         Me.Label47.TabIndex = 106
-        Me.Label47.Text = "Building Number : "
+        Me.Label47.Text = "رقم المبنى : "
         '
         'Identification_ID
         '
@@ -341,7 +341,7 @@ Partial Class FrmAMA01
         Me.Label46.Name = "Label46"
         Me.Label46.Size = New System.Drawing.Size(245, 13)
         Me.Label46.TabIndex = 104
-        Me.Label46.Text = "VAT Number : "
+        Me.Label46.Text = "الرقم الضريبي : "
         '
         'VAT_No
         '
@@ -362,7 +362,7 @@ Partial Class FrmAMA01
         Me.Label21.Name = "Label21"
         Me.Label21.Size = New System.Drawing.Size(245, 13)
         Me.Label21.TabIndex = 52
-        Me.Label21.Text = "Commercial Registration No : "
+        Me.Label21.Text = "رقم السجل التجاري : "
         '
         'FrmAMA01
         '
@@ -382,9 +382,11 @@ Partial Class FrmAMA01
         Me.MinimizeBox = false
         Me.MinimumSize = New System.Drawing.Size(584, 419)
         Me.Name = "FrmAMA01"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.RightToLeftLayout = True
         Me.ShowInTaskbar = false
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Tax Information For Clients & Customers ..."
+        Me.Text = "المعلومات الضريبية للعملاء والموردين ..."
         Me.GroupBox6.ResumeLayout(false)
         Me.GroupBox6.PerformLayout
         Me.ResumeLayout(false)

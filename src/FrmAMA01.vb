@@ -77,55 +77,55 @@ Public Class FrmAMA01
             ' MaxLength is 15, so only a trimmed length of exactly 15 passes. Val reads leading
             ' digits, so "000000000000000" is rejected but "300000000000003" passes.
             If Val(VAT_No.Text) = 0 Or VAT_No.Text.Trim.Length < 15 Then
-                MsgBox("Inappropriate VAT Number, Check It", MsgBoxStyle.Exclamation, STitle)
+                MsgBox("الرقم الضريبي غير مناسب، تحقق منه", MsgBoxStyle.Exclamation, STitle)
                 VAT_No.Focus()
                 Ok = False
                 Exit Sub
             End If
             If RegistrationName.Text.Trim = "" Then
-                MsgBox("Type Registration Name", MsgBoxStyle.Exclamation, STitle)
+                MsgBox("أدخل اسم التسجيل", MsgBoxStyle.Exclamation, STitle)
                 RegistrationName.Focus()
                 Ok = False
                 Exit Sub
             End If
 
             If StreetName.Text.Trim = "" Then
-                MsgBox("Type Street Name", MsgBoxStyle.Exclamation, STitle)
+                MsgBox("أدخل اسم الشارع", MsgBoxStyle.Exclamation, STitle)
                 StreetName.Focus()
                 Ok = False
                 Exit Sub
             End If
 
             If BuildingNumber.Text.Trim = "" Then
-                MsgBox("Type Building Number", MsgBoxStyle.Exclamation, STitle)
+                MsgBox("أدخل رقم المبنى", MsgBoxStyle.Exclamation, STitle)
                 BuildingNumber.Focus()
                 Ok = False
                 Exit Sub
             End If
 
             If CityName.Text.Trim = "" Then
-                MsgBox("Type City Name", MsgBoxStyle.Exclamation, STitle)
+                MsgBox("أدخل اسم المدينة", MsgBoxStyle.Exclamation, STitle)
                 CityName.Focus()
                 Ok = False
                 Exit Sub
             End If
 
             If PostalZone.Text.Trim = "" Then
-                MsgBox("Type Postal Zone", MsgBoxStyle.Exclamation, STitle)
+                MsgBox("أدخل الرمز البريدي", MsgBoxStyle.Exclamation, STitle)
                 PostalZone.Focus()
                 Ok = False
                 Exit Sub
             End If
 
             If Identification_ID.Text.Trim = "" Then
-                MsgBox("Type Commercial Registration No", MsgBoxStyle.Exclamation, STitle)
+                MsgBox("أدخل رقم السجل التجاري", MsgBoxStyle.Exclamation, STitle)
                 Identification_ID.Focus()
                 Ok = False
                 Exit Sub
             End If
 
             If CitySubdivisionName.Text.Trim = "" Then
-                MsgBox("Type City Subdivision Name", MsgBoxStyle.Exclamation, STitle)
+                MsgBox("أدخل اسم الحي", MsgBoxStyle.Exclamation, STitle)
                 CitySubdivisionName.Focus()
                 Ok = False
                 Exit Sub

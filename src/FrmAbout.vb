@@ -29,7 +29,7 @@ Public NotInheritable Class FrmAbout
         Else
             CmdReg.Visible = True
             Try
-                MySQLConnection.ConnectionString = "Server=mysql5041.site4now.net;Port=3306;User Id=YOUR_DB_USER;Pwd=YOUR_DB_PASSWORD;Database=YOUR_DB_NAME;Charset=utf8mb4;"
+                MySQLConnection.ConnectionString = "Server=" & My.Settings.RegServer & ";Port=3306;User Id=YOUR_DB_USER;Pwd=YOUR_DB_PASSWORD;Database=YOUR_DB_NAME;Charset=utf8mb4;"
                 MySQLConnection.Open()
                 MyDR = Nothing
 
@@ -95,7 +95,7 @@ Public NotInheritable Class FrmAbout
                 MsgBox("Incorrect Registration ID !", MsgBoxStyle.Exclamation, STitle)
             End If
             Try
-                MySQLConnection.ConnectionString = "Server=mysql5041.site4now.net;Port=3306;User Id=YOUR_DB_USER;Pwd=YOUR_DB_PASSWORD;Database=YOUR_DB_NAME;Charset=utf8mb4;"
+                MySQLConnection.ConnectionString = "Server=" & My.Settings.RegServer & ";Port=3306;User Id=YOUR_DB_USER;Pwd=YOUR_DB_PASSWORD;Database=YOUR_DB_NAME;Charset=utf8mb4;"
                 MySQLConnection.Open()
                 MyDR = Nothing
 

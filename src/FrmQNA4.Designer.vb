@@ -64,7 +64,7 @@ Partial Class FrmQNA4
         Me.BtnOK.Name = "BtnOK"
         Me.BtnOK.Size = New System.Drawing.Size(105, 27)
         Me.BtnOK.TabIndex = 0
-        Me.BtnOK.Text = "Ok"
+        Me.BtnOK.Text = "موافق"
         Me.BtnOK.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
         Me.BtnOK.UseVisualStyleBackColor = True
         '
@@ -78,7 +78,7 @@ Partial Class FrmQNA4
         Me.BtnCancel.Name = "BtnCancel"
         Me.BtnCancel.Size = New System.Drawing.Size(105, 27)
         Me.BtnCancel.TabIndex = 1
-        Me.BtnCancel.Text = "Cancel"
+        Me.BtnCancel.Text = "إلغاء الأمر"
         Me.BtnCancel.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
         Me.BtnCancel.UseVisualStyleBackColor = True
         '
@@ -100,7 +100,7 @@ Partial Class FrmQNA4
         Me.Group1.Size = New System.Drawing.Size(454, 162)
         Me.Group1.TabIndex = 0
         Me.Group1.TabStop = False
-        Me.Group1.Text = " Pay Or Return Selected Financial Documents … "
+        Me.Group1.Text = " تسديد أو إرجاع المستندات المالية المحددة … "
         '
         'NoInv2
         '
@@ -137,7 +137,7 @@ Partial Class FrmQNA4
         Me.Option2.Size = New System.Drawing.Size(70, 17)
         Me.Option2.TabIndex = 4
         Me.Option2.TabStop = True
-        Me.Option2.Text = "Returned"
+        Me.Option2.Text = "إرجاع"
         Me.Option2.UseVisualStyleBackColor = True
         '
         'Option1
@@ -152,7 +152,7 @@ Partial Class FrmQNA4
         Me.Option1.Size = New System.Drawing.Size(67, 17)
         Me.Option1.TabIndex = 2
         Me.Option1.TabStop = True
-        Me.Option1.Text = "Payment"
+        Me.Option1.Text = "تسديد"
         Me.Option1.UseVisualStyleBackColor = True
         '
         'TDate
@@ -174,7 +174,7 @@ Partial Class FrmQNA4
         Me.Label18.Name = "Label18"
         Me.Label18.Size = New System.Drawing.Size(93, 13)
         Me.Label18.TabIndex = 52
-        Me.Label18.Text = "Payment Date : "
+        Me.Label18.Text = "تاريخ التسديد : "
         Me.Label18.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'Name3
@@ -187,7 +187,7 @@ Partial Class FrmQNA4
         Me.Name3.Name = "Name3"
         Me.Name3.Size = New System.Drawing.Size(229, 17)
         Me.Name3.TabIndex = 50
-        Me.Name3.Text = "Account Name"
+        Me.Name3.Text = "اسم الحساب"
         Me.Name3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'Code3
@@ -207,7 +207,7 @@ Partial Class FrmQNA4
         Me.Label20.Name = "Label20"
         Me.Label20.Size = New System.Drawing.Size(94, 13)
         Me.Label20.TabIndex = 49
-        Me.Label20.Text = "Payment AC : "
+        Me.Label20.Text = "حساب التسديد : "
         Me.Label20.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'FrmQNA4
@@ -224,9 +224,11 @@ Partial Class FrmQNA4
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "FrmQNA4"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.RightToLeftLayout = True
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Pay Or Return Selected Financial Documents …"
+        Me.Text = "تسديد أو إرجاع المستندات المالية …"
         Me.TableLayoutPanel1.ResumeLayout(False)
         Me.Group1.ResumeLayout(False)
         Me.Group1.PerformLayout()

@@ -5,7 +5,7 @@ Public Class FrmQNA4
         On Error Resume Next
         ACombo1.Items.Clear()
         ACombo1.Sorted = 0
-        Read_To_DataSet("SELECT [NumDoc], [NumK] FROM [ACC_T] Where [T_UUID] = '0' And [Amount] = " & CodeInv & " And [Num] = 102 Group By [NumDoc], [NumK] Order By [NumK]", "ACC_T", DS)
+        Read_To_DataSet("SELECT [NumDoc], [NumK] FROM [ACC_T] Where [T_UUID] = '0' And [Amount] = " & CodeInv & " And [Num] = 101 Group By [NumDoc], [NumK] Order By [NumK]", "ACC_T", DS)
         For I As Integer = 0 To DS.Tables("ACC_T").Rows.Count - 1
             ACombo1.Items.Add(DS.Tables("ACC_T").Rows(I).Item("NumDoc").ToString)
         Next

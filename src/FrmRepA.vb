@@ -24,7 +24,15 @@ Public Class FrmRepA
         Me.SType = SType
         ' The screen in front is the one whose print button was pressed.
         Dim Caller As Form = Form.ActiveForm
-        If Caller Is Nothing AndAlso Application.OpenForms.Count > 0 Then Caller = Application.OpenForms(Application.OpenForms.Count - 1)
+        If Caller Is Nothing Then
+            ' Without an active window the last screen opened stands, not an earlier report.
+            For I As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                If Application.OpenForms(I).Visible AndAlso Not TypeOf Application.OpenForms(I) Is FrmReport Then
+                    Caller = Application.OpenForms(I)
+                    Exit For
+                End If
+            Next
+        End If
         If Caller IsNot Nothing Then Caller_Title = Caller.Text
     End Sub
 

@@ -48,7 +48,7 @@ Partial Class FrmSME03
         Me.CmdExit.Name = "CmdExit"
         Me.CmdExit.Size = New System.Drawing.Size(139, 50)
         Me.CmdExit.TabIndex = 3
-        Me.CmdExit.Text = "إلغاء الأمر"
+        Me.CmdExit.Text = "Cancel"
         Me.CmdExit.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.CmdExit.UseVisualStyleBackColor = False
         '
@@ -61,7 +61,7 @@ Partial Class FrmSME03
         Me.CmdPrint.Name = "CmdPrint"
         Me.CmdPrint.Size = New System.Drawing.Size(139, 50)
         Me.CmdPrint.TabIndex = 1
-        Me.CmdPrint.Text = "تسديد وطباعة"
+        Me.CmdPrint.Text = "Pay && Print"
         Me.CmdPrint.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.CmdPrint.UseVisualStyleBackColor = False
         '
@@ -117,7 +117,7 @@ Partial Class FrmSME03
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(115, 23)
         Me.Label1.TabIndex = 60
-        Me.Label1.Text = "عدد النسخ : "
+        Me.Label1.Text = "Copies : "
         '
         'Balance
         '
@@ -141,7 +141,7 @@ Partial Class FrmSME03
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(141, 23)
         Me.Label9.TabIndex = 58
-        Me.Label9.Text = "المبلغ المرتجع : "
+        Me.Label9.Text = "Change : "
         '
         'Label5
         '
@@ -152,7 +152,7 @@ Partial Class FrmSME03
         Me.Label5.Name = "Label5"
         Me.Label5.Size = New System.Drawing.Size(151, 23)
         Me.Label5.TabIndex = 12
-        Me.Label5.Text = "المبلغ المقبوض : "
+        Me.Label5.Text = "Amount Received : "
         '
         'SolNet
         '
@@ -186,7 +186,7 @@ Partial Class FrmSME03
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(147, 23)
         Me.Label11.TabIndex = 6
-        Me.Label11.Text = "المبلغ المطلوب : "
+        Me.Label11.Text = "Amount Due : "
         '
         'CmdCashDrawer
         '
@@ -197,7 +197,7 @@ Partial Class FrmSME03
         Me.CmdCashDrawer.Name = "CmdCashDrawer"
         Me.CmdCashDrawer.Size = New System.Drawing.Size(139, 50)
         Me.CmdCashDrawer.TabIndex = 2
-        Me.CmdCashDrawer.Text = "تسديد بدون طباعة"
+        Me.CmdCashDrawer.Text = "Pay Without Printing"
         Me.CmdCashDrawer.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.CmdCashDrawer.UseVisualStyleBackColor = False
         '
@@ -219,12 +219,10 @@ Partial Class FrmSME03
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "FrmSME03"
-        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.RightToLeftLayout = True
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "تسديد الفاتورة نقداُ ..."
+        Me.Text = "Cash Payment Of The Invoice ..."
         Me.GroupBox2.ResumeLayout(False)
         Me.GroupBox2.PerformLayout()
         Me.ResumeLayout(False)

@@ -66,7 +66,7 @@ Partial Class FrmStrE
         Me.CmdCancel.Name = "CmdCancel"
         Me.CmdCancel.Size = New System.Drawing.Size(109, 27)
         Me.CmdCancel.TabIndex = 2
-        Me.CmdCancel.Text = "إلغاء الأمر"
+        Me.CmdCancel.Text = "Cancel"
         Me.CmdCancel.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.CmdCancel.UseVisualStyleBackColor = True
         '
@@ -81,7 +81,7 @@ Partial Class FrmStrE
         Me.CmdOk.Name = "CmdOk"
         Me.CmdOk.Size = New System.Drawing.Size(108, 27)
         Me.CmdOk.TabIndex = 0
-        Me.CmdOk.Text = "موافق"
+        Me.CmdOk.Text = "Ok"
         Me.CmdOk.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.CmdOk.UseVisualStyleBackColor = True
         '
@@ -103,7 +103,7 @@ Partial Class FrmStrE
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(406, 16)
         Me.Label1.TabIndex = 4
-        Me.Label1.Text = "إعادة ترتيب الأرصدة ..."
+        Me.Label1.Text = "Rebuild Balances ..."
         '
         'Bar1
         '
@@ -121,7 +121,7 @@ Partial Class FrmStrE
         Me.Check1.Name = "Check1"
         Me.Check1.Size = New System.Drawing.Size(409, 18)
         Me.Check1.TabIndex = 0
-        Me.Check1.Text = "ترتيب أرصدة الحسابات"
+        Me.Check1.Text = "Rebuild Accounts Balances"
         Me.Check1.UseVisualStyleBackColor = True
         '
         'Check2
@@ -132,7 +132,7 @@ Partial Class FrmStrE
         Me.Check2.Name = "Check2"
         Me.Check2.Size = New System.Drawing.Size(409, 18)
         Me.Check2.TabIndex = 1
-        Me.Check2.Text = "ترتيب أرصدة مراكز التكلفة"
+        Me.Check2.Text = "Rebuild Cost Centers Balances"
         Me.Check2.UseVisualStyleBackColor = True
         '
         'Check3
@@ -143,7 +143,7 @@ Partial Class FrmStrE
         Me.Check3.Name = "Check3"
         Me.Check3.Size = New System.Drawing.Size(409, 18)
         Me.Check3.TabIndex = 2
-        Me.Check3.Text = "ترتيب أرصدة المستندات المسددة"
+        Me.Check3.Text = "Rebuild Paid Documents Balances"
         Me.Check3.UseVisualStyleBackColor = True
         '
         'Check4
@@ -154,7 +154,7 @@ Partial Class FrmStrE
         Me.Check4.Name = "Check4"
         Me.Check4.Size = New System.Drawing.Size(409, 18)
         Me.Check4.TabIndex = 3
-        Me.Check4.Text = "ترتيب أرصدة وكميات المواد"
+        Me.Check4.Text = "Rebuild Items Balances && Quantities"
         Me.Check4.UseVisualStyleBackColor = True
         '
         'Check5
@@ -165,7 +165,7 @@ Partial Class FrmStrE
         Me.Check5.Name = "Check5"
         Me.Check5.Size = New System.Drawing.Size(409, 18)
         Me.Check5.TabIndex = 4
-        Me.Check5.Text = "ترتيب المواد والفواتير (الأسعار والأرباح)"
+        Me.Check5.Text = "Rebuild Items && Invoices (Prices && Profits)"
         Me.Check5.UseVisualStyleBackColor = True
         '
         'Check6
@@ -176,7 +176,7 @@ Partial Class FrmStrE
         Me.Check6.Name = "Check6"
         Me.Check6.Size = New System.Drawing.Size(409, 18)
         Me.Check6.TabIndex = 5
-        Me.Check6.Text = "ترتيب أرصدة الموظفين والدوام"
+        Me.Check6.Text = "Rebuild Employees Balances && Attendance"
         Me.Check6.UseVisualStyleBackColor = True
         '
         'FrmStrE
@@ -200,11 +200,9 @@ Partial Class FrmStrE
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "FrmStrE"
-        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.RightToLeftLayout = True
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "إعادة ترتيب الأرصدة ..."
+        Me.Text = "Rebuild Balances ..."
         Me.TableLayoutPanel1.ResumeLayout(False)
         Me.GroupBox1.ResumeLayout(False)
         Me.ResumeLayout(False)

@@ -47,6 +47,7 @@ Partial Module MdlConnection
                 If IsOk = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    IsOk = False
                 End If
             End Try
         End While
@@ -114,6 +115,7 @@ Partial Module MdlConnection
                     If IsOk = False Or Count_Check_Connection = 2 Then
                         MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                         Close_All_Forms_And_Return()
+                        IsOk = False
                     End If
                 End Try
             End While
@@ -152,6 +154,7 @@ Partial Module MdlConnection
                 If IsOk = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    IsOk = False
                 End If
             End Try
         End While

@@ -200,7 +200,10 @@ Module MdlGeneral
     ''' <summary>
     ''' Adds one empty row to STable (a table of the kind TableCode names) on the open company
     ''' database, or on the history database while OpenHistory is set, and returns its Number. The
-    ''' row carries UUID and False in every required flag column; the caller then fills it with
+    ''' row carries UUID and False in every required flag column, but for a user's rights (Users'
+    ''' Code and U1-U169, Emp_Users' U1-U100), which start True: the one user that "new database
+    ''' file" makes (FrmNewA/FrmNewE) is the file's owner, and FrmCNA2/FrmCNE2 set the rights of a
+    ''' user they add as they save it. The caller then fills the row with
     ''' DataUpDate/Data_UpDate by UUID or Number. An empty UUID gets a new one (New_UUID), a given
     ''' UUID is kept, so an invoice and its voucher header can share one. With HistoryVer the insert
     ''' is written to the history under MasterKey1, MasterKey2 and CodeInv, as DataInsert does.
@@ -213,7 +216,7 @@ Module MdlGeneral
         Dim Fields_Value As String = "'" & Replace(UUID, "'", "''") & "'"
         For Each F As String In Fields
             Fields_Name &= ", [" & F & "]"
-            Fields_Value &= ", " & Change_To_String(False)
+            Fields_Value &= ", " & Change_To_String(Is_Right(STable, F))
         Next
 
         Dim ID As Integer = Insert_Empty_Row(STable, UUID, Fields)
@@ -221,6 +224,12 @@ Module MdlGeneral
         If HistoryVer = True And OpenHistory = False Then Save_To_History(STable, "Insert Into " & STable & " (" & Fields_Name & ") Values (" & Fields_Value & ")", "Insert", MasterKey1, MasterKey2, CodeInv, False)
 
         Return ID
+    End Function
+
+    ' True for a right of a user row (see Add_Empty_Rec); Users' Net flag is the session lock that
+    ' Open_Net waits on and stays False.
+    Private Function Is_Right(ByVal STable As String, ByVal Field As String) As Boolean
+        Return (UCase(STable) = "USERS" Or UCase(STable) = "EMP_USERS") And Field <> "Net"
     End Function
 
     ''' <summary>
@@ -257,7 +266,7 @@ Module MdlGeneral
                         C.CommandTimeout = 1000
                         C.Parameters.AddWithValue("?", UUID)
                         For I As Integer = 0 To Fields.Length - 1
-                            C.Parameters.AddWithValue("?", False)
+                            C.Parameters.AddWithValue("?", Is_Right(STable, Fields(I)))
                         Next
                         C.ExecuteNonQuery()
                     End Using
@@ -274,7 +283,7 @@ Module MdlGeneral
                         C.CommandTimeout = 1000
                         C.Parameters.AddWithValue("@P0", UUID)
                         For I As Integer = 0 To Fields.Length - 1
-                            C.Parameters.AddWithValue("@P" & (I + 1), False)
+                            C.Parameters.AddWithValue("@P" & (I + 1), Is_Right(STable, Fields(I)))
                         Next
                         ID = CInt(C.ExecuteScalar)
                     End Using

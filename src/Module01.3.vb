@@ -83,6 +83,7 @@ Partial Module Module01
                 If RunLoop = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, , STitle)
                     Close_All_Forms_And_Return()
+                    RunLoop = False
                 End If
             End Try
         End While
@@ -126,6 +127,7 @@ Partial Module Module01
                 If RunLoop = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, , STitle)
                     Close_All_Forms_And_Return()
+                    RunLoop = False
                 End If
             End Try
         End While
@@ -165,6 +167,7 @@ Partial Module Module01
                 If RunLoop = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, , STitle)
                     Close_All_Forms_And_Return()
+                    RunLoop = False
                 End If
             End Try
         End While
@@ -202,6 +205,7 @@ Partial Module Module01
                 If RunLoop = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, , STitle)
                     Close_All_Forms_And_Return()
+                    RunLoop = False
                 End If
             End Try
         End While
@@ -244,6 +248,7 @@ Partial Module Module01
                 If RunLoop = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, , STitle)
                     Close_All_Forms_And_Return()
+                    RunLoop = False
                 End If
             End Try
         End While
@@ -282,6 +287,7 @@ Partial Module Module01
                 If RunLoop = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, , STitle)
                     Close_All_Forms_And_Return()
+                    RunLoop = False
                 End If
             End Try
         End While
@@ -318,6 +324,7 @@ Partial Module Module01
                 If RunLoop = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, , STitle)
                     Close_All_Forms_And_Return()
+                    RunLoop = False
                 End If
             End Try
         End While

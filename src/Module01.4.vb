@@ -45,6 +45,7 @@ Partial Module Module01
                 If TryAgain = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    TryAgain = False
                 End If
             End Try
         End While
@@ -84,6 +85,7 @@ Partial Module Module01
                 If TryAgain = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    TryAgain = False
                 End If
 
             End Try
@@ -122,6 +124,7 @@ Partial Module Module01
                 If TryAgain = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    TryAgain = False
                 End If
             End Try
         End While

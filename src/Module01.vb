@@ -32,6 +32,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While
@@ -62,6 +63,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While
@@ -84,6 +86,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While
@@ -106,6 +109,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While
@@ -135,6 +139,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While
@@ -163,6 +168,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While
@@ -203,6 +209,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While
@@ -232,6 +239,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While
@@ -262,6 +270,7 @@ Partial Module Module01
                 If Re_Try = False Or Count_Check_Connection = 2 Then
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
                     Close_All_Forms_And_Return()
+                    Re_Try = False
                 End If
             End Try
         End While

@@ -1462,6 +1462,7 @@ Module Module14
                                 If ExitLoop = False Or Count_Check_Connection = 2 Then
                                     MsgBox(ex.Message, vbOKOnly, STitle)
                                     Close_All_Forms_And_Return()
+                                    ExitLoop = False
                                 End If
                             End Try
                         Loop
@@ -1587,6 +1588,7 @@ Module Module14
                         If ExitLoop = False Or Count_Check_Connection = 2 Then
                             MsgBox(ex.Message, vbOKOnly, STitle)
                             Close_All_Forms_And_Return()
+                            ExitLoop = False
                         End If
                     End Try
                 Loop

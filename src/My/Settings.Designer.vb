@@ -43,6 +43,19 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        ' The registration server that FrmAbout asks (a licence server): this machine, where none runs.
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("127.0.0.1")>  _
+        Public Property RegServer() As String
+            Get
+                Return CType(Me("RegServer"),String)
+            End Get
+            Set
+                Me("RegServer") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

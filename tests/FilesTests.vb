@@ -1,0 +1,63 @@
+' The Files menu jobs: a new company file, opening it with the login, closing it, maintaining (compacting) it.
+Public Class FilesTests
+
+    ' MenuF1 → FrmNewA/E: the company file is made from the Data.dat template, seeded (users, currency,
+    ' warehouse, chart of accounts, document types) and registered in DataBase.Mdb's Files list.
+    <Fact>
+    Public Sub NewFileIsMadeFromTheTemplateAndRegistered()
+        SignedIn()
+        Dim file = "N" & CompanyFile
+        NewCompany("New file test", file)
+        Dim p = Path.Combine(Application.StartupPath, "Data", file & ".DAT")
+        Assert.True(IO.File.Exists(p), "no " & p)
+        Dim reg = Rows(DataFile("DataBase.Mdb"), "SELECT * FROM [Files] WHERE [DataName] = @p0", "New file test")
+        Assert.Equal(1, reg.Rows.Count)
+        Assert.EndsWith(file & ".DAT", CStr(reg.Rows(0)("FileName")), StringComparison.OrdinalIgnoreCase)
+        Assert.Equal(1, CInt(reg.Rows(0)("SType")))
+        Assert.Equal(1, Rows(p, "SELECT * FROM [Users]").Rows.Count)
+        Assert.Equal("110001", CStr(Rows(p, "SELECT [Code] FROM [Stock_V]").Rows(0)(0)))
+        Assert.NotEmpty(Rows(p, "SELECT * FROM [ACC_A]").Rows)
+        Assert.NotEmpty(Rows(p, "SELECT * FROM [ACC_Y]").Rows)
+        ' MenuF1 closed the open file first, and the dialog opens none.
+        Assert.Equal("", ACCOUNT.MdlConnection.DataName)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuF2 → FrmOpenA/E → FrmPassA/E: a wrong password is refused (PassGo False, the login stays), the right
+    ' one signs in and opens the ledger menus; MenuF3 closes the file and the menus go back.
+    <Fact>
+    Public Sub OpenSignsInAndCloseLeavesNoFile()
+        SignedIn()
+        Click(Main.MenuF3)
+        Assert.Equal("", ACCOUNT.MdlConnection.DataName)
+        Assert.False(Main.HMenu3.Available)
+        Assert.True(OpenCompany(CompanyName, "", ""))
+        Assert.True(WrongPasswordRefused, "a wrong password was not refused")
+        Assert.Equal(CompanyPath, ACCOUNT.MdlConnection.DataName, ignoreCase:=True)
+        Assert.True(ACCOUNT.MdlConnection.Users_CheckL(0), "the new file's user is no administrator")
+        Assert.True(Main.HMenu3.Available, "signed in with every right, but the accounts menu is hidden")
+        Click(Main.MenuF3)
+        Assert.Equal("", ACCOUNT.MdlConnection.DataName)
+        Assert.False(Main.HMenu3.Available)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuF4: Report.mdb and Temp.mdb emptied, the company file, Report.mdb, Temp.mdb and POS.dat compacted in
+    ' place through JRO.JetEngine, the company file reopened; no error box.
+    <Fact>
+    Public Sub MaintainCompactsTheFilesInPlace()
+        SignedIn()
+        Dim report = DataFile("Report\Report.mdb")
+        Rows(report, "INSERT INTO [Inventory] DEFAULT VALUES")
+        Messages.Clear()
+        Click(Main.MenuF4)
+        Assert.DoesNotContain(Messages, Function(m) m <> ACCOUNT.MdlConnection.LMessage(2))
+        Assert.Empty(Rows(report, "SELECT * FROM [Inventory]").Rows)
+        Assert.True(IO.File.Exists(CompanyPath))
+        Assert.False(IO.File.Exists(DataFile("Compact_db1.mdb")))
+        Assert.Equal(ConnectionState.Open, ACCOUNT.MdlConnection.POSCon.State)
+        Assert.Equal(ConnectionState.Open, ACCOUNT.MdlConnection.AccessConnection.State)
+        Assert.NotEmpty(Rows(CompanyPath, "SELECT * FROM [ACC_A]").Rows)
+        Assert.Empty(Errors)
+    End Sub
+End Class

@@ -75,7 +75,7 @@ Partial Public Class FrmBNE3
     ''' each new instance of the form begins from those values.
     ''' </summary>
     Private SExit As Boolean
-    Private DS As DataSet
+    Private DS As New DataSet
     Private NewEdit As Boolean
     Private UUID As String
     ''' <summary>
@@ -86,10 +86,7 @@ Partial Public Class FrmBNE3
     Private Ok As Boolean
     Private dano As Boolean
 
-    ''' <summary>
-    ''' Declared without New, so this field holds Nothing until it is assigned.
-    ''' </summary>
-    Private LSolM As ListBox
+    Private LSolM As New ListBox
 
     ''' <summary>
     ''' A Byte holds only 0 to 255, and assigning a value outside that range throws an
@@ -97,14 +94,10 @@ Partial Public Class FrmBNE3
     ''' </summary>
     Private MenuType As Byte
 
-    ''' <summary>
-    ''' These four lists, like LSolM, are only declared here and stay Nothing until the form creates
-    ''' or assigns them, so any use before that throws a NullReferenceException.
-    ''' </summary>
-    Private Id_Number As ListBox
-    Private Width_List As ListBox
-    Private Serial_List As ListBox
-    Private Caption_List As ListBox
+    Private Id_Number As New ListBox
+    Private Width_List As New ListBox
+    Private Serial_List As New ListBox
+    Private Caption_List As New ListBox
 
     Private IsChanged As Boolean
     Private bDoNotEdit As Boolean

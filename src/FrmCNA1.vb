@@ -16,14 +16,14 @@ Partial Public Class FrmCNA1
     ''' are not reset between method calls.
     ''' </summary>
     Dim SExit As Boolean
-    Dim DS As DataSet
+    Dim DS As New DataSet
     Dim NumRec As Long
     Dim Ok As Boolean
     ''' <summary>
     ''' List_Id is not declared WithEvents, so no Handles clause can bind to it. Any event handling
     ''' for it has to be wired with AddHandler.
     ''' </summary>
-    Dim List_Id As ListBox
+    Dim List_Id As New ListBox
 
     Dim bDoNotEdit As Boolean
     Dim LastCol As Integer

@@ -145,6 +145,8 @@ Public Class FrmPassE
         End If
 
         Read_Constants()
+        ' The linked older databases (Constants.SDataBase) that the lists and statements read too.
+        Read_DataBases_List(DataName)
         Return True
     End Function
 

@@ -179,7 +179,7 @@ Partial Public Class FrmZNA501
         EnNoInv.Items.Insert(0, "")
         FillDataSetAndView()
         ShowPosition()
-        NumRec = CLng(Id_Number.Text)
+        NumRec = CLng(Val(Id_Number.Text))
         ' The change handlers are attached only after the first card is filled, so loading does
         ' not mark the form as changed.
         Fill_Card(True)

@@ -192,7 +192,7 @@ Partial Public Class FrmZNA502
         ' عرض البيانات
         Call FillDataSetAndView()
         Call ShowPosition()
-        NumRec = Id_Number.Text
+        NumRec = Val(Id_Number.Text)
         Call Fill_Card(True)
         ' Handlers are attached only after the first Fill_Card, so loading the first layout does
         ' not mark the form as changed.

@@ -215,21 +215,12 @@ Public Class FrmZNA504
     End Sub
 
     ''' <summary>
-    ''' Starting columns of a new template: the grid's default list (List table 17 for the Arabic
-    ''' captions, 117 for the English ones) where it has a row for the column, otherwise a
-    ''' numbered column 80 wide.
+    ''' Starting columns of a new template: numbered columns 80 wide, which the column dialog
+    ''' (CmdFields) names, sizes and orders.
     ''' </summary>
     Private Sub New_Columns()
-        On Error Resume Next
-        Read_From_POS_To_DataSet("SELECT * FROM [List] Where [Table_Number] = 17 Order By [Def_Serial_Number]", "List1", DS)
-        Read_From_POS_To_DataSet("SELECT * FROM [List] Where [Table_Number] = 117 Order By [Def_Serial_Number]", "List2", DS)
         For I As Integer = 0 To ColNums.Length - 1
             Dim A As String = "عمود " & (I + 1), E As String = "Column " & (I + 1), W As Integer = 80
-            If DS.Tables("List1") IsNot Nothing AndAlso I < DS.Tables("List1").Rows.Count Then
-                A = DS.Tables("List1").Rows(I)("Field_Caption1").ToString
-                If Val(DS.Tables("List1").Rows(I)("Field_Width").ToString) > 0 Then W = CInt(Val(DS.Tables("List1").Rows(I)("Field_Width").ToString))
-            End If
-            If DS.Tables("List2") IsNot Nothing AndAlso I < DS.Tables("List2").Rows.Count Then E = DS.Tables("List2").Rows(I)("Field_Caption1").ToString
             ColShow(I) = True
             ColWidth(I) = W
             ColSerial(I) = CByte(I + 1)
@@ -239,8 +230,6 @@ Public Class FrmZNA504
                 ColText(I) = E : ColOText(I) = A
             End If
         Next
-        If DS.Tables("List1") IsNot Nothing Then DS.Tables("List1").Clear()
-        If DS.Tables("List2") IsNot Nothing Then DS.Tables("List2").Clear()
         Show_Columns()
     End Sub
 

@@ -103,8 +103,18 @@ Public Class FrmZNA509
         CmdBackup.Text = LCommand(6)
         CmdRestore.Text = LCommand(7)
         ListChecks.Items.Clear()
+        ' The options that the document card reads are named after what it does with them;
+        ' the others keep their number (Option N is Check(N - 1) of the card's record).
         For I As Integer = 0 To CheckNums.Length - 1
-            ListChecks.Items.Add("خيار " & (CheckNums(I) - 123 + 1))
+            Select Case CheckNums(I) - 123
+                Case 0 : ListChecks.Items.Add("ترحيل السند افتراضياً")
+                Case 1 : ListChecks.Items.Add("عند إضافة جديد تضمين نفس القيم")
+                Case 4 : ListChecks.Items.Add("السماح بتغيير الترحيل")
+                Case 6 : ListChecks.Items.Add("تثبيت رقم وتاريخ السند")
+                Case 7 : ListChecks.Items.Add("تثبيت حساب الصندوق")
+                Case 8 : ListChecks.Items.Add("العميل إلزامي")
+                Case Else : ListChecks.Items.Add("خيار " & (CheckNums(I) - 123 + 1))
+            End Select
         Next
     End Sub
 
@@ -213,21 +223,15 @@ Public Class FrmZNA509
     End Sub
 
     ''' <summary>
-    ''' Starting columns of a new template: the grid's default list (List table 12 for the Arabic
-    ''' captions, 112 for the English ones) where it has a row for the column, otherwise a
-    ''' numbered column 80 wide.
+    ''' Starting columns of a new template: the columns of the card's own grid (FrmQNA2/FrmQNE2.DG),
+    ''' in the card's order, with their captions and widths.
     ''' </summary>
     Private Sub New_Columns()
-        On Error Resume Next
-        Read_From_POS_To_DataSet("SELECT * FROM [List] Where [Table_Number] = 12 Order By [Def_Serial_Number]", "List1", DS)
-        Read_From_POS_To_DataSet("SELECT * FROM [List] Where [Table_Number] = 112 Order By [Def_Serial_Number]", "List2", DS)
+        Dim CapA() As String = {"المقبوض", "المدفوع", "رمز الحساب", "إسم الحساب", "رمز المركز", "إسم المركز", "البيــــــــان", "نوع العملة", "سعر التعادل", "نوع المستند", "رقم المستند", "الفئة", "التاريخ"}
+        Dim CapE() As String = {"Cash Inflows", "Cash Outflows", "Account Code", "Account Name", "Center Code", "Cost Center Name", "Description", "Currency", "Exchange Rate", "Document Type", "Document No", "Category", "Date"}
+        Dim Wid() As Integer = {80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80}
         For I As Integer = 0 To ColNums.Length - 1
-            Dim A As String = "عمود " & (I + 1), E As String = "Column " & (I + 1), W As Integer = 80
-            If DS.Tables("List1") IsNot Nothing AndAlso I < DS.Tables("List1").Rows.Count Then
-                A = DS.Tables("List1").Rows(I)("Field_Caption1").ToString
-                If Val(DS.Tables("List1").Rows(I)("Field_Width").ToString) > 0 Then W = CInt(Val(DS.Tables("List1").Rows(I)("Field_Width").ToString))
-            End If
-            If DS.Tables("List2") IsNot Nothing AndAlso I < DS.Tables("List2").Rows.Count Then E = DS.Tables("List2").Rows(I)("Field_Caption1").ToString
+            Dim A As String = CapA(I), E As String = CapE(I), W As Integer = Wid(I)
             ColShow(I) = True
             ColWidth(I) = W
             ColSerial(I) = CByte(I + 1)
@@ -237,8 +241,6 @@ Public Class FrmZNA509
                 ColText(I) = E : ColOText(I) = A
             End If
         Next
-        If DS.Tables("List1") IsNot Nothing Then DS.Tables("List1").Clear()
-        If DS.Tables("List2") IsNot Nothing Then DS.Tables("List2").Clear()
         Show_Columns()
     End Sub
 

@@ -217,7 +217,7 @@ Partial Public Class FrmZNE501
         Call FillDataSetAndView()
         Call ShowPosition()
 
-        NumRec = Id_Number.Text
+        NumRec = Val(Id_Number.Text)
         Call Fill_Card(True)
 
         ' Change handlers are attached only after the first card is loaded, so loading it does not

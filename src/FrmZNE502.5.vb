@@ -178,7 +178,7 @@ Partial Public Class FrmZNE502
         Module02.Read_TSale(Note217, True)
         FillDataSetAndView()
         ShowPosition()
-        NumRec = CLng(Id_Number.Text)
+        NumRec = CLng(Val(Id_Number.Text))
         Fill_Card(True)
         ' Handlers are attached only after the first Fill_Card, so loading the first template does
         ' not mark the form as changed.

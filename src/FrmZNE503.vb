@@ -500,7 +500,7 @@ Public Class FrmZNE503
             ' taken from the selected key.
             FillDataSetAndView()
             ShowPosition()
-            NumRec = CLng(Id_Number.Text)
+            NumRec = CLng(Val(Id_Number.Text))
             Fill_Card(True)
         End If
     End Sub
@@ -561,7 +561,7 @@ Public Class FrmZNE503
         Read_TSale(Note51, True)
         FillDataSetAndView()
         ShowPosition()
-        NumRec = CLng(Id_Number.Text)
+        NumRec = CLng(Val(Id_Number.Text))
         Fill_Card(True)
         For Each Ctrl As Control In GetAllControls(Me.Controls)
             If TypeOf Ctrl Is TextBox Then

@@ -203,21 +203,15 @@ Public Class FrmZNE505
     End Sub
 
     ''' <summary>
-    ''' Starting columns of a new template: the grid's default list (List table 24 for the Arabic
-    ''' captions, 124 for the English ones) where it has a row for the column, otherwise a
-    ''' numbered column 80 wide.
+    ''' Starting columns of a new template: the columns of the card's own grid (FrmSNA40/FrmVELLANO40.DG1),
+    ''' in the card's order, with their captions and widths.
     ''' </summary>
     Private Sub New_Columns()
-        On Error Resume Next
-        Read_From_POS_To_DataSet("SELECT * FROM [List] Where [Table_Number] = 24 Order By [Def_Serial_Number]", "List1", DS)
-        Read_From_POS_To_DataSet("SELECT * FROM [List] Where [Table_Number] = 124 Order By [Def_Serial_Number]", "List2", DS)
+        Dim CapA() As String = {"من المستودع", "المجموعة", "رمز المادة", "إسم المادة", "الباركود", "القياس", "اللون", "Serial No", "الكمية", "الوحدة", "السعر الإفرادي", "السعر الإجمالي", "ملاحظات", "حالة المواد", "تاريخ الإنتاج", "تاريخ الصلاحية", "إلى المستودع", "الكمية المتبقية"}
+        Dim CapE() As String = {"From Warehouse", "Group", "Product Code", "Product Name", "BarCode", "Size", "Color", "Serial No", "Qty", "Unit", "Unit Price", "Total Amount", "Note", "Product Status", "Production", "Expiry Date", "To Warehouse", "Qty Now"}
+        Dim Wid() As Integer = {80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 60}
         For I As Integer = 0 To ColNums.Length - 1
-            Dim A As String = "عمود " & (I + 1), E As String = "Column " & (I + 1), W As Integer = 80
-            If DS.Tables("List1") IsNot Nothing AndAlso I < DS.Tables("List1").Rows.Count Then
-                A = DS.Tables("List1").Rows(I)("Field_Caption1").ToString
-                If Val(DS.Tables("List1").Rows(I)("Field_Width").ToString) > 0 Then W = CInt(Val(DS.Tables("List1").Rows(I)("Field_Width").ToString))
-            End If
-            If DS.Tables("List2") IsNot Nothing AndAlso I < DS.Tables("List2").Rows.Count Then E = DS.Tables("List2").Rows(I)("Field_Caption1").ToString
+            Dim A As String = CapA(I), E As String = CapE(I), W As Integer = Wid(I)
             ColShow(I) = True
             ColWidth(I) = W
             ColSerial(I) = CByte(I + 1)
@@ -227,8 +221,6 @@ Public Class FrmZNE505
                 ColText(I) = E : ColOText(I) = A
             End If
         Next
-        If DS.Tables("List1") IsNot Nothing Then DS.Tables("List1").Clear()
-        If DS.Tables("List2") IsNot Nothing Then DS.Tables("List2").Clear()
         Show_Columns()
     End Sub
 

@@ -219,21 +219,15 @@ Public Class FrmZNE506
     End Sub
 
     ''' <summary>
-    ''' Starting columns of a new template: the grid's default list (List table 29 for the Arabic
-    ''' captions, 129 for the English ones) where it has a row for the column, otherwise a
-    ''' numbered column 80 wide.
+    ''' Starting columns of a new template: the columns of the card's own grid (FrmSNA61/FrmVELLANO61.DG1),
+    ''' in the card's order, with their captions and widths.
     ''' </summary>
     Private Sub New_Columns()
-        On Error Resume Next
-        Read_From_POS_To_DataSet("SELECT * FROM [List] Where [Table_Number] = 29 Order By [Def_Serial_Number]", "List1", DS)
-        Read_From_POS_To_DataSet("SELECT * FROM [List] Where [Table_Number] = 129 Order By [Def_Serial_Number]", "List2", DS)
+        Dim CapA() As String = {"البيان", "القياس", "اللون", "الكمية", "الوحدة", "السعر الإفرادي", "الضريبة", "مجموع الضريبة", "بدون ضريبة", "السعر الإجمالي", "ملاحظات"}
+        Dim CapE() As String = {"Description", "Size", "Color", "Qty", "Unit", "Unit Price", "VAT", "VAT Total", "Without VAT", "Total Amount", "Note"}
+        Dim Wid() As Integer = {80, 80, 80, 80, 80, 80, 80, 80, 80, 80, 80}
         For I As Integer = 0 To ColNums.Length - 1
-            Dim A As String = "عمود " & (I + 1), E As String = "Column " & (I + 1), W As Integer = 80
-            If DS.Tables("List1") IsNot Nothing AndAlso I < DS.Tables("List1").Rows.Count Then
-                A = DS.Tables("List1").Rows(I)("Field_Caption1").ToString
-                If Val(DS.Tables("List1").Rows(I)("Field_Width").ToString) > 0 Then W = CInt(Val(DS.Tables("List1").Rows(I)("Field_Width").ToString))
-            End If
-            If DS.Tables("List2") IsNot Nothing AndAlso I < DS.Tables("List2").Rows.Count Then E = DS.Tables("List2").Rows(I)("Field_Caption1").ToString
+            Dim A As String = CapA(I), E As String = CapE(I), W As Integer = Wid(I)
             ColShow(I) = True
             ColWidth(I) = W
             ColSerial(I) = CByte(I + 1)
@@ -243,8 +237,6 @@ Public Class FrmZNE506
                 ColText(I) = E : ColOText(I) = A
             End If
         Next
-        If DS.Tables("List1") IsNot Nothing Then DS.Tables("List1").Clear()
-        If DS.Tables("List2") IsNot Nothing Then DS.Tables("List2").Clear()
         Show_Columns()
     End Sub
 

@@ -38,7 +38,7 @@ Partial Module MdlConnection
 
         ' All setting rows of one record share NumK, and sorting by Num gives a fixed visiting
         ' order.
-        Call Read_To_DataSet("SELECT * FROM [ACC_T] Where [Num] > " & Proc_Root & " And [NumK] = " & NumRec & " Order By [Num]", "ACC_T", DS1)
+        Call Read_To_DataSet("SELECT * FROM [ACC_T] Where [Num] >= " & Proc_Root & " And [NumK] = " & NumRec & " Order By [Num]", "ACC_T", DS1)
 
         For I = 0 To DS1.Tables("ACC_T").Rows.Count - 1
             ' Select Case runs only the first matching branch. A Num equal to a single constant
@@ -168,7 +168,7 @@ Err_Renamed:
         End If
 
 
-        Call Read_To_DataSet("SELECT * FROM [ACC_T] Where [Num] > " & Proc_Root & " And [NumK] = " & NumRec & " Order By [Num]", "ACC_T", DS1)
+        Call Read_To_DataSet("SELECT * FROM [ACC_T] Where [Num] >= " & Proc_Root & " And [NumK] = " & NumRec & " Order By [Num]", "ACC_T", DS1)
         For I = 0 To DS1.Tables("ACC_T").Rows.Count - 1
             Select Case Val(DS1.Tables("ACC_T").Rows(I).Item("Num").ToString)
                 Case Proc_Root

@@ -1,5 +1,6 @@
 ' The Files menu jobs: a new company file, opening it with the login, closing it, maintaining (compacting) it.
 Public Class FilesTests
+    Inherits JobTest
 
     ' MenuF1 → FrmNewA/E: the company file is made from the Data.dat template, seeded (users, currency,
     ' warehouse, chart of accounts, document types) and registered in DataBase.Mdb's Files list.
@@ -16,8 +17,10 @@ Public Class FilesTests
         Assert.Equal(1, CInt(reg.Rows(0)("SType")))
         Assert.Equal(1, Rows(p, "SELECT * FROM [Users]").Rows.Count)
         Assert.Equal("110001", CStr(Rows(p, "SELECT [Code] FROM [Stock_V]").Rows(0)(0)))
-        Assert.NotEmpty(Rows(p, "SELECT * FROM [ACC_A]").Rows)
-        Assert.NotEmpty(Rows(p, "SELECT * FROM [ACC_Y]").Rows)
+        Assert.Equal(1, Rows(p, "SELECT * FROM [ACC_Y]").Rows.Count)
+        ' The marker rows: the program's version (-109) and the branch typed in (-110).
+        Assert.Equal("Main branch", CStr(Rows(p, "SELECT [Note] FROM [ACC_T] WHERE [T_UUID] = '-110'").Rows(0)(0)))
+        Assert.Equal(1, Rows(p, "SELECT * FROM [ACC_T] WHERE [T_UUID] = '-109'").Rows.Count)
         ' MenuF1 closed the open file first, and the dialog opens none.
         Assert.Equal("", ACCOUNT.MdlConnection.DataName)
         Assert.Empty(Errors)
@@ -33,7 +36,7 @@ Public Class FilesTests
         Assert.False(Main.HMenu3.Available)
         Assert.True(OpenCompany(CompanyName, "", ""))
         Assert.True(WrongPasswordRefused, "a wrong password was not refused")
-        Assert.Equal(CompanyPath, ACCOUNT.MdlConnection.DataName, ignoreCase:=True)
+        Assert.Equal(CompanyPath, Path.GetFullPath(ACCOUNT.MdlConnection.DataName.Replace("\", "/")), ignoreCase:=True)
         Assert.True(ACCOUNT.MdlConnection.Users_CheckL(0), "the new file's user is no administrator")
         Assert.True(Main.HMenu3.Available, "signed in with every right, but the accounts menu is hidden")
         Click(Main.MenuF3)
@@ -57,7 +60,7 @@ Public Class FilesTests
         Assert.False(IO.File.Exists(DataFile("Compact_db1.mdb")))
         Assert.Equal(ConnectionState.Open, ACCOUNT.MdlConnection.POSCon.State)
         Assert.Equal(ConnectionState.Open, ACCOUNT.MdlConnection.AccessConnection.State)
-        Assert.NotEmpty(Rows(CompanyPath, "SELECT * FROM [ACC_A]").Rows)
+        Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [Users]").Rows.Count)
         Assert.Empty(Errors)
     End Sub
 End Class

@@ -11,6 +11,8 @@ Public Module Program
     ' While set, every other form that shows (but FrmMain) gets this, once.
     Public AnyForm As Action(Of Form)
     Private Answered As New HashSet(Of Form)
+    ' Every other form seen on the screen (but message boxes), so that tests can dispose of those closed.
+    Public ReadOnly Seen As New HashSet(Of Form)
     Private WithEvents Closer As New System.Windows.Forms.Timer With {.Interval = 200}
 
     ' Shows FrmMain (its Load runs) and pumps its first events, once for the whole run.
@@ -45,7 +47,10 @@ Public Module Program
     Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
         Answered.RemoveWhere(Function(x) Not x.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+            If f.Visible AndAlso f IsNot ACCOUNT.My.MyProject.Forms.FrmMain AndAlso f.GetType().Name <> "MessageBoxForm" Then Seen.Add(f)
+            If f.GetType().Name = "MessageBoxForm" Then
+                ' Once: a box that was answered can stay listed as visible for a while.
+                If Not f.Visible OrElse Not Answered.Add(f) Then Continue For
                 ' Mono's message box keeps its text and buttons in private fields; the first button is Yes or OK.
                 Dim fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", fl).GetValue(f)))

@@ -123,7 +123,56 @@ Public Module Session
         Return t
     End Function
 
+    ' Pumps until the condition holds or the time is up; returns the condition.
+    Public Function WaitFor(cond As Func(Of Boolean), Optional seconds As Integer = 15) As Boolean
+        Dim t = Environment.TickCount
+        Do Until cond() OrElse Environment.TickCount - t > seconds * 1000
+            Pump(100)
+        Loop
+        Return cond()
+    End Function
+
+    ' Closes every form but FrmMain that is still open (screens shown modeless).
+    Public Sub CloseScreens()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToList()
+            If f IsNot Main AndAlso f.Visible Then f.Close()
+        Next
+        Pump(200)
+    End Sub
+
+    ' The forms the tests saw that are closed now are disposed here, on this thread: left to the finalizer, Mono's
+    ' Form.Dispose lays out an owner that may be finalized already, and the run ends in an exception.
+    Public Sub DisposeClosed()
+        For Each f In Seen.ToList()
+            If Not f.Visible Then
+                If Not f.IsDisposed Then f.Dispose()
+                Seen.Remove(f)
+            End If
+        Next
+    End Sub
+
     Public Function DataFile(name As String) As String
         Return Path.Combine(Application.StartupPath, name)
     End Function
 End Module
+
+' A job test starts with no error recorded and leaves the program as it found it: no company file open, in the
+' language it started in.
+Public MustInherit Class JobTest
+    Implements IDisposable
+    Private ReadOnly Lang0 As Byte
+
+    Protected Sub New()
+        StartMain()
+        Errors.Clear() : Messages.Clear()
+        Lang0 = ACCOUNT.MdlConnection.xLang
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DialogActions.Clear() : AnyForm = Nothing
+        If ACCOUNT.MdlConnection.xLang <> Lang0 Then Click(Main.xLangMenu)
+        If ACCOUNT.MdlConnection.DataName <> "" Then Click(Main.MenuF3)
+        DisposeClosed()
+        Errors.Clear()
+    End Sub
+End Class

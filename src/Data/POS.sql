@@ -67,7 +67,7 @@ CREATE TABLE [Constants] (
 );
 
 INSERT INTO [Constants] ([Number], [NumP], [Type], [Note0], [Note1])
-  WITH RECURSIVE g(n, m) AS (VALUES (1, 152), (2, 74), (3, 20), (4, 20), (5, 20), (6, 20), (7, 20)),
+  WITH RECURSIVE g(n, m) AS (VALUES (1, 152), (2, 31), (3, 20), (4, 20), (5, 20), (6, 20), (7, 20)),
     r(n, i, m) AS (SELECT n, 0, m FROM g UNION ALL SELECT n, i + 1, m FROM r WHERE i < m)
   SELECT n, i, '', 'Co' || n || '.' || i, 'Co' || n || '.' || i FROM r;
 
@@ -112,7 +112,7 @@ CREATE TABLE [Models] (
 );
 
 INSERT INTO [Models] ([Number], [NumP], [Type], [Note0], [Note1])
-  WITH RECURSIVE g(n, m) AS (VALUES (1, 79), (2, 103), (3, 48), (4, 20), (5, 20), (6, 29), (7, 28), (8, 20), (9, 20), (10, 20)),
+  WITH RECURSIVE g(n, m) AS (VALUES (1, 79), (2, 103), (3, 30), (4, 20), (5, 20), (6, 29), (7, 28), (8, 20), (9, 20), (10, 20)),
     r(n, i, m) AS (SELECT n, 0, m FROM g UNION ALL SELECT n, i + 1, m FROM r WHERE i < m)
   SELECT n, i, '', 'Mo' || n || '.' || i, 'Mo' || n || '.' || i FROM r;
 
@@ -361,6 +361,8 @@ INSERT INTO [ListCap] VALUES
   ('E_Note', 'S', 150, 'البيان', 'Description'),
   ('E_NumInv', 'S', 90, 'رقم الفاتورة', 'Invoice No'),
   ('E_SolM', 'N', 70, 'سعر الصرف', 'Exchange Rate'),
+  ('EmpName', 'S', 180, 'إسم الموظف', 'Employee Name'),
+  ('EmpNameE', 'S', 150, 'الإسم الثاني', 'Second Name'),
   ('FDate', 'D', 90, 'تاريخ الإصدار', 'Issue Date'),
   ('FNum1', 'N', 80, 'الكمية الافتتاحية', 'Opening Qty'),
   ('FNum2', 'N', 80, 'الكمية الافتتاحية 2', 'Opening Qty 2'),
@@ -372,9 +374,12 @@ INSERT INTO [ListCap] VALUES
   ('GCode', 'S', 90, 'الباركود', 'Barcode'),
   ('GNum', 'N', 60, 'رقم المجموعة', 'Group No'),
   ('G_Code', 'S', 90, 'رمز المادة', 'Item Code'),
+  ('G_Color', 'S', 70, 'اللون', 'Color'),
   ('G_Discount', 'N', 70, 'حسم السطر', 'Line Discount'),
+  ('G_Mensure', 'S', 70, 'القياس', 'Size'),
   ('G_Name', 'S', 180, 'إسم المادة', 'Item Name'),
   ('G_Note', 'S', 120, 'ملاحظات المادة', 'Item Notes'),
+  ('G_SGroup', 'S', 110, 'المجموعة', 'Group'),
   ('G_Total', 'N', 100, 'إجمالي السطر', 'Line Total'),
   ('Gather', 'N', 50, 'تجميع', 'Assembly'),
   ('Gift', 'B', 50, 'هدايا', 'Gifts'),
@@ -456,6 +461,9 @@ INSERT INTO [ListCap] VALUES
   ('Phone2', 'S', 100, 'هاتف 2', 'Phone 2'),
   ('Phone3', 'S', 100, 'الجوال', 'Mobile'),
   ('Place', 'S', 90, 'مكان التخزين', 'Location'),
+  ('Price1', 'N', 80, 'السعر 1', 'Price 1'),
+  ('Price2', 'N', 80, 'السعر 2', 'Price 2'),
+  ('Price3', 'N', 80, 'السعر 3', 'Price 3'),
   ('Pur01', 'N', 90, 'سعر الشراء', 'Purchase Price'),
   ('Pur02', 'N', 80, 'سعر الشراء 02', 'Purchase Price 02'),
   ('Pur03', 'N', 80, 'سعر الشراء 03', 'Purchase Price 03'),
@@ -473,6 +481,9 @@ INSERT INTO [ListCap] VALUES
   ('PurF21', 'N', 80, 'سعر الشراء F21', 'Purchase Price F21'),
   ('PurF22', 'N', 80, 'سعر الشراء F22', 'Purchase Price F22'),
   ('Qty', 'N', 70, 'الكمية', 'Qty'),
+  ('Qty1', 'N', 80, 'الكمية 1', 'Qty 1'),
+  ('Qty2', 'N', 80, 'الكمية 2', 'Qty 2'),
+  ('Qty3', 'N', 80, 'الكمية 3', 'Qty 3'),
   ('QtyIn', 'N', 80, 'الكمية الواردة', 'Qty In'),
   ('QtyNow', 'N', 80, 'الكمية المتبقية', 'Remaining Qty'),
   ('QtyOut', 'N', 80, 'الكمية الصادرة', 'Qty Out'),
@@ -482,6 +493,7 @@ INSERT INTO [ListCap] VALUES
   ('ResidentExpiryDate', 'D', 90, 'انتهاء الإقامة', 'Residence Expiry'),
   ('ResidentFileNo', 'S', 100, 'رقم الإقامة', 'Residence No'),
   ('ResidentIssueDate', 'D', 90, 'إصدار الإقامة', 'Residence Issue'),
+  ('SG_NumCode', 'S', 80, 'حالة المادة', 'Item State'),
   ('SGroup', 'S', 110, 'المجموعة', 'Group'),
   ('SNoName', 'S', 60, 'النوع', 'Type'),
   ('SNumDoc', 'S', 90, 'رقم الوثيقة', 'Document No'),
@@ -544,9 +556,15 @@ INSERT INTO [ListCap] VALUES
   ('Stock_F.Total', 'N', 100, 'الإجمالي', 'Total'),
   ('Stock_F.Total AS InvTotal', 'N', 100, 'قيمة الفاتورة', 'Invoice Total'),
   ('Style', 'S', 90, 'الموديل', 'Model'),
+  ('Sum(IIf([CodeInv] <> 10, [QtyIn], 0)) AS SumIn1', 'N', 90, 'الكمية الواردة', 'Qty In'),
+  ('Sum(IIf([CodeInv] = 10, [QtyIn], 0)) AS SFQty', 'N', 90, 'الكمية الافتتاحية', 'Opening Qty'),
+  ('Sum(IIf([QtyIn] <> 0, Abs([NetTotal]), 0)) AS SumIn2', 'N', 100, 'قيمة الوارد', 'Value In'),
+  ('Sum(IIf([QtyOut] <> 0, Abs([NetTotal]), 0)) AS SumOut', 'N', 100, 'قيمة الصادر', 'Value Out'),
   ('Sum([G_Total]) AS SG_Total', 'N', 100, 'مجموع القيمة', 'Total Value'),
+  ('Sum([Profit] * [QtyOut]) AS Sprofit', 'N', 100, 'الربح', 'Profit'),
   ('Sum([QtyIn]) AS SQtyIn', 'N', 80, 'مجموع الوارد', 'Total In'),
   ('Sum([QtyOut]) AS SQtyOut', 'N', 80, 'مجموع الصادر', 'Total Out'),
+  ('Sum([QtyOut]) AS SumIn3', 'N', 90, 'الكمية الصادرة', 'Qty Out'),
   ('TDate', 'D', 90, 'تاريخ الاستحقاق', 'Due Date'),
   ('TPay', 'S', 90, 'طريقة الدفع', 'Payment Method'),
   ('TPayE', 'S', 90, 'الفرع', 'Branch'),
@@ -563,6 +581,7 @@ INSERT INTO [ListCap] VALUES
   ('Type', 'S', 70, 'الوحدة', 'Unit'),
   ('Type1', 'S', 70, 'الوحدة الأولى', 'Unit 1'),
   ('Type2', 'S', 70, 'الوحدة الثانية', 'Unit 2'),
+  ('Type3', 'S', 70, 'الوحدة الثالثة', 'Unit 3'),
   ('TypeE', 'S', 40, 'نوع السطر', 'Line Kind'),
   ('TypeG1', 'S', 70, 'وحدة الهدية', 'Gift Unit'),
   ('TypeG2', 'S', 70, 'وحدة الشراء للهدية', 'Purchase Unit For Gift'),
@@ -625,32 +644,44 @@ INSERT INTO [ListCols] VALUES
   (42, 'ACC_B.Code;ACC_B.Name;NameE;JobType;Salary;ACC_B.Nationality;PassportNo;IDNumber;ResidentFileNo;JoiningDate;LeavingDate;PassportExpiryDate;ResidentExpiryDate;IDExpiryDate;Phone1;Phone3;Rased;SRased~SRasedE;Money;Addr1;Addr2;Notes;Text01@0;Text02@0;Text03@0;Text04@0;ACC_B.Addr6;ACC_B.SSelect'),
   (43, 'CCode;Customer;Hour1;Hour2;Times;Hours;Times1;Hours1;Times2;Hours2;Shift;Date;UserName;Note;Audit'),
   (82, 'Code;FirstName;LastName;Father;Mother;Birthday;Nationality;Phone1;Phone2;Phone3;Fax;EMail;Web;Addr1;Addr2;Job;Note;UserName@0'),
-  (83, 'Code;NameA;NameE;JobType;Salary;Nationality;IDNumber;ResidentFileNo;JoiningDate;LeavingDate;PassportIssueDate;PassportExpiryDate;ResidentIssueDate;ResidentExpiryDate;IDIssueDate;IDExpiryDate;PassportNo;Notes;Text01@0;Text02@0;UserName@0'),
-  (84, 'Code;NameA;NameE;JobType;Salary;Nationality;IDNumber;ResidentFileNo;JoiningDate;LeavingDate;PassportNo;Notes;Text01@0;Text02@0;Text03@0;UserName@0'),
-  (8, 'Stock;SGroup;Code;Name@180;BarCode;Mensure;Color;Serial;Qty;Type;Discount;UPrice;VAT;TVAT;NoVAT;Total;Note;Date1;Date2;QtyNow');
+  (83, 'Code;NameA^EmpName;NameE^EmpNameE;JobType;Salary;Nationality;IDNumber;ResidentFileNo;JoiningDate;LeavingDate;PassportIssueDate;PassportExpiryDate;ResidentIssueDate;ResidentExpiryDate;IDIssueDate;IDExpiryDate;PassportNo;Notes;Text01@0;Text02@0;UserName@0'),
+  (84, 'Code;NameA^EmpName;NameE^EmpNameE;JobType;Salary;Nationality;IDNumber;ResidentFileNo;JoiningDate;LeavingDate;PassportNo;Notes;Text01@0;Text02@0;Text03@0;UserName@0'),
+  (8, 'Stock;SGroup;Code;Name@180;BarCode;Mensure;Color;Serial;Qty;Type;Discount;UPrice;VAT;TVAT;NoVAT;Total;Note;Date1;Date2;QtyNow'),
+  (20, 'Stock;G_SGroup;Code;NameA;NameE;G_Mensure;G_Color;SG_NumCode;Date2;Type1;Qty1;Price1;Type2;Qty2;Price2;Type3;Qty3;Price3;Total;Quality@0;Source@0;Place@0;Maker@0;Origin@0;NoTK;SSelect'),
+  (57, 'SGroup;Stock;G_Code;G_Name;Mensure;Color;Type;Sum(IIf([CodeInv] = 10, [QtyIn], 0)) AS SFQty;Sum(IIf([CodeInv] <> 10, [QtyIn], 0)) AS SumIn1;Sum(IIf([QtyIn] <> 0, Abs([NetTotal]), 0)) AS SumIn2;Sum([QtyOut]) AS SumIn3;Sum(IIf([QtyOut] <> 0, Abs([NetTotal]), 0)) AS SumOut;Sum([Profit] * [QtyOut]) AS Sprofit'),
+  (60, 'SGroup;Stock;G_Code;G_Name;Mensure;Color;Type;Sum(IIf([CodeInv] = 10, [QtyIn], 0)) AS SFQty;Sum(IIf([CodeInv] <> 10, [QtyIn], 0)) AS SumIn1;Sum(IIf([QtyIn] <> 0, Abs([NetTotal]), 0)) AS SumIn2;Sum([QtyOut]) AS SumIn3;Sum(IIf([QtyOut] <> 0, Abs([NetTotal]), 0)) AS SumOut;Sum([Profit] * [QtyOut]) AS Sprofit'),
+  (58, 'Stock;SGroup;Sum(IIf([CodeInv] = 10, [QtyIn], 0)) AS SFQty;Sum(IIf([CodeInv] <> 10, [QtyIn], 0)) AS SumIn1;Sum(IIf([QtyIn] <> 0, Abs([NetTotal]), 0)) AS SumIn2;Sum([QtyOut]) AS SumIn3;Sum(IIf([QtyOut] <> 0, Abs([NetTotal]), 0)) AS SumOut;Sum([Profit] * [QtyOut]) AS Sprofit'),
+  (59, 'Stock;Sum(IIf([CodeInv] = 10, [QtyIn], 0)) AS SFQty;Sum(IIf([CodeInv] <> 10, [QtyIn], 0)) AS SumIn1;Sum(IIf([QtyIn] <> 0, Abs([NetTotal]), 0)) AS SumIn2;Sum([QtyOut]) AS SumIn3;Sum(IIf([QtyOut] <> 0, Abs([NetTotal]), 0)) AS SumOut;Sum([Profit] * [QtyOut]) AS Sprofit'),
+  (62, 'Code;Name;Sum(IIf([CodeInv] = 10, [QtyIn], 0)) AS SFQty;Sum(IIf([CodeInv] <> 10, [QtyIn], 0)) AS SumIn1;Sum(IIf([QtyIn] <> 0, Abs([NetTotal]), 0)) AS SumIn2;Sum([QtyOut]) AS SumIn3;Sum(IIf([QtyOut] <> 0, Abs([NetTotal]), 0)) AS SumOut;Sum([Profit] * [QtyOut]) AS Sprofit'),
+  (63, 'CCode;Customer;Sum(IIf([CodeInv] = 10, [QtyIn], 0)) AS SFQty;Sum(IIf([CodeInv] <> 10, [QtyIn], 0)) AS SumIn1;Sum(IIf([QtyIn] <> 0, Abs([NetTotal]), 0)) AS SumIn2;Sum([QtyOut]) AS SumIn3;Sum(IIf([QtyOut] <> 0, Abs([NetTotal]), 0)) AS SumOut;Sum([Profit] * [QtyOut]) AS Sprofit');
 
--- Each entry of [Columns] becomes one List row for the Arabic screen (Table_Number) and one for
--- the English screen (Table_Number + 100): "A~E" gives each language its own field, "@W" sets
--- the width (0 hides the column); type, width and captions come from ListCap.
+-- Each entry "Field[~EnglishField][^CaptionKey][@Width]" of [Columns] becomes one List row for the
+-- Arabic screen (Table_Number) and one for the English screen (Table_Number + 100): "~" gives the
+-- English screen its own field, "^" takes type and captions from another ListCap entry, "@" sets
+-- the width (0 hides the column); the rest comes from ListCap.
 INSERT INTO [List] ([Table_Number], [Serial_Number], [Field_Name], [Field_Caption1], [Field_Caption2], [Field_Width], [Def_Field_Caption2], [Def_Field_Width], [Field_Type], [Def_Serial_Number])
   WITH RECURSIVE s(t, n, item, rest) AS (
       SELECT [Table_Number], 0, '', [Columns] || ';' FROM [ListCols]
       UNION ALL
       SELECT t, n + 1, substr(rest, 1, instr(rest, ';') - 1), substr(rest, instr(rest, ';') + 1) FROM s WHERE rest <> ''),
-    c(t, n, f, w) AS (
+    w(t, n, f, w) AS (
       SELECT t, n, CASE WHEN instr(item, '@') > 0 THEN substr(item, 1, instr(item, '@') - 1) ELSE item END,
              CASE WHEN instr(item, '@') > 0 THEN CAST(substr(item, instr(item, '@') + 1) AS int) END
       FROM s WHERE n > 0),
-    l(t, n, lang, f, fa, w) AS (
-      SELECT t, n, 0, CASE WHEN instr(f, '~') > 0 THEN substr(f, 1, instr(f, '~') - 1) ELSE f END,
-             CASE WHEN instr(f, '~') > 0 THEN substr(f, 1, instr(f, '~') - 1) ELSE f END, w FROM c
+    k(t, n, f, k, w) AS (
+      SELECT t, n, CASE WHEN instr(f, '^') > 0 THEN substr(f, 1, instr(f, '^') - 1) ELSE f END,
+             CASE WHEN instr(f, '^') > 0 THEN substr(f, instr(f, '^') + 1) END, w FROM w),
+    c(t, n, fa, fe, k, w) AS (
+      SELECT t, n, CASE WHEN instr(f, '~') > 0 THEN substr(f, 1, instr(f, '~') - 1) ELSE f END,
+             CASE WHEN instr(f, '~') > 0 THEN substr(f, instr(f, '~') + 1) ELSE f END, k, w FROM k),
+    l(t, n, lang, f, k, w) AS (
+      SELECT t, n, 0, fa, coalesce(k, fa), w FROM c
       UNION ALL
-      SELECT t + 100, n, 1, CASE WHEN instr(f, '~') > 0 THEN substr(f, instr(f, '~') + 1) ELSE f END,
-             CASE WHEN instr(f, '~') > 0 THEN substr(f, 1, instr(f, '~') - 1) ELSE f END, w FROM c)
+      SELECT t + 100, n, 1, fe, coalesce(k, fa), w FROM c)
   SELECT l.t, l.n, l.f,
          CASE l.lang WHEN 0 THEN p.[Caption0] ELSE p.[Caption1] END, CASE l.lang WHEN 0 THEN p.[Caption0] ELSE p.[Caption1] END,
          coalesce(l.w, p.[Width]), CASE l.lang WHEN 0 THEN p.[Caption0] ELSE p.[Caption1] END, coalesce(l.w, p.[Width]), p.[Type], l.n
-  FROM l JOIN [ListCap] p ON p.[Field] = l.fa
+  FROM l JOIN [ListCap] p ON p.[Field] = l.k
   ORDER BY l.t, l.n;
 
 DROP TABLE [ListCols];

@@ -147,6 +147,8 @@ Public Class FrmPassE
         Read_Constants()
         ' The linked older databases (Constants.SDataBase) that the lists and statements read too.
         Read_DataBases_List(DataName)
+        ' The settings of ConnectionHistory, and the history database when HistoryVer is set.
+        His_GeneralConnection(True)
         Return True
     End Function
 

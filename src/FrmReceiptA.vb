@@ -85,13 +85,13 @@ Partial Public Class FrmReceiptA
     Private Sub Save()
         'On Error Resume Next
         If InvLang.Checked = True Then Data_POS_UpDate("ACC_T", "[NumK] = 1, [Note] = '" & Replace(PrinterName1.Text, "'", "''") & "'", " Where [Number] = -99 And [Num] = 1") Else Data_POS_UpDate("ACC_T", "[NumK] = 0, [Note] = '" & Replace(PrinterName1.Text, "'", "''") & "'", " Where [Number] = -99 And [Num] = 1")
-        Data_POS_UpDate("ACC_T", "[NumK] = " & PagesCopy.Text & ", [Note] = '" & Replace(PrinterName2.Text, "'", "''") & "'", " Where [Number] = -99 And [Num] = 2")
+        Data_POS_UpDate("ACC_T", "[NumK] = " & Val(PagesCopy.Text) & ", [Note] = '" & Replace(PrinterName2.Text, "'", "''") & "'", " Where [Number] = -99 And [Num] = 2")
         ' Slot 3 stores the ItemLines flag next to POS_Printer.FileName.
         If ItemLines.Checked = True Then Data_POS_UpDate("ACC_T", "[NumK] = 1, [Note] = '" & Replace(POS_Printer.FileName, "'", "''") & "'", " Where [Number] = -99 And [Num] = 3") Else Data_POS_UpDate("ACC_T", "[NumK] = 0, [Note] = '" & Replace(POS_Printer.FileName, "'", "''") & "'", " Where [Number] = -99 And [Num] = 3")
         ' Val keeps only the leading number, so a logo width of "120px" is stored as 120 and an
         ' empty box as 0. The width is written into [Note] as text, while [NumK] takes the paper
         ' size.
-        Data_POS_UpDate("ACC_T", "[NumK] = " & PaperSize.Text & ", [Note] = '" & Val(LogoW.Text) & "'", " Where [Number] = -99 And [Num] = 4")
+        Data_POS_UpDate("ACC_T", "[NumK] = " & Val(PaperSize.Text) & ", [Note] = '" & Val(LogoW.Text) & "'", " Where [Number] = -99 And [Num] = 4")
         ' Slot 5 stores the QR flag in [NumK] and the logo height, passed through Val, in [Note].
         If ViewQR.Checked = True Then Data_POS_UpDate("ACC_T", "[NumK] = 1, [Note] = '" & Val(LogoH.Text) & "'", " Where [Number] = -99 And [Num] = 5") Else Data_POS_UpDate("ACC_T", "[NumK] = 0, [Note] = '" & Val(LogoH.Text) & "'", " Where [Number] = -99 And [Num] = 5")
         ' SelectedIndex is -1 when no font is picked, and that -1 is stored in [NumK] as it is.

@@ -45,6 +45,27 @@ Public Class FilesTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The login hands the user's rights to the menus (UnMajeda): a user with only right 1 (account cards) sees the
+    ' accounts menu with that item alone, and no stock menu; the file's administrator is not the one signed in.
+    <Fact>
+    Public Sub SignedInUserSeesTheMenusOfHisRights()
+        SignedIn()
+        Click(Main.MenuF3)
+        Rows(CompanyPath, "DELETE FROM [Users] WHERE [UserName] = 'clerk'")
+        Rows(CompanyPath, "INSERT INTO [Users] ([UserName], [PassWord], [U1]) VALUES ('clerk', 'pw', 1)")
+        Assert.True(OpenCompany(CompanyName, "clerk", "pw"))
+        Assert.Equal("clerk", ACCOUNT.MdlConnection.Users_UserName)
+        Assert.False(ACCOUNT.MdlConnection.Users_CheckL(0))
+        Assert.True(Main.HMenu3.Available)
+        Assert.True(Main.MenuA01.Available)
+        Assert.False(Main.MenuA20.Available)
+        Assert.False(Main.HMenu4.Available)
+        Assert.False(Main.HMenu2.Available)
+        Click(Main.MenuF3)
+        Rows(CompanyPath, "DELETE FROM [Users] WHERE [UserName] = 'clerk'")
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuF4: Report.mdb and Temp.mdb emptied, the company file, Report.mdb, Temp.mdb and POS.dat compacted in
     ' place through JRO.JetEngine, the company file reopened; no error box.
     <Fact>

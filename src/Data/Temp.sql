@@ -1,6 +1,7 @@
 -- Temp\Temp.mdb: the scratch file (TempCon, dbTemp). The program makes its working tables here
 -- itself (Module03.Create_Tables with a name from Get_TableName) and drops them; it empties Save and
--- Temp on closing. Save and Temp have the company shape; FrmAN11/FrmAN2 (Create_Tables case 2) and
+-- Temp on closing. Save and Temp have the company shape (but Temp's Number, the working table's name,
+-- is numbered by the file); FrmAN11/FrmAN2 (Create_Tables case 2) and
 -- FrmBN11 (case 1) stand beside them as in Report.mdb.
 
 CREATE TABLE [Save] (
@@ -27,7 +28,7 @@ CREATE TABLE [Save] (
 
 CREATE TABLE [Temp] (
     [Id] int NULL,
-    [Number] int NULL,
+    [Number] INTEGER PRIMARY KEY AUTOINCREMENT,
     [Total1] nvarchar(255) NULL,
     [Total2] nvarchar(255) NULL,
     [Money1] nvarchar(50) NULL,

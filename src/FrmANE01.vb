@@ -154,7 +154,7 @@ Public Class FrmANE01
 
     Private Sub Majed()
         ' Save is enabled only after a change and only when NewEdit allows editing.
-        If IsChanged Then CmdSave.Enabled = NewEdit : Else : CmdSave.Enabled = False
+        If IsChanged Then CmdSave.Enabled = NewEdit Else CmdSave.Enabled = False
         CmdImage.Enabled = True And Not OpenHistory
         CmdNew.Enabled = Users_CheckL(3) And Not OpenHistory
         ' Statement, customer and supplier all need a saved record.
@@ -221,7 +221,7 @@ Public Class FrmANE01
         ' already has children. For a new card LCode is empty, so this matches accounts with an
         ' empty CodeR; both uses below also need LNoName or a non-empty LCode.
         Read_To_DataSet("SELECT * FROM ACC_A Where [CodeR] = '" & LCode.Replace("'", "''") & "'", "ACC_A", DS)
-        If DS.Tables("ACC_A").Rows.Count = 0 Then OlderCA = False : Else : OlderCA = True
+        If DS.Tables("ACC_A").Rows.Count = 0 Then OlderCA = False Else OlderCA = True
         DS.Tables("ACC_A").Clear()
 
         If SName.Text.Trim = "" Then
@@ -700,7 +700,7 @@ Public Class FrmANE01
         On Error Resume Next
         ' Positive Sol shows BalanceType2(2), negative Sol shows BalanceType2(3), and zero clears
         ' the label.
-        If Val(Sol.Text) > 0 Then NoSol.Text = BalanceType2(2) : Else : If Val(Sol.Text) < 0 Then NoSol.Text = BalanceType2(3) : Else : NoSol.Text = ""
+        If Val(Sol.Text) > 0 Then NoSol.Text = BalanceType2(2) Else If Val(Sol.Text) < 0 Then NoSol.Text = BalanceType2(3) Else NoSol.Text = ""
         ' Worked cases with Sol 1000 and Rased 300: debits above credits give Bak 700, and credits
         ' above debits give 1300. With Sol -1000, debits above credits give 1300 and credits above
         ' debits give 700.

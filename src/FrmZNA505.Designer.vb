@@ -238,7 +238,7 @@ Partial Class FrmZNA505
         Me.Note03.BackColor = System.Drawing.Color.White
         Me.Note03.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Note03.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Note03.Tag = ""
+        Me.Note03.Tag = "255; 255; 255"
         '
         'Note04
         '
@@ -250,7 +250,7 @@ Partial Class FrmZNA505
         Me.Note04.BackColor = System.Drawing.Color.White
         Me.Note04.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Note04.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Note04.Tag = ""
+        Me.Note04.Tag = "128; 255; 255"
         '
         'GroupBox6
         '

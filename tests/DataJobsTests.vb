@@ -6,7 +6,7 @@ Public Class DataJobsTests
     ' code, name and currency typed, saved as a main account → one ACC_A row.
     <Theory>
     <InlineData(0, "7")>
-    <InlineData(1, "8", Skip:="FrmANE01.vb:157 'If IsChanged Then CmdSave.Enabled = NewEdit : Else : CmdSave.Enabled = False' compiles to a Save button always disabled (the statement after ': Else :' runs unconditionally); reported to the accounts part")>
+    <InlineData(1, "8")>
     Public Sub AccountCardIsSaved(language As Integer, code As String)
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)

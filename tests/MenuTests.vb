@@ -8,16 +8,10 @@ Public Class MenuTests
     ' Items whose sub-items (one a document type) UnMajeda builds from the company file's ACC_T rows.
     Private Shared ReadOnly DocumentTypes As String() = {"MenuQ2", "MenuQ3", "MenuQ5", "MenuQ6", "MenuQ8", "MenuI11", "MenuI12", "MenuI13", "MenuI20", "MenuI30", "MenuI40", "MenuI51", "MenuI52", "MenuI61", "MenuI62", "MenuI63", "MenuI64", "MenuI71", "MenuI72", "MenuI80"}
 
-    ' Known failures, reported to the parts that own them; the test holds every other item to its screen.
-    Private Shared ReadOnly Pending As New Dictionary(Of String, String) From {
-        {"MenuC2", "FrmCNA2/CNE2.C_Labels reads TConstants02(26..69): fewer texts in POS.sql's Translate rows (IndexOutOfRange)"},
-        {"MenuC1", "Read_TSale adds UnitPrice1/2(3..19), Nothing: the templates 0ACC_T1/0ACC_T2 in POS.sql hold price levels 1-2 only"},
-        {"MenuA30", "the same (Read_TSale)"}, {"MenuB1", "the same (Read_TSale)"}, {"MenuB2", "the same (Read_TSale)"},
-        {"MenuB3", "the same (Read_TSale; FrmBNE3.Get_Fields then meets Nothing)"},
-        {"MenuZ501", "the same (Read_TSale)"}, {"MenuZ502", "the same (Read_TSale)"}, {"MenuZ503", "FrmZNA503/ZNE503.C_Labels: fewer texts in POS.sql's Translate rows (IndexOutOfRange)"},
-        {"MenuZ504", "the same (Read_TSale)"}, {"MenuZ505", "the same (Read_TSale)"}}
-    ' The document-type items (DocumentTypes) are pending too while the templates 0ACC_T1/0ACC_T2 in POS.sql
-    ' hold no document types (Number 0 rows): a new file's ACC_T then has none, and UnMajeda builds no sub-item.
+    ' The document-type items are pending (their failures are printed, not asserted) while the templates
+    ' 0ACC_T1/0ACC_T2 in POS.sql hold no document types (Number 0 rows): a new file's ACC_T then has none, and
+    ' UnMajeda builds no sub-item. Items that failed for a reported fault of their own go here too, with the cause.
+    Private Shared ReadOnly Pending As New Dictionary(Of String, String)
 
     Private Shared Iterator Function Leaves(items As ToolStripItemCollection) As IEnumerable(Of ToolStripMenuItem)
         For Each i In items.OfType(Of ToolStripMenuItem)()

@@ -116,8 +116,8 @@ Public Class FrmZNE508
         NumDoc02.Text = ""
         Note02.Text = ""
         If Oky Then
-            Note03.Tag = "" : Note03.BackColor = Color.White
-            Note04.Tag = "" : Note04.BackColor = Color.White
+            Note03.Tag = "255; 255; 255" : Note03.BackColor = Color.White
+            Note04.Tag = "128; 255; 255" : Note04.BackColor = Color.FromArgb(128, 255, 255)
             Note105.Text = ""
             Note106.Text = ""
             Note107.SelectedIndex = -1

@@ -19,6 +19,8 @@ Public Class DataJobsTests
                                                  End Sub
         DialogActions("FrmAN" & Lang() & "01") = Sub(f)
                                                      Ctl(f, "Option1").Checked = True
+                                                     ' a main account: no parent (the list hands on the selected account as parent)
+                                                     Ctl(f, "CodeR").Text = ""
                                                      Ctl(f, "SCode").Text = code
                                                      Ctl(f, "SName").Text = name
                                                      Ctl(f, "Money").SelectedIndex = 0

@@ -220,11 +220,28 @@ Module MdlGeneral
         Next
 
         Dim ID As Integer = Insert_Empty_Row(STable, UUID, Fields)
+        ' An item (Stock_A) gets its Stock_B row too: StockAB joins the two on B_UUID, and the item
+        ' card then fills that row by B_UUID.
+        If UCase(STable) = "STOCK_A" Then Insert_Stock_B(UUID)
 
         If HistoryVer = True And OpenHistory = False Then Save_To_History(STable, "Insert Into " & STable & " (" & Fields_Name & ") Values (" & Fields_Value & ")", "Insert", MasterKey1, MasterKey2, CodeInv, False)
 
         Return ID
     End Function
+
+    Private Sub Insert_Stock_B(ByVal UUID As String)
+        If DatabaseType = 1 Then
+            Using C As New OleDbCommand("Insert Into [Stock_B] ([B_UUID]) Values (?)", If(OpenHistory, His_AccessConnection, AccessConnection))
+                C.Parameters.AddWithValue("?", UUID)
+                C.ExecuteNonQuery()
+            End Using
+        Else
+            Using C As New SqlCommand("Insert Into [Stock_B] ([B_UUID]) Values (@P0)", If(OpenHistory, His_GSQLConnection, GSQLConnection))
+                C.Parameters.AddWithValue("@P0", UUID)
+                C.ExecuteNonQuery()
+            End Using
+        End If
+    End Sub
 
     ' True for a right of a user row (see Add_Empty_Rec); Users' Net flag is the session lock that
     ' Open_Net waits on and stays False.

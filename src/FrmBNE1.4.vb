@@ -12,7 +12,7 @@ Partial Public Class FrmBNE1
     ''' Index does nothing.
     ''' </summary>
     Private Sub Ref(ByVal Index As Integer)
-        ' On Error Resume Next
+        On Error Resume Next
         If Index = 1 Then
             ' The Stock list only gets additions in the loop below, so it is emptied first.
             Stock.Items.Clear()

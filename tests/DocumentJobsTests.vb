@@ -4,47 +4,6 @@
 Public Class DocumentJobsTests
     Inherits JobTest
 
-    ' A key pressed on a control (its KeyDown handlers run, as for a key typed there).
-    Private Shared Sub Key(c As Object, k As Keys)
-        c.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
-    End Sub
-
-    ' MenuA01 → the account list → its "new account" item → the account card: a main account saved, or with a
-    ' parent a part account (the only kind a document takes).
-    Private Shared Sub NewAccount(code As String, name As String, Optional parent As String = "")
-        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
-        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
-                                                     Ctl(f, "NewAC").PerformClick()
-                                                     f.Close()
-                                                 End Sub
-        DialogActions("FrmAN" & Lang() & "01") = Sub(f)
-                                                     Ctl(f, If(parent = "", "Option1", "Option2")).Checked = True
-                                                     Ctl(f, "CodeR").Text = parent
-                                                     Ctl(f, "SCode").Text = code
-                                                     Ctl(f, "SName").Text = name
-                                                     Ctl(f, "Money").SelectedIndex = 0
-                                                     Ctl(f, "CmdSave").PerformClick()
-                                                     Ctl(f, "CmdExit").PerformClick()
-                                                 End Sub
-        Click(Main.MenuA01)
-        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = @p0", code).Rows.Count > 0), "account " & code & " not saved")
-        CloseScreens()
-    End Sub
-
-    ' A grid cell typed into as a user does: F2 opens the cell's editor (Text1), Enter writes it back.
-    Private Shared Sub TypeCell(card As Form, col As Integer, row As Integer, value As String)
-        Dim g As DataGridView = Ctl(card, "DG")
-        g.CurrentCell = g(col, row)
-        Key(g, Keys.F2)
-        Dim t As TextBox = Ctl(card, "Text1")
-        t.Text = value
-        Key(t, Keys.Enter)
-    End Sub
-
-    Private Function Report() As String
-        Return "screens: " & String.Join(",", Seen.Select(Function(f) f.Name)) & "; messages: " & String.Join(" / ", Messages) & "; errors: " & String.Join(" / ", Errors.Select(Function(e) e.Message & " " & e.StackTrace?.Split(ChrW(10)).FirstOrDefault(Function(l) l.Contains("ACCOUNT."))))
-    End Function
-
     ' MenuZ509 (FrmZNA509/FrmZNE509): a cash-voucher type (code 39) with its shortcuts, names and default colours →
     ' MenuQ2 lists it → its list (FrmQAA2/FrmQAE2) → New → the voucher card (FrmQNA2/FrmQNE2): a cash account,
     ' one line with another account and an amount, posted → saved: one ACC_D header, its ACC_E lines, the line

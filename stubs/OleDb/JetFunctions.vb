@@ -1,5 +1,5 @@
 ' Stand-in for the Jet engine's built-in SQL functions that SQLite lacks (part of the Jet stand-in,
-' see JetSql.vb): DateAdd, Year, Month, Day, Date() and Now() on dates held as text.
+' see JetSql.vb): DateAdd, Year, Month, Day, Date() and Now() on dates held as text, and Val.
 Imports System.Globalization
 Imports Mono.Data.Sqlite
 
@@ -77,6 +77,16 @@ Namespace Global.System.Data.OleDb
         Inherits SqliteFunction
         Public Overrides Function Invoke(ByVal Args() As Object) As Object
             Return JetSql.DateText(Date.Now)
+        End Function
+    End Class
+
+    ''' <summary>Val(text): the number the text begins with (spaces skipped), 0 when it begins with none.</summary>
+    <SqliteFunction(Name:="Val", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetVal
+        Inherits SqliteFunction
+        Public Overrides Function Invoke(ByVal Args() As Object) As Object
+            If Args(0) Is Nothing OrElse TypeOf Args(0) Is DBNull Then Return DBNull.Value
+            Return Microsoft.VisualBasic.Conversion.Val(Convert.ToString(Args(0), CultureInfo.InvariantCulture))
         End Function
     End Class
 

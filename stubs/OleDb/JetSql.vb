@@ -105,7 +105,7 @@ Namespace Global.System.Data.OleDb
             SyncLock Sync
                 If Registered Then Exit Sub
                 Registered = True
-                For Each T As Type In {GetType(JetDateAdd), GetType(JetYear), GetType(JetMonth), GetType(JetDay), GetType(JetToday), GetType(JetNowTime)}
+                For Each T As Type In {GetType(JetDateAdd), GetType(JetYear), GetType(JetMonth), GetType(JetDay), GetType(JetToday), GetType(JetNowTime), GetType(JetVal)}
                     SqliteFunction.RegisterFunction(T)
                 Next
             End SyncLock
@@ -326,6 +326,10 @@ Namespace Global.System.Data.OleDb
                                End If
                                Return Nothing
                            End Function
+            ' CREATE TABLE / ALTER TABLE: a Yes/No column that an insert leaves out is False, as in Jet
+            Dim First As Integer = NextToken(L, -1)
+            Dim IsDdl As Boolean = First >= 0 AndAlso (Word(L(First), "Create") OrElse Word(L(First), "Alter")) AndAlso
+                                   NextToken(L, First) > 0 AndAlso Word(L(NextToken(L, First)), "Table")
             ' LIMIT clauses owed at a bracket depth (TOP n)
             Dim Limits As New Dictionary(Of Integer, String)
             Dim Depth As Integer = 0
@@ -348,6 +352,15 @@ Namespace Global.System.Data.OleDb
                     If InValues AndAlso Depth = ValuesDepth Then ValueIndex += 1
                 ElseIf Word(T, "Values") Then
                     InValues = True : ValuesDepth = Depth + 1 : ValueIndex = 0
+                ElseIf IsDdl AndAlso (Word(T, "bit") OrElse Word(T, "YesNo") OrElse Word(T, "Logical")) AndAlso PrevToken(L, I) >= 0 AndAlso IsName(L(PrevToken(L, I))) Then
+                    Dim K As Integer = NextToken(L, I), Level As Integer = 0, HasDefault As Boolean
+                    While K > 0 AndAlso Not (Level = 0 AndAlso (L(K) = "," OrElse L(K) = ")"))
+                        If L(K) = "(" Then Level += 1
+                        If L(K) = ")" Then Level -= 1
+                        If Word(L(K), "Default") Then HasDefault = True
+                        K = NextToken(L, K)
+                    End While
+                    If Not HasDefault Then T &= " DEFAULT 0"
                 ElseIf C = "'"c Then
                     ' text put into or compared with a date or Yes/No column is stored as Jet would
                     Dim Want As Type = If(Cn Is Nothing, Nothing, TypeOfName(TargetOf(I)))
@@ -435,6 +448,53 @@ Namespace Global.System.Data.OleDb
             Next
             R.Text = Sb.ToString()
             Return R
+        End Function
+
+        ''' <summary>The names Jet gives the columns of a result: a name that more than one column has is
+        ''' given as Table.Column (the table's alias where the statement gives it one); the others stay as
+        ''' they are.</summary>
+        Public Shared Function ColumnNames(ByVal R As SqliteDataReader, ByVal Cn As SqliteConnection, ByVal Sql As String) As String()
+            Dim Names(R.FieldCount - 1) As String
+            For I As Integer = 0 To Names.Length - 1
+                Names(I) = R.GetName(I)
+            Next
+            Dim Clash As List(Of String) = Names.GroupBy(Function(N) N, StringComparer.OrdinalIgnoreCase).Where(Function(G) G.Count() > 1).Select(Function(G) G.Key).ToList()
+            If Clash.Count = 0 Then Return Names
+            Dim Info As DataTable = Nothing
+            Try : Info = R.GetSchemaTable() : Catch : End Try
+            ' the tables of FROM and JOIN in order: {table, name to give (alias or table)}
+            Dim Sources As New List(Of String())
+            Dim L As List(Of String) = Tokens(If(Sql, ""))
+            For K As Integer = 0 To L.Count - 1
+                If Not (Word(L(K), "From") OrElse Word(L(K), "Join")) Then Continue For
+                Dim Nx As Integer = NextToken(L, K)
+                While Nx > 0 AndAlso L(Nx) = "(" : Nx = NextToken(L, Nx) : End While
+                If Nx < 0 OrElse Not IsName(L(Nx)) Then Continue For
+                Dim Tb As String = L(Nx).Trim("["c, "]"c), Shown As String = Tb
+                Dim A As Integer = NextToken(L, Nx)
+                If A > 0 AndAlso Word(L(A), "As") Then A = NextToken(L, A)
+                If A > 0 AndAlso IsName(L(A)) AndAlso Not {"inner", "left", "right", "outer", "cross", "join", "where", "order", "group", "having", "union", "limit"}.Contains(Bare(L(A))) Then Shown = L(A).Trim("["c, "]"c)
+                Sources.Add({Tb, Shown})
+            Next
+            Dim Cols As Dictionary(Of String, Dictionary(Of String, Type)) = Schema(Cn)
+            For Each N As String In Clash
+                Dim At As List(Of Integer) = Enumerable.Range(0, Names.Length).Where(Function(I) String.Equals(Names(I), N, StringComparison.OrdinalIgnoreCase)).ToList()
+                ' the sources that have such a column, in the order SELECT * lists them
+                Dim Having As List(Of String()) = Sources.Where(Function(S) Cols.ContainsKey(S(0).ToLowerInvariant()) AndAlso Cols(S(0).ToLowerInvariant()).ContainsKey(N.ToLowerInvariant())).ToList()
+                For J As Integer = 0 To At.Count - 1
+                    Dim Base As String = ""
+                    If Info IsNot Nothing AndAlso At(J) < Info.Rows.Count AndAlso Info.Columns.Contains("BaseTableName") Then Base = Convert.ToString(Info.Rows(At(J))("BaseTableName"))
+                    Dim Named As List(Of String()) = Sources.Where(Function(S) String.Equals(S(0), Base, StringComparison.OrdinalIgnoreCase)).ToList()
+                    If Named.Count = 1 Then
+                        Names(At(J)) = Named(0)(1) & "." & Names(At(J))
+                    ElseIf Having.Count = At.Count Then
+                        Names(At(J)) = Having(J)(1) & "." & Names(At(J))
+                    ElseIf Base <> "" Then
+                        Names(At(J)) = Base & "." & Names(At(J))
+                    End If
+                Next
+            Next
+            Return Names
         End Function
 
         ''' <summary>The table name of "SELECT ... FROM t ..." (for the command builder and ADODB updates).</summary>

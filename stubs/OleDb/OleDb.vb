@@ -550,12 +550,14 @@ Namespace Global.System.Data.OleDb
         Private ReadOnly R As SqliteDataReader
         Private ReadOnly CloseCn As OleDbConnection
         Private ReadOnly Types() As Type
+        Private ReadOnly Names() As String
         Private Closed As Boolean
 
         Friend Sub New(ByVal Command As SqliteCommand, ByVal Reader As SqliteDataReader, ByVal CloseConnection As OleDbConnection)
             Cm = Command
             R = Reader
             CloseCn = CloseConnection
+            Names = JetSql.ColumnNames(R, Command.Connection, Command.CommandText)
             ReDim Types(R.FieldCount - 1)
             For I As Integer = 0 To R.FieldCount - 1
                 Types(I) = JetSql.TypeOfDeclared(R.GetDataTypeName(I))
@@ -636,12 +638,12 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Overrides Function GetName(ByVal Ordinal As Integer) As String
-            Return R.GetName(Ordinal)
+            Return Names(Ordinal)
         End Function
 
         Public Overrides Function GetOrdinal(ByVal Name As String) As Integer
             For I As Integer = 0 To Types.Length - 1
-                If String.Equals(R.GetName(I), Name, StringComparison.OrdinalIgnoreCase) Then Return I
+                If String.Equals(Names(I), Name, StringComparison.OrdinalIgnoreCase) Then Return I
             Next
             Throw New IndexOutOfRangeException(Name)
         End Function
@@ -748,6 +750,7 @@ Namespace Global.System.Data.OleDb
             If Dt IsNot Nothing AndAlso Dt.Columns.Contains("DataType") Then
                 For I As Integer = 0 To Math.Min(Dt.Rows.Count, Types.Length) - 1
                     Dt.Rows(I)("DataType") = Types(I)
+                    If Dt.Columns.Contains("ColumnName") Then Dt.Rows(I)("ColumnName") = Names(I)
                 Next
             End If
             Return Dt

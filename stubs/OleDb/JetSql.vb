@@ -481,16 +481,16 @@ Namespace Global.System.Data.OleDb
                 Dim At As List(Of Integer) = Enumerable.Range(0, Names.Length).Where(Function(I) String.Equals(Names(I), N, StringComparison.OrdinalIgnoreCase)).ToList()
                 ' the sources that have such a column, in the order SELECT * lists them
                 Dim Having As List(Of String()) = Sources.Where(Function(S) Cols.ContainsKey(S(0).ToLowerInvariant()) AndAlso Cols(S(0).ToLowerInvariant()).ContainsKey(N.ToLowerInvariant())).ToList()
+                ' the table SQLite gives each (a view's column gives the table under the view)
+                Dim Bases As List(Of String) = At.Select(Function(I) If(Info IsNot Nothing AndAlso I < Info.Rows.Count AndAlso Info.Columns.Contains("BaseTableName"), Convert.ToString(Info.Rows(I)("BaseTableName")), "")).ToList()
+                Dim ByBase As List(Of List(Of String())) = Bases.Select(Function(B) Sources.Where(Function(S) String.Equals(S(0), B, StringComparison.OrdinalIgnoreCase)).ToList()).ToList()
                 For J As Integer = 0 To At.Count - 1
-                    Dim Base As String = ""
-                    If Info IsNot Nothing AndAlso At(J) < Info.Rows.Count AndAlso Info.Columns.Contains("BaseTableName") Then Base = Convert.ToString(Info.Rows(At(J))("BaseTableName"))
-                    Dim Named As List(Of String()) = Sources.Where(Function(S) String.Equals(S(0), Base, StringComparison.OrdinalIgnoreCase)).ToList()
-                    If Named.Count = 1 Then
-                        Names(At(J)) = Named(0)(1) & "." & Names(At(J))
+                    If ByBase.All(Function(X) X.Count = 1) AndAlso ByBase.Select(Function(X) X(0)(1)).Distinct(StringComparer.OrdinalIgnoreCase).Count() = At.Count Then
+                        Names(At(J)) = ByBase(J)(0)(1) & "." & Names(At(J))
                     ElseIf Having.Count = At.Count Then
                         Names(At(J)) = Having(J)(1) & "." & Names(At(J))
-                    ElseIf Base <> "" Then
-                        Names(At(J)) = Base & "." & Names(At(J))
+                    ElseIf Bases(J) <> "" Then
+                        Names(At(J)) = Bases(J) & "." & Names(At(J))
                     End If
                 Next
             Next

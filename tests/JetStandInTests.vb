@@ -1,0 +1,151 @@
+' Jobs that rest on what the Access (Jet) engine does and its stand-in must do too: a join's clashing columns named
+' Table.Column (MenuA12), Yes/No columns of tables made at run time defaulting to False (MenuA45), Val in SQL
+' (MenuE4 from attendance), and the backup and export templates (MenuF6, MenuF7, MenuF8).
+Public Class JetStandInTests
+    Inherits JobTest
+
+    Private Const Centre As String = "921", Acct As String = "9201", Worker As String = "922"
+
+    Private Shared Function Currency() As String
+        Return Rows(CompanyPath, "SELECT [Money] FROM [ACC_Y] ORDER BY [Number] LIMIT 1").Rows(0)(0).ToString()
+    End Function
+
+    ' The account (through its card), a cost centre and two posted entries on them: 100 debit on the 10th of March,
+    ' 30 credit on the 20th. (The entries are written as a posted voucher leaves them: an ACC_D header, an ACC_E line.)
+    Private Shared Sub Movements()
+        NewAccount(Acct, "H2 Account")
+        Dim money = Currency()
+        Rows(CompanyPath, "DELETE FROM [ACC_B] WHERE [Code] = @p0", Centre)
+        Rows(CompanyPath, "INSERT INTO [ACC_B] ([Code], [Name], [CodeR], [NoName], [Money], [FRased], [Allow], [SP], [Addr6], [Mos], [UserName], [LastDate], [UUID]) VALUES (@p0, 'H2 Centre', '', 0, @p1, 0, 0, 0, '', 0, '', '2026-03-01 00:00:00', 'H2-C')", Centre, money)
+        Rows(CompanyPath, "DELETE FROM [ACC_E] WHERE [E_UUID] LIKE 'H2-D%'")
+        Rows(CompanyPath, "DELETE FROM [ACC_D] WHERE [UUID] LIKE 'H2-D%'")
+        For Each m In {New With {.Id = "H2-D1", .Day = "2026-03-10 00:00:00", .Maden = 100, .Daen = 0}, New With {.Id = "H2-D2", .Day = "2026-03-20 00:00:00", .Maden = 0, .Daen = 30}}
+            Rows(CompanyPath, "INSERT INTO [ACC_D] ([Date], [NumB], [NumRec], [NumInv], [Code], [NoInv], [NoInvE], [Maden], [Daen], [Money], [RMoney], [SolM], [CodeD], [NameD], [Note], [SP], [Audit], [Send], [UserName], [LastDate], [UUID]) " &
+                 "VALUES (@p0, 1, '', 1, 1, 'H2V', 'H2V', @p1, @p2, @p3, '', 1, '', '', '', 0, 0, 1, '', @p0, @p4)", m.Day, m.Maden, m.Daen, money, m.Id)
+            Rows(CompanyPath, "INSERT INTO [ACC_E] ([E_UUID], [Num], [Money], [RMoney], [SolM], [Code], [Name], [Maden], [Daen], [Note], [CCode], [Date]) " &
+                 "VALUES (@p0, 1, @p1, '', 1, @p2, 'H2 Acct', @p3, @p4, '', @p5, @p6)", m.Id, money, Acct, m.Maden, m.Daen, Centre, m.Day)
+        Next
+    End Sub
+
+    ' The staging table the report screen shows (Temp\Temp.mdb), read while that screen is open.
+    Private Shared Function Staged(sql As String) As DataTable
+        Return Rows(DataFile("Temp/Temp.mdb"), sql.Replace("TTi", "[" & ACCOUNT.MdlConnection.TTi & "]"))
+    End Function
+
+    ' MenuA12 (FrmAAA12/FrmAAE12): the cost centre's statement for March → FrmANA12 lists both entries with the
+    ' balance running 100, then 70, each linked to its voucher (code 1).
+    <Fact>
+    Public Sub CostCentreStatementRunsTheBalance()
+        SignedIn()
+        Movements()
+        Dim lines As DataTable = Nothing
+        DialogActions("FrmAA" & Lang() & "12") = Sub(f)
+                                                     Ctl(f, "SCode").Text = Centre
+                                                     Ctl(f, "FDate").Value = #3/1/2026# : Ctl(f, "TDate").Value = #3/31/2026#
+                                                     Ctl(f, "CmdOk").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmAN" & Lang() & "12") = Sub(f)
+                                                     lines = Staged("SELECT [Code], [NumInv], [Maden], [Daen], [Rased] FROM TTi ORDER BY [Number]")
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuA12)
+        CloseScreens()
+        Assert.True(lines IsNot Nothing, "no statement; " & Report())
+        Assert.Equal(2, lines.Rows.Count)
+        Assert.Equal({100.0, 70.0}, lines.Rows.Cast(Of DataRow).Select(Function(r) Val(r("Rased").ToString())).ToArray())
+        Assert.Equal({"1", "1"}, lines.Rows.Cast(Of DataRow).Select(Function(r) r("Code").ToString()).ToArray())
+        Assert.Equal("H2-D2", lines.Rows(1)("NumInv").ToString())
+    End Sub
+
+    ' MenuA45 (FrmAAA45/FrmAAE45): accounts and their last movement → FrmANA45 lists the account with the entry of
+    ' the 20th (30 credit).
+    <Fact>
+    Public Sub AccountsListTheirLastMovement()
+        SignedIn()
+        Movements()
+        Dim lines As DataTable = Nothing
+        DialogActions("FrmAA" & Lang() & "45") = Sub(f)
+                                                     Ctl(f, "Code1").Text = Acct : Ctl(f, "Code2").Text = Acct
+                                                     Ctl(f, "CmdOk").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmAN" & Lang() & "45") = Sub(f)
+                                                     lines = Staged("SELECT [CodeA], [Date], [Maden], [Daen], [NumInv] FROM TTi")
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuA45)
+        CloseScreens()
+        Assert.True(lines IsNot Nothing, "no list; " & Report())
+        Assert.Equal(1, lines.Rows.Count)
+        Assert.Equal(Acct, lines.Rows(0)("CodeA").ToString())
+        Assert.Equal("H2-D2", lines.Rows(0)("NumInv").ToString())
+        Assert.Equal(30.0, Val(lines.Rows(0)("Daen").ToString()))
+    End Sub
+
+    ' The program's save dialog (FrmMain.SaveFileDialog1) answered as a user does: the file name typed, then Save.
+    ' Its form is the dialog's own for the whole run, so it is kept from the disposal of closed screens.
+    Private Shared Sub SaveAs(file As String)
+        AnyForm = Sub(f)
+                      AnyForm = Nothing
+                      Const fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                      Dim d = Main.SaveFileDialog1
+                      CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = file
+                      CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
+                      Seen.Remove(f)
+                  End Sub
+    End Sub
+
+    ' MenuF6: a copy to an Access file (from the Backup.dat template) → the file holds the company's accounts.
+    <Fact>
+    Public Sub CopyToAccessFileHoldsTheRows()
+        SignedIn()
+        Movements()
+        Dim file = Path.Combine(Path.GetTempPath(), "H2copy.MDB")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        SaveAs(file)
+        Click(Main.MenuF6)
+        Assert.True(IO.File.Exists(file), "no copy; " & Report())
+        Assert.Equal(1, Rows(file, "SELECT * FROM [ACC_A] WHERE [Code] = @p0", Acct).Rows.Count)
+        Assert.Equal(2, Rows(file, "SELECT * FROM [ACC_E] WHERE [E_UUID] LIKE 'H2-D%'").Rows.Count)
+    End Sub
+
+    ' MenuF8: a copy to a SQLite file (from the Backup.db template) → the file holds the company's accounts.
+    <Fact>
+    Public Sub CopyToSqliteFileHoldsTheRows()
+        SignedIn()
+        Movements()
+        Dim file = Path.Combine(Path.GetTempPath(), "H2copy.db")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        SaveAs(file)
+        Click(Main.MenuF8)
+        Assert.True(IO.File.Exists(file), "no copy; " & Report())
+        Assert.Equal(1, Rows(file, "SELECT * FROM [ACC_A] WHERE [Code] = @p0", Acct).Rows.Count)
+        Assert.True(Rows(file, "SELECT * FROM [ACC_D] WHERE [UUID] LIKE 'H2-D%'").Rows.Count = 2, Report())
+    End Sub
+
+    ' MenuF7 → FrmImpA2/FrmImpE2, export tab, Save (CmdExport12): the accounts exported to an Access file.
+    <Fact>
+    Public Sub ExportToFileWritesTheAccounts()
+        SignedIn()
+        Movements()
+        Dim file = Path.Combine(Path.GetTempPath(), "H2export.MDB")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim tabs As Boolean
+        DialogActions("FrmImp" & Lang() & "2") = Sub(f)
+                                                     ' the export tab (the one that holds the Save button)
+                                                     Dim b As Control = Ctl(f, "CmdExport12"), p As Control = b.Parent
+                                                     While Not TypeOf p Is TabPage : p = p.Parent : End While
+                                                     CType(Ctl(f, "TabControl1"), TabControl).SelectedTab = CType(p, TabPage)
+                                                     Ctl(f, "CheckBox41").Checked = True
+                                                     SaveAs(file)
+                                                     Ctl(f, "CmdExport12").PerformClick()
+                                                     tabs = Ctl(f, "TabControl1").Enabled
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(Main.MenuF7)
+        Assert.True(IO.File.Exists(file), "no export; " & Report())
+        Assert.True(tabs)
+        Assert.Equal(1, Rows(file, "SELECT * FROM [ACC_A] WHERE [Code] = @p0", Acct).Rows.Count)
+    End Sub
+End Class

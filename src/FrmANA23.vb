@@ -364,9 +364,8 @@ Public Class FrmANA23
             Dim Book As New FrmAAA11
             DG.Focus()
 
-            ' Column 1 is the first field after the hidden UUID, and its value is passed on as
-            ' tCode.
-            tCode = DG.Item(1, DG.CurrentRow.Index).Value
+            ' Column 6 is the account's code (layout 80), passed on as tCode.
+            tCode = DG.Item(6, DG.CurrentRow.Index).Value
             If Users_Check(10) Then
                 Book.Show(Me)
             Else

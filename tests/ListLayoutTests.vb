@@ -7,8 +7,8 @@ Public Class ListLayoutTests
     ' branch, as the invoice cards save it; its UUID.
     Private Shared Function NewDocument(codeInv As Integer, num As String) As String
         Dim uuid = "H4-" & codeInv & "-" & Guid.NewGuid().ToString("N")
-        Rows(CompanyPath, "INSERT INTO [Stock_F] ([UUID], [Number], [CodeInv], [NoInv], [NoInvE], [NumB], [NumInv], [NumOrder], [Date], [Code], [Name], [CCode], [Customer], [Note], [SalesMan], [TPay], [TPayE], [Total], [SolNet], [SolRet], [SolM], [Money], [Audit], [SP], [Send]) " &
-             "VALUES (@p0, 0, @p1, '', '', 1, @p2, '', @p3, '94', 'H4 customer', '', '', '', '', '', @p4, 10, 10, 0, 1, '', 0, 0, 0)",
+        Rows(CompanyPath, "INSERT INTO [Stock_F] ([UUID], [CodeInv], [NoInv], [NoInvE], [NumB], [NumInv], [NumOrder], [Date], [Code], [Name], [CCode], [Customer], [Note], [SalesMan], [TPay], [TPayE], [Total], [SolNet], [SolRet], [SolM], [Money], [Audit], [SP], [Send]) " &
+             "VALUES (@p0, @p1, '', '', 1, @p2, '', @p3, '94', 'H4 customer', '', '', '', '', '', @p4, 10, 10, 0, 1, '', 0, 0, 0)",
              uuid, codeInv, num, Date.Today.ToString("yyyy-MM-dd 00:00:00"), ACCOUNT.MdlConnection.Users_PartName)
         Return uuid
     End Function
@@ -22,6 +22,137 @@ Public Class ListLayoutTests
         Dim frm = CType(Activator.CreateInstance(GetType(ACCOUNT.FrmMain).Assembly.GetType("ACCOUNT." & name)), Form)
         frm.ShowDialog(Main)
         Pump(200)
+    End Sub
+
+    ' An item (test data H4) in group "H4 group", unit "pc", with nowQty of it on hand.
+    Private Shared Sub NewItem(code As String, nowQty As Double)
+        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [Code] = @p0", code)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        Dim uuid = "H4-" & code
+        Rows(CompanyPath, "INSERT INTO [Stock_A] ([Code], [NameA], [NameE], [GCode], [SGroup], [Quality], [Mensure], [Color], [Type1], [Type2], [NoTK], [Note], [SSelect], [NumNow1], [NumType], [Sale01], [Pur01], [SolRet], [Gather], [DefType], [SP], [UUID]) " &
+             "VALUES (@p0, @p1, @p1, '', 'H4 group', '', '', '', 'pc', '', '', '', '', @p2, 1, 5, 3, 4, 0, 0, 0, @p3)", code, "H4 item " & code, nowQty, uuid)
+        Rows(CompanyPath, "INSERT INTO [Stock_B] ([B_UUID], [Code], [Stock], [Mensure], [Color], [NumNow1]) VALUES (@p0, @p1, 'Main store', '', '', 0)", uuid, code)
+    End Sub
+
+    ' A posted sales invoice (type 1) to customer account 94 of qty of each item at 5, cost 3.
+    Private Shared Function NewSale(qty As Double, ParamArray items() As String) As String
+        Dim uuid = NewDocument(1, "941")
+        Rows(CompanyPath, "UPDATE [Stock_F] SET [Total] = @p1, [SolNet] = @p1, [SolH] = 0, [SolOther] = 0, [MVAT] = 0, [RMoney] = '000000000', [Send] = 1 WHERE [UUID] = @p0", uuid, qty * 5 * items.Length)
+        For Each code In items
+            Rows(CompanyPath, "INSERT INTO [Stock_G] ([G_UUID], [Num], [Stock], [SGroup], [Code], [Name], [Serial], [Note], [Mensure], [Color], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]) " &
+                 "VALUES (@p0, 0, 'Main store', 'H4 group', @p1, @p2, '', '', '', '', 'pc', '', 0, 0, @p3, 5, @p4, 0, 3, 0)", uuid, code, "H4 item " & code, qty, qty * 5)
+        Next
+        Return uuid
+    End Function
+
+    Private Shared Sub DropSale(uuid As String)
+        For Each code In Rows(CompanyPath, "SELECT [Code] FROM [Stock_G] WHERE [G_UUID] = @p0", uuid).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToList()
+            Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [Code] = @p0", code)
+            Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        Next
+        Rows(CompanyPath, "DELETE FROM [Stock_G] WHERE [G_UUID] = @p0", uuid)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = @p0", uuid)
+    End Sub
+
+    ' The grid's rows as field name → value (by the column's data field).
+    Private Shared Function GridRows(f As Form) As List(Of Dictionary(Of String, String))
+        Dim g As DataGridView = Ctl(f, "DG")
+        Return g.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(
+            Function(r) g.Columns.Cast(Of DataGridViewColumn).ToDictionary(Function(c) c.DataPropertyName & "#" & c.Index, Function(c) CStr(If(r.Cells(c.Index).Value, "").ToString()))).ToList()
+    End Function
+
+    Private Shared Function Cell(row As Dictionary(Of String, String), field As String) As String
+        Return row.First(Function(kv) kv.Key.StartsWith(field & "#", StringComparison.OrdinalIgnoreCase)).Value
+    End Function
+
+    ' MenuB51 (FrmBAA51/FrmBAE51), the items list: an item's current quantity is its stock on hand, under its
+    ' own caption; the profit column is captioned as profit, not cost.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ItemListShowsStockOnHand(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "94" & language & "1"
+        NewItem(code, 7)
+        Dim qty As String = Nothing, profitCaption As String = Nothing, qtyCaption As String = Nothing
+        DialogActions("FrmBA" & Lang() & "51") = Sub(f)
+                                                     Dim g As DataGridView = Ctl(f, "DG")
+                                                     Dim r = GridRows(f).FirstOrDefault(Function(x) Cell(x, "Code") = code)
+                                                     If r IsNot Nothing Then qty = Cell(r, "NumNow1")
+                                                     qtyCaption = g.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = "NumNow1").HeaderText
+                                                     profitCaption = g.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = "SolRet").HeaderText
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuB51)
+        CloseScreens()
+        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [Code] = @p0", code)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        Assert.True(qty IsNot Nothing, "item not listed; " & Report())
+        Assert.Equal(7.0, Val(qty))
+        Assert.Equal(If(language = 0, "الكمية الحالية", "Current Qty"), qtyCaption)
+        Assert.Equal(If(language = 0, "الربح", "Profit"), profitCaption)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB42 (FrmBAA42/FrmBAE42) sales by document and group, MenuB43 (FrmBAA43/FrmBAE43) by document: a sale of
+    ' 2 × 5 at cost 3 shows its total 10 and its profit 4 in the totals bar.
+    <Theory>
+    <InlineData("42", 0)>
+    <InlineData("43", 1)>
+    Public Sub SalesReportsShowTheirTotals(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "94" & menu
+        NewItem(code, 0)
+        Dim sale = NewSale(2, code)
+        Dim sales As String = Nothing, profit As String = Nothing
+        DialogActions("FrmBA" & Lang() & menu) = Sub(f)
+                                                     sales = CType(Ctl(f, "Sum2"), ToolStripItem).Text
+                                                     profit = CType(Ctl(f, "SumRet"), ToolStripItem).Text
+                                                     f.Close()
+                                                 End Sub
+        Click(CType(Ctl(Main, "MenuB" & menu), ToolStripItem))
+        CloseScreens()
+        DropSale(sale)
+        Assert.True(sales IsNot Nothing, Report())
+        Assert.True(sales.EndsWith(": " & Format(10, ACCOUNT.MdlConnection.Users_Format)), sales & " " & Report())
+        Assert.EndsWith(": " & Format(4, ACCOUNT.MdlConnection.Users_Format), profit)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB65 (FrmBAA65/FrmBAE65) groups by customer, MenuB66 (FrmBAA66/FrmBAE66) customers by group: one row for
+    ' the customer's group holding both items bought (3 + 2), naming no single item; the customer's code where
+    ' the card button (P03) reads it, the group where P11 reads it (B65).
+    <Theory>
+    <InlineData("65", 0)>
+    <InlineData("66", 1)>
+    Public Sub GroupCustomerReportsAddUpTheGroup(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim a = "94" & menu & "1", b = "94" & menu & "2"
+        NewItem(a, 0) : NewItem(b, 0)
+        Dim s1 = NewSale(3, a), s2 = NewSale(2, b)
+        Dim rows As List(Of Dictionary(Of String, String)) = Nothing, fields As List(Of String) = Nothing
+        Dim codeAt As String = Nothing, groupAt As String = Nothing
+        DialogActions("FrmBA" & Lang() & menu) = Sub(f)
+                                                     Dim g As DataGridView = Ctl(f, "DG")
+                                                     rows = GridRows(f).Where(Function(x) Cell(x, "Code") = "94").ToList()
+                                                     fields = g.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.DataPropertyName).ToList()
+                                                     Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(If(menu = "65", 12, 1)).Value & "") = "94")
+                                                     If r IsNot Nothing Then codeAt = "94" : groupAt = CStr(r.Cells(If(menu = "65", 2, 3)).Value & "")
+                                                     f.Close()
+                                                 End Sub
+        Click(CType(Ctl(Main, "MenuB" & menu), ToolStripItem))
+        CloseScreens()
+        DropSale(s1) : DropSale(s2)
+        Assert.True(rows IsNot Nothing AndAlso rows.Count = 1, If(rows Is Nothing, "", rows.Count & " rows; ") & Report())
+        Assert.Equal(5.0, Val(Cell(rows(0), "Qty1")))
+        Assert.DoesNotContain("G_Code", fields)
+        Assert.DoesNotContain("NameA", fields)
+        Assert.Equal("94", codeAt)
+        Assert.Equal("H4 group", groupAt)
+        Assert.Empty(Errors)
     End Sub
 
     ' MenuI51/I52 (FrmSAA50/FrmSAE50), MenuI62 (FrmSAA61/FrmSAE61), MenuI63/I64 (FrmSAA63/FrmSAE63): a document

@@ -131,12 +131,14 @@ Public Class FrmCNA3
             MsgBox(LMessage(80), vbExclamation + vbOKOnly + vbRightAlign + vbMsgBoxRtlReading, STitle)
             SCode.Focus()
             Ok = False
+            Close_Net()
             Exit Sub
         End If
         If SName.Text = "" Then
             MsgBox(LMessage(81), vbExclamation + vbOKOnly + vbRightAlign + vbMsgBoxRtlReading, STitle)
             SName.Focus()
             Ok = False
+            Close_Net()
             Exit Sub
         End If
         Is_Older()
@@ -172,7 +174,6 @@ Public Class FrmCNA3
             MsgBox(LMessage(82), vbExclamation + vbOKOnly + vbRightAlign + vbMsgBoxRtlReading, STitle)
             SCode.Focus()
             Ok = False
-            Exit Sub
         End If
         Close_Net()
     End Sub

@@ -144,11 +144,11 @@ Public Class FrmCNE3
         If UserName.Checked Then gStr = "X"
 
         If SCode.Text = "" Then
-            MsgBox(LMessage(80), MsgBoxStyle.Exclamation, STitle) : SCode.Focus() : Ok = False : Exit Sub
+            MsgBox(LMessage(80), MsgBoxStyle.Exclamation, STitle) : SCode.Focus() : Ok = False : Close_Net() : Exit Sub
         End If
 
         If SName.Text = "" Then
-            MsgBox(LMessage(81), MsgBoxStyle.Exclamation, STitle) : SName.Focus() : Ok = False : Exit Sub
+            MsgBox(LMessage(81), MsgBoxStyle.Exclamation, STitle) : SName.Focus() : Ok = False : Close_Net() : Exit Sub
         End If
 
         Is_Older()

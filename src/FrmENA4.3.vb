@@ -85,8 +85,8 @@ Partial Public Class FrmENA4
 
         ' Both account codes are required, because every line's voucher pair debits Code1 and
         ' falls back to Code2 for the credit.
-        If NumCode1 = "" Then MsgBox(LMessage(119), MsgBoxStyle.Exclamation, STitle) : Code1.Focus() : Ok = False : Exit Sub
-        If NumCode2 = "" Then MsgBox(LMessage(120), MsgBoxStyle.Exclamation, STitle) : Code2.Focus() : Ok = False : Exit Sub
+        If NumCode1 = "" Then MsgBox(LMessage(119), MsgBoxStyle.Exclamation, STitle) : Code1.Focus() : Ok = False : Close_Net() : Exit Sub
+        If NumCode2 = "" Then MsgBox(LMessage(120), MsgBoxStyle.Exclamation, STitle) : Code2.Focus() : Ok = False : Close_Net() : Exit Sub
         Call SS_Save()
         Is_Save(26) = True
         DG.Focus()

@@ -147,7 +147,7 @@ Partial Public Class FrmReceiptA
         Me.Close()
     End Sub
 
-    Private Sub Me_Load(sender As Object, e As EventArgs)
+    Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Any failing statement below is skipped and loading continues. For example, a stored font
         ' index outside a combo's item list, or a logo file that cannot be loaded, leaves that
         ' control as it was.

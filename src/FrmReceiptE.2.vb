@@ -153,7 +153,7 @@ Partial Public Class FrmReceiptE
     End Sub
 
 #End Region
-    Private Sub Me_Load(sender As Object, e As EventArgs)
+    Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Any failing line is skipped and loading continues with the rest. One example is a font
         ' index outside a combo box's item range.
         On Error Resume Next

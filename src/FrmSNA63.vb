@@ -43,9 +43,9 @@ Partial Public Class FrmSNA63
     ''' </summary>
     Private MenuType As Byte
     Private Id_Number As ListBox
-    Private Width_List As ListBox
-    Private Serial_List As ListBox
-    Private Caption_List As ListBox
+    Private Width_List As New ListBox
+    Private Serial_List As New ListBox
+    Private Caption_List As New ListBox
     Private IsChanged As Boolean
     Private bDoNotEdit As Boolean
     Private Maden As Double

@@ -276,12 +276,12 @@ Partial Module MdlConnection
 
     End Function
     Public Function GetFileName(ByVal FilePath As String) As String
-        ' When there is no dot after the last '\', Substring fails. The error is swallowed and the
+        ' When there is no dot after the last '\' or '/', Substring fails. The error is swallowed and the
         ' function returns Nothing, which is also the result for a Nothing path.
         On Error Resume Next
 
         If FilePath IsNot Nothing Then
-            Dim start As Integer = FilePath.LastIndexOf("\")
+            Dim start As Integer = FilePath.LastIndexOfAny({"\"c, "/"c})
             Dim leng As Integer = FilePath.LastIndexOf(".")
             GetFileName = FilePath.Substring(start + 1, leng - start - 1)
         End If

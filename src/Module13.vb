@@ -6,7 +6,7 @@ Module Module13
 
     Public Function WhatsApp_Message(Numbers As String(), Body As String) As Boolean
         Try
-            Dim hwrequest As HttpWebRequest = WebRequest.Create("https://api.ultramsg.com/" & Users_InstanceID & "/messages/chat")
+            Dim hwrequest As HttpWebRequest = WebRequest.Create(My.Settings.WhatsAppServer & Users_InstanceID & "/messages/chat")
             Dim data = "token=" & Users_Token & "&to=" & ToNumbers(Numbers) & "&body=" & HttpUtility.UrlEncode(Body)
             Dim encoding = New System.Text.UTF8Encoding()
             Dim byteArray As Byte() = encoding.GetBytes(data)
@@ -25,8 +25,8 @@ Module Module13
     Public Function WhatsApp_Pdf_Document(Numbers As String(), FileName As String) As Boolean
         Try
             If WhatsApp_Uploading(FileName) = False Then Return False
-            Dim hwrequest As HttpWebRequest = WebRequest.Create("https://api.ultramsg.com/" & Users_InstanceID & "/messages/document")
-            Dim data = "token=" & Users_Token & "&to=" & ToNumbers(Numbers) & "&filename=" & GetFileName(FileName) & "&document=https://api.ultramsg.com/" & Users_InstanceID & "/media/upload/" & GetFileName(FileName) & "&caption=" & GetFileName(FileName)
+            Dim hwrequest As HttpWebRequest = WebRequest.Create(My.Settings.WhatsAppServer & Users_InstanceID & "/messages/document")
+            Dim data = "token=" & Users_Token & "&to=" & ToNumbers(Numbers) & "&filename=" & GetFileName(FileName) & "&document=" & My.Settings.WhatsAppServer & Users_InstanceID & "/media/upload/" & GetFileName(FileName) & "&caption=" & GetFileName(FileName)
             Dim encoding = New System.Text.UTF8Encoding()
             Dim byteArray As Byte() = encoding.GetBytes(data)
             hwrequest.Method = "POST"
@@ -43,8 +43,8 @@ Module Module13
     Public Function WhatsApp_Image(Numbers As String(), FileName As String) As Boolean
         Try
             If WhatsApp_Uploading(FileName) = False Then Return False
-            Dim hwrequest As HttpWebRequest = WebRequest.Create("https://api.ultramsg.com/" & Users_InstanceID & "/messages/image")
-            Dim data = "token=" & Users_Token & "&to=" & ToNumbers(Numbers) & "&filename=" & GetFileName(FileName) & "&image=https://api.ultramsg.com/" & Users_InstanceID & "/media/upload/" & GetFileName(FileName) & "&caption=" & GetFileName(FileName)
+            Dim hwrequest As HttpWebRequest = WebRequest.Create(My.Settings.WhatsAppServer & Users_InstanceID & "/messages/image")
+            Dim data = "token=" & Users_Token & "&to=" & ToNumbers(Numbers) & "&filename=" & GetFileName(FileName) & "&image=" & My.Settings.WhatsAppServer & Users_InstanceID & "/media/upload/" & GetFileName(FileName) & "&caption=" & GetFileName(FileName)
             Dim encoding = New System.Text.UTF8Encoding()
             Dim byteArray As Byte() = encoding.GetBytes(data)
             hwrequest.Method = "POST"
@@ -64,7 +64,7 @@ Module Module13
             Dim filePath As String = FileName
             Dim bytes As Byte() = File.ReadAllBytes(filePath)
             Dim base64 As String = Convert.ToBase64String(bytes)
-            Dim hwrequest As HttpWebRequest = WebRequest.Create("https://api.ultramsg.com/" & Users_InstanceID & "/messages/document")
+            Dim hwrequest As HttpWebRequest = WebRequest.Create(My.Settings.WhatsAppServer & Users_InstanceID & "/messages/document")
             Dim data = "token=" & Users_Token & "&to=" & ToNumbers(Numbers) & "&document=" & HttpUtility.UrlEncode(base64) & "&filename=" & GetFileName(FileName)
             Dim encoding = New System.Text.UTF8Encoding()
             Dim byteArray As Byte() = encoding.GetBytes(data)
@@ -84,7 +84,7 @@ Module Module13
             Dim filePath As String = FileName
             Dim bytes As Byte() = File.ReadAllBytes(filePath)
             Dim base64 As String = Convert.ToBase64String(bytes)
-            Dim hwrequest As HttpWebRequest = WebRequest.Create("https://api.ultramsg.com/" & Users_InstanceID & "/messages/image")
+            Dim hwrequest As HttpWebRequest = WebRequest.Create(My.Settings.WhatsAppServer & Users_InstanceID & "/messages/image")
             Dim data = "token=" & Users_Token & "&to=" & ToNumbers(Numbers) & "&image=" & HttpUtility.UrlEncode(base64) & "&caption=" & GetFileName(FileName)
             Dim encoding = New System.Text.UTF8Encoding()
             Dim byteArray As Byte() = encoding.GetBytes(data)
@@ -102,7 +102,7 @@ Module Module13
 
     Public Function WhatsApp_Uploading(FileName As String) As Boolean
         Try
-            Dim uploadUrl As String = "https://api.ultramsg.com/" & Users_InstanceID & "/media/upload/?token=" & Users_Token
+            Dim uploadUrl As String = My.Settings.WhatsAppServer & Users_InstanceID & "/media/upload/?token=" & Users_Token
             Dim client As New WebClient()
             Dim response As Byte() = client.UploadFile(uploadUrl, "POST", FileName)
             Dim respString As String = System.Text.Encoding.UTF8.GetString(response)

@@ -56,6 +56,19 @@ Namespace My
                 Me("RegServer") = value
             End Set
         End Property
+
+        ' The messaging service that WhatsApp sending (Module13) posts to: this machine (the stand-in in stubs/WhatsApp).
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8766/")>  _
+        Public Property WhatsAppServer() As String
+            Get
+                Return CType(Me("WhatsAppServer"),String)
+            End Get
+            Set
+                Me("WhatsAppServer") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

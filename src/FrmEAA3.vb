@@ -480,7 +480,7 @@ Public Class FrmEAA3
                             CardG_Note = Format(Math.Round(CardG_Maden \ 60 + ((CardG_Maden / 60) - Fix(CardG_Maden / 60)) * 0.6, 2), "0.00")
                             CardG_RMoney = Format(Math.Round(CardG_Daen \ 60 + ((CardG_Daen / 60) - Fix(CardG_Daen / 60)) * 0.6, 2), "0.00")
 
-                            T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format(CardG_Date1, S_Date), T_UUID)
+                            T_UUID = "" : T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format(CardG_Date1, S_Date), T_UUID)
                             Call DataUpDate("Emp_A", "[Hour1] = '" & Sql_Text(CardG_Color) & "', [Hour2] = '" & Sql_Text(CardG_Mensure) & "', [Times] = " & CardG_SolM & ", [Hours] = '" & CardG_Money &
                                             "', [Times1] = " & CardG_Maden & ", [Hours1] = '" & CardG_Note &
                                             "', [Times2] = " & CardG_Daen & ", [Hours2] = '" & CardG_RMoney &
@@ -543,7 +543,7 @@ Public Class FrmEAA3
                                 ' already has this time as Hour1 or Hour2. A repeated punch
                                 ' therefore adds nothing.
                                 If DS.Tables("Emp_A").Rows.Count = 0 Then
-                                    T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format(CardG_Date1, S_Date), T_UUID)
+                                    T_UUID = "" : T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format(CardG_Date1, S_Date), T_UUID)
                                     Call DataUpDate("Emp_A", "[Hour1] = '" + Sql_Text(TS1) + "', [Shift] = '" + Sql_Text(LShift.Trim) + "', [CCode] = '" + Sql_Text(CardG_Code) +
                                                     "', [Customer] = '" + Sql_Text(CardG_Name) +
                                                     "', [Date] = '" + Format(CardG_Date1, S_Date) +

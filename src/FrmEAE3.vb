@@ -472,7 +472,7 @@ Public Class FrmEAE3
 
                             ' The DataUpDate below targets T_UUID, so the key of the record just
                             ' added must be in it.
-                            T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format$(CardG_Date1, S_Date), T_UUID)
+                            T_UUID = "" : T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format$(CardG_Date1, S_Date), T_UUID)
                             DataUpDate("Emp_A", "[Hour1] = '" & CardG_Color.Replace("'", "''") & "', [Hour2] = '" & CardG_Mensure.Replace("'", "''") & "', " & _
                                                 "[Times] = " & CardG_SolM & ", [Hours] = '" & CardG_Money & "', " & _
                                                 "[Times1] = " & CardG_Maden & ", [Hours1] = '" & CardG_Note & "', " & _
@@ -544,7 +544,7 @@ Public Class FrmEAE3
                                                     "Emp_A", DS)
                                 End If
                                 If DS.Tables("Emp_A").Rows.Count = 0 Then
-                                    T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format$(CardG_Date1, S_Date), T_UUID)
+                                    T_UUID = "" : T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format$(CardG_Date1, S_Date), T_UUID)
                                     DataUpDate("Emp_A", "[Hour1] = '" & SHour.Replace("'", "''") & "', " & _
                                                         "[Shift] = '" & CardG_MaxW.Trim.Replace("'", "''") & "', " & _
                                                         "[CCode] = '" & CardG_Code.Replace("'", "''") & "', [Customer] = '" & CardG_Name.Replace("'", "''") & "', " & _

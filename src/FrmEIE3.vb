@@ -146,7 +146,7 @@ Public Class FrmEIE3
                             If DS.Tables("Emp_A").Rows.Count = 0 Then
                                 ' The empty row is created first and then filled by the update,
                                 ' which finds it through T_UUID.
-                                T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format(CardG_Date1, S_Date), T_UUID)
+                                T_UUID = "" : T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format(CardG_Date1, S_Date), T_UUID)
                                 DataUpDate("Emp_A", "[Hour1] = '" & SqlText(TTime) & "', [Shift] = '" & SqlText(ShiftCode.Trim) & "', [CCode] = '" & CardG_Code & "', [Customer] = '" & SqlText(CardG_Name) & "', [Date] = '" & Format(CardG_Date1, S_Date) & "', [UserName] = '" & SqlText(Users_PartName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & T_UUID & "'", CardG_Code, Format(CardG_Date1, R_Date), 0, False)
                             End If
                         End If

@@ -33,7 +33,7 @@ Public Class FrmExcelA
         If FrmMain.OpenFileDialog1.SafeFileName <> "" Then
 
             Me.SName.Items.Clear()
-            SFile.Text = UCase(FrmMain.OpenFileDialog1.FileName)
+            SFile.Text = FrmMain.OpenFileDialog1.FileName
             xlApp = New Excel.Application
             xlWorkBook = xlApp.Workbooks.Open(SFile.Text)
             ' The loop variable is the xlWorkSheet field, so it still holds the last sheet

@@ -29,7 +29,7 @@ Public Class FrmExcelE
         ' the current file is kept.
         If FrmMain.OpenFileDialog1.SafeFileName <> "" Then
             SName.Items.Clear()
-            SFile.Text = UCase(FrmMain.OpenFileDialog1.FileName)
+            SFile.Text = FrmMain.OpenFileDialog1.FileName
 
             xlApp = New Excel.Application
             'Open selected file to list its sheet names

@@ -164,7 +164,9 @@ Module MdlExcel
             xlWorkBook = xlApp.Workbooks.Open(Filename)
             xlWorkSheet = xlWorkBook.Sheets(Sheet)
             range = xlWorkSheet.UsedRange
-            ' Sizes the grid to the used range before filling it.
+            ' Sizes the grid to the used range before filling it: one row a sheet row below the
+            ' headers, with no new-row placeholder (it would count as one of them).
+            DG.AllowUserToAddRows = False
             DG.ColumnCount = range.Columns.Count
             DG.RowCount = range.Rows.Count - 1
             For RowCnt = 1 To range.Rows.Count

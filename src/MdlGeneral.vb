@@ -205,21 +205,32 @@ Module MdlGeneral
     ''' file" makes (FrmNewA/FrmNewE) is the file's owner, and FrmCNA2/FrmCNE2 set the rights of a
     ''' user they add as they save it. The caller then fills the row with
     ''' DataUpDate/Data_UpDate by UUID or Number. An empty UUID gets a new one (New_UUID), a given
-    ''' UUID is kept, so an invoice and its voucher header can share one. With HistoryVer the insert
-    ''' is written to the history under MasterKey1, MasterKey2 and CodeInv, as DataInsert does.
+    ''' UUID is kept, so an invoice and its voucher header can share one. A table that has a CodeInv
+    ''' column (Stock_F, ACC_S, ACC_C) gets the CodeInv given: what runs before the caller fills the
+    ''' row reads it (Ins_To_Pay, from a POS sale's payment lines). With HistoryVer the insert is
+    ''' written to the history under MasterKey1, MasterKey2 and CodeInv, as DataInsert does.
     ''' </summary>
     Public Function Add_Empty_Rec(ByVal TableCode As Integer, ByVal STable As String, ByVal CodeInv As Integer, ByVal MasterKey1 As String, Optional ByVal MasterKey2 As String = "", Optional ByRef UUID As String = "") As Integer
         If UUID = "" Then UUID = New_UUID(STable)
 
         Dim Fields() As String = Required_Flags(STable)
+        Dim Values As New List(Of Object)
         Dim Fields_Name As String = "[UUID]"
         Dim Fields_Value As String = "'" & Replace(UUID, "'", "''") & "'"
         For Each F As String In Fields
             Fields_Name &= ", [" & F & "]"
             Fields_Value &= ", " & Change_To_String(Is_Right(STable, F))
+            Values.Add(Is_Right(STable, F))
         Next
+        Select Case STable.ToUpperInvariant()
+            Case "STOCK_F", "ACC_S", "ACC_C"
+                Fields = Fields.Concat({"CodeInv"}).ToArray()
+                Fields_Name &= ", [CodeInv]"
+                Fields_Value &= ", " & CodeInv
+                Values.Add(CodeInv)
+        End Select
 
-        Dim ID As Integer = Insert_Empty_Row(STable, UUID, Fields)
+        Dim ID As Integer = Insert_Empty_Row(STable, UUID, Fields, Values.ToArray())
         ' An item (Stock_A) gets its Stock_B row too: StockAB joins the two on B_UUID, and the item
         ' card then fills that row by B_UUID.
         If UCase(STable) = "STOCK_A" Then Insert_Stock_B(UUID)
@@ -262,7 +273,7 @@ Module MdlGeneral
     ''' Inserts the empty row with its values as parameters and returns the new identity, retrying
     ''' once on a broken connection like DataInsert.
     ''' </summary>
-    Private Function Insert_Empty_Row(ByVal STable As String, ByVal UUID As String, ByVal Fields() As String) As Integer
+    Private Function Insert_Empty_Row(ByVal STable As String, ByVal UUID As String, ByVal Fields() As String, ByVal Values() As Object) As Integer
         Dim Fields_Name As String = "[UUID]"
         For Each F As String In Fields
             Fields_Name &= ", [" & F & "]"
@@ -283,7 +294,7 @@ Module MdlGeneral
                         C.CommandTimeout = 1000
                         C.Parameters.AddWithValue("?", UUID)
                         For I As Integer = 0 To Fields.Length - 1
-                            C.Parameters.AddWithValue("?", Is_Right(STable, Fields(I)))
+                            C.Parameters.AddWithValue("?", Values(I))
                         Next
                         C.ExecuteNonQuery()
                     End Using
@@ -300,7 +311,7 @@ Module MdlGeneral
                         C.CommandTimeout = 1000
                         C.Parameters.AddWithValue("@P0", UUID)
                         For I As Integer = 0 To Fields.Length - 1
-                            C.Parameters.AddWithValue("@P" & (I + 1), Is_Right(STable, Fields(I)))
+                            C.Parameters.AddWithValue("@P" & (I + 1), Values(I))
                         Next
                         ID = CInt(C.ExecuteScalar)
                     End Using

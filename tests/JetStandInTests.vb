@@ -84,7 +84,6 @@ Public Class JetStandInTests
     End Sub
 
     ' The program's save dialog (FrmMain.SaveFileDialog1) answered as a user does: the file name typed, then Save.
-    ' Its form is the dialog's own for the whole run, so it is kept from the disposal of closed screens.
     Private Shared Sub SaveAs(file As String)
         AnyForm = Sub(f)
                       AnyForm = Nothing
@@ -92,7 +91,6 @@ Public Class JetStandInTests
                       Dim d = Main.SaveFileDialog1
                       CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = file
                       CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
-                      Seen.Remove(f)
                   End Sub
     End Sub
 

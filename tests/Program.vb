@@ -11,7 +11,8 @@ Public Module Program
     ' While set, every other form that shows (but FrmMain) gets this, once.
     Public AnyForm As Action(Of Form)
     Private Answered As New HashSet(Of Form)
-    ' Every other form seen on the screen (but message boxes), so that tests can dispose of those closed.
+    ' Every other form seen on the screen (but message boxes and the file dialogs' own forms, which live as long as
+    ' their dialog), so that tests can dispose of those closed.
     Public ReadOnly Seen As New HashSet(Of Form)
     Private WithEvents Closer As New System.Windows.Forms.Timer With {.Interval = 200}
 
@@ -47,7 +48,8 @@ Public Module Program
     Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
         Answered.RemoveWhere(Function(x) Not x.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.Visible AndAlso f IsNot ACCOUNT.My.MyProject.Forms.FrmMain AndAlso f.GetType().Name <> "MessageBoxForm" Then Seen.Add(f)
+            If f.Visible AndAlso f IsNot ACCOUNT.My.MyProject.Forms.FrmMain AndAlso f.GetType().Name <> "MessageBoxForm" AndAlso
+                    f.GetType().DeclaringType IsNot GetType(CommonDialog) Then Seen.Add(f)
             If f.GetType().Name = "MessageBoxForm" Then
                 ' Once: a box that was answered can stay listed as visible for a while.
                 If Not f.Visible OrElse Not Answered.Add(f) Then Continue For

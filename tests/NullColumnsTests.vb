@@ -149,6 +149,85 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuE1 → the employee list → New → the employee card (FrmENA1): an employee with a monthly salary; MenuE4 → the
+    ' wage-sheet list (FrmEAA4) for monthly salaries → New → the wage sheet (FrmENA4): its accounts, the employees
+    ' added (OptionsA), saved → listed by MenuE4 and by MenuE5 (payments, FrmEAA5) → paid through its card (FrmENA5).
+    <Fact>
+    Public Sub WageSheetIsListedAndPaid()
+        SignedIn()
+        NewAccount("92", "H1 Wages")
+        NewAccount("921", "H1 Salaries", "92")
+        NewAccount("922", "H1 Payable", "92")
+        NewAccount("923", "H1 Cash", "92")
+        Messages.Clear()
+        DialogActions("FrmEA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = "91E1"
+                                                    Ctl(f, "SName").Text = "H1 Worker"
+                                                    Ctl(f, "SMoney").SelectedIndex = 0
+                                                    Ctl(f, "Option1").Checked = True
+                                                    Ctl(f, "E_Salary").Text = "1000"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                End Sub
+        Click(Main.MenuE1)
+        CloseScreens()
+        Dim listed4 = -1
+        DialogActions("FrmEA" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    DialogActions("OptionsA") = Sub(o)
+                                                                                  ' by salary, not by the attendance of the period
+                                                                                  Ctl(o, "Check4").Checked = False
+                                                                                  Ctl(o, "BtnOK").PerformClick()
+                                                                              End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    listed4 = CType(Ctl(f, "DG"), DataGridView).RowCount
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "Code1").Text = "921"
+                                                    Ctl(f, "Code2").Text = "922"
+                                                    Ctl(f, "CmdAdd").PerformClick()
+                                                    ' one hour at the monthly rate: the salary
+                                                    TypeIn(f, "DG", "Text1", 4, 0, "1")
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE4)
+        CloseScreens()
+        Dim sheet = Rows(CompanyPath, "SELECT [UUID], [SSum] FROM [Emp_B] WHERE [Code1] = '921'")
+        Assert.True(sheet.Rows.Count = 1, "no wage sheet; " & Report())
+        Assert.Equal(1000.0, CDbl(sheet.Rows(0)("SSum")))
+        Assert.True(listed4 = 1, "MenuE4 lists " & listed4 & " sheets")
+        Dim listed5 = -1
+        Dim info = ""
+        DialogActions("FrmEA" & Lang() & "5") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    listed5 = CType(Ctl(f, "DG"), DataGridView).RowCount
+                                                    If listed5 > 0 Then Ctl(f, "P04").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "5") = Sub(f)
+                                                    Ctl(f, "Code3").Text = "923"
+                                                    TypeIn(f, "DG", "Text1", 7, 0, "1000")
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    info = String.Join(";", g.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE5)
+        CloseScreens()
+        Assert.True(listed5 = 1, "MenuE5 lists " & listed5 & " sheets")
+        Dim paid = Rows(CompanyPath, "SELECT [SPaid] FROM [Emp_B] WHERE [UUID] = @p0", sheet.Rows(0)("UUID"))
+        Assert.True(1000.0 = CDbl(paid.Rows(0)("SPaid")), info & " ## " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' Module14.Insert_To_Stock_H, as UpLoad_Invoice calls it with the portal's answer: the 18 values land in
     ' Stock_H's columns H_UUID to Others5 of the Access form, and the same invoice is not stored twice.
     <Fact>

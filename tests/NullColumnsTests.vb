@@ -59,6 +59,31 @@ Public Class NullColumnsTests
         Pump(100)
     End Sub
 
+    ' The style manager (MenuZ501-Z510) makes a document type of the form's list entry, with its short names and
+    ' names; returns the menu item the document's menu lists it under.
+    Private Shared Function NewDocType(menu As ToolStripMenuItem, form As String, entry As Integer, sc As String, name As String, docMenu As ToolStripMenuItem) As ToolStripMenuItem
+        Dim item = docMenu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        If item IsNot Nothing Then Return item
+        DialogActions(form) = Sub(f)
+                                  Ctl(f, "CmdNew").PerformClick()
+                                  Ctl(f, "NoInv").SelectedIndex = entry
+                                  Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = name
+                                  Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = name
+                                  Ctl(f, "CmdSave").PerformClick()
+                                  Ctl(f, "CmdExit").PerformClick()
+                              End Sub
+        Click(menu)
+        item = docMenu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(item IsNot Nothing, docMenu.Name & " lists no '" & name & "'; " & Report())
+        Return item
+    End Function
+
+    ' The tab page that holds a control brought to the front, as a user clicks it.
+    Private Shared Sub ShowTab(f As Form, name As String)
+        Dim page = CType(Ctl(f, name), Control).Parent
+        If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
+    End Sub
+
     ' MenuC3 → the group list (FrmCAA3/FrmCAE3) → New → the group card: an item group saved.
     Private Shared Sub NewGroup(code As String, name As String)
         If Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Name] = @p0", name).Rows.Count > 0 Then Exit Sub
@@ -146,6 +171,65 @@ Public Class NullColumnsTests
         Assert.Equal({260.0, 0.0}, {CDbl(bal("911")("Maden")), CDbl(bal("911")("Daen"))})
         Assert.Equal({0.0, 260.0}, {CDbl(bal("912")("Maden")), CDbl(bal("912")("Daen"))})
         Assert.Equal({260.0, 260.0}, {CDbl(bal("91")("Maden")), CDbl(bal("91")("Daen"))})
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuI12 (a purchase-invoice type made in the style manager) → its list (FrmSAA12) → New → the invoice card
+    ' (FrmSNA12): two items with their quantities and prices from a supplier's account, posted → each item's own
+    ' stock in and value.
+    <Fact>
+    Public Sub PurchaseKeepsEachItemsOwnStock()
+        SignedIn()
+        NewAccount("93", "H1 Trade")
+        NewAccount("931", "H1 Supplier", "93")
+        NewAccount("932", "H1 Purchases", "93")
+        NewGroup("91", "H1 Group")
+        Dim codes = {"91C01", "91C02"}, qty = {20, 10}, price = {5, 3}
+        For i = 0 To 1
+            NewItem(codes(i), "H1 Bought " & i, "H1 Group")
+        Next
+        Dim item = NewDocType(Main.MenuZ501, "FrmZN" & Lang() & "501", 0, "91P", "H1 Purchase", Main.MenuI12)
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "12") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmSN" & Lang() & "12") = Sub(f)
+                                                     ' the test screen (640x480) leaves the lines' grid no height: the card at its designed size
+                                                     f.Size = New Drawing.Size(1000, 600)
+                                                     Ctl(f, "SCode").Text = "931"
+                                                     Ctl(f, "Send").Checked = True
+                                                     Ctl(f, "RMoney10").Checked = True
+                                                     For i = 0 To 1
+                                                         TypeIn(f, "DG1", "Text1", 2, i, codes(i))
+                                                         TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
+                                                         TypeIn(f, "DG1", "Text1", 11, i, price(i).ToString())
+                                                     Next
+                                                     ' F1: the invoice's settings (as the type gives them), then its journal lines are written
+                                                     DialogActions("FrmSMA12") = Sub(d) d.Close()
+                                                     Key(f, Keys.F1)
+                                                     Pump(300)
+                                                     ' the purchases account (the new type names none) on the journal's tab
+                                                     ShowTab(f, "DG2")
+                                                     TypeIn(f, "DG2", "Text2", 2, 0, "932")
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(item)
+        CloseScreens()
+        Dim t = Rows(CompanyPath, "SELECT [Code], [NumIn1], [NumNow1], [Rased1] FROM [StockAB] WHERE [Code] LIKE '91C0%' ORDER BY [Code]")
+        Assert.True(t.Rows.Count = 2, Report())
+        For i = 0 To 1
+            Assert.Equal(CDbl(qty(i)), CDbl(t.Rows(i)("NumIn1")))
+            Assert.Equal(CDbl(qty(i)), CDbl(t.Rows(i)("NumNow1")))
+            Assert.Equal(CDbl(qty(i) * price(i)), CDbl(t.Rows(i)("Rased1")))
+        Next
+        Dim inv = Rows(CompanyPath, "SELECT [SolNet], [SolPay] FROM [Stock_F] WHERE [CodeInv] = 0 AND [Code] = '931'").Rows(0)
+        Assert.Equal({130.0, 0.0}, {CDbl(inv("SolNet")), CDbl(inv("SolPay"))})
+        Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
+        Assert.Equal({130.0, 0.0}, {CDbl(bal("932")("Maden")), CDbl(bal("932")("Daen"))})
+        Assert.Equal({0.0, 130.0}, {CDbl(bal("931")("Maden")), CDbl(bal("931")("Daen"))})
         Assert.Empty(Errors)
     End Sub
 

@@ -53,7 +53,7 @@ Public Class NullColumnsTests
         Dim g As DataGridView = Ctl(card, grid)
         g.CurrentCell = g(col, row)
         Key(g, Keys.F2)
-        Dim t As TextBox = Ctl(card, editor)
+        Dim t As Control = Ctl(card, editor)
         t.Text = value
         Key(t, Keys.Enter)
         Pump(100)
@@ -61,7 +61,7 @@ Public Class NullColumnsTests
 
     ' The style manager (MenuZ501-Z510) makes a document type of the form's list entry, with its short names and
     ' names; returns the menu item the document's menu lists it under.
-    Private Shared Function NewDocType(menu As ToolStripMenuItem, form As String, entry As Integer, sc As String, name As String, docMenu As ToolStripMenuItem) As ToolStripMenuItem
+    Private Shared Function NewDocType(menu As ToolStripMenuItem, form As String, entry As Integer, sc As String, name As String, docMenu As ToolStripMenuItem, Optional more As Action(Of Form) = Nothing) As ToolStripMenuItem
         Dim item = docMenu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
         If item IsNot Nothing Then Return item
         DialogActions(form) = Sub(f)
@@ -69,6 +69,7 @@ Public Class NullColumnsTests
                                   Ctl(f, "NoInv").SelectedIndex = entry
                                   Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = name
                                   Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = name
+                                  If more IsNot Nothing Then more(f)
                                   Ctl(f, "CmdSave").PerformClick()
                                   Ctl(f, "CmdExit").PerformClick()
                               End Sub
@@ -125,6 +126,32 @@ Public Class NullColumnsTests
         Assert.True(Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = @p0", code).Rows.Count = 1, "item " & code & " not saved; " & Report())
     End Sub
 
+    ' MenuB3 → the opening-stock card (FrmBNA3/FrmBNE3): the items with their quantities and prices against the stock
+    ' account, the capital account on the journal's other side, posted and saved.
+    Private Shared Sub OpeningStock(codes() As String, qty() As Integer, price() As Integer, stockAccount As String, capitalAccount As String)
+        Messages.Clear()
+        DialogActions("FrmBN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "SCode").Text = stockAccount
+                                                    ' posted: the items (Send) and the accounts (RMoney10)
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "RMoney10").Checked = True
+                                                    For i = 0 To codes.Length - 1
+                                                        TypeIn(f, "DG1", "Text1", 2, i, codes(i))
+                                                        TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
+                                                        TypeIn(f, "DG1", "Text1", 10, i, price(i).ToString())
+                                                    Next
+                                                    ' the other side of the journal, on its tab: the capital account (a new user has none set)
+                                                    Dim page = CType(Ctl(f, "DG2"), Control).Parent
+                                                    If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
+                                                    TypeIn(f, "DG2", "Text2", 2, 1, capitalAccount)
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuB3)
+        CloseScreens()
+    End Sub
+
     ' MenuB3 → the opening-stock card (FrmBNA3/FrmBNE3): three items with their quantities and prices, against an
     ' account → saved: each item's own stock and value (Stock_A/Stock_B read and added to by Read_StockAB).
     <Fact>
@@ -138,27 +165,7 @@ Public Class NullColumnsTests
         For i = 0 To 2
             NewItem(codes(i), "H1 Item " & i, "H1 Group")
         Next
-        Messages.Clear()
-        DialogActions("FrmBN" & Lang() & "3") = Sub(f)
-                                                    Ctl(f, "SCode").Text = "911"
-                                                    ' posted: the items (Send) and the accounts (RMoney10)
-                                                    Ctl(f, "Send").Checked = True
-                                                    Ctl(f, "RMoney10").Checked = True
-                                                    For i = 0 To 2
-                                                        TypeIn(f, "DG1", "Text1", 2, i, codes(i))
-                                                        TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
-                                                        TypeIn(f, "DG1", "Text1", 10, i, price(i).ToString())
-                                                    Next
-                                                    ' the other side of the journal, on its tab: the capital account (a new user has none set)
-                                                    Dim page = CType(Ctl(f, "DG2"), Control).Parent
-                                                    If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
-                                                    TypeIn(f, "DG2", "Text2", 2, 1, "912")
-                                                    Ctl(f, "CmdSave").PerformClick()
-                                                    Ctl(f, "CmdExit").PerformClick()
-                                                    If f.Visible Then f.Close()
-                                                End Sub
-        Click(Main.MenuB3)
-        CloseScreens()
+        OpeningStock(codes, qty, price, "911", "912")
         Dim t = Rows(CompanyPath, "SELECT [Code], [FNum1], [NumNow1], [Rased1] FROM [StockAB] WHERE [Code] LIKE '91B0%' ORDER BY [Code]")
         Assert.True(t.Rows.Count = 3, Report())
         For i = 0 To 2
@@ -230,6 +237,70 @@ Public Class NullColumnsTests
         Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
         Assert.Equal({130.0, 0.0}, {CDbl(bal("932")("Maden")), CDbl(bal("932")("Daen"))})
         Assert.Equal({0.0, 130.0}, {CDbl(bal("931")("Maden")), CDbl(bal("931")("Daen"))})
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuC6 → the warehouse list (FrmCAA6/FrmCAE6) → New → the warehouse card: a second warehouse; MenuI40 (a
+    ' transfer type made in the style manager) → its list → New → the transfer card (FrmSNA40): two items with
+    ' opening stock moved from the main warehouse to it → each item's line out of the one and into the other.
+    <Fact>
+    Public Sub TransferWritesItsLines()
+        SignedIn()
+        NewAccount("94", "H1 Store funds")
+        NewAccount("941", "H1 Store stock", "94")
+        NewAccount("942", "H1 Store capital", "94")
+        NewGroup("91", "H1 Group")
+        Dim codes = {"91D01", "91D02"}
+        For i = 0 To 1
+            NewItem(codes(i), "H1 Moved " & i, "H1 Group")
+        Next
+        OpeningStock(codes, {10, 5}, {2, 4}, "941", "942")
+        If Rows(CompanyPath, "SELECT [Name] FROM [Stock_V] WHERE [Name] = 'H1 Store'").Rows.Count = 0 Then
+            DialogActions("FrmCA" & Lang() & "6") = Sub(f)
+                                                        Ctl(f, "P05").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            DialogActions("FrmCN" & Lang() & "6") = Sub(f)
+                                                        Ctl(f, "SCode").Text = "91"
+                                                        Ctl(f, "SName").Text = "H1 Store"
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        Ctl(f, "CmdExit").PerformClick()
+                                                    End Sub
+            Click(Main.MenuC6)
+            CloseScreens()
+        End If
+        Assert.True(Rows(CompanyPath, "SELECT [Name] FROM [Stock_V] WHERE [Name] = 'H1 Store'").Rows.Count = 1, "no warehouse; " & Report())
+        Dim item = NewDocType(Main.MenuZ505, "FrmZN" & Lang() & "505", 0, "91T", "H1 Transfer", Main.MenuI40,
+                              Sub(f) CType(Ctl(f, "Note109"), ComboBox).SelectedIndex = 0) ' its currency
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "40") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmSN" & Lang() & "40") = Sub(f)
+                                                     ' the test screen (640x480) leaves the lines' grid no height: the card at its designed size
+                                                     f.Size = New Drawing.Size(1000, 600)
+                                                     Ctl(f, "Send").Checked = True
+                                                     For i = 0 To 1
+                                                         TypeIn(f, "DG1", "Text1", 2, i, codes(i))
+                                                         TypeIn(f, "DG1", "Text1", 8, i, "2")
+                                                         TypeIn(f, "DG1", "ACombo1", 16, i, "H1 Store")
+                                                     Next
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(item)
+        CloseScreens()
+        Dim lines = Rows(CompanyPath, "SELECT [Code], [Qty], [UPrice], [Total], [Stock] FROM [Stock_G] WHERE [Code] LIKE '91D0%' AND [G_UUID] IN (SELECT [UUID] FROM [Stock_F] WHERE [CodeInv] = 20)")
+        Assert.True(lines.Rows.Count = 4, lines.Rows.Count & " lines; " & Report())
+        For Each code In codes
+            Dim out = lines.Select("[Code] = '" & code & "' AND [Stock] = 'Main store'"), [in] = lines.Select("[Code] = '" & code & "' AND [Stock] = 'H1 Store'")
+            Assert.Equal(1, out.Length)
+            Assert.Equal(1, [in].Length)
+            Assert.Equal(2.0, CDbl([in](0)("Qty")))
+            Assert.False(Double.IsNaN(CDbl([in](0)("UPrice"))))
+        Next
         Assert.Empty(Errors)
     End Sub
 

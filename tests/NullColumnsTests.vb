@@ -53,10 +53,36 @@ Public Class NullColumnsTests
         Dim g As DataGridView = Ctl(card, grid)
         g.CurrentCell = g(col, row)
         Key(g, Keys.F2)
-        Dim t As TextBox = Ctl(card, editor)
+        Dim t As Control = Ctl(card, editor)
         t.Text = value
         Key(t, Keys.Enter)
         Pump(100)
+    End Sub
+
+    ' The style manager (MenuZ501-Z510) makes a document type of the form's list entry, with its short names and
+    ' names; returns the menu item the document's menu lists it under.
+    Private Shared Function NewDocType(menu As ToolStripMenuItem, form As String, entry As Integer, sc As String, name As String, docMenu As ToolStripMenuItem, Optional more As Action(Of Form) = Nothing) As ToolStripMenuItem
+        Dim item = docMenu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        If item IsNot Nothing Then Return item
+        DialogActions(form) = Sub(f)
+                                  Ctl(f, "CmdNew").PerformClick()
+                                  Ctl(f, "NoInv").SelectedIndex = entry
+                                  Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = name
+                                  Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = name
+                                  If more IsNot Nothing Then more(f)
+                                  Ctl(f, "CmdSave").PerformClick()
+                                  Ctl(f, "CmdExit").PerformClick()
+                              End Sub
+        Click(menu)
+        item = docMenu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(item IsNot Nothing, docMenu.Name & " lists no '" & name & "'; " & Report())
+        Return item
+    End Function
+
+    ' The tab page that holds a control brought to the front, as a user clicks it.
+    Private Shared Sub ShowTab(f As Form, name As String)
+        Dim page = CType(Ctl(f, name), Control).Parent
+        If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
     End Sub
 
     ' MenuC3 → the group list (FrmCAA3/FrmCAE3) → New → the group card: an item group saved.
@@ -100,6 +126,32 @@ Public Class NullColumnsTests
         Assert.True(Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = @p0", code).Rows.Count = 1, "item " & code & " not saved; " & Report())
     End Sub
 
+    ' MenuB3 → the opening-stock card (FrmBNA3/FrmBNE3): the items with their quantities and prices against the stock
+    ' account, the capital account on the journal's other side, posted and saved.
+    Private Shared Sub OpeningStock(codes() As String, qty() As Integer, price() As Integer, stockAccount As String, capitalAccount As String)
+        Messages.Clear()
+        DialogActions("FrmBN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "SCode").Text = stockAccount
+                                                    ' posted: the items (Send) and the accounts (RMoney10)
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "RMoney10").Checked = True
+                                                    For i = 0 To codes.Length - 1
+                                                        TypeIn(f, "DG1", "Text1", 2, i, codes(i))
+                                                        TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
+                                                        TypeIn(f, "DG1", "Text1", 10, i, price(i).ToString())
+                                                    Next
+                                                    ' the other side of the journal, on its tab: the capital account (a new user has none set)
+                                                    Dim page = CType(Ctl(f, "DG2"), Control).Parent
+                                                    If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
+                                                    TypeIn(f, "DG2", "Text2", 2, 1, capitalAccount)
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuB3)
+        CloseScreens()
+    End Sub
+
     ' MenuB3 → the opening-stock card (FrmBNA3/FrmBNE3): three items with their quantities and prices, against an
     ' account → saved: each item's own stock and value (Stock_A/Stock_B read and added to by Read_StockAB).
     <Fact>
@@ -113,27 +165,7 @@ Public Class NullColumnsTests
         For i = 0 To 2
             NewItem(codes(i), "H1 Item " & i, "H1 Group")
         Next
-        Messages.Clear()
-        DialogActions("FrmBN" & Lang() & "3") = Sub(f)
-                                                    Ctl(f, "SCode").Text = "911"
-                                                    ' posted: the items (Send) and the accounts (RMoney10)
-                                                    Ctl(f, "Send").Checked = True
-                                                    Ctl(f, "RMoney10").Checked = True
-                                                    For i = 0 To 2
-                                                        TypeIn(f, "DG1", "Text1", 2, i, codes(i))
-                                                        TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
-                                                        TypeIn(f, "DG1", "Text1", 10, i, price(i).ToString())
-                                                    Next
-                                                    ' the other side of the journal, on its tab: the capital account (a new user has none set)
-                                                    Dim page = CType(Ctl(f, "DG2"), Control).Parent
-                                                    If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
-                                                    TypeIn(f, "DG2", "Text2", 2, 1, "912")
-                                                    Ctl(f, "CmdSave").PerformClick()
-                                                    Ctl(f, "CmdExit").PerformClick()
-                                                    If f.Visible Then f.Close()
-                                                End Sub
-        Click(Main.MenuB3)
-        CloseScreens()
+        OpeningStock(codes, qty, price, "911", "912")
         Dim t = Rows(CompanyPath, "SELECT [Code], [FNum1], [NumNow1], [Rased1] FROM [StockAB] WHERE [Code] LIKE '91B0%' ORDER BY [Code]")
         Assert.True(t.Rows.Count = 3, Report())
         For i = 0 To 2
@@ -146,6 +178,208 @@ Public Class NullColumnsTests
         Assert.Equal({260.0, 0.0}, {CDbl(bal("911")("Maden")), CDbl(bal("911")("Daen"))})
         Assert.Equal({0.0, 260.0}, {CDbl(bal("912")("Maden")), CDbl(bal("912")("Daen"))})
         Assert.Equal({260.0, 260.0}, {CDbl(bal("91")("Maden")), CDbl(bal("91")("Daen"))})
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuI12 (a purchase-invoice type made in the style manager) → its list (FrmSAA12) → New → the invoice card
+    ' (FrmSNA12): two items with their quantities and prices from a supplier's account, posted → each item's own
+    ' stock in and value.
+    <Fact>
+    Public Sub PurchaseKeepsEachItemsOwnStock()
+        SignedIn()
+        NewAccount("93", "H1 Trade")
+        NewAccount("931", "H1 Supplier", "93")
+        NewAccount("932", "H1 Purchases", "93")
+        NewGroup("91", "H1 Group")
+        Dim codes = {"91C01", "91C02"}, qty = {20, 10}, price = {5, 3}
+        For i = 0 To 1
+            NewItem(codes(i), "H1 Bought " & i, "H1 Group")
+        Next
+        Dim item = NewDocType(Main.MenuZ501, "FrmZN" & Lang() & "501", 0, "91P", "H1 Purchase", Main.MenuI12)
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "12") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmSN" & Lang() & "12") = Sub(f)
+                                                     ' the test screen (640x480) leaves the lines' grid no height: the card at its designed size
+                                                     f.Size = New Drawing.Size(1000, 600)
+                                                     Ctl(f, "SCode").Text = "931"
+                                                     Ctl(f, "Send").Checked = True
+                                                     Ctl(f, "RMoney10").Checked = True
+                                                     For i = 0 To 1
+                                                         TypeIn(f, "DG1", "Text1", 2, i, codes(i))
+                                                         TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
+                                                         TypeIn(f, "DG1", "Text1", 11, i, price(i).ToString())
+                                                     Next
+                                                     ' F1: the invoice's settings (as the type gives them), then its journal lines are written
+                                                     DialogActions("FrmSMA12") = Sub(d) d.Close()
+                                                     Key(f, Keys.F1)
+                                                     Pump(300)
+                                                     ' the purchases account (the new type names none) on the journal's tab
+                                                     ShowTab(f, "DG2")
+                                                     TypeIn(f, "DG2", "Text2", 2, 0, "932")
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(item)
+        CloseScreens()
+        Dim t = Rows(CompanyPath, "SELECT [Code], [NumIn1], [NumNow1], [Rased1] FROM [StockAB] WHERE [Code] LIKE '91C0%' ORDER BY [Code]")
+        Assert.True(t.Rows.Count = 2, Report())
+        For i = 0 To 1
+            Assert.Equal(CDbl(qty(i)), CDbl(t.Rows(i)("NumIn1")))
+            Assert.Equal(CDbl(qty(i)), CDbl(t.Rows(i)("NumNow1")))
+            Assert.Equal(CDbl(qty(i) * price(i)), CDbl(t.Rows(i)("Rased1")))
+        Next
+        Dim inv = Rows(CompanyPath, "SELECT [SolNet], [SolPay] FROM [Stock_F] WHERE [CodeInv] = 0 AND [Code] = '931'").Rows(0)
+        Assert.Equal({130.0, 0.0}, {CDbl(inv("SolNet")), CDbl(inv("SolPay"))})
+        Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
+        Assert.Equal({130.0, 0.0}, {CDbl(bal("932")("Maden")), CDbl(bal("932")("Daen"))})
+        Assert.Equal({0.0, 130.0}, {CDbl(bal("931")("Maden")), CDbl(bal("931")("Daen"))})
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuC6 → the warehouse list (FrmCAA6/FrmCAE6) → New → the warehouse card: a second warehouse; MenuI40 (a
+    ' transfer type made in the style manager) → its list → New → the transfer card (FrmSNA40): two items with
+    ' opening stock moved from the main warehouse to it → each item's line out of the one and into the other.
+    <Fact>
+    Public Sub TransferWritesItsLines()
+        SignedIn()
+        NewAccount("94", "H1 Store funds")
+        NewAccount("941", "H1 Store stock", "94")
+        NewAccount("942", "H1 Store capital", "94")
+        NewGroup("91", "H1 Group")
+        Dim codes = {"91D01", "91D02"}
+        For i = 0 To 1
+            NewItem(codes(i), "H1 Moved " & i, "H1 Group")
+        Next
+        OpeningStock(codes, {10, 5}, {2, 4}, "941", "942")
+        If Rows(CompanyPath, "SELECT [Name] FROM [Stock_V] WHERE [Name] = 'H1 Store'").Rows.Count = 0 Then
+            DialogActions("FrmCA" & Lang() & "6") = Sub(f)
+                                                        Ctl(f, "P05").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            DialogActions("FrmCN" & Lang() & "6") = Sub(f)
+                                                        Ctl(f, "SCode").Text = "91"
+                                                        Ctl(f, "SName").Text = "H1 Store"
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        Ctl(f, "CmdExit").PerformClick()
+                                                    End Sub
+            Click(Main.MenuC6)
+            CloseScreens()
+        End If
+        Assert.True(Rows(CompanyPath, "SELECT [Name] FROM [Stock_V] WHERE [Name] = 'H1 Store'").Rows.Count = 1, "no warehouse; " & Report())
+        Dim item = NewDocType(Main.MenuZ505, "FrmZN" & Lang() & "505", 0, "91T", "H1 Transfer", Main.MenuI40,
+                              Sub(f) CType(Ctl(f, "Note109"), ComboBox).SelectedIndex = 0) ' its currency
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "40") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmSN" & Lang() & "40") = Sub(f)
+                                                     ' the test screen (640x480) leaves the lines' grid no height: the card at its designed size
+                                                     f.Size = New Drawing.Size(1000, 600)
+                                                     Ctl(f, "Send").Checked = True
+                                                     For i = 0 To 1
+                                                         TypeIn(f, "DG1", "Text1", 2, i, codes(i))
+                                                         TypeIn(f, "DG1", "Text1", 8, i, "2")
+                                                         TypeIn(f, "DG1", "ACombo1", 16, i, "H1 Store")
+                                                     Next
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(item)
+        CloseScreens()
+        Dim lines = Rows(CompanyPath, "SELECT [Code], [Qty], [UPrice], [Total], [Stock] FROM [Stock_G] WHERE [Code] LIKE '91D0%' AND [G_UUID] IN (SELECT [UUID] FROM [Stock_F] WHERE [CodeInv] = 20)")
+        Assert.True(lines.Rows.Count = 4, lines.Rows.Count & " lines; " & Report())
+        For Each code In codes
+            Dim out = lines.Select("[Code] = '" & code & "' AND [Stock] = 'Main store'"), [in] = lines.Select("[Code] = '" & code & "' AND [Stock] = 'H1 Store'")
+            Assert.Equal(1, out.Length)
+            Assert.Equal(1, [in].Length)
+            Assert.Equal(2.0, CDbl([in](0)("Qty")))
+            Assert.False(Double.IsNaN(CDbl([in](0)("UPrice"))))
+        Next
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuE1 → the employee list → New → the employee card (FrmENA1): an employee with a monthly salary; MenuE4 → the
+    ' wage-sheet list (FrmEAA4) for monthly salaries → New → the wage sheet (FrmENA4): its accounts, the employees
+    ' added (OptionsA), saved → listed by MenuE4 and by MenuE5 (payments, FrmEAA5) → paid through its card (FrmENA5).
+    <Fact>
+    Public Sub WageSheetIsListedAndPaid()
+        SignedIn()
+        NewAccount("92", "H1 Wages")
+        NewAccount("921", "H1 Salaries", "92")
+        NewAccount("922", "H1 Payable", "92")
+        NewAccount("923", "H1 Cash", "92")
+        Messages.Clear()
+        DialogActions("FrmEA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = "91E1"
+                                                    Ctl(f, "SName").Text = "H1 Worker"
+                                                    Ctl(f, "SMoney").SelectedIndex = 0
+                                                    Ctl(f, "Option1").Checked = True
+                                                    Ctl(f, "E_Salary").Text = "1000"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                End Sub
+        Click(Main.MenuE1)
+        CloseScreens()
+        Dim listed4 = -1
+        DialogActions("FrmEA" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    DialogActions("OptionsA") = Sub(o)
+                                                                                  ' by salary, not by the attendance of the period
+                                                                                  Ctl(o, "Check4").Checked = False
+                                                                                  Ctl(o, "BtnOK").PerformClick()
+                                                                              End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    listed4 = CType(Ctl(f, "DG"), DataGridView).RowCount
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "Code1").Text = "921"
+                                                    Ctl(f, "Code2").Text = "922"
+                                                    Ctl(f, "CmdAdd").PerformClick()
+                                                    ' one hour at the monthly rate: the salary
+                                                    TypeIn(f, "DG", "Text1", 4, 0, "1")
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE4)
+        CloseScreens()
+        Dim sheet = Rows(CompanyPath, "SELECT [UUID], [SSum] FROM [Emp_B] WHERE [Code1] = '921'")
+        Assert.True(sheet.Rows.Count = 1, "no wage sheet; " & Report())
+        Assert.Equal(1000.0, CDbl(sheet.Rows(0)("SSum")))
+        Assert.True(listed4 = 1, "MenuE4 lists " & listed4 & " sheets")
+        Dim listed5 = -1
+        Dim info = ""
+        DialogActions("FrmEA" & Lang() & "5") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    listed5 = CType(Ctl(f, "DG"), DataGridView).RowCount
+                                                    If listed5 > 0 Then Ctl(f, "P04").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "5") = Sub(f)
+                                                    Ctl(f, "Code3").Text = "923"
+                                                    TypeIn(f, "DG", "Text1", 7, 0, "1000")
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    info = String.Join(";", g.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE5)
+        CloseScreens()
+        Assert.True(listed5 = 1, "MenuE5 lists " & listed5 & " sheets")
+        Dim paid = Rows(CompanyPath, "SELECT [SPaid] FROM [Emp_B] WHERE [UUID] = @p0", sheet.Rows(0)("UUID"))
+        Assert.True(1000.0 = CDbl(paid.Rows(0)("SPaid")), info & " ## " & Report())
         Assert.Empty(Errors)
     End Sub
 

@@ -83,6 +83,74 @@ Public Class JetStandInTests
         Assert.Equal(30.0, Val(lines.Rows(0)("Daen").ToString()))
     End Sub
 
+    ' MenuE1 → the employee list → New → the employee card: an employee paid 10 an hour, 8 hours a day.
+    ' MenuE3 → the attendance list → New → the attendance card: 480 minutes on the 2nd of March, and the 3rd a day
+    ' off counted as worked (the third kind, which the sheet adds as the employee's daily hours, Val(Phone2) * 60).
+    ' MenuE4 → the wage sheets → New → the sheet card → Add, from attendance (OptionsA Check4) for March → one row for
+    ' the employee: 16 hours at 10, 160.
+    <Fact>
+    Public Sub WageSheetIsBuiltFromAttendance()
+        SignedIn()
+        Rows(CompanyPath, "DELETE FROM [ACC_B] WHERE [Code] = @p0", Worker)
+        Rows(CompanyPath, "DELETE FROM [Employee] WHERE [Code] = @p0", Worker)
+        Rows(CompanyPath, "DELETE FROM [Emp_A] WHERE [CCode] = @p0", Worker)
+        DialogActions("FrmEA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = Worker : Ctl(f, "SName").Text = "H2 Worker"
+                                                    Ctl(f, "SMoney").SelectedIndex = 0 : Ctl(f, "Option1").Checked = True
+                                                    Ctl(f, "E_Salary").Text = "10" : Ctl(f, "Phone2").Text = "8"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE1)
+        CloseScreens()
+        Assert.True(Rows(CompanyPath, "SELECT * FROM [Employee] WHERE [Code] = @p0", Worker).Rows.Count = 1, "no employee; " & Report())
+        DialogActions("FrmEA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "3") = Sub(f)
+                                                    For Each d In {New With {.Day = #3/2/2026#, .Kind = "Option1", .Minutes = "480"}, New With {.Day = #3/3/2026#, .Kind = "Option3", .Minutes = "0"}}
+                                                        Ctl(f, "CmdNew").PerformClick()
+                                                        Ctl(f, "SDate").Value = d.Day
+                                                        Ctl(f, "CCode").Text = Worker
+                                                        Ctl(f, d.Kind).Checked = True
+                                                        Ctl(f, "Times").Text = d.Minutes
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                    Next
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE3)
+        CloseScreens()
+        Assert.True(Rows(CompanyPath, "SELECT * FROM [Emp_A] WHERE [CCode] = @p0", Worker).Rows.Count = 2, "attendance not saved; " & Report())
+        Dim sheet As Object() = Nothing
+        DialogActions("FrmEA" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("Options" & Lang()) = Sub(f)
+                                                Ctl(f, "FDate").Value = #3/1/2026# : Ctl(f, "TDate").Value = #3/31/2026#
+                                                Ctl(f, "Check4").Checked = True
+                                                Ctl(f, "BtnOK").PerformClick()
+                                            End Sub
+        DialogActions("FrmEN" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "CmdAdd").PerformClick()
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(0).Value) = Worker)
+                                                    If r IsNot Nothing Then sheet = {r.Cells(3).Value, r.Cells(4).Value, r.Cells(6).Value}
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuE4)
+        CloseScreens()
+        Assert.True(sheet IsNot Nothing, "no sheet row; " & Report())
+        Assert.Equal({10.0, 16.0, 160.0}, sheet.Select(Function(v) Val(CStr(v))).ToArray())
+    End Sub
+
     ' The program's save dialog (FrmMain.SaveFileDialog1) answered as a user does: the file name typed, then Save.
     ' Its form is the dialog's own for the whole run, so it is kept from the disposal of closed screens.
     Private Shared Sub SaveAs(file As String)

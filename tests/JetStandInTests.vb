@@ -23,7 +23,7 @@ Public Class JetStandInTests
             Rows(CompanyPath, "INSERT INTO [ACC_D] ([Date], [NumB], [NumRec], [NumInv], [Code], [NoInv], [NoInvE], [Maden], [Daen], [Money], [RMoney], [SolM], [CodeD], [NameD], [Note], [SP], [Audit], [Send], [UserName], [LastDate], [UUID]) " &
                  "VALUES (@p0, 1, '', 1, 1, 'H2V', 'H2V', @p1, @p2, @p3, '', 1, '', '', '', 0, 0, 1, '', @p0, @p4)", m.Day, m.Maden, m.Daen, money, m.Id)
             Rows(CompanyPath, "INSERT INTO [ACC_E] ([E_UUID], [Num], [Money], [RMoney], [SolM], [Code], [Name], [Maden], [Daen], [Note], [CCode], [Date]) " &
-                 "VALUES (@p0, 1, @p1, '', 1, @p2, 'H2 Acct', @p3, @p4, '', @p5, @p6)", m.Id, money, Acct, m.Maden, m.Daen, Centre, m.Day)
+                 "VALUES (@p0, 1, @p1, '', 1, @p2, 'H2 Account', @p3, @p4, '', @p5, @p6)", m.Id, money, Acct, m.Maden, m.Daen, Centre, m.Day)
         Next
     End Sub
 

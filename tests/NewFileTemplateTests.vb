@@ -15,7 +15,7 @@ Public Class NewFileTemplateTests
         Dim item = "3601"
         NewGroup("361", "H3 Group")
         NewItem(item, "H3 Item", "H3 Group", 8)
-        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] IN ('فش', 'فم')")
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] IN ('فش', 'فم') AND [Code] = '11'")
         Dim money = Rows(CompanyPath, "SELECT [Money] FROM [ACC_Y]").Rows(0)(0).ToString()
         Dim bought = Invoice(Main.MenuI12, "فاتورة مشتريات", "12", "فش", item, 10, 5)
         Dim sold = Invoice(Main.MenuI11, "فاتورة مبيعات", "11", "فم", item, 4, 8)
@@ -35,9 +35,116 @@ Public Class NewFileTemplateTests
         Assert.Empty(Errors)
     End Sub
 
-    ' An invoice of the template's type named typeName, from its menu: the list's New, then the card: the cash box
-    ' (11) as the account, one line typed (code, quantity, price), posted, saved. Returns its Stock_F row.
-    Private Function Invoice(menu As ToolStripMenuItem, typeName As String, form As String, shortcut As String, item As String, qty As Double, price As Double) As DataRow
+    ' MenuF1 → FrmNewA with each chart option, another currency and warehouse typed: the full chart (Option1), the
+    ' short chart (Option2) or its core (Option3), and in each the template's 19 document types, their currency and
+    ' warehouse rows holding what was typed, the item states and the number format.
+    <Theory>
+    <InlineData("Option1", 26)>
+    <InlineData("Option2", 18)>
+    <InlineData("Option3", 16)>
+    Public Sub NewFileHasTheChosenChartAndTheTypes(chart As String, accounts As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Dim name = "H3 " & chart, file = "H3" & chart & CompanyFile
+        Dim p = Path.Combine(Application.StartupPath, "Data", file & ".DAT")
+        Rows(DataFile("DataBase.Mdb"), "DELETE FROM [Files] WHERE [DataName] = @p0", name)
+        DialogActions("FrmNewA") = Sub(f)
+                                       Ctl(f, "SName").Text = name : Ctl(f, "SFile").Text = file
+                                       Dim m As ComboBox = Ctl(f, "Money"), l As ComboBox = Ctl(f, "LMoney")
+                                       m.SelectedIndex = m.FindStringExact("يورو") : l.SelectedIndex = l.FindStringExact("يورو")
+                                       Ctl(f, "PartCode").Text = "1" : Ctl(f, "PartName").Text = "H3 branch"
+                                       Ctl(f, "SYear").Text = "2026" : Ctl(f, "Stock").Text = "H3 store"
+                                       Ctl(f, chart).Checked = True
+                                       Ctl(f, "OK_Button").PerformClick()
+                                   End Sub
+        Click(Main.MenuF1)
+        Rows(DataFile("DataBase.Mdb"), "DELETE FROM [Files] WHERE [DataName] = @p0", name)
+        Assert.True(IO.File.Exists(p), "no " & p & "; " & Report())
+        Dim codes = Rows(p, "SELECT [Code] FROM [ACC_A] ORDER BY [Code]").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToList()
+        Assert.Equal(accounts, codes.Count)
+        ' the accounts the types name are in every chart
+        For Each c In {"11", "12", "13", "14", "22", "31", "32", "33", "41", "42", "43"}
+            Assert.Contains(c, codes)
+        Next
+        Assert.Equal(19, Rows(p, "SELECT * FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101").Rows.Count)
+        Dim money = Rows(p, "SELECT DISTINCT [Note] FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumDoc] = 'نوع العملة'")
+        Assert.Equal("يورو", String.Join(",", money.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+        Dim stores = Rows(p, "SELECT DISTINCT [Note] FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumDoc] IN ('المستودع', 'مستودع الإخراج', 'مستودع الإدخال', 'مستودع المصدر', 'مستودع الهدف')")
+        Assert.Equal("H3 store", String.Join(",", stores.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+        Assert.Equal(5, Rows(p, "SELECT * FROM [ACC_T] WHERE [T_UUID] = '-5'").Rows.Count)
+        Assert.Equal("#,##0.00", Rows(p, "SELECT [Text12] FROM [Others]").Rows(0)(0).ToString())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB61, MenuB63 to MenuB66 (FrmBAA61, FrmBAA63-66), the sales totals, after a purchase and a sale of the
+    ' template's types, with the number format the template gives (Replace_Format takes it out of the totals
+    ' query; a blank one cut the query's end off): each screen shows its rows, and its sales total in the format,
+    ' with no error.
+    <Fact>
+    Public Sub TotalsScreensWorkOnANewFile()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Assert.Equal("#,##0.00", ACCOUNT.MdlConnection.Users_Format)
+        NewGroup("362", "H3 Group 2")
+        NewItem("3602", "H3 Item 2", "H3 Group 2", 9)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] IN ('فش', 'فم') AND [Code] = '12'")
+        Invoice(Main.MenuI12, "فاتورة مشتريات", "12", "فش", "3602", 3, 7, "12")
+        Invoice(Main.MenuI11, "فاتورة مبيعات", "11", "فم", "3602", 2, 9, "12")
+        Dim shown As New Dictionary(Of String, String)
+        For Each m In {Main.MenuB61, Main.MenuB63, Main.MenuB64, Main.MenuB65, Main.MenuB66}
+            Messages.Clear()
+            Dim e0 = Errors.Count
+            Dim form = "FrmBAA" & m.Name.Substring(5)
+            DialogActions(form) = Sub(f)
+                                      Dim g As DataGridView = Ctl(f, "DG")
+                                      shown(m.Name) = g.RowCount & " rows, " & CType(Ctl(f, "SSumOut"), ToolStripItem).Text
+                                      f.Close()
+                                  End Sub
+            Click(m)
+            CloseScreens()
+            Assert.True(Messages.Count = 0 AndAlso Errors.Count = e0, m.Name & ": " & Report())
+        Next
+        Dim seen = String.Join("; ", shown.Select(Function(k) k.Key & " " & k.Value))
+        ' B61 lists sales by salesman (none here); the others list the sale, their sales total in the format
+        For Each m In {"MenuB63", "MenuB64", "MenuB65", "MenuB66"}
+            Assert.True(shown.ContainsKey(m) AndAlso Text.RegularExpressions.Regex.IsMatch(shown(m), "^[1-9]\d* rows, .* : [\d,]+\.\d\d$"), seen)
+        Next
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuI80 → the template's contract type → its list (FrmSAA80) → New → the contract card (FrmSNA80): its item
+    ' states listed (the template's -5 rows), the customers account typed, saved → one Stock_L contract.
+    <Fact>
+    Public Sub ContractCardSavesOnANewFile()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Rows(CompanyPath, "DELETE FROM [Stock_L] WHERE [NoInv] = 'عق'")
+        Dim entry = Main.MenuI80.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = "عقد")
+        Assert.True(entry IsNot Nothing, "MenuI80 lists no contract type")
+        Dim states As String = Nothing
+        DialogActions("FrmSAA80") = Sub(f)
+                                        Ctl(f, "P05").PerformClick()
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSNA80") = Sub(f)
+                                        Dim c As ComboBox = Ctl(f, "SSend")
+                                        states = String.Join(",", c.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+                                        Ctl(f, "SCode").Text = "13"
+                                        Ctl(f, "CmdSave").PerformClick()
+                                        Ctl(f, "CmdExit").PerformClick()
+                                        If f.Visible Then f.Close()
+                                    End Sub
+        Click(entry)
+        CloseScreens()
+        Assert.Equal("جديد,مستعمل,تالف,مرتجع,أخرى", states)
+        Dim saved = Rows(CompanyPath, "SELECT * FROM [Stock_L] WHERE [NoInv] = 'عق'")
+        Assert.True(saved.Rows.Count = 1, saved.Rows.Count & " contracts; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' An invoice of the template's type named typeName, from its menu: the list's New, then the card: the account
+    ' (the cash box 11 unless told), one line typed (code, quantity, price), posted, saved. Returns its Stock_F row.
+    Private Function Invoice(menu As ToolStripMenuItem, typeName As String, form As String, shortcut As String, item As String, qty As Double, price As Double, Optional account As String = "11") As DataRow
         Dim entry = menu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = typeName)
         Assert.True(entry IsNot Nothing, menu.Name & " lists no '" & typeName & "'")
         DialogActions("FrmSAA" & form) = Sub(f)
@@ -45,7 +152,7 @@ Public Class NewFileTemplateTests
                                              f.Close()
                                          End Sub
         DialogActions("FrmSNA" & form) = Sub(f)
-                                             Ctl(f, "SCode").Text = "11"
+                                             Ctl(f, "SCode").Text = account
                                              Cell(f, 2, 0, item)
                                              Cell(f, 8, 0, qty.ToString())
                                              Cell(f, 11, 0, price.ToString())
@@ -56,7 +163,7 @@ Public Class NewFileTemplateTests
                                          End Sub
         Click(entry)
         CloseScreens()
-        Dim head = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] = @p0", shortcut)
+        Dim head = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] = @p0 AND [Code] = @p1", shortcut, account)
         Assert.True(head.Rows.Count = 1, shortcut & ": " & head.Rows.Count & " invoices; " & Report())
         Return head.Rows(0)
     End Function

@@ -5,12 +5,11 @@ Public Class MenuTests
     ' the Files jobs, the two backups, exit, Windows' calculator, the language switch.
     Private Shared ReadOnly NoScreen As String() = {"MenuF1", "MenuF2", "MenuF3", "MenuF4", "MenuF6", "MenuF8", "MenuExit", "MenuZ10", "xLangMenu"}
 
-    ' Items whose sub-items (one a document type) UnMajeda builds from the company file's ACC_T rows.
+    ' Items whose sub-items (one a document type) UnMajeda builds from the company file's ACC_T rows: a new file
+    ' has one type for each (the templates 0ACC_T1/0ACC_T2 in POS.sql), and the sweep opens each type's screen.
     Private Shared ReadOnly DocumentTypes As String() = {"MenuQ2", "MenuQ3", "MenuQ5", "MenuQ6", "MenuQ8", "MenuI11", "MenuI12", "MenuI13", "MenuI20", "MenuI30", "MenuI40", "MenuI51", "MenuI52", "MenuI61", "MenuI62", "MenuI63", "MenuI64", "MenuI71", "MenuI72", "MenuI80"}
 
-    ' The document-type items are pending (their failures are printed, not asserted) while the templates
-    ' 0ACC_T1/0ACC_T2 in POS.sql hold no document types (Number 0 rows): a new file's ACC_T then has none, and
-    ' UnMajeda builds no sub-item. Items that failed for a reported fault of their own go here too, with the cause.
+    ' Items that failed for a reported fault of their own go here (printed, not asserted), with the cause.
     Private Shared ReadOnly Pending As New Dictionary(Of String, String)
 
     Private Shared Iterator Function Leaves(items As ToolStripItemCollection) As IEnumerable(Of ToolStripMenuItem)
@@ -36,34 +35,36 @@ Public Class MenuTests
                       opened.Add(f.Name)
                       f.Close()
                   End Sub
+        Dim empty = DocumentTypes.Where(Function(n) CType(Ctl(Main, n), ToolStripMenuItem).DropDownItems.Count = 0).ToList()
+        Assert.True(empty.Count = 0, "no document type in " & String.Join(", ", empty))
         Dim items = Leaves(Main.MainMenuStrip.Items).Where(Function(i) i.Available).ToList()
         Assert.True(items.Count > 60, items.Count & " menu items available")
         For Each item In items
+            ' a document type's item is named by its place in the list: its menu's name goes with it
+            Dim name = If(item.OwnerItem IsNot Nothing AndAlso DocumentTypes.Contains(item.OwnerItem.Name), item.OwnerItem.Name & "/" & item.Text, item.Name)
             opened.Clear() : Messages.Clear()
             Dim e0 = Errors.Count
             Try
                 Click(item, 20)
             Catch ex As Exception
-                failed.Add(New KeyValuePair(Of String, String)(item.Name, ex.Message))
+                failed.Add(New KeyValuePair(Of String, String)(name, ex.Message))
             End Try
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If f IsNot Main AndAlso f.Visible Then opened.Add(f.Name) : f.Close()
             Next
             Pump(100)
             DisposeClosed()
-            If DocumentTypes.Contains(item.Name) Then
-                failed.Add(New KeyValuePair(Of String, String)(item.Name, "has no document types (no ACC_T rows with T_UUID '0')"))
-            ElseIf opened.Count = 0 Then
-                failed.Add(New KeyValuePair(Of String, String)(item.Name, "opened nothing " & String.Join(" / ", Messages)))
+            If opened.Count = 0 Then
+                failed.Add(New KeyValuePair(Of String, String)(name, "opened nothing " & String.Join(" / ", Messages)))
             End If
             For Each ex In Errors.Skip(e0)
-                failed.Add(New KeyValuePair(Of String, String)(item.Name, String.Join(",", opened.Distinct()) & ": " & ex.GetType().Name & ": " & ex.Message & " at " & ex.StackTrace?.Split(ChrW(10)).FirstOrDefault(Function(l) l.Contains("ACCOUNT."))))
+                failed.Add(New KeyValuePair(Of String, String)(name, String.Join(",", opened.Distinct()) & ": " & ex.GetType().Name & ": " & ex.Message & " at " & ex.StackTrace?.Split(ChrW(10)).FirstOrDefault(Function(l) l.Contains("ACCOUNT."))))
             Next
         Next
-        For Each f In failed.Where(Function(x) Pending.ContainsKey(x.Key) OrElse DocumentTypes.Contains(x.Key))
+        For Each f In failed.Where(Function(x) Pending.ContainsKey(x.Key))
             Console.WriteLine("  pending (language " & language & "): " & f.Key & " " & f.Value)
         Next
-        Dim real = failed.Where(Function(x) Not Pending.ContainsKey(x.Key) AndAlso Not DocumentTypes.Contains(x.Key)).ToList()
+        Dim real = failed.Where(Function(x) Not Pending.ContainsKey(x.Key)).ToList()
         Assert.True(real.Count = 0, String.Join(vbLf, real.Select(Function(x) x.Key & " " & x.Value)))
     End Sub
 End Class

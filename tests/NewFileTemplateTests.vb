@@ -19,6 +19,14 @@ Public Class NewFileTemplateTests
         Dim money = Rows(CompanyPath, "SELECT [Money] FROM [ACC_Y]").Rows(0)(0).ToString()
         Dim bought = Invoice(Main.MenuI12, "فاتورة مشتريات", "12", "فش", item, 10, 5)
         Dim sold = Invoice(Main.MenuI11, "فاتورة مبيعات", "11", "فم", item, 4, 8)
+        Try
+            BoughtAndSold(money, item, bought, sold)
+        Finally
+            Drop(bought, sold)
+        End Try
+    End Sub
+
+    Private Sub BoughtAndSold(money As String, item As String, bought As DataRow, sold As DataRow)
         For Each inv In {bought, sold}
             Assert.Equal(money, inv("Money").ToString())
         Next
@@ -88,8 +96,16 @@ Public Class NewFileTemplateTests
         NewGroup("362", "H3 Group 2")
         NewItem("3602", "H3 Item 2", "H3 Group 2", 9)
         Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] IN ('فش', 'فم') AND [Code] = '12'")
-        Invoice(Main.MenuI12, "فاتورة مشتريات", "12", "فش", "3602", 3, 7, "12")
-        Invoice(Main.MenuI11, "فاتورة مبيعات", "11", "فم", "3602", 2, 9, "12")
+        Dim bought = Invoice(Main.MenuI12, "فاتورة مشتريات", "12", "فش", "3602", 3, 7, "12")
+        Dim sold = Invoice(Main.MenuI11, "فاتورة مبيعات", "11", "فم", "3602", 2, 9, "12")
+        Try
+            TotalsShown()
+        Finally
+            Drop(bought, sold)
+        End Try
+    End Sub
+
+    Private Sub TotalsShown()
         Dim shown As New Dictionary(Of String, String)
         For Each m In {Main.MenuB61, Main.MenuB63, Main.MenuB64, Main.MenuB65, Main.MenuB66}
             Messages.Clear()
@@ -140,6 +156,21 @@ Public Class NewFileTemplateTests
         Dim saved = Rows(CompanyPath, "SELECT * FROM [Stock_L] WHERE [NoInv] = 'عق'")
         Assert.True(saved.Rows.Count = 1, saved.Rows.Count & " contracts; " & Report())
         Assert.Empty(Errors)
+    End Sub
+
+    ' The invoices made here leave the shared company file (other tests total its sales), with their lines, entries and item.
+    Private Sub Drop(ParamArray invoices() As DataRow)
+        For Each inv In invoices
+            Dim uuid = inv("UUID").ToString()
+            For Each code In Rows(CompanyPath, "SELECT [Code] FROM [Stock_G] WHERE [G_UUID] = @p0", uuid).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToList()
+                Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [Code] = @p0", code)
+                Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+            Next
+            Rows(CompanyPath, "DELETE FROM [Stock_G] WHERE [G_UUID] = @p0", uuid)
+            Rows(CompanyPath, "DELETE FROM [ACC_E] WHERE [E_UUID] = @p0", uuid)
+            Rows(CompanyPath, "DELETE FROM [ACC_D] WHERE [UUID] = @p0", uuid)
+            Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = @p0", uuid)
+        Next
     End Sub
 
     ' An invoice of the template's type named typeName, from its menu: the list's New, then the card: the account

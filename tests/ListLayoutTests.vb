@@ -24,13 +24,13 @@ Public Class ListLayoutTests
         Pump(200)
     End Sub
 
-    ' An item (test data H4) in group "H4 group", unit "pc", with nowQty of it on hand.
+    ' An item (test data H4) in group "H4 group", unit "pc", priced in the file's first currency, with nowQty of it on hand.
     Private Shared Sub NewItem(code As String, nowQty As Double)
         Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [Code] = @p0", code)
         Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
         Dim uuid = "H4-" & code
-        Rows(CompanyPath, "INSERT INTO [Stock_A] ([Code], [NameA], [NameE], [GCode], [SGroup], [Quality], [Mensure], [Color], [Type1], [Type2], [NoTK], [Note], [SSelect], [NumNow1], [NumType], [Sale01], [Pur01], [SolRet], [Gather], [DefType], [SP], [UUID]) " &
-             "VALUES (@p0, @p1, @p1, '', 'H4 group', '', '', '', 'pc', '', '', '', '', @p2, 1, 5, 3, 4, 0, 0, 0, @p3)", code, "H4 item " & code, nowQty, uuid)
+        Rows(CompanyPath, "INSERT INTO [Stock_A] ([Code], [NameA], [NameE], [GCode], [SGroup], [Quality], [Mensure], [Color], [Type1], [Type2], [NoTK], [Note], [SSelect], [NumNow1], [NumType], [Sale01], [Pur01], [SolRet], [Gather], [DefType], [SP], [UUID], [Money], [NoPec], [NoPecE]) " &
+             "VALUES (@p0, @p1, @p1, '', 'H4 group', '', '', '', 'pc', '', '', '', '', @p2, 1, 5, 3, 4, 0, 0, 0, @p3, (SELECT Min([Money]) FROM [ACC_Y]), '0', '0')", code, "H4 item " & code, nowQty, uuid)
         Rows(CompanyPath, "INSERT INTO [Stock_B] ([B_UUID], [Code], [Stock], [Mensure], [Color], [NumNow1]) VALUES (@p0, @p1, 'Main store', '', '', 0)", uuid, code)
     End Sub
 
@@ -152,6 +152,47 @@ Public Class ListLayoutTests
         Assert.DoesNotContain("NameA", fields)
         Assert.Equal("94", codeAt)
         Assert.Equal("H4 group", groupAt)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB2 stock-take (FrmBAA2/FrmBAE2) → settlement (P12, FrmBNA2): an item bought 9 at a time comes over
+    ' with its book quantity 9 in the first unit, its unit and its code.
+    <Fact>
+    Public Sub StockTakeSettlesAtBookQuantity()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Dim code = "9421"
+        NewItem(code, 9)
+        Dim buy = NewSale(9, code)
+        Rows(CompanyPath, "UPDATE [Stock_F] SET [CodeInv] = 0 WHERE [UUID] = @p0", buy)
+        ' the settlement is saved as an "in" note (type 4): a new file has no such type, so one is named
+        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [Amount] = 4 AND [NumDoc] = 'H4 in note'")
+        Rows(CompanyPath, "INSERT INTO [ACC_T] ([T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]) VALUES ('0', 101, 94, 'H4 in note', 4, 'H4 in note')")
+        Dim book As String = Nothing, unit As String = Nothing, listed As String = Nothing
+        DialogActions("FrmBNA2") = Sub(f)
+                                       Dim g As DataGridView = Ctl(f, "DG")
+                                       Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(3).Value & "") = code)
+                                       If r IsNot Nothing Then book = CStr(r.Cells(9).Value & "") : unit = CStr(r.Cells(11).Value & "")
+                                       f.Close()
+                                   End Sub
+        DialogActions("FrmBAA2") = Sub(f)
+                                       ' the item's code typed as a filter (Enter lists)
+                                       Ctl(f, "SCode").Text = code
+                                       Key(Ctl(f, "SCode"), Keys.Enter)
+                                       Dim g As DataGridView = Ctl(f, "DG")
+                                       Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(3).Value & "") = code)
+                                       If r IsNot Nothing Then listed = CStr(r.Cells(16).Value & "")
+                                       Ctl(f, "P12").PerformClick()
+                                       f.Close()
+                                   End Sub
+        Click(Main.MenuB2)
+        CloseScreens()
+        DropSale(buy)
+        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [Amount] = 4 AND [NumDoc] = 'H4 in note'")
+        Assert.True(listed IsNot Nothing, "not listed; " & Report())
+        Assert.Equal(9.0, Val(listed))
+        Assert.Equal(9.0, Val(book))
+        Assert.Equal("pc", unit)
         Assert.Empty(Errors)
     End Sub
 

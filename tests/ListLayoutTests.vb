@@ -156,24 +156,42 @@ Public Class ListLayoutTests
     End Sub
 
     ' MenuB2 stock-take (FrmBAA2/FrmBAE2) → settlement (P12, FrmBNA2): an item bought 9 at a time comes over
-    ' with its book quantity 9 in the first unit, its unit and its code.
+    ' with its book quantity 9 in the first unit; a count of 7 typed against it is saved (to an account, as
+    ' an "in" note) as the difference, -2.
     <Fact>
     Public Sub StockTakeSettlesAtBookQuantity()
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewAccount("940", "H4 funds")
+        NewAccount("9401", "H4 stock-take", "940")
         Dim code = "9421"
         NewItem(code, 9)
         Dim buy = NewSale(9, code)
         Rows(CompanyPath, "UPDATE [Stock_F] SET [CodeInv] = 0 WHERE [UUID] = @p0", buy)
-        ' the settlement is saved as an "in" note (type 4): a new file has no such type, so one is named
-        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [Amount] = 4 AND [NumDoc] = 'H4 in note'")
-        Rows(CompanyPath, "INSERT INTO [ACC_T] ([T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]) VALUES ('0', 101, 94, 'H4 in note', 4, 'H4 in note')")
+        ' The settlement is saved as an "in" note (type 4): a new file has none, so one is made in the style
+        ' manager (MenuZ501).
+        If Rows(CompanyPath, "SELECT [NumK] FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101 AND [NumDoc] = 'H4N'").Rows.Count = 0 Then
+            DialogActions("FrmZNA501") = Sub(f)
+                                             Ctl(f, "CmdNew").PerformClick()
+                                             Ctl(f, "NoInv").SelectedIndex = 4
+                                             Ctl(f, "NumDoc01").Text = "H4N" : Ctl(f, "Note01").Text = "H4 in note"
+                                             Ctl(f, "NumDoc02").Text = "H4NE" : Ctl(f, "Note02").Text = "H4 in note"
+                                             Ctl(f, "CmdSave").PerformClick()
+                                             Ctl(f, "CmdExit").PerformClick()
+                                         End Sub
+            Click(Main.MenuZ501)
+        End If
         Dim book As String = Nothing, unit As String = Nothing, listed As String = Nothing
+        DialogActions("FrmSNA13") = Sub(f) f.Close()
         DialogActions("FrmBNA2") = Sub(f)
                                        Dim g As DataGridView = Ctl(f, "DG")
                                        Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(3).Value & "") = code)
-                                       If r IsNot Nothing Then book = CStr(r.Cells(9).Value & "") : unit = CStr(r.Cells(11).Value & "")
-                                       f.Close()
+                                       If r Is Nothing Then f.Close() : Return
+                                       book = CStr(r.Cells(9).Value & "") : unit = CStr(r.Cells(11).Value & "")
+                                       TypeCell(f, 10, r.Index, "7")
+                                       Ctl(f, "SCode").Text = "9401"
+                                       Ctl(f, "CmdSave").PerformClick()
+                                       If f.Visible Then f.Close()
                                    End Sub
         DialogActions("FrmBAA2") = Sub(f)
                                        ' the item's code typed as a filter (Enter lists)
@@ -187,12 +205,18 @@ Public Class ListLayoutTests
                                    End Sub
         Click(Main.MenuB2)
         CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT g.[Qty], g.[Type] FROM [Stock_G] g JOIN [Stock_F] h ON h.[UUID] = g.[G_UUID] WHERE h.[CodeInv] = 4 AND g.[Code] = @p0", code)
+        For Each h In Rows(CompanyPath, "SELECT DISTINCT g.[G_UUID] FROM [Stock_G] g JOIN [Stock_F] h ON h.[UUID] = g.[G_UUID] WHERE h.[CodeInv] = 4 AND g.[Code] = @p0", code).Rows.Cast(Of DataRow).ToList()
+            Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = @p0", h(0))
+            Rows(CompanyPath, "DELETE FROM [Stock_G] WHERE [G_UUID] = @p0", h(0))
+        Next
         DropSale(buy)
-        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [Amount] = 4 AND [NumDoc] = 'H4 in note'")
         Assert.True(listed IsNot Nothing, "not listed; " & Report())
         Assert.Equal(9.0, Val(listed))
         Assert.Equal(9.0, Val(book))
         Assert.Equal("pc", unit)
+        Assert.True(saved.Rows.Count = 1, saved.Rows.Count & " lines saved; " & Report())
+        Assert.Equal(-2.0, Val(saved.Rows(0)("Qty").ToString()))
         Assert.Empty(Errors)
     End Sub
 

@@ -810,6 +810,7 @@ Public Class FrmQNA8
                 Next
                 If Ok Then
                     IsChanged = False
+                    Is_Save(32) = True
                     Majed()
                 End If
             End With

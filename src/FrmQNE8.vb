@@ -871,6 +871,7 @@ Public Class FrmQNE8
                 Next i
                 If Ok = True Then
                     IsChanged = False
+                    Is_Save(32) = True
                     Majed()
                 End If
             End With

@@ -298,6 +298,7 @@ Public Class FrmSMA08
         End With
         ' Clearing bDoNotEdit stops DG_CellClick from committing the same value again.
         bDoNotEdit = False
+        SomethingChanged()
     End Sub
 
     ''' <summary>
@@ -741,7 +742,7 @@ Public Class FrmSMA08
         End With
         Close_Net()
         Cursor = Cursors.Default
-        DS.Clear() : IsChanged = False
+        DS.Clear() : IsChanged = False : Is_Save(31) = True
         Majed()
     End Sub
 

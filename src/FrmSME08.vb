@@ -299,6 +299,7 @@ Public Class FrmSME08
             End If
         End With
         bDoNotEdit = False
+        SomethingChanged()
     End Sub
     ''' <summary>
     ''' Overlays an editor on the current cell: 1 is the payment-method combo, 2 the text box, 3 the
@@ -719,7 +720,7 @@ Public Class FrmSME08
             Next
             Close_Net()
             Me.Cursor = Cursors.Default
-            DS.Clear() : IsChanged = False
+            DS.Clear() : IsChanged = False : Is_Save(31) = True
             Majed()
         End With
     End Sub

@@ -24,7 +24,7 @@ Partial Public Class FrmSNA63
     ''' Boolean fields start as False and Double fields as 0 until code assigns them.
     ''' </summary>
     Private SExit As Boolean
-    Private DS As DataSet
+    Private DS As New DataSet
     Private NewEdit As Boolean
     ''' <summary>
     ''' String fields start as Nothing rather than an empty string, so they need a null-safe check
@@ -33,16 +33,12 @@ Partial Public Class FrmSNA63
     Private UUID As String
     Private MSolM As Double
     Private Sum_Rec As MdlConnection.Sum_Recs
-    ''' <summary>
-    ''' No ListBox instances are created in these declarations, so these fields stay Nothing until
-    ''' something assigns them.
-    ''' </summary>
-    Private LSolM As ListBox
+    Private LSolM As New ListBox
     ''' <summary>
     ''' As a Byte this can only hold 0 through 255.
     ''' </summary>
     Private MenuType As Byte
-    Private Id_Number As ListBox
+    Private Id_Number As New ListBox
     Private Width_List As New ListBox
     Private Serial_List As New ListBox
     Private Caption_List As New ListBox
@@ -59,8 +55,8 @@ Partial Public Class FrmSNA63
     ''' A class-level Dim is Private by default, so these fields are as hidden as the Private ones
     ''' above.
     ''' </summary>
-    Dim EnNoInvContract As ComboBox
-    Dim CodeInvContract As ComboBox
+    Dim EnNoInvContract As New ComboBox
+    Dim CodeInvContract As New ComboBox
     Dim NoInv As String
     ''' <summary>
     ''' In VB.NET the As clause covers every name in the list, so all three of these are String.

@@ -201,4 +201,108 @@ Public Class SlipsTests
         Assert.True(running, "the calculator ended at once")
         Assert.Empty(Errors)
     End Sub
+    ' A document type made in the style manager (a new company file has none): its kind, shortcuts and names saved;
+    ' returns the item the given menu then lists for it.
+    Private Function NewType(styleMenu As ToolStripMenuItem, styleForm As String, kind As Integer, shortcut As String, name As String, list As ToolStripMenuItem, Optional more As Action(Of Form) = Nothing) As ToolStripMenuItem
+        DialogActions("FrmZN" & Lang() & styleForm) = Sub(f)
+                                                          Ctl(f, "CmdNew").PerformClick()
+                                                          Ctl(f, "NoInv").SelectedIndex = kind
+                                                          Ctl(f, "NumDoc01").Text = shortcut : Ctl(f, "Note01").Text = name
+                                                          Ctl(f, "NumDoc02").Text = shortcut & "E" : Ctl(f, "Note02").Text = name
+                                                          If more IsNot Nothing Then more(f)
+                                                          Ctl(f, "CmdSave").PerformClick()
+                                                          Ctl(f, "CmdExit").PerformClick()
+                                                      End Sub
+        Click(styleMenu)
+        Dim item = list.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(item IsNot Nothing, list.Name & " lists no '" & name & "'; " & Report())
+        Return item
+    End Function
+
+    ' MenuZ506 makes a summary order type (kind 27) → MenuI63 → its list (FrmSAA63) → New → the Arabic summary card
+    ' (FrmSNA63): it opens numbered, takes the customer account and saves one Stock_F row of that type.
+    <Fact>
+    Public Sub ArabicSummaryOrderIsSaved()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewAccount("953", "H5 Customers")
+        NewAccount("9531", "H5 Customer A", "953")
+        Messages.Clear()
+        Dim item = NewType(Main.MenuZ506, "506", 27 - 23, "H5SO", "H5 Summary order", Main.MenuI63)
+        Dim number As String = Nothing
+        DialogActions("FrmSAA63") = Sub(f)
+                                        Ctl(f, "P05").PerformClick()
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSNA63") = Sub(f)
+                                        number = Ctl(f, "NumInv").Text
+                                        Ctl(f, "SCode").Text = "9531"
+                                        Ctl(f, "Note").Text = "H5 order"
+                                        Ctl(f, "CmdSave").PerformClick()
+                                        Ctl(f, "CmdExit").PerformClick()
+                                        If f.Visible Then f.Close()
+                                    End Sub
+        Click(item)
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [NumInv], [Code], [Name] FROM [Stock_F] WHERE [NoInv] = 'H5SO'")
+        Assert.True(saved.Rows.Count = 1, saved.Rows.Count & " Stock_F rows; " & Report())
+        Assert.NotEqual("", number)
+        Assert.Equal(number, saved.Rows(0)("NumInv").ToString())
+        Assert.Equal("9531", saved.Rows(0)("Code").ToString())
+        Assert.Equal("H5 Customer A", saved.Rows(0)("Name").ToString())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuZ507 makes a horizontal sales invoice type (kind 35) → MenuI71 → its list (FrmSAA70) → P12, several
+    ' invoices at once (FrmSMA08): two rows typed (account, value) and saved → two Stock_F invoices with their
+    ' ACC_D headers and posted lines (the type's first account the sales account, its option 7 "post"), and the list
+    ' shows them.
+    <Fact>
+    Public Sub HorizontalInvoicesAreSavedAndListed()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewAccount("954", "H5 Buyers")
+        NewAccount("9541", "H5 Buyer A", "954")
+        NewAccount("9542", "H5 Buyer B", "954")
+        NewAccount("9543", "H5 Sales", "954")
+        Messages.Clear()
+        Dim item = NewType(Main.MenuZ507, "507", 35 - 33, "H5HI", "H5 Horizontal invoice", Main.MenuI71,
+                           Sub(f)
+                               Ctl(f, "Note105").Text = "9543"
+                               CType(Ctl(f, "ListChecks"), CheckedListBox).SetItemChecked(5, True)
+                           End Sub)
+        Dim listed As Integer = -1, saveEnabled As Boolean
+        DialogActions("FrmSAA70") = Sub(f)
+                                        Ctl(f, "P12").PerformClick()
+                                        listed = CType(Ctl(f, "DG"), DataGridView).RowCount
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSMA08") = Sub(f)
+                                        ' posted, so that they move the balances
+                                        Ctl(f, "RMoney10").Checked = True
+                                        TypeCell(f, 2, 0, "9541") : TypeCell(f, 6, 0, "100")
+                                        TypeCell(f, 2, 1, "9542") : TypeCell(f, 6, 1, "250")
+                                        saveEnabled = Ctl(f, "CmdSave").Enabled
+                                        Ctl(f, "CmdSave").PerformClick()
+                                        Ctl(f, "CmdExit").PerformClick()
+                                        If f.Visible Then f.Close()
+                                    End Sub
+        Click(item)
+        CloseScreens()
+        Assert.True(saveEnabled, "typing rows left Save disabled; " & Report())
+        Dim saved = Rows(CompanyPath, "SELECT [UUID], [Code], [SolNet] FROM [Stock_F] WHERE [NoInv] = 'H5HI' ORDER BY [Code]")
+        Assert.True(saved.Rows.Count = 2, saved.Rows.Count & " Stock_F rows; " & Report())
+        Assert.Equal({"9541", "9542"}, saved.AsEnumerable().Select(Function(r) r("Code").ToString()).ToArray())
+        Assert.Equal({100.0, 250.0}, saved.AsEnumerable().Select(Function(r) Val(r("SolNet").ToString())).ToArray())
+        For Each r As DataRow In saved.Rows
+            Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [ACC_D] WHERE [UUID] = @p0", r("UUID").ToString()).Rows.Count)
+            Assert.True(Rows(CompanyPath, "SELECT * FROM [ACC_E] WHERE [E_UUID] = @p0 AND [Code] = @p1", r("UUID").ToString(), r("Code").ToString()).Rows.Count > 0, "invoice of " & r("Code").ToString() & " not posted")
+        Next
+        Dim bal = Function(code As String, side As String) Val(Rows(CompanyPath, "SELECT [" & side & "] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)(0).ToString())
+        Assert.Equal(100.0, bal("9541", "Maden"))
+        Assert.Equal(250.0, bal("9542", "Maden"))
+        Assert.Equal(350.0, bal("9543", "Daen"))
+        Assert.Equal(2, listed)
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -305,4 +305,77 @@ Public Class SlipsTests
         Assert.Equal(2, listed)
         Assert.Empty(Errors)
     End Sub
+    ' MenuB1 → the item list (FrmBAA1) → New → the item card (FrmBNA1): code, name, group, currency, unit and the
+    ' first sale price typed in its price grid, saved.
+    Private Sub NewItem(code As String, name As String, price As Double)
+        ' its group first (MenuC3 → the group list → New → the group card)
+        If Rows(CompanyPath, "SELECT * FROM [Stock_W] WHERE [Name] = 'H5 Items'").Rows.Count = 0 Then
+            DialogActions("FrmCA" & Lang() & "3") = Sub(f)
+                                                        Ctl(f, "P05").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            DialogActions("FrmCN" & Lang() & "3") = Sub(f)
+                                                        Ctl(f, "SCode").Text = "957" : Ctl(f, "SName").Text = "H5 Items"
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            Click(Main.MenuC3)
+        End If
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmBAA1") = Sub(f)
+                                       Ctl(f, "P05").PerformClick()
+                                       f.Close()
+                                   End Sub
+        DialogActions("FrmBNA1") = Sub(f)
+                                       Ctl(f, "SCode").Text = code
+                                       Ctl(f, "NameA").Text = name : Ctl(f, "NameE").Text = name
+                                       Ctl(f, "SGroup").Text = "H5 Items"
+                                       Ctl(f, "SMoney").SelectedIndex = 0
+                                       Ctl(f, "Type1").Text = "H5 piece"
+                                       CType(Ctl(f, "DG5"), DataGridView).Item(1, 14).Value = price
+                                       Ctl(f, "CmdSave").PerformClick()
+                                       Ctl(f, "CmdExit").PerformClick()
+                                       If f.Visible Then f.Close()
+                                   End Sub
+        Click(Main.MenuB1)
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [LSale1] FROM [StockAB] WHERE [Code] = @p0", code)
+        Assert.True(saved.Rows.Count = 1 AndAlso Val(saved.Rows(0)(0).ToString()) = price, "item " & code & " not saved with its price; " & Report())
+    End Sub
+
+    ' MenuZ504 makes a manufacturing type (kind 16) → MenuI30 → its list (FrmSAA30) → New → the Arabic manufacturing
+    ' card (FrmSNA30): an item typed on a line takes its list price, as on the English card; CmdPrice prices it again.
+    <Fact>
+    Public Sub ArabicManufacturingCardPricesItsLines()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewItem("9561", "H5 Item", 12)
+        Messages.Clear()
+        Dim item = NewType(Main.MenuZ504, "504", 0, "H5MF", "H5 Manufacturing", Main.MenuI30)
+        Dim typed As String = Nothing, repriced As String = Nothing
+        DialogActions("FrmSAA30") = Sub(f)
+                                        Ctl(f, "P05").PerformClick()
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSNA30") = Sub(f)
+                                        ' the products' page
+                                        CType(Ctl(f, "TabControl1"), TabControl).SelectedTab = Ctl(f, "TabPage2")
+                                        Dim g As DataGridView = Ctl(f, "DG2")
+                                        g.CurrentCell = g(2, 0)
+                                        Key(g, Keys.F2)
+                                        Ctl(f, "Text2").Text = "9561"
+                                        Key(Ctl(f, "Text2"), Keys.Enter)
+                                        typed = String.Join("|", g.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
+                                        g(10, 0).Value = ""
+                                        Ctl(f, "CmdPrice").PerformClick()
+                                        repriced = CStr(g(10, 0).Value)
+                                        f.Close()
+                                    End Sub
+        Click(item)
+        CloseScreens()
+        Assert.True(typed IsNot Nothing AndAlso typed.Split("|"c)(2) = "9561", "the item was not taken: " & typed & "; " & Report())
+        Assert.True(Val(typed.Split("|"c)(10)) = 12, "the line's price: " & typed & "; " & Report())
+        Assert.Equal(12.0, Val(repriced))
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -128,6 +128,8 @@ Public Class SlipsTests
                       CType(field("fileTypeComboBox"), ComboBox).SelectedIndex = filterIndex - 1
                       CType(field("fileNameComboBox"), ComboBox).Text = file
                       CType(field("openSaveButton"), Button).PerformClick()
+                      ' the dialog's own form serves the whole run: kept from the disposal of closed screens
+                      Seen.Remove(f)
                   End Sub
     End Sub
 

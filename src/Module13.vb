@@ -14,7 +14,7 @@ Module Module13
             hwrequest.ContentType = "application/x-www-form-urlencoded"
             hwrequest.GetRequestStream().Write(byteArray, 0, byteArray.Length)
             Dim hwresponse As HttpWebResponse = hwrequest.GetResponse()
-            Dim sr As StreamReader = New StreamReader(hwresponse.GetResponseStream())
+            hwresponse.Close()
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -33,7 +33,7 @@ Module Module13
             hwrequest.ContentType = "application/x-www-form-urlencoded"
             hwrequest.GetRequestStream().Write(byteArray, 0, byteArray.Length)
             Dim hwresponse As HttpWebResponse = hwrequest.GetResponse()
-            Dim sr As StreamReader = New StreamReader(hwresponse.GetResponseStream())
+            hwresponse.Close()
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -51,7 +51,7 @@ Module Module13
             hwrequest.ContentType = "application/x-www-form-urlencoded"
             hwrequest.GetRequestStream().Write(byteArray, 0, byteArray.Length)
             Dim hwresponse As HttpWebResponse = hwrequest.GetResponse()
-            Dim sr As StreamReader = New StreamReader(hwresponse.GetResponseStream())
+            hwresponse.Close()
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -72,7 +72,7 @@ Module Module13
             hwrequest.ContentType = "application/x-www-form-urlencoded"
             hwrequest.GetRequestStream().Write(byteArray, 0, byteArray.Length)
             Dim hwresponse As HttpWebResponse = hwrequest.GetResponse()
-            Dim sr As StreamReader = New StreamReader(hwresponse.GetResponseStream())
+            hwresponse.Close()
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -92,7 +92,7 @@ Module Module13
             hwrequest.ContentType = "application/x-www-form-urlencoded"
             hwrequest.GetRequestStream().Write(byteArray, 0, byteArray.Length)
             Dim hwresponse As HttpWebResponse = hwrequest.GetResponse()
-            Dim sr As StreamReader = New StreamReader(hwresponse.GetResponseStream())
+            hwresponse.Close()
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -1,0 +1,192 @@
+' The jobs that reach outside the program, run against this machine's stand-ins: grid print to the PDF printer
+' that CUPS serves (cups-pdf, set up by .ci/run), and WhatsApp sending to the messaging service's stand-in
+' (stubs/WhatsApp, started here on a free loopback port).
+Public Class OutsideServicesTests
+    Inherits JobTest
+
+    ' Where cups-pdf writes the jobs of this user: the Out line of its settings, ${HOME} as this user's.
+    Private Shared Function PdfFolder() As String
+        Dim conf = "/etc/cups/cups-pdf.conf"
+        Assert.True(IO.File.Exists(conf), "no cups-pdf: .ci/run installs it and adds the printer")
+        Dim out = IO.File.ReadAllLines(conf).Select(Function(l) l.Trim()).LastOrDefault(Function(l) l.StartsWith("Out "))
+        Return If(out, "Out ${HOME}/PDF").Substring(4).Trim().Replace("${HOME}", Environment.GetEnvironmentVariable("HOME"))
+    End Function
+
+    ' The text of a PDF, through ghostscript (which cups-pdf itself runs).
+    Private Shared Function PdfText(file As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & file & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim text = p.StandardOutput.ReadToEnd()
+        p.WaitForExit(20000)
+        Return text
+    End Function
+
+    ' MenuA01 → the account list (FrmAAA01/FrmAAE01) → grid print (P06) → the print options (PrintOptionsA/E), OK →
+    ' the print preview shows the list's pages → its print button → the printer writes a PDF that holds the rows.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub GridPrintLandsAsPdf(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "96" & language, name = "H6 Printed " & language
+        NewAccount(code, name)
+        Messages.Clear()
+        Dim folder = PdfFolder(), since = DateTime.Now.AddSeconds(-1)
+        Dim pages = -1
+        Dim preview As Action(Of Form) =
+            Sub(f)
+                If Not TypeOf f Is PrintPreviewDialog Then Exit Sub
+                Dim control = f.Controls.OfType(Of PrintPreviewControl).First()
+                WaitFor(Function() control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control) IsNot Nothing, 10)
+                Dim infos = CType(control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control), Drawing.Printing.PreviewPageInfo())
+                pages = If(infos Is Nothing, 0, infos.Length)
+                Dim bar = f.Controls.OfType(Of ToolBar).First()
+                Dim print = bar.Buttons.Cast(Of ToolBarButton).First(Function(b) TypeOf b.Tag Is Integer AndAlso CInt(b.Tag) = 0)
+                GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, {New ToolBarButtonClickEventArgs(print)})
+                f.Close()
+            End Sub
+        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                     Ctl(f, "P06").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("PrintOptions" & Lang()) = Sub(f)
+                                                     AnyForm = preview
+                                                     Ctl(f, "BtnOK").PerformClick()
+                                                 End Sub
+        Click(Main.MenuA01)
+        AnyForm = Nothing
+        Assert.True(pages > 0, "the preview showed no page; " & Report())
+        Dim printed As String = Nothing
+        WaitFor(Function()
+                    printed = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= since).OrderBy(Function(p) IO.File.GetLastWriteTime(p)).LastOrDefault(), Nothing)
+                    Return printed IsNot Nothing
+                End Function, 30)
+        Assert.True(printed IsNot Nothing, "no PDF in " & folder & "; " & Report())
+        Dim text = PdfText(printed)
+        Assert.Contains(name, text)
+        Assert.Contains(code, text)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' The messaging service's stand-in (stubs/WhatsApp), built if need be and started on a free loopback port for
+    ' one instance and its token; it keeps what it receives in store.
+    Private Shared Function StartService(instance As String, token As String, ByRef port As Integer, ByRef store As String) As Process
+        Dim root = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", ".."))
+        Dim build = Process.Start(New ProcessStartInfo("dotnet", "build """ & Path.Combine(root, "stubs", "WhatsApp", "WhatsApp.vbproj") & """ -c Release -nologo -v q") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        build.StandardOutput.ReadToEnd()
+        Assert.True(build.WaitForExit(120000) AndAlso build.ExitCode = 0, "the WhatsApp stand-in did not build")
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start() : port = CType(free.LocalEndpoint, Net.IPEndPoint).Port : free.Stop()
+        store = Path.Combine(DataFile("TEMP"), "WhatsApp" & port)
+        Dim p = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(root, "stubs", "WhatsApp", "bin", "Release", "WhatsApp.exe") & """ --prefix http://127.0.0.1:" & port & "/ --instance " & instance & " --token " & token & " --store """ & store & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim ready = p.StandardOutput.ReadLineAsync()
+        Assert.True(ready.Wait(20000) AndAlso ready.Result IsNot Nothing AndAlso ready.Result.Contains("listening"), "the WhatsApp stand-in did not start")
+        Return p
+    End Function
+
+    ' My.Settings.WhatsAppServer (My.Settings is the program's own, Friend).
+    Private Shared Property WhatsAppServer As String
+        Get
+            Dim t = GetType(ACCOUNT.FrmMain).Assembly.GetType("ACCOUNT.My.MySettings")
+            Return t.GetProperty("WhatsAppServer").GetValue(t.GetProperty("Default").GetValue(Nothing))
+        End Get
+        Set(value As String)
+            Dim t = GetType(ACCOUNT.FrmMain).Assembly.GetType("ACCOUNT.My.MySettings")
+            t.GetProperty("WhatsAppServer").SetValue(t.GetProperty("Default").GetValue(Nothing), value)
+        End Set
+    End Property
+
+    ' MenuC1 → the settings screen (FrmCNA1): the service's instance and token typed in, saved.
+    Private Sub EnterInstance(instance As String, token As String)
+        DialogActions("FrmCNA1") = Sub(f)
+                                       Ctl(f, "InstanceID").Text = instance
+                                       Ctl(f, "Token").Text = token
+                                       Ctl(f, "CmdSave").PerformClick()
+                                       If f.Visible Then f.Close()
+                                   End Sub
+        Click(Main.MenuC1)
+        Assert.Equal(token, ACCOUNT.MdlConnection.Users_Token)
+    End Sub
+
+    ' MenuA02 → the customer list (FrmAAA02): a new customer card (FrmANA02) under a main account made first, with
+    ' a mobile number, saved; the
+    ' customer's row selected → WhatsApp (P12) → WhatsAppA with the customer's number: a PDF and a text → Send.
+    ' The stand-in holds the PDF as sent, under its name, then the text, both to that number; with a wrong
+    ' token the service refuses and the code's error box says so, and nothing more arrives.
+    <Fact>
+    Public Sub WhatsAppSendArrives()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Dim port As Integer, store As String = Nothing
+        Dim service = StartService("h6instance", "h6token", port, store)
+        Dim server = WhatsAppServer
+        Try
+            WhatsAppServer = "http://127.0.0.1:" & port & "/"
+            EnterInstance("h6instance", "h6token")
+            ' the customers' main account, which the customer card asks for
+            NewAccount("96", "H6 Customers")
+            Dim code = "962", phone = "966500000962"
+            Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+            Dim pdf = Application.StartupPath & "\TEMP\H6-Statement.PDF"
+            Dim bytes = Text.Encoding.ASCII.GetBytes("%PDF-1.4" & vbLf & "% H6 statement" & vbLf & "%%EOF" & vbLf)
+            IO.File.WriteAllBytes(pdf.Replace("\", "/"), bytes)
+            DialogActions("FrmAAA02") = Sub(f)
+                                            Ctl(f, "P05").PerformClick()
+                                            Ctl(f, "P01").PerformClick()
+                                        End Sub
+            DialogActions("FrmANA02") = Sub(f)
+                                            Ctl(f, "CodeR").Text = "96"
+                                            Ctl(f, "SCode").Text = code
+                                            Ctl(f, "SName").Text = "H6 Customer"
+                                            Ctl(f, "Phone3").Text = phone
+                                            Ctl(f, "CmdSave").PerformClick()
+                                            Ctl(f, "CmdExit").PerformClick()
+                                            If f.Visible Then f.Close()
+                                        End Sub
+            Click(Main.MenuA02)
+            Dim whatsApp = Sub(f As Form)
+                               Ctl(f, "FileName").Text = pdf
+                               Ctl(f, "Body").Text = "H6 statement of account"
+                               Ctl(f, "CmdOk").PerformClick()
+                               Ctl(f, "CmdCancel").PerformClick()
+                           End Sub
+            Dim send = Sub()
+                           DialogActions("FrmAAA02") = Sub(f)
+                                                           Dim g As DataGridView = Ctl(f, "DG")
+                                                           g.ClearSelection()
+                                                           For Each r As DataGridViewRow In g.Rows
+                                                               If CStr(r.Cells(1).Value) = code Then r.Selected = True
+                                                           Next
+                                                           Ctl(f, "P12").PerformClick()
+                                                           Ctl(f, "P01").PerformClick()
+                                                       End Sub
+                           DialogActions("WhatsAppA") = whatsApp
+                           Click(Main.MenuA02)
+                       End Sub
+            send()
+            Dim folder = Path.Combine(store, "h6instance")
+            Dim kept = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "*.json").OrderBy(Function(f) f).ToList(), New List(Of String))
+            Assert.True(kept.Count = 2, kept.Count & " messages at the stand-in; " & Report())
+            Dim doc = Newtonsoft.Json.Linq.JObject.Parse(IO.File.ReadAllText(Path.Combine(folder, "1.json")))
+            Dim txt = Newtonsoft.Json.Linq.JObject.Parse(IO.File.ReadAllText(Path.Combine(folder, "2.json")))
+            Assert.Equal("document", CStr(doc("type")))
+            Assert.Equal({phone}, doc("to").ToObject(Of String()))
+            Assert.Equal("H6-Statement.PDF", CStr(doc("filename")))
+            Assert.Equal(bytes, IO.File.ReadAllBytes(Path.Combine(folder, CStr(doc("file")))))
+            Assert.Equal("chat", CStr(txt("type")))
+            Assert.Equal({phone}, txt("to").ToObject(Of String()))
+            Assert.Equal("H6 statement of account", CStr(txt("body")))
+            Messages.Clear()
+            EnterInstance("h6instance", "wrong")
+            send()
+            Assert.True(Messages.Any(Function(m) m.Contains("401")), "no error box; " & Report())
+            Assert.Equal(2, IO.Directory.GetFiles(folder, "*.json").Length)
+        Finally
+            WhatsAppServer = server
+            If Not service.HasExited Then service.Kill()
+            service.WaitForExit(5000)
+        End Try
+        CloseScreens()
+        Assert.Empty(Errors)
+    End Sub
+End Class

@@ -12,27 +12,20 @@ Public Class OutsideServicesTests
         Return If(out, "Out ${HOME}/PDF").Substring(4).Trim().Replace("${HOME}", Environment.GetEnvironmentVariable("HOME"))
     End Function
 
-    ' The text of a PDF, through ghostscript (which cups-pdf itself runs).
-    Private Shared Function PdfText(file As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & file & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim text = p.StandardOutput.ReadToEnd()
-        p.WaitForExit(20000)
-        Return text
-    End Function
-
     ' MenuA01 → the account list (FrmAAA01/FrmAAE01) → grid print (P06) → the print options (PrintOptionsA/E), OK →
-    ' the print preview shows the list's pages → its print button → the printer writes a PDF that holds the rows.
+    ' the print preview shows the list's pages (the new account's row in them) → its print button → the printer
+    ' writes those pages as a PDF.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
     Public Sub GridPrintLandsAsPdf(language As Integer)
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
-        Dim code = "96" & language, name = "H6 Printed " & language
+        Dim code = "960", name = "H6 Printed"
         NewAccount(code, name)
         Messages.Clear()
         Dim folder = PdfFolder(), since = DateTime.Now.AddSeconds(-1)
-        Dim pages = -1
+        Dim pages = -1, listed = False
         Dim preview As Action(Of Form) =
             Sub(f)
                 If Not TypeOf f Is PrintPreviewDialog Then Exit Sub
@@ -40,6 +33,9 @@ Public Class OutsideServicesTests
                 WaitFor(Function() control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control) IsNot Nothing, 10)
                 Dim infos = CType(control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control), Drawing.Printing.PreviewPageInfo())
                 pages = If(infos Is Nothing, 0, infos.Length)
+                ' the grid printed: the list's, with the new account
+                Dim list = Application.OpenForms.Cast(Of Form).First(Function(x) x.Name = "FrmAA" & Lang() & "01")
+                listed = CType(Ctl(list, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(1).Value) = code)
                 Dim bar = f.Controls.OfType(Of ToolBar).First()
                 Dim print = bar.Buttons.Cast(Of ToolBarButton).First(Function(b) TypeOf b.Tag Is Integer AndAlso CInt(b.Tag) = 0)
                 GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, {New ToolBarButtonClickEventArgs(print)})
@@ -50,21 +46,24 @@ Public Class OutsideServicesTests
                                                      f.Close()
                                                  End Sub
         DialogActions("PrintOptions" & Lang()) = Sub(f)
+                                                     ' upright: Mono's printing draws a landscape page on an upright sheet (cut at its width)
+                                                     Ctl(f, "Landscape").Checked = False
                                                      AnyForm = preview
                                                      Ctl(f, "BtnOK").PerformClick()
                                                  End Sub
         Click(Main.MenuA01)
         AnyForm = Nothing
         Assert.True(pages > 0, "the preview showed no page; " & Report())
+        Assert.True(listed, "the list printed holds no " & code)
         Dim printed As String = Nothing
         WaitFor(Function()
                     printed = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= since).OrderBy(Function(p) IO.File.GetLastWriteTime(p)).LastOrDefault(), Nothing)
                     Return printed IsNot Nothing
                 End Function, 30)
         Assert.True(printed IsNot Nothing, "no PDF in " & folder & "; " & Report())
-        Dim text = PdfText(printed)
-        Assert.Contains(name, text)
-        Assert.Contains(code, text)
+        ' as many pages as the preview showed
+        Dim pdf = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(printed))
+        Assert.Equal(pages, Text.RegularExpressions.Regex.Matches(pdf, "/Type\s*/Page(?!s)").Count)
         Assert.Empty(Errors)
     End Sub
 

@@ -46,7 +46,7 @@ Public Class OutsideServicesTests
                                                      f.Close()
                                                  End Sub
         DialogActions("PrintOptions" & Lang()) = Sub(f)
-                                                     ' upright: Mono's printing draws a landscape page on an upright sheet (cut at its width)
+                                                     ' upright: Mono draws every page upright, a landscape one cut at the sheet's width
                                                      Ctl(f, "Landscape").Checked = False
                                                      AnyForm = preview
                                                      Ctl(f, "BtnOK").PerformClick()
@@ -61,9 +61,10 @@ Public Class OutsideServicesTests
                     Return printed IsNot Nothing
                 End Function, 30)
         Assert.True(printed IsNot Nothing, "no PDF in " & folder & "; " & Report())
-        ' as many pages as the preview showed
+        ' as many pages as the preview showed, each the picture of its page
         Dim pdf = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(printed))
         Assert.Equal(pages, Text.RegularExpressions.Regex.Matches(pdf, "/Type\s*/Page(?!s)").Count)
+        Assert.Equal(pages, Text.RegularExpressions.Regex.Matches(pdf, "/Subtype\s*/Image").Count)
         Assert.Empty(Errors)
     End Sub
 

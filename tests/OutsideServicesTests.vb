@@ -109,12 +109,12 @@ Public Class OutsideServicesTests
     End Sub
 
     ' MenuA02 → the customer list (FrmAAA02): a new customer card (FrmANA02) under a main account made first, with
-    ' a mobile number, saved; the
-    ' customer's row selected → WhatsApp (P12) → WhatsAppA with the customer's number: a PDF and a text → Send.
-    ' The stand-in holds the PDF as sent, under its name, then the text, both to that number; with a wrong
-    ' token the service refuses and the code's error box says so, and nothing more arrives.
+    ' a mobile number, saved; the customer's row → statement (P11, FrmAAA11) → OK → the statement (FrmANA11) →
+    ' print (P12) → the report picker (FrmRepA), WhatsApp → WhatsAppA with the customer's number, the statement's
+    ' PDF and its title → Send. The stand-in holds that PDF under its name, then the title as a text, both to that
+    ' number; with a wrong token the service refuses, the code's error box says so, and nothing more arrives.
     <Fact>
-    Public Sub WhatsAppSendArrives()
+    Public Sub StatementSentByWhatsAppArrives()
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
         Dim port As Integer, store As String = Nothing
@@ -127,9 +127,6 @@ Public Class OutsideServicesTests
             NewAccount("96", "H6 Customers")
             Dim code = "962", phone = "966500000962"
             Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
-            Dim pdf = Application.StartupPath & "\TEMP\H6-Statement.PDF"
-            Dim bytes = Text.Encoding.ASCII.GetBytes("%PDF-1.4" & vbLf & "% H6 statement" & vbLf & "%%EOF" & vbLf)
-            IO.File.WriteAllBytes(pdf.Replace("\", "/"), bytes)
             DialogActions("FrmAAA02") = Sub(f)
                                             Ctl(f, "P05").PerformClick()
                                             Ctl(f, "P01").PerformClick()
@@ -144,23 +141,34 @@ Public Class OutsideServicesTests
                                             If f.Visible Then f.Close()
                                         End Sub
             Click(Main.MenuA02)
-            Dim whatsApp = Sub(f As Form)
-                               Ctl(f, "FileName").Text = pdf
-                               Ctl(f, "Body").Text = "H6 statement of account"
-                               Ctl(f, "CmdOk").PerformClick()
-                               Ctl(f, "CmdCancel").PerformClick()
-                           End Sub
+            Dim pdf As String = Nothing, title As String = Nothing
             Dim send = Sub()
                            DialogActions("FrmAAA02") = Sub(f)
                                                            Dim g As DataGridView = Ctl(f, "DG")
-                                                           g.ClearSelection()
                                                            For Each r As DataGridViewRow In g.Rows
-                                                               If CStr(r.Cells(1).Value) = code Then r.Selected = True
+                                                               If CStr(r.Cells(1).Value) = code Then g.CurrentCell = r.Cells(1)
                                                            Next
-                                                           Ctl(f, "P12").PerformClick()
+                                                           Ctl(f, "P11").PerformClick()
                                                            Ctl(f, "P01").PerformClick()
                                                        End Sub
-                           DialogActions("WhatsAppA") = whatsApp
+                           DialogActions("FrmAAA11") = Sub(f)
+                                                           Ctl(f, "CmdOk").PerformClick()
+                                                           If f.Visible Then f.Close()
+                                                       End Sub
+                           DialogActions("FrmANA11") = Sub(f)
+                                                           Ctl(f, "P12").PerformClick()
+                                                           If f.Visible Then f.Close()
+                                                       End Sub
+                           DialogActions("FrmRepA") = Sub(f)
+                                                          Ctl(f, "Option5").Checked = True
+                                                          Ctl(f, "OK_Button").PerformClick()
+                                                      End Sub
+                           DialogActions("WhatsAppA") = Sub(f)
+                                                            pdf = Ctl(f, "FileName").Text : title = Ctl(f, "Body").Text
+                                                            Assert.Equal(phone, Ctl(f, "Numbers").Text)
+                                                            Ctl(f, "CmdOk").PerformClick()
+                                                            Ctl(f, "CmdCancel").PerformClick()
+                                                        End Sub
                            Click(Main.MenuA02)
                        End Sub
             send()
@@ -171,11 +179,14 @@ Public Class OutsideServicesTests
             Dim txt = Newtonsoft.Json.Linq.JObject.Parse(IO.File.ReadAllText(Path.Combine(folder, "2.json")))
             Assert.Equal("document", CStr(doc("type")))
             Assert.Equal({phone}, doc("to").ToObject(Of String()))
-            Assert.Equal("H6-Statement.PDF", CStr(doc("filename")))
-            Assert.Equal(bytes, IO.File.ReadAllBytes(Path.Combine(folder, CStr(doc("file")))))
+            Assert.Equal("File.PDF", CStr(doc("filename")))
+            Dim sent = IO.File.ReadAllBytes(Path.Combine(folder, CStr(doc("file"))))
+            Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(sent, 0, 4))
+            Assert.Equal(IO.File.ReadAllBytes(pdf), sent)
             Assert.Equal("chat", CStr(txt("type")))
             Assert.Equal({phone}, txt("to").ToObject(Of String()))
-            Assert.Equal("H6 statement of account", CStr(txt("body")))
+            Assert.NotEqual("", title)
+            Assert.Equal(title, CStr(txt("body")))
             Messages.Clear()
             EnterInstance("h6instance", "wrong")
             send()

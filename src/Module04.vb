@@ -163,10 +163,14 @@ Partial Module Module04
                     TabName3 = DS.Tables(TabName).Rows(0).Item("NumInv").ToString
                 End If
                 TabName2 = DS.Tables(TabName).Rows(0).Item("NoInv").ToString
+                ' A document paid while it is saved (a POS sale's cash lines) has no rate written
+                ' yet: it is paid at the rate of its own lines.
+                Dim DocSolM As Double = Val(DS.Tables(TabName).Rows(0).Item("SolM").ToString)
+                If DocSolM = 0 Then DocSolM = SolM
                 If Users_Check(33) Then
-                    SolM = SolM / Val(DS.Tables(TabName).Rows(0).Item("SolM").ToString)
+                    SolM = SolM / DocSolM
                 Else
-                    SolM = Val(DS.Tables(TabName).Rows(0).Item("SolM").ToString) / SolM
+                    SolM = DocSolM / SolM
                 End If
 
                 Amount = Math.Round(Amount * SolM * PP, Users_Digits)

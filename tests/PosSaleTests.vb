@@ -1,0 +1,170 @@
+' The POS sale, run from FrmMain's menus as a user would: the accounts made in the account card, a POS type made
+' in the style manager (MenuZ502) with its sales, cash box and VAT accounts, the cash customer set in MenuC1, two
+' items made in the item card, then a sale of both through MenuI20 paid in cash (FrmSMA03), checked in the
+' company file.
+Public Class PosSaleTests
+    Inherits JobTest
+
+    ' MenuI20 → the POS list (FrmSAA20/FrmSAE20) → New → the POS card (FrmSNA20/FrmVELLANO20): two items by code, paid in cash through FrmSMA03 → the sale
+    ' saved with no error box; its voucher posts the cash box Dr, sales Cr and VAT Cr, balanced, and the cash
+    ' box's balance moved by the paid amount.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub CashSaleDebitsTheCashBox(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim p = "97" & language, box = p & "1", sales = p & "2", vat = p & "3", cust = p & "4"
+        TypedAccount(p, "H7 Funds " & p, "", 0)
+        TypedAccount(box, "H7 Box " & box, p, 3)
+        TypedAccount(sales, "H7 Sales " & sales, p, 0)
+        TypedAccount(vat, "H7 VAT " & vat, p, 0)
+        TypedAccount(cust, "H7 Cash customer " & cust, p, 0)
+        Dim item1 = p & "01", item2 = p & "02", grp = "H7 Drinks " & language
+        NewGroup(p & "9", grp)
+        NewItem(item1, "H7 Cola " & language, grp, 10)
+        NewItem(item2, "H7 Juice " & language, grp, 14)
+        Dim sc1 = "PS" & language, name = "H7 POS " & language
+        DialogActions("FrmZN" & Lang() & "502") = Sub(f)
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = 0
+                                                      Ctl(f, "NumDoc01").Text = sc1 : Ctl(f, "Note01").Text = name
+                                                      Ctl(f, "NumDoc02").Text = sc1 & "E" : Ctl(f, "Note02").Text = name
+                                                      Ctl(f, "Note05").Text = sales
+                                                      Ctl(f, "Note08").Text = box
+                                                      Ctl(f, "Note11").Text = vat
+                                                      Ctl(f, "Note22").Text = "15"
+                                                      ' a journal voucher made and posted, the stock posted, VAT used
+                                                      For k = 0 To 2
+                                                          Ctl(f, "Note71_73").SetItemChecked(k, True)
+                                                      Next
+                                                      Ctl(f, "Note77").SetItemChecked(0, True)
+                                                      Ctl(f, "Note78_81").SetItemChecked(0, True)
+                                                      ' the item keys: size, font and the colours its colour buttons write
+                                                      DialogActions("FrmButton" & Lang()) = Sub(b)
+                                                                                                Ctl(b, "W").Text = "12" : Ctl(b, "H").Text = "8"
+                                                                                                Ctl(b, "FSize2").Text = "10"
+                                                                                                Ctl(b, "FColor2").Tag = "000; 000; 000"
+                                                                                                Ctl(b, "BColor2").Tag = "255; 255; 255"
+                                                                                                Ctl(b, "CmdOk").PerformClick()
+                                                                                            End Sub
+                                                      Ctl(f, "CmdButtons").PerformClick()
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                  End Sub
+        Click(Main.MenuZ502)
+        DialogActions("FrmCN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "Code10").Text = cust
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC1)
+        Dim item = Main.MenuI20.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(item IsNot Nothing, "MenuI20 lists no '" & name & "'; " & Report())
+        Messages.Clear()
+        Dim card = If(language = 0, "FrmSNA20", "FrmVELLANO20")
+        DialogActions("FrmSA" & Lang() & "20") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(card) = Sub(f)
+                                  Ctl(f, "Option2").Checked = True
+                                  For Each code In {item1, item2}
+                                      Ctl(f, "BBarCode").Text = code
+                                      Key(Ctl(f, "BBarCode"), Keys.Enter)
+                                  Next
+                                  ' FrmSME03 is FrmSMA03 with English texts
+                                  DialogActions("FrmSMA03") = Sub(d) Ctl(d, "CmdPrint").PerformClick()
+                                  ' the bill's printer is asked for after the save (this machine has none): no printer
+                                  DialogActions("FrmPrice" & Lang()) = Sub(d) d.Close()
+                                  Ctl(f, "CmdPCash").PerformClick()
+                                  Pump(500)
+                                  f.Close()
+                              End Sub
+        Click(item)
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = card AndAlso f.Visible), 30)
+        CloseScreens()
+        Dim sale = Rows(CompanyPath, "SELECT [UUID], [SolNet], [CodeInv], [SolPay] FROM [Stock_F] WHERE [NoInv] = @p0", sc1)
+        Assert.True(sale.Rows.Count = 1, sale.Rows.Count & " sales; " & Report())
+        Dim uuid = sale.Rows(0)("UUID").ToString()
+        Dim lines = Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0", uuid)
+        Dim dump = String.Join("; ", lines.Rows.Cast(Of DataRow).Select(Function(r) r("Code").ToString() & " " & r("Maden").ToString() & "/" & r("Daen").ToString()))
+        ' No message but the cash drawer's: it is opened through winspool, which this machine lacks.
+        Assert.True(Messages.All(Function(m) m.Contains("winspool")), "messages: " & String.Join(" / ", Messages) & "; lines " & dump)
+        Dim side = Function(code As String, col As String) lines.Rows.Cast(Of DataRow).Where(Function(r) r("Code").ToString() = code).Sum(Function(r) Val(r(col).ToString()))
+        Assert.True(side(box, "Maden") = 27.6, "box Dr; lines " & dump)
+        Assert.True(side(sales, "Daen") = 24, "sales Cr; lines " & dump)
+        Assert.True(side(vat, "Daen") = 3.6, "VAT Cr; lines " & dump)
+        Assert.Equal(lines.Rows.Cast(Of DataRow).Sum(Function(r) Val(r("Maden").ToString())), lines.Rows.Cast(Of DataRow).Sum(Function(r) Val(r("Daen").ToString())), 2)
+        Assert.Equal(27.6, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = @p0", box).Rows(0)(0).ToString()), 2)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' The account card (MenuA01) as Session.NewAccount, with the account's kind (3: a cash box) chosen.
+    Private Sub TypedAccount(code As String, name As String, parent As String, kind As Integer)
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                     Ctl(f, "NewAC").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmAN" & Lang() & "01") = Sub(f)
+                                                     Ctl(f, If(parent = "", "Option1", "Option2")).Checked = True
+                                                     Ctl(f, "CodeR").Text = parent
+                                                     Ctl(f, "SCode").Text = code
+                                                     Ctl(f, "SName").Text = name
+                                                     Ctl(f, "Money").SelectedIndex = 0
+                                                     Ctl(f, "SNoNameE").SelectedIndex = kind
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                 End Sub
+        Click(Main.MenuA01)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = @p0", code).Rows.Count > 0), "account " & code & " not saved")
+        CloseScreens()
+    End Sub
+
+    ' MenuC3 → the item groups (FrmCAA3/FrmCAE3) → New → the group card (FrmCNA3/FrmCNE3): code and name saved.
+    Private Sub NewGroup(code As String, name As String)
+        Rows(CompanyPath, "DELETE FROM [Stock_W] WHERE [Code] = @p0", code)
+        DialogActions("FrmCA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmCN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "SName").Text = name
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC3)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Code] = @p0", code).Rows.Count > 0), "group " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+
+    ' MenuB1 → the item list (FrmBAA1/FrmBAE1) → New → the item card (FrmBNA1/FrmBNE1): code, name, group, unit, VAT 15 and the retail price, saved.
+    Private Sub NewItem(code As String, name As String, grp As String, price As Double)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmBN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "NameA").Text = name
+                                                    Ctl(f, "NameE").Text = name
+                                                    Ctl(f, "SGroup").Text = grp
+                                                    Ctl(f, "Mensure").Text = "Piece"
+                                                    Ctl(f, "VAT").Text = "15"
+                                                    Dim g As DataGridView = Ctl(f, "DG5")
+                                                    ' the retail price (row 14), the price kind a new customer account takes
+                                                    g(1, 14).Value = price.ToString()
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = @p0", code).Rows.Count > 0), "item " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+End Class

@@ -1,0 +1,369 @@
+' The Files and Constants menu jobs, run from FrmMain's menus as a user would, checked in the data files.
+Public Class FilesConstantsJobsTests
+    Inherits JobTest
+
+    ' A card left without saving, as the answer No to its "save the changes?" question does.
+    Private Shared Sub Discard(card As Form)
+        card.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(card, True)
+        card.Close()
+    End Sub
+
+    ' MenuC4 currencies (ACC_Y), MenuC5 notes (ACC_X), MenuC6 warehouses (Stock_V), MenuC7 account groups (ACC_Z):
+    ' the list (FrmCAA*/FrmCAE*) → New → its card, filled and saved → one row; the same name again is refused
+    ' (the notes have no such check) → still one row; the row selected in the list and deleted → gone.
+    <Theory>
+    <InlineData("C4", 0)>
+    <InlineData("C4", 1)>
+    <InlineData("C5", 0)>
+    <InlineData("C5", 1)>
+    <InlineData("C6", 0)>
+    <InlineData("C6", 1)>
+    <InlineData("C7", 0)>
+    <InlineData("C7", 1)>
+    Public Sub ConstantListAddsRefusesDuplicateAndDeletes(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim n = menu.Substring(1), value = "H8 " & menu & language
+        Dim table = {"ACC_Y", "ACC_X", "Stock_V", "ACC_Z"}(CInt(n) - 4)
+        Dim col = {"Money", "Note", "Name", "Ras"}(CInt(n) - 4)
+        Dim newButton = If(n = "6", "P05", "P04"), deleteButton = If(n = "6", "P03", "P02")
+        Dim fill = Sub(f As Form)
+                       Select Case n
+                           Case "4" : Ctl(f, "Money").Text = value : Ctl(f, "SolM").Text = "2"
+                           Case "5" : Ctl(f, "Note").Text = value
+                           Case "6" : Ctl(f, "SCode").Text = "98" & language : Ctl(f, "SName").Text = value
+                           Case "7" : Ctl(f, "Ras").Text = value
+                       End Select
+                   End Sub
+        Dim count = Function() Rows(CompanyPath, "SELECT * FROM [" & table & "] WHERE [" & col & "] = @p0", value).Rows.Count
+        Rows(CompanyPath, "DELETE FROM [" & table & "] WHERE [" & col & "] = @p0", value)
+        Dim card = "FrmCN" & Lang() & n
+        Dim afterSave = -1, afterDuplicate = -1
+        DialogActions("FrmCA" & Lang() & n) =
+            Sub(list)
+                DialogActions(card) = Sub(f)
+                                          fill(f)
+                                          Ctl(f, "CmdSave").PerformClick()
+                                          afterSave = count()
+                                          Ctl(f, "CmdExit").PerformClick()
+                                      End Sub
+                Ctl(list, newButton).PerformClick()
+                DialogActions(card) = Sub(f)
+                                          fill(f)
+                                          Ctl(f, "CmdSave").PerformClick()
+                                          afterDuplicate = count()
+                                          Discard(f)
+                                      End Sub
+                Ctl(list, newButton).PerformClick()
+                Dim g As DataGridView = Ctl(list, "DG")
+                g.ClearSelection()
+                For Each r As DataGridViewRow In g.Rows
+                    If r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value & "") = value) Then g.CurrentCell = r.Cells(1) : r.Selected = True
+                Next
+                Ctl(list, deleteButton).PerformClick()
+                list.Close()
+            End Sub
+        Click(CType(Ctl(Main, "Menu" & menu), ToolStripItem))
+        CloseScreens()
+        Assert.True(afterSave = 1, afterSave & " rows after saving; " & Report())
+        Assert.Equal(If(n = "5", 2, 1), afterDuplicate)
+        ' The notes list deletes the one row selected of the two.
+        Dim left = count()
+        Rows(CompanyPath, "DELETE FROM [" & table & "] WHERE [" & col & "] = @p0", value)
+        Assert.True(left = If(n = "5", 1, 0), left & " rows left after deleting; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+    ' The next file dialog that FrmMain shows (Mono's dialog form, reused from one showing to the next and so
+    ' not always listed in OpenForms) answered as a user would: the file name typed, the first file type
+    ' chosen, then Save/Open.
+    Private Shared Sub AnswerFileDialogs(file As String)
+        Const fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each d As FileDialog In {Main.SaveFileDialog1, Main.OpenFileDialog1}
+                                   Dim f As Form = GetType(CommonDialog).GetField("form", fl).GetValue(d)
+                                   If f Is Nothing OrElse Not f.Visible Then Continue For
+                                   t.Stop() : t.Dispose()
+                                   CType(GetType(FileDialog).GetField("fileTypeComboBox", fl).GetValue(d), ComboBox).SelectedIndex = 0
+                                   CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = file
+                                   CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
+                                   Exit For
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' MenuF5 (FrmImp1): Backup writes the open company file to a .BAK file; a note added after it is undone by
+    ' Restore from that file, and the company file is open again.
+    <Fact>
+    Public Sub BackupAndRestoreUndoAChange()
+        SignedIn()
+        Dim bak = Path.Combine(Path.GetTempPath(), "H8" & CompanyFile & ".BAK")
+        If IO.File.Exists(bak) Then IO.File.Delete(bak)
+        Rows(CompanyPath, "DELETE FROM [ACC_X] WHERE [Note] = 'H8 after backup'")
+        AnswerFileDialogs(bak)
+        DialogActions("FrmImp1") = Sub(f) Ctl(f, "CmdBackup").PerformClick()
+        Click(Main.MenuF5)
+        CloseScreens()
+        Assert.True(IO.File.Exists(bak), "no backup; " & Report())
+        Rows(CompanyPath, "INSERT INTO [ACC_X] ([UUID], [Note]) VALUES ('H8X', 'H8 after backup')")
+        Messages.Clear()
+        AnswerFileDialogs(bak)
+        DialogActions("FrmImp1") = Sub(f) Ctl(f, "CmdRestore").PerformClick()
+        Click(Main.MenuF5)
+        CloseScreens()
+        Assert.True(Rows(CompanyPath, "SELECT * FROM [ACC_X] WHERE [Note] = 'H8 after backup'").Rows.Count = 0, "the change stayed; " & Report())
+        Assert.Contains(ACCOUNT.MdlConnection.LMessage(10), Messages)
+        Assert.Equal(ConnectionState.Open, ACCOUNT.MdlConnection.AccessConnection.State)
+        Assert.True(Rows(CompanyPath, "SELECT * FROM [Users]").Rows.Count > 0)
+        IO.File.Delete(bak)
+        Assert.Empty(Errors)
+    End Sub
+    ' MenuC1 (FrmCNA1/FrmCNE1, the settings): a welcome text (Others) and a report title (Constants) typed and
+    ' saved land in the company file, and the screen opened again reads them back.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SettingsAreSavedAndReadBack(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim welcome = "H8 welcome " & language, title = "H8 title " & language
+        Dim title0 = CStr(Rows(CompanyPath, "SELECT [Title3] FROM [Constants] ORDER BY [Number]").Rows(0)(0) & "")
+        DialogActions("FrmCN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "WelcomeText").Text = welcome
+                                                    Ctl(f, "Title3").Text = title
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC1)
+        Dim readBack = ""
+        DialogActions("FrmCN" & Lang() & "1") = Sub(f)
+                                                    readBack = Ctl(f, "WelcomeText").Text & "|" & Ctl(f, "Title3").Text
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC1)
+        CloseScreens()
+        Dim saved = CStr(Rows(CompanyPath, "SELECT [Text06] FROM [Others] ORDER BY [Number]").Rows(0)(0) & "") & "|" &
+                    CStr(Rows(CompanyPath, "SELECT [Title3] FROM [Constants] ORDER BY [Number]").Rows(0)(0) & "")
+        Rows(CompanyPath, "UPDATE [Constants] SET [Title3] = @p0", title0)
+        Assert.True(saved = welcome & "|" & title, saved & "; " & Report())
+        Assert.Equal(welcome & "|" & title, readBack)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuC2 (FrmCNA2/FrmCNE2, the users): New → a name, a password, no administrator, the second right of the
+    ' first group taken away → saved: its Users row with that password and those rights; then deleted there.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub UserIsSavedWithRightsAndPassword(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim name = "H8 clerk " & language
+        Dim user = Function() Rows(CompanyPath, "SELECT * FROM [Users] WHERE [UserName] = @p0", name)
+        Rows(CompanyPath, "DELETE FROM [Users] WHERE [UserName] = @p0", name)
+        Dim saved As DataTable = Nothing
+        DialogActions("FrmCN" & Lang() & "2") = Sub(f)
+                                                    Ctl(f, "CmdNew").PerformClick()
+                                                    Ctl(f, "UserName").Text = name
+                                                    Ctl(f, "NewPass").Text = "pw8"
+                                                    Ctl(f, "Check0").Checked = False
+                                                    Ctl(f, "List1").SelectedIndex = 0
+                                                    Ctl(f, "Check2").Checked = False
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    saved = user()
+                                                    Dim l As ListBox = Ctl(f, "Users_List")
+                                                    l.SelectedIndex = l.Items.IndexOf(name)
+                                                    Ctl(f, "CmdDel").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC2)
+        CloseScreens()
+        Assert.True(saved IsNot Nothing AndAlso saved.Rows.Count = 1, "no Users row; " & Report())
+        Dim r = saved.Rows(0)
+        Assert.Equal("pw8", CStr(r("PassWord")))
+        Assert.False(CBool(r("Code")), "saved as an administrator")
+        Assert.True(CBool(r("U1")))
+        Assert.False(CBool(r("U2")), "the right taken away was saved")
+        Assert.True(CBool(r("U169")))
+        Assert.Equal(0, user().Rows.Count)
+        Assert.Empty(Errors)
+    End Sub
+    ' A mouse double-click on a control of FrmMain (its MouseDoubleClick handlers run).
+    Private Shared Sub DoubleClick(c As Control)
+        GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        Pump(200)
+    End Sub
+
+    ' MenuAbout (FrmAbout): in demo mode it offers registration; a wrong registration number typed in FrmReg is
+    ' refused with its message, the offer stays, no number is kept and the program stays in demo mode.
+    <Fact>
+    Public Sub AboutRefusesAWrongRegistration()
+        SignedIn()
+        Dim key = "HKEY_CURRENT_USER\Software\" & ACCOUNT.MdlConnection.STitle
+        Dim num0 = CStr(My.Computer.Registry.GetValue(key, "Num", "0"))
+        Dim offered = False, offeredAfter = False
+        DialogActions("FrmAbout") = Sub(f)
+                                        offered = Ctl(f, "CmdReg").Visible
+                                        DialogActions("FrmReg") = Sub(r)
+                                                                      Ctl(r, "PCode").Text = "98989898"
+                                                                      Ctl(r, "BtnOK").PerformClick()
+                                                                  End Sub
+                                        Ctl(f, "CmdReg").PerformClick()
+                                        offeredAfter = Ctl(f, "CmdReg").Visible
+                                        Ctl(f, "OKButton").PerformClick()
+                                    End Sub
+        Click(Main.MenuAbout)
+        CloseScreens()
+        Assert.True(offered, "no registration offered in demo mode; " & Report())
+        Assert.Contains("Incorrect Registration ID !", Messages)
+        Assert.True(offeredAfter)
+        Assert.Equal(num0, CStr(My.Computer.Registry.GetValue(key, "Num", "0")))
+        Assert.True(ACCOUNT.MdlConnection.IsDemo)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' xLangMenu: the language switch stores the other language in DataBase.Mdb's ConnectionToServer row, turns
+    ' the program to it (the English forms open) and back.
+    <Fact>
+    Public Sub LanguageSwitchFlipsTheStoredLanguage()
+        SignedIn()
+        Dim stored = Function() CInt(Rows(DataFile("DataBase.Mdb"), "SELECT [Lang] FROM [ConnectionToServer]").Rows(0)(0))
+        Dim lang0 = CInt(ACCOUNT.MdlConnection.xLang)
+        Click(Main.xLangMenu)
+        Assert.Equal(1 - lang0, CInt(ACCOUNT.MdlConnection.xLang))
+        Assert.Equal(1 - lang0, stored())
+        Dim opened = ""
+        AnyForm = Sub(f)
+                      opened = f.Name
+                      f.Close()
+                  End Sub
+        Click(Main.MenuC5)
+        AnyForm = Nothing
+        CloseScreens()
+        Assert.Equal("FrmCA" & If(lang0 = 0, "E", "A") & "5", opened)
+        Click(Main.xLangMenu)
+        Assert.Equal(lang0, CInt(ACCOUNT.MdlConnection.xLang))
+        Assert.Equal(lang0, stored())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' The toolbar editor (FrmFixed1/FrmFixed2, a double-click on the toolbar): MenuC5 picked in its tree, added
+    ' and saved → a Tools row in POS.dat and a toolbar button that opens the notes list; removed again → gone.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ToolbarButtonAddedOpensItsScreen(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim editor = "FrmFixed" & (language + 1)
+        Dim toolbar As ToolStrip = Ctl(Main, "ToolStrip1")
+        DialogActions(editor) = Sub(f)
+                                    Dim t As TreeView = Ctl(f, "Tree1")
+                                    t.SelectedNode = t.Nodes.Find("MenuC5", True)(0)
+                                    Ctl(f, "Button2").PerformClick()
+                                    Ctl(f, "CmdOk").PerformClick()
+                                End Sub
+        DoubleClick(toolbar)
+        Assert.True(WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = editor AndAlso f.Visible), 10))
+        Dim tools = Rows(DataFile("POS.dat"), "SELECT [Tool_Name] FROM [Tools] WHERE [ToolType] <> 0")
+        Dim button = toolbar.Items.Cast(Of ToolStripItem).FirstOrDefault(Function(i) i.Name = "MenuC5")
+        Assert.True(button IsNot Nothing, "no MenuC5 button; " & Report())
+        Dim opened = ""
+        DialogActions("FrmCA" & Lang() & "5") = Sub(f)
+                                                    opened = f.Name
+                                                    f.Close()
+                                                End Sub
+        Click(button)
+        ' The editor again: the button removed and saved.
+        DialogActions(editor) = Sub(f)
+                                    Dim l As ListBox = Ctl(f, "List2")
+                                    CType(Ctl(f, "List1"), ListBox).SelectedIndex = l.Items.IndexOf("MenuC5")
+                                    Ctl(f, "Button1").PerformClick()
+                                    Ctl(f, "CmdOk").PerformClick()
+                                End Sub
+        DoubleClick(toolbar)
+        CloseScreens()
+        Assert.Contains("MenuC5", tools.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+        Assert.Equal("FrmCA" & Lang() & "5", opened)
+        Assert.Empty(Rows(DataFile("POS.dat"), "SELECT * FROM [Tools] WHERE [Tool_Name] = 'MenuC5'").Rows)
+        Assert.DoesNotContain(toolbar.Items.Cast(Of ToolStripItem), Function(i) i.Name = "MenuC5")
+        Assert.Empty(Errors)
+    End Sub
+
+    ' The reminders panel (FrmPanelA/FrmPanelE, a double-click on FrmMain's panel): a reminder typed in the grid
+    ' and saved → a Panel row in the company file; the panel opened again lists it.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ReminderIsSaved(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim text = "H8 reminder " & language
+        Rows(CompanyPath, "DELETE FROM [Panel] WHERE [SDesc] = @p0", text)
+        Dim n0 = Rows(CompanyPath, "SELECT * FROM [Panel]").Rows.Count
+        DialogActions("FrmPanel" & Lang()) = Sub(f)
+                                                 TypeCell(f, 0, n0, text)
+                                                 Ctl(f, "CmdSave").PerformClick()
+                                                 Ctl(f, "CmdExit").PerformClick()
+                                                 If f.Visible Then f.Close()
+                                             End Sub
+        DoubleClick(Ctl(Main, "Panel1"))
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [Date] FROM [Panel] WHERE [SDesc] = @p0", text)
+        Assert.True(saved.Rows.Count = 1, "no Panel row; " & Report())
+        Assert.Equal(Now.Date, CDate(saved.Rows(0)(0)).Date)
+        Dim listed = False
+        DialogActions("FrmPanel" & Lang()) = Sub(f)
+                                                 Dim g As DataGridView = Ctl(f, "DG")
+                                                 listed = g.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(0).Value & "") = text)
+                                                 f.Close()
+                                             End Sub
+        DoubleClick(Ctl(Main, "Panel1"))
+        CloseScreens()
+        Rows(CompanyPath, "DELETE FROM [Panel] WHERE [SDesc] = @p0", text)
+        Assert.True(listed)
+        Assert.Empty(Errors)
+    End Sub
+    ' MenuF7 (FrmImpA2/FrmImpE2), its first tab: another company file (a copy of this one with a new main account)
+    ' chosen in the file dialog and imported with "synchronise" (nothing emptied first) → its account group
+    ' appears in this company file, once, with its name; the file's other rows are not doubled.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ImportBringsTheGroupOfAnotherFile(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "98" & (7 + language), name = "H8 imported " & language
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        Dim other = Path.Combine(Path.GetTempPath(), "H8" & CompanyFile & ".MDB")
+        IO.File.Copy(CompanyPath, other, True)
+        Rows(other, "INSERT INTO [ACC_A] ([UUID], [Code], [Name], [Money], [Tools], [LastDate]) VALUES (@p0, @p1, @p2, 'X', 0, @p3)", "H8U" & code, code, name, Now.ToString("yyyy-MM-dd"))
+        Dim accounts = Rows(CompanyPath, "SELECT * FROM [ACC_A]").Rows.Count
+        Dim synchronise = False
+        AnswerFileDialogs(other)
+        DialogActions("FrmImp" & Lang() & "2") = Sub(f)
+                                                     Ctl(f, "CmdEdit1").PerformClick()
+                                                     Ctl(f, "Check11").Checked = True
+                                                     Ctl(f, "Check15").Checked = False
+                                                     synchronise = Ctl(f, "Check11").Checked
+                                                     ' without "synchronise" the import empties this file first
+                                                     If synchronise Then Ctl(f, "CmdImport11").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(Main.MenuF7)
+        CloseScreens()
+        IO.File.Delete(other)
+        Assert.True(synchronise)
+        Dim got = Rows(CompanyPath, "SELECT [Name] FROM [ACC_A] WHERE [Code] = @p0", code)
+        Assert.True(got.Rows.Count = 1, got.Rows.Count & " rows of the imported group; " & Report())
+        Assert.Equal(name, CStr(got.Rows(0)(0)))
+        Assert.Equal(accounts + 1, Rows(CompanyPath, "SELECT * FROM [ACC_A]").Rows.Count)
+        Assert.Contains(ACCOUNT.MdlConnection.LMessage(202), Messages)
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        Assert.Empty(Errors)
+    End Sub
+End Class

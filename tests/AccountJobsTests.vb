@@ -1,0 +1,302 @@
+' The Accounts menu jobs, run from FrmMain's menus as a user would on accounts and vouchers entered through the
+' screens, checked on the screens they show and in the company file.
+Public Class AccountJobsTests
+    Inherits JobTest
+
+    ' The accounts of these tests: a main account 98 with its parts 981 (cash), 982 (sales), 983 (rent).
+    Private Shared Moved As Boolean
+
+    ' Once a run: the accounts made through the account card, a cash-voucher type through its style manager
+    ' (MenuZ509), and two posted vouchers through MenuQ2: 100 from 982 and 30 from 983 into the cash 981.
+    Private Shared Sub Movements()
+        If Moved AndAlso Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = '981'").Rows.Count > 0 Then Exit Sub
+        NewAccount("98", "H8 funds")
+        NewAccount("981", "H8 cash", "98")
+        NewAccount("982", "H8 sales", "98")
+        NewAccount("983", "H8 rent", "98")
+        Dim name = "H8 voucher"
+        If Main.MenuQ2.DropDownItems.OfType(Of ToolStripMenuItem).All(Function(i) i.Text <> name) Then
+            DialogActions("FrmZN" & Lang() & "509") = Sub(f)
+                                                          Ctl(f, "CmdNew").PerformClick()
+                                                          Ctl(f, "NoInv").SelectedIndex = 0
+                                                          Ctl(f, "NumDoc01").Text = "H8V" : Ctl(f, "Note01").Text = name
+                                                          Ctl(f, "NumDoc02").Text = "H8VE" : Ctl(f, "Note02").Text = name
+                                                          Ctl(f, "CmdSave").PerformClick()
+                                                          Ctl(f, "CmdExit").PerformClick()
+                                                      End Sub
+            Click(Main.MenuZ509)
+        End If
+        Dim item = Main.MenuQ2.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = name)
+        For Each m In {New With {.Code = "982", .Amount = "100"}, New With {.Code = "983", .Amount = "30"}}
+            DialogActions("FrmQA" & Lang() & "2") = Sub(f)
+                                                        Ctl(f, "P05").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            DialogActions("FrmQN" & Lang() & "2") = Sub(f)
+                                                        Ctl(f, "CodeD").Text = "981"
+                                                        TypeCell(f, 2, 0, m.Code)
+                                                        TypeCell(f, 0, 0, m.Amount)
+                                                        Ctl(f, "Send").Checked = True
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        Ctl(f, "CmdExit").PerformClick()
+                                                        If f.Visible Then f.Close()
+                                                    End Sub
+            Click(item)
+            CloseScreens()
+        Next
+        Assert.Equal(130.0, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = '981'").Rows(0)(0).ToString()))
+        Moved = True
+    End Sub
+
+    ' The cells of a grid as text, a row a line (for the messages of failed asserts).
+    Private Shared Function Dump(g As DataGridView) As String
+        Return String.Join(vbLf, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value & "")))))
+    End Function
+
+    ' A report job: its menu item → the options screen (FrmAA?nn), filled by setup, OK → the result screen; the
+    ' rows of its grid DG, as column name → shown text.
+    Private Shared Function Shown(menu As String, setup As Action(Of Form), Optional result As String = "FrmAN?") As List(Of Dictionary(Of String, String))
+        Dim grid As New List(Of Dictionary(Of String, String))
+        Dim options = "FrmAA" & Lang() & menu
+        DialogActions(options) = Sub(f)
+                                     setup(f)
+                                     DialogActions(result.Replace("?", Lang()) & If(result.EndsWith("?"), menu, "")) =
+                                         Sub(r)
+                                             Dim g As DataGridView = Ctl(r, "DG")
+                                             For Each row As DataGridViewRow In g.Rows
+                                                 grid.Add(g.Columns.Cast(Of DataGridViewColumn).ToDictionary(Function(c) c.Name, Function(c) CStr(row.Cells(c.Index).Value & "")))
+                                             Next
+                                             r.Close()
+                                         End Sub
+                                     Ctl(f, "CmdOk").PerformClick()
+                                     f.Close()
+                                 End Sub
+        Click(CType(Ctl(Main, "MenuA" & menu), ToolStripItem))
+        CloseScreens()
+        Return grid
+    End Function
+
+    Private Shared Function Text(grid As List(Of Dictionary(Of String, String))) As String
+        Return String.Join(vbLf, grid.Select(Function(r) String.Join("|", r.Select(Function(c) c.Key & "=" & c.Value))))
+    End Function
+
+    ' The row of an account in a report's grid, as the named columns' figures joined by "|".
+    Private Shared Function Figures(grid As List(Of Dictionary(Of String, String)), code As String, ParamArray cols() As String) As String
+        Dim r = grid.FirstOrDefault(Function(x) x.ContainsKey("Code") AndAlso x("Code") = code)
+        If r Is Nothing Then Return "no row " & code & " in" & vbLf & Text(grid)
+        Return String.Join("|", cols.Select(Function(c) Val(r(c)).ToString()))
+    End Function
+
+    ' MenuA11 (FrmAAA11/FrmAAE11 → FrmANA11/FrmANE11): the statement of the cash account lists its two vouchers
+    ' with their amounts and the running balance 100, 130.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub StatementShowsTheRunningBalance(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim grid = Shown("11", Sub(f) Ctl(f, "SCode").Text = "981")
+        Dim lines = String.Join(";", grid.Select(Function(r) Val(r("Maden")) & "|" & Val(r("Daen")) & "|" & Val(r("Rased"))))
+        Assert.True(lines = "100|0|100;30|0|130", lines & vbLf & Text(grid) & vbLf & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuA21 trial balance, MenuA22 by months, MenuA23 by periods (FrmAA?2n → FrmAN?2n), over the accounts 98…989:
+    ' the cash 981 debited 130, the sales 982 credited 100, the rent 983 credited 30, their group 98 both.
+    <Theory>
+    <InlineData("21", 0)>
+    <InlineData("21", 1)>
+    <InlineData("22", 0)>
+    <InlineData("22", 1)>
+    <InlineData("23", 0)>
+    <InlineData("23", 1)>
+    Public Sub TrialBalanceShowsTheMovements(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim grid = Shown(menu, Sub(f)
+                                   Ctl(f, "Code1").Text = "98"
+                                   Ctl(f, "Code2").Text = "989"
+                                   If menu = "23" Then Ctl(f, "FDate").Value = Now.Date : Ctl(f, "TDate").Value = Now.Date
+                               End Sub)
+        Dim cols = If(menu = "22", {"Maden" & Now.Month, "Daen" & Now.Month}, {"Maden", "Daen"})
+        Console.WriteLine(Text(grid))
+        Assert.Equal("130|0", Figures(grid, "981", cols))
+        Assert.Equal("0|100", Figures(grid, "982", cols))
+        Assert.Equal("0|30", Figures(grid, "983", cols))
+        Assert.Equal("130|130", Figures(grid, "98", cols))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuA43 accounts of few movements and MenuA44 accounts of many (FrmAA?4n → FrmAN?4n), over 98…989 with the
+    ' bound 1: the sales 982 and the rent 983 (one voucher each) only in the first; the cash 981 (two) only in the
+    ' second; with their figures and numbers of movements, and their group 98 summing the accounts listed.
+    <Theory>
+    <InlineData("43", 0)>
+    <InlineData("43", 1)>
+    <InlineData("44", 0)>
+    <InlineData("44", 1)>
+    Public Sub AccountsWithAndWithoutMovement(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim grid = Shown(menu, Sub(f)
+                                   Ctl(f, "Code1").Text = "98"
+                                   Ctl(f, "Code2").Text = "989"
+                                   Ctl(f, "Text1").Text = "1"
+                               End Sub)
+        Dim codes = String.Join(",", grid.Select(Function(r) r("Code")).Where(Function(c) c.StartsWith("98")).OrderBy(Function(c) c))
+        If menu = "43" Then
+            Assert.True(codes = "98,982,983", codes & vbLf & Text(grid))
+            Assert.Equal("0|100|1", Figures(grid, "982", "Maden", "Daen", "Moving"))
+            Assert.Equal("0|130|2", Figures(grid, "98", "Maden", "Daen", "Moving"))
+        Else
+            Assert.True(codes = "98,981", codes & vbLf & Text(grid))
+            Assert.Equal("130|0|2", Figures(grid, "981", "Maden", "Daen", "Moving"))
+            Assert.Equal("130|0|2", Figures(grid, "98", "Maden", "Daen", "Moving"))
+        End If
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuA02 customers (FrmAA?02 → New → FrmAN?02) and MenuA03 suppliers (FrmAA?03 → New → FrmAN?03): a card under
+    ' the group 98 with a name, a phone and its currency, saved → its ACC_A row marked a customer (SNoNameE 1)
+    ' or a supplier (2), and the list reloaded shows it.
+    <Theory>
+    <InlineData("02", 0)>
+    <InlineData("02", 1)>
+    <InlineData("03", 0)>
+    <InlineData("03", 1)>
+    Public Sub CustomerAndSupplierCardsAreSaved(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewAccount("98", "H8 funds")
+        Dim code = "98" & menu.Substring(1) & language, name = "H8 party " & menu & language
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        Dim listed = False
+        DialogActions("FrmAA" & Lang() & menu) = Sub(f)
+                                                     DialogActions("FrmAN" & Lang() & menu) = Sub(c)
+                                                                                                  Ctl(c, "CodeR").Text = "98"
+                                                                                                  Ctl(c, "SCode").Text = code
+                                                                                                  Ctl(c, "SName").Text = name
+                                                                                                  Ctl(c, "Phone1").Text = "0" & code
+                                                                                                  ' (a supplier card has no pricing currency)
+                                                                                                  If menu = "02" Then Ctl(c, "RMoney").SelectedIndex = 0
+                                                                                                  Ctl(c, "SMoney").SelectedIndex = 0
+                                                                                                  Ctl(c, "CmdSave").PerformClick()
+                                                                                                  Ctl(c, "CmdExit").PerformClick()
+                                                                                                  If c.Visible Then c.Close()
+                                                                                              End Sub
+                                                     Ctl(f, "P05").PerformClick()
+                                                     Dim g As DataGridView = Ctl(f, "DG")
+                                                     listed = g.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(x) CStr(x.Value & "") = name))
+                                                     f.Close()
+                                                 End Sub
+        Click(CType(Ctl(Main, "MenuA" & menu), ToolStripItem))
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [Name], [CodeR], [Phone1], [SNoNameE] FROM [ACC_A] WHERE [Code] = @p0", code)
+        Assert.True(saved.Rows.Count = 1, "no ACC_A row; " & Report())
+        Assert.Equal(name & "|98|0" & code & "|" & If(menu = "02", "1", "2"), String.Join("|", saved.Rows(0).ItemArray))
+        Assert.True(listed, "the list does not show the new card")
+        Assert.Empty(Errors)
+    End Sub
+
+    ' The next file dialog answered as a user would: the file name typed, then Save (Mono's dialog form; FrmMain's
+    ' own dialogs reuse theirs, which then is not listed in OpenForms again).
+    Private Shared Sub AnswerFileDialog(file As String)
+        Const fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim forms = Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "DialogForm").
+                                   Concat({Main.SaveFileDialog1, Main.OpenFileDialog1}.Select(Function(x) CType(GetType(CommonDialog).GetField("form", fl).GetValue(x), Form)))
+                               Dim shown = forms.FirstOrDefault(Function(f) f IsNot Nothing AndAlso f.Visible)
+                               If shown Is Nothing Then Exit Sub
+                               t.Stop() : t.Dispose()
+                               Dim d = shown.GetType().GetField("owner", fl).GetValue(shown)
+                               CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = file
+                               CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' The customer list (MenuA02, FrmAA?02) with two customers: its column layout (FrmFixedA/E) renames the phone
+    ' column and hides the address → the grid shows so; its filter (FrmFilterA/E) on one code → only that row; its
+    ' Excel export (ExpExcelA/E, saved when Excel is left) → a file with the renamed column and the rows shown.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub CustomerListLayoutFilterAndExport(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewAccount("98", "H8 funds")
+        Dim codes = {"9861" & language, "9862" & language}
+        For Each c In codes
+            Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", c)
+        Next
+        Dim pos = DataFile("POS.dat"), layout = Rows(pos, "SELECT [Table_Number], [Def_Serial_Number], [Serial_Number], [Field_Caption2], [Field_Width] FROM [List] WHERE [Table_Number] IN (2, 102)")
+        Dim csv = Path.Combine(Path.GetTempPath(), "H8" & CompanyFile & language & ".csv")
+        If IO.File.Exists(csv) Then IO.File.Delete(csv)
+        Dim heads As New List(Of String), shown As New List(Of String)
+        DialogActions("FrmAA" & Lang() & "02") =
+            Sub(f)
+                For Each c In codes
+                    DialogActions("FrmAN" & Lang() & "02") = Sub(x)
+                                                                 Ctl(x, "CodeR").Text = "98" : Ctl(x, "SCode").Text = c : Ctl(x, "SName").Text = "H8 customer " & c
+                                                                 Ctl(x, "RMoney").SelectedIndex = 0 : Ctl(x, "SMoney").SelectedIndex = 0
+                                                                 Ctl(x, "CmdSave").PerformClick()
+                                                                 Ctl(x, "CmdExit").PerformClick()
+                                                                 If x.Visible Then x.Close()
+                                                             End Sub
+                    Ctl(f, "P05").PerformClick()
+                Next
+                DialogActions("FrmFixed" & Lang()) = Sub(x)
+                                                         Dim serials = CType(Ctl(x, "List4"), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)).ToList()
+                                                         Dim l As CheckedListBox = Ctl(x, "List1")
+                                                         l.SelectedIndex = serials.IndexOf("19")
+                                                         Ctl(x, "Field_Caption2").Text = "H8 phone"
+                                                         l.SetItemChecked(serials.IndexOf("25"), False)
+                                                         Ctl(x, "CmdOk").PerformClick()
+                                                     End Sub
+                Ctl(f, "P08").PerformClick()
+                Dim g As DataGridView = Ctl(f, "DG")
+                heads.AddRange(g.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.Name & "=" & c.HeaderText))
+                DialogActions("FrmFilter" & Lang()) = Sub(x)
+                                                          Dim fields = CType(Ctl(x, "Field_List"), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)).ToList()
+                                                          Dim l As CheckedListBox = Ctl(x, "List1")
+                                                          l.SetItemChecked(fields.IndexOf("Code"), True)
+                                                          l.SelectedIndex = fields.IndexOf("Code")
+                                                          Ctl(x, "ComboBox1").SelectedIndex = 0
+                                                          Ctl(x, "Text1").Text = codes(1)
+                                                          Ctl(x, "OK_Button").PerformClick()
+                                                      End Sub
+                Ctl(f, "P02").PerformClick()
+                shown.AddRange(g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Code").Value)))
+                AnswerFileDialog(csv)
+                DialogActions("ExpExcel" & Lang()) = Sub(x) Ctl(x, "BtnOK").PerformClick()
+                Ctl(f, "P09").PerformClick()
+                f.Close()
+            End Sub
+        Click(Main.MenuA02)
+        CloseScreens()
+        For Each r As DataRow In layout.Rows
+            Rows(pos, "UPDATE [List] SET [Serial_Number] = @p0, [Field_Caption2] = @p1, [Field_Width] = @p2 WHERE [Table_Number] = @p3 AND [Def_Serial_Number] = @p4", r(2), r(3), r(4), r(0), r(1))
+        Next
+        Assert.True(heads.Contains("Phone1=H8 phone"), String.Join(", ", heads) & "; " & Report())
+        Assert.DoesNotContain(heads, Function(h) h.StartsWith("Addr1="))
+        Assert.True(String.Join(",", shown) = codes(1), String.Join(",", shown) & "; " & Report())
+        Assert.True(IO.File.Exists(csv), "no export; " & Report())
+        Dim lines = IO.File.ReadAllLines(csv)
+        IO.File.Delete(csv)
+        Assert.Contains("H8 phone", lines(0))
+        Assert.Equal(2, lines.Length)
+        Assert.Contains(codes(1), lines(1))
+        Assert.Empty(Errors)
+    End Sub
+
+    <Fact>
+    Public Sub Explore()
+        SignedIn()
+        Movements()
+        Console.WriteLine(Report())
+    End Sub
+End Class

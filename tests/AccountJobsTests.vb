@@ -3,17 +3,33 @@
 Public Class AccountJobsTests
     Inherits JobTest
 
-    ' The accounts of these tests: a main account 98 with its parts 981 (cash), 982 (sales), 983 (rent).
+    ' The accounts of these tests: a main account 98 with its parts 981 (cash), 982 (sales), 983 (rent) and the
+    ' customer 985 (the second payment type).
     Private Shared Moved As Boolean
 
-    ' Once a run: the accounts made through the account card, a cash-voucher type through its style manager
-    ' (MenuZ509), and two posted vouchers through MenuQ2: 100 from 982 and 30 from 983 into the cash 981.
+    ' Once a run: the accounts made through the account card and the customer card (MenuA02), a cash-voucher type
+    ' through its style manager (MenuZ509), and three posted vouchers through MenuQ2: 100 from 982, 30 from 983
+    ' and 50 from 985 into the cash 981.
     Private Shared Sub Movements()
-        If Moved AndAlso Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = '981'").Rows.Count > 0 Then Exit Sub
+        If Moved AndAlso Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = '985'").Rows.Count > 0 Then Exit Sub
         NewAccount("98", "H8 funds")
         NewAccount("981", "H8 cash", "98")
         NewAccount("982", "H8 sales", "98")
         NewAccount("983", "H8 rent", "98")
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = '985'")
+        DialogActions("FrmAA" & Lang() & "02") = Sub(f)
+                                                     DialogActions("FrmAN" & Lang() & "02") = Sub(c)
+                                                                                                  Ctl(c, "CodeR").Text = "98" : Ctl(c, "SCode").Text = "985" : Ctl(c, "SName").Text = "H8 customer"
+                                                                                                  Ctl(c, "RMoney").SelectedIndex = 0 : Ctl(c, "SMoney").SelectedIndex = 0 : Ctl(c, "TPay").SelectedIndex = 1
+                                                                                                  Ctl(c, "CmdSave").PerformClick()
+                                                                                                  Ctl(c, "CmdExit").PerformClick()
+                                                                                                  If c.Visible Then c.Close()
+                                                                                              End Sub
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuA02)
+        CloseScreens()
         Dim name = "H8 voucher"
         If Main.MenuQ2.DropDownItems.OfType(Of ToolStripMenuItem).All(Function(i) i.Text <> name) Then
             DialogActions("FrmZN" & Lang() & "509") = Sub(f)
@@ -27,7 +43,7 @@ Public Class AccountJobsTests
             Click(Main.MenuZ509)
         End If
         Dim item = Main.MenuQ2.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = name)
-        For Each m In {New With {.Code = "982", .Amount = "100"}, New With {.Code = "983", .Amount = "30"}}
+        For Each m In {New With {.Code = "982", .Amount = "100"}, New With {.Code = "983", .Amount = "30"}, New With {.Code = "985", .Amount = "50"}}
             DialogActions("FrmQA" & Lang() & "2") = Sub(f)
                                                         Ctl(f, "P05").PerformClick()
                                                         f.Close()
@@ -44,7 +60,7 @@ Public Class AccountJobsTests
             Click(item)
             CloseScreens()
         Next
-        Assert.Equal(130.0, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = '981'").Rows(0)(0).ToString()))
+        Assert.Equal(180.0, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = '981'").Rows(0)(0).ToString()))
         Moved = True
     End Sub
 
@@ -88,7 +104,7 @@ Public Class AccountJobsTests
     End Function
 
     ' MenuA11 (FrmAAA11/FrmAAE11 → FrmANA11/FrmANE11): the statement of the cash account lists its two vouchers
-    ' with their amounts and the running balance 100, 130.
+    ' with their amounts and the running balance 100, 130, 180.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -98,12 +114,12 @@ Public Class AccountJobsTests
         Movements()
         Dim grid = Shown("11", Sub(f) Ctl(f, "SCode").Text = "981")
         Dim lines = String.Join(";", grid.Select(Function(r) Val(r("Maden")) & "|" & Val(r("Daen")) & "|" & Val(r("Rased"))))
-        Assert.True(lines = "100|0|100;30|0|130", lines & vbLf & Text(grid) & vbLf & Report())
+        Assert.True(lines = "100|0|100;30|0|130;50|0|180", lines & vbLf & Text(grid) & vbLf & Report())
         Assert.Empty(Errors)
     End Sub
 
     ' MenuA21 trial balance, MenuA22 by months, MenuA23 by periods (FrmAA?2n → FrmAN?2n), over the accounts 98…989:
-    ' the cash 981 debited 130, the sales 982 credited 100, the rent 983 credited 30, their group 98 both.
+    ' the cash 981 debited 180, the sales 982 credited 100, the rent 983 30, the customer 985 50, their group 98 both.
     <Theory>
     <InlineData("21", 0)>
     <InlineData("21", 1)>
@@ -121,16 +137,16 @@ Public Class AccountJobsTests
                                    If menu = "23" Then Ctl(f, "FDate").Value = Now.Date : Ctl(f, "TDate").Value = Now.Date
                                End Sub)
         Dim cols = If(menu = "22", {"Maden" & Now.Month, "Daen" & Now.Month}, {"Maden", "Daen"})
-        Console.WriteLine(Text(grid))
-        Assert.Equal("130|0", Figures(grid, "981", cols))
+        Assert.Equal("180|0", Figures(grid, "981", cols))
         Assert.Equal("0|100", Figures(grid, "982", cols))
         Assert.Equal("0|30", Figures(grid, "983", cols))
-        Assert.Equal("130|130", Figures(grid, "98", cols))
+        Assert.Equal("0|50", Figures(grid, "985", cols))
+        Assert.Equal("180|180", Figures(grid, "98", cols))
         Assert.Empty(Errors)
     End Sub
 
-    ' MenuA43 accounts of few movements and MenuA44 accounts of many (FrmAA?4n → FrmAN?4n), over 98…989 with the
-    ' bound 1: the sales 982 and the rent 983 (one voucher each) only in the first; the cash 981 (two) only in the
+    ' MenuA43 accounts of few movements and MenuA44 accounts of many (FrmAA?4n → FrmAN?4n), over 98…985 with the
+    ' bound 1: the sales 982, the rent 983 and the customer 985 (one voucher each) only in the first; the cash 981 (three) only in the
     ' second; with their figures and numbers of movements, and their group 98 summing the accounts listed.
     <Theory>
     <InlineData("43", 0)>
@@ -143,18 +159,18 @@ Public Class AccountJobsTests
         Movements()
         Dim grid = Shown(menu, Sub(f)
                                    Ctl(f, "Code1").Text = "98"
-                                   Ctl(f, "Code2").Text = "989"
+                                   Ctl(f, "Code2").Text = "985"
                                    Ctl(f, "Text1").Text = "1"
                                End Sub)
         Dim codes = String.Join(",", grid.Select(Function(r) r("Code")).Where(Function(c) c.StartsWith("98")).OrderBy(Function(c) c))
         If menu = "43" Then
-            Assert.True(codes = "98,982,983", codes & vbLf & Text(grid))
+            Assert.True(codes = "98,982,983,985", codes & vbLf & Text(grid))
             Assert.Equal("0|100|1", Figures(grid, "982", "Maden", "Daen", "Moving"))
-            Assert.Equal("0|130|2", Figures(grid, "98", "Maden", "Daen", "Moving"))
+            Assert.Equal("0|180|3", Figures(grid, "98", "Maden", "Daen", "Moving"))
         Else
             Assert.True(codes = "98,981", codes & vbLf & Text(grid))
-            Assert.Equal("130|0|2", Figures(grid, "981", "Maden", "Daen", "Moving"))
-            Assert.Equal("130|0|2", Figures(grid, "98", "Maden", "Daen", "Moving"))
+            Assert.Equal("180|0|3", Figures(grid, "981", "Maden", "Daen", "Moving"))
+            Assert.Equal("180|0|3", Figures(grid, "98", "Maden", "Daen", "Moving"))
         End If
         Assert.Empty(Errors)
     End Sub
@@ -293,10 +309,139 @@ Public Class AccountJobsTests
         Assert.Empty(Errors)
     End Sub
 
-    <Fact>
-    Public Sub Explore()
+    ' MenuA13 (FrmAAA13/FrmAAE13, the statements of the customers and suppliers listed): the list narrowed to the
+    ' customer 985, its statement printed (P03) → the report's rows (Report.mdb FrmAN11, which the report viewer
+    ' shows) hold its voucher (its shortcut in the language shown): 50 to its credit.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub CustomerStatementsArePrinted(language As Integer)
         SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Movements()
-        Console.WriteLine(Report())
+        Dim viewer = False
+        DialogActions("FrmAA" & Lang() & "13") = Sub(f)
+                                                     Ctl(f, "SCode").Text = "985"
+                                                     Key(Ctl(f, "SCode"), Keys.Enter)
+                                                     DialogActions("FrmRep" & Lang()) = Sub(x)
+                                                                                            viewer = True
+                                                                                            x.Close()
+                                                                                        End Sub
+                                                     Ctl(f, "P03").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuA13)
+        CloseScreens()
+        Dim lines = Rows(DataFile("Report\Report.mdb"), "SELECT [CodeA], [NoInv], [Maden], [Daen] FROM [FrmAN11]")
+        Dim got = String.Join(";", lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1) & "|" & Val(r(2).ToString()) & "|" & Val(r(3).ToString())))
+        Assert.True(got = "985|H8V" & If(language = 1, "E", "") & "|0|50", got & "; " & Report())
+        Assert.True(viewer, "no report shown")
+        Assert.Empty(Errors)
+    End Sub
+
+    ' An account made through MenuA01's account card as NewAccount does, with its kind for the final accounts
+    ' (SNoName: 0 the trading account).
+    Private Shared Sub NewKindAccount(code As String, name As String, parent As String, kind As Integer)
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                     Ctl(f, "NewAC").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmAN" & Lang() & "01") = Sub(f)
+                                                     Ctl(f, If(parent = "", "Option1", "Option2")).Checked = True
+                                                     Ctl(f, "CodeR").Text = parent
+                                                     Ctl(f, "SCode").Text = code
+                                                     Ctl(f, "SName").Text = name
+                                                     Ctl(f, "Money").SelectedIndex = 0
+                                                     Ctl(f, "SNoName").SelectedIndex = kind
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                 End Sub
+        Click(Main.MenuA01)
+        CloseScreens()
+        Assert.True(Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = @p0", code).Rows.Count = 1, "account " & code & " not saved")
+    End Sub
+
+    ' Once a run: a trading pair under its own main account 988 (kind "trading" chosen on the account card), sold
+    ' 100 and bought 40 through two posted vouchers of the till 9881.
+    Private Shared Traded As Boolean
+    Private Shared Sub Trading()
+        Movements()
+        If Traded AndAlso Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = '9883'").Rows.Count > 0 Then Exit Sub
+        NewKindAccount("988", "H8 trade", "", 0)
+        NewKindAccount("9881", "H8 till", "988", 3)
+        NewKindAccount("9882", "H8 goods sold", "988", 0)
+        NewKindAccount("9883", "H8 goods bought", "988", 0)
+        Dim item = Main.MenuQ2.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "H8 voucher")
+        ' the amount typed in the first column credits the line's account, in the second debits it
+        For Each m In {New With {.Code = "9882", .Col = 0, .Amount = "100"}, New With {.Code = "9883", .Col = 1, .Amount = "40"}}
+            DialogActions("FrmQA" & Lang() & "2") = Sub(f)
+                                                        Ctl(f, "P05").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            DialogActions("FrmQN" & Lang() & "2") = Sub(f)
+                                                        Ctl(f, "CodeD").Text = "9881"
+                                                        TypeCell(f, 2, 0, m.Code)
+                                                        TypeCell(f, m.Col, 0, m.Amount)
+                                                        Ctl(f, "Send").Checked = True
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        Ctl(f, "CmdExit").PerformClick()
+                                                        If f.Visible Then f.Close()
+                                                    End Sub
+            Click(item)
+            CloseScreens()
+        Next
+        Assert.Equal("100|40", String.Join("|", Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = '9881'").Rows(0).ItemArray.Select(Function(x) Val(x.ToString()))))
+        Traded = True
+    End Sub
+
+    ' MenuA30 final accounts (FrmAA?30 → FrmAN?30): the trading account lists the goods sold 9882 (100 to its
+    ' credit) and bought 9883 (40 to its debit), not the rent 983; the profit and loss account opens with the
+    ' gross profit, the credit less the debit of the trading accounts listed (60 when this pair is alone).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub FinalAccountsCarryTheGrossProfit(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Trading()
+        Dim tradingRows = Shown("30", Sub(f) Ctl(f, "Option1").Checked = True)
+        Assert.Equal("0|100", Figures(tradingRows, "9882", "RMaden", "RDaen"))
+        Assert.Equal("40|0", Figures(tradingRows, "9883", "RMaden", "RDaen"))
+        Assert.DoesNotContain(tradingRows, Function(r) r("Code") = "983")
+        Dim accounts = tradingRows.Where(Function(r) r("Code") <> "").ToList()
+        Dim gross = accounts.Sum(Function(r) Val(r("RDaen"))) - accounts.Sum(Function(r) Val(r("RMaden")))
+        Dim profitLoss = Shown("30", Sub(f) Ctl(f, "Option2").Checked = True)
+        Dim line = profitLoss.FirstOrDefault(Function(r) r("Code") = "" AndAlso r("Name") = ACCOUNT.MdlConnection.TAccounts09(28))
+        Assert.True(line IsNot Nothing, "no gross profit line" & vbLf & Text(profitLoss))
+        Assert.Equal(gross, Val(line("RDaen")) - Val(line("RMaden")))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuA41 (FrmAAA41/FrmAAE41), the customers of the second payment type with a balance: it lists the customer
+    ' 985 with its balance 50, and none of the other accounts 98….
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub CustomersOfAPaymentTypeAreListed(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim listed As New List(Of String)
+        DialogActions("FrmAA" & Lang() & "41") = Sub(f)
+                                                     Try
+                                                         Ctl(f, "SCode").Text = "98"
+                                                         Key(Ctl(f, "SCode"), Keys.Enter)
+                                                         Dim g As DataGridView = Ctl(f, "DG")
+                                                         listed.AddRange(g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Code").Value & "|" & Val(r.Cells("Rased").Value & ""))))
+                                                     Finally
+                                                         f.Close()
+                                                     End Try
+                                                 End Sub
+        Click(Main.MenuA41)
+        CloseScreens()
+        Dim got = String.Join(",", listed.Where(Function(x) x.StartsWith("98")))
+        Assert.True(got = "985|50", got & "; " & Report())
+        Assert.Empty(Errors)
     End Sub
 End Class

@@ -1,0 +1,258 @@
+' The Stock menu jobs, run from FrmMain's menus as a user would on items, a purchase and a sale entered through
+' the screens, checked on the screens they show and in the company file.
+Public Class StockJobsTests
+    Inherits JobTest
+
+    ' The cells of a grid as text, a row a line (for the messages of failed asserts).
+    Private Shared Function Dump(g As DataGridView) As String
+        Return String.Join(vbLf, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value & "")))))
+    End Function
+
+    ' MenuC3 → the group list → New → the group card: the item group of these tests.
+    Private Shared Sub NewGroup()
+        If Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Name] = 'H8 group'").Rows.Count > 0 Then Exit Sub
+        DialogActions("FrmCA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmCN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "SCode").Text = "98"
+                                                    Ctl(f, "SName").Text = "H8 group"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                End Sub
+        Click(Main.MenuC3)
+        CloseScreens()
+    End Sub
+
+    ' MenuZ501 (the style manager of item invoices): a type of the given kind (0 purchase, 1 sale) with its
+    ' shortcuts and names, unless there is one.
+    Private Shared Sub NewInvoiceType(kind As Integer, name As String, sc As String)
+        If Rows(CompanyPath, "SELECT [Note] FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101 AND [Note] = @p0", name).Rows.Count > 0 Then Exit Sub
+        DialogActions("FrmZN" & Lang() & "501") = Sub(f)
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = kind
+                                                      Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = name
+                                                      Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = name
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                  End Sub
+        Click(Main.MenuZ501)
+        CloseScreens()
+    End Sub
+
+    ' A cell of the named grid typed into as a user does: F2 opens the cell's editor, Enter writes it back.
+    Private Shared Sub TypeIn(card As Form, grid As String, editor As String, col As Integer, row As Integer, value As String)
+        Dim g As DataGridView = Ctl(card, grid)
+        g.CurrentCell = g(col, row)
+        Key(g, Keys.F2)
+        Dim t As TextBox = Ctl(card, editor)
+        t.Text = value
+        Key(t, Keys.Enter)
+    End Sub
+
+    ' The item card (FrmBNA1/FrmBNE1) filled in: code, name, the group, the currency, the unit, and the cost taken
+    ' from the purchases (the second cost price, which a purchase keeps).
+    Private Shared Sub FillItem(f As Form, code As String, name As String)
+        Ctl(f, "SCode").Text = code
+        Ctl(f, "NameA").Text = name
+        Dim g As ComboBox = Ctl(f, "SGroup")
+        g.SelectedIndex = g.Items.IndexOf("H8 group")
+        Ctl(f, "SMoney").SelectedIndex = 0
+        Ctl(f, "Type1").Text = "Piece"
+        Ctl(f, "RMoney").SelectedIndex = 1
+    End Sub
+
+    ' A card left without saving, as the answer No to its "save the changes?" question does.
+    Private Shared Sub Discard(card As Form)
+        card.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(card, True)
+        card.Close()
+    End Sub
+
+    ' MenuB1 → the item list (FrmBAA1/FrmBAE1) → New → the item card: an item of the group saved → its Stock_A row
+    ' and its Stock_B row (the warehouse stock it starts with); the same code again on a new card is refused →
+    ' still one item.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ItemCardRefusesADuplicate(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewGroup()
+        Dim code = "98I" & language, name = "H8 item " & language
+        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [B_UUID] IN (SELECT [UUID] FROM [Stock_A] WHERE [Code] = @p0)", code)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        Dim items = Function() Rows(CompanyPath, "SELECT [NameA], [SGroup] FROM [Stock_A] WHERE [Code] = @p0", code)
+        Dim afterSave As DataTable = Nothing, afterDuplicate = -1
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    DialogActions("FrmBN" & Lang() & "1") = Sub(c)
+                                                                                                FillItem(c, code, name)
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                afterSave = items()
+                                                                                                Ctl(c, "CmdExit").PerformClick()
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    DialogActions("FrmBN" & Lang() & "1") = Sub(c)
+                                                                                                FillItem(c, code, name & " again")
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                afterDuplicate = items().Rows.Count
+                                                                                                Discard(c)
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        CloseScreens()
+        Assert.True(afterSave IsNot Nothing AndAlso afterSave.Rows.Count = 1, "no Stock_A row; " & Report())
+        Assert.Equal(name & "|H8 group", String.Join("|", afterSave.Rows(0).ItemArray))
+        Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [Stock_B] WHERE [B_UUID] IN (SELECT [UUID] FROM [Stock_A] WHERE [Code] = @p0)", code).Rows.Count)
+        Assert.Equal(1, afterDuplicate)
+        Assert.Equal(name, CStr(items().Rows(0)(0)))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' Once a run: the item 98S of the group (through the item card), a purchase type and a sale type (MenuZ501),
+    ' then through their cards (MenuI12 → FrmSA?12 → New → FrmSN?12, MenuI11 → FrmSA?11 → New → FrmSN?11), a
+    ' purchase of 10 at 3 from the account 981 and a sale of 4 at 5 to it, both posted to the stock.
+    Private Shared Moved As Boolean
+    Private Shared Sub Movements()
+        If Moved AndAlso Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = '98S'").Rows.Count > 0 Then Exit Sub
+        NewAccount("98", "H8 funds")
+        NewAccount("981", "H8 cash", "98")
+        NewGroup()
+        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [B_UUID] IN (SELECT [UUID] FROM [Stock_A] WHERE [Code] = '98S')")
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = '98S'")
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    DialogActions("FrmBN" & Lang() & "1") = Sub(c)
+                                                                                                FillItem(c, "98S", "H8 stock item")
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                Ctl(c, "CmdExit").PerformClick()
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        CloseScreens()
+        NewInvoiceType(0, "H8 purchase", "H8P")
+        NewInvoiceType(1, "H8 sale", "H8S")
+        For Each d In {New With {.Menu = Main.MenuI12, .Name = "H8 purchase", .Form = "12", .Qty = "10", .Price = "3"},
+                       New With {.Menu = Main.MenuI11, .Name = "H8 sale", .Form = "11", .Qty = "4", .Price = "5"}}
+            Dim item = d.Menu.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = d.Name)
+            DialogActions("FrmSA" & Lang() & d.Form) = Sub(f)
+                                                           Ctl(f, "P05").PerformClick()
+                                                           f.Close()
+                                                       End Sub
+            DialogActions("FrmSN" & Lang() & d.Form) = Sub(f)
+                                                           Ctl(f, "SCode").Text = "981"
+                                                           TypeIn(f, "DG1", "Text1", 2, 0, "98S")
+                                                           TypeIn(f, "DG1", "Text1", 8, 0, d.Qty)
+                                                           TypeIn(f, "DG1", "Text1", 11, 0, d.Price)
+                                                           Ctl(f, "Send").Checked = True
+                                                           Ctl(f, "CmdSave").PerformClick()
+                                                           Ctl(f, "CmdExit").PerformClick()
+                                                           If f.Visible Then f.Close()
+                                                       End Sub
+            Click(item)
+            CloseScreens()
+        Next
+        Moved = True
+    End Sub
+
+    ' A stock screen opened from its menu item (FrmBA?nn), optionally narrowed (filter, then Enter in it); the rows
+    ' of its grid DG as field → shown text, and the texts of its totals bar.
+    Private Shared Function Shown(menu As String, Optional filter As String = Nothing, Optional value As String = Nothing) As Tuple(Of List(Of Dictionary(Of String, String)), String)
+        Dim grid As New List(Of Dictionary(Of String, String)), totals = ""
+        DialogActions("FrmBA" & Lang() & If(menu = "8", "81", menu)) =
+            Sub(f)
+                Try
+                    If filter IsNot Nothing Then
+                        Ctl(f, filter).Text = value
+                        Key(Ctl(f, filter), Keys.Enter)
+                    End If
+                    Dim g As DataGridView = Ctl(f, "DG")
+                    For Each r As DataGridViewRow In g.Rows
+                        grid.Add(g.Columns.Cast(Of DataGridViewColumn).ToDictionary(Function(c) c.Name, Function(c) CStr(r.Cells(c.Index).Value & "")))
+                    Next
+                    totals = String.Join("; ", GetAll(f).OfType(Of ToolStrip).SelectMany(Function(x) x.Items.Cast(Of ToolStripItem)).Where(Function(x) x.Text <> "" AndAlso Not TypeOf x Is ToolStripButton).Select(Function(x) x.Name & "=" & x.Text))
+                Finally
+                    f.Close()
+                End Try
+            End Sub
+        Click(CType(Ctl(Main, "MenuB" & menu), ToolStripItem))
+        CloseScreens()
+        Return Tuple.Create(grid, totals)
+    End Function
+
+    ' The named fields of the grid's rows where key = value, as numbers joined by "|", rows by ";".
+    Private Shared Function Figures(shown As Tuple(Of List(Of Dictionary(Of String, String)), String), key As String, value As String, ParamArray cols() As String) As String
+        Dim rows = shown.Item1.Where(Function(r) r.ContainsKey(key) AndAlso r(key) = value).ToList()
+        If rows.Count = 0 Then Return "no row " & key & "=" & value & " in" & vbLf & String.Join(vbLf, shown.Item1.Select(Function(r) String.Join("|", r.Values)))
+        Return String.Join(";", rows.Select(Function(r) String.Join("|", cols.Select(Function(c) Val(r(c)).ToString()))))
+    End Function
+
+    ' MenuB41 (FrmBAA41/FrmBAE41), the daily movement of the items: the purchase line (10 in at 3, 30) and the sale
+    ' line (4 out at 5, 20) of the item 98S, in that order.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub DailyMovementShowsThePurchaseAndTheSale(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim got = Figures(Shown("41"), "G_Code", "98S", "QtyIn", "QtyOut", "UPrice", "G_Total")
+        Assert.True(got = "10|0|3|30;0|4|5|20", got & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB47 totals by item, MenuB48 by group, MenuB49 by warehouse (narrowed to the group H8 group): opening 0,
+    ' 10 in worth 30, 4 out worth 20, profit 8 (the sale less 4 at the purchase cost 3).
+    <Theory>
+    <InlineData("47", 0)>
+    <InlineData("47", 1)>
+    <InlineData("48", 0)>
+    <InlineData("48", 1)>
+    <InlineData("49", 0)>
+    <InlineData("49", 1)>
+    Public Sub StockTotalsShowThePurchaseAndTheSale(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim screen = If(menu = "49", Shown(menu, "SGroup", "H8 group"), Shown(menu))
+        Dim key = {"G_Code", "SGroup", "Stock"}(CInt(menu) - 47), value = {"98S", "H8 group", "Main store"}(CInt(menu) - 47)
+        Dim got = Figures(screen, key, value, "SFQty", "SumIn1", "SumIn2", "SumIn3", "SumOut", "Sprofit")
+        Assert.True(got = "0|10|30|4|20|8", got & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB52 (FrmBAA52/FrmBAE52), the sales by account: the account 981 bought 4 worth 20, profit 8.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SalesByAccountShowTheSale(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim got = Figures(Shown("52"), "Code", "981", "SumIn3", "SumOut", "Sprofit")
+        Assert.True(got = "4|20|8", got & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB54 (FrmBAA54/FrmBAE54), the sales invoices: the sale of type H8 sale with its total 20, net 20 and
+    ' profit 8; not the purchase.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SalesInvoicesListTheSale(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim screen = Shown("54")
+        Dim got = Figures(screen, "Code", "981", "Total", "SolNet", "SolRet")
+        Assert.True(got = "20|20|8", got & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    Private Shared Function GetAll(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetAll(x)))
+    End Function
+End Class

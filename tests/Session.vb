@@ -3,9 +3,16 @@
 Imports Mono.Data.Sqlite
 
 Public Module Session
-    Public Const CompanyName As String = "Test Company"
-    ' A file name of its own for each run, so that a run never meets the files of the last one.
-    Public ReadOnly CompanyFile As String = "T" & DateTime.Now.ToString("HHmmss")
+    ' Each test class works on a company file of its own, made for it when its first test signs in, so that the
+    ' figures one class checks hold no rows of another's. A file name of its own for each run, so that a run never
+    ' meets the files of the last one.
+    Private ReadOnly Stamp As String = "T" & DateTime.Now.ToString("HHmmss")
+    Public Property CompanyName As String = "Test Company"
+    Public Property CompanyFile As String = Stamp
+    ' The test class running now (set by JobTest) and the one whose file is made.
+    Public TestClass As Type
+    Private ReadyFor As Type
+    Private Files As Integer
     Public ReadOnly Property CompanyPath As String
         Get
             Return Path.Combine(Application.StartupPath, "Data", CompanyFile & ".DAT")
@@ -97,15 +104,18 @@ Public Module Session
     Private Ready As Boolean
     Public Sub SignedIn()
         StartMain()
-        If Ready AndAlso ACCOUNT.MdlConnection.DataName <> "" Then Exit Sub
-        If Not Ready Then
+        If Ready AndAlso ReadyFor Is TestClass AndAlso ACCOUNT.MdlConnection.DataName <> "" Then Exit Sub
+        If Not Ready OrElse ReadyFor IsNot TestClass Then
+            If ACCOUNT.MdlConnection.DataName <> "" Then Click(Main.MenuF3)
+            Files += 1
+            CompanyFile = Stamp & "_" & Files : CompanyName = "Test Company " & Files
             ' A fresh install has no file registered (earlier runs may have left some in the output folder).
             Rows(DataFile("DataBase.Mdb"), "DELETE FROM [Files]")
             Assert.True(OpenCompany(CompanyName, "", "", CompanyFile), "the new file's user could not sign in")
         Else
             Assert.True(OpenCompany(CompanyName, "", ""), "the new file's user could not sign in")
         End If
-        Ready = True
+        Ready = True : ReadyFor = TestClass
     End Sub
 
     ' The rows of a data file on disk, read with SQLite itself (the files the Jet stand-in writes).
@@ -205,6 +215,7 @@ Public MustInherit Class JobTest
 
     Protected Sub New()
         StartMain()
+        TestClass = Me.GetType()
         Errors.Clear() : Messages.Clear()
         Lang0 = ACCOUNT.MdlConnection.xLang
     End Sub

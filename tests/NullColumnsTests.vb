@@ -304,6 +304,84 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuQ5 (a received-cheque type made in the style manager) → its list (FrmQAA5) → New → the cheque card
+    ' (FrmQNA5): a cheque from a customer into the cheque box, saved → the list's "move" (P12) → FrmQNA4: to the
+    ' bank with a deposit type (MenuQ6's kind) → the cheque shows collected, nothing left; MenuQ4 lists the day's
+    ' voucher of the move.
+    <Fact>
+    Public Sub ChequeMovedToBankIsCollected()
+        SignedIn()
+        NewAccount("95", "H1 Papers")
+        NewAccount("951", "H1 Cheque box", "95")
+        NewAccount("952", "H1 Customer", "95")
+        NewAccount("953", "H1 Bank", "95")
+        ' its currency, and its first option: posted
+        Dim money As Action(Of Form) = Sub(f)
+                                           CType(Ctl(f, "Note107"), ComboBox).SelectedIndex = 0
+                                           CType(Ctl(f, "ListChecks"), CheckedListBox).SetItemChecked(0, True)
+                                       End Sub
+        Dim item = NewDocType(Main.MenuZ508, "FrmZN" & Lang() & "508", 0, "91K", "H1 Cheque", Main.MenuQ5, money)
+        ' the deposit takes the cheque out of the cheque box (its first account)
+        NewDocType(Main.MenuZ508, "FrmZN" & Lang() & "508", 2, "91M", "H1 Deposit", Main.MenuQ6, Sub(f)
+                                                                                              money(f)
+                                                                                              Ctl(f, "Note105").Text = "951"
+                                                                                          End Sub)
+        Messages.Clear()
+        Dim listed = 0
+        DialogActions("FrmQA" & Lang() & "5") = Sub(f)
+                                                    DialogActions("FrmQN" & Lang() & "5") = Sub(c)
+                                                                                                ' from the customer into the cheque box
+                                                                                                Ctl(c, "Code1").Text = "952"
+                                                                                                Ctl(c, "Code2").Text = "951"
+                                                                                                Ctl(c, "Amount").Text = "500"
+                                                                                                Ctl(c, "Send").Checked = True
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                Ctl(c, "CmdExit").PerformClick()
+                                                                                                If c.Visible Then c.Close()
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    Pump(300)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    listed = g.RowCount
+                                                    If g.RowCount > 0 Then
+                                                        g.CurrentCell = g(1, 0) : g.Rows(0).Selected = True
+                                                        DialogActions("FrmQN" & Lang() & "4") = Sub(m)
+                                                                                                    Ctl(m, "Code3").Text = "953"
+                                                                                                    Ctl(m, "BtnOK").PerformClick()
+                                                                                                    If m.Visible Then m.Close()
+                                                                                                End Sub
+                                                        Ctl(f, "P12").PerformClick()
+                                                    End If
+                                                    f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Assert.True(listed = 1, "MenuQ5 lists " & listed & " cheques; " & Report())
+        Dim k = Rows(CompanyPath, "SELECT [Amount], [SolPay], [NumCode3], [Code3] FROM [ACC_K] WHERE [NoInv] = '91K'")
+        Assert.True(k.Rows.Count = 1, Report())
+        ' collected: paid in full (status 0), at the bank
+        Assert.Equal(500.0, CDbl(k.Rows(0)("SolPay")))
+        Assert.Equal(0, CInt(k.Rows(0)("NumCode3")))
+        Assert.Equal("953", k.Rows(0)("Code3").ToString())
+        Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
+        Assert.Equal({500.0, 0.0}, {CDbl(bal("953")("Maden")), CDbl(bal("953")("Daen"))})
+        Assert.Equal({500.0, 500.0}, {CDbl(bal("951")("Maden")), CDbl(bal("951")("Daen"))})
+        ' MenuQ4: the day's movement lists the lines of both vouchers (the move's header has no note of its own)
+        Dim shown As New List(Of String)
+        DialogActions("FrmQA" & Lang() & "4") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    For Each r As DataGridViewRow In g.Rows
+                                                        shown.Add(String.Join(";", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.FormattedValue))))
+                                                    Next
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuQ4)
+        CloseScreens()
+        Dim count = Function(noInv As String) shown.Where(Function(r) r.Split(";"c).Contains(noInv)).Count()
+        Assert.True(count("91K") = 2 AndAlso count("91M") = 2, String.Join(" | ", shown))
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuE1 → the employee list → New → the employee card (FrmENA1): an employee with a monthly salary; MenuE4 → the
     ' wage-sheet list (FrmEAA4) for monthly salaries → New → the wage sheet (FrmENA4): its accounts, the employees
     ' added (OptionsA), saved → listed by MenuE4 and by MenuE5 (payments, FrmEAA5) → paid through its card (FrmENA5).

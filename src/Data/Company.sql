@@ -3,10 +3,10 @@
 -- form) in the form the Jet stand-in (stubs/OleDb/JetSql.vb) reads: AutoNumber keys as INTEGER
 -- PRIMARY KEY AUTOINCREMENT, bigint as int (Jet Long), date as datetime, Yes/No and Number columns
 -- default 0 (as an Access file's fields start: the program adds to them and filters on them), the
--- text columns it filters but does not write (ACC_D.Note, Emp_A.Hour2) default '', Stock_H without
--- the SQL Server form's [Id] (Module14 writes its 18 values into columns 0-17), the saved queries
--- as views (bit compared with 1/0, CHARINDEX as instr, SUBSTRING as substr, IsNumeric as a digits
--- test). No rows: FrmNewA/FrmNewE write the first ones.
+-- text columns it filters but not every writer fills (ACC_D.Note, Emp_A.Hour2, ACC_K.EnDate and
+-- EmDate) default '', Stock_H without the SQL Server form's [Id] (Module14 writes its 18 values
+-- into columns 0-17), the saved queries as views (bit compared with 1/0, CHARINDEX as instr,
+-- SUBSTRING as substr, IsNumeric as a digits test). No rows: FrmNewA/FrmNewE write the first ones.
 
 CREATE TABLE [ACC_A] (
     [Number] INTEGER PRIMARY KEY AUTOINCREMENT,
@@ -192,8 +192,8 @@ CREATE TABLE [ACC_K] (
     [TDate] datetime NULL,
     [PDate] nvarchar(10) NULL,
     [RDate] nvarchar(10) NULL,
-    [EnDate] nvarchar(10) NULL,
-    [EmDate] nvarchar(10) NULL,
+    [EnDate] nvarchar(10) NULL DEFAULT '',
+    [EmDate] nvarchar(10) NULL DEFAULT '',
     [NumRec1] nvarchar(100) NULL,
     [NumRec2] nvarchar(100) NULL,
     [NumRec3] nvarchar(100) NULL,

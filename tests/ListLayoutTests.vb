@@ -22,6 +22,7 @@ Public Class ListLayoutTests
         Dim frm = CType(Activator.CreateInstance(GetType(ACCOUNT.FrmMain).Assembly.GetType("ACCOUNT." & name)), Form)
         frm.ShowDialog(Main)
         Pump(200)
+        frm.Dispose()
     End Sub
 
     ' An item (test data H4) in group "H4 group", unit "pc", priced in the file's first currency, with nowQty of it on hand.

@@ -12,9 +12,13 @@ Public Class OutsideServicesTests
         Return If(out, "Out ${HOME}/PDF").Substring(4).Trim().Replace("${HOME}", Environment.GetEnvironmentVariable("HOME"))
     End Function
 
-    ' MenuA01 → the account list (FrmAAA01/FrmAAE01) → grid print (P06) → the print options (PrintOptionsA/E), OK →
-    ' the print preview shows the list's pages (the new account's row in them) → its print button → the printer
-    ' writes those pages as a PDF.
+    Private Shared Function Nodes(list As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return list.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
+    End Function
+
+    ' MenuA01 → the account list (FrmAAA01/FrmAAE01), the new account picked in its tree → grid print (P06) → the
+    ' print options (PrintOptionsA/E), OK → the print preview shows the list's pages (the new account's row in them)
+    ' → its print button → the printer writes those pages as a PDF.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -42,6 +46,9 @@ Public Class OutsideServicesTests
                 f.Close()
             End Sub
         DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                     ' the account picked in the tree: the list shows it and its parts
+                                                     Dim tree As TreeView = Ctl(f, "Tree1")
+                                                     tree.SelectedNode = Nodes(tree.Nodes).First(Function(n) n.Text.StartsWith(code & " "))
                                                      Ctl(f, "P06").PerformClick()
                                                      f.Close()
                                                  End Sub

@@ -1,0 +1,162 @@
+' The attendance import (MenuE3), run from FrmMain's menus as a user would: the import layout set in MenuC1, two
+' employees made in the employee card, then a spreadsheet or a text file of punches read in, checked in the
+' company file.
+Imports System.Reflection
+
+Public Class AttendanceImportTests
+    Inherits JobTest
+
+    ' MenuE3 → the attendance list (FrmEAA3/FrmEAE3) → P11 → the spreadsheet picker (FrmExcelA/FrmExcelE): a real
+    ' xlsx of four rows (code, date, in, out) for two employees, at a path with small letters → four Emp_A rows,
+    ' each with its own times and its own UUID.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SpreadsheetRowsAreImported(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim e1 = "972" & language & "1", e2 = "972" & language & "2"
+        Layout("Excel File", {1, 0, 2, 0, 3, 0, 4, 0})
+        NewEmployee(e1, "H7 Employee " & e1)
+        NewEmployee(e2, "H7 Employee " & e2)
+        Dim sheet = Path.Combine(Path.GetTempPath(), "h7 attendance " & language & ".xlsx")
+        Dim punches = {{e1, "01/12/2026", "08:00", "16:00"}, {e2, "01/12/2026", "09:00", "17:30"},
+                       {e1, "02/12/2026", "08:15", "16:15"}, {e2, "02/12/2026", "10:00", "14:00"}}
+        GC.KeepAlive(GetType(Microsoft.Office.Interop.Excel.Application))
+        Dim xl As Object = CreateObject("Excel.Application")
+        Dim wb As Object = xl.Workbooks.Add()
+        Dim ws As Object = wb.Worksheets(1)
+        Dim heads = {"Code", "Date", "In", "Out"}
+        For c = 0 To 3
+            ws.Cells(1, c + 1) = heads(c)
+            For r = 0 To 3
+                ws.Cells(r + 2, c + 1) = punches(r, c)
+            Next
+        Next
+        If File.Exists(sheet) Then File.Delete(sheet)
+        wb.SaveAs(sheet)
+        wb.Close()
+        xl.Quit()
+        Messages.Clear()
+        DialogActions("FrmEA" & Lang() & "3") = Sub(f)
+                                                    DialogActions("FrmExcel" & Lang()) = Sub(x)
+                                                                                             AnswerFileDialog(Main.OpenFileDialog1, sheet)
+                                                                                             Ctl(x, "CmdEdit").PerformClick()
+                                                                                             Ctl(x, "CmdOk").PerformClick()
+                                                                                             Ctl(x, "CmdSave").PerformClick()
+                                                                                         End Sub
+                                                    Ctl(f, "P11").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuE3)
+        KeepFileDialog()
+        CloseScreens()
+        Dim got = Rows(CompanyPath, "SELECT [CCode], [Date], [Hour1], [Hour2], [Times], [UUID] FROM [Emp_A] WHERE [CCode] IN (@p0, @p1) ORDER BY [Date], [CCode]", e1, e2)
+        Dim dump = String.Join("; ", got.Rows.Cast(Of DataRow).Select(Function(r) r("CCode") & " " & r("Date").ToString() & " " & r("Hour1") & "-" & r("Hour2") & " " & r("Times")))
+        Assert.True(got.Rows.Count = 4, got.Rows.Count & " rows: " & dump & "; " & Report())
+        For r = 0 To 3
+            Assert.Equal(punches(r, 0), got.Rows(r)("CCode").ToString())
+            Assert.Equal(punches(r, 2), got.Rows(r)("Hour1").ToString())
+            Assert.Equal(punches(r, 3), got.Rows(r)("Hour2").ToString())
+        Next
+        Assert.Equal(480, CInt(got.Rows(0)("Times")))
+        Assert.Equal(240, CInt(got.Rows(3)("Times")))
+        Assert.Equal(4, got.Rows.Cast(Of DataRow).Select(Function(r) r("UUID").ToString()).Distinct().Count())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuE3 → the attendance list → P11 with the text-file layout → FrmEIA3/FrmEIE3: a file of in and out
+    ' punches (code, date, time at fixed columns), one line a punch → each employee's in and out paired in one row.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub TextPunchesArePaired(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim e1 = "973" & language & "1", e2 = "973" & language & "2"
+        ' "97301 03/12/2026 08:00": code at 1 (5 long), date at 7 (10 long), time at 18 (5 long)
+        Layout("Text File", {1, 5, 7, 10, 18, 5, 18, 5})
+        NewEmployee(e1, "H7 Employee " & e1)
+        NewEmployee(e2, "H7 Employee " & e2)
+        Dim text = Path.Combine(Path.GetTempPath(), "h7 punches " & language & ".txt")
+        File.WriteAllLines(text, {e1 & " 03/12/2026 08:00", e2 & " 03/12/2026 09:00", e1 & " 03/12/2026 16:00", e2 & " 03/12/2026 13:30"})
+        Messages.Clear()
+        DialogActions("FrmEA" & Lang() & "3") = Sub(f)
+                                                    DialogActions("FrmEI" & Lang() & "3") = Sub(x)
+                                                                                                AnswerFileDialog(Main.OpenFileDialog1, text)
+                                                                                                Ctl(x, "CmdEdit").PerformClick()
+                                                                                                Ctl(x, "FDate").Value = New Date(2026, 12, 1)
+                                                                                                Ctl(x, "TDate").Value = New Date(2026, 12, 31)
+                                                                                                Ctl(x, "CmdOk").PerformClick()
+                                                                                               End Sub
+                                                    Ctl(f, "P11").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuE3)
+        KeepFileDialog()
+        CloseScreens()
+        Dim got = Rows(CompanyPath, "SELECT [CCode], [Hour1], [Hour2], [Times] FROM [Emp_A] WHERE [CCode] IN (@p0, @p1) ORDER BY [CCode]", e1, e2)
+        Dim dump = String.Join("; ", got.Rows.Cast(Of DataRow).Select(Function(r) r("CCode") & " " & r("Hour1") & "-" & r("Hour2") & " " & r("Times")))
+        Assert.True(got.Rows.Count = 2, got.Rows.Count & " rows: " & dump & "; " & Report())
+        Assert.Equal("08:00-16:00 480", got.Rows(0)("Hour1") & "-" & got.Rows(0)("Hour2") & " " & got.Rows(0)("Times"))
+        Assert.Equal("09:00-13:30 270", got.Rows(1)("Hour1") & "-" & got.Rows(1)("Hour2") & " " & got.Rows(1)("Times"))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuC1 (FrmCNA1/FrmCNE1): the daily file's kind and the import columns (code, date, in, out: position and,
+    ' for a text file, length), saved.
+    Private Sub Layout(kind As String, cols() As Integer)
+        Dim names = {"EmpCode1", "EmpCode2", "EmpDate1", "EmpDate2", "EmpHou1", "EmpHou2", "EmpHou3", "EmpHou4"}
+        DialogActions("FrmCN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "DailyFile").Text = kind
+                                                    For i = 0 To 7
+                                                        Ctl(f, names(i)).Text = cols(i).ToString()
+                                                    Next
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC1)
+        Assert.Equal(kind, ACCOUNT.MdlConnection.Users_DailyFile)
+    End Sub
+
+    ' MenuE1 → the employee list (FrmEAA1/FrmEAE1) → New → the employee card (FrmENA1/FrmENE1): code and name saved.
+    Private Sub NewEmployee(code As String, name As String)
+        Rows(CompanyPath, "DELETE FROM [ACC_B] WHERE [Code] = @p0", code)
+        Rows(CompanyPath, "DELETE FROM [Employee] WHERE [Code] = @p0", code)
+        Rows(CompanyPath, "DELETE FROM [Emp_A] WHERE [CCode] = @p0", code)
+        DialogActions("FrmEA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "SName").Text = name
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE1)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [ACC_B] WHERE [Code] = @p0 AND [Allow] = 1", code).Rows.Count > 0), "employee " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+
+    ' The program's file dialog is kept for the next job: its form is no screen of the test's to dispose of.
+    Private Sub KeepFileDialog()
+        Dim form = GetType(FileDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main.OpenFileDialog1)
+        Seen.Remove(form)
+    End Sub
+
+    ' A file dialog (Mono's own) answered as a user would: the name typed, Open.
+    Private Sub AnswerFileDialog(d As FileDialog, file As String)
+        AnyForm = Sub(f)
+                      Const fl = BindingFlags.NonPublic Or BindingFlags.Instance
+                      Dim field = Function(n As String) GetType(FileDialog).GetField(n, fl).GetValue(d)
+                      If f IsNot field("form") Then Exit Sub
+                      AnyForm = Nothing
+                      CType(field("fileNameComboBox"), ComboBox).Text = file
+                      CType(field("openSaveButton"), Button).PerformClick()
+                      KeepFileDialog()
+                  End Sub
+    End Sub
+End Class

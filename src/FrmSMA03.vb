@@ -189,8 +189,9 @@ Public Class FrmSMA03
         CmdExit.Text = LCommand(9)
 
         Read_CashAC(CashAC)
-        CashAC.Text = Me.Tag
-        ' Me.Tag preselects the cash account. When it matches no item, the first item is used.
+        ' Me.Tag preselects the cash account (code and name), cut as Read_CashAC cuts the items, to
+        ' 20 characters. When it matches no item, the first item is used.
+        CashAC.Text = Mid(Me.Tag, 1, 20)
         If CashAC.Text = "" Then CashAC.SelectedIndex = 0
 
         Open_Pole()

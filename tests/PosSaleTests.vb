@@ -16,7 +16,7 @@ Public Class PosSaleTests
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Dim p = "97" & language, box = p & "1", sales = p & "2", vat = p & "3", cust = p & "4"
         TypedAccount(p, "H7 Funds " & p, "", 0)
-        TypedAccount(box, "H7 Box " & box, p, 3)
+        TypedAccount(box, "H7 Main till cash box " & box, p, 3)
         TypedAccount(sales, "H7 Sales " & sales, p, 0)
         TypedAccount(vat, "H7 VAT " & vat, p, 0)
         TypedAccount(cust, "H7 Cash customer " & cust, p, 0)

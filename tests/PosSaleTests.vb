@@ -68,19 +68,14 @@ Public Class PosSaleTests
                                                      Ctl(f, "P05").PerformClick()
                                                      f.Close()
                                                  End Sub
+        ' The sale is typed once the card has done loading (its Load pumps events while it lays out the group keys).
         DialogActions(card) = Sub(f)
-                                  Ctl(f, "Option2").Checked = True
-                                  For Each code In {item1, item2}
-                                      Ctl(f, "BBarCode").Text = code
-                                      Key(Ctl(f, "BBarCode"), Keys.Enter)
-                                  Next
-                                  ' FrmSME03 is FrmSMA03 with English texts
-                                  DialogActions("FrmSMA03") = Sub(d) Ctl(d, "CmdPrint").PerformClick()
-                                  ' the bill's printer is asked for after the save (this machine has none): no printer
-                                  DialogActions("FrmPrice" & Lang()) = Sub(d) d.Close()
-                                  Ctl(f, "CmdPCash").PerformClick()
-                                  Pump(500)
-                                  f.Close()
+                                  Dim t As New System.Windows.Forms.Timer With {.Interval = 1500}
+                                  AddHandler t.Tick, Sub()
+                                                         t.Stop() : t.Dispose()
+                                                         PayCash(f, {item1, item2})
+                                                     End Sub
+                                  t.Start()
                               End Sub
         Click(item)
         WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = card AndAlso f.Visible), 30)
@@ -99,6 +94,22 @@ Public Class PosSaleTests
         Assert.Equal(lines.Rows.Cast(Of DataRow).Sum(Function(r) Val(r("Maden").ToString())), lines.Rows.Cast(Of DataRow).Sum(Function(r) Val(r("Daen").ToString())), 2)
         Assert.Equal(27.6, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = @p0", box).Rows(0)(0).ToString()), 2)
         Assert.Empty(Errors)
+    End Sub
+
+    ' The POS card: the items by code (Option2), then paid in cash (CmdPCash → FrmSMA03, the full amount).
+    Private Sub PayCash(f As Form, codes() As String)
+        Ctl(f, "Option2").Checked = True
+        For Each code In codes
+            Ctl(f, "BBarCode").Text = code
+            Key(Ctl(f, "BBarCode"), Keys.Enter)
+        Next
+        ' FrmSME03 is FrmSMA03 with English texts
+        DialogActions("FrmSMA03") = Sub(d) Ctl(d, "CmdPrint").PerformClick()
+        ' the bill's printer is asked for after the save (this machine has none): no printer
+        DialogActions("FrmPrice" & Lang()) = Sub(d) d.Close()
+        Ctl(f, "CmdPCash").PerformClick()
+        Pump(500)
+        f.Close()
     End Sub
 
     ' The account card (MenuA01) as Session.NewAccount, with the account's kind (3: a cash box) chosen.

@@ -112,8 +112,9 @@ Public Class StockJobsTests
     End Sub
 
     ' Once a run: the item 98S of the group (through the item card), a purchase type and a sale type (MenuZ501),
-    ' then through their cards (MenuI12 → FrmSA?12 → New → FrmSN?12, MenuI11 → FrmSA?11 → New → FrmSN?11), a
-    ' purchase of 10 at 3 from the account 981 and a sale of 4 at 5 to it, both posted to the stock.
+    ' the cost centre 98C (MenuA04's card), then through their cards (MenuI12 → FrmSA?12 → New → FrmSN?12,
+    ' MenuI11 → FrmSA?11 → New → FrmSN?11), a purchase of 10 at 3 from the account 981 and a sale of 4 at 5 to it
+    ' for the cost centre, both posted to the stock.
     Private Shared Moved As Boolean
     Private Shared Sub Movements()
         If Moved AndAlso Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = '98S'").Rows.Count > 0 Then Exit Sub
@@ -135,6 +136,22 @@ Public Class StockJobsTests
         CloseScreens()
         NewInvoiceType(0, "H8 purchase", "H8P")
         NewInvoiceType(1, "H8 sale", "H8S")
+        Rows(CompanyPath, "DELETE FROM [ACC_B] WHERE [Code] = '98C'")
+        DialogActions("FrmAA" & Lang() & "04") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmAN" & Lang() & "04") = Sub(f)
+                                                     Ctl(f, "Option1").Checked = True
+                                                     Ctl(f, "CodeR").Text = ""
+                                                     Ctl(f, "SCode").Text = "98C"
+                                                     Ctl(f, "SName").Text = "H8 centre"
+                                                     Ctl(f, "SMoney").SelectedIndex = 0
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                 End Sub
+        Click(Main.MenuA04)
+        CloseScreens()
         For Each d In {New With {.Menu = Main.MenuI12, .Name = "H8 purchase", .Form = "12", .Qty = "10", .Price = "3"},
                        New With {.Menu = Main.MenuI11, .Name = "H8 sale", .Form = "11", .Qty = "4", .Price = "5"}}
             Dim item = d.Menu.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = d.Name)
@@ -144,6 +161,7 @@ Public Class StockJobsTests
                                                        End Sub
             DialogActions("FrmSN" & Lang() & d.Form) = Sub(f)
                                                            Ctl(f, "SCode").Text = "981"
+                                                           If d.Form = "11" Then Ctl(f, "CCode").Text = "98C"
                                                            TypeIn(f, "DG1", "Text1", 2, 0, "98S")
                                                            TypeIn(f, "DG1", "Text1", 8, 0, d.Qty)
                                                            TypeIn(f, "DG1", "Text1", 11, 0, d.Price)
@@ -190,8 +208,8 @@ Public Class StockJobsTests
         Return String.Join(";", rows.Select(Function(r) String.Join("|", cols.Select(Function(c) Val(r(c)).ToString()))))
     End Function
 
-    ' MenuB41 (FrmBAA41/FrmBAE41), the daily movement of the items: the purchase line (10 in at 3, 30) and the sale
-    ' line (4 out at 5, 20) of the item 98S, in that order.
+    ' MenuB41 (FrmBAA41/FrmBAE41), the daily movement of the items: the purchase line (10 in at 3, 34.5 with its
+    ' 15% VAT) and the sale line (4 out at 5, 23 with its VAT) of the item 98S, in that order.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -200,7 +218,7 @@ Public Class StockJobsTests
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Movements()
         Dim got = Figures(Shown("41"), "G_Code", "98S", "QtyIn", "QtyOut", "UPrice", "G_Total")
-        Assert.True(got = "10|0|3|30;0|4|5|20", got & "; " & Report())
+        Assert.True(got = "10|0|3|34.5;0|4|5|23", got & "; " & Report())
         Assert.Empty(Errors)
     End Sub
 
@@ -237,8 +255,8 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
-    ' MenuB54 (FrmBAA54/FrmBAE54), the sales invoices: the sale of type H8 sale with its total 20, net 20 and
-    ' profit 8; not the purchase.
+    ' MenuB54 (FrmBAA54/FrmBAE54), the sales invoices: the sale alone (not the purchase) with its total 20, VAT 3,
+    ' net 23 and profit 8.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -247,8 +265,34 @@ Public Class StockJobsTests
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Movements()
         Dim screen = Shown("54")
-        Dim got = Figures(screen, "Code", "981", "Total", "SolNet", "SolRet")
-        Assert.True(got = "20|20|8", got & "; " & Report())
+        Dim got = Figures(screen, "Code", "981", "Total", "MVAT", "SolNet", "SolRet")
+        Assert.True(got = "20|3|23|8", got & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB53 (FrmBAA53/FrmBAE53), the sales by cost centre: the centre 98C sold 4 worth 20, profit 8.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SalesByCostCentreShowTheSale(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim got = Figures(Shown("53"), "CCode", "98C", "SumIn3", "SumOut", "Sprofit")
+        Assert.True(got = "4|20|8", got & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB8 (FrmBAA81/FrmBAE81), the sales that carry VAT: the sale to 981 with its total 20, VAT 3 and net 23.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub VatSalesListTheSale(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim got = Figures(Shown("8"), "Code", "981", "Total", "MVAT", "SolNet")
+        Assert.True(got = "20|3|23", got & "; " & Report())
         Assert.Empty(Errors)
     End Sub
 

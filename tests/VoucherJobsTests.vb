@@ -1,0 +1,172 @@
+' Voucher jobs, run from FrmMain's menus as a user would and checked in the company file: the journal voucher
+' (MenuQ1), the receipt (MenuQ3) and the balance adjustment (MenuQ7).
+Public Class VoucherJobsTests
+    Inherits JobTest
+
+    ' MenuQ1 → the journal list (FrmQAA1/FrmQAE1) → New → the journal card (FrmQNA1/FrmQNE1): 100 debit against 60
+    ' credit is refused (no ACC_D row); the credit made 100 saves it posted: its two ACC_E lines, both balances moved.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub JournalVoucherPostsOnlyWhenBalanced(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & language, dr = grp & "1", cr = grp & "2"
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(dr, "H9 Debit " & dr, grp)
+        NewAccount(cr, "H9 Credit " & cr, grp)
+        Messages.Clear()
+        Dim refused As Boolean, linesAfterRefusal As String = Nothing
+        DialogActions("FrmQA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "1") = Sub(f)
+                                                    TypeCell(f, 2, 0, dr)
+                                                    TypeCell(f, 0, 0, "100")
+                                                    TypeCell(f, 2, 1, cr)
+                                                    TypeCell(f, 1, 1, "60")
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    refused = Messages.Count > 0
+                                                    linesAfterRefusal = Rows(CompanyPath, "SELECT COUNT(*) FROM [ACC_E] WHERE [Code] IN (@p0, @p1)", dr, cr).Rows(0)(0).ToString()
+                                                    TypeCell(f, 1, 1, "100")
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuQ1)
+        CloseScreens()
+        Assert.True(refused, "an unbalanced voucher was not refused; " & Report())
+        Assert.Equal("0", linesAfterRefusal)
+        Dim lines = Rows(CompanyPath, "SELECT [Code], [Maden], [Daen], [E_UUID] FROM [ACC_E] WHERE [Code] IN (@p0, @p1) ORDER BY [Code]", dr, cr)
+        Assert.True(lines.Rows.Count = 2, lines.Rows.Count & " ACC_E lines; " & Report())
+        Assert.Equal(lines.Rows(0)("E_UUID").ToString(), lines.Rows(1)("E_UUID").ToString())
+        Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [ACC_D] WHERE [UUID] = @p0", lines.Rows(0)("E_UUID").ToString()).Rows.Count)
+        Assert.Equal(100.0, Val(lines.Rows(0)("Maden").ToString()))
+        Assert.Equal(100.0, Val(lines.Rows(1)("Daen").ToString()))
+        Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
+        Assert.Equal(100.0, Val(bal(dr)("Maden").ToString()))
+        Assert.Equal(100.0, Val(bal(cr)("Daen").ToString()))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' A posted journal voucher through MenuQ1: amount from dr to cr.
+    Private Sub PostJournal(dr As String, cr As String, amount As String)
+        DialogActions("FrmQA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "1") = Sub(f)
+                                                    TypeCell(f, 2, 0, dr) : TypeCell(f, 0, 0, amount)
+                                                    TypeCell(f, 2, 1, cr) : TypeCell(f, 1, 1, amount)
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuQ1)
+        CloseScreens()
+    End Sub
+
+    Private Function Balance(code As String) As DataRow
+        Return Rows(CompanyPath, "SELECT [Maden], [Daen], [Rased] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
+    End Function
+
+    ' MenuZ509 → a receipt type (Amount 42) → MenuQ3 lists it → its list (FrmQAA3/FrmQAE3) → New → the receipt card
+    ' (FrmQNA3/FrmQNE3): cash account, customer account, amount, posted → one ACC_D row, the customer credited and
+    ' the cash debited by the amount.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ReceiptIsPosted(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & language, cash = grp & "3", cust = grp & "4"
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(cash, "H9 Cash " & cash, grp)
+        NewAccount(cust, "H9 Customer " & cust, grp)
+        Dim sc1 = "H9R" & language, sc2 = "H9RE" & language, name = "H9 Receipt " & language
+        DialogActions("FrmZN" & Lang() & "509") = Sub(f)
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = 3
+                                                      Ctl(f, "NumDoc01").Text = sc1 : Ctl(f, "Note01").Text = name
+                                                      Ctl(f, "NumDoc02").Text = sc2 : Ctl(f, "Note02").Text = name
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                  End Sub
+        Click(Main.MenuZ509)
+        Dim item = Main.MenuQ3.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(item IsNot Nothing, "MenuQ3 lists no '" & name & "'; " & Report())
+        Messages.Clear()
+        DialogActions("FrmQA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "3") = Sub(f)
+                                                    ' the type names no currency: the user picks one
+                                                    Ctl(f, "SMoney").SelectedIndex = 0
+                                                    Ctl(f, "CodeD").Text = cash
+                                                    Ctl(f, "SCode").Text = cust
+                                                    Ctl(f, "Amount").Text = "250"
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Dim heads = Rows(CompanyPath, "SELECT [UUID] FROM [ACC_D] WHERE [NoInv] IN (@p0, @p1)", sc1, sc2)
+        Assert.True(heads.Rows.Count = 1, heads.Rows.Count & " ACC_D rows; " & Report())
+        Assert.True(250.0 = Val(Balance(cash)("Maden").ToString()), "cash not debited; " & Report())
+        Assert.Equal(250.0, Val(Balance(cust)("Daen").ToString()))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' A journal leaves 100 on a debit account; MenuQ7 (FrmQAA7/FrmQAE7) lists it with its balance: 40 typed as its
+    ' adjustment against an offset account → 60 shown as its new balance; saved → a voucher of 40 from the account
+    ' to the offset account.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub BalanceAdjustmentIsSaved(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & language, dr = grp & "5", cr = grp & "6", off = grp & "7"
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(dr, "H9 Debit " & dr, grp)
+        NewAccount(cr, "H9 Credit " & cr, grp)
+        NewAccount(off, "H9 Offset " & off, grp)
+        PostJournal(dr, cr, "100")
+        Assert.True(Val(Balance(dr)("Rased").ToString()) = 100, "the journal left no balance; " & Report())
+        Messages.Clear()
+        Dim listed As Boolean, newBalance As String = Nothing
+        DialogActions("FrmQA" & Lang() & "7") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(1).Value) = dr)
+                                                    listed = r IsNot Nothing AndAlso Val(r.Cells(3).Value) = 100
+                                                    If r IsNot Nothing Then
+                                                        TypeCell(f, 7, r.Index, off)
+                                                        TypeCell(f, 6, r.Index, "40")
+                                                        newBalance = CStr(r.Cells(11).Value)
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                    End If
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuQ7)
+        CloseScreens()
+        Assert.True(listed, "MenuQ7 does not list " & dr & " with its 100; " & Report())
+        ' The new balance shown, and the voucher saved: the account credited and the offset account debited by 40
+        ' (saved unposted unless the user's option 12 posts it, so the balances wait for its posting).
+        Assert.Equal(60.0, Val(newBalance))
+        Dim lines = Rows(CompanyPath, "SELECT [Code], [Maden], [Daen], [E_UUID] FROM [ACC_E] WHERE [Code] IN (@p0, @p1) AND [E_UUID] NOT IN (SELECT [E_UUID] FROM [ACC_E] WHERE [Code] = @p2)", dr, off, cr)
+        Assert.True(lines.Rows.Count = 2, lines.Rows.Count & " adjustment lines; " & Report())
+        Dim line = Function(code As String) lines.Rows.Cast(Of DataRow).First(Function(x) x("Code").ToString() = code)
+        Assert.Equal(40.0, Val(line(dr)("Daen").ToString()))
+        Assert.Equal(40.0, Val(line(off)("Maden").ToString()))
+        Dim head = Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_D] WHERE [UUID] = @p0", line(dr)("E_UUID").ToString())
+        Assert.Equal(40.0, Val(head.Rows(0)("Maden").ToString()))
+        Assert.Equal(40.0, Val(head.Rows(0)("Daen").ToString()))
+        Assert.Empty(Errors)
+    End Sub
+End Class

@@ -1,0 +1,179 @@
+' Invoice jobs, run from FrmMain's menus as a user would and checked in the company file: the document types of the
+' style managers (MenuZ501–Z510) and the invoices, orders and contracts entered under the menus that list them.
+Public Class InvoiceJobsTests
+    Inherits JobTest
+
+    ' MenuZ501 (FrmZNA501/FrmZNE501): a type with no name is refused, a sales type (kind 1) saved appears under
+    ' MenuI11, and a second type with its first shortcut is refused: one ACC_T row of that shortcut stays.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub StyleManagerSavesAType(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim sc1 = "H9T" & language, sc2 = "H9TE" & language, name = "H9 Type " & language
+        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumK] IN (SELECT [NumK] FROM [ACC_T] WHERE [Num] = 101 AND [NumDoc] = @p0)", sc1)
+        Dim refusedEmpty = 0, refusedTwin = 0
+        DialogActions("FrmZN" & Lang() & "501") = Sub(f)
+                                                      ' no name: refused
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = 1
+                                                      Ctl(f, "NumDoc01").Text = sc1 : Ctl(f, "NumDoc02").Text = sc2
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      refusedEmpty = Rows(CompanyPath, "SELECT * FROM [ACC_T] WHERE [NumDoc] = @p0", sc1).Rows.Count
+                                                      Ctl(f, "Note01").Text = name : Ctl(f, "Note02").Text = name
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      ' the same first shortcut again: refused
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = 1
+                                                      Ctl(f, "NumDoc01").Text = sc1 : Ctl(f, "NumDoc02").Text = sc2 & "X"
+                                                      Ctl(f, "Note01").Text = name & "X" : Ctl(f, "Note02").Text = name & "X"
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      refusedTwin = Messages.Count
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                      If f.Visible Then f.Close()
+                                                  End Sub
+        Messages.Clear()
+        Click(Main.MenuZ501)
+        CloseScreens()
+        Assert.Equal(0, refusedEmpty)
+        Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [ACC_T] WHERE [Num] = 101 AND [NumDoc] = @p0", sc1).Rows.Count)
+        Assert.Equal(0, Rows(CompanyPath, "SELECT * FROM [ACC_T] WHERE [NumDoc] = @p0", sc2 & "X").Rows.Count)
+        Assert.True(Main.MenuI11.DropDownItems.OfType(Of ToolStripMenuItem).Any(Function(i) i.Text = name), "MenuI11 lists no '" & name & "'; " & Report())
+        Assert.False(Main.MenuI11.DropDownItems.OfType(Of ToolStripMenuItem).Any(Function(i) i.Text = name & "X"))
+        Assert.True(refusedTwin >= 2, "messages: " & String.Join(" / ", Messages))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' A document type made in a style manager (MenuZ501–Z510: form number, kind index), returned as the item that
+    ' its menu lists.
+    Private Function NewType(manager As ToolStripMenuItem, form As String, kind As Integer, shortcut As String, name As String, menu As ToolStripMenuItem, Optional goods As String = "") As ToolStripMenuItem
+        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumK] IN (SELECT [NumK] FROM [ACC_T] WHERE [Num] = 101 AND [NumDoc] = @p0)", shortcut)
+        DialogActions("FrmZN" & Lang() & form) = Sub(f)
+                                                     Ctl(f, "CmdNew").PerformClick()
+                                                     Ctl(f, "NoInv").SelectedIndex = kind
+                                                     Ctl(f, "NumDoc01").Text = shortcut : Ctl(f, "Note01").Text = name
+                                                     Ctl(f, "NumDoc02").Text = shortcut & "E" : Ctl(f, "Note02").Text = name
+                                                     ' the goods account, and the entries made and posted by themselves
+                                                     If goods <> "" Then
+                                                         Ctl(f, "Note05").Text = goods
+                                                         Ctl(f, "Note54_58").SetItemChecked(0, True)
+                                                         Ctl(f, "Note54_58").SetItemChecked(1, True)
+                                                     End If
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(manager)
+        CloseScreens()
+        Dim item = menu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(item IsNot Nothing, menu.Name & " lists no '" & name & "'; " & Report())
+        Return item
+    End Function
+
+    ' A cell of a card's item grid typed into as a user does: F2 opens the editor (Text1), Enter writes it back.
+    Private Sub Cell(card As Form, col As Integer, row As Integer, value As String, Optional grid As String = "DG1")
+        Dim g As DataGridView = Ctl(card, grid)
+        g.CurrentCell = g(col, row)
+        Key(g, Keys.F2)
+        Dim t As TextBox = Ctl(card, "Text1")
+        t.Text = value
+        Key(t, Keys.Enter)
+    End Sub
+
+    ' MenuC3 → the item groups → New → the group card: code and name saved.
+    Private Sub NewGroup(code As String, name As String)
+        Rows(CompanyPath, "DELETE FROM [Stock_W] WHERE [Code] = @p0", code)
+        DialogActions("FrmCA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmCN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "SName").Text = name
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC3)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Code] = @p0", code).Rows.Count > 0), "group " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+
+    ' MenuB1 → the item list → New → the item card: code, name, group, unit and the first sale price, saved.
+    Private Sub NewItem(code As String, name As String, grp As String, price As Double)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmBN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "NameA").Text = name
+                                                    Ctl(f, "NameE").Text = name
+                                                    Ctl(f, "SGroup").Text = grp
+                                                    Ctl(f, "Mensure").Text = "Piece"
+                                                    Dim g As DataGridView = Ctl(f, "DG5")
+                                                    g(1, 0).Value = price.ToString()
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = @p0", code).Rows.Count > 0), "item " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+
+    ' The type made in MenuZ501 (kind 1, a sale) → MenuI11 → its list (FrmSAA11/FrmSAE11) → New → the sales card:
+    ' a customer account, 4 of an item at 8, posted → one Stock_F invoice of 32, its Stock_G line, its ACC_E entries
+    ' (the customer debited 32) and the item's stock out by 4.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SalesInvoicePostsAndMovesStock(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & language, cust = grp & "8", sales = grp & "9", item = "99" & language & "1", sc = "H9S" & language
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(cust, "H9 Customer " & cust, grp)
+        NewAccount(sales, "H9 Sales " & sales, grp)
+        NewGroup("99" & language, "H9 Group " & language)
+        NewItem(item, "H9 Item " & item, "H9 Group " & language, 8)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Dim entry = NewType(Main.MenuZ501, "501", 1, sc, "H9 Sale " & language, Main.MenuI11, sales)
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "11") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        AnyForm = Sub(f)
+                      If f.Name = "FrmSNA11" OrElse f.Name = "FrmVELLANO11" Then
+                          ' the type names no currency: the user picks one
+                          Ctl(f, "SMoney").SelectedIndex = 0
+                          Ctl(f, "SCode").Text = cust
+                          Cell(f, 2, 0, item)
+                          Cell(f, 8, 0, "4")
+                          Cell(f, 11, 0, "8")
+                          Ctl(f, "Send").Checked = True
+                          Ctl(f, "CmdSave").PerformClick()
+                          Ctl(f, "CmdExit").PerformClick()
+                          If f.Visible Then f.Close()
+                      End If
+                  End Sub
+        Click(entry)
+        AnyForm = Nothing
+        CloseScreens()
+        Dim head = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Assert.True(head.Rows.Count = 1, head.Rows.Count & " invoices; " & Report())
+        Dim uuid = head.Rows(0)("UUID").ToString()
+        Dim line = Rows(CompanyPath, "SELECT [Code], [Qty], [UPrice] FROM [Stock_G] WHERE [G_UUID] = @p0", uuid)
+        Dim entries = String.Join(" ", Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code]", uuid).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & r(1).ToString() & "/" & r(2).ToString()))
+        Dim stock = Rows(CompanyPath, "SELECT [NumIn1], [NumOut1], [NumNow1] FROM [Stock_A] WHERE [Code] = @p0", item).Rows(0)
+        Assert.Equal(32.0, Val(head.Rows(0)("SolNet").ToString()))
+        Assert.Equal(item & "|4|8", String.Join("|", line.Rows(0).ItemArray.Select(Function(v) v.ToString())))
+        Assert.Equal(cust & ":32/0 " & sales & ":0/32", entries)
+        Assert.Equal("0|4|-4", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
+        Assert.Equal(32.0, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = @p0", cust).Rows(0)(0).ToString()))
+        Assert.Empty(Errors)
+    End Sub
+End Class

@@ -54,11 +54,15 @@ Public Class InvoiceJobsTests
                                                      Ctl(f, "NoInv").SelectedIndex = kind
                                                      Ctl(f, "NumDoc01").Text = shortcut : Ctl(f, "Note01").Text = name
                                                      Ctl(f, "NumDoc02").Text = shortcut & "E" : Ctl(f, "Note02").Text = name
-                                                     ' the goods account, and the entries made and posted by themselves
+                                                     ' an order type's pricing methods picked (an order type saved without them can't be read: -1 overflows
+                                                     ' Order_Rec's Byte fields)
+                                                     If form = "503" Then Ctl(f, "Note05").SelectedIndex = 0 : Ctl(f, "Note06").SelectedIndex = 0 : Ctl(f, "Note51").SelectedIndex = 0
+                                                     ' the goods account, the entries made and posted and the stores moved by themselves
                                                      If goods <> "" Then
                                                          Ctl(f, "Note05").Text = goods
                                                          Ctl(f, "Note54_58").SetItemChecked(0, True)
                                                          Ctl(f, "Note54_58").SetItemChecked(1, True)
+                                                         Ctl(f, "Note67").SetItemChecked(0, True)
                                                      End If
                                                      Ctl(f, "CmdSave").PerformClick()
                                                      Ctl(f, "CmdExit").PerformClick()
@@ -174,6 +178,71 @@ Public Class InvoiceJobsTests
         Assert.Equal(cust & ":32/0 " & sales & ":0/32", entries)
         Assert.Equal("0|4|-4", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
         Assert.Equal(32.0, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = @p0", cust).Rows(0)(0).ToString()))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' A sales order type (MenuZ503, kind 1) → MenuI51 → its list (FrmSAA50/FrmSAE50) → New → the order card: 3 of an
+    ' item at 10 for a customer, saved; then Change → the options dialog (OptionsA/OptionsE): into a sales invoice of
+    ' a sales type → the order's Stock_F row is now that invoice (CodeInv 1, its shortcut, the order's number kept in
+    ' NumOrder), with its entries (the customer debited 30) and the stock out by 3.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub OrderIsConvertedIntoAnInvoice(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & language, cust = grp & "8", sales = grp & "9", item = "99" & language & "2"
+        Dim scInv = "H9OI" & language, scOrder = "H9O" & language
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(cust, "H9 Customer " & cust, grp)
+        NewAccount(sales, "H9 Sales " & sales, grp)
+        NewGroup("99" & language, "H9 Group " & language)
+        NewItem(item, "H9 Item " & item, "H9 Group " & language, 10)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] IN (@p0, @p1)", scInv, scOrder)
+        NewType(Main.MenuZ501, "501", 1, scInv, "H9 Order sale " & language, Main.MenuI11, sales)
+        Dim entry = NewType(Main.MenuZ503, "503", 1, scOrder, "H9 Order " & language, Main.MenuI51)
+        Messages.Clear()
+        Dim number As String = Nothing
+        DialogActions("FrmSA" & Lang() & "50") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("Options" & Lang()) = Sub(f)
+                                                Ctl(f, "Option2").Checked = True
+                                                ' the English list shows the types' second shortcuts
+                                                Ctl(f, "NoInv2").Text = If(language = 0, scInv, scInv & "E")
+                                                Ctl(f, "BtnOK").PerformClick()
+                                            End Sub
+        DialogActions(If(language = 0, "FrmSNA50", "FrmVELLANO50")) =
+            Sub(f)
+                Ctl(f, "SMoney").SelectedIndex = 0
+                Ctl(f, "SCode").Text = cust
+                Cell(f, 2, 0, item)
+                Cell(f, 8, 0, "3")
+                Cell(f, 11, 0, "10")
+                Ctl(f, "CmdSave").PerformClick()
+                number = Ctl(f, "NumInv").Text
+                Ctl(f, "CmdChange").PerformClick()
+                Ctl(f, "CmdExit").PerformClick()
+                If f.Visible Then f.Close()
+            End Sub
+        ' the invoice made opens in its own card
+        DialogActions(If(language = 0, "FrmSNA11", "FrmVELLANO11")) = Sub(f)
+                                                                          Ctl(f, "CmdExit").PerformClick()
+                                                                          If f.Visible Then f.Close()
+                                                                      End Sub
+        Click(entry)
+        CloseScreens()
+        Dim inv = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] IN (@p0, @p1)", scInv, scOrder)
+        Assert.True(inv.Rows.Count = 1 AndAlso inv.Rows(0)("NoInv").ToString() = scInv, inv.Rows.Count & " rows; " & Report())
+        Dim uuid = inv.Rows(0)("UUID").ToString()
+        Dim entries = String.Join(" ", Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code]", uuid).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & r(1).ToString() & "/" & r(2).ToString()))
+        Dim stock = Rows(CompanyPath, "SELECT [NumIn1], [NumOut1], [NumNow1] FROM [Stock_A] WHERE [Code] = @p0", item).Rows(0)
+        Dim line = Rows(CompanyPath, "SELECT [Code], [Qty], [UPrice] FROM [Stock_G] WHERE [G_UUID] = @p0", uuid)
+        Assert.Equal("1|" & number & "|30", String.Join("|", {inv.Rows(0)("CodeInv"), inv.Rows(0)("NumOrder"), inv.Rows(0)("SolNet")}.Select(Function(v) Val(v.ToString()).ToString())))
+        Assert.Equal(item & "|3|10", String.Join("|", line.Rows(0).ItemArray.Select(Function(v) v.ToString())))
+        Assert.Equal(cust & ":30/0 " & sales & ":0/30", entries)
+        Assert.Equal("0|3|-3", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
         Assert.Empty(Errors)
     End Sub
 End Class

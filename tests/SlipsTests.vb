@@ -128,6 +128,8 @@ Public Class SlipsTests
                       CType(field("fileTypeComboBox"), ComboBox).SelectedIndex = filterIndex - 1
                       CType(field("fileNameComboBox"), ComboBox).Text = file
                       CType(field("openSaveButton"), Button).PerformClick()
+                      ' the dialog's own form serves the whole run: kept from the disposal of closed screens
+                      Seen.Remove(f)
                   End Sub
     End Sub
 
@@ -199,6 +201,183 @@ Public Class SlipsTests
         Dim running = Not p.HasExited
         p.Kill()
         Assert.True(running, "the calculator ended at once")
+        Assert.Empty(Errors)
+    End Sub
+    ' A document type made in the style manager (a new company file has none): its kind, shortcuts and names saved;
+    ' returns the item the given menu then lists for it.
+    Private Function NewType(styleMenu As ToolStripMenuItem, styleForm As String, kind As Integer, shortcut As String, name As String, list As ToolStripMenuItem, Optional more As Action(Of Form) = Nothing) As ToolStripMenuItem
+        DialogActions("FrmZN" & Lang() & styleForm) = Sub(f)
+                                                          Ctl(f, "CmdNew").PerformClick()
+                                                          Ctl(f, "NoInv").SelectedIndex = kind
+                                                          Ctl(f, "NumDoc01").Text = shortcut : Ctl(f, "Note01").Text = name
+                                                          Ctl(f, "NumDoc02").Text = shortcut & "E" : Ctl(f, "Note02").Text = name
+                                                          If more IsNot Nothing Then more(f)
+                                                          Ctl(f, "CmdSave").PerformClick()
+                                                          Ctl(f, "CmdExit").PerformClick()
+                                                      End Sub
+        Click(styleMenu)
+        Dim item = list.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(item IsNot Nothing, list.Name & " lists no '" & name & "'; " & Report())
+        Return item
+    End Function
+
+    ' MenuZ506 makes a summary order type (kind 27) → MenuI63 → its list (FrmSAA63) → New → the Arabic summary card
+    ' (FrmSNA63): it opens numbered, takes the customer account and saves one Stock_F row of that type.
+    <Fact>
+    Public Sub ArabicSummaryOrderIsSaved()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewAccount("953", "H5 Customers")
+        NewAccount("9531", "H5 Customer A", "953")
+        Messages.Clear()
+        Dim item = NewType(Main.MenuZ506, "506", 27 - 23, "H5SO", "H5 Summary order", Main.MenuI63)
+        Dim number As String = Nothing
+        DialogActions("FrmSAA63") = Sub(f)
+                                        Ctl(f, "P05").PerformClick()
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSNA63") = Sub(f)
+                                        number = Ctl(f, "NumInv").Text
+                                        Ctl(f, "SCode").Text = "9531"
+                                        Ctl(f, "Note").Text = "H5 order"
+                                        Ctl(f, "CmdSave").PerformClick()
+                                        Ctl(f, "CmdExit").PerformClick()
+                                        If f.Visible Then f.Close()
+                                    End Sub
+        Click(item)
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [NumInv], [Code], [Name] FROM [Stock_F] WHERE [NoInv] = 'H5SO'")
+        Assert.True(saved.Rows.Count = 1, saved.Rows.Count & " Stock_F rows; " & Report())
+        Assert.NotEqual("", number)
+        Assert.Equal(number, saved.Rows(0)("NumInv").ToString())
+        Assert.Equal("9531", saved.Rows(0)("Code").ToString())
+        Assert.Equal("H5 Customer A", saved.Rows(0)("Name").ToString())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuZ507 makes a horizontal sales invoice type (kind 35) → MenuI71 → its list (FrmSAA70) → P12, several
+    ' invoices at once (FrmSMA08): two rows typed (account, value) and saved → two Stock_F invoices with their
+    ' ACC_D headers and posted lines (the type's first account the sales account, its option 7 "post"), and the list
+    ' shows them.
+    <Fact>
+    Public Sub HorizontalInvoicesAreSavedAndListed()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewAccount("954", "H5 Buyers")
+        NewAccount("9541", "H5 Buyer A", "954")
+        NewAccount("9542", "H5 Buyer B", "954")
+        NewAccount("9543", "H5 Sales", "954")
+        Messages.Clear()
+        Dim item = NewType(Main.MenuZ507, "507", 35 - 33, "H5HI", "H5 Horizontal invoice", Main.MenuI71,
+                           Sub(f)
+                               Ctl(f, "Note105").Text = "9543"
+                               CType(Ctl(f, "ListChecks"), CheckedListBox).SetItemChecked(5, True)
+                           End Sub)
+        Dim listed As Integer = -1, saveEnabled As Boolean
+        DialogActions("FrmSAA70") = Sub(f)
+                                        Ctl(f, "P12").PerformClick()
+                                        listed = CType(Ctl(f, "DG"), DataGridView).RowCount
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSMA08") = Sub(f)
+                                        ' posted, so that they move the balances
+                                        Ctl(f, "RMoney10").Checked = True
+                                        TypeCell(f, 2, 0, "9541") : TypeCell(f, 6, 0, "100")
+                                        TypeCell(f, 2, 1, "9542") : TypeCell(f, 6, 1, "250")
+                                        saveEnabled = Ctl(f, "CmdSave").Enabled
+                                        Ctl(f, "CmdSave").PerformClick()
+                                        Ctl(f, "CmdExit").PerformClick()
+                                        If f.Visible Then f.Close()
+                                    End Sub
+        Click(item)
+        CloseScreens()
+        Assert.True(saveEnabled, "typing rows left Save disabled; " & Report())
+        Dim saved = Rows(CompanyPath, "SELECT [UUID], [Code], [SolNet] FROM [Stock_F] WHERE [NoInv] = 'H5HI' ORDER BY [Code]")
+        Assert.True(saved.Rows.Count = 2, saved.Rows.Count & " Stock_F rows; " & Report())
+        Assert.Equal({"9541", "9542"}, saved.AsEnumerable().Select(Function(r) r("Code").ToString()).ToArray())
+        Assert.Equal({100.0, 250.0}, saved.AsEnumerable().Select(Function(r) Val(r("SolNet").ToString())).ToArray())
+        For Each r As DataRow In saved.Rows
+            Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [ACC_D] WHERE [UUID] = @p0", r("UUID").ToString()).Rows.Count)
+            Assert.True(Rows(CompanyPath, "SELECT * FROM [ACC_E] WHERE [E_UUID] = @p0 AND [Code] = @p1", r("UUID").ToString(), r("Code").ToString()).Rows.Count > 0, "invoice of " & r("Code").ToString() & " not posted")
+        Next
+        Dim bal = Function(code As String, side As String) Val(Rows(CompanyPath, "SELECT [" & side & "] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)(0).ToString())
+        Assert.Equal(100.0, bal("9541", "Maden"))
+        Assert.Equal(250.0, bal("9542", "Maden"))
+        Assert.Equal(350.0, bal("9543", "Daen"))
+        Assert.Equal(2, listed)
+        Assert.Empty(Errors)
+    End Sub
+    ' MenuB1 → the item list (FrmBAA1) → New → the item card (FrmBNA1): code, name, group, currency, unit and the
+    ' first sale price typed in its price grid, saved.
+    Private Sub NewItem(code As String, name As String, price As Double)
+        ' its group first (MenuC3 → the group list → New → the group card)
+        If Rows(CompanyPath, "SELECT * FROM [Stock_W] WHERE [Name] = 'H5 Items'").Rows.Count = 0 Then
+            DialogActions("FrmCA" & Lang() & "3") = Sub(f)
+                                                        Ctl(f, "P05").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            DialogActions("FrmCN" & Lang() & "3") = Sub(f)
+                                                        Ctl(f, "SCode").Text = "957" : Ctl(f, "SName").Text = "H5 Items"
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            Click(Main.MenuC3)
+        End If
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmBAA1") = Sub(f)
+                                       Ctl(f, "P05").PerformClick()
+                                       f.Close()
+                                   End Sub
+        DialogActions("FrmBNA1") = Sub(f)
+                                       Ctl(f, "SCode").Text = code
+                                       Ctl(f, "NameA").Text = name : Ctl(f, "NameE").Text = name
+                                       Ctl(f, "SGroup").Text = "H5 Items"
+                                       Ctl(f, "SMoney").SelectedIndex = 0
+                                       Ctl(f, "Type1").Text = "H5 piece"
+                                       CType(Ctl(f, "DG5"), DataGridView).Item(1, 14).Value = price
+                                       Ctl(f, "CmdSave").PerformClick()
+                                       Ctl(f, "CmdExit").PerformClick()
+                                       If f.Visible Then f.Close()
+                                   End Sub
+        Click(Main.MenuB1)
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [LSale1] FROM [StockAB] WHERE [Code] = @p0", code)
+        Assert.True(saved.Rows.Count = 1 AndAlso Val(saved.Rows(0)(0).ToString()) = price, "item " & code & " not saved with its price; " & Report())
+    End Sub
+
+    ' MenuZ504 makes a manufacturing type (kind 16) → MenuI30 → its list (FrmSAA30) → New → the Arabic manufacturing
+    ' card (FrmSNA30): an item typed on a line takes its list price, as on the English card; CmdPrice prices it again.
+    <Fact>
+    Public Sub ArabicManufacturingCardPricesItsLines()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewItem("9561", "H5 Item", 12)
+        Messages.Clear()
+        Dim item = NewType(Main.MenuZ504, "504", 0, "H5MF", "H5 Manufacturing", Main.MenuI30)
+        Dim typed As String = Nothing, repriced As String = Nothing
+        DialogActions("FrmSAA30") = Sub(f)
+                                        Ctl(f, "P05").PerformClick()
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSNA30") = Sub(f)
+                                        ' the products' page
+                                        CType(Ctl(f, "TabControl1"), TabControl).SelectedTab = Ctl(f, "TabPage2")
+                                        Dim g As DataGridView = Ctl(f, "DG2")
+                                        g.CurrentCell = g(2, 0)
+                                        Key(g, Keys.F2)
+                                        Ctl(f, "Text2").Text = "9561"
+                                        Key(Ctl(f, "Text2"), Keys.Enter)
+                                        typed = String.Join("|", g.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
+                                        g(10, 0).Value = ""
+                                        Ctl(f, "CmdPrice").PerformClick()
+                                        repriced = CStr(g(10, 0).Value)
+                                        f.Close()
+                                    End Sub
+        Click(item)
+        CloseScreens()
+        Assert.True(typed IsNot Nothing AndAlso typed.Split("|"c)(2) = "9561", "the item was not taken: " & typed & "; " & Report())
+        Assert.True(Val(typed.Split("|"c)(10)) = 12, "the line's price: " & typed & "; " & Report())
+        Assert.Equal(12.0, Val(repriced))
         Assert.Empty(Errors)
     End Sub
 End Class

@@ -72,4 +72,61 @@ Public Class EmployeeServiceJobsTests
         Assert.Equal(100.0, Rased(b))
         Assert.Empty(Errors)
     End Sub
+
+    ' A card made through a list's New (P05) and saved, the list then closed.
+    Private Sub NewCard(menu As ToolStripMenuItem, list As String, card As String, fill As Action(Of Form))
+        DialogActions(list) = Sub(f)
+                                  Ctl(f, "P05").PerformClick()
+                                  f.Close()
+                              End Sub
+        DialogActions(card) = Sub(f)
+                                  fill(f)
+                                  Ctl(f, "CmdSave").PerformClick()
+                                  Ctl(f, "CmdExit").PerformClick()
+                                  If f.Visible Then f.Close()
+                              End Sub
+        Click(menu)
+        CloseScreens()
+    End Sub
+
+    ' MenuZ40 (the phone book: FrmZAA40/FrmZAE40 → FrmZNA40/FrmZNE40) → one Phones row with its names and phone;
+    ' MenuZ60 and MenuZ70 (FrmZA?60/FrmZN?60, FrmZA?70/FrmZN?70) → an Employee row each (Mos 1 and 2) with the
+    ' name and salary typed.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ServiceCardsAreSaved(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim phone = "H9P" & language, worker = "H9W" & language, driver = "H9D" & language
+        Rows(CompanyPath, "DELETE FROM [Phones] WHERE [Code] = @p0", phone)
+        Rows(CompanyPath, "DELETE FROM [Employee] WHERE [Code] IN (@p0, @p1)", worker, driver)
+        Messages.Clear()
+        NewCard(Main.MenuZ40, "FrmZA" & Lang() & "40", "FrmZN" & Lang() & "40",
+                Sub(f)
+                    Ctl(f, "SCode").Text = phone
+                    Ctl(f, "FirstName").Text = "H9 First " & language
+                    Ctl(f, "LastName").Text = "H9 Last"
+                    Ctl(f, "Phone1").Text = "555 0199"
+                End Sub)
+        NewCard(Main.MenuZ60, "FrmZA" & Lang() & "60", "FrmZN" & Lang() & "60",
+                Sub(f)
+                    Ctl(f, "SCode").Text = worker
+                    Ctl(f, "NameA").Text = "H9 Worker" : Ctl(f, "NameE").Text = "H9 Worker"
+                    Ctl(f, "Salary").Text = "1200"
+                End Sub)
+        NewCard(Main.MenuZ70, "FrmZA" & Lang() & "70", "FrmZN" & Lang() & "70",
+                Sub(f)
+                    Ctl(f, "SCode").Text = driver
+                    Ctl(f, "NameA").Text = "H9 Driver"
+                    Ctl(f, "Salary").Text = "900"
+                End Sub)
+        Dim p = Rows(CompanyPath, "SELECT [FirstName], [LastName], [Phone1] FROM [Phones] WHERE [Code] = @p0", phone)
+        Assert.True(p.Rows.Count = 1, p.Rows.Count & " Phones rows; " & Report())
+        Assert.Equal("H9 First " & language & "|H9 Last|555 0199", String.Join("|", p.Rows(0).ItemArray))
+        Dim emp = Function(code As String) String.Join("|", Rows(CompanyPath, "SELECT [NameA], [Salary], [Mos] FROM [Employee] WHERE [Code] = @p0", code).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & "|" & Val(r(1).ToString()) & "|" & Val(r(2).ToString())))
+        Assert.True(emp(worker) = "H9 Worker|1200|1", "MenuZ60 card: '" & emp(worker) & "'; " & Report())
+        Assert.True(emp(driver) = "H9 Driver|900|2", "MenuZ70 card: '" & emp(driver) & "'; " & Report())
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -47,7 +47,7 @@ Public Class InvoiceJobsTests
 
     ' A document type made in a style manager (MenuZ501–Z510: form number, kind index), returned as the item that
     ' its menu lists.
-    Private Function NewType(manager As ToolStripMenuItem, form As String, kind As Integer, shortcut As String, name As String, menu As ToolStripMenuItem, Optional goods As String = "") As ToolStripMenuItem
+    Private Function NewType(manager As ToolStripMenuItem, form As String, kind As Integer, shortcut As String, name As String, menu As ToolStripMenuItem, Optional goods As String = "", Optional more As Action(Of Form) = Nothing) As ToolStripMenuItem
         Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumK] IN (SELECT [NumK] FROM [ACC_T] WHERE [Num] = 101 AND [NumDoc] = @p0)", shortcut)
         DialogActions("FrmZN" & Lang() & form) = Sub(f)
                                                      Ctl(f, "CmdNew").PerformClick()
@@ -64,6 +64,7 @@ Public Class InvoiceJobsTests
                                                          Ctl(f, "Note54_58").SetItemChecked(1, True)
                                                          Ctl(f, "Note67").SetItemChecked(0, True)
                                                      End If
+                                                     If more IsNot Nothing Then more(f)
                                                      Ctl(f, "CmdSave").PerformClick()
                                                      Ctl(f, "CmdExit").PerformClick()
                                                      If f.Visible Then f.Close()
@@ -243,6 +244,60 @@ Public Class InvoiceJobsTests
         Assert.Equal(item & "|3|10", String.Join("|", line.Rows(0).ItemArray.Select(Function(v) v.ToString())))
         Assert.Equal(cust & ":30/0 " & sales & ":0/30", entries)
         Assert.Equal("0|3|-3", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' A horizontal sales type (MenuZ507, kind 2: goods account, VAT account, VAT 15%, entries made from the totals) →
+    ' MenuI71 → its list (FrmSAA70/FrmSAE70) → New → the horizontal card: a customer and a total of 100 before VAT →
+    ' saved: one Stock_F invoice with its VAT of 15 and net of 115, and its entries (the customer debited 115, the
+    ' goods account credited 100, the VAT account 15).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub HorizontalInvoiceAddsVat(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & language, cust = grp & "8", sales = grp & "9", vat = "99" & (language + 6), sc = "H9H" & language
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(cust, "H9 Customer " & cust, grp)
+        NewAccount(sales, "H9 Sales " & sales, grp)
+        NewAccount(vat, "H9 VAT " & vat)
+        NewAccount(vat & "1", "H9 VAT " & vat & "1", vat)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Dim entry = NewType(Main.MenuZ507, "507", 2, sc, "H9 Horizontal " & language, Main.MenuI71, "",
+                            Sub(f)
+                                Ctl(f, "Note105").Text = sales
+                                Ctl(f, "Note109").Text = vat & "1"
+                                Ctl(f, "Note110").SelectedIndex = 0
+                                Ctl(f, "Note113").Text = "15"
+                                ' option 7 (Check(6)): the entries made from the totals
+                                Ctl(f, "ListChecks").SetItemChecked(5, True)
+                            End Sub)
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "70") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(If(language = 0, "FrmSNA70", "FrmVELLANO70")) =
+            Sub(f)
+                Ctl(f, "SCode").Text = cust
+                ' VAT charged (the card starts with "no VAT" ticked), on a total without VAT
+                Ctl(f, "TSaleE2").Checked = False
+                ' and carried into the entries
+                Ctl(f, "TSaleE1").Checked = True
+                Ctl(f, "Audit").Checked = True
+                Ctl(f, "Total").Text = "100"
+                Ctl(f, "CmdSave").PerformClick()
+                Ctl(f, "CmdExit").PerformClick()
+                If f.Visible Then f.Close()
+            End Sub
+        Click(entry)
+        CloseScreens()
+        Dim inv = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Assert.True(inv.Rows.Count = 1, inv.Rows.Count & " invoices; " & Report())
+        Assert.Equal("100|15|115", String.Join("|", {"Total", "MVAT", "SolNet"}.Select(Function(c) Val(inv.Rows(0)(c).ToString()).ToString())))
+        Dim entries = String.Join(" ", Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code]", inv.Rows(0)("UUID").ToString()).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & r(1).ToString() & "/" & r(2).ToString()))
+        Assert.Equal(cust & ":115/0 " & sales & ":0/100 " & vat & "1:0/15", entries)
         Assert.Empty(Errors)
     End Sub
 End Class

@@ -128,7 +128,7 @@ Namespace CrystalDecisions.ReportSource
         Public Sub DrawPage(g As Graphics, index As Integer)
             SetUnits(g)
             Dim Y As Single = _Bounds.Top
-            Dim Format As New StringFormat(StringFormatFlags.NoWrap) With {.Trimming = StringTrimming.EllipsisCharacter, .LineAlignment = StringAlignment.Center}
+            Dim Format As New StringFormat(StringFormatFlags.NoWrap Or StringFormatFlags.NoClip) With {.Trimming = StringTrimming.EllipsisCharacter, .LineAlignment = StringAlignment.Center}
             For Each L As Line In _Pages(index)
                 Dim H As Single = LineHeight(L.Kind)
                 Select Case L.Kind

@@ -60,6 +60,7 @@ Public Class InvoiceJobsTests
                                                      ' the goods account, the entries made and posted and the stores moved by themselves
                                                      If goods <> "" Then
                                                          Ctl(f, "Note05").Text = goods
+                                                         Ctl(f, "Note19").Text = "0"
                                                          Ctl(f, "Note54_58").SetItemChecked(0, True)
                                                          Ctl(f, "Note54_58").SetItemChecked(1, True)
                                                          Ctl(f, "Note67").SetItemChecked(0, True)
@@ -105,7 +106,7 @@ Public Class InvoiceJobsTests
         CloseScreens()
     End Sub
 
-    ' MenuB1 → the item list → New → the item card: code, name, group, unit and the first sale price, saved.
+    ' MenuB1 → the item list → New → the item card: code, name, group, unit, no VAT and the first sale price, saved.
     Private Sub NewItem(code As String, name As String, grp As String, price As Double)
         Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
         DialogActions("FrmBA" & Lang() & "1") = Sub(f)
@@ -118,6 +119,8 @@ Public Class InvoiceJobsTests
                                                     Ctl(f, "NameE").Text = name
                                                     Ctl(f, "SGroup").Text = grp
                                                     Ctl(f, "Mensure").Text = "Piece"
+                                                    ' no VAT on the item (a new file's settings may give one)
+                                                    Ctl(f, "VAT").Text = "0"
                                                     Dim g As DataGridView = Ctl(f, "DG5")
                                                     g(1, 0).Value = price.ToString()
                                                     Ctl(f, "CmdSave").PerformClick()

@@ -35,7 +35,7 @@ Public Class FilesConstantsJobsTests
                            Case "7" : Ctl(f, "Ras").Text = value
                        End Select
                    End Sub
-        Dim count = Function() Rows(CompanyPath, "SELECT * FROM [" & table & "] WHERE [" & col & "] = @p0", value).Rows.Count
+        Dim count = Function() Rows(CompanyPath, "SELECT [" & col & "] FROM [" & table & "] WHERE [" & col & "] = @p0", value).Rows.Count
         Rows(CompanyPath, "DELETE FROM [" & table & "] WHERE [" & col & "] = @p0", value)
         Dim card = "FrmCN" & Lang() & n
         Dim afterSave = -1, afterDuplicate = -1
@@ -112,10 +112,10 @@ Public Class FilesConstantsJobsTests
         DialogActions("FrmImp1") = Sub(f) Ctl(f, "CmdRestore").PerformClick()
         Click(Main.MenuF5)
         CloseScreens()
-        Assert.True(Rows(CompanyPath, "SELECT * FROM [ACC_X] WHERE [Note] = 'H8 after backup'").Rows.Count = 0, "the change stayed; " & Report())
+        Assert.True(Rows(CompanyPath, "SELECT [Note] FROM [ACC_X] WHERE [Note] = 'H8 after backup'").Rows.Count = 0, "the change stayed; " & Report())
         Assert.Contains(ACCOUNT.MdlConnection.LMessage(10), Messages)
         Assert.Equal(ConnectionState.Open, ACCOUNT.MdlConnection.AccessConnection.State)
-        Assert.True(Rows(CompanyPath, "SELECT * FROM [Users]").Rows.Count > 0)
+        Assert.True(Rows(CompanyPath, "SELECT [UserName] FROM [Users]").Rows.Count > 0)
         IO.File.Delete(bak)
         Assert.Empty(Errors)
     End Sub
@@ -162,7 +162,7 @@ Public Class FilesConstantsJobsTests
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Dim name = "H8 clerk " & language
-        Dim user = Function() Rows(CompanyPath, "SELECT * FROM [Users] WHERE [UserName] = @p0", name)
+        Dim user = Function() Rows(CompanyPath, "SELECT [PassWord], [Code], [U1], [U2], [U169] FROM [Users] WHERE [UserName] = @p0", name)
         Rows(CompanyPath, "DELETE FROM [Users] WHERE [UserName] = @p0", name)
         Dim saved As DataTable = Nothing
         DialogActions("FrmCN" & Lang() & "2") = Sub(f)
@@ -289,7 +289,7 @@ Public Class FilesConstantsJobsTests
         CloseScreens()
         Assert.Contains("MenuC5", tools.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
         Assert.Equal("FrmCA" & Lang() & "5", opened)
-        Assert.Empty(Rows(DataFile("POS.dat"), "SELECT * FROM [Tools] WHERE [Tool_Name] = 'MenuC5'").Rows)
+        Assert.Empty(Rows(DataFile("POS.dat"), "SELECT [Tool_Name] FROM [Tools] WHERE [Tool_Name] = 'MenuC5'").Rows)
         Assert.DoesNotContain(toolbar.Items.Cast(Of ToolStripItem), Function(i) i.Name = "MenuC5")
         Assert.Empty(Errors)
     End Sub
@@ -304,7 +304,7 @@ Public Class FilesConstantsJobsTests
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Dim text = "H8 reminder " & language
         Rows(CompanyPath, "DELETE FROM [Panel] WHERE [SDesc] = @p0", text)
-        Dim n0 = Rows(CompanyPath, "SELECT * FROM [Panel]").Rows.Count
+        Dim n0 = Rows(CompanyPath, "SELECT [SDesc] FROM [Panel]").Rows.Count
         DialogActions("FrmPanel" & Lang()) = Sub(f)
                                                  TypeCell(f, 0, n0, text)
                                                  Ctl(f, "CmdSave").PerformClick()
@@ -337,12 +337,12 @@ Public Class FilesConstantsJobsTests
     Public Sub ImportBringsTheGroupOfAnotherFile(language As Integer)
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
-        Dim code = "98" & (7 + language), name = "H8 imported " & language
+        Dim code = "98M" & language, name = "H8 imported " & language
         Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
         Dim other = Path.Combine(Path.GetTempPath(), "H8" & CompanyFile & ".MDB")
         IO.File.Copy(CompanyPath, other, True)
         Rows(other, "INSERT INTO [ACC_A] ([UUID], [Code], [Name], [Money], [Tools], [LastDate]) VALUES (@p0, @p1, @p2, 'X', 0, @p3)", "H8U" & code, code, name, Now.ToString("yyyy-MM-dd"))
-        Dim accounts = Rows(CompanyPath, "SELECT * FROM [ACC_A]").Rows.Count
+        Dim accounts = Rows(CompanyPath, "SELECT [Code] FROM [ACC_A]").Rows.Count
         Dim synchronise = False
         AnswerFileDialogs(other)
         DialogActions("FrmImp" & Lang() & "2") = Sub(f)
@@ -361,7 +361,7 @@ Public Class FilesConstantsJobsTests
         Dim got = Rows(CompanyPath, "SELECT [Name] FROM [ACC_A] WHERE [Code] = @p0", code)
         Assert.True(got.Rows.Count = 1, got.Rows.Count & " rows of the imported group; " & Report())
         Assert.Equal(name, CStr(got.Rows(0)(0)))
-        Assert.Equal(accounts + 1, Rows(CompanyPath, "SELECT * FROM [ACC_A]").Rows.Count)
+        Assert.Equal(accounts + 1, Rows(CompanyPath, "SELECT [Code] FROM [ACC_A]").Rows.Count)
         Assert.Contains(ACCOUNT.MdlConnection.LMessage(202), Messages)
         Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
         Assert.Empty(Errors)

@@ -105,7 +105,7 @@ Public Class StockJobsTests
         CloseScreens()
         Assert.True(afterSave IsNot Nothing AndAlso afterSave.Rows.Count = 1, "no Stock_A row; " & Report())
         Assert.Equal(name & "|H8 group", String.Join("|", afterSave.Rows(0).ItemArray))
-        Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [Stock_B] WHERE [B_UUID] IN (SELECT [UUID] FROM [Stock_A] WHERE [Code] = @p0)", code).Rows.Count)
+        Assert.Equal(1, Rows(CompanyPath, "SELECT [Code] FROM [Stock_B] WHERE [B_UUID] IN (SELECT [UUID] FROM [Stock_A] WHERE [Code] = @p0)", code).Rows.Count)
         Assert.Equal(1, afterDuplicate)
         Assert.Equal(name, CStr(items().Rows(0)(0)))
         Assert.Empty(Errors)
@@ -114,7 +114,7 @@ Public Class StockJobsTests
     ' Once a run: the item 98S of the group (through the item card), a purchase type and a sale type (MenuZ501),
     ' the cost centre 98C (MenuA04's card), then through their cards (MenuI12 → FrmSA?12 → New → FrmSN?12,
     ' MenuI11 → FrmSA?11 → New → FrmSN?11), a purchase of 10 at 3 from the account 981 and a sale of 4 at 5 to it
-    ' for the cost centre, both posted to the stock.
+    ' for the cost centre, both posted to the stock only.
     Private Shared Moved As Boolean
     Private Shared Sub Movements()
         If Moved AndAlso Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = '98S'").Rows.Count > 0 Then Exit Sub
@@ -165,7 +165,9 @@ Public Class StockJobsTests
                                                            TypeIn(f, "DG1", "Text1", 2, 0, "98S")
                                                            TypeIn(f, "DG1", "Text1", 8, 0, d.Qty)
                                                            TypeIn(f, "DG1", "Text1", 11, 0, d.Price)
+                                                           ' posted to the stock, not to the accounts (the account tests count 981's movements)
                                                            Ctl(f, "Send").Checked = True
+                                                           Ctl(f, "RMoney10").Checked = False
                                                            Ctl(f, "CmdSave").PerformClick()
                                                            Ctl(f, "CmdExit").PerformClick()
                                                            If f.Visible Then f.Close()

@@ -166,19 +166,22 @@ Public Class FilesConstantsJobsTests
         Rows(CompanyPath, "DELETE FROM [Users] WHERE [UserName] = @p0", name)
         Dim saved As DataTable = Nothing
         DialogActions("FrmCN" & Lang() & "2") = Sub(f)
-                                                    Ctl(f, "CmdNew").PerformClick()
-                                                    Ctl(f, "UserName").Text = name
-                                                    Ctl(f, "NewPass").Text = "pw8"
-                                                    Ctl(f, "Check0").Checked = False
-                                                    Ctl(f, "List1").SelectedIndex = 0
-                                                    Ctl(f, "Check2").Checked = False
-                                                    Ctl(f, "CmdSave").PerformClick()
-                                                    saved = user()
-                                                    Dim l As ListBox = Ctl(f, "Users_List")
-                                                    l.SelectedIndex = l.Items.IndexOf(name)
-                                                    Ctl(f, "CmdDel").PerformClick()
-                                                    Ctl(f, "CmdExit").PerformClick()
-                                                    If f.Visible Then f.Close()
+                                                    Try
+                                                        Ctl(f, "CmdNew").PerformClick()
+                                                        Ctl(f, "UserName").Text = name
+                                                        Ctl(f, "NewPass").Text = "pw8"
+                                                        Ctl(f, "Check0").Checked = False
+                                                        Ctl(f, "List1").SelectedIndex = 0
+                                                        Ctl(f, "Check2").Checked = False
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        saved = user()
+                                                        Dim l As ListBox = Ctl(f, "Users_List")
+                                                        l.SelectedIndex = l.Items.IndexOf(name)
+                                                        Ctl(f, "CmdDel").PerformClick()
+                                                        Ctl(f, "CmdExit").PerformClick()
+                                                    Finally
+                                                        If f.Visible Then Discard(f)
+                                                    End Try
                                                 End Sub
         Click(Main.MenuC2)
         CloseScreens()
@@ -189,7 +192,7 @@ Public Class FilesConstantsJobsTests
         Assert.True(CBool(r("U1")))
         Assert.False(CBool(r("U2")), "the right taken away was saved")
         Assert.True(CBool(r("U169")))
-        Assert.Equal(0, user().Rows.Count)
+        Assert.True(user().Rows.Count = 0, "not deleted; " & Report())
         Assert.Empty(Errors)
     End Sub
     ' A mouse double-click on a control of FrmMain (its MouseDoubleClick handlers run).

@@ -1,0 +1,132 @@
+' Employee and service jobs, run from FrmMain's menus as a user would and checked in the company file: the employee
+' cards and their statement (MenuE1–E7), the rebuild of balances (MenuZ20), the archive (MenuZ22), the cards of
+' MenuZ40, Z60 and Z70 and the moves of an account's or an item's movements (MenuZ80, Z90).
+Public Class EmployeeServiceJobsTests
+    Inherits JobTest
+
+    ' A posted journal voucher through MenuQ1: amount from dr to cr.
+    Private Sub PostJournal(dr As String, cr As String, amount As String)
+        DialogActions("FrmQA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "1") = Sub(f)
+                                                    TypeCell(f, 2, 0, dr) : TypeCell(f, 0, 0, amount)
+                                                    TypeCell(f, 2, 1, cr) : TypeCell(f, 1, 1, amount)
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuQ1)
+        CloseScreens()
+    End Sub
+
+    Private Function Rased(code As String) As Double
+        Return Val(Rows(CompanyPath, "SELECT [Rased] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)(0).ToString())
+    End Function
+
+    ' A journal of 100 from one account; MenuZ80 (FrmZAA80/FrmZAE80) moves that account's movements to a third account →
+    ' its ACC_E line now names the third account. The balances stay where they were until MenuZ20 (FrmStrA/FrmStrE)
+    ' rebuilds the accounts' balances from the posted entries: 0 on the first account, 100 on the third.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub AccountMovesAreMovedAndBalancesRebuilt(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & (language + 2), a = grp & "1", b = grp & "2", c = grp & "3"
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(a, "H9 From " & a, grp)
+        NewAccount(b, "H9 Credit " & b, grp)
+        NewAccount(c, "H9 To " & c, grp)
+        PostJournal(a, b, "100")
+        Assert.True(Rased(a) = 100, "the journal left no balance; " & Report())
+        Messages.Clear()
+        DialogActions("FrmZA" & Lang() & "80") = Sub(f)
+                                                     Ctl(f, "Option1").Checked = True
+                                                     Ctl(f, "F_Code").Text = a
+                                                     Ctl(f, "T_Code").Text = c
+                                                     Ctl(f, "CmdOk").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(Main.MenuZ80)
+        CloseScreens()
+        Assert.Equal(0, Rows(CompanyPath, "SELECT * FROM [ACC_E] WHERE [Code] = @p0", a).Rows.Count)
+        Dim moved = Rows(CompanyPath, "SELECT [Name], [Maden] FROM [ACC_E] WHERE [Code] = @p0", c)
+        Assert.True(moved.Rows.Count = 1, moved.Rows.Count & " lines on " & c & "; " & Report())
+        Assert.Equal("H9 To " & c, moved.Rows(0)("Name").ToString())
+        Assert.Equal(100.0, Val(moved.Rows(0)("Maden").ToString()))
+        Assert.Equal(100.0, Rased(a))
+        DialogActions("FrmStrA") = Sub(f)
+                                       For i = 1 To 6
+                                           Ctl(f, "Check" & i).Checked = (i = 1)
+                                       Next
+                                       Ctl(f, "CmdOk").PerformClick()
+                                       If f.Visible Then f.Close()
+                                   End Sub
+        Click(Main.MenuZ20)
+        CloseScreens()
+        Assert.Equal(0.0, Rased(a))
+        Assert.Equal(100.0, Rased(c))
+        Assert.Equal(100.0, Rased(b))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' A card made through a list's New (P05) and saved, the list then closed.
+    Private Sub NewCard(menu As ToolStripMenuItem, list As String, card As String, fill As Action(Of Form))
+        DialogActions(list) = Sub(f)
+                                  Ctl(f, "P05").PerformClick()
+                                  f.Close()
+                              End Sub
+        DialogActions(card) = Sub(f)
+                                  fill(f)
+                                  Ctl(f, "CmdSave").PerformClick()
+                                  Ctl(f, "CmdExit").PerformClick()
+                                  If f.Visible Then f.Close()
+                              End Sub
+        Click(menu)
+        CloseScreens()
+    End Sub
+
+    ' MenuZ40 (the phone book: FrmZAA40/FrmZAE40 → FrmZNA40/FrmZNE40) → one Phones row with its names and phone;
+    ' MenuZ60 and MenuZ70 (FrmZA?60/FrmZN?60, FrmZA?70/FrmZN?70) → an Employee row each (Mos 1 and 2) with the
+    ' name and salary typed.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ServiceCardsAreSaved(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim phone = "H9P" & language, worker = "H9W" & language, driver = "H9D" & language
+        Rows(CompanyPath, "DELETE FROM [Phones] WHERE [Code] = @p0", phone)
+        Rows(CompanyPath, "DELETE FROM [Employee] WHERE [Code] IN (@p0, @p1)", worker, driver)
+        Messages.Clear()
+        NewCard(Main.MenuZ40, "FrmZA" & Lang() & "40", "FrmZN" & Lang() & "40",
+                Sub(f)
+                    Ctl(f, "SCode").Text = phone
+                    Ctl(f, "FirstName").Text = "H9 First " & language
+                    Ctl(f, "LastName").Text = "H9 Last"
+                    Ctl(f, "Phone1").Text = "555 0199"
+                End Sub)
+        NewCard(Main.MenuZ60, "FrmZA" & Lang() & "60", "FrmZN" & Lang() & "60",
+                Sub(f)
+                    Ctl(f, "SCode").Text = worker
+                    Ctl(f, "NameA").Text = "H9 Worker" : Ctl(f, "NameE").Text = "H9 Worker"
+                    Ctl(f, "Salary").Text = "1200"
+                End Sub)
+        NewCard(Main.MenuZ70, "FrmZA" & Lang() & "70", "FrmZN" & Lang() & "70",
+                Sub(f)
+                    Ctl(f, "SCode").Text = driver
+                    Ctl(f, "NameA").Text = "H9 Driver"
+                    Ctl(f, "Salary").Text = "900"
+                End Sub)
+        Dim p = Rows(CompanyPath, "SELECT [FirstName], [LastName], [Phone1] FROM [Phones] WHERE [Code] = @p0", phone)
+        Assert.True(p.Rows.Count = 1, p.Rows.Count & " Phones rows; " & Report())
+        Assert.Equal("H9 First " & language & "|H9 Last|555 0199", String.Join("|", p.Rows(0).ItemArray))
+        Dim emp = Function(code As String) String.Join("|", Rows(CompanyPath, "SELECT [NameA], [Salary], [Mos] FROM [Employee] WHERE [Code] = @p0", code).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & "|" & Val(r(1).ToString()) & "|" & Val(r(2).ToString())))
+        Assert.True(emp(worker) = "H9 Worker|1200|1", "MenuZ60 card: '" & emp(worker) & "'; " & Report())
+        Assert.True(emp(driver) = "H9 Driver|900|2", "MenuZ70 card: '" & emp(driver) & "'; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+End Class

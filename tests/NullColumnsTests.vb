@@ -181,20 +181,10 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
-    ' MenuI12 (a purchase-invoice type made in the style manager) → its list (FrmSAA12) → New → the invoice card
-    ' (FrmSNA12): two items with their quantities and prices from a supplier's account, posted → each item's own
-    ' stock in and value.
-    <Fact>
-    Public Sub PurchaseKeepsEachItemsOwnStock()
-        SignedIn()
-        NewAccount("93", "H1 Trade")
-        NewAccount("931", "H1 Supplier", "93")
-        NewAccount("932", "H1 Purchases", "93")
-        NewGroup("91", "H1 Group")
-        Dim codes = {"91C01", "91C02"}, qty = {20, 10}, price = {5, 3}
-        For i = 0 To 1
-            NewItem(codes(i), "H1 Bought " & i, "H1 Group")
-        Next
+    ' MenuI12 (a purchase-invoice type "91P" made in the style manager) → its list (FrmSAA12) → New → the invoice
+    ' card (FrmSNA12): the items with their quantities and prices from the supplier 931, its journal against the
+    ' purchases account 932, posted and saved.
+    Private Shared Sub Purchase(codes() As String, qty() As Integer, price() As Integer)
         Dim item = NewDocType(Main.MenuZ501, "FrmZN" & Lang() & "501", 0, "91P", "H1 Purchase", Main.MenuI12)
         Messages.Clear()
         DialogActions("FrmSA" & Lang() & "12") = Sub(f)
@@ -207,7 +197,7 @@ Public Class NullColumnsTests
                                                      Ctl(f, "SCode").Text = "931"
                                                      Ctl(f, "Send").Checked = True
                                                      Ctl(f, "RMoney10").Checked = True
-                                                     For i = 0 To 1
+                                                     For i = 0 To codes.Length - 1
                                                          TypeIn(f, "DG1", "Text1", 2, i, codes(i))
                                                          TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
                                                          TypeIn(f, "DG1", "Text1", 11, i, price(i).ToString())
@@ -225,6 +215,23 @@ Public Class NullColumnsTests
                                                  End Sub
         Click(item)
         CloseScreens()
+    End Sub
+
+    ' MenuI12 (a purchase-invoice type made in the style manager) → its list (FrmSAA12) → New → the invoice card
+    ' (FrmSNA12): two items with their quantities and prices from a supplier's account, posted → each item's own
+    ' stock in and value.
+    <Fact>
+    Public Sub PurchaseKeepsEachItemsOwnStock()
+        SignedIn()
+        NewAccount("93", "H1 Trade")
+        NewAccount("931", "H1 Supplier", "93")
+        NewAccount("932", "H1 Purchases", "93")
+        NewGroup("91", "H1 Group")
+        Dim codes = {"91C01", "91C02"}, qty = {20, 10}, price = {5, 3}
+        For i = 0 To 1
+            NewItem(codes(i), "H1 Bought " & i, "H1 Group")
+        Next
+        Purchase(codes, qty, price)
         Dim t = Rows(CompanyPath, "SELECT [Code], [NumIn1], [NumNow1], [Rased1] FROM [StockAB] WHERE [Code] LIKE '91C0%' ORDER BY [Code]")
         Assert.True(t.Rows.Count = 2, Report())
         For i = 0 To 1
@@ -232,7 +239,7 @@ Public Class NullColumnsTests
             Assert.Equal(CDbl(qty(i)), CDbl(t.Rows(i)("NumNow1")))
             Assert.Equal(CDbl(qty(i) * price(i)), CDbl(t.Rows(i)("Rased1")))
         Next
-        Dim inv = Rows(CompanyPath, "SELECT [SolNet], [SolPay] FROM [Stock_F] WHERE [CodeInv] = 0 AND [Code] = '931'").Rows(0)
+        Dim inv = Rows(CompanyPath, "SELECT [SolNet], [SolPay] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = '91C01')").Rows(0)
         Assert.Equal({130.0, 0.0}, {CDbl(inv("SolNet")), CDbl(inv("SolPay"))})
         Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
         Assert.Equal({130.0, 0.0}, {CDbl(bal("932")("Maden")), CDbl(bal("932")("Daen"))})
@@ -379,6 +386,48 @@ Public Class NullColumnsTests
         CloseScreens()
         Dim count = Function(noInv As String) shown.Where(Function(r) r.Split(";"c).Contains(noInv)).Count()
         Assert.True(count("91K") = 2 AndAlso count("91M") = 2, String.Join(" | ", shown))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuQ8 (a settlement type made in the style manager) → its list (FrmQAA8) → New → the settlement card
+    ' (FrmQNA8): a line of the purchase type → the invoice picker (FrmSLA12) lists the open purchase invoice (its
+    ' [SolNet] <> [SolPay] of a new Stock_F row).
+    <Fact>
+    Public Sub SettlementPickerListsTheOpenInvoice()
+        SignedIn()
+        NewAccount("93", "H1 Trade")
+        NewAccount("931", "H1 Supplier", "93")
+        NewAccount("932", "H1 Purchases", "93")
+        NewGroup("91", "H1 Group")
+        NewItem("91F01", "H1 Settled", "H1 Group")
+        Purchase({"91F01"}, {4}, {25})
+        Dim inv = Rows(CompanyPath, "SELECT [NumInv] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = '91F01')")
+        Assert.True(inv.Rows.Count = 1, Report())
+        Dim item = NewDocType(Main.MenuZ509, "FrmZN" & Lang() & "509", 3, "91S", "H1 Settlement", Main.MenuQ8)
+        Messages.Clear()
+        Dim picked As New List(Of String)
+        DialogActions("FrmQA" & Lang() & "8") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "8") = Sub(f)
+                                                    DialogActions("FrmSLA12") = Sub(l)
+                                                                                    Dim g As DataGridView = Ctl(l, "DG")
+                                                                                    For Each r As DataGridViewRow In g.Rows
+                                                                                        picked.Add(String.Join(";", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.FormattedValue))))
+                                                                                    Next
+                                                                                    l.Close()
+                                                                                End Sub
+                                                    ' the type, then Enter: the card moves on to the invoice and opens its picker
+                                                    TypeIn(f, "DG", "ACombo1", 3, 0, "91P")
+                                                    Pump(300)
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Dim numInv = inv.Rows(0)("NumInv").ToString()
+        Assert.True(picked.Any(Function(r) r.Split(";"c).Contains(numInv)), "the picker lists: " & String.Join(" | ", picked) & "; " & Report())
         Assert.Empty(Errors)
     End Sub
 

@@ -79,12 +79,6 @@ Public Class NullColumnsTests
         Return item
     End Function
 
-    ' The tab page that holds a control brought to the front, as a user clicks it.
-    Private Shared Sub ShowTab(f As Form, name As String)
-        Dim page = CType(Ctl(f, name), Control).Parent
-        If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
-    End Sub
-
     ' MenuC3 → the group list (FrmCAA3/FrmCAE3) → New → the group card: an item group saved.
     Private Shared Sub NewGroup(code As String, name As String)
         If Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Name] = @p0", name).Rows.Count > 0 Then Exit Sub
@@ -183,9 +177,11 @@ Public Class NullColumnsTests
 
     ' MenuI12 (a purchase-invoice type "91P" made in the style manager) → its list (FrmSAA12) → New → the invoice
     ' card (FrmSNA12): the items with their quantities and prices from the supplier 931, its journal against the
-    ' purchases account 932, posted and saved.
+    ' purchases account 932, posted and saved. The style manager's New keeps the settings of the type it shows
+    ' (the new file's sales invoice: VAT 15% to account 22), so the type names its own items account, 932.
     Private Shared Sub Purchase(codes() As String, qty() As Integer, price() As Integer)
-        Dim item = NewDocType(Main.MenuZ501, "FrmZN" & Lang() & "501", 0, "91P", "H1 Purchase", Main.MenuI12)
+        Dim item = NewDocType(Main.MenuZ501, "FrmZN" & Lang() & "501", 0, "91P", "H1 Purchase", Main.MenuI12,
+                              Sub(f) Ctl(f, "Note05").Text = "932")
         Messages.Clear()
         DialogActions("FrmSA" & Lang() & "12") = Sub(f)
                                                      Ctl(f, "P05").PerformClick()
@@ -206,9 +202,6 @@ Public Class NullColumnsTests
                                                      DialogActions("FrmSMA12") = Sub(d) d.Close()
                                                      Key(f, Keys.F1)
                                                      Pump(300)
-                                                     ' the purchases account (the new type names none) on the journal's tab
-                                                     ShowTab(f, "DG2")
-                                                     TypeIn(f, "DG2", "Text2", 2, 0, "932")
                                                      Ctl(f, "CmdSave").PerformClick()
                                                      Ctl(f, "CmdExit").PerformClick()
                                                      If f.Visible Then f.Close()
@@ -239,11 +232,12 @@ Public Class NullColumnsTests
             Assert.Equal(CDbl(qty(i)), CDbl(t.Rows(i)("NumNow1")))
             Assert.Equal(CDbl(qty(i) * price(i)), CDbl(t.Rows(i)("Rased1")))
         Next
-        Dim inv = Rows(CompanyPath, "SELECT [SolNet], [SolPay] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = '91C01')").Rows(0)
-        Assert.Equal({130.0, 0.0}, {CDbl(inv("SolNet")), CDbl(inv("SolPay"))})
+        ' 130 of goods and 15% VAT on them, owed to the supplier, nothing paid
+        Dim inv = Rows(CompanyPath, "SELECT [Total], [MVAT], [SolNet], [SolPay] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = '91C01')").Rows(0)
+        Assert.Equal({130.0, 19.5, 149.5, 0.0}, {CDbl(inv("Total")), CDbl(inv("MVAT")), CDbl(inv("SolNet")), CDbl(inv("SolPay"))})
         Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
         Assert.Equal({130.0, 0.0}, {CDbl(bal("932")("Maden")), CDbl(bal("932")("Daen"))})
-        Assert.Equal({0.0, 130.0}, {CDbl(bal("931")("Maden")), CDbl(bal("931")("Daen"))})
+        Assert.Equal({0.0, 149.5}, {CDbl(bal("931")("Maden")), CDbl(bal("931")("Daen"))})
         Assert.Empty(Errors)
     End Sub
 
@@ -353,6 +347,9 @@ Public Class NullColumnsTests
                                                     If g.RowCount > 0 Then
                                                         g.CurrentCell = g(1, 0) : g.Rows(0).Selected = True
                                                         DialogActions("FrmQN" & Lang() & "4") = Sub(m)
+                                                                                                    ' the deposit type (the new file's own movement type is listed first)
+                                                                                                    Dim t As ComboBox = Ctl(m, "NoInv1")
+                                                                                                    t.SelectedIndex = t.Items.IndexOf(If(Lang() = "A", "91M", "91ME"))
                                                                                                     Ctl(m, "Code3").Text = "953"
                                                                                                     Ctl(m, "BtnOK").PerformClick()
                                                                                                     If m.Visible Then m.Close()

@@ -79,12 +79,6 @@ Public Class NullColumnsTests
         Return item
     End Function
 
-    ' The tab page that holds a control brought to the front, as a user clicks it.
-    Private Shared Sub ShowTab(f As Form, name As String)
-        Dim page = CType(Ctl(f, name), Control).Parent
-        If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
-    End Sub
-
     ' MenuC3 → the group list (FrmCAA3/FrmCAE3) → New → the group card: an item group saved.
     Private Shared Sub NewGroup(code As String, name As String)
         If Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Name] = @p0", name).Rows.Count > 0 Then Exit Sub
@@ -181,6 +175,41 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuI12 (a purchase-invoice type "91P" made in the style manager) → its list (FrmSAA12) → New → the invoice
+    ' card (FrmSNA12): the items with their quantities and prices from the supplier 931, its journal against the
+    ' purchases account 932, posted and saved. The style manager's New keeps the settings of the type it shows
+    ' (the new file's sales invoice: VAT 15% to account 22), so the type names its own items account, 932.
+    Private Shared Sub Purchase(codes() As String, qty() As Integer, price() As Integer)
+        Dim item = NewDocType(Main.MenuZ501, "FrmZN" & Lang() & "501", 0, "91P", "H1 Purchase", Main.MenuI12,
+                              Sub(f) Ctl(f, "Note05").Text = "932")
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "12") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmSN" & Lang() & "12") = Sub(f)
+                                                     ' the test screen (640x480) leaves the lines' grid no height: the card at its designed size
+                                                     f.Size = New Drawing.Size(1000, 600)
+                                                     Ctl(f, "SCode").Text = "931"
+                                                     Ctl(f, "Send").Checked = True
+                                                     Ctl(f, "RMoney10").Checked = True
+                                                     For i = 0 To codes.Length - 1
+                                                         TypeIn(f, "DG1", "Text1", 2, i, codes(i))
+                                                         TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
+                                                         TypeIn(f, "DG1", "Text1", 11, i, price(i).ToString())
+                                                     Next
+                                                     ' F1: the invoice's settings (as the type gives them), then its journal lines are written
+                                                     DialogActions("FrmSMA12") = Sub(d) d.Close()
+                                                     Key(f, Keys.F1)
+                                                     Pump(300)
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(item)
+        CloseScreens()
+    End Sub
+
     ' MenuI12 (a purchase-invoice type made in the style manager) → its list (FrmSAA12) → New → the invoice card
     ' (FrmSNA12): two items with their quantities and prices from a supplier's account, posted → each item's own
     ' stock in and value.
@@ -195,36 +224,7 @@ Public Class NullColumnsTests
         For i = 0 To 1
             NewItem(codes(i), "H1 Bought " & i, "H1 Group")
         Next
-        Dim item = NewDocType(Main.MenuZ501, "FrmZN" & Lang() & "501", 0, "91P", "H1 Purchase", Main.MenuI12)
-        Messages.Clear()
-        DialogActions("FrmSA" & Lang() & "12") = Sub(f)
-                                                     Ctl(f, "P05").PerformClick()
-                                                     f.Close()
-                                                 End Sub
-        DialogActions("FrmSN" & Lang() & "12") = Sub(f)
-                                                     ' the test screen (640x480) leaves the lines' grid no height: the card at its designed size
-                                                     f.Size = New Drawing.Size(1000, 600)
-                                                     Ctl(f, "SCode").Text = "931"
-                                                     Ctl(f, "Send").Checked = True
-                                                     Ctl(f, "RMoney10").Checked = True
-                                                     For i = 0 To 1
-                                                         TypeIn(f, "DG1", "Text1", 2, i, codes(i))
-                                                         TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
-                                                         TypeIn(f, "DG1", "Text1", 11, i, price(i).ToString())
-                                                     Next
-                                                     ' F1: the invoice's settings (as the type gives them), then its journal lines are written
-                                                     DialogActions("FrmSMA12") = Sub(d) d.Close()
-                                                     Key(f, Keys.F1)
-                                                     Pump(300)
-                                                     ' the purchases account (the new type names none) on the journal's tab
-                                                     ShowTab(f, "DG2")
-                                                     TypeIn(f, "DG2", "Text2", 2, 0, "932")
-                                                     Ctl(f, "CmdSave").PerformClick()
-                                                     Ctl(f, "CmdExit").PerformClick()
-                                                     If f.Visible Then f.Close()
-                                                 End Sub
-        Click(item)
-        CloseScreens()
+        Purchase(codes, qty, price)
         Dim t = Rows(CompanyPath, "SELECT [Code], [NumIn1], [NumNow1], [Rased1] FROM [StockAB] WHERE [Code] LIKE '91C0%' ORDER BY [Code]")
         Assert.True(t.Rows.Count = 2, Report())
         For i = 0 To 1
@@ -232,11 +232,12 @@ Public Class NullColumnsTests
             Assert.Equal(CDbl(qty(i)), CDbl(t.Rows(i)("NumNow1")))
             Assert.Equal(CDbl(qty(i) * price(i)), CDbl(t.Rows(i)("Rased1")))
         Next
-        Dim inv = Rows(CompanyPath, "SELECT [SolNet], [SolPay] FROM [Stock_F] WHERE [CodeInv] = 0 AND [Code] = '931'").Rows(0)
-        Assert.Equal({130.0, 0.0}, {CDbl(inv("SolNet")), CDbl(inv("SolPay"))})
+        ' 130 of goods and 15% VAT on them, owed to the supplier, nothing paid
+        Dim inv = Rows(CompanyPath, "SELECT [Total], [MVAT], [SolNet], [SolPay] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = '91C01')").Rows(0)
+        Assert.Equal({130.0, 19.5, 149.5, 0.0}, {CDbl(inv("Total")), CDbl(inv("MVAT")), CDbl(inv("SolNet")), CDbl(inv("SolPay"))})
         Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
         Assert.Equal({130.0, 0.0}, {CDbl(bal("932")("Maden")), CDbl(bal("932")("Daen"))})
-        Assert.Equal({0.0, 130.0}, {CDbl(bal("931")("Maden")), CDbl(bal("931")("Daen"))})
+        Assert.Equal({0.0, 149.5}, {CDbl(bal("931")("Maden")), CDbl(bal("931")("Daen"))})
         Assert.Empty(Errors)
     End Sub
 
@@ -346,6 +347,9 @@ Public Class NullColumnsTests
                                                     If g.RowCount > 0 Then
                                                         g.CurrentCell = g(1, 0) : g.Rows(0).Selected = True
                                                         DialogActions("FrmQN" & Lang() & "4") = Sub(m)
+                                                                                                    ' the deposit type (the new file's own movement type is listed first)
+                                                                                                    Dim t As ComboBox = Ctl(m, "NoInv1")
+                                                                                                    t.SelectedIndex = t.Items.IndexOf(If(Lang() = "A", "91M", "91ME"))
                                                                                                     Ctl(m, "Code3").Text = "953"
                                                                                                     Ctl(m, "BtnOK").PerformClick()
                                                                                                     If m.Visible Then m.Close()
@@ -379,6 +383,48 @@ Public Class NullColumnsTests
         CloseScreens()
         Dim count = Function(noInv As String) shown.Where(Function(r) r.Split(";"c).Contains(noInv)).Count()
         Assert.True(count("91K") = 2 AndAlso count("91M") = 2, String.Join(" | ", shown))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuQ8 (a settlement type made in the style manager) → its list (FrmQAA8) → New → the settlement card
+    ' (FrmQNA8): a line of the purchase type → the invoice picker (FrmSLA12) lists the open purchase invoice (its
+    ' [SolNet] <> [SolPay] of a new Stock_F row).
+    <Fact>
+    Public Sub SettlementPickerListsTheOpenInvoice()
+        SignedIn()
+        NewAccount("93", "H1 Trade")
+        NewAccount("931", "H1 Supplier", "93")
+        NewAccount("932", "H1 Purchases", "93")
+        NewGroup("91", "H1 Group")
+        NewItem("91F01", "H1 Settled", "H1 Group")
+        Purchase({"91F01"}, {4}, {25})
+        Dim inv = Rows(CompanyPath, "SELECT [NumInv] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = '91F01')")
+        Assert.True(inv.Rows.Count = 1, Report())
+        Dim item = NewDocType(Main.MenuZ509, "FrmZN" & Lang() & "509", 3, "91S", "H1 Settlement", Main.MenuQ8)
+        Messages.Clear()
+        Dim picked As New List(Of String)
+        DialogActions("FrmQA" & Lang() & "8") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "8") = Sub(f)
+                                                    DialogActions("FrmSLA12") = Sub(l)
+                                                                                    Dim g As DataGridView = Ctl(l, "DG")
+                                                                                    For Each r As DataGridViewRow In g.Rows
+                                                                                        picked.Add(String.Join(";", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.FormattedValue))))
+                                                                                    Next
+                                                                                    l.Close()
+                                                                                End Sub
+                                                    ' the type, then Enter: the card moves on to the invoice and opens its picker
+                                                    TypeIn(f, "DG", "ACombo1", 3, 0, "91P")
+                                                    Pump(300)
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Dim numInv = inv.Rows(0)("NumInv").ToString()
+        Assert.True(picked.Any(Function(r) r.Split(";"c).Contains(numInv)), "the picker lists: " & String.Join(" | ", picked) & "; " & Report())
         Assert.Empty(Errors)
     End Sub
 

@@ -129,4 +129,126 @@ Public Class EmployeeServiceJobsTests
         Assert.True(emp(driver) = "H9 Driver|900|2", "MenuZ70 card: '" & emp(driver) & "'; " & Report())
         Assert.Empty(Errors)
     End Sub
+
+    Private Shared Sub TypeIn(card As Form, grid As String, editor As String, col As Integer, row As Integer, value As String)
+        Dim g As DataGridView = Ctl(card, grid)
+        g.CurrentCell = g(col, row)
+        Key(g, Keys.F2)
+        Dim t As Control = Ctl(card, editor)
+        t.Text = value
+        Key(t, Keys.Enter)
+        Pump(100)
+    End Sub
+
+    ' MenuE1 (FrmEA?1 → FrmEN?1) an employee on a monthly salary of 1000; MenuE4 his wage sheet of 1000 (wages to
+    ' payable); MenuE6 (FrmEA?6 → FrmEN?6) an advance of 200 from the cash account; MenuE5 the sheet paid 1000 from
+    ' cash → MenuE2 (FrmEA?2 → FrmEN?2) lists his wage, advance and payment, the balance running 1000, 800 and
+    ' 200 (the advance he owes).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub EmployeeStatementShowsWageAdvanceAndPayment(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & (language + 5), wages = grp & "1", payable = grp & "2", cash = grp & "3", advances = grp & "4", emp = "H9E" & language
+        NewAccount(grp, "H9 Staff " & grp)
+        NewAccount(wages, "H9 Wages " & grp, grp)
+        NewAccount(payable, "H9 Payable " & grp, grp)
+        NewAccount(cash, "H9 Cash " & grp, grp)
+        NewAccount(advances, "H9 Advances " & grp, grp)
+        Messages.Clear()
+        DialogActions("FrmEA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = emp : Ctl(f, "SName").Text = "H9 Worker " & language
+                                                    Ctl(f, "SMoney").SelectedIndex = 0 : Ctl(f, "Option1").Checked = True
+                                                    Ctl(f, "E_Salary").Text = "1000"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE1)
+        CloseScreens()
+        Assert.True(Rows(CompanyPath, "SELECT * FROM [ACC_B] WHERE [Code] = @p0", emp).Rows.Count = 1, "no employee; " & Report())
+        DialogActions("FrmEA" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    DialogActions("Options" & Lang()) = Sub(o)
+                                                                                          Ctl(o, "Check4").Checked = False
+                                                                                          Ctl(o, "BtnOK").PerformClick()
+                                                                                      End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "Code1").Text = wages : Ctl(f, "Code2").Text = payable
+                                                    Ctl(f, "CmdAdd").PerformClick()
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    Dim r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(0).Value) = emp)
+                                                    For Each o In g.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Index <> r.Index AndAlso Not x.IsNewRow).Reverse().ToList()
+                                                        g.Rows.Remove(o)
+                                                    Next
+                                                    TypeIn(f, "DG", "Text1", 4, 0, "1")
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE4)
+        CloseScreens()
+        DialogActions("FrmEA" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "CCode").Text = emp
+                                                    Ctl(f, "Code2").Text = advances : Ctl(f, "Code3").Text = cash
+                                                    Ctl(f, "SPaid").Text = "200"
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE6)
+        CloseScreens()
+        Dim sheet = Rows(CompanyPath, "SELECT [UUID] FROM [Emp_B] WHERE [Code1] = @p0", wages)
+        Assert.True(sheet.Rows.Count = 1, "no wage sheet; " & Report())
+        DialogActions("FrmEA" & Lang() & "5") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    For Each r As DataGridViewRow In g.Rows.Cast(Of DataGridViewRow).ToList()
+                                                        If CStr(r.Cells(0).Value) = sheet.Rows(0)(0).ToString() Then g.CurrentCell = r.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible) : Ctl(f, "P04").PerformClick() : Exit For
+                                                    Next
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "5") = Sub(f)
+                                                    Ctl(f, "Code3").Text = cash
+                                                    TypeIn(f, "DG", "Text1", 7, 0, "1000")
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE5)
+        CloseScreens()
+        Dim shown As New List(Of String)
+        DialogActions("FrmEA" & Lang() & "2") = Sub(f)
+                                                    Ctl(f, "SCode").Text = emp
+                                                    Ctl(f, "Check06").Checked = True : Ctl(f, "Check07").Checked = True
+                                                    Ctl(f, "CmdOk").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "2") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    For Each r As DataGridViewRow In g.Rows
+                                                        shown.Add(String.Join(";", {5, 6, 7, 17}.Select(Function(c) Val(CStr(r.Cells(c).Value)))))
+                                                    Next
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuE2)
+        CloseScreens()
+        ' debit; credit; balance; the document's code (10 wage sheet, 12 advance, 11 payment)
+        Assert.True(String.Join(" | ", shown) = "0;1000;1000;10 | 200;0;800;12 | 1000;0;200;11", String.Join(" | ", shown) & " ## " & Report())
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -251,4 +251,77 @@ Public Class EmployeeServiceJobsTests
         Assert.True(String.Join(" | ", shown) = "0;1000;1000;10 | 200;0;800;12 | 1000;0;200;11", String.Join(" | ", shown) & " ## " & Report())
         Assert.Empty(Errors)
     End Sub
+
+    ' MenuE7 (FrmEA?7 → New → FrmEN?7) a shift of 08:00 to 16:00 with overtime at 1.5 → listed with its 480 minutes;
+    ' MenuE1 an employee on that shift every day; MenuE3 (FrmEA?3 → FrmEN?3) a day of 540 minutes for him → the
+    ' attendance row names the shift and counts the hour over it as 30 more minutes of overtime (60 at 1.5, less 60).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ShiftGivesAttendanceItsOvertime(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim shift = "H9 Day " & language, emp = "H9S" & language
+        Rows(CompanyPath, "DELETE FROM [Emp_S] WHERE [Shift] = @p0", shift)
+        Rows(CompanyPath, "DELETE FROM [Emp_A] WHERE [CCode] = @p0", emp)
+        Messages.Clear()
+        Dim listed = ""
+        DialogActions("FrmEA" & Lang() & "7") = Sub(f)
+                                                    Ctl(f, "P04").PerformClick()
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    For Each r As DataGridViewRow In g.Rows
+                                                        If CStr(r.Cells(1).Value) = shift Then listed = CStr(r.Cells(4).Value) & ";" & CStr(r.Cells(6).Value)
+                                                    Next
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "7") = Sub(f)
+                                                    Ctl(f, "Shift").Text = shift
+                                                    Ctl(f, "Hour1").Value = Today.AddHours(8)
+                                                    Ctl(f, "Hour2").Value = Today.AddHours(16)
+                                                    Ctl(f, "Rate1").Text = "1.5"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE7)
+        CloseScreens()
+        Assert.True(listed = "480;1.5", "MenuE7 lists '" & listed & "'; " & Report())
+        DialogActions("FrmEA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = emp : Ctl(f, "SName").Text = "H9 Shift worker " & language
+                                                    Ctl(f, "SMoney").SelectedIndex = 0 : Ctl(f, "Option1").Checked = True
+                                                    Ctl(f, "E_Salary").Text = "10"
+                                                    For d = 1 To 7
+                                                        Ctl(f, "E_Text0" & d).Text = shift
+                                                    Next
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE1)
+        CloseScreens()
+        DialogActions("FrmEA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "CmdNew").PerformClick()
+                                                    Ctl(f, "SDate").Value = #3/2/2026#
+                                                    Ctl(f, "CCode").Text = emp
+                                                    Ctl(f, "Option1").Checked = True
+                                                    Ctl(f, "Times").Text = "540"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE3)
+        CloseScreens()
+        Dim day = Rows(CompanyPath, "SELECT [Shift], [Times], [Times1], [Times2] FROM [Emp_A] WHERE [CCode] = @p0", emp)
+        Assert.True(day.Rows.Count = 1, day.Rows.Count & " attendance rows; " & Report())
+        Assert.Equal(shift & "|540|30|0", String.Join("|", day.Rows(0).ItemArray.Select(Function(v) If(TypeOf v Is String, CStr(v), CStr(Val(v.ToString()))))))
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -303,4 +303,58 @@ Public Class InvoiceJobsTests
         Assert.Equal(cust & ":115/0 " & sales & ":0/100 " & vat & "1:0/15", entries)
         Assert.Empty(Errors)
     End Sub
+
+    ' A sale of 4 of one item (as in SalesInvoicePostsAndMovesStock); MenuZ90 (FrmZAA90/FrmZAE90) moves that item's
+    ' movements to a second item → the invoice's Stock_G line now names the second item, with its name.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ItemMovesAreMovedToAnotherItem(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & (language + 4), cust = grp & "8", sales = grp & "9", a = grp & "1", b = grp & "2", sc = "H9Z" & language
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(cust, "H9 Customer " & cust, grp)
+        NewAccount(sales, "H9 Sales " & sales, grp)
+        NewGroup(grp, "H9 Group " & grp)
+        NewItem(a, "H9 Item " & a, "H9 Group " & grp, 8)
+        NewItem(b, "H9 Item " & b, "H9 Group " & grp, 9)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Dim entry = NewType(Main.MenuZ501, "501", 1, sc, "H9 Sale Z " & language, Main.MenuI11, sales)
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "11") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        AnyForm = Sub(f)
+                      If f.Name = "FrmSNA11" OrElse f.Name = "FrmVELLANO11" Then
+                          Ctl(f, "SMoney").SelectedIndex = 0
+                          Ctl(f, "SCode").Text = cust
+                          Cell(f, 2, 0, a)
+                          Cell(f, 8, 0, "4")
+                          Cell(f, 11, 0, "8")
+                          Ctl(f, "Send").Checked = True
+                          Ctl(f, "CmdSave").PerformClick()
+                          Ctl(f, "CmdExit").PerformClick()
+                          If f.Visible Then f.Close()
+                      End If
+                  End Sub
+        Click(entry)
+        AnyForm = Nothing
+        CloseScreens()
+        Dim head = Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Assert.True(head.Rows.Count = 1, head.Rows.Count & " invoices; " & Report())
+        Dim line = Function() String.Join("|", Rows(CompanyPath, "SELECT [Code], [Name], [Qty] FROM [Stock_G] WHERE [G_UUID] = @p0", head.Rows(0)(0)).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & "|" & r(1).ToString() & "|" & Val(r(2).ToString())))
+        Assert.Equal(a & "|H9 Item " & a & "|4", line())
+        DialogActions("FrmZA" & Lang() & "90") = Sub(f)
+                                                     Ctl(f, "F_Code").Text = a
+                                                     Ctl(f, "T_Code").Text = b
+                                                     Ctl(f, "CmdOk").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(Main.MenuZ90)
+        CloseScreens()
+        Assert.True(line() = b & "|H9 Item " & b & "|4", "after MenuZ90: '" & line() & "'; " & Report())
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -32,19 +32,20 @@ Partial Public Class FrmNewA
                 If DatabaseType = 1 Then
                     ' Folder.Text is joined directly to the file name, so it must end with a path
                     ' separator. CompactDatabase writes a new file from the template, so the
-                    ' template in the startup folder is left unchanged.
+                    ' template in the startup folder is left unchanged; a History.DAT already in
+                    ' the folder is kept and connected, as an existing MDF is attached below.
                     If Not File.Exists(Folder.Text & "History.DAT") Then
                         Dim Access As Object
                         Access = CreateObject("JRO.JetEngine")
                         Access.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\History.dat", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Folder.Text & "History.DAT")
-
-                        HistoryVer = False
-                        HistoryUpdate()
-                        ' Retries the connection until HistoryVer becomes True.
-                        Do While HistoryVer = False
-                            His_GeneralConnection(False)
-                        Loop
                     End If
+
+                    HistoryVer = False
+                    HistoryUpdate()
+                    ' Retries the connection until HistoryVer becomes True.
+                    Do While HistoryVer = False
+                        His_GeneralConnection(False)
+                    Loop
                 Else
                     ' If no MDF exists, a new database is created and its tables are built. If the
                     ' file exists on this computer, it is attached and its tables are kept. On

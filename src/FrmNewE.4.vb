@@ -20,18 +20,19 @@ Partial Public Class FrmNewE
 
             If DatabaseType = 1 Then
 
+                ' A History.DAT already in the folder is kept and connected, as an existing MDF is
+                ' attached below.
                 If Not File.Exists(Folder.Text + "History.DAT") Then
                     Dim Jo
                     Jo = CreateObject("JRO.JetEngine")
                     Jo.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Application.StartupPath + "\History.dat", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Folder.Text + "History.DAT")
-
-                    HistoryVer = False
-                    HistoryUpdate()
-                    While False = HistoryVer
-                        His_GeneralConnection(False)
-                    End While
-
                 End If
+
+                HistoryVer = False
+                HistoryUpdate()
+                While False = HistoryVer
+                    His_GeneralConnection(False)
+                End While
 
             Else
 

@@ -51,4 +51,33 @@ Public Class ArchiveJobsTests
         Assert.Equal({"Insert T13 first " & code, "Update T13 second " & code}, listed.ToArray())
         Assert.Empty(Errors)
     End Sub
+
+    ' MenuF1 → FrmNewA/FrmNewE while DataBase.Mdb names no history file (as a fresh one) and a History.DAT already lies
+    ' in the Data folder: the new company file is joined to that file (ConnectionHistory names it, the dialog's
+    ' connection opens), and the file is kept as it was, not replaced.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub NewFileJoinsTheHistoryFileInItsFolder(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim his = Path.Combine(Application.StartupPath, "Data", "History.DAT")
+        Dim db = DataFile("DataBase.Mdb"), name = "T13 new file " & language, file = "T13N" & language & CompanyFile
+        Dim path0 = CStr(Rows(db, "SELECT [HistoryPath] FROM [ConnectionHistory]").Rows(0)(0))
+        Dim last = CLng(Rows(his, "SELECT MAX([Number]) FROM [History]").Rows(0)(0))
+        Dim named As String
+        Try
+            Rows(db, "UPDATE [ConnectionHistory] SET [HistoryPath] = ''")
+            NewCompany(name, file)
+            named = CStr(Rows(db, "SELECT [HistoryPath] FROM [ConnectionHistory]").Rows(0)(0))
+        Finally
+            Rows(db, "UPDATE [ConnectionHistory] SET [HistoryPath] = @p0", path0)
+            Rows(db, "DELETE FROM [Files] WHERE [DataName] = @p0", name)
+            IO.File.Delete(Path.Combine(Application.StartupPath, "Data", file & ".DAT"))
+        End Try
+        Assert.Equal(his, named.Replace("\", "/"))
+        Assert.True(ACCOUNT.MdlConnection.HistoryVer, "not connected; " & Report())
+        Assert.Equal(last, CLng(Rows(his, "SELECT COUNT(*) FROM [History] WHERE [Number] <= @p0", last).Rows(0)(0)))
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -64,20 +64,23 @@ Public Class ArchiveJobsTests
         Dim his = Path.Combine(Application.StartupPath, "Data", "History.DAT")
         Dim db = DataFile("DataBase.Mdb"), name = "T13 new file " & language, file = "T13N" & language & CompanyFile
         Dim path0 = CStr(Rows(db, "SELECT [HistoryPath] FROM [ConnectionHistory]").Rows(0)(0))
-        Dim last = CLng(Rows(his, "SELECT MAX([Number]) FROM [History]").Rows(0)(0))
-        Dim named As String
+        ' A row of the history file as it lies, which a replaced file would not hold.
+        Rows(his, "INSERT INTO [History] ([TableName], [SCommand]) VALUES ('T13', 'T13 kept')")
+        Dim named As String, kept As Integer
         Try
             Rows(db, "UPDATE [ConnectionHistory] SET [HistoryPath] = ''")
             NewCompany(name, file)
             named = CStr(Rows(db, "SELECT [HistoryPath] FROM [ConnectionHistory]").Rows(0)(0))
+            kept = Rows(his, "SELECT [Number] FROM [History] WHERE [TableName] = 'T13'").Rows.Count
         Finally
+            Rows(his, "DELETE FROM [History] WHERE [TableName] = 'T13'")
             Rows(db, "UPDATE [ConnectionHistory] SET [HistoryPath] = @p0", path0)
             Rows(db, "DELETE FROM [Files] WHERE [DataName] = @p0", name)
             IO.File.Delete(Path.Combine(Application.StartupPath, "Data", file & ".DAT"))
         End Try
         Assert.Equal(his, named.Replace("\", "/"))
         Assert.True(ACCOUNT.MdlConnection.HistoryVer, "not connected; " & Report())
-        Assert.Equal(last, CLng(Rows(his, "SELECT COUNT(*) FROM [History] WHERE [Number] <= @p0", last).Rows(0)(0)))
+        Assert.Equal(1, kept)
         Assert.Empty(Errors)
     End Sub
 End Class

@@ -1,0 +1,210 @@
+' The POS reports of the Stock menu, run from FrmMain's menus as a user would on a POS sale made through the
+' screens (the accounts, the items, a POS type in MenuZ502 and the cash customer in MenuC1, then a sale of two
+' items through MenuI20 paid in cash), checked on the screens they show.
+Public Class PosReportJobsTests
+    Inherits JobTest
+
+    Private Const Box = "T121", Sales = "T122", Vat = "T123", Cust = "T124", Item1 = "T1201", Item2 = "T1202"
+    Private Const Grp = "T12 Drinks", PosName = "T12 POS", Sc = "T12P"
+
+    ' Once a run on this class's file: the accounts (a cash box among them), the group, two items at 10 and 14
+    ' with VAT 15, the POS type with its sales, cash box and VAT accounts, the cash customer, then the sale of
+    ' both items through MenuI20 → the POS list → New → the POS card, paid in cash (27.6 with 3.6 VAT).
+    Private Shared Sold As Boolean
+    Private Shared Sub Sale()
+        If Sold AndAlso Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [NoInv] = @p0", Sc).Rows.Count = 1 Then Exit Sub
+        TypedAccount("T12", "T12 Funds", "", 0)
+        TypedAccount(Box, "T12 Till " & Box, "T12", 3)
+        TypedAccount(Sales, "T12 Sales " & Sales, "T12", 0)
+        TypedAccount(Vat, "T12 VAT " & Vat, "T12", 0)
+        TypedAccount(Cust, "T12 Cash customer " & Cust, "T12", 0)
+        NewGroup("T129", Grp)
+        NewItem(Item1, "T12 Cola", 10)
+        NewItem(Item2, "T12 Juice", 14)
+        DialogActions("FrmZN" & Lang() & "502") = Sub(f)
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = 0
+                                                      Ctl(f, "NumDoc01").Text = Sc : Ctl(f, "Note01").Text = PosName
+                                                      Ctl(f, "NumDoc02").Text = Sc & "E" : Ctl(f, "Note02").Text = PosName
+                                                      Ctl(f, "Note05").Text = Sales
+                                                      Ctl(f, "Note08").Text = Box
+                                                      Ctl(f, "Note11").Text = Vat
+                                                      Ctl(f, "Note22").Text = "15"
+                                                      For k = 0 To 2
+                                                          Ctl(f, "Note71_73").SetItemChecked(k, True)
+                                                      Next
+                                                      Ctl(f, "Note77").SetItemChecked(0, True)
+                                                      Ctl(f, "Note78_81").SetItemChecked(0, True)
+                                                      DialogActions("FrmButton" & Lang()) = Sub(b)
+                                                                                                Ctl(b, "W").Text = "12" : Ctl(b, "H").Text = "8"
+                                                                                                Ctl(b, "FSize2").Text = "10"
+                                                                                                Ctl(b, "FColor2").Tag = "000; 000; 000"
+                                                                                                Ctl(b, "BColor2").Tag = "255; 255; 255"
+                                                                                                Ctl(b, "CmdOk").PerformClick()
+                                                                                            End Sub
+                                                      Ctl(f, "CmdButtons").PerformClick()
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                  End Sub
+        Click(Main.MenuZ502)
+        DialogActions("FrmCN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "Code10").Text = Cust
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC1)
+        Dim item = Main.MenuI20.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = PosName)
+        Assert.True(item IsNot Nothing, "MenuI20 lists no '" & PosName & "'; " & Report())
+        Dim card = If(ACCOUNT.MdlConnection.xLang = 0, "FrmSNA20", "FrmVELLANO20")
+        DialogActions("FrmSA" & Lang() & "20") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        ' The sale is typed once the card has done loading (its Load pumps events while it lays out the group keys).
+        DialogActions(card) = Sub(f)
+                                  Dim t As New System.Windows.Forms.Timer With {.Interval = 1500}
+                                  AddHandler t.Tick, Sub()
+                                                         t.Stop() : t.Dispose()
+                                                         Ctl(f, "Option2").Checked = True
+                                                         For Each code In {Item1, Item2}
+                                                             Ctl(f, "BBarCode").Text = code
+                                                             Key(Ctl(f, "BBarCode"), Keys.Enter)
+                                                         Next
+                                                         DialogActions("FrmSMA03") = Sub(d) Ctl(d, "CmdPrint").PerformClick()
+                                                         DialogActions("FrmPrice" & Lang()) = Sub(d) d.Close()
+                                                         Ctl(f, "CmdPCash").PerformClick()
+                                                         Pump(500)
+                                                         f.Close()
+                                                     End Sub
+                                  t.Start()
+                              End Sub
+        Click(item)
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = card AndAlso f.Visible), 30)
+        CloseScreens()
+        Assert.True(Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [NoInv] = @p0", Sc).Rows.Count = 1, "no sale; " & Report())
+        ' the cash drawer's box (winspool) is the only message a paid sale shows
+        Messages.Clear()
+        Sold = True
+    End Sub
+
+    ' A report screen opened from its menu item, as a user would: its grid DG as rows of shown texts ("|" between
+    ' cells, the hidden columns left out), and its totals bar as label name → the figure after " : ".
+    Private Shared Function Shown(menu As ToolStripItem, form As String) As Tuple(Of List(Of String), Dictionary(Of String, Double))
+        Dim grid As New List(Of String), totals As New Dictionary(Of String, Double), done = False
+        DialogActions(form) = Sub(f)
+                                  Try
+                                      Dim g As DataGridView = Ctl(f, "DG")
+                                      For Each r As DataGridViewRow In g.Rows
+                                          grid.Add(String.Join("|", r.Cells.Cast(Of DataGridViewCell).Where(Function(c) c.OwningColumn.Visible).Select(Function(c) CStr(c.FormattedValue & ""))))
+                                      Next
+                                      For Each x In GetAll(f).OfType(Of StatusStrip).SelectMany(Function(s) s.Items.Cast(Of ToolStripItem))
+                                          If x.Text.Contains(" : ") Then totals(x.Name) = Val(x.Text.Substring(x.Text.LastIndexOf(" : ") + 3).Replace(",", ""))
+                                      Next
+                                  Finally
+                                      done = True
+                                      f.Close()
+                                  End Try
+                              End Sub
+        Click(menu)
+        WaitFor(Function() done)
+        CloseScreens()
+        Return Tuple.Create(grid, totals)
+    End Function
+
+    ' MenuB71 (FrmBAA71/FrmBAE71) today's shift and MenuB72 (FrmBAA72/FrmBAE72) the shifts of a period (today to
+    ' today), by item group: the group sold 2 pieces worth 27.6 with their VAT; the totals bar: cash 27.6, VAT 3.6,
+    ' total 27.6. MenuB73 (FrmBAA73/FrmBAE73), by item: each item with its unit, quantity and worth (10 and 14
+    ' with 15% VAT).
+    <Theory>
+    <InlineData("71", 0)>
+    <InlineData("71", 1)>
+    <InlineData("72", 0)>
+    <InlineData("72", 1)>
+    <InlineData("73", 0)>
+    <InlineData("73", 1)>
+    Public Sub ShiftReportsShowTheSale(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Sale()
+        Dim got = Shown(CType(Ctl(Main, "MenuB" & menu), ToolStripItem), "FrmBA" & Lang() & menu)
+        Dim grid = String.Join(vbLf, got.Item1), totals = String.Join("; ", got.Item2.Select(Function(t) t.Key & "=" & t.Value))
+        Dim want = If(menu = "73", "T12 Drinks|T1201|T12 Cola|Piece|1|11.50" & vbLf & "T12 Drinks|T1202|T12 Juice|Piece|1|16.10", "T12 Drinks|2|27.60")
+        Assert.True(grid = want, grid & vbLf & totals & "; " & Report())
+        Assert.True(totals.Contains("TCash=27.6") AndAlso totals.Contains("TVAT=3.6") AndAlso totals.Contains("TTotal=27.6"), totals)
+        Assert.Empty(Errors)
+    End Sub
+
+    Private Shared Function GetAll(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetAll(x)))
+    End Function
+
+    ' The account card (MenuA01 → the account list → new account → FrmANA01/FrmANE01) with the account's kind
+    ' (3: a cash box).
+    Private Shared Sub TypedAccount(code As String, name As String, parent As String, kind As Integer)
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                     Ctl(f, "NewAC").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmAN" & Lang() & "01") = Sub(f)
+                                                     Ctl(f, If(parent = "", "Option1", "Option2")).Checked = True
+                                                     Ctl(f, "CodeR").Text = parent
+                                                     Ctl(f, "SCode").Text = code
+                                                     Ctl(f, "SName").Text = name
+                                                     Ctl(f, "Money").SelectedIndex = 0
+                                                     Ctl(f, "SNoNameE").SelectedIndex = kind
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                 End Sub
+        Click(Main.MenuA01)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = @p0", code).Rows.Count > 0), "account " & code & " not saved")
+        CloseScreens()
+    End Sub
+
+    ' MenuC3 → the item groups → New → the group card: code and name saved.
+    Private Shared Sub NewGroup(code As String, name As String)
+        Rows(CompanyPath, "DELETE FROM [Stock_W] WHERE [Code] = @p0", code)
+        DialogActions("FrmCA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmCN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "SName").Text = name
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC3)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Code] = @p0", code).Rows.Count > 0), "group " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+
+    ' MenuB1 → the item list → New → the item card: code, name, the group, unit, VAT 15 and the retail price.
+    Private Shared Sub NewItem(code As String, name As String, price As Double)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmBN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "NameA").Text = name
+                                                    Ctl(f, "NameE").Text = name
+                                                    Ctl(f, "SGroup").Text = Grp
+                                                    Ctl(f, "Mensure").Text = "Piece"
+                                                    Ctl(f, "Type1").Text = "Piece"
+                                                    Ctl(f, "VAT").Text = "15"
+                                                    Dim g As DataGridView = Ctl(f, "DG5")
+                                                    ' the retail price (row 14), the price kind a new customer account takes
+                                                    g(1, 14).Value = price.ToString()
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = @p0", code).Rows.Count > 0), "item " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+End Class

@@ -52,7 +52,6 @@ Partial Module Module07
         If Oky = 0 Then
             Import_DailyWorking(Oky)
             Import_Wages(Oky)
-            Import_ACC_C()
             Import_Telephone(Oky)
         End If
 

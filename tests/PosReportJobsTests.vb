@@ -135,6 +135,87 @@ Public Class PosReportJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB67 (FrmBAA67/FrmBAE67), the salesmen's visits to customers: a visit the seller app recorded for the sale
+    ' (in another company file, a copy of this one, imported through MenuF7's first tab with "synchronise") is
+    ' listed with its salesman, times, the sale's type and number, its amount and customer, the totals bar counts
+    ' one visit worth 27.6, and a double click on it opens the sale in the POS card (its net 27.6).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub VisitsListTheImportedVisitOfTheSale(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Sale()
+        Rows(CompanyPath, "DELETE FROM [ACC_C]")
+        Dim numInv = CStr(Rows(CompanyPath, "SELECT [NumInv] FROM [Stock_F] WHERE [NoInv] = @p0", Sc).Rows(0)(0))
+        Dim other = Path.Combine(Path.GetTempPath(), "T12" & CompanyFile & ".MDB")
+        IO.File.Copy(CompanyPath, other, True)
+        Rows(other, "INSERT INTO [ACC_C] ([Number], [Date], [TimeIn], [TimeOut], [Times], [Lat], [Lon], [NumRec], [CodeInv], [NoInv], [NoInvE], [SolNet], [Code], [Name], [SalesMan], [Note], [SSendE], [UUID]) " &
+             "VALUES (1, @p0, '09:10', '09:25', 15, '24.71', '46.67', @p1, 7, @p2, @p3, 27.6, @p4, 'T12 Cash customer', 'T12 Salesman', 'T12 visit', '', 'T12V')",
+             Today.ToString("yyyy-MM-dd HH:mm:ss"), numInv, Sc, Sc & "E", Cust)
+        AnswerFileDialog(other)
+        DialogActions("FrmImp" & Lang() & "2") = Sub(f)
+                                                     Ctl(f, "CmdEdit1").PerformClick()
+                                                     Ctl(f, "Check11").Checked = True
+                                                     Ctl(f, "Check15").Checked = False
+                                                     Ctl(f, "CmdImport11").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(Main.MenuF7)
+        CloseScreens()
+        IO.File.Delete(other)
+        Dim card = If(language = 0, "FrmSNA20", "FrmVELLANO20"), net = ""
+        DialogActions(card) = Sub(f)
+                                  net = CStr(Ctl(f, "SolNet").Text)
+                                  f.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, True)
+                                  f.Close()
+                              End Sub
+        Dim grid As New List(Of String), totals = ""
+        DialogActions("FrmBA" & Lang() & "67") = Sub(f)
+                                                     Dim g As DataGridView = Ctl(f, "DG")
+                                                     For Each r As DataGridViewRow In g.Rows
+                                                         grid.Add(String.Join("|", r.Cells.Cast(Of DataGridViewCell).Where(Function(c) c.OwningColumn.Visible).Select(Function(c) CStr(c.FormattedValue & ""))))
+                                                     Next
+                                                     ' the figures after " : " in the labels of the visits' count and sum
+                                                     totals = String.Join("|", {"SLines", "SSum"}.Select(Function(n) CStr(Ctl(f, n).Text).Split({" : "}, StringSplitOptions.None).Last()))
+                                                     If g.RowCount > 0 Then
+                                                         g.CurrentCell = g(1, 0)
+                                                         g.GetType().GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(1, 0)})
+                                                         WaitFor(Function() net <> "", 10)
+                                                     End If
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuB67)
+        WaitFor(Function() grid.Count > 0 OrElse totals <> "")
+        CloseScreens()
+        Dim shown = String.Join(vbLf, grid)
+        Assert.True(shown = "T12 Salesman|" & Today.ToString("dd/MM/yyyy") & "|09:10|09:25|" & Sc & If(language = 0, "", "E") & "|" & numInv & "|27.60|" & Cust & "|T12 Cash customer|T12 visit", shown & vbLf & totals & "; " & Report())
+        Assert.Equal("1|27.60", totals)
+        Assert.Equal(1, Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [NoInv] = @p0", Sc).Rows.Count)
+        Assert.Equal(27.6, Val(net.Replace(",", "")))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' The file dialog that opens next is answered with this file, as a user picks it: its folder first (the folder
+    ' the dialog starts in, the desktop, may not exist here), then the file.
+    Private Shared Sub AnswerFileDialog(file As String)
+        Const fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 300}, steps = {Path.GetDirectoryName(file), file}, k = 0
+        AddHandler t.Tick, Sub()
+                               Dim d As FileDialog = Main.OpenFileDialog1
+                               Dim f As Form = GetType(CommonDialog).GetField("form", fl).GetValue(d)
+                               If f Is Nothing OrElse Not f.Visible Then
+                                   If k = 2 Then t.Stop() : t.Dispose()
+                                   Exit Sub
+                               End If
+                               If k = 0 Then CType(GetType(FileDialog).GetField("fileTypeComboBox", fl).GetValue(d), ComboBox).SelectedIndex = 0
+                               CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = steps(Math.Min(k, 1))
+                               CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
+                               k = Math.Min(k + 1, 2)
+                           End Sub
+        t.Start()
+    End Sub
+
     Private Shared Function GetAll(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetAll(x)))
     End Function

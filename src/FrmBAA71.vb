@@ -490,9 +490,10 @@ Public Class FrmBAA71
             Open_Net()
             Read_NumB_ACC_D(0, S1, "", "000000", TNumB, NumCodeD, S_NumRec)
             History_Check(36, S_NumRec, OperationType1(0), Cash & " " & OptionsA.SMoney.Text)
-            ' Add_Empty_Rec creates the voucher header and returns its UUID in T_UUID. DataUpDate
-            ' then fills that row, with Maden and Daen both set to the computed Cash.
-            T_NumRec = Add_Empty_Rec(12, "ACC_D", 0, S_NumRec, S1, T_UUID)
+            ' Add_Empty_Rec creates the voucher header under a new UUID (T_UUID emptied, or it would
+            ' take the UUID left there) and returns it in T_UUID. DataUpDate then fills that row, with
+            ' Maden and Daen both set to the computed Cash.
+            T_UUID = "" : T_NumRec = Add_Empty_Rec(12, "ACC_D", 0, S_NumRec, S1, T_UUID)
             DataUpDate("ACC_D", "[NumRec] = '" & S_NumRec & "', [NumCodeD] = " & NumCodeD & ", [Date] = '" & Format(SDate.Value, S_Date) & "', [NoInvE] = '" & OperationType2(0) & "', [SSendE] = '', [NumB] = " & TNumB & ", [Code] = 0, [Maden] = " & Cash & ", [Daen] = " & Cash & ", [Money] = '" & Replace(OptionsA.SMoney.Text, "'", "''") & "', [SolM] = " & Val(OptionsA.SolM.Text) & ", [NameD] = '" & Replace(Users_PartName, "'", "''") & "', [Send] = " & Change_To_String(Users_Check(12)) & ", [UserName] = '" & Replace(Users_UserName, "'", "''") & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & T_UUID & "'", S_NumRec, S1, 0, False)
             ' The counted amount is posted as a matching pair: the first amount slot against the
             ' account chosen in OptionsA, the second against POS_Rec.Code4.

@@ -577,7 +577,7 @@ Public Class FrmBAE71
             '-----------------------------------------
             History_Check(36, ST, OperationType2(0), Cash & " " & OptionsE.SMoney.Text)
             '------------------------------------------------------------------
-            T_NumRec = Add_Empty_Rec(12, "ACC_D", 0, ST, Dr, T_UUID)
+            T_UUID = "" : T_NumRec = Add_Empty_Rec(12, "ACC_D", 0, ST, Dr, T_UUID)
             ' The voucher header records the expected Cash on both Maden and Daen.
             DataUpDate("ACC_D", "[NumRec] = '" & ST & "', [NumCodeD] = " & NumCodeD & ", [Date] = '" & Format(SDate.Value, S_Date) & "'" &
                 ", [NoInvE] = '" & OperationType2(0) & "', [SSendE] = ''" & ", [NumB] = " & NumB & ", [Code] = 0" &

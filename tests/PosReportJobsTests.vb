@@ -4,20 +4,21 @@
 Public Class PosReportJobsTests
     Inherits JobTest
 
-    Private Const Box = "T121", Sales = "T122", Vat = "T123", Cust = "T124", Item1 = "T1201", Item2 = "T1202"
+    Private Const Box = "9121", Sales = "9122", Vat = "9123", Cust = "9124", MainBox = "9125", Item1 = "T1201", Item2 = "T1202"
     Private Const Grp = "T12 Drinks", PosName = "T12 POS", Sc = "T12P"
 
-    ' Once a run on this class's file: the accounts (a cash box among them), the group, two items at 10 and 14
+    ' Once a run on this class's file: the accounts (the till and the main box are cash boxes), the group, two items at 10 and 14
     ' with VAT 15, the POS type with its sales, cash box and VAT accounts, the cash customer, then the sale of
     ' both items through MenuI20 → the POS list → New → the POS card, paid in cash (27.6 with 3.6 VAT).
     Private Shared Sold As Boolean
     Private Shared Sub Sale()
         If Sold AndAlso Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [NoInv] = @p0", Sc).Rows.Count = 1 Then Exit Sub
-        TypedAccount("T12", "T12 Funds", "", 0)
-        TypedAccount(Box, "T12 Till " & Box, "T12", 3)
-        TypedAccount(Sales, "T12 Sales " & Sales, "T12", 0)
-        TypedAccount(Vat, "T12 VAT " & Vat, "T12", 0)
-        TypedAccount(Cust, "T12 Cash customer " & Cust, "T12", 0)
+        TypedAccount("912", "T12 Funds", "", 0)
+        TypedAccount(Box, "T12 Till " & Box, "912", 3)
+        TypedAccount(Sales, "T12 Sales " & Sales, "912", 0)
+        TypedAccount(Vat, "T12 VAT " & Vat, "912", 0)
+        TypedAccount(Cust, "T12 Cash customer " & Cust, "912", 0)
+        TypedAccount(MainBox, "T12 Main box " & MainBox, "912", 3)
         NewGroup("T129", Grp)
         NewItem(Item1, "T12 Cola", 10)
         NewItem(Item2, "T12 Juice", 14)
@@ -132,6 +133,40 @@ Public Class PosReportJobsTests
         Dim want = If(menu = "73", "T12 Drinks|T1201|T12 Cola|Piece|1|11.50" & vbLf & "T12 Drinks|T1202|T12 Juice|Piece|1|16.10", "T12 Drinks|2|27.60")
         Assert.True(grid = want, grid & vbLf & totals & "; " & Report())
         Assert.True(totals.Contains("TCash=27.6") AndAlso totals.Contains("TVAT=3.6") AndAlso totals.Contains("TTotal=27.6"), totals)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuB71's "close the shift" (CmdClose) of the POS type chosen in the report: the shift's cash (27.6, offered
+    ' in OptionsA/OptionsE) counted into the main box 9125 → a voucher of 27.6 to the main box's debit from the
+    ' till 9121 (the type's cash box), a voucher of its own.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ClosingTheShiftMovesTheCashToTheBox(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Sale()
+        Dim side = Function(code As String, col As String) Val(Rows(CompanyPath, "SELECT Sum([" & col & "]) FROM [ACC_E] WHERE [Code] = @p0", code).Rows(0)(0).ToString())
+        Dim main0 = side(MainBox, "Maden"), till0 = side(Box, "Daen"), offered = ""
+        DialogActions("Options" & Lang()) = Sub(o)
+                                                offered = CStr(Ctl(o, "Cash").Text)
+                                                Ctl(o, "SCode").Text = MainBox
+                                                Ctl(o, "BtnOK").PerformClick()
+                                            End Sub
+        DialogActions("FrmBA" & Lang() & "71") = Sub(f)
+                                                     Dim types As ComboBox = Ctl(f, "NoInv")
+                                                     types.SelectedItem = Sc & If(language = 0, "", "E")
+                                                     Ctl(f, "CmdClose").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuB71)
+        CloseScreens()
+        Assert.True(Val(offered) = 27.6, "offered " & offered & "; " & Report())
+        Assert.True(side(MainBox, "Maden") - main0 = 27.6, "main box Dr " & side(MainBox, "Maden") & "; " & Report())
+        Assert.Equal(27.6, side(Box, "Daen") - till0, 2)
+        ' a voucher of its own: its UUID on no other voucher (the sale's, or an earlier close)
+        Dim voucher = CStr(Rows(CompanyPath, "SELECT [E_UUID] FROM [ACC_E] WHERE [Code] = @p0 ORDER BY [Id] DESC LIMIT 1", MainBox).Rows(0)(0))
+        Assert.Equal(1, Rows(CompanyPath, "SELECT [Number] FROM [ACC_D] WHERE [UUID] = @p0", voucher).Rows.Count)
         Assert.Empty(Errors)
     End Sub
 

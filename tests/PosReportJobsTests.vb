@@ -7,9 +7,10 @@ Public Class PosReportJobsTests
     Private Const Box = "9121", Sales = "9122", Vat = "9123", Cust = "9124", MainBox = "9125", Item1 = "T1201", Item2 = "T1202"
     Private Const Grp = "T12 Drinks", PosName = "T12 POS", Sc = "T12P"
 
-    ' Once a run on this class's file: the accounts (the till and the main box are cash boxes), the group, two items at 10 and 14
-    ' with VAT 15, the POS type with its sales, cash box and VAT accounts, the cash customer, then the sale of
-    ' both items through MenuI20 → the POS list → New → the POS card, paid in cash (27.6 with 3.6 VAT).
+    ' Once a run on this class's file: the accounts (the till and the main box are cash boxes), the group, two
+    ' items at 10 and 14 with VAT 15, the POS type with its sales, cash box and VAT accounts, the cash customer,
+    ' then the sale of both items through MenuI20 → the POS list → New → the POS card, paid in cash (27.6 with
+    ' 3.6 VAT).
     Private Shared Sold As Boolean
     Private Shared Sub Sale()
         If Sold AndAlso Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [NoInv] = @p0", Sc).Rows.Count = 1 Then Exit Sub

@@ -54,6 +54,96 @@ Public Class ContractGoodsInJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuI13 → the template's goods-received type (سند إدخال / Goods Received, the goods account 14, stores moved by
+    ' themselves) → its list (FrmSAA13/FrmSAE13) → New → the card (FrmSNA13/FrmVELLANO13): the cash box 11, 5 of an
+    ' item at 6 into the type's store → one Stock_F note of 30 (34.5 with the type's VAT of 15%) with its Stock_G line
+    ' and its entries, and the item's stock in by 5.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub GoodsInMovesStock(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim item = "T11" & language
+        NewGroup("T11", "T11 Group")
+        NewItem(item, "T11 Item " & language, "T11 Group", 9)
+        Dim entry = Main.MenuI13.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = If(language = 0, "سند إدخال", "Goods Received"))
+        Assert.True(entry IsNot Nothing, "MenuI13 lists no goods-received type")
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "13") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(If(language = 0, "FrmSNA13", "FrmVELLANO13")) =
+            Sub(f)
+                ' as tall as on a full screen (see above)
+                f.Height = 900
+                Ctl(f, "SCode").Text = "11"
+                Cell(f, 2, 0, item) : Cell(f, 8, 0, "5") : Cell(f, 11, 0, "6")
+                Ctl(f, "CmdSave").PerformClick()
+                Ctl(f, "CmdExit").PerformClick()
+                If f.Visible Then f.Close()
+            End Sub
+        Click(entry)
+        CloseScreens()
+        Dim line = Rows(CompanyPath, "SELECT * FROM [Stock_G] WHERE [Code] = @p0", item)
+        Assert.True(line.Rows.Count = 1, line.Rows.Count & " lines; " & Report())
+        Dim head = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [UUID] = @p0", line.Rows(0)("G_UUID").ToString()).Rows(0)
+        Dim stock = Rows(CompanyPath, "SELECT * FROM [Stock_A] WHERE [Code] = @p0", item).Rows(0)
+        Assert.Equal("سد|GR|4|11|30|4.5|34.5", String.Join("|", head("NoInv"), head("NoInvE"), Val(head("CodeInv").ToString()), head("Code"), Val(head("Total").ToString()), Val(head("MVAT").ToString()), Val(head("SolNet").ToString())))
+        Assert.Equal("Main store|5|6", String.Join("|", line.Rows(0)("Stock"), Val(line.Rows(0)("Qty").ToString()), Val(line.Rows(0)("UPrice").ToString())))
+        ' the goods account debited with the cost, the VAT account with the type's 15%, the cash box credited
+        Dim entries = String.Join(" ", Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code]", head("UUID").ToString()).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & Val(r(1).ToString()) & "/" & Val(r(2).ToString())))
+        Assert.Equal("11:0/34.5 14:30/0 22:4.5/0", entries)
+        ' the item's stock in by 5, worth 30
+        Assert.Equal("5|0|5|30", String.Join("|", {"NumIn1", "NumOut1", "NumNow1", "Rased1"}.Select(Function(k) Val(stock(k).ToString()))))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuC3 → the item groups → New → the group card: code and name saved.
+    Private Sub NewGroup(code As String, name As String)
+        Rows(CompanyPath, "DELETE FROM [Stock_W] WHERE [Code] = @p0", code)
+        DialogActions("FrmCA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmCN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "SName").Text = name
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC3)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Code] = @p0", code).Rows.Count > 0), "group " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+
+    ' MenuB1 → the item list → New → the item card: code, name, group, unit, no VAT and the first sale price, saved.
+    Private Sub NewItem(code As String, name As String, grp As String, price As Double)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmBN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = code
+                                                    Ctl(f, "NameA").Text = name
+                                                    Ctl(f, "NameE").Text = name
+                                                    Ctl(f, "SGroup").Text = grp
+                                                    Ctl(f, "Mensure").Text = "Piece"
+                                                    Ctl(f, "VAT").Text = "0"
+                                                    Dim g As DataGridView = Ctl(f, "DG5")
+                                                    g(1, 0).Value = price.ToString()
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = @p0", code).Rows.Count > 0), "item " & code & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+
     ' A cell of a card's grid typed into as a user does: F2 opens the editor (Text1), Enter writes it back.
     Private Sub Cell(card As Form, col As Integer, row As Integer, value As String)
         Dim g As DataGridView = Ctl(card, "DG1")

@@ -241,7 +241,7 @@ Partial Public Class FrmSNA80
     Private Sub Ins_To_Flex2(ByVal Penalty As Double, ByVal Code4 As String, ByVal Name4 As String, ByVal RDate As Date)
         ' Val turns text that does not parse into 0, and "12abc" into 12. Empty totals are
         ' therefore passed as 0 and do not raise an error.
-        Ins_To_Con_Flex(DG2, Con_Rec, CodeInv, Val(Total.Text), Val(Discount.Text), Val(MVAT.Text), Val(SolH.Text), Penalty, SCode.Text, SName.Text, CCode.Text, Customer.Text, Code4, Name4, SMoney.Text, Val(SolM.Text), SDate.Value, RDate, NumInv.Text, CInt(UUID))
+        Ins_To_Con_Flex(DG2, Con_Rec, CodeInv, Val(Total.Text), Val(Discount.Text), Val(MVAT.Text), Val(SolH.Text), Penalty, SCode.Text, SName.Text, CCode.Text, Customer.Text, Code4, Name4, SMoney.Text, Val(SolM.Text), SDate.Value, RDate, NumInv.Text, UUID)
     End Sub
     Private Sub Fill_Card(ByVal MR As Boolean)
         ' On Error Resume Next

@@ -157,7 +157,7 @@ Partial Module Module08
     ''' </summary>
     Public Sub Ins_To_Con_Flex(ByRef DG As DataGridView, ByVal Con_Rec As Con_Recs, ByVal CodeInv As Byte, ByVal Total As Double, ByVal SolOther As Double, ByVal MVAT As Double, ByVal SolH As Double, ByVal Penalty As Double,
     ByVal SCode As String, ByVal SName As String, ByVal CCode As String, ByVal Customer As String, ByVal Code4 As String, ByVal Name4 As String, ByVal SMoney As String, ByVal SolM As Double, ByVal SDate As Date, ByVal RDate As Date,
-    ByVal NumInv As String, ByVal NumRec As Integer)
+    ByVal NumInv As String, ByVal NumRec As String)
         On Error Resume Next
         Dim xline As Integer = -1
         With DG

@@ -54,6 +54,70 @@ Public Class ContractGoodsInJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuZ510 (FrmZNA510/FrmZNE510): a contract type of the second kind (Amount 52) with its first account 31 and
+    ' options 5 (entries made from the contract) and 6 (the main pair posted) → MenuI80 → a contract of 1×100 for the
+    ' customers account 13 → saved with its entries (13 debited 100, 31 credited); then closed with a penalty of 20
+    ' (the closing dialog's account is the type's fourth one, 11): the penalty pair is added to the entries. (The card
+    ' passed its text UUID to Ins_To_Con_Flex's Integer parameter, so no entry was ever made.)
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ContractEntriesAndClosingPenalty(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim sc = "T11C" & language, name = "T11 Contract " & language, note = "T11 penalty " & language
+        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumK] IN (SELECT [NumK] FROM [ACC_T] WHERE [Num] = 101 AND [NumDoc] = @p0)", sc)
+        DialogActions("FrmZN" & Lang() & "510") = Sub(f)
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = 1
+                                                      Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = name
+                                                      Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = name
+                                                      Ctl(f, "Note105").Text = "31" : Ctl(f, "Note108").Text = "11"
+                                                      Ctl(f, "Note110").SelectedIndex = 0
+                                                      Ctl(f, "ListChecks").SetItemChecked(3, True)
+                                                      Ctl(f, "ListChecks").SetItemChecked(4, True)
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                      If f.Visible Then f.Close()
+                                                  End Sub
+        Click(Main.MenuZ510)
+        CloseScreens()
+        Dim entry = Main.MenuI80.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(entry IsNot Nothing, "MenuI80 lists no '" & name & "'; " & Report())
+        Dim uuid As String = Nothing, before As String = Nothing
+        Dim entries = Function() String.Join(" ", Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code], [Maden]", uuid).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & Val(r(1).ToString()) & "/" & Val(r(2).ToString())))
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "80") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmSM" & Lang() & "11") = Sub(f)
+                                                     Ctl(f, "Soler").Text = "20"
+                                                     Ctl(f, "BtnOK").PerformClick()
+                                                 End Sub
+        DialogActions(If(language = 0, "FrmSNA80", "FrmVELLANO80")) =
+            Sub(f)
+                f.Height = 900
+                Ctl(f, "SCode").Text = "13"
+                Ctl(f, "Note").Text = note
+                Cell(f, 0, 0, "T11 rent") : Cell(f, 1, 0, "1") : Cell(f, 2, 0, "100")
+                Ctl(f, "CmdSave").PerformClick()
+                uuid = Rows(CompanyPath, "SELECT [UUID] FROM [Stock_L] WHERE [Note] = @p0", note).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).FirstOrDefault()
+                before = entries()
+                Ctl(f, "CmdClose").PerformClick()
+                Ctl(f, "CmdExit").PerformClick()
+                If f.Visible Then f.Close()
+            End Sub
+        Click(entry)
+        CloseScreens()
+        Assert.True(uuid IsNot Nothing, "no contract; " & Report())
+        Assert.Equal("13:100/0 31:0/100", before)
+        ' the penalty pair of a second-kind contract: the dialog's account debited, the customer credited
+        Assert.Equal("11:20/0 13:0/20 13:100/0 31:0/100", entries())
+        Assert.Equal(1.0, Val(Rows(CompanyPath, "SELECT [SSend] FROM [Stock_L] WHERE [UUID] = @p0", uuid).Rows(0)(0).ToString()))
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuI13 → the template's goods-received type (سند إدخال / Goods Received, the goods account 14, stores moved by
     ' themselves) → its list (FrmSAA13/FrmSAE13) → New → the card (FrmSNA13/FrmVELLANO13): the cash box 11, 5 of an
     ' item at 6 into the type's store → one Stock_F note of 30 (34.5 with the type's VAT of 15%) with its Stock_G line

@@ -230,7 +230,7 @@ Public Class AccountJobsTests
                                t.Stop() : t.Dispose()
                                Dim d = shown.GetType().GetField("owner", fl).GetValue(shown)
                                CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = file
-                               CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
+                               FolderListed(d) : CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
                            End Sub
         t.Start()
     End Sub

@@ -155,7 +155,7 @@ Public Class AttendanceImportTests
                       If f IsNot field("form") Then Exit Sub
                       AnyForm = Nothing
                       CType(field("fileNameComboBox"), ComboBox).Text = file
-                      CType(field("openSaveButton"), Button).PerformClick()
+                      FolderListed(d) : CType(field("openSaveButton"), Button).PerformClick()
                       KeepFileDialog()
                   End Sub
     End Sub

@@ -86,7 +86,7 @@ Public Class FilesConstantsJobsTests
                                    t.Stop() : t.Dispose()
                                    CType(GetType(FileDialog).GetField("fileTypeComboBox", fl).GetValue(d), ComboBox).SelectedIndex = 0
                                    CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = file
-                                   CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
+                                   FolderListed(d) : CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
                                    Exit For
                                Next
                            End Sub

@@ -158,7 +158,7 @@ Public Class JetStandInTests
                       Const fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                       Dim d = Main.SaveFileDialog1
                       CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = file
-                      CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
+                      FolderListed(d) : CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
                   End Sub
     End Sub
 

@@ -246,7 +246,7 @@ Public Class PosReportJobsTests
                                End If
                                If k = 0 Then CType(GetType(FileDialog).GetField("fileTypeComboBox", fl).GetValue(d), ComboBox).SelectedIndex = 0
                                CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(d), ComboBox).Text = steps(Math.Min(k, 1))
-                               CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
+                               FolderListed(d) : CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(d), Button).PerformClick()
                                k = Math.Min(k + 1, 2)
                            End Sub
         t.Start()

@@ -142,6 +142,17 @@ Public Module Session
         Return cond()
     End Function
 
+    ' Mono's file dialog lists its folder on threads of its own, and one that ends after the dialog is gone stops the
+    ' whole run: a dialog is answered once its folder is listed.
+    Public Sub FolderListed(d As FileDialog)
+        Const fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim view = GetType(FileDialog).GetField("mwfFileView", fl).GetValue(d)
+        For Each vfs In {GetType(FileDialog).GetField("vfs", fl).GetValue(d), view.GetType().GetField("vfs", fl).GetValue(view)}
+            If vfs Is Nothing Then Continue For
+            CType(vfs.GetType().GetField("worker", fl).GetValue(vfs), Threading.Thread)?.Join(30000)
+        Next
+    End Sub
+
     ' Closes every form but FrmMain that is still open (screens shown modeless).
     Public Sub CloseScreens()
         For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToList()

@@ -127,7 +127,7 @@ Public Class SlipsTests
                       AnyForm = Nothing
                       CType(field("fileTypeComboBox"), ComboBox).SelectedIndex = filterIndex - 1
                       CType(field("fileNameComboBox"), ComboBox).Text = file
-                      CType(field("openSaveButton"), Button).PerformClick()
+                      FolderListed(d) : CType(field("openSaveButton"), Button).PerformClick()
                       ' the dialog's own form serves the whole run: kept from the disposal of closed screens
                       Seen.Remove(f)
                   End Sub

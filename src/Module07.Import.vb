@@ -14,7 +14,8 @@ Partial Module Module07
     ''' every Import_ routine, which picks its rows by it. Checks(6) to Checks(9) choose the parts,
     ''' as Export_To_AlMotawar does: accounts, cost centres, currencies and salesmen; groups,
     ''' warehouses and items; contracts and invoices; documents and vouchers. A whole file also
-    ''' brings the settings lists, the staff, the daily work and the phone book.
+    ''' brings the settings lists (with the visits), the staff, the daily work and the phone book; the
+    ''' seller app brings its visits with Import_ACC_C.
     ''' </summary>
     Public Sub Import_From_AlMotawar(ByVal Oky As Byte)
         Synchroniztion_Now = True
@@ -53,6 +54,9 @@ Partial Module Module07
             Import_DailyWorking(Oky)
             Import_Wages(Oky)
             Import_Telephone(Oky)
+        End If
+        If Oky = 3 Then
+            Import_ACC_C()
         End If
 
         FrmMain.Bar1.Visible = False

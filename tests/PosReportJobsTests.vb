@@ -202,6 +202,8 @@ Public Class PosReportJobsTests
         IO.File.Delete(other)
         Dim card = If(language = 0, "FrmSNA20", "FrmVELLANO20"), net = ""
         DialogActions(card) = Sub(f)
+                                  ' the card fills its figures after it is shown (slower on a cold start)
+                                  WaitFor(Function() Val(CStr(Ctl(f, "SolNet").Text)) <> 0, 30)
                                   net = CStr(Ctl(f, "SolNet").Text)
                                   f.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, True)
                                   f.Close()
@@ -217,7 +219,7 @@ Public Class PosReportJobsTests
                                                      If g.RowCount > 0 Then
                                                          g.CurrentCell = g(1, 0)
                                                          g.GetType().GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(1, 0)})
-                                                         WaitFor(Function() net <> "", 10)
+                                                         WaitFor(Function() net <> "", 40)
                                                      End If
                                                      f.Close()
                                                  End Sub

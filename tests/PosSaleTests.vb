@@ -96,6 +96,57 @@ Public Class PosSaleTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuI20 → the new file's own POS type (نقطة بيع / Point of Sale: the chart's sales 31, cash box 11, VAT 22)
+    ' → the POS card: an item at 4 sold to the chart's customers account (MenuC1's cash customer) and paid in cash →
+    ' the pay screen lists the chart's cash box, the sale's entry is balanced and debits the box 4.6.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub TemplateTypeDebitsTheChartsCashBox(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "96" & language & "01"
+        NewGroup("96" & language, "H7 Snacks " & language)
+        NewItem(code, "H7 Crisps " & language, "H7 Snacks " & language, 4)
+        Dim item = Main.MenuI20.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = If(language = 0, "نقطة بيع", "Point of Sale"))
+        Assert.True(item IsNot Nothing, "MenuI20 lists no template type; " & Report())
+        ' the chart's customers account as the cash customer (MenuC1)
+        DialogActions("FrmCN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "Code10").Text = "13"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuC1)
+        Dim before = Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = '11'").Rows(0)(0).ToString())
+        Messages.Clear()
+        Dim card = If(language = 0, "FrmSNA20", "FrmVELLANO20")
+        DialogActions("FrmSA" & Lang() & "20") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(card) = Sub(f)
+                                  Dim t As New System.Windows.Forms.Timer With {.Interval = 1500}
+                                  AddHandler t.Tick, Sub()
+                                                         t.Stop() : t.Dispose()
+                                                         PayCash(f, {code})
+                                                     End Sub
+                                  t.Start()
+                              End Sub
+        Click(item)
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = card AndAlso f.Visible), 30)
+        CloseScreens()
+        Dim sale = Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = @p0)", code)
+        Assert.True(sale.Rows.Count = 1, sale.Rows.Count & " sales; " & Report())
+        Dim lines = Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0", sale.Rows(0)(0).ToString())
+        Dim dump = String.Join("; ", lines.Rows.Cast(Of DataRow).Select(Function(r) r("Code").ToString() & " " & r("Maden").ToString() & "/" & r("Daen").ToString()))
+        Dim side = Function(c As String, col As String) lines.Rows.Cast(Of DataRow).Where(Function(r) r("Code").ToString() = c).Sum(Function(r) Val(r(col).ToString()))
+        Assert.True(side("11", "Maden") = 4.6 AndAlso side("31", "Daen") = 4 AndAlso side("22", "Daen") = 0.6, "lines " & dump & "; " & Report())
+        Assert.Equal(lines.Rows.Cast(Of DataRow).Sum(Function(r) Val(r("Maden").ToString())), lines.Rows.Cast(Of DataRow).Sum(Function(r) Val(r("Daen").ToString())), 2)
+        Assert.Equal(before + 4.6, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = '11'").Rows(0)(0).ToString()), 2)
+        Assert.Empty(Errors)
+    End Sub
+
     ' The POS card: the items by code (Option2), then paid in cash (CmdPCash → FrmSMA03, the full amount).
     Private Sub PayCash(f As Form, codes() As String)
         Ctl(f, "Option2").Checked = True

@@ -169,4 +169,60 @@ Public Class VoucherJobsTests
         Assert.Equal(40.0, Val(head.Rows(0)("Daen").ToString()))
         Assert.Empty(Errors)
     End Sub
+
+    ' MenuQ5 → the new file's own cheque type (مستند مالي / Financial Document, its cheques kept on 13) → its list
+    ' (FrmQAA5/FrmQAE5) → New → the cheque card (FrmQNA5/FrmQNE5): 500 from a customer, saved as the type has it
+    ' (posted) → the list's "move" (P12) → FrmQNA4/FrmQNE4: the new file's own movement type (حم / FM) to the bank
+    ' 12 → the cheque shows collected at the bank, and both vouchers posted: the customer credited, 13 debited and
+    ' credited, the bank debited 500.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub TemplateChequeMovedToBankIsCollected(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim cust = "94" & language & "1"
+        NewAccount("94" & language, "H14 Papers " & language)
+        NewAccount(cust, "H14 Customer " & cust, "94" & language)
+        Dim item = Main.MenuQ5.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = If(language = 0, "مستند مالي", "Financial Document"))
+        Assert.True(item IsNot Nothing, "MenuQ5 lists no template type; " & Report())
+        Dim bank0 = Val(Balance("12")("Maden").ToString()), held0 = Balance("13")
+        Messages.Clear()
+        DialogActions("FrmQA" & Lang() & "5") = Sub(f)
+                                                    DialogActions("FrmQN" & Lang() & "5") = Sub(c)
+                                                                                                Ctl(c, "Code1").Text = cust
+                                                                                                Ctl(c, "Amount").Text = "500"
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                Ctl(c, "CmdExit").PerformClick()
+                                                                                                If c.Visible Then c.Close()
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    Pump(300)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) x.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue).Contains("H14 Customer " & cust)))
+                                                    If r IsNot Nothing Then
+                                                        g.CurrentCell = r.Cells(1) : g.ClearSelection() : r.Selected = True
+                                                        DialogActions("FrmQN" & Lang() & "4") = Sub(m)
+                                                                                                    Dim t As ComboBox = Ctl(m, "NoInv1")
+                                                                                                    t.SelectedIndex = t.Items.IndexOf(If(language = 0, "حم", "FM"))
+                                                                                                    Ctl(m, "Code3").Text = "12"
+                                                                                                    Ctl(m, "BtnOK").PerformClick()
+                                                                                                    If m.Visible Then m.Close()
+                                                                                                End Sub
+                                                        Ctl(f, "P12").PerformClick()
+                                                    End If
+                                                    f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Dim k = Rows(CompanyPath, "SELECT [SolPay], [NumCode3], [Code3] FROM [ACC_K] WHERE [Code1] = @p0", cust)
+        Assert.True(k.Rows.Count = 1, k.Rows.Count & " cheques; " & Report())
+        ' collected: paid in full (status 0), at the bank
+        Assert.Equal("500|0|12", String.Join("|", Val(k.Rows(0)("SolPay").ToString()), Val(k.Rows(0)("NumCode3").ToString()), k.Rows(0)("Code3")))
+        Assert.Equal(500.0, Val(Balance(cust)("Daen").ToString()))
+        Dim held = Balance("13")
+        Assert.Equal({500.0, 500.0}, {Val(held("Maden").ToString()) - Val(held0("Maden").ToString()), Val(held("Daen").ToString()) - Val(held0("Daen").ToString())})
+        Assert.Equal(bank0 + 500, Val(Balance("12")("Maden").ToString()))
+        Assert.Empty(Errors)
+    End Sub
 End Class

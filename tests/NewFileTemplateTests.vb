@@ -113,7 +113,7 @@ Public Class NewFileTemplateTests
             Dim form = "FrmBAA" & m.Name.Substring(5)
             DialogActions(form) = Sub(f)
                                       Dim g As DataGridView = Ctl(f, "DG")
-                                      shown(m.Name) = g.RowCount & " rows, " & CType(Ctl(f, "SSumOut"), ToolStripItem).Text
+                                      shown(m.Name) = g.RowCount & " rows, " & String.Join(", ", If(m Is Main.MenuB61, {"SSumOut"}, {"SSumOut", "SSumCost", "SSolRet", "PSolRet"}).Select(Function(n) CType(Ctl(f, n), ToolStripItem).Text))
                                       f.Close()
                                   End Sub
             Click(m)
@@ -123,7 +123,7 @@ Public Class NewFileTemplateTests
         Dim seen = String.Join("; ", shown.Select(Function(k) k.Key & " " & k.Value))
         ' B61 lists sales by salesman (none here); the others list the sale, their sales total in the format
         For Each m In {"MenuB63", "MenuB64", "MenuB65", "MenuB66"}
-            Assert.True(shown.ContainsKey(m) AndAlso Text.RegularExpressions.Regex.IsMatch(shown(m), "^[1-9]\d* rows, .* : [\d,]+\.\d\d$"), seen)
+            Assert.True(shown.ContainsKey(m) AndAlso Text.RegularExpressions.Regex.IsMatch(shown(m), "^[1-9]\d* rows, .* : 18\.00, .* : 14\.00, .* : 4\.00, .* : 28\.57 %$"), seen)
         Next
         Assert.Empty(Errors)
     End Sub

@@ -86,8 +86,8 @@ Public Class NewFileTemplateTests
 
     ' MenuB61, MenuB63 to MenuB66 (FrmBAA61, FrmBAA63-66), the sales totals, after a purchase and a sale of the
     ' template's types, with the number format the template gives (Replace_Format takes it out of the totals
-    ' query; a blank one cut the query's end off): each screen shows its rows, and its sales total in the format,
-    ' with no error.
+    ' query; a blank one cut the query's end off): each screen shows its rows, and its sales, cost and profit totals
+    ' in the format (2 sold at 9 that cost 7: 18, 14, 4, profit 28.57 % of the cost), with no error.
     <Fact>
     Public Sub TotalsScreensWorkOnANewFile()
         SignedIn()
@@ -121,7 +121,7 @@ Public Class NewFileTemplateTests
             Assert.True(Messages.Count = 0 AndAlso Errors.Count = e0, m.Name & ": " & Report())
         Next
         Dim seen = String.Join("; ", shown.Select(Function(k) k.Key & " " & k.Value))
-        ' B61 lists sales by salesman (none here); the others list the sale, their sales total in the format
+        ' B61 lists sales by salesman (none here); the others list the sale, their sales, cost and profit in the format
         For Each m In {"MenuB63", "MenuB64", "MenuB65", "MenuB66"}
             Assert.True(shown.ContainsKey(m) AndAlso Text.RegularExpressions.Regex.IsMatch(shown(m), "^[1-9]\d* rows, .* : 18\.00, .* : 14\.00, .* : 4\.00, .* : 28\.57 %$"), seen)
         Next

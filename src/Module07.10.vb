@@ -72,6 +72,11 @@ Partial Module Module07
                 If Names(K).EndsWith("_UUID") Or ((S = "Stock_D" Or S = "Stock_J") And Names(K) = "NumInv") Then Vals(K) = UUID : Exit For
             Next
         End If
+        ' An ACC_T row (a settings row the open file holds too) is keyed by T_UUID, NumK, Num and Amount: the open
+        ' file's row of that key is written over, and only a row of a new key is added.
+        If S = "ACC_T" Then
+            If Memory_Execute("Update [ACC_T] Set [NumDoc] = " & Memory_Mark(0) & ", [Note] = " & Memory_Mark(1) & " Where [T_UUID] = " & Memory_Mark(2) & " And [NumK] = " & Memory_Mark(3) & " And [Num] = " & Memory_Mark(4) & " And [Amount] = " & Memory_Mark(5), New List(Of Object)({Vals(3), Vals(5), Vals(0), Vals(2), Vals(1), Vals(4)})) > 0 Then Exit Sub
+        End If
         Dim Marks As String = ""
         SQL = ""
         For I As Integer = 0 To Names.Count - 1
@@ -122,14 +127,14 @@ Partial Module Module07
         End If
     End Function
 
-    Private Sub Memory_Execute(ByVal SQL As String, ByVal Vals As List(Of Object))
+    Private Function Memory_Execute(ByVal SQL As String, ByVal Vals As List(Of Object)) As Integer
         If DatabaseType = 1 Then
             Using C As New OleDbCommand(SQL, AccessConnection)
                 C.CommandTimeout = 1000
                 For I As Integer = 0 To Vals.Count - 1
                     C.Parameters.AddWithValue("?", If(Vals(I), DBNull.Value))
                 Next
-                C.ExecuteNonQuery()
+                Return C.ExecuteNonQuery()
             End Using
         Else
             Using C As New SqlCommand(SQL, GSQLConnection)
@@ -137,10 +142,10 @@ Partial Module Module07
                 For I As Integer = 0 To Vals.Count - 1
                     C.Parameters.AddWithValue("@P" & I, If(Vals(I), DBNull.Value))
                 Next
-                C.ExecuteNonQuery()
+                Return C.ExecuteNonQuery()
             End Using
         End If
-    End Sub
+    End Function
     ' The posting steps of Synchronize (UpDate_ACC_AB, UpDate_Stock_AB) on this module's arrays: the
     ' journal line in ACC_E and the invoice line in Stock_G, for the document UUID.
     Private Sub UpDate_ACC_AB(ByVal UUID As String)

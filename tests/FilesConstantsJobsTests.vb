@@ -333,7 +333,8 @@ Public Class FilesConstantsJobsTests
     End Sub
     ' MenuF7 (FrmImpA2/FrmImpE2), its first tab: another company file (a copy of this one with a new main account)
     ' chosen in the file dialog and imported with "synchronise" (nothing emptied first) → its account group
-    ' appears in this company file, once, with its name; the file's other rows are not doubled.
+    ' appears in this company file, once, with its name; the file's other rows, its document types' settings (ACC_T) too,
+    ' are not doubled.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -346,6 +347,7 @@ Public Class FilesConstantsJobsTests
         IO.File.Copy(CompanyPath, other, True)
         Rows(other, "INSERT INTO [ACC_A] ([UUID], [Code], [Name], [Money], [Tools], [LastDate]) VALUES (@p0, @p1, @p2, 'X', 0, @p3)", "H8U" & code, code, name, Now.ToString("yyyy-MM-dd"))
         Dim accounts = Rows(CompanyPath, "SELECT [Code] FROM [ACC_A]").Rows.Count
+        Dim settings = Rows(CompanyPath, "SELECT [Num] FROM [ACC_T] WHERE [T_UUID] = '0'").Rows.Count
         Dim synchronise = False
         AnswerFileDialogs(other)
         DialogActions("FrmImp" & Lang() & "2") = Sub(f)
@@ -365,6 +367,7 @@ Public Class FilesConstantsJobsTests
         Assert.True(got.Rows.Count = 1, got.Rows.Count & " rows of the imported group; " & Report())
         Assert.Equal(name, CStr(got.Rows(0)(0)))
         Assert.Equal(accounts + 1, Rows(CompanyPath, "SELECT [Code] FROM [ACC_A]").Rows.Count)
+        Assert.Equal(settings, Rows(CompanyPath, "SELECT [Num] FROM [ACC_T] WHERE [T_UUID] = '0'").Rows.Count)
         Assert.Contains(ACCOUNT.MdlConnection.LMessage(202), Messages)
         Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
         Assert.Empty(Errors)

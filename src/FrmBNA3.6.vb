@@ -66,13 +66,13 @@ Partial Public Class FrmBNA3
         ' NumInv stores the Stock_F record number NumRec, and the Stock_F NumRec stores the
         ' voucher record NumQ. This links the two headers, which share the same UUID.
         DataUpDate("ACC_D", "[NumRec] = " & "'" & NumInv.Text.Trim.Replace("'", "''") & "'" & ", [Date] = " & "'" & Format(SDate.Value, S_Date) & "'" & _
-                   ", [NumB] = " & ACC_D_NumB & ", [Code] = " & 19 & ", [NoInvE] = " & "'" & OperationType2(13) & "'" & ", [NumInv] = " & NumRec & ", [SSendE] = " & "'" & "'" & _
+                   ", [NumB] = " & ACC_D_NumB & ", [Code] = " & 19 & ", [NoInv] = '" & Replace(NoInv, "'", "''") & "', [NoInvE] = " & "'" & OperationType2(13) & "'" & ", [NumInv] = " & NumRec & ", [SSendE] = " & "'" & "'" & _
                    ", [Maden] = " & Val(Maden.Text) & ", [Daen] = " & Val(Daen.Text) & ", [Betwen] = " & Val(Betwen.Text) & ", [Money] = " & "'" & SMoney.Text.Replace("'", "''") & "'" & _
                    ", [SolM] = " & Val(SolM.Text) & ", [NameD] = " & "'" & TPayE.Text.Trim.Replace("'", "''") & "'" & ", [Note] = " & "'" & Note.Text.Trim.Replace("'", "''") & "'" & _
                    ", [SP] = " & Change_To_String(SP.Checked) & ", [Send] = " & Change_To_String(RMoney10.Checked) & _
                    ", [UserName] = " & "'" & Users_UserName & "'" & ", [LastDate] = " & "'" & Format(Now.Date, S_Date) & "'", " Where [UUID] = " & "'" & UUID & "'", NumInv.Text, NoInv, 0, False)
         DataUpDate("Stock_F", "[NumInv] = " & "'" & NumInv.Text.Trim.Replace("'", "''") & "'" & ", [Date] = " & "'" & Format(SDate.Value, S_Date) & "'" & _
-                   ", [NumB] = " & NumB & ", [NumRec] = " & NumQ & ", [SSendE] = " & "'" & "'" & ", [CodeInv] = " & CodeInv & ", [NoInvE] = " & "'" & OperationType2(13) & "'" & _
+                   ", [NumB] = " & NumB & ", [NumRec] = " & NumQ & ", [SSendE] = " & "'" & "'" & ", [CodeInv] = " & CodeInv & ", [NoInv] = '" & Replace(NoInv, "'", "''") & "', [NoInvE] = " & "'" & OperationType2(13) & "'" & _
                    ", [Total] = " & Val(Total.Text) & ", [SolNet] = " & Val(Total.Text) & ", [Money] = " & "'" & SMoney.Text.Replace("'", "''") & "'" & ", [RMoney] = " & "'" & RMoney1 & "'" & _
                    ", [SolM] = " & Val(SolM.Text) & ", [Code] = " & "'" & SCode.Text.Trim.Replace("'", "''") & "'" & _
                     ", [Name] = " & "'" & SName.Text.Trim.Replace("'", "''") & "'" & ", [TSale] = " & "'" & TSale.Text.Trim.Replace("'", "''") & "'" & ", [TPayE] = " & "'" & TPayE.Text.Trim.Replace("'", "''") & "'" & ", [Note] = " & "'" & Note.Text.Trim.Replace("'", "''") & "'" & ", [Audit] = " & Change_To_String(Audit.Checked) & ", [SP] = " & Change_To_String(SP.Checked) & _

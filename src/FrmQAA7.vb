@@ -810,7 +810,7 @@ Public Class FrmQAA7
         History_Check(36, SNumRec, MdlConnection.OperationType1(0), Maden & " " & SMoney.Text)
 
         ' إضافة سجلات فارغة في صندوق القيود
-        NumRec = Add_Empty_Rec(12, "ACC_D", 0, SNumRec, NoInv, UUID)
+        UUID = "" : NumRec = Add_Empty_Rec(12, "ACC_D", 0, SNumRec, NoInv, UUID)
 
         ' يجب أن يكون مدين
         Maden = 0

@@ -382,7 +382,7 @@ Public Class FrmQAE7
             History_Check(36, SNumRec, OperationType2(0), Maden & " " & SMoney.Text)
             ' The header record is created empty first so its UUID exists for the entries. Its
             ' totals are filled in only after every entry is written.
-            NumRec = Add_Empty_Rec(12, "ACC_D", 0, SNumRec, NoInv, UUID)
+            UUID = "" : NumRec = Add_Empty_Rec(12, "ACC_D", 0, SNumRec, NoInv, UUID)
             '-------------------------------------------------------------------------
             Maden = 0
             Daen = 0

@@ -142,6 +142,7 @@ Partial Public Class FrmSNA30
             TabControl1.TabPages.RemoveByKey("TabPage1")
             TabControl1.TabPages.RemoveByKey("TabPage2")
             TabControl1.TabPages.RemoveByKey("TabPage3")
+            TabPage4.Show()
             SCode.Enabled = False
             SName.Enabled = False
             CmdExp1.Visible = False

@@ -132,7 +132,7 @@ Public Class ClassPrinterE
 
                         ' Reassigned for each column, so the height measured for the last selected
                         ' column (plus 11) is the one used.
-                        HeaderHeight = e.Graphics.MeasureString(dgv.Columns(i).HeaderText, HeaderFont(dgv.Columns(i)), ColWidth).Height() + 11
+                        HeaderHeight = e.Graphics.MeasureString(dgv.Columns(i).HeaderText, ColumnHeaderFont(dgv.Columns(i)), ColWidth).Height() + 11
                         ColumnLefts.Add(Left)
                         ColumnWidths.Add(ColWidth)
                         ColumnTypes.Add(dgv.Columns(i).GetType)
@@ -186,7 +186,7 @@ Public Class ClassPrinterE
                             e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.LightGray), New Rectangle(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight))
                             e.Graphics.DrawRectangle(Pens.Black, New Rectangle(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight))
                             StrFormat.Alignment = StringAlignment.Center
-                            e.Graphics.DrawString(dgv.Columns(i).HeaderText, HeaderFont(dgv.Columns(i)), New SolidBrush(HeaderColor(dgv.Columns(i))), New RectangleF(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight), StrFormat)
+                            e.Graphics.DrawString(dgv.Columns(i).HeaderText, ColumnHeaderFont(dgv.Columns(i)), New SolidBrush(ColumnHeaderColor(dgv.Columns(i))), New RectangleF(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight), StrFormat)
                             ColIndex += 1
                             Exit For
                         End If
@@ -262,13 +262,13 @@ Public Class ClassPrinterE
 
     ''' <summary>The column's header font and colour; where the column's style leaves them unset (as Mono's
     ''' grid does), the grid's header style, else the grid's font and black.</summary>
-    Private Shared Function HeaderFont(ByVal Col As DataGridViewColumn) As Font
+    Private Shared Function ColumnHeaderFont(ByVal Col As DataGridViewColumn) As Font
         If Col.InheritedStyle.Font IsNot Nothing Then Return Col.InheritedStyle.Font
         If dgv.ColumnHeadersDefaultCellStyle.Font IsNot Nothing Then Return dgv.ColumnHeadersDefaultCellStyle.Font
         Return dgv.Font
     End Function
 
-    Private Shared Function HeaderColor(ByVal Col As DataGridViewColumn) As Color
+    Private Shared Function ColumnHeaderColor(ByVal Col As DataGridViewColumn) As Color
         If Not Col.InheritedStyle.ForeColor.IsEmpty Then Return Col.InheritedStyle.ForeColor
         If Not dgv.ColumnHeadersDefaultCellStyle.ForeColor.IsEmpty Then Return dgv.ColumnHeadersDefaultCellStyle.ForeColor
         Return Color.Black

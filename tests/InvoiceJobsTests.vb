@@ -77,12 +77,12 @@ Public Class InvoiceJobsTests
         Return item
     End Function
 
-    ' A cell of a card's item grid typed into as a user does: F2 opens the editor (Text1), Enter writes it back.
+    ' A cell of a card's item grid typed into as a user does: F2 opens the editor (Text1 for DG1), Enter writes it back.
     Private Sub Cell(card As Form, col As Integer, row As Integer, value As String, Optional grid As String = "DG1")
         Dim g As DataGridView = Ctl(card, grid)
         g.CurrentCell = g(col, row)
         Key(g, Keys.F2)
-        Dim t As TextBox = Ctl(card, "Text1")
+        Dim t As TextBox = Ctl(card, "Text" & grid.Substring(2))
         t.Text = value
         Key(t, Keys.Enter)
     End Sub
@@ -355,6 +355,50 @@ Public Class InvoiceJobsTests
         Click(Main.MenuZ90)
         CloseScreens()
         Assert.True(line() = b & "|H9 Item " & b & "|4", "after MenuZ90: '" & line() & "'; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' A stock-count type (MenuZ504, kind 18) → MenuI30 → its list (FrmSAA30/FrmSAE30) → New → the count card
+    ' (FrmSNA30/FrmVELLANO30), its one page (DG3): 5 of an item at 8, posted → one Stock_F row of 40 with its line,
+    ' and the item's stock in by 5.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub StockCountCardMovesStock(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & (language + 6), item = grp & "1", sc = "H9K" & language
+        NewGroup(grp, "H9 Group " & grp)
+        NewItem(item, "H9 Item " & item, "H9 Group " & grp, 8)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Dim entry = NewType(Main.MenuZ504, "504", 2, sc, "H9 Count " & language, Main.MenuI30)
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "30") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        AnyForm = Sub(f)
+                      If f.Name = "FrmSNA30" OrElse f.Name = "FrmVELLANO30" Then
+                          Cell(f, 2, 0, item, "DG3")
+                          Cell(f, 8, 0, "5", "DG3")
+                          Cell(f, 10, 0, "8", "DG3")
+                          Ctl(f, "Send").Checked = True
+                          Ctl(f, "CmdSave").PerformClick()
+                          Ctl(f, "CmdExit").PerformClick()
+                          If f.Visible Then f.Close()
+                      End If
+                  End Sub
+        Click(entry)
+        AnyForm = Nothing
+        CloseScreens()
+        Dim head = Rows(CompanyPath, "SELECT [UUID], [Total] FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Assert.True(head.Rows.Count = 1, head.Rows.Count & " counts; " & Report())
+        Dim line = Rows(CompanyPath, "SELECT [Code], [Qty], [UPrice] FROM [Stock_G] WHERE [G_UUID] = @p0 ORDER BY [Num]", head.Rows(0)("UUID").ToString())
+        Assert.True(line.Rows.Count > 0, "the count saved no line; " & Report())
+        Assert.Equal(item & "|5|8", String.Join("|", line.Rows(0).ItemArray.Select(Function(v) v.ToString())))
+        Assert.Equal(40.0, Val(head.Rows(0)("Total").ToString()))
+        Dim stock = Rows(CompanyPath, "SELECT [NumIn1], [NumOut1], [NumNow1] FROM [Stock_A] WHERE [Code] = @p0", item).Rows(0)
+        Assert.Equal("5|0|5", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
         Assert.Empty(Errors)
     End Sub
 End Class

@@ -125,7 +125,7 @@ Public Class VoucherJobsTests
 
     ' A journal leaves 100 on a debit account; MenuQ7 (FrmQAA7/FrmQAE7) lists it with its balance: 40 typed as its
     ' adjustment against an offset account → 60 shown as its new balance; saved → a voucher of 40 from the account
-    ' to the offset account.
+    ' to the offset account; a second adjustment in the same session (the credit account by 30) makes its own.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -150,6 +150,11 @@ Public Class VoucherJobsTests
                                                         TypeCell(f, 6, r.Index, "40")
                                                         newBalance = CStr(r.Cells(11).Value)
                                                         Ctl(f, "CmdSave").PerformClick()
+                                                        ' a second adjustment in the same session: the credit account by 30
+                                                        r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(1).Value) = cr)
+                                                        TypeCell(f, 7, r.Index, off)
+                                                        TypeCell(f, 6, r.Index, "30")
+                                                        Ctl(f, "CmdSave").PerformClick()
                                                     End If
                                                     f.Close()
                                                 End Sub
@@ -167,6 +172,10 @@ Public Class VoucherJobsTests
         Dim head = Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_D] WHERE [UUID] = @p0", line(dr)("E_UUID").ToString())
         Assert.Equal(40.0, Val(head.Rows(0)("Maden").ToString()))
         Assert.Equal(40.0, Val(head.Rows(0)("Daen").ToString()))
+        ' two vouchers, numbered apart, each with its own two lines
+        Dim vouchers = Rows(CompanyPath, "SELECT [E_UUID], COUNT(*) AS [N] FROM [ACC_E] WHERE [E_UUID] IN (SELECT [E_UUID] FROM [ACC_E] WHERE [Code] = @p0) GROUP BY [E_UUID]", off)
+        Assert.Equal("2|2", String.Join("|", vouchers.Rows.Cast(Of DataRow).Select(Function(x) x("N").ToString())))
+        Assert.Equal(2, Rows(CompanyPath, "SELECT DISTINCT [NumB] FROM [ACC_D] WHERE [UUID] IN (SELECT [E_UUID] FROM [ACC_E] WHERE [Code] = @p0)", off).Rows.Count)
         Assert.Empty(Errors)
     End Sub
 End Class

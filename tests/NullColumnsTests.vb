@@ -175,6 +175,33 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' In Arabic, an opening-stock card saved (MenuB3, as above) → MenuB41 (FrmBAA41), the kinds ticked as it opens:
+    ' the document's opening line, 7 in (the document kept its kind, NoInv).
+    <Fact>
+    Public Sub OpeningQuantitiesShowInTheMovements()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewAccount("92", "H1 Funds B")
+        NewAccount("921", "H1 Stock B", "92")
+        NewAccount("922", "H1 Capital B", "92")
+        NewGroup("92", "H1 Group B")
+        NewItem("92B01", "H1 Opening", "H1 Group B")
+        OpeningStock({"92B01"}, {7}, {2}, "921", "922")
+        Dim moved As String = Nothing
+        DialogActions("FrmBAA41") = Sub(f)
+                                        Try
+                                            Dim g As DataGridView = Ctl(f, "DG")
+                                            moved = String.Join(";", g.Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells("G_Code").Value & "") = "92B01").Select(Function(r) Val(r.Cells("QtyIn").Value & "").ToString()))
+                                        Finally
+                                            f.Close()
+                                        End Try
+                                    End Sub
+        Click(Main.MenuB41)
+        CloseScreens()
+        Assert.True(moved = "7", "MenuB41 shows '" & moved & "'; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuI12 (a purchase-invoice type "91P" made in the style manager) → its list (FrmSAA12) → New → the invoice
     ' card (FrmSNA12): the items with their quantities and prices from the supplier 931, its journal against the
     ' purchases account 932, posted and saved. The style manager's New keeps the settings of the type it shows

@@ -29,7 +29,7 @@ Public Class OutsideServicesTests
         NewAccount(code, name)
         Messages.Clear()
         Dim folder = PdfFolder(), since = DateTime.Now.AddSeconds(-1)
-        Dim pages = -1, listed = False
+        Dim pages = -1, listed = False, headed = False
         Dim preview As Action(Of Form) =
             Sub(f)
                 If Not TypeOf f Is PrintPreviewDialog Then Exit Sub
@@ -37,6 +37,9 @@ Public Class OutsideServicesTests
                 WaitFor(Function() control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control) IsNot Nothing, 10)
                 Dim infos = CType(control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control), Drawing.Printing.PreviewPageInfo())
                 pages = If(infos Is Nothing, 0, infos.Length)
+                ' the grid's header row: its light grey cells on the first page
+                Dim img = TryCast(infos?.FirstOrDefault()?.Image, Drawing.Bitmap)
+                headed = img IsNot Nothing AndAlso Enumerable.Range(0, img.Height \ 2).Any(Function(y) Enumerable.Range(0, img.Width).Any(Function(x) img.GetPixel(x, y).ToArgb() = Drawing.Color.LightGray.ToArgb()))
                 ' the grid printed: the list's, with the new account
                 Dim list = Application.OpenForms.Cast(Of Form).First(Function(x) x.Name = "FrmAA" & Lang() & "01")
                 listed = CType(Ctl(list, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(1).Value) = code)
@@ -62,6 +65,7 @@ Public Class OutsideServicesTests
         AnyForm = Nothing
         Assert.True(pages > 0, "the preview showed no page; " & Report())
         Assert.True(listed, "the list printed holds no " & code)
+        Assert.True(headed, "the page printed has no header row")
         Dim printed As String = Nothing
         WaitFor(Function()
                     printed = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= since).OrderBy(Function(p) IO.File.GetLastWriteTime(p)).LastOrDefault(), Nothing)

@@ -37,9 +37,9 @@ Public Class OutsideServicesTests
                 WaitFor(Function() control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control) IsNot Nothing, 10)
                 Dim infos = CType(control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control), Drawing.Printing.PreviewPageInfo())
                 pages = If(infos Is Nothing, 0, infos.Length)
-                ' the grid's header row: its light grey cells on the first page
+                ' the grid's header row: a line of light grey cells across the first page
                 Dim img = TryCast(infos?.FirstOrDefault()?.Image, Drawing.Bitmap)
-                headed = img IsNot Nothing AndAlso Enumerable.Range(0, img.Height \ 2).Any(Function(y) Enumerable.Range(0, img.Width).Any(Function(x) img.GetPixel(x, y).ToArgb() = Drawing.Color.LightGray.ToArgb()))
+                headed = img IsNot Nothing AndAlso Enumerable.Range(0, img.Height \ 2).Any(Function(y) Enumerable.Range(0, img.Width).Count(Function(x) img.GetPixel(x, y).ToArgb() = Drawing.Color.LightGray.ToArgb()) > img.Width \ 4)
                 ' the grid printed: the list's, with the new account
                 Dim list = Application.OpenForms.Cast(Of Form).First(Function(x) x.Name = "FrmAA" & Lang() & "01")
                 listed = CType(Ctl(list, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(1).Value) = code)

@@ -199,6 +199,16 @@ Public Class NullColumnsTests
         Click(Main.MenuB41)
         CloseScreens()
         Assert.True(moved = "7", "MenuB41 shows '" & moved & "'; " & Report())
+        ' MenuB3 again: its navigation finds the saved opening document by its kind and shows its line
+        Dim found As String = Nothing
+        DialogActions("FrmBNA3") = Sub(f)
+                                       Ctl(f, "MoveLast").PerformClick()
+                                       found = CStr(CType(Ctl(f, "DG1"), DataGridView).Rows(0).Cells(2).Value & "")
+                                       f.Close()
+                                   End Sub
+        Click(Main.MenuB3)
+        CloseScreens()
+        Assert.True(found = "92B01", "MenuB3 shows '" & found & "'; " & Report())
         Assert.Empty(Errors)
     End Sub
 

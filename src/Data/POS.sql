@@ -1041,6 +1041,10 @@ INSERT INTO [ACC_T] ([Number], [Num], [NumK], [NumDoc], [Amount], [Note])
   WITH RECURSIVE g(n, m) AS (VALUES (-7, 5), (-8, 5), (-9, 5), (-10, 5), (-11, 5), (-12, 5), (-13, 5), (-14, 5), (-15, 3), (-16, 3), (-17, 2), (-18, 2), (-19, 11), (-20, 11), (-21, 2), (-22, 2), (-23, 4), (-24, 4), (-25, 40), (-26, 40), (-27, 4), (-28, 4), (-29, 4), (-30, 4), (-31, 2), (-32, 2), (-33, 3), (-34, 3), (-35, 7), (-36, 7)),
     r(n, i, m) AS (SELECT n, 0, m FROM g UNION ALL SELECT n, i + 1, m FROM r WHERE i < m)
   SELECT n, i, 0, '', 0, 'L' || n || '.' || i FROM r;
+-- OperationType1/2(13), the kind an opening-quantity document is saved under (MenuB3), is the text that the code
+-- looks such documents up by ([NoInv] = 'أول المدة', [NoInvE] = 'Opening Inventory').
+UPDATE [ACC_T] SET [Note] = 'أول المدة' WHERE [Number] = -25 AND [Num] = 13;
+UPDATE [ACC_T] SET [Note] = 'Opening Inventory' WHERE [Number] = -26 AND [Num] = 13;
 
 INSERT INTO [ACC_T] ([Number], [Num], [NumK], [NumDoc], [Amount], [Note])
   WITH RECURSIVE r(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM r WHERE i < 62)

@@ -305,6 +305,15 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The list's first row as it shows it: each visible column's caption and value, and "DG1" with the work grids
+    ' in sight ("" when they are hidden and the list has room for its row).
+    Private Shared Function FirstRow(f As Form) As Dictionary(Of String, String)
+        Dim g As DataGridView = Ctl(f, "DG")
+        Dim d = g.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).GroupBy(Function(c) c.HeaderText).ToDictionary(Function(c) c.Key, Function(c) CStr(g(c.First().Index, 0).FormattedValue))
+        d("DG1") = If(Ctl(f, "DG1").Visible OrElse Ctl(f, "DG2").Visible OrElse g.Height < g.ColumnHeadersHeight + g.Rows(0).Height, "in sight", "")
+        Return d
+    End Function
+
     ' MenuQ5 (a received-cheque type made in the style manager) → its list (FrmQAA5) → New → the cheque card
     ' (FrmQNA5): a cheque from a customer into the cheque box, saved → the list's "move" (P12) → FrmQNA4: to the
     ' bank with a deposit type (MenuQ6's kind) → the cheque shows collected, nothing left; MenuQ4 lists the day's
@@ -328,7 +337,7 @@ Public Class NullColumnsTests
                                                                                               Ctl(f, "Note105").Text = "951"
                                                                                           End Sub)
         Messages.Clear()
-        Dim listed = 0
+        Dim listed = 0, before As Dictionary(Of String, String) = Nothing, lang0 = ACCOUNT.MdlConnection.xLang
         DialogActions("FrmQA" & Lang() & "5") = Sub(f)
                                                     DialogActions("FrmQN" & Lang() & "5") = Sub(c)
                                                                                                 ' from the customer into the cheque box
@@ -345,6 +354,7 @@ Public Class NullColumnsTests
                                                     Dim g As DataGridView = Ctl(f, "DG")
                                                     listed = g.RowCount
                                                     If g.RowCount > 0 Then
+                                                        before = FirstRow(f)
                                                         g.CurrentCell = g(1, 0) : g.Rows(0).Selected = True
                                                         DialogActions("FrmQN" & Lang() & "4") = Sub(m)
                                                                                                     ' the deposit type (the new file's own movement type is listed first)
@@ -367,6 +377,27 @@ Public Class NullColumnsTests
         Assert.Equal(500.0, CDbl(k.Rows(0)("SolPay")))
         Assert.Equal(0, CInt(k.Rows(0)("NumCode3")))
         Assert.Equal("953", k.Rows(0)("Code3").ToString())
+        ' the list (in this language, then in the other) shows the cheque's number, its paid and remaining amounts
+        ' under their captions and no UUID, clear of the work grids: 0 paid and 500 left before the move, then
+        ' 500 and 0
+        Dim kNum = Rows(CompanyPath, "SELECT [NumDoc], [NumRec1], [NumRec2] FROM [ACC_K] WHERE [NoInv] = '91K'").Rows(0)
+        Dim check = Sub(row As Dictionary(Of String, String), paid As Double)
+                        Dim cap = Function(a As String, e As String) row(If(ACCOUNT.MdlConnection.xLang = 0, a, e))
+                        Assert.True(row("DG1") = "" AndAlso cap("رقم الوثيقة", "Document No") = kNum("NumDoc").ToString(), String.Join(" | ", row))
+                        Assert.Equal({paid, 500 - paid}, {Val(cap("المدفوع", "Paid")), Val(cap("الباقي", "Remaining"))})
+                        Assert.DoesNotContain(kNum("NumRec1").ToString(), row.Values)
+                    End Sub
+        check(before, 0)
+        Click(Main.xLangMenu)
+        Dim after As Dictionary(Of String, String) = Nothing
+        DialogActions("FrmQA" & Lang() & "5") = Sub(f)
+                                                    after = FirstRow(f)
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuQ5.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "H1 Cheque"))
+        CloseScreens()
+        check(after, 500)
+        If ACCOUNT.MdlConnection.xLang <> lang0 Then Click(Main.xLangMenu)
         Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
         Assert.Equal({500.0, 0.0}, {CDbl(bal("953")("Maden")), CDbl(bal("953")("Daen"))})
         Assert.Equal({500.0, 500.0}, {CDbl(bal("951")("Maden")), CDbl(bal("951")("Daen"))})

@@ -598,7 +598,7 @@ INSERT INTO [ListCap] VALUES
   ('Stock_F.NoInv', 'S', 110, 'نوع المستند', 'Document Type'),
   ('Stock_F.Note', 'S', 150, 'ملاحظات', 'Notes'),
   ('Stock_F.NumB', 'N', 60, 'الرقم', 'No'),
-  ('Stock_F.NumB AS InvNumB', 'N', 70, 'رقم الفاتورة', 'Invoice No'),
+  ('Stock_F.NumInv AS InvNumInv', 'S', 90, 'رقم الفاتورة', 'Invoice No'),
   ('Stock_F.NumInv', 'S', 90, 'رقم المستند', 'Document No'),
   ('Stock_F.NumOrder', 'S', 90, 'رقم الطلبية', 'Order No'),
   ('Stock_F.SalesMan', 'S', 100, 'البائع', 'Salesman'),
@@ -609,7 +609,7 @@ INSERT INTO [ListCap] VALUES
   ('Stock_F.TPay AS InvTPay', 'S', 90, 'طريقة دفع الفاتورة', 'Invoice Payment'),
   ('Stock_F.TPayE', 'S', 90, 'الفرع', 'Branch'),
   ('Stock_F.Total', 'N', 100, 'الإجمالي', 'Total'),
-  ('Stock_F.Total AS InvTotal', 'N', 100, 'قيمة الفاتورة', 'Invoice Total'),
+  ('Stock_F.SolNet AS InvSolNet', 'N', 100, 'قيمة الفاتورة', 'Invoice Total'),
   ('Stock_F_G.Code', 'S', 90, 'الرمز', 'Code'),
   ('Stock_F_G.Code AS Code', 'S', 90, 'الرمز', 'Code'),
   ('Stock_F_G.Color AS G_Color', 'S', 70, 'اللون', 'Color'),
@@ -727,8 +727,8 @@ INSERT INTO [ListCols] VALUES
   (56, 'Date;NumInv;NumOrder;Code;Name;CCode;Customer;Money;SolM;TypeE@0;Stock;NoInv~NoInvE;TPayE;Sum([QtyIn]) AS SQtyIn;Sum([QtyOut]) AS SQtyOut;Sum([G_Total]) AS SG_Total;Sum([Profit] * [QtyOut]) AS Sprofit'),  -- FrmBAA43, FrmBAE43
   (12, 'NumB;NumRec;E_Date;NoInv~NoInvE;E_Code;Name;E_Maden;E_Daen;E_Note;CodeD;Amount;E_Money;E_SolM;CCode;Customer;E_NumInv;SNumDoc;Abeer;SSend~SSendE;NameD;Audit;UserName@0'),  -- FrmQAA3, FrmQAE3
   (49, 'NumB;NumRec;E_Date;CodeD;E_Code;Name;E_Maden;E_Daen;E_Money;E_SolM;E_Note;CCode;Customer;E_NumInv;NoInv~NoInvE;NameD;SSend~SSendE;UserName@0'),  -- FrmQAA4, FrmQAE4
-  (37, 'ACC_D_E.NumB;ACC_D_E.NoInv~ACC_D_E.NoInvE;Stock_F.NumB AS InvNumB;Stock_F.Date AS InvDate;ACC_D_E.Name;ACC_D_E.E_Code;Stock_F.Total AS InvTotal;ACC_D_E.E_Note;ACC_D_E.NumRec;ACC_D_E.E_Date;ACC_D_E.E_Maden;ACC_D_E.Amount;ACC_D_E.E_Money;ACC_D_E.E_SolM;ACC_D_E.CCode;ACC_D_E.Customer;ACC_D_E.CodeD;ACC_D_E.Abeer;ACC_D_E.SSend~ACC_D_E.SSendE;ACC_D_E.Audit;Stock_F.TPay AS InvTPay;ACC_D_E.NameD;ACC_D_E.UserName@0'),  -- FrmQAA8, FrmQAE8
-  (21, 'NumB;NumDoc;NoInv~NoInvE;TDate;FDate;PDate;NumRec1;NumRec2;NumRec3;Part1;Amount;SolPay;Money;SolM;Code1;Name1;Code2;Name2;Code3;Name3;CCode;Customer;Note;NumInv;SSend~SSendE;Audit;SPay;Type;UserName@0'),  -- FrmQAA5, FrmQAE5
+  (37, 'ACC_D_E.NumB;ACC_D_E.NoInv~ACC_D_E.NoInvE;Stock_F.NumInv AS InvNumInv;Stock_F.Date AS InvDate;ACC_D_E.Name;ACC_D_E.E_Code;Stock_F.SolNet AS InvSolNet;ACC_D_E.E_Note;ACC_D_E.NumRec;ACC_D_E.E_Date;ACC_D_E.E_Maden;ACC_D_E.Amount;ACC_D_E.E_Money;ACC_D_E.E_SolM;ACC_D_E.CCode;ACC_D_E.Customer;ACC_D_E.CodeD;ACC_D_E.Abeer;ACC_D_E.SSend~ACC_D_E.SSendE;ACC_D_E.Audit;Stock_F.TPay AS InvTPay;ACC_D_E.NameD;ACC_D_E.UserName@0'),  -- FrmQAA8, FrmQAE8
+  (21, 'NumB;NumDoc;NoInv~NoInvE;TDate;FDate;PDate;NumRec1@0;NumRec2@0;NumRec3@0;Amount;SolPay^SolD;[Amount] - [SolPay] AS SolRest^SolPay;Money;SolM;Code1;Name1;Code2;Name2;Code3;Name3;CCode;Customer;Note;NumInv;SSend~SSendE;Audit;SPay;Type;UserName@0'),  -- FrmQAA5, FrmQAE5
   (22, 'NumB;NoInv~NoInvE;NumInv;NumRec;Code2;Name2;Total;NDoc;Money;Date;Name1;Code1;SolM;Note;SSend~SSendE;Audit;UserName@0'),  -- FrmQAA6, FrmQAE6
   (42, 'ACC_B.Code;ACC_B.Name;NameE;JobType;Salary;ACC_B.Nationality;PassportNo;IDNumber;ResidentFileNo;JoiningDate;LeavingDate;PassportExpiryDate;ResidentExpiryDate;IDExpiryDate;Phone1;Phone3;Rased;SRased~SRasedE;Money;Addr1;Addr2;Notes;Text01@0;Text02@0;Text03@0;Text04@0;ACC_B.Addr6;ACC_B.SSelect'),  -- FrmEAA1, FrmEAE1
   (43, 'CCode;Customer;Hour1;Hour2;Times;Hours;Times1;Hours1;Times2;Hours2;Shift;Date;UserName;Note;Audit'),  -- FrmEAA3, FrmEAE3

@@ -305,13 +305,20 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
-    ' The list's first row as it shows it: each visible column's caption and value, and "DG1" with the work grids
-    ' in sight ("" when they are hidden and the list has room for its row).
-    Private Shared Function FirstRow(f As Form) As Dictionary(Of String, String)
+    ' The list's rows as it shows them: each visible column's caption and value, and "DG1" with work grids (DG1,
+    ' DG2) in sight ("" when they are hidden and the list has room for a row).
+    Private Shared Function ListRows(f As Form) As List(Of Dictionary(Of String, String))
         Dim g As DataGridView = Ctl(f, "DG")
-        Dim d = g.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).GroupBy(Function(c) c.HeaderText).ToDictionary(Function(c) c.Key, Function(c) CStr(g(c.First().Index, 0).FormattedValue))
-        d("DG1") = If(Ctl(f, "DG1").Visible OrElse Ctl(f, "DG2").Visible OrElse g.Height < g.ColumnHeadersHeight + g.Rows(0).Height, "in sight", "")
-        Return d
+        Dim hidden = Not f.Controls.Find("DG1", True).Concat(f.Controls.Find("DG2", True)).Any(Function(c) c.Visible) AndAlso g.Height >= g.ColumnHeadersHeight + g.RowTemplate.Height
+        Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r)
+                                                          Dim d = g.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).GroupBy(Function(c) c.HeaderText).ToDictionary(Function(c) c.Key, Function(c) CStr(r.Cells(c.First().Index).FormattedValue))
+                                                          d("DG1") = If(hidden, "", "in sight")
+                                                          Return d
+                                                      End Function).ToList()
+    End Function
+
+    Private Shared Function Caption(arabic As String, english As String) As String
+        Return If(ACCOUNT.MdlConnection.xLang = 0, arabic, english)
     End Function
 
     ' MenuQ5 (a received-cheque type made in the style manager) → its list (FrmQAA5) → New → the cheque card
@@ -354,7 +361,7 @@ Public Class NullColumnsTests
                                                     Dim g As DataGridView = Ctl(f, "DG")
                                                     listed = g.RowCount
                                                     If g.RowCount > 0 Then
-                                                        before = FirstRow(f)
+                                                        before = ListRows(f)(0)
                                                         g.CurrentCell = g(1, 0) : g.Rows(0).Selected = True
                                                         DialogActions("FrmQN" & Lang() & "4") = Sub(m)
                                                                                                     ' the deposit type (the new file's own movement type is listed first)
@@ -382,7 +389,7 @@ Public Class NullColumnsTests
         ' 500 and 0
         Dim kNum = Rows(CompanyPath, "SELECT [NumDoc], [NumRec1], [NumRec2] FROM [ACC_K] WHERE [NoInv] = '91K'").Rows(0)
         Dim check = Sub(row As Dictionary(Of String, String), paid As Double)
-                        Dim cap = Function(a As String, e As String) row(If(ACCOUNT.MdlConnection.xLang = 0, a, e))
+                        Dim cap = Function(a As String, e As String) row(Caption(a, e))
                         Assert.True(row("DG1") = "" AndAlso cap("رقم الوثيقة", "Document No") = kNum("NumDoc").ToString(), String.Join(" | ", row))
                         Assert.Equal({paid, 500 - paid}, {Val(cap("المدفوع", "Paid")), Val(cap("الباقي", "Remaining"))})
                         Assert.DoesNotContain(kNum("NumRec1").ToString(), row.Values)
@@ -391,7 +398,7 @@ Public Class NullColumnsTests
         Click(Main.xLangMenu)
         Dim after As Dictionary(Of String, String) = Nothing
         DialogActions("FrmQA" & Lang() & "5") = Sub(f)
-                                                    after = FirstRow(f)
+                                                    after = ListRows(f)(0)
                                                     f.Close()
                                                 End Sub
         Click(Main.MenuQ5.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "H1 Cheque"))
@@ -419,7 +426,7 @@ Public Class NullColumnsTests
 
     ' MenuQ8 (a settlement type made in the style manager) → its list (FrmQAA8) → New → the settlement card
     ' (FrmQNA8): a line of the purchase type → the invoice picker (FrmSLA12) lists the open purchase invoice (its
-    ' [SolNet] <> [SolPay] of a new Stock_F row).
+    ' [SolNet] <> [SolPay] of a new Stock_F row); picked, paid and saved → MenuQ8 lists the invoice's number and value.
     <Fact>
     Public Sub SettlementPickerListsTheOpenInvoice()
         SignedIn()
@@ -431,6 +438,7 @@ Public Class NullColumnsTests
         Purchase({"91F01"}, {4}, {25})
         Dim inv = Rows(CompanyPath, "SELECT [NumInv] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = '91F01')")
         Assert.True(inv.Rows.Count = 1, Report())
+        Dim numInv = inv.Rows(0)("NumInv").ToString()
         Dim item = NewDocType(Main.MenuZ509, "FrmZN" & Lang() & "509", 3, "91S", "H1 Settlement", Main.MenuQ8)
         Messages.Clear()
         Dim picked As New List(Of String)
@@ -444,17 +452,33 @@ Public Class NullColumnsTests
                                                                                     For Each r As DataGridViewRow In g.Rows
                                                                                         picked.Add(String.Join(";", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.FormattedValue))))
                                                                                     Next
-                                                                                    l.Close()
+                                                                                    Dim r0 = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = numInv))
+                                                                                    If r0 IsNot Nothing Then g.CurrentCell = g(1, r0.Index)
+                                                                                    Ctl(l, "P03").PerformClick()
+                                                                                    If l.Visible Then l.Close()
                                                                                 End Sub
                                                     ' the type, then Enter: the card moves on to the invoice and opens its picker
                                                     TypeIn(f, "DG", "ACombo1", 3, 0, "91P")
                                                     Pump(300)
+                                                    ' the invoice picked, paid in full, saved
+                                                    TypeIn(f, "DG", "Text1", 8, 0, "115")
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "CmdSave").PerformClick()
                                                     Ctl(f, "CmdExit").PerformClick()
                                                     If f.Visible Then f.Close()
                                                 End Sub
         Click(item)
         CloseScreens()
-        Dim numInv = inv.Rows(0)("NumInv").ToString()
+        ' MenuQ8 lists the settlement with the invoice's number and its value (4 × 25 with VAT: 115)
+        Dim settled As List(Of Dictionary(Of String, String)) = Nothing
+        DialogActions("FrmQA" & Lang() & "8") = Sub(f)
+                                                    settled = ListRows(f)
+                                                    f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Assert.True(settled IsNot Nothing AndAlso settled.Any(Function(r) r(Caption("رقم الفاتورة", "Invoice No")) = numInv AndAlso Val(r(Caption("قيمة الفاتورة", "Invoice Total"))) = 115),
+                    "MenuQ8 lists: " & If(settled Is Nothing, "", String.Join(" | ", settled.Select(Function(r) String.Join(";", r)))) & "; " & Report())
         Assert.True(picked.Any(Function(r) r.Split(";"c).Contains(numInv)), "the picker lists: " & String.Join(" | ", picked) & "; " & Report())
         Assert.Empty(Errors)
     End Sub

@@ -393,6 +393,7 @@ Public Class NullColumnsTests
                         Assert.True(row("DG1") = "" AndAlso cap("رقم الوثيقة", "Document No") = kNum("NumDoc").ToString(), String.Join(" | ", row))
                         Assert.Equal({paid, 500 - paid}, {Val(cap("المدفوع", "Paid")), Val(cap("الباقي", "Remaining"))})
                         Assert.DoesNotContain(kNum("NumRec1").ToString(), row.Values)
+                        Assert.DoesNotContain(kNum("NumRec2").ToString(), row.Values)
                     End Sub
         check(before, 0)
         Click(Main.xLangMenu)

@@ -342,6 +342,22 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The list's rows as it shows them: each visible column's caption and value, and "DG1" with work grids (DG1,
+    ' DG2) in sight ("" when they are hidden and the list has room for a row).
+    Private Shared Function ListRows(f As Form) As List(Of Dictionary(Of String, String))
+        Dim g As DataGridView = Ctl(f, "DG")
+        Dim hidden = Not f.Controls.Find("DG1", True).Concat(f.Controls.Find("DG2", True)).Any(Function(c) c.Visible) AndAlso g.Height >= g.ColumnHeadersHeight + g.RowTemplate.Height
+        Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r)
+                                                          Dim d = g.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).GroupBy(Function(c) c.HeaderText).ToDictionary(Function(c) c.Key, Function(c) CStr(r.Cells(c.First().Index).FormattedValue))
+                                                          d("DG1") = If(hidden, "", "in sight")
+                                                          Return d
+                                                      End Function).ToList()
+    End Function
+
+    Private Shared Function Caption(arabic As String, english As String) As String
+        Return If(ACCOUNT.MdlConnection.xLang = 0, arabic, english)
+    End Function
+
     ' MenuQ5 (a received-cheque type made in the style manager) → its list (FrmQAA5) → New → the cheque card
     ' (FrmQNA5): a cheque from a customer into the cheque box, saved → the list's "move" (P12) → FrmQNA4: to the
     ' bank with a deposit type (MenuQ6's kind) → the cheque shows collected, nothing left; MenuQ4 lists the day's
@@ -365,7 +381,7 @@ Public Class NullColumnsTests
                                                                                               Ctl(f, "Note105").Text = "951"
                                                                                           End Sub)
         Messages.Clear()
-        Dim listed = 0
+        Dim listed = 0, before As Dictionary(Of String, String) = Nothing, lang0 = ACCOUNT.MdlConnection.xLang
         DialogActions("FrmQA" & Lang() & "5") = Sub(f)
                                                     DialogActions("FrmQN" & Lang() & "5") = Sub(c)
                                                                                                 ' from the customer into the cheque box
@@ -382,6 +398,7 @@ Public Class NullColumnsTests
                                                     Dim g As DataGridView = Ctl(f, "DG")
                                                     listed = g.RowCount
                                                     If g.RowCount > 0 Then
+                                                        before = ListRows(f)(0)
                                                         g.CurrentCell = g(1, 0) : g.Rows(0).Selected = True
                                                         DialogActions("FrmQN" & Lang() & "4") = Sub(m)
                                                                                                     ' the deposit type (the new file's own movement type is listed first)
@@ -404,6 +421,28 @@ Public Class NullColumnsTests
         Assert.Equal(500.0, CDbl(k.Rows(0)("SolPay")))
         Assert.Equal(0, CInt(k.Rows(0)("NumCode3")))
         Assert.Equal("953", k.Rows(0)("Code3").ToString())
+        ' the list (in this language, then in the other) shows the cheque's number, its paid and remaining amounts
+        ' under their captions and no UUID, clear of the work grids: 0 paid and 500 left before the move, then
+        ' 500 and 0
+        Dim kNum = Rows(CompanyPath, "SELECT [NumDoc], [NumRec1], [NumRec2] FROM [ACC_K] WHERE [NoInv] = '91K'").Rows(0)
+        Dim check = Sub(row As Dictionary(Of String, String), paid As Double)
+                        Dim cap = Function(a As String, e As String) row(Caption(a, e))
+                        Assert.True(row("DG1") = "" AndAlso cap("رقم الوثيقة", "Document No") = kNum("NumDoc").ToString(), String.Join(" | ", row))
+                        Assert.Equal({paid, 500 - paid}, {Val(cap("المدفوع", "Paid")), Val(cap("الباقي", "Remaining"))})
+                        Assert.DoesNotContain(kNum("NumRec1").ToString(), row.Values)
+                        Assert.DoesNotContain(kNum("NumRec2").ToString(), row.Values)
+                    End Sub
+        check(before, 0)
+        Click(Main.xLangMenu)
+        Dim after As Dictionary(Of String, String) = Nothing
+        DialogActions("FrmQA" & Lang() & "5") = Sub(f)
+                                                    after = ListRows(f)(0)
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuQ5.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "H1 Cheque"))
+        CloseScreens()
+        check(after, 500)
+        If ACCOUNT.MdlConnection.xLang <> lang0 Then Click(Main.xLangMenu)
         Dim bal = Function(code As String) Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)
         Assert.Equal({500.0, 0.0}, {CDbl(bal("953")("Maden")), CDbl(bal("953")("Daen"))})
         Assert.Equal({500.0, 500.0}, {CDbl(bal("951")("Maden")), CDbl(bal("951")("Daen"))})
@@ -425,7 +464,7 @@ Public Class NullColumnsTests
 
     ' MenuQ8 (a settlement type made in the style manager) → its list (FrmQAA8) → New → the settlement card
     ' (FrmQNA8): a line of the purchase type → the invoice picker (FrmSLA12) lists the open purchase invoice (its
-    ' [SolNet] <> [SolPay] of a new Stock_F row).
+    ' [SolNet] <> [SolPay] of a new Stock_F row); picked, paid and saved → MenuQ8 lists the invoice's number and value.
     <Fact>
     Public Sub SettlementPickerListsTheOpenInvoice()
         SignedIn()
@@ -437,6 +476,7 @@ Public Class NullColumnsTests
         Purchase({"91F01"}, {4}, {25})
         Dim inv = Rows(CompanyPath, "SELECT [NumInv] FROM [Stock_F] WHERE [UUID] IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = '91F01')")
         Assert.True(inv.Rows.Count = 1, Report())
+        Dim numInv = inv.Rows(0)("NumInv").ToString()
         Dim item = NewDocType(Main.MenuZ509, "FrmZN" & Lang() & "509", 3, "91S", "H1 Settlement", Main.MenuQ8)
         Messages.Clear()
         Dim picked As New List(Of String)
@@ -450,17 +490,33 @@ Public Class NullColumnsTests
                                                                                     For Each r As DataGridViewRow In g.Rows
                                                                                         picked.Add(String.Join(";", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.FormattedValue))))
                                                                                     Next
-                                                                                    l.Close()
+                                                                                    Dim r0 = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = numInv))
+                                                                                    If r0 IsNot Nothing Then g.CurrentCell = g(1, r0.Index)
+                                                                                    Ctl(l, "P03").PerformClick()
+                                                                                    If l.Visible Then l.Close()
                                                                                 End Sub
                                                     ' the type, then Enter: the card moves on to the invoice and opens its picker
                                                     TypeIn(f, "DG", "ACombo1", 3, 0, "91P")
                                                     Pump(300)
+                                                    ' the invoice picked, paid in full, saved
+                                                    TypeIn(f, "DG", "Text1", 8, 0, "115")
+                                                    Ctl(f, "Send").Checked = True
+                                                    Ctl(f, "CmdSave").PerformClick()
                                                     Ctl(f, "CmdExit").PerformClick()
                                                     If f.Visible Then f.Close()
                                                 End Sub
         Click(item)
         CloseScreens()
-        Dim numInv = inv.Rows(0)("NumInv").ToString()
+        ' MenuQ8 lists the settlement with the invoice's number and its value (4 × 25 with VAT: 115)
+        Dim settled As List(Of Dictionary(Of String, String)) = Nothing
+        DialogActions("FrmQA" & Lang() & "8") = Sub(f)
+                                                    settled = ListRows(f)
+                                                    f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Assert.True(settled IsNot Nothing AndAlso settled.Any(Function(r) r(Caption("رقم الفاتورة", "Invoice No")) = numInv AndAlso Val(r(Caption("قيمة الفاتورة", "Invoice Total"))) = 115),
+                    "MenuQ8 lists: " & If(settled Is Nothing, "", String.Join(" | ", settled.Select(Function(r) String.Join(";", r)))) & "; " & Report())
         Assert.True(picked.Any(Function(r) r.Split(";"c).Contains(numInv)), "the picker lists: " & String.Join(" | ", picked) & "; " & Report())
         Assert.Empty(Errors)
     End Sub

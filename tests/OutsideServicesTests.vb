@@ -17,8 +17,9 @@ Public Class OutsideServicesTests
     End Function
 
     ' MenuA01 → the account list (FrmAAA01/FrmAAE01), the new account picked in its tree → grid print (P06) → the
-    ' print options (PrintOptionsA/E), OK → the print preview shows the list's pages (the new account's row in them)
-    ' → its print button → the printer writes those pages as a PDF.
+    ' print options (PrintOptionsA/E), landscape, OK → the print preview shows the list's pages (the new account's row
+    ' in them) landscape, drawn past a portrait sheet's width → its print button → the printer writes those pages as
+    ' a landscape PDF.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -29,7 +30,7 @@ Public Class OutsideServicesTests
         NewAccount(code, name)
         Messages.Clear()
         Dim folder = PdfFolder(), since = DateTime.Now.AddSeconds(-1)
-        Dim pages = -1, listed = False
+        Dim pages = -1, listed = False, wide = False
         Dim preview As Action(Of Form) =
             Sub(f)
                 If Not TypeOf f Is PrintPreviewDialog Then Exit Sub
@@ -37,6 +38,11 @@ Public Class OutsideServicesTests
                 WaitFor(Function() control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control) IsNot Nothing, 10)
                 Dim infos = CType(control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control), Drawing.Printing.PreviewPageInfo())
                 pages = If(infos Is Nothing, 0, infos.Length)
+                ' the columns drawn past a portrait sheet's width (the paper's short side) are on the page
+                If pages > 0 Then
+                    Dim pic = CType(infos(0).Image, Drawing.Bitmap), across = infos(0).PhysicalSize.Height
+                    wide = pic.Width > pic.Height AndAlso Enumerable.Range(across, pic.Width - across).Any(Function(x) Enumerable.Range(0, pic.Height \ 4).Any(Function(y) pic.GetPixel(x, y * 4).R < 128))
+                End If
                 ' the grid printed: the list's, with the new account
                 Dim list = Application.OpenForms.Cast(Of Form).First(Function(x) x.Name = "FrmAA" & Lang() & "01")
                 listed = CType(Ctl(list, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(1).Value) = code)
@@ -53,8 +59,7 @@ Public Class OutsideServicesTests
                                                      f.Close()
                                                  End Sub
         DialogActions("PrintOptions" & Lang()) = Sub(f)
-                                                     ' upright: Mono draws every page upright, a landscape one cut at the sheet's width
-                                                     Ctl(f, "Landscape").Checked = False
+                                                     Ctl(f, "Landscape").Checked = True
                                                      AnyForm = preview
                                                      Ctl(f, "BtnOK").PerformClick()
                                                  End Sub
@@ -62,6 +67,7 @@ Public Class OutsideServicesTests
         AnyForm = Nothing
         Assert.True(pages > 0, "the preview showed no page; " & Report())
         Assert.True(listed, "the list printed holds no " & code)
+        Assert.True(wide, "the landscape page is cut at a portrait sheet's width")
         Dim printed As String = Nothing
         WaitFor(Function()
                     printed = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= since).OrderBy(Function(p) IO.File.GetLastWriteTime(p)).LastOrDefault(), Nothing)
@@ -72,6 +78,8 @@ Public Class OutsideServicesTests
         Dim pdf = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(printed))
         Assert.Equal(pages, Text.RegularExpressions.Regex.Matches(pdf, "/Type\s*/Page(?!s)").Count)
         Assert.Equal(pages, Text.RegularExpressions.Regex.Matches(pdf, "/Subtype\s*/Image").Count)
+        Dim box = Text.RegularExpressions.Regex.Match(pdf, "/MediaBox\s*\[\s*([\d.]+)\s+([\d.]+)\s+([\d.]+)\s+([\d.]+)")
+        Assert.True(box.Success AndAlso Val(box.Groups(3).Value) > Val(box.Groups(4).Value), "the PDF's page is not landscape: " & box.Value)
         Assert.Empty(Errors)
     End Sub
 

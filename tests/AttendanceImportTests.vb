@@ -7,8 +7,9 @@ Public Class AttendanceImportTests
     Inherits JobTest
 
     ' MenuE3 → the attendance list (FrmEAA3/FrmEAE3) → P11 → the spreadsheet picker (FrmExcelA/FrmExcelE): a real
-    ' xlsx of four rows (code, date, in, out) for two employees, at a path with small letters → four Emp_A rows,
-    ' each with its own times and its own UUID.
+    ' xlsx of four rows (code, date, in, out) for two employees, at a path with small letters, the second day's dates
+    ' date cells (a number with a date format, as a spreadsheet program saves them) → four Emp_A rows, each on its own
+    ' day, with its own times and its own UUID.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -31,6 +32,7 @@ Public Class AttendanceImportTests
             ws.Cells(1, c + 1) = heads(c)
             For r = 0 To 3
                 ws.Cells(r + 2, c + 1) = punches(r, c)
+                If c = 1 AndAlso r >= 2 Then ws.Cells(r + 2, 2) = New Date(2026, 12, 2).ToOADate() : ws.Cells(r + 2, 2).NumberFormat = "dd/mm/yyyy"
             Next
         Next
         If File.Exists(sheet) Then File.Delete(sheet)
@@ -56,6 +58,7 @@ Public Class AttendanceImportTests
         Assert.True(got.Rows.Count = 4, got.Rows.Count & " rows: " & dump & "; " & Report())
         For r = 0 To 3
             Assert.Equal(punches(r, 0), got.Rows(r)("CCode").ToString())
+            Assert.Equal(punches(r, 1), CDate(got.Rows(r)("Date")).ToString("dd/MM/yyyy"))
             Assert.Equal(punches(r, 2), got.Rows(r)("Hour1").ToString())
             Assert.Equal(punches(r, 3), got.Rows(r)("Hour2").ToString())
         Next

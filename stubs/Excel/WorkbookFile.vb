@@ -61,7 +61,7 @@ Namespace Microsoft.Office.Interop.Excel
             Return CInt(key And &HFFFFL)
         End Function
 
-        Private Function NumberFormatOf(sheet As Worksheet, key As Long) As String
+        Friend Function NumberFormatOf(sheet As Worksheet, key As Long) As String
             Dim Cell As CellData = sheet.CellsData(key)
             If Cell.NumberFormat IsNot Nothing Then Return Cell.NumberFormat
             Dim F As String = Nothing
@@ -79,9 +79,18 @@ Namespace Microsoft.Office.Interop.Excel
             Return If(Cell.Bold, "1", "0") & "|" & Color & "|" & If(Cell.Border, "1", "0") & "|" & F
         End Function
 
-        Private Function IsNumber(v As Object) As Boolean
+        Friend Function IsNumber(v As Object) As Boolean
             Return TypeOf v Is Integer OrElse TypeOf v Is Long OrElse TypeOf v Is Short OrElse TypeOf v Is Byte OrElse
                    TypeOf v Is Double OrElse TypeOf v Is Single OrElse TypeOf v Is Decimal
+        End Function
+
+        ''' <summary>Whether a number format shows a date or a time: a letter d, m, y, h or s outside its literal
+        ''' text ("...", \x), padding (_x, *x) and colour or locale brackets ([Red], [$-409]; [h], [mm], [ss] are
+        ''' elapsed time).</summary>
+        Friend Function IsDateFormat(format As String) As Boolean
+            If String.IsNullOrEmpty(format) Then Return False
+            Dim Bare As String = RegularExpressions.Regex.Replace(format, """[^""]*""|\\.|_.|\*.|\[(?![hms]+\])[^\]]*\]", "", RegularExpressions.RegexOptions.IgnoreCase)
+            Return RegularExpressions.Regex.IsMatch(Bare, "[dmyhs]", RegularExpressions.RegexOptions.IgnoreCase)
         End Function
 
         Private Sub SaveXmlSpreadsheet(book As Workbook, filename As String)
@@ -380,8 +389,35 @@ Namespace Microsoft.Office.Interop.Excel
             Next
         End Sub
 
+        ''' <summary>The built-in number formats that show a date or a time (the others are not kept).</summary>
+        Private ReadOnly BuiltInDateFormats As New Dictionary(Of String, String) From {
+            {"14", "m/d/yyyy"}, {"15", "d-mmm-yy"}, {"16", "d-mmm"}, {"17", "mmm-yy"}, {"18", "h:mm AM/PM"}, {"19", "h:mm:ss AM/PM"},
+            {"20", "h:mm"}, {"21", "h:mm:ss"}, {"22", "m/d/yyyy h:mm"}, {"45", "mm:ss"}, {"46", "[h]:mm:ss"}, {"47", "mmss.0"}}
+
+        ''' <summary>The number format of each cell style (cellXfs, by index): a custom format's code, a built-in
+        ''' date or time format's, else Nothing.</summary>
+        Private Function XlsxCellFormats(zip As ZipArchive) As List(Of String)
+            Dim Formats As New List(Of String)
+            Dim Entry As ZipArchiveEntry = FindEntry(zip, "xl/styles.xml")
+            If Entry Is Nothing Then Return Formats
+            Dim Doc As XmlDocument = ReadXml(Entry)
+            Dim Codes As New Dictionary(Of String, String)(BuiltInDateFormats)
+            For Each F As XmlElement In Doc.GetElementsByTagName("numFmt", MainNs)
+                Codes(F.GetAttribute("numFmtId")) = F.GetAttribute("formatCode")
+            Next
+            For Each Xfs As XmlElement In Doc.GetElementsByTagName("cellXfs", MainNs)
+                For Each Xf As XmlElement In Xfs.GetElementsByTagName("xf", MainNs)
+                    Dim Code As String = Nothing
+                    Codes.TryGetValue(Xf.GetAttribute("numFmtId"), Code)
+                    Formats.Add(Code)
+                Next
+            Next
+            Return Formats
+        End Function
+
         Private Sub LoadXlsx(book As Workbook, filename As String)
             Using Zip As ZipArchive = ZipFile.OpenRead(filename)
+                Dim Formats As List(Of String) = XlsxCellFormats(Zip)
                 Dim Shared_ As New List(Of String)
                 Dim SsEntry As ZipArchiveEntry = FindEntry(Zip, "xl/sharedStrings.xml")
                 If SsEntry IsNot Nothing Then
@@ -442,7 +478,12 @@ Namespace Microsoft.Office.Interop.Excel
                                     Dim D As Double
                                     If Text IsNot Nothing Then V = If(Double.TryParse(Text, NumberStyles.Float, CultureInfo.InvariantCulture, D), CObj(D), Text)
                             End Select
-                            If V IsNot Nothing Then Sheet.GetCell(R, C, True).Value = V
+                            If V IsNot Nothing Then
+                                Dim Cell As CellData = Sheet.GetCell(R, C, True)
+                                Cell.Value = V
+                                Dim S As Integer
+                                If Integer.TryParse(CNode.GetAttribute("s"), S) AndAlso S < Formats.Count Then Cell.NumberFormat = Formats(S)
+                            End If
                         Next
                     Next
                 Next

@@ -263,9 +263,19 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
+        ''' <summary>As Value2, but a number in a cell with a date or time format is that Date (a time alone on
+        ''' 30/12/1899, Excel's day 0).</summary>
         Public Property Value(Optional RangeValueDataType As Object = Nothing) As Object
             Get
-                Return Value2
+                Dim V As Object = Value2
+                Dim A As Object(,) = TryCast(V, Object(,))
+                If A Is Nothing Then Return AsDate(V, Row1, Col1)
+                For R As Integer = Row1 To Row2
+                    For C As Integer = Col1 To Col2
+                        A(R - Row1 + 1, C - Col1 + 1) = AsDate(A(R - Row1 + 1, C - Col1 + 1), R, C)
+                    Next
+                Next
+                Return A
             End Get
             Set(value As Object)
                 Value2 = value
@@ -320,6 +330,12 @@ Namespace Microsoft.Office.Interop.Excel
                 Next
             Next
         End Sub
+
+        Private Function AsDate(v As Object, r As Integer, c As Integer) As Object
+            If Not WorkbookFile.IsNumber(v) OrElse Not WorkbookFile.IsDateFormat(WorkbookFile.NumberFormatOf(Sheet, Worksheet.Key(r, c))) Then Return v
+            Dim D As Double = Convert.ToDouble(v)
+            Return If(D >= 0 AndAlso D < 2958466, CObj(Date.FromOADate(D)), v)
+        End Function
 
         Private Sub SetValue(r As Integer, c As Integer, v As Object)
             If v Is Nothing OrElse TypeOf v Is DBNull Then

@@ -134,7 +134,8 @@ Public Class InvoiceJobsTests
 
     ' The type made in MenuZ501 (kind 1, a sale) → MenuI11 → its list (FrmSAA11/FrmSAE11) → New → the sales card:
     ' a customer account, 4 of an item at 8, posted → one Stock_F invoice of 32, its Stock_G line, its ACC_E entries
-    ' (the customer debited 32) and the item's stock out by 4.
+    ' (the customer debited 32) and the item's stock out by 4; its print (CmdPrint → FrmRepA, the preview → FrmReport)
+    ' shows the line in the preview's Stock_F_G table, though the card clears what it read once the preview is up.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -154,6 +155,7 @@ Public Class InvoiceJobsTests
                                                      Ctl(f, "P05").PerformClick()
                                                      f.Close()
                                                  End Sub
+        Dim previewed As String = Nothing
         AnyForm = Sub(f)
                       If f.Name = "FrmSNA11" OrElse f.Name = "FrmVELLANO11" Then
                           ' the type names no currency: the user picks one
@@ -164,6 +166,11 @@ Public Class InvoiceJobsTests
                           Cell(f, 11, 0, "8")
                           Ctl(f, "Send").Checked = True
                           Ctl(f, "CmdSave").PerformClick()
+                          DialogActions("FrmRep" & Lang()) = Sub(r) Ctl(r, "OK_Button").PerformClick()
+                          Ctl(f, "CmdPrint").PerformClick()
+                          Dim viewer = Application.OpenForms.Cast(Of Form).Where(Function(x) x.Name = "FrmReport").Select(Function(x) CType(Ctl(x, "CrystalReportViewer1"), Control)).FirstOrDefault()
+                          Dim tab = viewer?.Controls.OfType(Of TabControl).First().TabPages.Cast(Of TabPage).FirstOrDefault(Function(t) t.Text.StartsWith("Stock_F_G "))
+                          If tab IsNot Nothing Then previewed = String.Join(" ", tab.Controls.OfType(Of DataGridView).First().Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("G_Code").Value & "x" & r.Cells("Qty").Value))
                           Ctl(f, "CmdExit").PerformClick()
                           If f.Visible Then f.Close()
                       End If
@@ -182,6 +189,7 @@ Public Class InvoiceJobsTests
         Assert.Equal(cust & ":32/0 " & sales & ":0/32", entries)
         Assert.Equal("0|4|-4", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
         Assert.Equal(32.0, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = @p0", cust).Rows(0)(0).ToString()))
+        Assert.Equal(item & "x4", previewed)
         Assert.Empty(Errors)
     End Sub
 

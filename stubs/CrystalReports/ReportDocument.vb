@@ -13,7 +13,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
         ''' <summary>The report file given to Load.</summary>
         Public ReadOnly Property FileName As String = ""
-        ''' <summary>The data given to SetDataSource.</summary>
+        ''' <summary>The data given to SetDataSource, as it was at that call.</summary>
         Public ReadOnly Property DataSource As DataSet
         Public ReadOnly Property ExportOptions As New ExportOptions
 
@@ -29,8 +29,10 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _FileName = If(filename, "")
         End Sub
 
+        ''' <summary>Takes a copy of the data, as the engine reads it at this call: the caller may clear its DataSet
+        ''' while the report is still shown.</summary>
         Public Sub SetDataSource(ByVal dataSet As DataSet)
-            _DataSource = dataSet
+            _DataSource = dataSet?.Copy()
         End Sub
 
         ''' <summary>Sets a parameter; setting the same name again replaces its value.</summary>

@@ -231,16 +231,16 @@ Public Class ClassPrinterA
     End Sub
 
     ''' <summary>The column's header font and colour; where the column's style leaves them unset (as Mono's
-    ''' grid does), the grid's header style, else the grid's font and black.</summary>
-    Private Shared Function HeaderFont(ByVal Col As DataGridViewColumn) As Font
+    ''' grid does), the grid's header style, else the grid's font and black. ClassPrinterE uses them too.</summary>
+    Friend Shared Function HeaderFont(ByVal Col As DataGridViewColumn) As Font
         If Col.InheritedStyle.Font IsNot Nothing Then Return Col.InheritedStyle.Font
-        If dgv.ColumnHeadersDefaultCellStyle.Font IsNot Nothing Then Return dgv.ColumnHeadersDefaultCellStyle.Font
-        Return dgv.Font
+        If Col.DataGridView.ColumnHeadersDefaultCellStyle.Font IsNot Nothing Then Return Col.DataGridView.ColumnHeadersDefaultCellStyle.Font
+        Return Col.DataGridView.Font
     End Function
 
-    Private Shared Function HeaderColor(ByVal Col As DataGridViewColumn) As Color
+    Friend Shared Function HeaderColor(ByVal Col As DataGridViewColumn) As Color
         If Not Col.InheritedStyle.ForeColor.IsEmpty Then Return Col.InheritedStyle.ForeColor
-        If Not dgv.ColumnHeadersDefaultCellStyle.ForeColor.IsEmpty Then Return dgv.ColumnHeadersDefaultCellStyle.ForeColor
+        If Not Col.DataGridView.ColumnHeadersDefaultCellStyle.ForeColor.IsEmpty Then Return Col.DataGridView.ColumnHeadersDefaultCellStyle.ForeColor
         Return Color.Black
     End Function
 

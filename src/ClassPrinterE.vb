@@ -132,7 +132,7 @@ Public Class ClassPrinterE
 
                         ' Reassigned for each column, so the height measured for the last selected
                         ' column (plus 11) is the one used.
-                        HeaderHeight = e.Graphics.MeasureString(dgv.Columns(i).HeaderText, ColumnHeaderFont(dgv.Columns(i)), ColWidth).Height() + 11
+                        HeaderHeight = e.Graphics.MeasureString(dgv.Columns(i).HeaderText, ClassPrinterA.HeaderFont(dgv.Columns(i)), ColWidth).Height() + 11
                         ColumnLefts.Add(Left)
                         ColumnWidths.Add(ColWidth)
                         ColumnTypes.Add(dgv.Columns(i).GetType)
@@ -186,7 +186,7 @@ Public Class ClassPrinterE
                             e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.LightGray), New Rectangle(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight))
                             e.Graphics.DrawRectangle(Pens.Black, New Rectangle(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight))
                             StrFormat.Alignment = StringAlignment.Center
-                            e.Graphics.DrawString(dgv.Columns(i).HeaderText, ColumnHeaderFont(dgv.Columns(i)), New SolidBrush(ColumnHeaderColor(dgv.Columns(i))), New RectangleF(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight), StrFormat)
+                            e.Graphics.DrawString(dgv.Columns(i).HeaderText, ClassPrinterA.HeaderFont(dgv.Columns(i)), New SolidBrush(ClassPrinterA.HeaderColor(dgv.Columns(i))), New RectangleF(ColumnLefts(ColIndex), Top, ColumnWidths(ColIndex), HeaderHeight), StrFormat)
                             ColIndex += 1
                             Exit For
                         End If
@@ -259,20 +259,6 @@ Public Class ClassPrinterE
             e.Graphics.DrawString(MdlConnection.Footer, dgv.Font, Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top + e.MarginBounds.Height + 55, StrFormat)
         End If
     End Sub
-
-    ''' <summary>The column's header font and colour; where the column's style leaves them unset (as Mono's
-    ''' grid does), the grid's header style, else the grid's font and black.</summary>
-    Private Shared Function ColumnHeaderFont(ByVal Col As DataGridViewColumn) As Font
-        If Col.InheritedStyle.Font IsNot Nothing Then Return Col.InheritedStyle.Font
-        If dgv.ColumnHeadersDefaultCellStyle.Font IsNot Nothing Then Return dgv.ColumnHeadersDefaultCellStyle.Font
-        Return dgv.Font
-    End Function
-
-    Private Shared Function ColumnHeaderColor(ByVal Col As DataGridViewColumn) As Color
-        If Not Col.InheritedStyle.ForeColor.IsEmpty Then Return Col.InheritedStyle.ForeColor
-        If Not dgv.ColumnHeadersDefaultCellStyle.ForeColor.IsEmpty Then Return dgv.ColumnHeadersDefaultCellStyle.ForeColor
-        Return Color.Black
-    End Function
 
     Private Shared Sub PrintDoc_QueryPageSettings1(sender As Object, e As Printing.QueryPageSettingsEventArgs) Handles PrintDoc.QueryPageSettings
         e.PageSettings.Landscape = ViewLandscape

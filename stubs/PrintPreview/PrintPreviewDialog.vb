@@ -74,6 +74,13 @@ Public Class PrintPreviewDialog
                 e.PageSettings.PaperSize = paper
             End Try
         End Function
+
+        ' Each page's Graphics closed with its page: Mono's controller leaves it to the finalizer, which brings the
+        ' process down (SIGSEGV in GdipDeleteGraphics) once the page's picture is gone.
+        Public Overrides Sub OnEndPage(document As PrintDocument, e As PrintPageEventArgs)
+            e.Graphics.Dispose()
+            MyBase.OnEndPage(document, e)
+        End Sub
     End Class
 
 End Class

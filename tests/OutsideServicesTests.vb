@@ -28,6 +28,9 @@ Public Class OutsideServicesTests
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Dim code = "960", name = "H6 Printed"
         NewAccount(code, name)
+        ' its parts, enough for the list to take two landscape pages
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [CodeR] = @p0", code)
+        Rows(CompanyPath, "WITH RECURSIVE n(i) AS (SELECT 10 UNION ALL SELECT i + 1 FROM n WHERE i < 49) INSERT INTO [ACC_A] ([Code], [Name], [CodeR], [NameR], [Mos], [Money], [Kind], [UUID]) SELECT [Code] || i, [Name] || ' ' || i, [Code], [Name], 2, [Money], [Kind], [UUID] || i FROM [ACC_A], n WHERE [Code] = @p0", code)
         Messages.Clear()
         Dim folder = PdfFolder(), since = DateTime.Now.AddSeconds(-1)
         Dim pages = -1, listed = False, headed = False, wide = False
@@ -68,7 +71,7 @@ Public Class OutsideServicesTests
                                                  End Sub
         Click(Main.MenuA01)
         AnyForm = Nothing
-        Assert.True(pages > 0, "the preview showed no page; " & Report())
+        Assert.True(pages > 1, "the preview showed no second page; " & Report())
         Assert.True(listed, "the list printed holds no " & code)
         Assert.True(headed, "the page printed has no header row")
         Assert.True(wide, "the landscape page is cut at a portrait sheet's width")
@@ -82,8 +85,19 @@ Public Class OutsideServicesTests
         Dim pdf = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(printed))
         Assert.Equal(pages, Text.RegularExpressions.Regex.Matches(pdf, "/Type\s*/Page(?!s)").Count)
         Assert.Equal(pages, Text.RegularExpressions.Regex.Matches(pdf, "/Subtype\s*/Image").Count)
-        Dim box = Text.RegularExpressions.Regex.Match(pdf, "/MediaBox\s*\[\s*([\d.]+)\s+([\d.]+)\s+([\d.]+)\s+([\d.]+)")
-        Assert.True(box.Success AndAlso Val(box.Groups(3).Value) > Val(box.Groups(4).Value), "the PDF's page is not landscape: " & box.Value)
+        ' every page landscape, none turned, each picture drawn upright across its page (a turned one: "0 w -h 0 x y cm")
+        Dim boxes = Text.RegularExpressions.Regex.Matches(pdf, "/MediaBox\s*\[\s*([\d.]+)\s+([\d.]+)\s+([\d.]+)\s+([\d.]+)").Cast(Of Text.RegularExpressions.Match)()
+        Assert.Equal(pages, boxes.Count)
+        Assert.All(boxes, Sub(box) Assert.True(Val(box.Groups(3).Value) > Val(box.Groups(4).Value), "a PDF page is not landscape: " & box.Value))
+        Assert.DoesNotContain("/Rotate", pdf)
+        Dim drawn = Text.RegularExpressions.Regex.Matches(pdf, "(?<!end)stream\r?\n").Cast(Of Text.RegularExpressions.Match)().SelectMany(
+            Function(m)
+                Using z As New IO.Compression.DeflateStream(New IO.MemoryStream(Text.Encoding.GetEncoding(28591).GetBytes(pdf.Substring(m.Index + m.Length + 2))), IO.Compression.CompressionMode.Decompress), r As New IO.StreamReader(z, Text.Encoding.GetEncoding(28591))
+                    Return Text.RegularExpressions.Regex.Matches(r.ReadToEnd(), "([-\d.]+) ([-\d.]+) ([-\d.]+) ([-\d.]+) [-\d.]+ [-\d.]+ cm\s*/\w+ Do").Cast(Of Text.RegularExpressions.Match)().ToList()
+                End Using
+            End Function).ToList()
+        Assert.Equal(pages, drawn.Count)
+        Assert.All(drawn, Sub(m) Assert.True(Val(m.Groups(2).Value) = 0 AndAlso Val(m.Groups(3).Value) = 0 AndAlso Val(m.Groups(1).Value) > Val(m.Groups(4).Value), "a page's picture is drawn turned: " & m.Value))
         Assert.Empty(Errors)
     End Sub
 

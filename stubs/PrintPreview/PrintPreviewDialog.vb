@@ -42,7 +42,9 @@ Public Class PrintPreviewDialog
         Using sheet As New PrintDocument()
             sheet.DocumentName = Document.DocumentName
             sheet.PrinterSettings.PrinterName = Document.PrinterSettings.PrinterName
-            sheet.DefaultPageSettings.Landscape = pages(0).PhysicalSize.Width > pages(0).PhysicalSize.Height
+            ' Landscape pages go on the paper turned: with Mono's Landscape flag the printer turns every page after the first.
+            Dim sheetPaper As PaperSize = sheet.DefaultPageSettings.PaperSize
+            If pages(0).PhysicalSize.Width > pages(0).PhysicalSize.Height Then sheet.DefaultPageSettings.PaperSize = New PaperSize(sheetPaper.PaperName, sheetPaper.Height, sheetPaper.Width)
             sheet.PrintController = New StandardPrintController()
             AddHandler sheet.PrintPage,
                 Sub(s As Object, p As PrintPageEventArgs)

@@ -42,7 +42,9 @@ Public Class PrintPreviewDialog
         Using sheet As New PrintDocument()
             sheet.DocumentName = Document.DocumentName
             sheet.PrinterSettings.PrinterName = Document.PrinterSettings.PrinterName
-            sheet.DefaultPageSettings.Landscape = pages(0).PhysicalSize.Width > pages(0).PhysicalSize.Height
+            ' Landscape pages go on the paper turned: with Mono's Landscape flag the printer turns every page after the first.
+            Dim sheetPaper As PaperSize = sheet.DefaultPageSettings.PaperSize
+            If pages(0).PhysicalSize.Width > pages(0).PhysicalSize.Height Then sheet.DefaultPageSettings.PaperSize = New PaperSize(sheetPaper.PaperName, sheetPaper.Height, sheetPaper.Width)
             sheet.PrintController = New StandardPrintController()
             AddHandler sheet.PrintPage,
                 Sub(s As Object, p As PrintPageEventArgs)
@@ -74,6 +76,13 @@ Public Class PrintPreviewDialog
                 e.PageSettings.PaperSize = paper
             End Try
         End Function
+
+        ' Each page's Graphics closed with its page: Mono's controller leaves it to the finalizer, which brings the
+        ' process down (SIGSEGV in GdipDeleteGraphics) once the page's picture is gone.
+        Public Overrides Sub OnEndPage(document As PrintDocument, e As PrintPageEventArgs)
+            e.Graphics.Dispose()
+            MyBase.OnEndPage(document, e)
+        End Sub
     End Class
 
 End Class

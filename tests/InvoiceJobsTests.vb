@@ -135,7 +135,8 @@ Public Class InvoiceJobsTests
     ' The type made in MenuZ501 (kind 1, a sale) → MenuI11 → its list (FrmSAA11/FrmSAE11) → New → the sales card:
     ' a customer account, 4 of an item at 8, posted → one Stock_F invoice of 32, its Stock_G line, its ACC_E entries
     ' (the customer debited 32) and the item's stock out by 4; its print (CmdPrint → FrmRepA, the preview → FrmReport)
-    ' shows the line in the preview's Stock_F_G table, though the card clears what it read once the preview is up.
+    ' shows the line in the preview's Stock_F_G table, though the card clears what it read once the preview is up;
+    ' the preview's Print sends the page to the PDF printer as one picture.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -155,7 +156,7 @@ Public Class InvoiceJobsTests
                                                      Ctl(f, "P05").PerformClick()
                                                      f.Close()
                                                  End Sub
-        Dim previewed As String = Nothing
+        Dim previewed As String = Nothing, folder = OutsideServicesTests.PdfFolder(), since = DateTime.Now.AddSeconds(-1)
         AnyForm = Sub(f)
                       If f.Name = "FrmSNA11" OrElse f.Name = "FrmVELLANO11" Then
                           ' the type names no currency: the user picks one
@@ -171,6 +172,7 @@ Public Class InvoiceJobsTests
                           Dim viewer = Application.OpenForms.Cast(Of Form).Where(Function(x) x.Name = "FrmReport").Select(Function(x) CType(Ctl(x, "CrystalReportViewer1"), Control)).FirstOrDefault()
                           Dim tab = viewer?.Controls.OfType(Of TabControl).First().TabPages.Cast(Of TabPage).FirstOrDefault(Function(t) t.Text.StartsWith("Stock_F_G "))
                           If tab IsNot Nothing Then previewed = String.Join(" ", tab.Controls.OfType(Of DataGridView).First().Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("G_Code").Value & "x" & r.Cells("Qty").Value))
+                          viewer?.Controls.OfType(Of ToolStrip).First().Items(0).PerformClick()
                           Ctl(f, "CmdExit").PerformClick()
                           If f.Visible Then f.Close()
                       End If
@@ -190,6 +192,15 @@ Public Class InvoiceJobsTests
         Assert.Equal("0|4|-4", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
         Assert.Equal(32.0, Val(Rows(CompanyPath, "SELECT [Maden] FROM [ACC_A] WHERE [Code] = @p0", cust).Rows(0)(0).ToString()))
         Assert.Equal(item & "x4", previewed)
+        Dim printed As String = Nothing
+        WaitFor(Function()
+                    printed = IO.Directory.GetFiles(folder, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= since AndAlso IO.File.ReadAllText(p).Contains("%%EOF")).OrderBy(AddressOf IO.File.GetLastWriteTime).LastOrDefault()
+                    Return printed IsNot Nothing
+                End Function, 30)
+        Assert.True(printed IsNot Nothing, "nothing printed in " & folder)
+        ' one page, the report's page picture (not text the printer draws)
+        Dim pdf = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(printed))
+        Assert.Equal("1 page, 1 image", Text.RegularExpressions.Regex.Matches(pdf, "/Type\s*/Page(?!s)").Count & " page, " & Text.RegularExpressions.Regex.Matches(pdf, "/Subtype\s*/Image").Count & " image")
         Assert.Empty(Errors)
     End Sub
 

@@ -5,7 +5,7 @@ Public Class OutsideServicesTests
     Inherits JobTest
 
     ' Where cups-pdf writes the jobs of this user: the Out line of its settings, ${HOME} as this user's.
-    Private Shared Function PdfFolder() As String
+    Friend Shared Function PdfFolder() As String
         Dim conf = "/etc/cups/cups-pdf.conf"
         Assert.True(IO.File.Exists(conf), "no cups-pdf: .ci/run installs it and adds the printer")
         Dim out = IO.File.ReadAllLines(conf).Select(Function(l) l.Trim()).LastOrDefault(Function(l) l.StartsWith("Out "))

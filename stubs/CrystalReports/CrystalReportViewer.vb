@@ -74,19 +74,25 @@ Namespace CrystalDecisions.Windows.Forms
         End Sub
 
         ''' <summary>Prints the report on the default printer.</summary>
+        ''' <remarks>Mono's printer output (PostScript) draws text and lines at different scales and loses the
+        ''' text drawn in a cell's rectangle, so each page is printed as the picture the PDF export draws,
+        ''' fitted inside the margins.</remarks>
         Public Sub PrintReport()
             Dim Rep As ReportDocument = Report
             If Rep Is Nothing Then Exit Sub
-            Dim Pages As ReportPages = Nothing
+            Dim Pictures As List(Of Byte()) = ReportPages.PagePictures(Rep)
             Dim Index As Integer = 0
             Using Doc As New PrintDocument
                 Doc.DocumentName = Rep.Title
                 AddHandler Doc.PrintPage,
                     Sub(sender As Object, e As PrintPageEventArgs)
-                        If Pages Is Nothing Then Pages = New ReportPages(Rep, e.Graphics, e.MarginBounds)
-                        Pages.DrawPage(e.Graphics, Index)
+                        Using Ms As New IO.MemoryStream(Pictures(Index)), Pic As Image = Image.FromStream(Ms)
+                            Dim Box As Rectangle = e.MarginBounds
+                            Dim Scale As Single = Math.Min(Box.Width / Pic.Width, Box.Height / Pic.Height)
+                            e.Graphics.DrawImage(Pic, New RectangleF(Box.Left, Box.Top, Pic.Width * Scale, Pic.Height * Scale))
+                        End Using
                         Index += 1
-                        e.HasMorePages = Index < Pages.PageCount
+                        e.HasMorePages = Index < Pictures.Count
                     End Sub
                 Doc.Print()
             End Using

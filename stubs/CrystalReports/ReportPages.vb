@@ -1,7 +1,7 @@
 ' Part of the stand-in for the Crystal Reports library (no .rpt layout is rendered): lays out what a
 ' ReportDocument was given – its title, the parameter values and each table of its data source as
-' rows and columns – on pages, for printing (CrystalReportViewer.PrintReport) and for the PDF that
-' ReportDocument.Export writes.
+' rows and columns – on pages, drawn as pictures for printing (CrystalReportViewer.PrintReport) and for
+' the PDF that ReportDocument.Export writes.
 Imports System.Drawing.Imaging
 Imports System.IO
 Imports System.Text
@@ -155,10 +155,10 @@ Namespace CrystalDecisions.ReportSource
                          New StringFormat With {.Alignment = StringAlignment.Center})
         End Sub
 
-        ''' <summary>Writes the report as a PDF file: one A4 page image (150 dpi) per page.</summary>
-        Public Shared Sub WritePdf(report As ReportDocument, fileName As String)
-            Const Dpi As Integer = 150
-            Dim PxW As Integer = CInt(8.27 * Dpi), PxH As Integer = CInt(11.69 * Dpi)
+        Private Const Dpi As Integer = 150, PxW As Integer = CInt(8.27 * Dpi), PxH As Integer = CInt(11.69 * Dpi)
+
+        ''' <summary>Each page as a picture (JPEG) of an A4 sheet at 150 dpi, for the PDF and the printer.</summary>
+        Public Shared Function PagePictures(report As ReportDocument) As List(Of Byte())
             Dim Images As New List(Of Byte())
             Using Bmp As New Bitmap(PxW, PxH)
                 Bmp.SetResolution(Dpi, Dpi)
@@ -175,7 +175,12 @@ Namespace CrystalDecisions.ReportSource
                     Next
                 End Using
             End Using
+            Return Images
+        End Function
 
+        ''' <summary>Writes the report as a PDF file: one A4 page image (150 dpi) per page.</summary>
+        Public Shared Sub WritePdf(report As ReportDocument, fileName As String)
+            Dim Images As List(Of Byte()) = PagePictures(report)
             Using Fs As New FileStream(fileName, FileMode.Create, FileAccess.Write)
                 Dim Offsets As New List(Of Long)
                 Dim Ascii As Encoding = Encoding.ASCII

@@ -228,6 +228,12 @@ Module MdlGeneral
                 Fields_Name &= ", [CodeInv]"
                 Fields_Value &= ", " & CodeInv
                 Values.Add(CodeInv)
+            Case "ACC_A"
+                ' An account holds the day it is made, as the account card (MenuA01) starts its date.
+                Fields = Fields.Concat({"Date"}).ToArray()
+                Fields_Name &= ", [Date]"
+                Fields_Value &= ", '" & Format(Now.Date, S_Date) & "'"
+                Values.Add(Now.Date)
         End Select
 
         Dim ID As Integer = Insert_Empty_Row(STable, UUID, Fields, Values.ToArray())

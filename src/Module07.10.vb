@@ -8,9 +8,9 @@ Partial Module Module07
     ''' <summary>
     ''' Writes the array that Read_To_Memory filled for table S into the open company database.
     ''' A table keyed by UUID (accounts, documents, items, users ...) is updated in the row whose
-    ''' UUID is UUID (the row Add_Empty_Rec made), or inserted when there is none. A line table
-    ''' (ACC_E, Stock_G, Stock_I, Stock_D ...) gets a new row, tied to the document UUID when one is
-    ''' given. Values go back to the source column's type.
+    ''' UUID is UUID (the row Add_Empty_Rec made), or inserted when there is none; an item's Stock_B
+    ''' row likewise by its B_UUID. A line table (ACC_E, Stock_G, Stock_I, Stock_D ...) gets a new row,
+    ''' tied to the document UUID when one is given. Values go back to the source column's type.
     ''' </summary>
     Public Sub Add_To_Data(ByVal UUID As String, ByVal S As String)
         On Error Resume Next
@@ -71,6 +71,15 @@ Partial Module Module07
             For K = 0 To Names.Count - 1
                 If Names(K).EndsWith("_UUID") Or ((S = "Stock_D" Or S = "Stock_J") And Names(K) = "NumInv") Then Vals(K) = UUID : Exit For
             Next
+        End If
+        ' An item's Stock_B row is written over the one that stands for its B_UUID (Add_Empty_Rec makes one with the
+        ' item), and added only where none does.
+        If S = "Stock_B" Then
+            SQL = ""
+            For I As Integer = 0 To Names.Count - 1
+                SQL &= If(I = 0, "", ", ") & "[" & Names(I) & "] = " & Memory_Mark(I)
+            Next
+            If Memory_Execute("Update [Stock_B] Set " & SQL & " Where [B_UUID] = " & Memory_Mark(Names.Count), New List(Of Object)(Vals.Concat({Vals(0)}))) > 0 Then Exit Sub
         End If
         ' An ACC_T row (a settings row the open file holds too) is keyed by T_UUID, NumK, Num and Amount: the open
         ' file's row of that key is written over, and only a row of a new key is added.

@@ -331,10 +331,11 @@ Public Class FilesConstantsJobsTests
         Assert.True(listed)
         Assert.Empty(Errors)
     End Sub
-    ' MenuF7 (FrmImpA2/FrmImpE2), its first tab: another company file (a copy of this one with a new main account)
-    ' chosen in the file dialog and imported with "synchronise" (nothing emptied first) → its account group
-    ' appears in this company file, once, with its name; the file's other rows, its document types' settings (ACC_T) too,
-    ' are not doubled.
+    ' MenuF7 (FrmImpA2/FrmImpE2), its first tab: another company file (a copy of this one with two new main accounts
+    ' and two items in a warehouse) chosen in the file dialog and imported with "synchronise" (nothing emptied first)
+    ' → each account group appears in this company file, once, with its name, each item once in MenuB1's list with its
+    ' warehouse; the file's other rows, its document types' settings (ACC_T) too, are not doubled; MenuF8 then copies
+    ' all the accounts, vouchers and items to a SQLite file.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -342,10 +343,19 @@ Public Class FilesConstantsJobsTests
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Dim code = "98M" & language, name = "H8 imported " & language
-        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        Dim clear = Sub()
+                        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] LIKE @p0", code & "_")
+                        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [B_UUID] LIKE @p0", "H8I" & code & "_")
+                        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] LIKE @p0", code & "_")
+                    End Sub
+        clear()
         Dim other = Path.Combine(Path.GetTempPath(), "H8" & CompanyFile & ".MDB")
         IO.File.Copy(CompanyPath, other, True)
-        Rows(other, "INSERT INTO [ACC_A] ([UUID], [Code], [Name], [Money], [Tools], [LastDate]) VALUES (@p0, @p1, @p2, 'X', 0, @p3)", "H8U" & code, code, name, Now.ToString("yyyy-MM-dd"))
+        For Each k In {"1", "2"}
+            Rows(other, "INSERT INTO [ACC_A] ([UUID], [Code], [Name], [Money], [Tools], [LastDate]) VALUES (@p0, @p1, @p2, 'X', 0, @p3)", "H8U" & code & k, code & k, name & k, Now.ToString("yyyy-MM-dd"))
+            Rows(other, "INSERT INTO [Stock_A] ([UUID], [Code], [NameA], [LastDate]) VALUES (@p0, @p1, @p2, @p3)", "H8I" & code & k, code & k, name & k, Now.ToString("yyyy-MM-dd"))
+            Rows(other, "INSERT INTO [Stock_B] ([B_UUID], [Stock]) VALUES (@p0, 'H8 store')", "H8I" & code & k)
+        Next
         Dim accounts = Rows(CompanyPath, "SELECT [Code] FROM [ACC_A]").Rows.Count
         Dim settings = Rows(CompanyPath, "SELECT [Num] FROM [ACC_T] WHERE [T_UUID] = '0'").Rows.Count
         Dim synchronise = False
@@ -363,13 +373,29 @@ Public Class FilesConstantsJobsTests
         CloseScreens()
         IO.File.Delete(other)
         Assert.True(synchronise)
-        Dim got = Rows(CompanyPath, "SELECT [Name] FROM [ACC_A] WHERE [Code] = @p0", code)
-        Assert.True(got.Rows.Count = 1, got.Rows.Count & " rows of the imported group; " & Report())
-        Assert.Equal(name, CStr(got.Rows(0)(0)))
-        Assert.Equal(accounts + 1, Rows(CompanyPath, "SELECT [Code] FROM [ACC_A]").Rows.Count)
+        Dim got = Rows(CompanyPath, "SELECT [Name] FROM [ACC_A] WHERE [Code] LIKE @p0 ORDER BY [Code]", code & "_")
+        Assert.Equal({name & "1", name & "2"}, got.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+        Assert.Equal(accounts + 2, Rows(CompanyPath, "SELECT [Code] FROM [ACC_A]").Rows.Count)
         Assert.Equal(settings, Rows(CompanyPath, "SELECT [Num] FROM [ACC_T] WHERE [T_UUID] = '0'").Rows.Count)
         Assert.Contains(ACCOUNT.MdlConnection.LMessage(202), Messages)
-        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        Dim listed As New List(Of String)
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    For Each r As DataGridViewRow In CType(Ctl(f, "DG"), DataGridView).Rows
+                                                        If CStr(r.Cells("Code").Value).StartsWith(code) Then listed.Add(r.Cells("Code").Value & " " & r.Cells("Stock").Value)
+                                                    Next
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        CloseScreens()
+        Assert.Equal({code & "1 H8 store", code & "2 H8 store"}, listed)
+        Dim copy = Path.Combine(Path.GetTempPath(), "H8" & CompanyFile & ".db")
+        AnswerFileDialogs(copy)
+        Click(Main.MenuF8)
+        For Each t In {"ACC_A", "ACC_D", "Stock_A"}
+            Assert.True(Rows(CompanyPath, "SELECT * FROM [" & t & "]").Rows.Count = Rows(copy, "SELECT * FROM [" & t & "]").Rows.Count, t & " not copied; " & Report())
+        Next
+        IO.File.Delete(copy)
+        clear()
         Assert.Empty(Errors)
     End Sub
 End Class

@@ -4,9 +4,11 @@
 -- PRIMARY KEY AUTOINCREMENT, bigint as int (Jet Long), date as datetime, Yes/No and Number columns
 -- default 0 (as an Access file's fields start: the program adds to them and filters on them), the
 -- text columns it filters but not every writer fills (ACC_D.Note, Emp_A.Hour2, ACC_K.EnDate and
--- EmDate) default '', Stock_H without the SQL Server form's [Id] (Module14 writes its 18 values
--- into columns 0-17), the saved queries as views (bit compared with 1/0, CHARINDEX as instr,
--- SUBSTRING as substr, IsNumeric as a digits test). No rows: FrmNewA/FrmNewE write the first ones.
+-- EmDate) default '', the dates that the SQLite copy (Module06) takes through CDate but not every
+-- writer fills (Stock_F.FPay and LastDate, Employee's dates after JoiningDate) default to the day,
+-- Stock_H without the SQL Server form's [Id] (Module14 writes its 18 values into columns 0-17), the
+-- saved queries as views (bit compared with 1/0, CHARINDEX as instr, SUBSTRING as substr, IsNumeric
+-- as a digits test). No rows: FrmNewA/FrmNewE write the first ones.
 
 CREATE TABLE [ACC_A] (
     [Number] INTEGER PRIMARY KEY AUTOINCREMENT,
@@ -607,13 +609,13 @@ CREATE TABLE [Employee] (
     [IDNumber] nvarchar(25) NULL,
     [ResidentFileNo] nvarchar(20) NULL,
     [JoiningDate] datetime NULL,
-    [LeavingDate] datetime NULL,
-    [PassportIssueDate] datetime NULL,
-    [PassportExpiryDate] datetime NULL,
-    [ResidentIssueDate] datetime NULL,
-    [ResidentExpiryDate] datetime NULL,
-    [IDIssueDate] datetime NULL,
-    [IDExpiryDate] datetime NULL,
+    [LeavingDate] datetime NULL DEFAULT (date('now', 'localtime')),
+    [PassportIssueDate] datetime NULL DEFAULT (date('now', 'localtime')),
+    [PassportExpiryDate] datetime NULL DEFAULT (date('now', 'localtime')),
+    [ResidentIssueDate] datetime NULL DEFAULT (date('now', 'localtime')),
+    [ResidentExpiryDate] datetime NULL DEFAULT (date('now', 'localtime')),
+    [IDIssueDate] datetime NULL DEFAULT (date('now', 'localtime')),
+    [IDExpiryDate] datetime NULL DEFAULT (date('now', 'localtime')),
     [Notes] nvarchar(255) NULL,
     [Text01] nvarchar(50) NULL,
     [Text02] nvarchar(50) NULL,
@@ -970,9 +972,9 @@ CREATE TABLE [Stock_F] (
     [PayE] nvarchar(7) NULL,
     [Payment] float NULL DEFAULT 0,
     [CPay] int NULL DEFAULT 0,
-    [FPay] datetime NULL,
+    [FPay] datetime NULL DEFAULT (date('now', 'localtime')),
     [UserName] nvarchar(50) NULL,
-    [LastDate] datetime NULL,
+    [LastDate] datetime NULL DEFAULT (date('now', 'localtime')),
     [UUID] nvarchar(100) NULL
 );
 

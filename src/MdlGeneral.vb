@@ -234,6 +234,12 @@ Module MdlGeneral
                 Fields_Name &= ", [Date]"
                 Fields_Value &= ", '" & Format(Now.Date, S_Date) & "'"
                 Values.Add(Now.Date)
+            Case "ACC_Z"
+                ' A representative holds its name (Ras), by which the employee card then stamps the row.
+                Fields = Fields.Concat({"Ras"}).ToArray()
+                Fields_Name &= ", [Ras]"
+                Fields_Value &= ", '" & Replace(MasterKey1, "'", "''") & "'"
+                Values.Add(MasterKey1)
         End Select
 
         Dim ID As Integer = Insert_Empty_Row(STable, UUID, Fields, Values.ToArray())

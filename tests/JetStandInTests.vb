@@ -102,6 +102,7 @@ Public Class JetStandInTests
                                                     Ctl(f, "SCode").Text = Worker : Ctl(f, "SName").Text = "H2 Worker"
                                                     Ctl(f, "SMoney").SelectedIndex = 0 : Ctl(f, "Option1").Checked = True
                                                     Ctl(f, "E_Salary").Text = "10" : Ctl(f, "Phone2").Text = "8"
+                                                    Ctl(f, "Salesman").Checked = True
                                                     Ctl(f, "CmdSave").PerformClick()
                                                     Ctl(f, "CmdExit").PerformClick()
                                                     If f.Visible Then f.Close()
@@ -109,6 +110,8 @@ Public Class JetStandInTests
         Click(Main.MenuE1)
         CloseScreens()
         Assert.True(Rows(CompanyPath, "SELECT * FROM [Employee] WHERE [Code] = @p0", Worker).Rows.Count = 1, "no employee; " & Report())
+        ' ticked as a salesman, he stands among the representatives under his name, stamped with the day
+        Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [ACC_Z] WHERE [Ras] = 'H2 Worker' AND [LastDate] IS NOT NULL").Rows.Count)
         DialogActions("FrmEA" & Lang() & "3") = Sub(f)
                                                     Ctl(f, "P05").PerformClick()
                                                     f.Close()

@@ -176,18 +176,55 @@ Public Class JetStandInTests
         Assert.Equal(2, Rows(file, "SELECT * FROM [ACC_E] WHERE [E_UUID] LIKE 'H2-D%'").Rows.Count)
     End Sub
 
-    ' MenuF8: a copy to a SQLite file (from the Backup.db template) → the file holds the company's accounts.
+    ' MenuF8: a copy to a SQLite file (from the Backup.db template), after a sale saved through the card of the new
+    ' file's sales type (MenuI11) and a vehicle through its card (MenuZ60) → the copy holds every row of the accounts,
+    ' entries, employees, items and invoices, and the only box shown is the one that says the copy is done.
     <Fact>
     Public Sub CopyToSqliteFileHoldsTheRows()
         SignedIn()
         Movements()
-        Dim file = Path.Combine(Path.GetTempPath(), "H2copy.db")
+        NewGroup("924", "H24 Group")
+        NewItem("9241", "H24 Item", "H24 Group", 8)
+        DialogActions("FrmSA" & Lang() & "11") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(If(Lang() = "A", "FrmSNA11", "FrmVELLANO11")) = Sub(f)
+                                                                          Ctl(f, "SCode").Text = "11"
+                                                                          TypeCell(f, 2, 0, "9241", "DG1") : TypeCell(f, 8, 0, "4", "DG1") : TypeCell(f, 11, 0, "8", "DG1")
+                                                                          Ctl(f, "Send").Checked = True
+                                                                          Ctl(f, "CmdSave").PerformClick()
+                                                                          Ctl(f, "CmdExit").PerformClick()
+                                                                          If f.Visible Then f.Close()
+                                                                      End Sub
+        Click(Main.MenuI11.DropDownItems.OfType(Of ToolStripMenuItem).First())
+        CloseScreens()
+        Rows(CompanyPath, "DELETE FROM [Employee] WHERE [Code] = 'H24V'")
+        DialogActions("FrmZA" & Lang() & "60") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmZN" & Lang() & "60") = Sub(f)
+                                                     Ctl(f, "SCode").Text = "H24V"
+                                                     Ctl(f, "NameA").Text = "H24 Vehicle" : Ctl(f, "NameE").Text = "H24 Vehicle"
+                                                     Ctl(f, "CmdSave").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(Main.MenuZ60)
+        CloseScreens()
+        Assert.True(Rows(CompanyPath, "SELECT * FROM [Stock_G] WHERE [Code] = '9241'").Rows.Count = 1, "no sale; " & Report())
+        Assert.True(Rows(CompanyPath, "SELECT * FROM [Employee] WHERE [Code] = 'H24V'").Rows.Count = 1, "no vehicle; " & Report())
+        ' a name of this run's own (other runs on the machine copy to the temp folder too)
+        Dim file = Path.Combine(Path.GetTempPath(), "H2copy" & CompanyFile & ".db")
         If IO.File.Exists(file) Then IO.File.Delete(file)
+        Messages.Clear()
         SaveAs(file)
         Click(Main.MenuF8)
         Assert.True(IO.File.Exists(file), "no copy; " & Report())
-        Assert.Equal(1, Rows(file, "SELECT * FROM [ACC_A] WHERE [Code] = @p0", Acct).Rows.Count)
-        Assert.True(Rows(file, "SELECT * FROM [ACC_D] WHERE [UUID] LIKE 'H2-D%'").Rows.Count = 2, Report())
+        Dim counts = Function(db As String) String.Join(" ", {"ACC_A", "ACC_D", "ACC_E", "Employee", "Stock_A", "Stock_F", "Stock_G"}.Select(Function(t) t & ":" & Rows(db, "SELECT Count(*) FROM [" & t & "]").Rows(0)(0).ToString()))
+        Assert.Equal({ACCOUNT.MdlConnection.LMessage(12)}, Messages)
+        Assert.Equal(counts(CompanyPath), counts(file))
     End Sub
 
     ' MenuF7 → FrmImpA2/FrmImpE2, export tab, Save (CmdExport12): the accounts exported to an Access file.

@@ -331,11 +331,12 @@ Public Class FilesConstantsJobsTests
         Assert.True(listed)
         Assert.Empty(Errors)
     End Sub
-    ' MenuF7 (FrmImpA2/FrmImpE2), its first tab: another company file (a copy of this one with two new main accounts
-    ' and two items in a warehouse) chosen in the file dialog and imported with "synchronise" (nothing emptied first)
-    ' → each account group appears in this company file, once, with its name, each item once in MenuB1's list with its
-    ' warehouse; the file's other rows, its document types' settings (ACC_T) too, are not doubled; MenuF8 then copies
-    ' all the accounts, vouchers and items to a SQLite file.
+    ' MenuF7 (FrmImpA2/FrmImpE2), its first tab: another company file (a copy of this one with two new main accounts,
+    ' two items in a warehouse and a purchase of the first saved through its card) chosen in the file dialog and
+    ' imported with "synchronise" (nothing emptied first) → each account group appears in this company file, once,
+    ' with its name, each item once in MenuB1's list with its warehouse, the purchase in Stock_F; the file's other
+    ' rows, its document types' settings (ACC_T) too, are not doubled; MenuF8 then copies all the accounts, vouchers,
+    ' items and invoices to a SQLite file.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -343,19 +344,30 @@ Public Class FilesConstantsJobsTests
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
         Dim code = "98M" & language, name = "H8 imported " & language
+        Dim purchase = " IN (SELECT [G_UUID] FROM [Stock_G] WHERE [Code] LIKE @p0)"
         Dim clear = Sub()
+                        Rows(CompanyPath, "DELETE FROM [ACC_D] WHERE [UUID]" & purchase, code & "_")
+                        Rows(CompanyPath, "DELETE FROM [ACC_E] WHERE [E_UUID]" & purchase, code & "_")
+                        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID]" & purchase, code & "_")
+                        Rows(CompanyPath, "DELETE FROM [Stock_G] WHERE [Code] LIKE @p0", code & "_")
                         Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] LIKE @p0", code & "_")
                         Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [B_UUID] LIKE @p0", "H8I" & code & "_")
                         Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] LIKE @p0", code & "_")
                     End Sub
         clear()
+        NewAccount("98P", "H8 suppliers") : NewAccount("98P" & language, "H8 supplier", "98P")
+        NewInvoiceType(0, "H8 purchase", "H8P")
+        ' the accounts, items (NumType and NoPecE 1, as the item card keeps them) and purchase made in this file, which is
+        ' copied as the other one, then taken away here
+        For Each k In {"1", "2"}
+            Rows(CompanyPath, "INSERT INTO [ACC_A] ([UUID], [Code], [Name], [Money], [Tools], [LastDate]) VALUES (@p0, @p1, @p2, 'X', 0, @p3)", "H8U" & code & k, code & k, name & k, Now.ToString("yyyy-MM-dd"))
+            Rows(CompanyPath, "INSERT INTO [Stock_A] ([UUID], [Code], [NameA], [NumType], [NoPecE], [LastDate]) VALUES (@p0, @p1, @p2, 1, '1', @p3)", "H8I" & code & k, code & k, name & k, Now.ToString("yyyy-MM-dd"))
+            Rows(CompanyPath, "INSERT INTO [Stock_B] ([B_UUID], [Stock]) VALUES (@p0, 'H8 store')", "H8I" & code & k)
+        Next
+        SaveInvoice(Main.MenuI12, "H8 purchase", "12", "98P" & language, code & "1", "10", "3")
         Dim other = Path.Combine(Path.GetTempPath(), "H8" & CompanyFile & ".MDB")
         IO.File.Copy(CompanyPath, other, True)
-        For Each k In {"1", "2"}
-            Rows(other, "INSERT INTO [ACC_A] ([UUID], [Code], [Name], [Money], [Tools], [LastDate]) VALUES (@p0, @p1, @p2, 'X', 0, @p3)", "H8U" & code & k, code & k, name & k, Now.ToString("yyyy-MM-dd"))
-            Rows(other, "INSERT INTO [Stock_A] ([UUID], [Code], [NameA], [LastDate]) VALUES (@p0, @p1, @p2, @p3)", "H8I" & code & k, code & k, name & k, Now.ToString("yyyy-MM-dd"))
-            Rows(other, "INSERT INTO [Stock_B] ([B_UUID], [Stock]) VALUES (@p0, 'H8 store')", "H8I" & code & k)
-        Next
+        clear()
         Dim accounts = Rows(CompanyPath, "SELECT [Code] FROM [ACC_A]").Rows.Count
         Dim settings = Rows(CompanyPath, "SELECT [Num] FROM [ACC_T] WHERE [T_UUID] = '0'").Rows.Count
         Dim synchronise = False
@@ -388,10 +400,11 @@ Public Class FilesConstantsJobsTests
         Click(Main.MenuB1)
         CloseScreens()
         Assert.Equal({code & "1 H8 store", code & "2 H8 store"}, listed)
+        Assert.True(Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [UUID]" & purchase, code & "_").Rows.Count = 1, "no purchase; " & Report())
         Dim copy = Path.Combine(Path.GetTempPath(), "H8" & CompanyFile & ".db")
         AnswerFileDialogs(copy)
         Click(Main.MenuF8)
-        For Each t In {"ACC_A", "ACC_D", "Stock_A"}
+        For Each t In {"ACC_A", "ACC_D", "Stock_A", "Stock_F", "Stock_G"}
             Assert.True(Rows(CompanyPath, "SELECT * FROM [" & t & "]").Rows.Count = Rows(copy, "SELECT * FROM [" & t & "]").Rows.Count, t & " not copied; " & Report())
         Next
         IO.File.Delete(copy)

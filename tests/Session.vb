@@ -199,14 +199,57 @@ Public Module Session
         CloseScreens()
     End Sub
 
-    ' A grid cell typed into as a user does: F2 opens the cell's editor (Text1), Enter writes it back.
-    Public Sub TypeCell(card As Form, col As Integer, row As Integer, value As String)
-        Dim g As DataGridView = Ctl(card, "DG")
+    ' A grid cell (of DG, or the grid named) typed into as a user does: F2 opens the cell's editor (Text1), Enter writes it back.
+    Public Sub TypeCell(card As Form, col As Integer, row As Integer, value As String, Optional grid As String = "DG")
+        Dim g As DataGridView = Ctl(card, grid)
         g.CurrentCell = g(col, row)
         Key(g, Keys.F2)
         Dim t As TextBox = Ctl(card, "Text1")
         t.Text = value
         Key(t, Keys.Enter)
+    End Sub
+
+    ' MenuZ501 (the style manager of item invoices): a type of the given kind (0 purchase, 1 sale) with its
+    ' shortcuts and names, unless there is one.
+    Public Sub NewInvoiceType(kind As Integer, name As String, sc As String)
+        If Rows(CompanyPath, "SELECT [Note] FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101 AND [Note] = @p0", name).Rows.Count > 0 Then Exit Sub
+        DialogActions("FrmZN" & Lang() & "501") = Sub(f)
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = kind
+                                                      Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = name
+                                                      Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = name
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                  End Sub
+        Click(Main.MenuZ501)
+        CloseScreens()
+    End Sub
+
+    ' The type named under menu (MenuI12 → FrmSA?12 → New → FrmSNA12/FrmVELLANO12 for a purchase, MenuI11 → FrmSA?11 →
+    ' New → FrmSNA11/FrmVELLANO11 for a sale, with the cost centre): one line of the item from or to the account, saved
+    ' through the card.
+    Public Sub SaveInvoice(menu As ToolStripMenuItem, name As String, form As String, account As String, item As String, qty As String, price As String, Optional centre As String = "")
+        Dim entry = menu.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = name)
+        DialogActions("FrmSA" & Lang() & form) = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        Dim card = If(Lang() = "A", "FrmSNA", "FrmVELLANO") & form
+        DialogActions(card) = Sub(f)
+                                  Ctl(f, "SCode").Text = account
+                                  If centre <> "" Then Ctl(f, "CCode").Text = centre
+                                  TypeCell(f, 2, 0, item, "DG1")
+                                  TypeCell(f, 8, 0, qty, "DG1")
+                                  TypeCell(f, 11, 0, price, "DG1")
+                                  ' posted to the stock, not to the accounts (the account tests count the account's movements)
+                                  Ctl(f, "Send").Checked = True
+                                  Ctl(f, "RMoney10").Checked = False
+                                  Ctl(f, "CmdSave").PerformClick()
+                                  Ctl(f, "CmdExit").PerformClick()
+                                  If f.Visible Then f.Close()
+                              End Sub
+        Click(entry)
+        CloseScreens()
     End Sub
 
     Public Function Report() As String

@@ -25,32 +25,6 @@ Public Class StockJobsTests
         CloseScreens()
     End Sub
 
-    ' MenuZ501 (the style manager of item invoices): a type of the given kind (0 purchase, 1 sale) with its
-    ' shortcuts and names, unless there is one.
-    Private Shared Sub NewInvoiceType(kind As Integer, name As String, sc As String)
-        If Rows(CompanyPath, "SELECT [Note] FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101 AND [Note] = @p0", name).Rows.Count > 0 Then Exit Sub
-        DialogActions("FrmZN" & Lang() & "501") = Sub(f)
-                                                      Ctl(f, "CmdNew").PerformClick()
-                                                      Ctl(f, "NoInv").SelectedIndex = kind
-                                                      Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = name
-                                                      Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = name
-                                                      Ctl(f, "CmdSave").PerformClick()
-                                                      Ctl(f, "CmdExit").PerformClick()
-                                                  End Sub
-        Click(Main.MenuZ501)
-        CloseScreens()
-    End Sub
-
-    ' A cell of the named grid typed into as a user does: F2 opens the cell's editor, Enter writes it back.
-    Private Shared Sub TypeIn(card As Form, grid As String, editor As String, col As Integer, row As Integer, value As String)
-        Dim g As DataGridView = Ctl(card, grid)
-        g.CurrentCell = g(col, row)
-        Key(g, Keys.F2)
-        Dim t As TextBox = Ctl(card, editor)
-        t.Text = value
-        Key(t, Keys.Enter)
-    End Sub
-
     ' The item card (FrmBNA1/FrmBNE1) filled in: code, name, the group, the currency, the unit, and the cost taken
     ' from the purchases (the second cost price, which a purchase keeps).
     Private Shared Sub FillItem(f As Form, code As String, name As String)
@@ -152,29 +126,8 @@ Public Class StockJobsTests
                                                  End Sub
         Click(Main.MenuA04)
         CloseScreens()
-        For Each d In {New With {.Menu = Main.MenuI12, .Name = "H8 purchase", .Form = "12", .Qty = "10", .Price = "3"},
-                       New With {.Menu = Main.MenuI11, .Name = "H8 sale", .Form = "11", .Qty = "4", .Price = "5"}}
-            Dim item = d.Menu.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = d.Name)
-            DialogActions("FrmSA" & Lang() & d.Form) = Sub(f)
-                                                           Ctl(f, "P05").PerformClick()
-                                                           f.Close()
-                                                       End Sub
-            DialogActions("FrmSN" & Lang() & d.Form) = Sub(f)
-                                                           Ctl(f, "SCode").Text = "981"
-                                                           If d.Form = "11" Then Ctl(f, "CCode").Text = "98C"
-                                                           TypeIn(f, "DG1", "Text1", 2, 0, "98S")
-                                                           TypeIn(f, "DG1", "Text1", 8, 0, d.Qty)
-                                                           TypeIn(f, "DG1", "Text1", 11, 0, d.Price)
-                                                           ' posted to the stock, not to the accounts (the account tests count 981's movements)
-                                                           Ctl(f, "Send").Checked = True
-                                                           Ctl(f, "RMoney10").Checked = False
-                                                           Ctl(f, "CmdSave").PerformClick()
-                                                           Ctl(f, "CmdExit").PerformClick()
-                                                           If f.Visible Then f.Close()
-                                                       End Sub
-            Click(item)
-            CloseScreens()
-        Next
+        SaveInvoice(Main.MenuI12, "H8 purchase", "12", "981", "98S", "10", "3")
+        SaveInvoice(Main.MenuI11, "H8 sale", "11", "981", "98S", "4", "5", "98C")
         Moved = True
     End Sub
 

@@ -164,50 +164,6 @@ Public Class ContractGoodsInJobsTests
         Assert.Empty(Errors)
     End Sub
 
-    ' MenuC3 → the item groups → New → the group card: code and name saved.
-    Private Sub NewGroup(code As String, name As String)
-        Rows(CompanyPath, "DELETE FROM [Stock_W] WHERE [Code] = @p0", code)
-        DialogActions("FrmCA" & Lang() & "3") = Sub(f)
-                                                    Ctl(f, "P05").PerformClick()
-                                                    f.Close()
-                                                End Sub
-        DialogActions("FrmCN" & Lang() & "3") = Sub(f)
-                                                    Ctl(f, "SCode").Text = code
-                                                    Ctl(f, "SName").Text = name
-                                                    Ctl(f, "CmdSave").PerformClick()
-                                                    Ctl(f, "CmdExit").PerformClick()
-                                                    If f.Visible Then f.Close()
-                                                End Sub
-        Click(Main.MenuC3)
-        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_W] WHERE [Code] = @p0", code).Rows.Count > 0), "group " & code & " not saved; " & Report())
-        CloseScreens()
-    End Sub
-
-    ' MenuB1 → the item list → New → the item card: code, name, group, unit, no VAT and the first sale price, saved.
-    Private Sub NewItem(code As String, name As String, grp As String, price As Double)
-        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
-        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
-                                                    Ctl(f, "P05").PerformClick()
-                                                    f.Close()
-                                                End Sub
-        DialogActions("FrmBN" & Lang() & "1") = Sub(f)
-                                                    Ctl(f, "SCode").Text = code
-                                                    Ctl(f, "NameA").Text = name
-                                                    Ctl(f, "NameE").Text = name
-                                                    Ctl(f, "SGroup").Text = grp
-                                                    Ctl(f, "Mensure").Text = "Piece"
-                                                    Ctl(f, "VAT").Text = "0"
-                                                    Dim g As DataGridView = Ctl(f, "DG5")
-                                                    g(1, 0).Value = price.ToString()
-                                                    Ctl(f, "CmdSave").PerformClick()
-                                                    Ctl(f, "CmdExit").PerformClick()
-                                                    If f.Visible Then f.Close()
-                                                End Sub
-        Click(Main.MenuB1)
-        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Code] FROM [Stock_A] WHERE [Code] = @p0", code).Rows.Count > 0), "item " & code & " not saved; " & Report())
-        CloseScreens()
-    End Sub
-
     ' A cell of a card's grid typed into as a user does: F2 opens the editor (Text1), Enter writes it back.
     Private Sub Cell(card As Form, col As Integer, row As Integer, value As String)
         Dim g As DataGridView = Ctl(card, "DG1")

@@ -9,12 +9,14 @@ Public Class ClassReportA
     ''' the Catch block.
     ''' </summary>
     Public Shared Sub Print_Crystal(ByVal DataSet1 As DataSet, ByVal SType As Integer, ByVal Ok As Boolean)
+        Dim ReportDocument As ReportDocument = Nothing
+        Dim Viewed As Boolean = False
+        Dim Form As FrmReport = Nothing
         Try
             Read_TAdditional(14)
             Dim FrmRep As New FrmRepA(SType)
             If FrmRep.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim Form As New FrmReport
-                Dim ReportDocument As ReportDocument
+                Form = New FrmReport
                 ReportDocument = New ReportDocument
                 ReportDocument.Load(Application.StartupPath & "\Report\" & FrmRep.Report_File)
                 ReportDocument.SetDataSource(DataSet1)
@@ -143,12 +145,22 @@ Public Class ClassReportA
                 Else
                     ' The viewer opens only when no print, PDF or send option was chosen. It is
                     ' shown non-modally.
+                    AddHandler Form.FormClosed, Sub(s, e)
+                                                    ReportDocument.Close()
+                                                    ReportDocument.Dispose()
+                                                End Sub
                     Form.Show()
+                    Viewed = True
                 End If
             End If
         Catch ex As Exception
             MsgBox(LMessage(179), MsgBoxStyle.Exclamation, STitle)
         Finally
+            If ReportDocument IsNot Nothing AndAlso Not Viewed Then
+                ReportDocument.Close()
+                ReportDocument.Dispose()
+            End If
+            If Form IsNot Nothing AndAlso Not Viewed Then Form.Dispose()
         End Try
     End Sub
 

@@ -119,8 +119,16 @@ Public Class ClassReportE
                 FrmForm.Body.Text = RepE.Report_Name
                 FrmForm.ShowDialog()
             Else
+                AddHandler FrmViewRpt.FormClosed, Sub(s, e)
+                                                       RepDoc.Close()
+                                                       RepDoc.Dispose()
+                                                   End Sub
                 FrmViewRpt.Show()
+                Exit Sub
             End If
+            RepDoc.Close()
+            RepDoc.Dispose()
+            FrmViewRpt.Dispose()
         Catch ex As Exception
             ' Every failure shows the same message; the exception text is not shown.
             MsgBox(LMessage(179), MsgBoxStyle.Exclamation, STitle)

@@ -118,7 +118,7 @@ Public Class ExpExcelA
                             ' Date columns are recognised only by the header text containing
                             ' "Date" or "تاريخ".
                             If DG.Item(M, K).Value.ToString <> "" And (DG.Columns(M).HeaderText Like "*Date*" Or DG.Columns(M).HeaderText Like "*تاريخ*") Then
-                                xlWorkSheet.Cells(I, J) = Convert.ToDateTime((Format(CDate(DG.Item(M, K).Value.ToString), "dd/MM/yyyy"))).GetDateTimeFormats(System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat)
+                                xlWorkSheet.Cells(I, J) = CDate(DG.Item(M, K).Value.ToString).GetDateTimeFormats(System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat)
                             Else
                                 xlWorkSheet.Cells(I, J) = DG.Item(M, K).Value.ToString
                             End If
@@ -134,7 +134,7 @@ Public Class ExpExcelA
             If I Mod 65500 = 0 Then
                 I = 0
                 NSheet += 1
-                xlWorkSheet = xlApp.Worksheets(NSheet)
+                xlWorkSheet = xlApp.ActiveWorkbook.Worksheets.Add(After:=xlWorkSheet)
             End If
 
             J = 1
@@ -142,10 +142,15 @@ Public Class ExpExcelA
             Bar1.Value += 1
         Next
         Me.Cursor = Cursors.Default
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        End If
         xlApp.Visible = True
-        xlApp.Quit()
+        xlApp.UserControl = True
         xlApp = Nothing
         xlWorkSheet = Nothing
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
 
         Me.Close()
 
@@ -250,19 +255,26 @@ Public Class ExpExcelA
         Me.Refresh()
 
 
-        ' Filter 1 is the .xlsx entry; any other choice is saved in the older xlExcel5 format.
+        ' Filter 1 is the .xlsx entry; any other choice is saved in the 97-2003 xlExcel8 format.
+        Err.Clear()
         If FrmMain.SaveFileDialog1.FilterIndex = 1 Then
             objBook.SaveAs(FrmMain.SaveFileDialog1.FileName)
         Else
-            objBook.SaveAs(FrmMain.SaveFileDialog1.FileName, Excel.XlFileFormat.xlExcel5)
+            objBook.SaveAs(FrmMain.SaveFileDialog1.FileName, Excel.XlFileFormat.xlExcel8)
         End If
+        Dim SaveFailed As Boolean = Err.Number <> 0
+        Dim SaveError As String = Err.Description
 
 
         'Close Excel
-        objBook.Close(True)
+        objBook.Close(Not SaveFailed)
         objBook = Nothing
         objApp.Quit()
-        MsgBox(LMessage(47), MsgBoxStyle.OkOnly, STitle)
+        If SaveFailed Then
+            MsgBox(SaveError, MsgBoxStyle.Critical, STitle)
+        Else
+            MsgBox(LMessage(47), MsgBoxStyle.OkOnly, STitle)
+        End If
 
         objApp = Nothing
 
@@ -276,7 +288,7 @@ Public Class ExpExcelA
     ''' </summary>
     Private Function ExcelColName(ByVal Col As Integer) As String
         On Error Resume Next
-        If Col < 0 And Col > 256 Then
+        If Col < 1 Or Col > 702 Then
             MsgBox("Invalid Argument", MsgBoxStyle.Critical)
             Return Nothing
         End If

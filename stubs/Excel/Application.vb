@@ -27,6 +27,27 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>The workbook added or opened last.</summary>
+        Public ReadOnly Property ActiveWorkbook As Workbook
+            Get
+                If _Workbooks.Count = 0 Then Return Nothing
+                Return _Workbooks(_Workbooks.Count)
+            End Get
+        End Property
+
+        ''' <summary>True when the user, not the program, is to close Excel. No Excel window exists here for
+        ''' the user to work in, so a visible application handed to the user is left at once, as Quit does.</summary>
+        Public Property UserControl As Boolean
+            Get
+                Return _UserControl
+            End Get
+            Set(value As Boolean)
+                _UserControl = value
+                If value AndAlso Visible Then Quit()
+            End Set
+        End Property
+        Private _UserControl As Boolean
+
         ''' <summary>No Excel window exists here. A visible application asks on Quit, as Excel does,
         ''' whether to save each new workbook that holds data.</summary>
         Public Property Visible As Boolean
@@ -144,7 +165,7 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>Writes the workbook to the file: xlExcel5 or a .xls/.xml name give an XML
+        ''' <summary>Writes the workbook to the file: xlExcel5, xlExcel8 or a .xls/.xml name give an XML
         ''' spreadsheet, a .csv name the first sheet as CSV, any other name an xlsx workbook.</summary>
         Public Sub SaveAs(Optional Filename As Object = Nothing, Optional FileFormat As Object = Nothing, Optional Password As Object = Nothing,
                           Optional WriteResPassword As Object = Nothing, Optional ReadOnlyRecommended As Object = Nothing, Optional CreateBackup As Object = Nothing)
@@ -193,6 +214,14 @@ Namespace Microsoft.Office.Interop.Excel
                 Return _List(I - 1)
             End Get
         End Property
+
+        ''' <summary>Adds a new sheet after the one given (else at the end) and returns it.</summary>
+        Public Function Add(Optional Before As Object = Nothing, Optional After As Object = Nothing, Optional Count As Object = Nothing, Optional Type As Object = Nothing) As Worksheet
+            Dim Sheet As New Worksheet(_Book, "Sheet" & (_List.Count + 1))
+            Dim At As Integer = If(TypeOf After Is Worksheet, _List.IndexOf(CType(After, Worksheet)) + 1, _List.Count)
+            _List.Insert(If(At <= 0, _List.Count, At), Sheet)
+            Return Sheet
+        End Function
 
         Friend Function AddSheet(name As String) As Worksheet
             Dim Sheet As New Worksheet(_Book, name)

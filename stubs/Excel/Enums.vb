@@ -4,6 +4,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Enum XlFileFormat
         xlExcel5 = 39
+        xlExcel8 = 56
     End Enum
 
     Public Enum XlLineStyle

@@ -1,6 +1,6 @@
 ' Part of the stand-in for the Excel object library (Microsoft.Office.Interop.Excel): writes a
 ' workbook to a real spreadsheet file and reads one back. Written: an xlsx workbook (Office Open
-' XML), the XML spreadsheet of Excel 2002/2003 (for xlExcel5 and .xls/.xml names) or CSV (.csv,
+' XML), the XML spreadsheet of Excel 2002/2003 (for xlExcel5, xlExcel8 and .xls/.xml names) or CSV (.csv,
 ' first sheet). Read: the same three, and any xlsx with shared strings; old binary .xls is not read.
 Imports System.Globalization
 Imports System.IO
@@ -34,7 +34,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim Fmt As Integer = 0
             If fileFormat IsNot Nothing AndAlso Not TypeOf fileFormat Is System.Reflection.Missing Then Fmt = CInt(fileFormat)
             Dim K As Kind = Kind.Xlsx
-            If Fmt = XlFileFormat.xlExcel5 OrElse (Fmt = 0 AndAlso (Ext = ".xls" OrElse Ext = ".xml")) Then
+            If Fmt = XlFileFormat.xlExcel5 OrElse Fmt = XlFileFormat.xlExcel8 OrElse (Fmt = 0 AndAlso (Ext = ".xls" OrElse Ext = ".xml")) Then
                 K = Kind.XmlSpreadsheet
             ElseIf Fmt = XlCsv OrElse (Fmt = 0 AndAlso Ext = ".csv") Then
                 K = Kind.Csv

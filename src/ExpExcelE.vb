@@ -71,7 +71,7 @@ Public Class ExpExcelE
 
    Private Sub cmdExport()
 
-      ' Any failing cell write is skipped and the loop goes on.
+      ' Any failing cell write is skipped and the loop goes on; the last error is reported at the end.
       On Error Resume Next
 
       Dim I As Integer
@@ -114,7 +114,7 @@ Public Class ExpExcelE
                      Sheet.Cells(Row, Col) = ""
                   Else
                      If DG.Item(J, I).Value.ToString <> "" And (DG.Columns(J).HeaderText Like "*Date*" Or DG.Columns(J).HeaderText Like "*تاريخ*") Then
-                        Sheet.Cells(Row, Col) = Convert.ToDateTime(Format(CDate(DG.Item(J, I).Value.ToString), "dd/MM/yyyy")).GetDateTimeFormats(Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat)
+                        Sheet.Cells(Row, Col) = CDate(DG.Item(J, I).Value.ToString).GetDateTimeFormats(Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat)
                      Else
                         Sheet.Cells(Row, Col) = DG.Item(J, I).Value.ToString
                      End If
@@ -129,6 +129,7 @@ Public Class ExpExcelE
          If Row Mod 65500 = 0 Then
             Row = 0
             NSheet += 1
+            If Obj.Worksheets.Count < NSheet Then Obj.Worksheets.Add(After:=Sheet)
             Sheet = CType(Obj.Worksheets(NSheet), Excel.Worksheet)
          End If
          Col = 1
@@ -137,11 +138,16 @@ Public Class ExpExcelE
       Next I
 
       Cursor = Cursors.Default
+      If Err.Number <> 0 Then
+         MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+      End If
 
       Obj.Visible = True
-      Obj.Quit()
+      Obj.UserControl = True
       Obj = Nothing
       Sheet = Nothing
+      GC.Collect()
+      GC.WaitForPendingFinalizers()
 
       Me.Close()
 
@@ -173,7 +179,7 @@ Public Class ExpExcelE
 
       Dim H As Integer = 0
       For I = 0 To DG.ColumnCount() - 1
-         If DG.Columns(I).Visible = True Then
+         If SelectedColumns.Contains(DG.Columns(I).HeaderText) Then
             H += 1
          End If
       Next I
@@ -181,7 +187,7 @@ Public Class ExpExcelE
       Bar1.Maximum = DG.RowCount() + 1
 
       Dim C As Integer = 0
-      ' Row 0 holds the headers and rows 1 to RowCount the data; for 10 rows and 3 visible columns
+      ' Row 0 holds the headers and rows 1 to RowCount the data; for 10 rows and 3 selected columns
       ' this is T(10, 2), 11 by 3.
       Dim T(DG.RowCount, H - 1) As Object
 
@@ -241,18 +247,25 @@ Public Class ExpExcelE
       Refresh()
 
       ' FilterIndex is 1-based; 1 is the xlsx entry of the filter set above.
+      Err.Clear()
       If FrmMain.SaveFileDialog1.FilterIndex = 1 Then
          xlBook.SaveAs(FrmMain.SaveFileDialog1.FileName)
       Else
-         xlBook.SaveAs(FrmMain.SaveFileDialog1.FileName, Excel.XlFileFormat.xlExcel5)
+         xlBook.SaveAs(FrmMain.SaveFileDialog1.FileName, Excel.XlFileFormat.xlExcel8)
       End If
+      Dim SaveErrNumber As Integer = Err.Number
+      Dim SaveErrText As String = Err.Description
 
       xlBook.Close(True)
       xlBook = Nothing
 
       xlApp.Quit()
 
-      MsgBox(LMessage(47), MsgBoxStyle.OkOnly, STitle)
+      If SaveErrNumber = 0 Then
+         MsgBox(LMessage(47), MsgBoxStyle.OkOnly, STitle)
+      Else
+         MsgBox(SaveErrText, MsgBoxStyle.Critical, STitle)
+      End If
 
       xlApp = Nothing
 
@@ -269,7 +282,7 @@ Public Class ExpExcelE
 
       On Error Resume Next
 
-      If (Col < 0) And (Col > 256) Then
+      If (Col < 1) Or (Col > 702) Then
          MsgBox("Invalid Argument", MsgBoxStyle.Critical)
          Return Nothing
       End If

@@ -187,7 +187,7 @@ CancelS:
                         If (Sam And DG2(2, i).Value <> "") Or Not Sam Then
                             ' Rows with no currency, no account, or the invoice currency use the
                             ' invoice rate; other rows use their own rate from column 8.
-                            If DG2(7, i).Value = "" Or DG2(2, i).Value = "" Or DG2(7, i).Value = SMoney.Text Then
+                            If DG2(7, i).Value = "" Or DG2(2, i).Value = "" Or DG2(7, i).Value = SMoney.Text Or (Val(DG2(8, i).Value) = 0 And Not Users_Check(33)) Then
                                 Temp = Val(SolM.Text)
                             Else
                                 Temp = Val(DG2(8, i).Value)

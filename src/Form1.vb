@@ -17,7 +17,7 @@ Partial Public Class Form1
         Dim cuts = CalculateOptimalCuts(maxLength, pieces)
         Label1.Text = $"العدد الأمثل من الأطوال الكاملة (6 متر) المطلوبة: {cuts.Count}"
         For i As Integer = 0 To cuts.Count - 1
-            ListBox1.Items.Add($"{String.Join(" + ", cuts(i))} = {maxLength} سم")
+            ListBox1.Items.Add($"{String.Join(" + ", cuts(i))} = {cuts(i).Sum()} سم")
         Next
     End Sub
 

@@ -46,24 +46,24 @@ Partial Public Class FrmSN3
                     If Col = 0 Then
                         ' The list is cleared and the key that opened the editor is sent again, so
                         ' the first character typed lands in the combo.
-                        Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 1 Then
-                        Read_SGroup(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_SGroup(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 5 Then
-                        Read_Serial(ACombo1, DG1.Item(2, Row).Value) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Serial(ACombo1, DG1.Item(2, Row).Value) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 6 Then
-                        Read_Text(ACombo1, "Stock_B", "Mensure") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo1, "Stock_B", "Mensure") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 7 Then
-                        Read_Text(ACombo1, "Stock_B", "Color") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo1, "Stock_B", "Color") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 9 Then
-                        Read_Type(ACombo1, DG1.Item(2, Row).Value) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Type(ACombo1, DG1.Item(2, Row).Value) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 13 Or Col = 14 Then
                         Activation_Item(1, 3)
                         If DG1.Item(Col, Row).Value = "" Then TDate1.Value = SDate.Value Else TDate1.Value = DG1.Item(Col, Row).Value
                     Else
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(EscKey(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -93,24 +93,24 @@ Partial Public Class FrmSN3
                     If Col <> 13 And Col <> 14 Then SendKeys.Send("{End}")
                 Else
                     If Col = 0 Then
-                        Read_Stock(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Stock(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 1 Then
-                        Read_SGroup(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_SGroup(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 5 Then
-                        Read_Serial(ACombo2, DG2.Item(2, Row).Value) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Serial(ACombo2, DG2.Item(2, Row).Value) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 6 Then
-                        Read_Text(ACombo2, "Stock_B", "Mensure") : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo2, "Stock_B", "Mensure") : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 7 Then
-                        Read_Text(ACombo2, "Stock_B", "Color") : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo2, "Stock_B", "Color") : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 9 Then
-                        Read_Type(ACombo2, DG2.Item(2, Row).Value) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Type(ACombo2, DG2.Item(2, Row).Value) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 13 Or Col = 14 Then
                         Activation_Item(2, 3)
                         If DG2.Item(Col, Row).Value = "" Then TDate2.Value = SDate.Value Else TDate2.Value = DG2.Item(Col, Row).Value
                     Else
                         Activation_Item(2, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(EscKey(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -141,22 +141,22 @@ Partial Public Class FrmSN3
                     If Col <> 13 And Col <> 14 Then SendKeys.Send("{End}")
                 Else
                     If Col = 0 Then
-                        Read_Stock(ACombo3) : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Stock(ACombo3) : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 1 Then
-                        Read_SGroup(ACombo3) : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(KeyCode)
+                        Read_SGroup(ACombo3) : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 5 Then
-                        Read_Serial(ACombo3, DG3.Item(2, Row).Value) : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Serial(ACombo3, DG3.Item(2, Row).Value) : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 6 Then
-                        Read_Text(ACombo3, "Stock_B", "Mensure") : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo3, "Stock_B", "Mensure") : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 7 Then
-                        Read_Text(ACombo3, "Stock_B", "Color") : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo3, "Stock_B", "Color") : Activation_Item(3, 1) : ACombo3.Text = "" : SendKeys.Send(EscKey(KeyCode))
                     ElseIf Col = 13 Or Col = 14 Then
                         Activation_Item(3, 3)
                         If DG3.Item(Col, Row).Value = "" Then TDate3.Value = SDate.Value Else TDate3.Value = DG3.Item(Col, Row).Value
                     Else
                         Activation_Item(3, 2)
                         Text3.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(EscKey(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -230,6 +230,7 @@ Partial Public Class FrmSN3
     ''' </summary>
     Private Sub Is_Older()
         On Error Resume Next
+        Ok = False
         If DatabaseType = True Then
             ' The shared command is reused, so its parameters are cleared both before and after
             ' this query.
@@ -273,4 +274,8 @@ Partial Public Class FrmSN3
             AccessCmd.Parameters.Clear()
         End If
     End Sub
+    Private Function EscKey(ByVal K As Char) As String
+        If "+^%~(){}[]".IndexOf(K) >= 0 Then Return "{" & K & "}"
+        Return K.ToString()
+    End Function
 End Class

@@ -143,6 +143,8 @@ Public Class FrmAA4
                         ' This moves one level up; the walk ends at an account whose CodeR is
                         ' empty.
                         tCode = TDataRc.Fields.Item("CodeR").Value
+                    Else
+                        tCode = ""
                     End If
                     Application.DoEvents()
                     CN = CN + 1
@@ -349,17 +351,17 @@ Public Class FrmAA4
 
         '---------------------------------------------------------------
         If DatabaseType = True Then
-            ' This window takes movements strictly after the load-time start date and strictly
+            ' This window takes movements on or after the load-time start date and strictly
             ' before the chosen start date. Together with the second window, stock moves from the
             ' default start still count when a later start date is picked. While FDate is still
             ' the load-time date this window is empty.
             gStr = " FROM (Stock_F_G INNER JOIN Stock_A ON Stock_F_G.G_Code = Stock_A.Code) INNER JOIN ACC_Y ON Stock_A.Money = ACC_Y.Money " & _
 "Where [NoInv] <> 'نموذج صنع' And [NoInv] <> 'تصحيح' And [NoPec] = 'مخزنية' " & _
-" And [CodeInv] <> 4 And [Date] > '" & Format(F_Date1, R_Date) & "' And [Date] < '" & Format(FDate.Value, R_Date) & "'"
+" And [CodeInv] <> 4 And [Date] >= '" & Format(F_Date1, R_Date) & "' And [Date] < '" & Format(FDate.Value, R_Date) & "'"
         Else
             gStr = " FROM (Stock_F_G INNER JOIN Stock_A ON Stock_F_G.G_Code = Stock_A.Code) INNER JOIN ACC_Y ON Stock_A.Money = ACC_Y.Money " & _
 "Where [NoInv] <> 'نموذج صنع' And [NoInv] <> 'تصحيح' And [NoPec] = 'مخزنية' " & _
-" And [CodeInv] <> 4 And [Date] > #" & Format(F_Date1, R_Date) & "# And [Date] < #" & Format(FDate.Value, R_Date) & "#"
+" And [CodeInv] <> 4 And [Date] >= #" & Format(F_Date1, R_Date) & "# And [Date] < #" & Format(FDate.Value, R_Date) & "#"
         End If
 
         ' Jared only replaces CommandText, so gStr must be set just before this call. The command
@@ -529,10 +531,10 @@ Public Class FrmAA4
                         ' A positive SumJ goes on the debit side here, while the closing-stock
                         ' line added for the trading statement takes it as a credit.
                         If SumJ > 0 Then
-                            .Fields.Item("Maden").Value = Math.Round(Math.Abs(SumJ) * tSolM, Users_Digits)
+                            .Fields.Item("Maden").Value = Math.Round(Math.Abs(SumJ), Users_Digits)
                             .Fields.Item("RMaden").Value = Math.Abs(SumJ)
                         Else
-                            .Fields.Item("Daen").Value = Math.Round(Math.Abs(SumJ) * tSolM, Users_Digits)
+                            .Fields.Item("Daen").Value = Math.Round(Math.Abs(SumJ), Users_Digits)
                             .Fields.Item("RDaen").Value = Math.Abs(SumJ)
                         End If
                     Else
@@ -609,10 +611,10 @@ Public Class FrmAA4
                         .Fields.Item("RDaen").Value = 0
                         .Fields.Item("NameKh").Value = NameKh.Text
                         If SumJ > 0 Then
-                            .Fields.Item("Daen").Value = Math.Round(Math.Abs(SumJ) * tSolM, Users_Digits)
+                            .Fields.Item("Daen").Value = Math.Round(Math.Abs(SumJ), Users_Digits)
                             .Fields.Item("RDaen").Value = Math.Abs(SumJ)
                         Else
-                            .Fields.Item("Maden").Value = Math.Round(Math.Abs(SumJ) * tSolM, Users_Digits)
+                            .Fields.Item("Maden").Value = Math.Round(Math.Abs(SumJ), Users_Digits)
                             .Fields.Item("RMaden").Value = Math.Abs(SumJ)
                         End If
                         If SMoney.Text <> "مختلفة" Then

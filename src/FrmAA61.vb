@@ -126,24 +126,24 @@ Public Class FrmAA61
                 ' alias on the derived table, while the Access query below runs without one.
                 GSQLCmd.CommandText = "Select Sum([Rased]) AS SMaden, Sum([Discount]) AS SDiscount From (SELECT [Number], " & STable & " FROM ACC_A" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي') AS STable"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                Maden.Text = "الأرصدة المدينة : " & Math.Round(GDR("SMaden"), Users_Digits)
-                Balance1.Text = "المتوجب (مدين) : " & Math.Round(GDR("SDiscount"), Users_Digits)
+                Maden.Text = "الأرصدة المدينة : " & Math.Round(IIf(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits)
+                Balance1.Text = "المتوجب (مدين) : " & Math.Round(IIf(IsDBNull(GDR("SDiscount")), 0, GDR("SDiscount")), Users_Digits)
                 GDR.Close()
                 GSQLCmd.CommandText = "Select Sum([Rased]) AS SDaen, Sum([Discount]) AS SDiscount From (SELECT [Number], " & STable & " FROM ACC_A" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي') AS STable"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                Daen.Text = "الأرصدة الدائنة : " & Math.Round(GDR("SDaen"), Users_Digits)
-                Balance2.Text = "المتوجب (دائن) : " & Math.Round(GDR("SDiscount"), Users_Digits)
+                Daen.Text = "الأرصدة الدائنة : " & Math.Round(IIf(IsDBNull(GDR("SDaen")), 0, GDR("SDaen")), Users_Digits)
+                Balance2.Text = "المتوجب (دائن) : " & Math.Round(IIf(IsDBNull(GDR("SDiscount")), 0, GDR("SDiscount")), Users_Digits)
                 GDR.Close()
             Else
                 AccessCmd.CommandText = "Select Sum([Rased]) AS SMaden, Sum([Discount]) AS SDiscount From (SELECT [Number], " & STable & " FROM ACC_A" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي')"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                Maden.Text = "الأرصدة المدينة : " & Math.Round(AccessDR("SMaden"), Users_Digits)
-                Balance1.Text = "المتوجب (مدين) : " & Math.Round(AccessDR("SDiscount"), Users_Digits)
+                Maden.Text = "الأرصدة المدينة : " & Math.Round(IIf(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits)
+                Balance1.Text = "المتوجب (مدين) : " & Math.Round(IIf(IsDBNull(AccessDR("SDiscount")), 0, AccessDR("SDiscount")), Users_Digits)
                 AccessDR.Close()
                 AccessCmd.CommandText = "Select Sum([Rased]) AS SDaen, Sum([Discount]) AS SDiscount From (SELECT [Number], " & STable & " FROM ACC_A" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي')"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                Daen.Text = "الأرصدة الدائنة : " & Math.Round(AccessDR("SDaen"), Users_Digits)
-                Balance2.Text = "المتوجب (دائن) : " & Math.Round(AccessDR("SDiscount"), Users_Digits)
+                Daen.Text = "الأرصدة الدائنة : " & Math.Round(IIf(IsDBNull(AccessDR("SDaen")), 0, AccessDR("SDaen")), Users_Digits)
+                Balance2.Text = "المتوجب (دائن) : " & Math.Round(IIf(IsDBNull(AccessDR("SDiscount")), 0, AccessDR("SDiscount")), Users_Digits)
                 AccessDR.Close()
             End If
         Else
@@ -154,9 +154,9 @@ Public Class FrmAA61
         '----------------
         If Not Users_CheckL(6) Then
             ' These hide the same totals whose columns Get_Fields hides without permission 6.
-            Maden.Visible = False : Daen.Visible = False
+            Maden.Visible = False : Daen.Visible = False : Balance1.Visible = False : Balance2.Visible = False
         Else
-            Maden.Visible = True : Daen.Visible = True
+            Maden.Visible = True : Daen.Visible = True : Balance1.Visible = True : Balance2.Visible = True
         End If
         Cursor = Cursors.Default
     End Sub
@@ -222,6 +222,7 @@ Public Class FrmAA61
     End Sub
     Private Sub P06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P06.Click
         Header = "* جمعية الزبائن *" : Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text & "    " & Balance1.Text & "    " & Balance2.Text
+        If Not Users_CheckL(6) Then Footer = TQty.Text
         ClassPrinter.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P07.Click

@@ -188,31 +188,31 @@ Public Class FrmAA62
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 ' Rounded to Users_Digits decimal places.
-                Maden.Text = "الأرصدة المدينة : " & Round(GDR("SMaden"), Users_Digits)
-                Balance1.Text = "المتوجب (مدين) : " & Round(GDR("SDiscount"), Users_Digits)
+                Maden.Text = "الأرصدة المدينة : " & Round(If(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits)
+                Balance1.Text = "المتوجب (مدين) : " & Round(If(IsDBNull(GDR("SDiscount")), 0, GDR("SDiscount")), Users_Digits)
                 GDR.Close()
 
                 GSQLCmd.CommandText = "Select Sum([Rased]) AS SDaen, Sum([Discount]) AS SDiscount From (SELECT [Number], " & STable & " FROM (ACC_A INNER JOIN (SELECT Sum(Stock_J.Payment) AS SPayment, Stock_J.Code AS Code1 FROM Stock_J WHERE Stock_J.NumDoc = 0 AND Stock_J.Date <= '" & Format(SDate.Value, R_Date) & "' GROUP BY Stock_J.Code) AS STable1 ON ACC_A.Code = STable1.Code1) LEFT JOIN (SELECT Sum(Stock_J.Payment) AS SPayment, Stock_J.Code AS Code2 FROM Stock_J WHERE Stock_J.NumDoc = 0 AND Stock_J.Date > '" & Format(SDate.Value, R_Date) & "' GROUP BY Stock_J.Code) AS STable2 ON ACC_A.Code = STable2.Code2" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي') AS STable"
 
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
-                Daen.Text = "الأرصدة الدائنة : " & Round(GDR("SDaen"), Users_Digits)
-                Balance2.Text = "المتوجب (دائن) : " & Round(GDR("SDiscount"), Users_Digits)
+                Daen.Text = "الأرصدة الدائنة : " & Round(If(IsDBNull(GDR("SDaen")), 0, GDR("SDaen")), Users_Digits)
+                Balance2.Text = "المتوجب (دائن) : " & Round(If(IsDBNull(GDR("SDiscount")), 0, GDR("SDiscount")), Users_Digits)
                 GDR.Close()
             Else
 
                 AccessCmd.CommandText = "Select Sum([Rased]) AS SMaden, Sum([Discount]) AS SDiscount From (SELECT [Number], " & STable & " FROM (ACC_A INNER JOIN (SELECT Sum(Stock_J.Payment) AS SPayment, Stock_J.Code AS Code1 FROM Stock_J WHERE Stock_J.NumDoc = 0 AND Stock_J.Date <= #" & Format(SDate.Value, R_Date) & "# GROUP BY Stock_J.Code) AS STable1 ON ACC_A.Code = STable1.Code1) LEFT JOIN (SELECT Sum(Stock_J.Payment) AS SPayment, Stock_J.Code AS Code2 FROM Stock_J WHERE Stock_J.NumDoc = 0 AND Stock_J.Date > #" & Format(SDate.Value, R_Date) & "# GROUP BY Stock_J.Code) AS STable2 ON ACC_A.Code = STable2.Code2" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي')"
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
-                Maden.Text = "الأرصدة المدينة : " & Round(AccessDR("SMaden"), Users_Digits)
-                Balance1.Text = "المتوجب (مدين) : " & Round(AccessDR("SDiscount"), Users_Digits)
+                Maden.Text = "الأرصدة المدينة : " & Round(If(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits)
+                Balance1.Text = "المتوجب (مدين) : " & Round(If(IsDBNull(AccessDR("SDiscount")), 0, AccessDR("SDiscount")), Users_Digits)
                 AccessDR.Close()
 
                 AccessCmd.CommandText = "Select Sum([Rased]) AS SDaen, Sum([Discount]) AS SDiscount From (SELECT [Number], " & STable & " FROM (ACC_A INNER JOIN (SELECT Sum(Stock_J.Payment) AS SPayment, Stock_J.Code AS Code1 FROM Stock_J WHERE Stock_J.NumDoc = 0 AND Stock_J.Date <= #" & Format(SDate.Value, R_Date) & "# GROUP BY Stock_J.Code) AS STable1 ON ACC_A.Code = STable1.Code1) LEFT JOIN (SELECT Sum(Stock_J.Payment) AS SPayment, Stock_J.Code AS Code2 FROM Stock_J WHERE Stock_J.NumDoc = 0 AND Stock_J.Date > #" & Format(SDate.Value, R_Date) & "# GROUP BY Stock_J.Code) AS STable2 ON ACC_A.Code = STable2.Code2" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي')"
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
-                Daen.Text = "الأرصدة الدائنة : " & Round(AccessDR("SDaen"), Users_Digits)
-                Balance2.Text = "المتوجب (دائن) : " & Round(AccessDR("SDiscount"), Users_Digits)
+                Daen.Text = "الأرصدة الدائنة : " & Round(If(IsDBNull(AccessDR("SDaen")), 0, AccessDR("SDaen")), Users_Digits)
+                Balance2.Text = "المتوجب (دائن) : " & Round(If(IsDBNull(AccessDR("SDiscount")), 0, AccessDR("SDiscount")), Users_Digits)
                 AccessDR.Close()
             End If
         Else
@@ -224,14 +224,17 @@ Public Class FrmAA62
 
         End If
 
-        ' Hides the debit and credit totals without permission 6. Balance1 and Balance2 stay
-        ' visible.
+        ' Hides the debit, credit and discount totals without permission 6.
         If Users_CheckL(6) = False Then
             Maden.Visible = False
             Daen.Visible = False
+            Balance1.Visible = False
+            Balance2.Visible = False
         Else
             Maden.Visible = True
             Daen.Visible = True
+            Balance1.Visible = True
+            Balance2.Visible = True
         End If
 
         Me.Cursor = Cursors.Default
@@ -320,6 +323,7 @@ Public Class FrmAA62
         Header = "* الزبائن والأقساط *"
         ' The print footer repeats the five status totals.
         Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text & "    " & Balance1.Text & "    " & Balance2.Text
+        If Users_CheckL(6) = False Then Footer = TQty.Text
         Print_DataGridView(DG)
     End Sub
 

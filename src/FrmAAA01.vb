@@ -649,6 +649,7 @@ Public Class FrmAAA01
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
 
         ' The last grid column is expected to be SSelect. A click toggles the 'X' in both the
         ' table and the cell, and CheckBox3 shows only marked rows.
@@ -666,8 +667,9 @@ Public Class FrmAAA01
     End Sub
     Private Sub Tree1_MouseDown(sender As Object, e As MouseEventArgs) Handles Tree1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            ' A right-click does not change Tree1.SelectedNode, so the menu items act on the last
-            ' node selected, not necessarily the one under the cursor.
+            ' A right-click selects the node under the cursor, so the menu items act on it.
+            Dim N As TreeNode = Tree1.GetNodeAt(e.X, e.Y)
+            If N IsNot Nothing Then Tree1.SelectedNode = N
             PopMnu.Show(MousePosition.X, MousePosition.Y)
         End If
     End Sub
@@ -707,6 +709,7 @@ Public Class FrmAAA01
 
         Dim FrmPL As New FrmANA01
         tCodeR = ""
+        T_UUID = ""
         New_Edit(0) = P04.Enabled
 
         Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'", "ACC_A", DS)
@@ -714,6 +717,7 @@ Public Class FrmAAA01
             T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
         End If
         DS.Clear()
+        If T_UUID = "" Then Exit Sub
 
         Is_Save(0) = False
         If Users_Check(10) Then
@@ -751,8 +755,14 @@ Public Class FrmAAA01
                     Exit Sub
                 End If
             End If
+            T_UUID = ""
             T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             DS.Clear()
+            If T_UUID = "" Then
+                Cursor = Cursors.Default
+                Close_Net()
+                Exit Sub
+            End If
 
             If PassGo Then
                 Read_To_DataSet("SELECT [Number] FROM ACC_D_E Where [CodeD] = '" & Val(Tree1.SelectedNode.Text) & "' OR E_Code = '" & Val(Tree1.SelectedNode.Text) & "'", "ACC_D_E", DS)
@@ -786,6 +796,7 @@ Public Class FrmAAA01
         End If
     End Sub
     Private Sub MoveAC_Click(sender As Object, e As EventArgs) Handles MoveAC.Click
+        If Tree1.SelectedNode Is Nothing Then Exit Sub
         Dim S As New FrmAAA11
 
         Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'", "ACC_A", DS)

@@ -277,10 +277,16 @@ Public Class FrmAAA02
                     If PassGo Then
                         Last_UUID_History = DG.Item(0, row.Index).Value
                         History_Check(6, DG.Item(1, row.Index).Value, "", DG.Item(2, row.Index).Value)
+                        Err.Clear()
                         DataDelete("ACC_A", " Where [UUID] = '" & Sql_Text(Convert.ToString(DG.Item(0, row.Index).Value)) & "'", DG.Item(1, row.Index).Value, "", 0, False)
-                        DataDelete("Stock_D", " Where [CodeA] = '" & Sql_Text(Convert.ToString(DG.Item(1, row.Index).Value)) & "'", "", "", 0, False)
-                        DataDelete("Stock_I", " Where I_UUID = '" & Sql_Text(Convert.ToString(DG.Item(0, row.Index).Value)) & "'", DG.Item(1, row.Index).Value, "", 0, False)
-                        DG.Rows.RemoveAt(row.Index)
+                        If Err.Number <> 0 Then
+                            MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                            Err.Clear()
+                        Else
+                            DataDelete("Stock_D", " Where [CodeA] = '" & Sql_Text(Convert.ToString(DG.Item(1, row.Index).Value)) & "'", "", "", 0, False)
+                            DataDelete("Stock_I", " Where I_UUID = '" & Sql_Text(Convert.ToString(DG.Item(0, row.Index).Value)) & "'", DG.Item(1, row.Index).Value, "", 0, False)
+                            DG.Rows.RemoveAt(row.Index)
+                        End If
                         Close_History()
                     Else
                         MsgBox(LMessage(67), MsgBoxStyle.Exclamation, STitle)
@@ -439,6 +445,7 @@ Public Class FrmAAA02
     Private Sub DG_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             UpDateData("ACC_A", "[SSelect] = '" & "X" & "'", " Where UUID = '" & Sql_Text(Convert.ToString(DG.Item(0, DG.CurrentRow.Index).Value)) & "'")
             DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"

@@ -857,7 +857,7 @@ Gy2:    '-----------------------------------------------------------------------
             LastInv = ""
             OldGeneralConnection(LastDatabase, False)
             If PassGo = True Then
-                If DBIndex = 0 Then
+                If TTi1 = "" Then
                     TTi1 = Get_TableName()
                     Create_Tables(TTi1, 2)
                 End If
@@ -924,7 +924,7 @@ Gy2:    '-----------------------------------------------------------------------
             OldGSQLConnection.Close()
             OldAccessConnection.Close()
         Next
-        If DBIndex > 0 Then
+        If TTi1 <> "" Then
             CN = 1
             Checks(2) = True
             Open_Rec(dbTemp, TDataRc, "Select * From [" & TTi1 & "] Order By [Date], [Number]")
@@ -966,7 +966,9 @@ Gy1:    '-----------------------------------------------------------------------
         Dim F As New FrmANA11
         F.Tag = MainAC
         LastDatabase = ""
+        Enabled = False
         MoveAC()
+        Enabled = True
         '-----------------------------
         tCode = SCode.Text
         tName = SName.Text
@@ -1015,7 +1017,7 @@ Gy1:    '-----------------------------------------------------------------------
             Check01.Checked = DS.Tables("ACC_T").Rows(0)("Note").ToString
             Check02.Checked = DS.Tables("ACC_T").Rows(1)("Note").ToString
             Check03.Checked = DS.Tables("ACC_T").Rows(2)("Note").ToString
-            Check04.Checked = DS.Tables("ACC_T").Rows(3)("Note").ToString
+            If Users_Check(17) Then Check04.Checked = DS.Tables("ACC_T").Rows(3)("Note").ToString
             Check05.Checked = DS.Tables("ACC_T").Rows(4)("Note").ToString
             Check06.Checked = DS.Tables("ACC_T").Rows(5)("Note").ToString
             Check07.Checked = DS.Tables("ACC_T").Rows(6)("Note").ToString

@@ -795,18 +795,20 @@ Public Class FrmAAA12
         TTi1 = "" : Checks(2) = False
         If Check05.Checked Then
             Dim CountDB As Integer = 0
-            ' DataBasesList(0) is skipped. Only entries 1 onward are opened. S1, S3 and S8 from
-            ' the current run are reused, so the same filters and date range apply.
+            ' DataBasesList(0) is skipped. Only entries 1 onward are opened. S3 and S8 from the
+            ' current run are reused and S1 is set to the same join, so the same filters and date
+            ' range apply.
             For iDB As Integer = 1 To DataBasesList.Length - 1
                 LastDatabase = DataBasesList(iDB)
                 ' For each older database CN, Rased and LastInv start over. So numbering and the
                 ' running balance restart per database, and these tables never get an opening row.
                 CN = 0 : Rased = 0 : LastInv = ""
+                S1 = " [ACC_D_E] INNER JOIN [ACC_A] ON ACC_D_E.E_Code = ACC_A.Code "
                 OldGeneralConnection(LastDatabase, False)
                 If PassGo Then
                     ' All older databases append to the single table TTi1. It is created only
-                    ' while CountDB is still 0.
-                    If CountDB = 0 Then
+                    ' while TTi1 is still empty.
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 2)
                     End If
@@ -870,7 +872,7 @@ Public Class FrmAAA12
             ' Each older database numbered its rows from 1, so Number values repeat across
             ' databases in TTi1. This pass sorts by Date, then Number, and rewrites Number as one
             ' sequence 1, 2, 3 and so on.
-            If CountDB > 0 Then
+            If TTi1 <> "" Then
                 CN = 1
                 Checks(2) = True
                 Open_Rec(dbTemp, TDataRc, "Select * From [" & TTi1 & "] Order By [Date], [Number]")
@@ -913,7 +915,9 @@ Public Class FrmAAA12
         ' Rows from the current database keep NumCode empty. Rows from older databases carry that
         ' database's name.
         LastDatabase = ""
+        Enabled = False
         MoveAC()
+        Enabled = True
 
         ' These shared values are set only after MoveAC finishes. Users_Check(10) opens the report
         ' modeless instead of modal.
@@ -971,7 +975,7 @@ Public Class FrmAAA12
             Check01.Checked = DS.Tables("ACC_T").Rows(0).Item("Note").ToString
             Check02.Checked = DS.Tables("ACC_T").Rows(1).Item("Note").ToString
             Check03.Checked = DS.Tables("ACC_T").Rows(2).Item("Note").ToString
-            Check04.Checked = DS.Tables("ACC_T").Rows(3).Item("Note").ToString
+            If Users_Check(17) Then Check04.Checked = DS.Tables("ACC_T").Rows(3).Item("Note").ToString
             Check05.Checked = DS.Tables("ACC_T").Rows(4).Item("Note").ToString
             Check06.Checked = DS.Tables("ACC_T").Rows(5).Item("Note").ToString
             Check07.Checked = DS.Tables("ACC_T").Rows(6).Item("Note").ToString
@@ -1007,6 +1011,7 @@ Public Class FrmAAA12
                 SMoney.Text = tMoney
                 tMoney = DS.Tables("ACC_B").Rows(0).Item("Money").ToString
                 If Users_Check(16) Then SMoney.Text = DS.Tables("ACC_B").Rows(0).Item("Money").ToString
+                FRased = 0
                 FRased = DS.Tables("ACC_B").Rows(0).Item("FRased").ToString
                 SName.Text = DS.Tables("ACC_B").Rows(0).Item("Name").ToString
                 NumCode = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString

@@ -248,10 +248,10 @@ Public Class FrmAAA13
                 .Fields("Daen").Value = DT1.Rows(X)("E_Daen").ToString
                 .Fields("Rased").Value = 0
                 ' SNoNameE1 and SNoNameE2 give opposite signs for the same entry. With SNoNameE1,
-                ' Maden greater than Daen gives -1 and anything else, equal amounts included,
-                ' gives 1. With SNoNameE2, equal amounts give -1.
+                ' Daen greater than Maden gives -1 and anything else, equal amounts included,
+                ' gives 1. With SNoNameE2, it is the reverse.
                 If SNoNameE1.Checked Then
-                    If .Fields("Maden").Value > .Fields("Daen").Value Then
+                    If .Fields("Maden").Value < .Fields("Daen").Value Then
                         .Fields("SRased").Value = -1
                     Else
                         .Fields("SRased").Value = 1
@@ -530,6 +530,7 @@ Public Class FrmAAA13
         ' because it is appended after the date and E_Code conditions.
         Dim SWhere As String = ""
         Cursor = Cursors.WaitCursor
+        Enabled = False
         CN = 0
         If dbTemp.State = 1 Then dbTemp.Close()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Temp\Temp.mdb")
@@ -672,6 +673,7 @@ Public Class FrmAAA13
         TDataRc.Close()
         dbTemp.Close()
         Cursor = Cursors.Default
+        Enabled = True
         If dbTemp.State = 1 Then dbTemp.Close()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb")
         ' Save holds the single row with the date range the report shows. FrmAN11 is emptied so no
@@ -742,6 +744,7 @@ Public Class FrmAAA13
         CN = 0
         Dim S1, S2, S3, S4 As String, S5 As String = "", S6 As String = ""
         Cursor = Cursors.WaitCursor
+        Enabled = False
         If dbTemp.State = 1 Then dbTemp.Close()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb")
         dbTemp.Execute("Delete * From [FrmAN11]")
@@ -836,6 +839,7 @@ Public Class FrmAAA13
         DS.Clear()
         dbTemp.Close()
         Cursor = Cursors.Default
+        Enabled = True
         Text = TAccounts07(0) & " ..."
         TDataRc.Close()
         ReportCon.Open()
@@ -854,6 +858,7 @@ Public Class FrmAAA13
         CN = 0
         Dim S1 As String, S5 As String = "", S6 As String = ""
         Cursor = Cursors.WaitCursor
+        Enabled = False
         If dbTemp.State = 1 Then dbTemp.Close()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb")
         dbTemp.Execute("Delete * From [FrmAN11]")
@@ -922,6 +927,7 @@ Public Class FrmAAA13
         DS.Clear()
         dbTemp.Close()
         Cursor = Cursors.Default
+        Enabled = True
         Text = TAccounts07(0) & " ..."
         TDataRc.Close()
         ReportCon.Open()
@@ -999,6 +1005,7 @@ Public Class FrmAAA13
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             UpDateData("ACC_A", "[SSelect] = 'X'", " Where UUID = '" & DG(0, DG.CurrentRow.Index).Value.ToString.Replace("'", "''") & "'")
             DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"

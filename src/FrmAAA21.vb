@@ -402,7 +402,9 @@ Public Class FrmAAA21
         Dim F As New FrmANA21
         ' The temp table must be filled before the report opens. TTi, tCodeR, F_Date and T_Date
         ' are read as globals.
+        CmdOk.Enabled = False
         Mezan()
+        CmdOk.Enabled = True
         tCodeR = SMoney.Text
         F.Tag = Check03.Checked
         F_Date = FDate.Value
@@ -452,7 +454,7 @@ Public Class FrmAAA21
         DataPOSAdapter.Fill(Ds, "ACC_T")
         If Ds.Tables("ACC_T").Rows.Count > 0 Then
             Check01.Checked = Ds.Tables("ACC_T").Rows(0).Item("Note").ToString
-            Check02.Checked = Ds.Tables("ACC_T").Rows(1).Item("Note").ToString
+            If Check02.Enabled Then Check02.Checked = Ds.Tables("ACC_T").Rows(1).Item("Note").ToString
             Check03.Checked = Ds.Tables("ACC_T").Rows(2).Item("Note").ToString
             Check04.Checked = Ds.Tables("ACC_T").Rows(3).Item("Note").ToString
             Check05.Checked = Ds.Tables("ACC_T").Rows(4).Item("Note").ToString

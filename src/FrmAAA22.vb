@@ -9,6 +9,7 @@ Public Class FrmAAA22
     Dim DT1 As New DataTable
     Dim ArNoInv As New ComboBox
     Dim TDataRc As New Recordset
+    Dim MezanFailed As Boolean
     '____________________________________________________________________________________________
     Private Sub C_Labels()
         Text = TAccounts08(23) + " ..."
@@ -184,7 +185,8 @@ Public Class FrmAAA22
     End Sub
     '____________________________________________________________________________________________
     Private Sub Mezan()
-        On Error Resume Next
+        MezanFailed = False
+        On Error GoTo Mezan_Error
         Dim y As Integer
         ' Single quotes are doubled so these texts can sit inside SQL string literals.
         Dim Code1Q As String = Replace(Code1.Text, "'", "''")
@@ -239,10 +241,10 @@ Public Class FrmAAA22
         ' Each unchecked item adds one exclusion on NoInv, and each unchecked item of List2 does
         ' the same on NoInvE.
         For i = 0 To List1.Items.Count - 1
-            If List1.GetItemChecked(i) = False Then S2 = S2 & " And [NoInv] <> '" & List1.Items(i) & "'"
+            If List1.GetItemChecked(i) = False Then S2 = S2 & " And [NoInv] <> '" & Replace(List1.Items(i).ToString, "'", "''") & "'"
         Next
         For i = 0 To List2.Items.Count - 1
-            If List2.GetItemChecked(i) = False Then S2 = S2 & " And [NoInvE] <> '" & List2.Items(i) & "'"
+            If List2.GetItemChecked(i) = False Then S2 = S2 & " And [NoInvE] <> '" & Replace(List2.Items(i).ToString, "'", "''") & "'"
         Next
         ' This recordset on the empty table receives the parent rows and is reused by
         ' Add_to_Mezan.
@@ -343,6 +345,8 @@ Public Class FrmAAA22
         dbTemp.Close()
         Me.Cursor = Cursors.Default
         If Check07.Checked Then
+            ' FrmAAA30 is never shown, so setting its lists raises errors; they are skipped as before.
+            On Error Resume Next
             ' The code after Khetam treats TTi as naming that form's table: it reads it, drops it,
             ' then restores this name.
             Dim SystemTTi As String = TTi
@@ -419,6 +423,12 @@ Public Class FrmAAA22
             dbTemp.Close()
             TTi = SystemTTi
         End If
+        Exit Sub
+Mezan_Error:
+        MezanFailed = True
+        Me.Cursor = Cursors.Default
+        Me.Text = TAccounts08(23) + " ..."
+        MsgBox(Err.Description)
     End Sub
     '____________________________________________________________________________________________
     Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -446,7 +456,10 @@ Public Class FrmAAA22
         Dim frm As New FrmANA22
         ' Mezan fills the temp table before FrmANA22 is shown. FrmANA22 gets its inputs through
         ' tCodeR, F_Date, T_Date and its Tag.
+        Me.Enabled = False
         Mezan()
+        Me.Enabled = True
+        If MezanFailed Then Exit Sub
         tCodeR = SMoney.Text
         frm.Tag = Check03.Checked
         F_Date = FDate.Value
@@ -489,7 +502,7 @@ Public Class FrmAAA22
         ' "True"/"False" in Note becomes the Boolean.
         If DTX2.Tables("ACC_T").Rows.Count > 0 Then
             Check01.Checked = DTX2.Tables("ACC_T").Rows(0).Item("Note").ToString
-            Check02.Checked = DTX2.Tables("ACC_T").Rows(1).Item("Note").ToString
+            Check02.Checked = Users_Check(17) AndAlso CBool(DTX2.Tables("ACC_T").Rows(1).Item("Note").ToString)
             Check03.Checked = DTX2.Tables("ACC_T").Rows(2).Item("Note").ToString
             Check04.Checked = DTX2.Tables("ACC_T").Rows(3).Item("Note").ToString
             Check05.Checked = DTX2.Tables("ACC_T").Rows(4).Item("Note").ToString

@@ -8,6 +8,7 @@ Imports ADODB
 ''' </summary>
 Public Class FrmAAA23
     Dim Ok As Boolean
+    Dim MezanFailed As Boolean
     Dim CN As Integer, i As Integer
     Dim S1 As String, S2 As String, S3 As String
     ''' <summary>
@@ -264,7 +265,8 @@ Public Class FrmAAA23
         Next
     End Sub
     Private Sub Mezan()
-        On Error Resume Next
+        MezanFailed = False
+        On Error GoTo Mezan_Err
 
         S1 = "" : S2 = ""
 
@@ -507,6 +509,8 @@ Public Class FrmAAA23
         dbTemp.Close()
         Me.Cursor = Cursors.Default
         If Check07.Checked Then
+            ' FrmAAA30 is never shown, so setting its lists raises errors; they are skipped as before.
+            On Error Resume Next
             Dim S As String = TTi
             Dim frm = New FrmAAA30()
             Read_TAccounts(9)
@@ -581,6 +585,12 @@ Public Class FrmAAA23
             dbTemp.Close()
             TTi = S
         End If
+        Exit Sub
+Mezan_Err:
+        MezanFailed = True
+        Me.Cursor = Cursors.Default
+        Me.Text = TAccounts08(32) & " ..."
+        MsgBox(Err.Description)
     End Sub
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -588,8 +598,8 @@ Public Class FrmAAA23
         Read_TAccounts(8)
         C_Labels()
 
-        ' Without Users_Check(17) the box is cleared and locked. Saved options restored later can
-        ' still set it.
+        ' Without Users_Check(17) the box is cleared and locked. Saved options restored later
+        ' leave it cleared.
         Check02.Checked = Users_Check(17)
         Check02.Enabled = Users_Check(17)
 
@@ -622,6 +632,7 @@ Public Class FrmAAA23
         ' Mezan must finish filling the temp table before FrmANA23 is shown. tCodeR, F_Date and
         ' T_Date are passed as shared values.
         Mezan()
+        If MezanFailed Then Exit Sub
 
         tCodeR = SMoney.Text
         frm.Tag = Check03.Checked
@@ -678,7 +689,7 @@ Public Class FrmAAA23
         If DS.Tables("ACC_T").Rows.Count > 0 Then
 
             Check01.Checked = DS.Tables("ACC_T").Rows(0)("Note").ToString
-            Check02.Checked = DS.Tables("ACC_T").Rows(1)("Note").ToString
+            If Users_Check(17) Then Check02.Checked = DS.Tables("ACC_T").Rows(1)("Note").ToString
             Check03.Checked = DS.Tables("ACC_T").Rows(2)("Note").ToString
             Check04.Checked = DS.Tables("ACC_T").Rows(3)("Note").ToString
             Check05.Checked = DS.Tables("ACC_T").Rows(4)("Note").ToString

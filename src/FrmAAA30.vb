@@ -27,7 +27,7 @@ Public Class FrmAAA30
         CmdCancel.Text = LCommand(9)
 
         ' Item 1 defaults to Users_Check(17) and item 4 starts checked. Restore_CmdOk_MouseDown
-        ' may override both.
+        ' may override both (item 1 only with Users_Check(17)).
         List1.SetItemChecked(1, Users_Check(17))
         List1.SetItemChecked(4, True)
     End Sub
@@ -316,6 +316,7 @@ Public Class FrmAAA30
 
                         SS = Val(DS.Tables("Employee").Rows(n)("Text02").ToString)
                         Read_To_DataSet("SELECT * FROM ACC_Y Where [Money] = '" & iMoney.Replace("'", "''") & "'", "ACC_Y", DS)
+                        If DS.Tables("ACC_Y").Rows.Count = 0 Then Continue For
                         M_SolM = DS.Tables("ACC_Y").Rows(0)("SolM").ToString
                         Dim iRow1 As DataRow = DT1.NewRow
 
@@ -1130,7 +1131,7 @@ Public Class FrmAAA30
             For i = 0 To List1.Items.Count - 1
                 ' Row i is read as item i, so there must be at least as many saved rows as items.
                 ' "True" and "False" in Note convert to Boolean.
-                List1.SetItemChecked(i, iDataSet.Tables("ACC_T").Rows(i)("Note").ToString)
+                If i <> 1 Or Users_Check(17) Then List1.SetItemChecked(i, iDataSet.Tables("ACC_T").Rows(i)("Note").ToString)
             Next
         End If
         iDataSet.Clear()
@@ -1343,7 +1344,7 @@ Public Class FrmAAA30
     Private Sub List1_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles List1.ItemCheck
         If List1.SelectedIndex = 1 And Not Users_Check(17) Then
             e.NewValue = e.CurrentValue
-        ElseIf List1.SelectedIndex = 4 Then
+        ElseIf List1.SelectedIndex = 4 And e.Index = 4 Then
             List1.SetItemChecked(5, False)
             List1.SetItemChecked(6, False)
         ElseIf (List1.SelectedIndex = 5 Or List1.SelectedIndex = 6) And List1.GetItemChecked(4) Then

@@ -242,7 +242,8 @@ Public Class FrmAAA41
     End Sub
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " & TAccounts03(48) & " *"
-        Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text & "    " & Balance1.Text & "    " & Balance2.Text
+        Footer = TQty.Text
+        If Users_EmpChk(56) = True Then Footer = Footer & "    " & Maden.Text & "    " & Daen.Text & "    " & Balance1.Text & "    " & Balance2.Text
         ClassPrinterA.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click

@@ -69,7 +69,7 @@ Public Class FrmAAA43
                     CN += 1
                     TDataRc.Fields("Number").Value = CN
                     TDataRc.Fields("NoName").Value = False
-                    TDataRc.Fields("UUID").Value = DT1.Rows(i)("SUUID").ToString
+                    TDataRc.Fields("UUID").Value = DT1.Rows(i)("UUID").ToString
                     TDataRc.Fields("Code").Value = DT1.Rows(i)("SCode").ToString
                     TDataRc.Fields("Name").Value = DT1.Rows(i)("Name").ToString
                     TDataRc.Fields("CodeR").Value = DT1.Rows(i)("CodeR").ToString

@@ -60,7 +60,7 @@ Public Class FrmAAA44
                     CN += 1
                     TDataRc.Fields("Number").Value = CN
                     TDataRc.Fields("NoName").Value = False
-                    TDataRc.Fields("UUID").Value = DT1.Rows(i).Item("SUUID").ToString
+                    TDataRc.Fields("UUID").Value = DT1.Rows(i).Item("UUID").ToString
                     TDataRc.Fields("Code").Value = DT1.Rows(i).Item("SCode").ToString
                     TDataRc.Fields("Name").Value = DT1.Rows(i).Item("Name").ToString
                     TDataRc.Fields("CodeR").Value = DT1.Rows(i).Item("CodeR").ToString

@@ -1,6 +1,7 @@
 Imports ADODB
 Public Class FrmAAA45
     Dim Ok As Boolean
+    Dim MezanOk As Boolean
     Dim S1, S2 As String
     Dim CN, i As Integer
     Dim DS As New DataSet
@@ -139,12 +140,14 @@ Public Class FrmAAA45
         Next
     End Sub
     Private Sub Mezan()
-        On Error Resume Next
+        On Error GoTo MezanFail
+        MezanOk = False
         Checks(1) = Check03.Checked
         Checks(2) = Check04.Checked
 
         S1 = "" : S2 = ""
         Me.Cursor = Cursors.WaitCursor
+        Me.Enabled = False
         CN = 0
         ' State 1 means open. Closing first keeps Open from failing on an already open connection.
         If dbTemp.State = 1 Then
@@ -241,7 +244,17 @@ Public Class FrmAAA45
         TDataRc.Close()
         Me.Text = TAccounts08(27) + " ..."
         dbTemp.Close()
+        Me.Enabled = True
         Me.Cursor = Cursors.Default
+        MezanOk = True
+        Exit Sub
+MezanFail:
+        If TDataRc.State = 1 Then TDataRc.Close()
+        If dbTemp.State = 1 Then dbTemp.Close()
+        Me.Text = TAccounts08(27) + " ..."
+        Me.Enabled = True
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description)
     End Sub
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles Me.Load
         Read_TAccounts(8)
@@ -267,6 +280,7 @@ Public Class FrmAAA45
     Private Sub CmdOk_Click(sender As Object, e As EventArgs) Handles CmdOk.Click
         Dim _FrmANA45 As New FrmANA45
         Mezan()
+        If Not MezanOk Then Exit Sub
         ' tCodeR takes the currency after the temporary table is filled and before the report
         ' opens.
         tCodeR = SMoney.Text

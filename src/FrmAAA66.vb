@@ -12,6 +12,7 @@ Public Class FrmAAA66
     Private R1 As Double
     Private DS As New DataSet
     Dim CN As Integer = 0
+    Dim Is_Moving As Boolean = False
     Private LastPass As Boolean
     Private Is_SP As Boolean = False
     Private Width_List, Field_List As New ListBox
@@ -80,7 +81,7 @@ Public Class FrmAAA66
 
     Private Sub Flex_Ref()
         On Error Resume Next
-        If Not Is_SP Then Exit Sub
+        If Not Is_SP Or Is_Moving Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         Reading_Record(SWhere)
         DG.DataBindings.Clear() : DG.DataMember = "" : DG.ClearSelection() : DG.DataSource = Nothing
@@ -108,29 +109,29 @@ Public Class FrmAAA66
                 ' the visible rows.
                 GSQLCmd.CommandText = "Select Sum([Rased]) AS SMaden From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي'"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                Maden.Text = ("الأرصدة المدينة : " & Math.Round(GDR("SMaden"), Users_Digits))
+                Maden.Text = ("الأرصدة المدينة : " & Math.Round(If(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits))
                 GDR.Close()
                 GSQLCmd.CommandText = "Select Sum([Rased]) AS SDaen From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي'"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                Daen.Text = ("الأرصدة الدائنة : " & Math.Round(GDR("SDaen"), Users_Digits))
+                Daen.Text = ("الأرصدة الدائنة : " & Math.Round(If(IsDBNull(GDR("SDaen")), 0, GDR("SDaen")), Users_Digits))
                 GDR.Close()
             ElseIf DatabaseType = 1 Then
                 AccessCmd.CommandText = "Select Sum([Rased]) AS SMaden From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي'"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                Maden.Text = ("الأرصدة المدينة : " & Math.Round(AccessDR("SMaden"), Users_Digits))
+                Maden.Text = ("الأرصدة المدينة : " & Math.Round(If(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits))
                 AccessDR.Close()
                 AccessCmd.CommandText = "Select Sum([Rased]) AS SDaen From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي'"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                Daen.Text = ("الأرصدة الدائنة : " & Math.Round(AccessDR("SDaen"), Users_Digits))
+                Daen.Text = ("الأرصدة الدائنة : " & Math.Round(If(IsDBNull(AccessDR("SDaen")), 0, AccessDR("SDaen")), Users_Digits))
                 AccessDR.Close()
             ElseIf DatabaseType = 2 Then
                 MySQLCmd.CommandText = "Select Sum(Rased) AS SMaden From ACC_A" & SWhere & TSFilter & " And SRased = 'مدين' And SNoName = 'فرعي'"
                 MyDR = MySQLCmd.ExecuteReader : MyDR.Read()
-                Maden.Text = ("الأرصدة المدينة : " & Math.Round(MyDR("SMaden"), Users_Digits))
+                Maden.Text = ("الأرصدة المدينة : " & Math.Round(If(IsDBNull(MyDR("SMaden")), 0, MyDR("SMaden")), Users_Digits))
                 MyDR.Close()
                 MySQLCmd.CommandText = "Select Sum(Rased) AS SDaen From ACC_A" & SWhere & TSFilter & " And SRased = 'دائن' And SNoName = 'فرعي'"
                 MyDR = MySQLCmd.ExecuteReader : MyDR.Read()
-                Daen.Text = ("الأرصدة الدائنة : " & Math.Round(MyDR("SDaen"), Users_Digits))
+                Daen.Text = ("الأرصدة الدائنة : " & Math.Round(If(IsDBNull(MyDR("SDaen")), 0, MyDR("SDaen")), Users_Digits))
                 MyDR.Close()
             End If
         Else
@@ -510,6 +511,8 @@ Public Class FrmAAA66
     Private Sub MoveAC(ByVal Sel As Boolean)
         On Error Resume Next
         Dim SP_Insert As String = ""
+        If Is_Moving Then Exit Sub
+        Is_Moving = True
         Me.Cursor = Cursors.WaitCursor
         CN = 0 : If dbTemp.State = 1 Then dbTemp.Close()
         ' The work table lives in Temp.mdb under a fresh name from Get_TableName.
@@ -672,6 +675,7 @@ Public Class FrmAAA66
         ' DataReportSet is cleared after printing because the next run's Fill would append to the
         ' same tables.
         Print_Crystal(DataReportSet, 76, False) : DataReportSet.Clear()
+        Is_Moving = False
     End Sub
 
     Private Sub P01_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles P01.Click

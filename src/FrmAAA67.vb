@@ -14,6 +14,7 @@ Public Class FrmAAA67
     ''' Add_to_Mezan works against the same table TTi.
     ''' </summary>
     Dim TDataRc As New ADODB.Recordset
+    Dim Built As Boolean
 
 
     ''' <summary>
@@ -67,9 +68,9 @@ Public Class FrmAAA67
                         End If
                     Else
                         If Cod = 0 Then
-                            Read_To_DataSet("SELECT * FROM [ACC_D_E] Where [E_Date] = '" & Format(CDate(DT1.Rows(I).Item("SDate").ToString), R_Date) & "' And [E_Code] = '" & DbCode & "' And [E_Maden] + [E_Daen] <> 0 Order By [Number] DESC, [Num]", "ACC_D_E", DS)
+                            Read_To_DataSet("SELECT * FROM ACC_D_E Where E_Date = '" & Format(CDate(DT1.Rows(I).Item("SDate").ToString), R_Date) & "' And E_Code = '" & DbCode & "' And E_Maden + E_Daen <> 0 Order By Number DESC, Num", "ACC_D_E", DS)
                         Else
-                            Read_To_DataSet("SELECT * FROM [ACC_D_E] Where [E_Date] = '" & Format(CDate(DT1.Rows(I).Item("SDate").ToString), R_Date) & "' And [CodeD] = '" & DbCode & "' And [E_Maden] + [E_Daen] <> 0 Order By [Number] DESC, [Num]", "ACC_D_E", DS)
+                            Read_To_DataSet("SELECT * FROM ACC_D_E Where E_Date = '" & Format(CDate(DT1.Rows(I).Item("SDate").ToString), R_Date) & "' And CodeD = '" & DbCode & "' And E_Maden + E_Daen <> 0 Order By Number DESC, Num", "ACC_D_E", DS)
                         End If
                     End If
                 Else
@@ -83,7 +84,7 @@ Public Class FrmAAA67
                     If DatabaseType = 1 Then
                         Read_To_DataSet("SELECT * FROM [ACC_D_E] Where [E_Date] = #" & Format(CDate(DT1.Rows(I).Item("SDate").ToString), R_Date) & "# And [CCode] =  '" & DbCode & "' And [E_Maden] + [E_Daen] <> 0 Order By [Number] DESC, [Num]", "ACC_D_E", DS)
                     Else
-                        Read_To_DataSet("SELECT * FROM [ACC_D_E] Where [E_Date] = '" & Format(CDate(DT1.Rows(I).Item("SDate").ToString), R_Date) & "' And [CCode] =  '" & DbCode & "' And [E_Maden] + [E_Daen] <> 0 Order By [Number] DESC, [Num]", "ACC_D_E", DS)
+                        Read_To_DataSet("SELECT * FROM ACC_D_E Where E_Date = '" & Format(CDate(DT1.Rows(I).Item("SDate").ToString), R_Date) & "' And CCode =  '" & DbCode & "' And E_Maden + E_Daen <> 0 Order By Number DESC, Num", "ACC_D_E", DS)
                     End If
                 End If
                 ' The row is overwritten only when this date is not earlier than the one already
@@ -143,7 +144,8 @@ Public Class FrmAAA67
     ''' Cost-centre mode (Check2) runs one pass over CCode.
     ''' </summary>
     Private Sub Mezan()
-        On Error Resume Next
+        On Error GoTo Mezan_Err
+        Built = False
         S1 = ""
         S2 = ""
         CN = 0
@@ -275,6 +277,22 @@ Public Class FrmAAA67
             Add_to_Mezan(1)
             DT1.Clear()
         End If
+        TDataRc.Close()
+        dbTemp.Close()
+        Me.Cursor = Cursors.Default
+        Me.Text = "الحسابات الأكثر حركة ..."
+        Built = True
+        Exit Sub
+Mezan_Err:
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
+        Resume Mezan_End
+Mezan_End:
+        On Error Resume Next
+        GDR.Close()
+        AccessDR.Close()
+        MyDR.Close()
+        DT1.Clear()
+        DS.Clear()
         TDataRc.Close()
         dbTemp.Close()
         Me.Cursor = Cursors.Default
@@ -446,7 +464,10 @@ Public Class FrmAAA67
         ' The results form is created before Mezan runs, but it is shown only after the temp table
         ' is filled and closed.
         Dim [OF] As New FrmANA67
+        CmdOk.Enabled = False
         Mezan()
+        CmdOk.Enabled = True
+        If Not Built Then Exit Sub
         ' Set before the results form is shown.
         Checks(1) = Check1.Checked
         Checks(2) = Check2.Checked
@@ -476,6 +497,7 @@ Public Class FrmAAA67
             If RE = 1 Or RE = 6 Then
                 Code1.Text = ALA.DG.Item(1, ALA.DG.CurrentRow.Index).Value
             End If
+            ALA.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_CheckL(1) = True And Check2.Checked = True Then
             Dim ALA As New FrmALA5
             tCode = Code1.Text
@@ -483,6 +505,7 @@ Public Class FrmAAA67
             If RE = 1 Or RE = 6 Then
                 Code1.Text = ALA.DG.Item(1, ALA.DG.CurrentRow.Index).Value
             End If
+            ALA.Dispose()
         End If
     End Sub
     Private Sub Code2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Code2.KeyDown
@@ -495,6 +518,7 @@ Public Class FrmAAA67
             If RE = 1 Or RE = 6 Then
                 Code2.Text = ALA.DG.Item(1, ALA.DG.CurrentRow.Index).Value
             End If
+            ALA.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_CheckL(1) = True And Check2.Checked = True Then
             Dim ALA As New FrmALA5
             tCode = Code2.Text
@@ -502,6 +526,7 @@ Public Class FrmAAA67
             If RE = 1 Or RE = 6 Then
                 Code2.Text = ALA.DG.Item(1, ALA.DG.CurrentRow.Index).Value
             End If
+            ALA.Dispose()
         End If
     End Sub
 

@@ -362,11 +362,16 @@ Public Class FrmAAE01
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then UpDateData("ACC_A", "[SSelect] = 'X'", " Where UUID = '" & Sql_Literal(DG.Item(0, DG.CurrentRow.Index).Value) & "'") : DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X" Else UpDateData("ACC_A", "[SSelect] = ''", " Where UUID = '" & Sql_Literal(DG.Item(0, DG.CurrentRow.Index).Value) & "'") : DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = ""
     End Sub
 
     Private Sub Tree1_MouseDown(sender As Object, e As MouseEventArgs) Handles Tree1.MouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right Then PopMnu.Show(MousePosition.X, MousePosition.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right Then
+            Dim N As TreeNode = Tree1.GetNodeAt(e.X, e.Y)
+            If N IsNot Nothing Then Tree1.SelectedNode = N
+            PopMnu.Show(MousePosition.X, MousePosition.Y)
+        End If
     End Sub
 
     Private Sub NewAC_Click(sender As Object, e As EventArgs) Handles NewAC.Click
@@ -384,9 +389,10 @@ Public Class FrmAAE01
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
         Dim A As New FrmANE01
-        tCodeR = "" : New_Edit(0) = P04.Enabled : Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" + Val(Tree1.SelectedNode.Text).ToString + "'", "ACC_A", DS)
+        tCodeR = "" : T_UUID = "" : New_Edit(0) = P04.Enabled : Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" + Val(Tree1.SelectedNode.Text).ToString + "'", "ACC_A", DS)
         If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
-        DS.Clear() : Is_Save(0) = False
+        DS.Clear() : If T_UUID = "" Then Exit Sub
+        Is_Save(0) = False
         If Users_Check(10) Then A.Show(Me) Else A.ShowDialog(Me)
         If Is_Save(0) Then Call Flex_Ref()
     End Sub
@@ -399,7 +405,8 @@ Public Class FrmAAE01
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" + Val(Tree1.SelectedNode.Text).ToString + "'", "ACC_A", DS)
             History_Check(3, DS.Tables("ACC_A").Rows(0).Item("Code").ToString, "", DS.Tables("ACC_A").Rows(0).Item("Name").ToString)
             If Not Users_Check(27) Then If DS.Tables("ACC_A").Rows(0).Item("Kind").ToString <> Users_PartName Then Close_Net() : MsgBox(LMessage(229), vbExclamation, STitle) : Cursor = Cursors.Default : DS.Clear() : Exit Sub
-            T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString : DS.Clear()
+            T_UUID = "" : T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString : DS.Clear()
+            If T_UUID = "" Then Cursor = Cursors.Default : Close_Net() : Exit Sub
             If PassGo Then
                 Read_To_DataSet("SELECT [Number] FROM ACC_D_E Where [CodeD] = '" + Val(Tree1.SelectedNode.Text).ToString + "' OR E_Code = '" + Val(Tree1.SelectedNode.Text).ToString + "'", "ACC_D_E", DS)
                 If DS.Tables("ACC_D_E").Rows.Count > 0 Then PassGo = False
@@ -426,6 +433,7 @@ Public Class FrmAAE01
     End Sub
 
     Private Sub MoveAC_Click(sender As Object, e As EventArgs) Handles MoveAC.Click
+        If Tree1.SelectedNode Is Nothing Then Exit Sub
         Dim F As New FrmAAE11
         Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" + Val(Tree1.SelectedNode.Text).ToString + "'", "ACC_A", DS)
         If DS.Tables("ACC_A").Rows.Count > 0 Then tCode = DS.Tables("ACC_A").Rows(0).Item("Code").ToString

@@ -240,10 +240,10 @@ Public Class FrmAAE02
         ' On Error Resume Next
         Dim NumbersList As String = ""
         For Each R As DataGridViewRow In DG.SelectedRows
-            If DG(21, R.Index).Value <> "" And NumbersList = "" Then
-                NumbersList = DG(21, R.Index).Value
-            ElseIf DG(21, R.Index).Value <> "" And NumbersList <> "" Then
-                NumbersList = NumbersList & "," & DG(21, R.Index).Value
+            If Convert.ToString(DG(21, R.Index).Value) <> "" And NumbersList = "" Then
+                NumbersList = Convert.ToString(DG(21, R.Index).Value)
+            ElseIf Convert.ToString(DG(21, R.Index).Value) <> "" And NumbersList <> "" Then
+                NumbersList = NumbersList & "," & Convert.ToString(DG(21, R.Index).Value)
             End If
         Next
         NumbersTo = NumbersList.Split(",")
@@ -277,6 +277,7 @@ Public Class FrmAAE02
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         ' On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then UpDateData("ACC_A", "[SSelect] = 'X'", " Where UUID = '" & SqlText(DG.Item(0, DG.CurrentRow.Index).Value.ToString) & "'") : DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X" Else UpDateData("ACC_A", "[SSelect] = ''", " Where UUID = '" & SqlText(DG.Item(0, DG.CurrentRow.Index).Value.ToString) & "'") : DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = ""
     End Sub
 End Class

@@ -448,6 +448,8 @@ Public Class FrmAAE03
         On Error Resume Next
 
         If DG.RowCount = 0 Then Exit Sub
+        Dim Pt As Point = DG.PointToClient(Control.MousePosition)
+        If DG.HitTest(Pt.X, Pt.Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             Call UpDateData("ACC_A", "[SSelect] = 'X'", " Where UUID = '" & Sql_Text(DG.Item(0, DG.CurrentRow.Index).Value) & "'")
             DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"

@@ -59,7 +59,7 @@ Public Class FrmAAE04
         End If
 
         If Filter_Parts(1) = "" And Not Users_EmpChk(80) Then
-            S1 = S1 & " And ([Addr6] = '" & Users_PartName & "' Or Addr6 = '')"
+            S1 = S1 & " And ([Addr6] = '" & Sql_Text(Users_PartName) & "' Or Addr6 = '')"
         Else
             If Not Users_EmpChk(80) Then
                 S1 = S1 & Filter_Parts(1)
@@ -438,6 +438,7 @@ Public Class FrmAAE04
     Private Sub DG_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             UpDateData("ACC_B", "[SSelect] = 'X'", " Where UUID = '" & Sql_Text(Convert.ToString(DG(0, DG.CurrentRow.Index).Value)) & "'")
             DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"

@@ -970,9 +970,9 @@ Public Class FrmAAE11
                 LastInv = ""
                 OldGeneralConnection(LastDatabase, False)
                 If PassGo = True Then
-                    ' The archive table is created once, while T is still 0. Every later archive
-                    ' appends to the same table.
-                    If T = 0 Then
+                    ' The archive table is created once, by the first archive that opens. Every
+                    ' later archive appends to the same table.
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 2)
                     End If
@@ -1041,7 +1041,7 @@ Public Class FrmAAE11
                     TDataRc.Close()
                     T += 1
                 Else
-                    ' A failed archive lowers T, and T above 0 decides whether renumbering runs.
+                    ' A failed archive lowers T; renumbering runs only when an archive table was made.
                     T -= 1
                 End If
                 ' Both archive connections are closed after each archive, whether or not it
@@ -1052,7 +1052,7 @@ Public Class FrmAAE11
             ' Each archive restarted CN at zero, so rows from different archives share Number
             ' values. This pass renumbers the whole archive table 1, 2, 3… in Date then Number
             ' order, so the report gets one continuous sequence.
-            If T > 0 Then
+            If TTi1 <> "" Then
                 CN = 1
                 Checks(2) = True
                 Open_Rec(dbTemp, TDataRc, "Select * From [" & TTi1 & "] Order By [Date], [Number]")
@@ -1106,7 +1106,9 @@ Public Class FrmAAE11
         Dim F As New FrmANE11 : F.Tag = MainAC
         ' Clearing LastDatabase gives current-database rows an empty NumCode.
         LastDatabase = ""
+        Enabled = False
         MoveAC()
+        Enabled = True
         tCode = SCode.Text
         tName = SName.Text
         tCodeR = SMoney.Text
@@ -1164,7 +1166,7 @@ Public Class FrmAAE11
             Check01.Checked = DS.Tables("ACC_T").Rows(0).Item("Note").ToString
             Check02.Checked = DS.Tables("ACC_T").Rows(1).Item("Note").ToString
             Check03.Checked = DS.Tables("ACC_T").Rows(2).Item("Note").ToString
-            Check04.Checked = DS.Tables("ACC_T").Rows(3).Item("Note").ToString
+            If Users_Check(17) = True Then Check04.Checked = DS.Tables("ACC_T").Rows(3).Item("Note").ToString
             Check05.Checked = DS.Tables("ACC_T").Rows(4).Item("Note").ToString
             Check06.Checked = DS.Tables("ACC_T").Rows(5).Item("Note").ToString
             Check07.Checked = DS.Tables("ACC_T").Rows(6).Item("Note").ToString

@@ -830,6 +830,7 @@ Public Class FrmAAE12
                 CN = 0
                 Rased = 0
                 LastInv = ""
+                S1 = " [ACC_D_E] INNER JOIN [ACC_A] ON ACC_D_E.E_Code = ACC_A.Code "
                 '............................................
                 OldGeneralConnection(LastDatabase, False)
                 '............................................
@@ -896,8 +897,6 @@ Public Class FrmAAE12
                     '-------------------------------------
                     CO += 1
 
-                Else
-                    CO -= 1
                 End If
                 '............................................
                 OldGSQLConnection.Close()
@@ -966,7 +965,9 @@ Public Class FrmAAE12
         ' Tag takes MainAC from the last account lookup.
         FrmAANE12.Tag = MainAC
         LastDatabase = ""
+        Enabled = False
         MoveAC()
+        Enabled = True
         tCode = SCode.Text
         tName = SName.Text
         tCodeR = SMoney.Text
@@ -1026,7 +1027,7 @@ Public Class FrmAAE12
             Check01.Checked = DS.Tables("ACC_T").Rows(0).Item("Note").ToString
             Check02.Checked = DS.Tables("ACC_T").Rows(1).Item("Note").ToString
             Check03.Checked = DS.Tables("ACC_T").Rows(2).Item("Note").ToString
-            Check04.Checked = DS.Tables("ACC_T").Rows(3).Item("Note").ToString
+            If Users_Check(17) = True Then Check04.Checked = DS.Tables("ACC_T").Rows(3).Item("Note").ToString
             Check05.Checked = DS.Tables("ACC_T").Rows(4).Item("Note").ToString
             Check06.Checked = DS.Tables("ACC_T").Rows(5).Item("Note").ToString
             Check07.Checked = DS.Tables("ACC_T").Rows(6).Item("Note").ToString
@@ -1067,6 +1068,7 @@ Public Class FrmAAE12
                 tMoney = DS.Tables("ACC_B").Rows(0).Item("Money").ToString
                 ' Users_Check(16) leaves the account's currency selected.
                 If Users_Check(16) = True Then SMoney.Text = DS.Tables("ACC_B").Rows(0).Item("Money").ToString
+                FRased = 0
                 FRased = CDbl(DS.Tables("ACC_B").Rows(0).Item("FRased").ToString)
                 SName.Text = DS.Tables("ACC_B").Rows(0).Item("Name").ToString
                 NumCode = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString

@@ -358,10 +358,10 @@ Public Class FrmAAE13
                 .Fields("Daen").Value = DT1.Rows(X).Item("E_Daen").ToString
                 .Fields("Rased").Value = 0
 
-                ' SRased holds the sign of the line. With SNoNameE1, a debit-heavy entry gets -1
+                ' SRased holds the sign of the line. With SNoNameE1, a credit-heavy entry gets -1
                 ' and a tie gets 1. With SNoNameE2, a credit-heavy entry gets 1 and a tie gets -1.
                 If SNoNameE1.Checked Then
-                    If .Fields("Maden").Value > .Fields("Daen").Value Then
+                    If .Fields("Maden").Value < .Fields("Daen").Value Then
                         .Fields("SRased").Value = -1
                     Else
                         .Fields("SRased").Value = 1
@@ -661,6 +661,7 @@ Public Class FrmAAE13
         Dim SFilter As String = "", D As Integer, Y As Integer, K As Integer
 
         Cursor = Cursors.WaitCursor
+        Enabled = False
         ' CN restarts at 0, so the first line written gets Number 1; Option7's [Number] > 0 relies
         ' on this.
         CN = 0
@@ -837,6 +838,7 @@ Public Class FrmAAE13
         dbTemp.Close()
 
         Cursor = Cursors.Default
+        Enabled = True
 
         If dbTemp.State = 1 Then dbTemp.Close()
 
@@ -925,6 +927,7 @@ Public Class FrmAAE13
         S1 = "" : S2 = ""
 
         Cursor = Cursors.WaitCursor
+        Enabled = False
 
         If dbTemp.State = 1 Then dbTemp.Close()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb", "", "", -1)
@@ -1040,6 +1043,7 @@ Public Class FrmAAE13
         DS.Clear()
         dbTemp.Close()
         Cursor = Cursors.Default
+        Enabled = True
 
         Text = TAccounts07(0) & " ..."
 
@@ -1064,6 +1068,7 @@ Public Class FrmAAE13
         CN = 0
 
         Cursor = Cursors.WaitCursor
+        Enabled = False
 
         If dbTemp.State = 1 Then dbTemp.Close()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb", "", "", -1)
@@ -1149,6 +1154,7 @@ Public Class FrmAAE13
         DS.Clear()
         dbTemp.Close()
         Cursor = Cursors.Default
+        Enabled = True
 
         Text = TAccounts07(0) & " ..."
 
@@ -1250,6 +1256,7 @@ Public Class FrmAAE13
     Private Sub DG_Click(sender As Object, e As System.EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             UpDateData("ACC_A", "[SSelect] = 'X'", " Where UUID = '" & Replace(Convert.ToString(DG.Item(0, DG.CurrentRow.Index).Value), "'", "''") & "'")
             DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"

@@ -406,7 +406,9 @@ Public Class FrmAAE21
     End Sub
     Private Sub CmdOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdOk.Click
         Dim Me1 As New FrmANE21
+        CmdOk.Enabled = False
         Call Mezan()
+        CmdOk.Enabled = True
         ' These shared values and Tag pass the chosen currency, dates and Check03 to FrmANE21,
         ' after Mezan has built the table.
         tCodeR = SMoney.Text
@@ -453,7 +455,7 @@ Public Class FrmAAE21
         ' On Error Resume Next, a missing row leaves that check as it was. List2 is not restored.
         If DataSet2.Tables("ACC_T").Rows.Count > 0 Then
             Check01.Checked = DataSet2.Tables("ACC_T").Rows(0).Item("Note").ToString
-            Check02.Checked = DataSet2.Tables("ACC_T").Rows(1).Item("Note").ToString
+            If Users_Check(17) Then Check02.Checked = DataSet2.Tables("ACC_T").Rows(1).Item("Note").ToString
             Check03.Checked = DataSet2.Tables("ACC_T").Rows(2).Item("Note").ToString
             Check04.Checked = DataSet2.Tables("ACC_T").Rows(3).Item("Note").ToString
             Check05.Checked = DataSet2.Tables("ACC_T").Rows(4).Item("Note").ToString

@@ -26,6 +26,7 @@ Public Class FrmAAE22
     Dim DT1 As New DataTable
     Dim EnNoInv As New ComboBox
     Dim TDataRc As New ADODB.Recordset
+    Dim MezanFailed As Boolean
 
 #Region " C_Labels "
     Private Sub C_Labels()
@@ -240,7 +241,8 @@ Public Class FrmAAE22
 #Region " Mezan "
     Private Sub Mezan()
 
-        On Error Resume Next
+        MezanFailed = False
+        On Error GoTo Mezan_Error
 
         S1 = ""
         S2 = ""
@@ -425,6 +427,8 @@ Public Class FrmAAE22
         ' to it. Only the totals of the 'ZZ' row are copied; its monthly columns are appended as
         ' zeros.
         If Check07.Checked Then
+            ' FrmAAE30 is never shown, so setting its lists raises errors; they are skipped as before.
+            On Error Resume Next
 
             Dim T_Tafsili As String = TTi
 
@@ -514,6 +518,14 @@ Public Class FrmAAE22
 
         End If
 
+        Exit Sub
+
+Mezan_Error:
+        MezanFailed = True
+        Me.Cursor = Cursors.Default
+        Me.Text = TAccounts08(23) & " ..."
+        MsgBox(Err.Description)
+
     End Sub
 #End Region
 
@@ -544,7 +556,8 @@ Public Class FrmAAE22
         ' rate "1".
         SMoney.Text = TAccounts08(15)
 
-        ' Runs last so saved options override the Check02 default from Users_Check(17).
+        ' Runs last so saved options override the defaults above; a disabled Check02 keeps its
+        ' Users_Check(17) default.
         Restore_CmdOk_MouseDown()
 
     End Sub
@@ -559,7 +572,10 @@ Public Class FrmAAE22
 
         Dim AE22 As New FrmANE22
 
+        Me.Enabled = False
         Mezan()
+        Me.Enabled = True
+        If MezanFailed Then Exit Sub
 
         tCodeR = SMoney.Text
         AE22.Tag = Check03.Checked
@@ -622,7 +638,7 @@ Public Class FrmAAE22
         If DataPOS.Tables("ACC_T").Rows.Count > 0 Then
 
             Check01.Checked = DataPOS.Tables("ACC_T").Rows(0)("Note").ToString
-            Check02.Checked = DataPOS.Tables("ACC_T").Rows(1)("Note").ToString
+            If Check02.Enabled Then Check02.Checked = DataPOS.Tables("ACC_T").Rows(1)("Note").ToString
             Check03.Checked = DataPOS.Tables("ACC_T").Rows(2)("Note").ToString
             Check04.Checked = DataPOS.Tables("ACC_T").Rows(3)("Note").ToString
             Check05.Checked = DataPOS.Tables("ACC_T").Rows(4)("Note").ToString

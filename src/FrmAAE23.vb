@@ -1,5 +1,6 @@
 Public Class FrmAAE23
     Dim Ok As Boolean, CN As Integer, i As Integer
+    Dim MezanFailed As Boolean
     Dim S1 As String, S2 As String, S3 As String
     ''' <summary>
     ''' LSolM is a rate list that is never shown. It is kept on the same index as SMoney, so its
@@ -260,10 +261,10 @@ Public Class FrmAAE23
         Next
     End Sub
     Private Sub Mezan()
-        On Error Resume Next
+        On Error GoTo Mezan_Err
 
         ' S1, S2 and CN are fields that keep their values between clicks, so they are reset here.
-        S1 = "" : S2 = "" : Me.Cursor = Cursors.WaitCursor : CN = 0
+        S1 = "" : S2 = "" : Me.Cursor = Cursors.WaitCursor : CN = 0 : MezanFailed = False
 
         ' State 1 is ADO's open state. Closing first lets the Open below succeed when the button
         ' is clicked again.
@@ -446,6 +447,8 @@ Public Class FrmAAE23
         Me.Cursor = Cursors.Default
 
         If Check07.Checked = True Then
+            ' FrmAAE30 is never shown, so setting its lists raises errors; they are skipped as before.
+            On Error Resume Next
             ' After Khetam, the 'ZZ' row is looked up in the table TTi names at that point and
             ' copied into Tab. That table is then dropped, and TTi is set back to Tab, the table
             ' this report built.
@@ -534,6 +537,12 @@ Public Class FrmAAE23
 
             TTi = Tab
         End If
+        Exit Sub
+Mezan_Err:
+        MezanFailed = True
+        Me.Cursor = Cursors.Default
+        Me.Text = TAccounts08(32) & " ..."
+        MsgBox(Err.Description)
     End Sub
 
     Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -548,8 +557,8 @@ Public Class FrmAAE23
         ' a rate here, because index 0 uses each account's own rate.
         SMoney.Items.Insert(0, TAccounts08(15))
         LSolM.Items.Insert(0, "1")
-        ' Restore runs last, so saved check states override the designer defaults and the Check02
-        ' value set above.
+        ' Restore runs last, so saved check states override the designer defaults and, where the
+        ' branch right allows it, the Check02 value set above.
         Code1.Text = "" : SMoney.Text = TAccounts08(15) : Code2.Text = "" : Restore_CmdOk_MouseDown()
     End Sub
     Private Sub CmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdOk.Click
@@ -558,7 +567,8 @@ Public Class FrmAAE23
         ' The temp table is built before the report form opens. The currency text and dates go to
         ' FrmANE23 through globals, and Check03 goes through Tag. Users_Check(10) selects a
         ' modeless window.
-        Mezan() : tCodeR = SMoney.Text : FrmANE23.Tag = Check03.Checked : F_Date = FDate.Value : T_Date = TDate.Value
+        Mezan() : If MezanFailed = True Then Exit Sub
+        tCodeR = SMoney.Text : FrmANE23.Tag = Check03.Checked : F_Date = FDate.Value : T_Date = TDate.Value
         If Users_Check(10) = True Then FrmANE23.Show(Me) Else FrmANE23.ShowDialog(Me)
     End Sub
     Private Sub CmdOk_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CmdOk.MouseDown
@@ -596,7 +606,7 @@ Public Class FrmAAE23
         DataPOSAdapter.Fill(DataTable, "ACC_T")
         If DataTable.Tables("ACC_T").Rows.Count > 0 Then
             Check01.Checked = DataTable.Tables("ACC_T").Rows(0)("Note").ToString
-            Check02.Checked = DataTable.Tables("ACC_T").Rows(1)("Note").ToString
+            If Users_Check(17) = True Then Check02.Checked = DataTable.Tables("ACC_T").Rows(1)("Note").ToString
             Check03.Checked = DataTable.Tables("ACC_T").Rows(2)("Note").ToString
             Check04.Checked = DataTable.Tables("ACC_T").Rows(3)("Note").ToString
             Check05.Checked = DataTable.Tables("ACC_T").Rows(4)("Note").ToString

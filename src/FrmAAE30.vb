@@ -68,7 +68,7 @@ Public Class FrmAAE30
         CmdOk.Text = LCommand(68)
         CmdCancel.Text = LCommand(9)
         ' These are defaults only. Restore_CmdOk_MouseDown overwrites them when saved states
-        ' exist.
+        ' exist (item 1 only with Users_Check(17)).
         List1.SetItemChecked(1, Users_Check(17))
         List1.SetItemChecked(4, True)
     End Sub
@@ -353,6 +353,7 @@ Public Class FrmAAE30
                     If F_Name <> "" And T_Name <> "" Then
                         Depreciations = Val(DS.Tables("Employee").Rows(R).Item("Text02").ToString)
                         Read_To_DataSet("SELECT * FROM ACC_Y Where [Money] = '" + mdOne.Replace("'", "''") + "'", "ACC_Y", DS)
+                        If DS.Tables("ACC_Y").Rows.Count = 0 Then Continue For
                         M_SolM = DS.Tables("ACC_Y").Rows(0)("SolM").ToString
                         Dim NewRow1 As DataRow = DT1.NewRow()
                         Read_To_DataSet("SELECT * FROM ACC_Y Where [Money] = '" + F_Money.Replace("'", "''") + "'", "ACC_Y", DS)
@@ -1119,7 +1120,7 @@ Public Class FrmAAE30
         ' Saved rows are applied by position after ordering by Num, so row i sets list item i.
         If DS.Tables("ACC_T").Rows.Count > 0 Then
             For i = 0 To List1.Items.Count - 1
-                List1.SetItemChecked(i, DS.Tables("ACC_T").Rows(i).Item("Note").ToString)
+                If i <> 1 Or Users_Check(17) Then List1.SetItemChecked(i, DS.Tables("ACC_T").Rows(i).Item("Note").ToString)
             Next
         End If
         DS.Clear()
@@ -1303,7 +1304,7 @@ Public Class FrmAAE30
         ' and items 5 and 6 stay fixed while item 4 is ticked.
         If List1.SelectedIndex = 1 And Not Users_Check(17) Then
             e.NewValue = e.CurrentValue
-        ElseIf List1.SelectedIndex = 4 Then
+        ElseIf List1.SelectedIndex = 4 And e.Index = 4 Then
             List1.SetItemChecked(5, False)
             List1.SetItemChecked(6, False)
         ElseIf (List1.SelectedIndex = 5 Or List1.SelectedIndex = 6) And List1.GetItemChecked(4) Then

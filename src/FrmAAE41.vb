@@ -205,7 +205,7 @@ Public Class FrmAAE41
                                  " FROM ACC_A" & SWhere & TSFilter & " And [NoName] = False) AS STable", "ACCA", DS)
             Else
                 Call Read_To_DataSet("Select Sum(CASE [SRasedE] WHEN '" & BalanceType2(2) & "' THEN [Rased] ELSE 0 END) AS SMaden, Sum(CASE [SRasedE] WHEN '" & BalanceType2(3) &
-                                 "' THEN [RasedE] ELSE 0 END) AS SDaen, Sum(CASE [SRased] WHEN '" & BalanceType2(2) & "' THEN [Discount] ELSE 0 END) AS Bl1, Sum(CASE [SRasedE] WHEN '" & BalanceType2(3) & "' THEN [Discount] ELSE 0 " &
+                                 "' THEN [Rased] ELSE 0 END) AS SDaen, Sum(CASE [SRasedE] WHEN '" & BalanceType2(2) & "' THEN [Discount] ELSE 0 END) AS Bl1, Sum(CASE [SRasedE] WHEN '" & BalanceType2(3) & "' THEN [Discount] ELSE 0 " &
                                      "END) AS Bl2 From (SELECT [Number], " & X &
                                      " FROM ACC_A" & SWhere & TSFilter & " And [NoName] = 'False') AS STable", "ACCA", DS)
             End If
@@ -323,7 +323,8 @@ Public Class FrmAAE41
     End Sub
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " & TAccounts03(48) & " *"
-        Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text & "    " & Balance1.Text & "    " & Balance2.Text
+        Footer = TQty.Text
+        If Users_EmpChk(56) = True Then Footer = Footer & "    " & Maden.Text & "    " & Daen.Text & "    " & Balance1.Text & "    " & Balance2.Text
         Call ClassPrinterE.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click

@@ -137,7 +137,7 @@ Public Class FrmAAE42
 
     End Sub
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo Flex_Err
         If Is_SP = False Then Exit Sub
 
         DG.DataBindings.Clear() : DG.DataMember = "" : DG.ClearSelection() : DG.DataSource = Nothing
@@ -206,7 +206,10 @@ Public Class FrmAAE42
             Maden.Visible = True : Daen.Visible = True : Balance1.Visible = True : Balance2.Visible = True
         End If
         Cursor = Cursors.Default
-
+        Exit Sub
+Flex_Err:
+        Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
     End Sub
     Private Sub DG_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting
         DG.DefaultCellStyle.BackColor = Color.LimeGreen
@@ -260,7 +263,8 @@ Public Class FrmAAE42
     End Sub
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " & TAccounts03(48) & " *"
-        Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text & "    " & Balance1.Text & "    " & Balance2.Text
+        Footer = TQty.Text
+        If Users_EmpChk(56) = True Then Footer = Footer & "    " & Maden.Text & "    " & Daen.Text & "    " & Balance1.Text & "    " & Balance2.Text
         Call ClassPrinterE.Print_DataGridView(DG)
     End Sub
     Private Sub P07_Click(sender As Object, e As EventArgs) Handles P07.Click

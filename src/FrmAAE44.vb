@@ -84,7 +84,7 @@ Public Class FrmAAE44
                     CN += 1
                     TDataRc.Fields("Number").Value = CN
                     TDataRc.Fields("NoName").Value = False
-                    TDataRc.Fields("UUID").Value = DT1.Rows(j)("SUUID").ToString
+                    TDataRc.Fields("UUID").Value = DT1.Rows(j)("UUID").ToString
                     TDataRc.Fields("Code").Value = DT1.Rows(j)("SCode").ToString
                     TDataRc.Fields("Name").Value = DT1.Rows(j)("Name").ToString
                     TDataRc.Fields("CodeR").Value = DT1.Rows(j)("CodeR").ToString

@@ -7,6 +7,7 @@ Imports ADODB
 ''' </summary>
 Public Class FrmAAE45
     Dim Ok As Boolean
+    Dim MezanOk As Boolean
     Dim S1, S2 As String
     Dim CN, i As Integer
     Dim DS As New DataSet
@@ -131,7 +132,8 @@ Public Class FrmAAE45
         Next
     End Sub
     Private Sub Mezan()
-        On Error Resume Next
+        On Error GoTo MezanFail
+        MezanOk = False
         Checks(1) = Check03.Checked
         Checks(2) = Check04.Checked
         S1 = "" : S2 = ""
@@ -228,6 +230,14 @@ Public Class FrmAAE45
         Text = TAccounts08(27) + " ..."
         dbTemp.Close()
         Cursor = Cursors.Default
+        MezanOk = True
+        Exit Sub
+MezanFail:
+        If TDataRc.State = 1 Then TDataRc.Close()
+        If dbTemp.State = 1 Then dbTemp.Close()
+        Text = TAccounts08(27) + " ..."
+        Cursor = Cursors.Default
+        MsgBox(Err.Description)
     End Sub
 
     Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -250,7 +260,10 @@ Public Class FrmAAE45
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         ' The report form is created first, but shown only after Mezan has filled the temp table.
         Dim FRM As New FrmANE45
+        Enabled = False
         Call Mezan()
+        Enabled = True
+        If MezanOk = False Then Exit Sub
         tCodeR = SMoney.Text
         ' Users_Check(10) picks a modeless report window over a modal one.
         If Users_Check(10) = True Then

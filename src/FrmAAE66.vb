@@ -7,6 +7,7 @@ Public Class FrmAAE66
   Dim DS As New DataSet
   Dim CN As Integer = 0
   Dim LastPass As Boolean
+  Dim Is_Moving As Boolean = False
   Dim Is_SP As Boolean = False
   Dim Width_List As New ListBox             'Save Fields Width
   Dim Field_List As New ListBox             'Save Fields
@@ -82,7 +83,7 @@ Public Class FrmAAE66
   ''' </summary>
   Private Sub Flex_Ref()
     On Error Resume Next
-    If Is_SP = False Then Exit Sub
+    If Is_SP = False Or Is_Moving = True Then Exit Sub
     Me.Cursor = Cursors.WaitCursor
     Call Reading_Record(SWhere)
     ' The grid is unbound before DT is cleared, so it is never bound to a table while that table
@@ -131,34 +132,34 @@ Public Class FrmAAE66
         GSQLCmd.CommandText = "Select Sum([Rased]) AS SMaden From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي'"
         GDR = GSQLCmd.ExecuteReader
         GDR.Read()
-        Maden.Text = "Debits Balance : " & Math.Round(GDR("SMaden"), Users_Digits)
+        Maden.Text = "Debits Balance : " & Math.Round(Val(GDR("SMaden") & ""), Users_Digits)
         GDR.Close()
         GSQLCmd.CommandText = "Select Sum([Rased]) AS SDaen From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي'"
         GDR = GSQLCmd.ExecuteReader
         GDR.Read()
-        Daen.Text = "Credits Balance : " & Math.Round(GDR("SDaen"), Users_Digits)
+        Daen.Text = "Credits Balance : " & Math.Round(Val(GDR("SDaen") & ""), Users_Digits)
         GDR.Close()
       ElseIf DatabaseType = 1 Then
         AccessCmd.CommandText = "Select Sum([Rased]) AS SMaden From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي'"
         AccessDR = AccessCmd.ExecuteReader
         AccessDR.Read()
-        Maden.Text = "Debits Balance : " & Math.Round(AccessDR("SMaden"), Users_Digits)
+        Maden.Text = "Debits Balance : " & Math.Round(Val(AccessDR("SMaden") & ""), Users_Digits)
         AccessDR.Close()
         AccessCmd.CommandText = "Select Sum([Rased]) AS SDaen From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي'"
         AccessDR = AccessCmd.ExecuteReader
         AccessDR.Read()
-        Daen.Text = "Credits Balance : " & Math.Round(AccessDR("SDaen"), Users_Digits)
+        Daen.Text = "Credits Balance : " & Math.Round(Val(AccessDR("SDaen") & ""), Users_Digits)
         AccessDR.Close()
       ElseIf DatabaseType = 2 Then
         MySQLCmd.CommandText = "Select Sum(Rased) AS SMaden From ACC_A" & SWhere & TSFilter & " And SRased = 'مدين' And SNoName = 'فرعي'"
         MyDR = MySQLCmd.ExecuteReader
         MyDR.Read()
-        Maden.Text = "Debits Balance : " & Math.Round(MyDR("SMaden"), Users_Digits)
+        Maden.Text = "Debits Balance : " & Math.Round(Val(MyDR("SMaden") & ""), Users_Digits)
         MyDR.Close()
         MySQLCmd.CommandText = "Select Sum(Rased) AS SDaen From ACC_A" & SWhere & TSFilter & " And SRased = 'دائن' And SNoName = 'فرعي'"
         MyDR = MySQLCmd.ExecuteReader
         MyDR.Read()
-        Daen.Text = "Credits Balance : " & Math.Round(MyDR("SDaen"), Users_Digits)
+        Daen.Text = "Credits Balance : " & Math.Round(Val(MyDR("SDaen") & ""), Users_Digits)
         MyDR.Close()
       End If
     Else
@@ -576,6 +577,8 @@ Public Class FrmAAE66
   Private Sub MoveAC(ByVal Sel As Boolean)
     On Error Resume Next
     Dim SPass As String = ""
+    If Is_Moving = True Then Exit Sub
+    Is_Moving = True
     Me.Cursor = Cursors.WaitCursor
     CN = 0
     If dbTemp.State = 1 Then dbTemp.Close()
@@ -757,6 +760,7 @@ Public Class FrmAAE66
     Call ClassReportE.Print_Crystal(DataReportSet, 176, False)
     '-----------
     DataReportSet.Clear()
+    Is_Moving = False
   End Sub
   Private Sub P01_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P01.Click
     Me.Close()

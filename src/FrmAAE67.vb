@@ -7,6 +7,7 @@ Public Class FrmAAE67
     Dim DS As New DataSet
     Dim DT1 As New DataTable
     Dim TDataRc As New ADODB.Recordset
+    Dim Built As Boolean
     ''' <summary>
     ''' Escapes a value for a quoted SQL literal. Quotes are always doubled, and backslashes are
     ''' doubled too for DatabaseType 2 (MySQL) unless Jet is True. Example: O'B\1 becomes O''B\1, or
@@ -62,10 +63,10 @@ Public Class FrmAAE67
                         End If
                     Else
                         If Cod = 0 Then
-                            S = "SELECT * FROM [ACC_D_E] Where [E_Date] = '" & Format(CDate(DT1.Rows(I)("SDate").ToString), R_Date) & "' And [E_Code] = '" & Sql_Text(DT1.Rows(I)("SCode").ToString, False) & "' And [E_Maden] + [E_Daen] <> 0 Order By [Number] DESC, [Num]"
+                            S = "SELECT * FROM ACC_D_E Where E_Date = '" & Format(CDate(DT1.Rows(I)("SDate").ToString), R_Date) & "' And E_Code = '" & Sql_Text(DT1.Rows(I)("SCode").ToString, False) & "' And E_Maden + E_Daen <> 0 Order By Number DESC, Num"
                             Read_To_DataSet(S, "ACC_D_E", DS)
                         Else
-                            S = "SELECT * FROM [ACC_D_E] Where [E_Date] = '" & Format(CDate(DT1.Rows(I)("SDate").ToString), R_Date) & "' And [CodeD] = '" & Sql_Text(DT1.Rows(I)("SCode").ToString, False) & "' And [E_Maden] + [E_Daen] <> 0 Order By [Number] DESC, [Num]"
+                            S = "SELECT * FROM ACC_D_E Where E_Date = '" & Format(CDate(DT1.Rows(I)("SDate").ToString), R_Date) & "' And CodeD = '" & Sql_Text(DT1.Rows(I)("SCode").ToString, False) & "' And E_Maden + E_Daen <> 0 Order By Number DESC, Num"
                             Read_To_DataSet(S, "ACC_D_E", DS)
                         End If
                     End If
@@ -81,7 +82,7 @@ Public Class FrmAAE67
                         S = "SELECT * FROM [ACC_D_E] Where [E_Date] = #" & Format(CDate(DT1.Rows(I)("SDate").ToString), R_Date) & "# And [CCode] =  '" & Sql_Text(DT1.Rows(I)("SCode").ToString, False) & "' And [E_Maden] + [E_Daen] <> 0 Order By [Number] DESC, [Num]"
                         Read_To_DataSet(S, "ACC_D_E", DS)
                     Else
-                        S = "SELECT * FROM [ACC_D_E] Where [E_Date] = '" & Format(CDate(DT1.Rows(I)("SDate").ToString), R_Date) & "' And [CCode] =  '" & Sql_Text(DT1.Rows(I)("SCode").ToString, False) & "' And [E_Maden] + [E_Daen] <> 0 Order By [Number] DESC, [Num]"
+                        S = "SELECT * FROM ACC_D_E Where E_Date = '" & Format(CDate(DT1.Rows(I)("SDate").ToString), R_Date) & "' And CCode =  '" & Sql_Text(DT1.Rows(I)("SCode").ToString, False) & "' And E_Maden + E_Daen <> 0 Order By Number DESC, Num"
                         Read_To_DataSet(S, "ACC_D_E", DS)
                     End If
                 End If
@@ -148,7 +149,8 @@ Public Class FrmAAE67
         End If
     End Sub
     Private Sub Mezan()
-        On Error Resume Next
+        On Error GoTo Mezan_Err
+        Built = False
         S1 = ""
         S2 = ""
         CN = 0
@@ -272,6 +274,22 @@ Public Class FrmAAE67
             Add_to_Mezan(1)
             DT1.Clear()
         End If
+        TDataRc.Close()
+        dbTemp.Close()
+        Me.Cursor = Cursors.Default
+        Me.Text = "Accounts & Last Movement ..."
+        Built = True
+        Exit Sub
+Mezan_Err:
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
+        Resume Mezan_End
+Mezan_End:
+        On Error Resume Next
+        GDR.Close()
+        AccessDR.Close()
+        MyDR.Close()
+        DT1.Clear()
+        DS.Clear()
         TDataRc.Close()
         dbTemp.Close()
         Me.Cursor = Cursors.Default
@@ -442,7 +460,10 @@ Public Class FrmAAE67
     ''' </summary>
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim F As New FrmANE67()
+        CmdOk.Enabled = False
         Call Mezan()
+        CmdOk.Enabled = True
+        If Not Built Then Exit Sub
         Checks(1) = Check1.Checked
         Checks(2) = Check2.Checked
         If Users_Check(10) Then
@@ -470,6 +491,7 @@ Public Class FrmAAE67
                 Case MsgBoxResult.Ok, MsgBoxResult.Yes
                     Code1.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End Select
+            F.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_CheckL(1) And Check2.Checked = True Then
             Dim F As New FrmALE5()
             tCode = Code1.Text
@@ -477,6 +499,7 @@ Public Class FrmAAE67
                 Case MsgBoxResult.Ok, MsgBoxResult.Yes
                     Code1.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End Select
+            F.Dispose()
         End If
     End Sub
 
@@ -489,6 +512,7 @@ Public Class FrmAAE67
                 Case MsgBoxResult.Ok, MsgBoxResult.Yes
                     Code2.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End Select
+            F.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_CheckL(1) And Check2.Checked = True Then
             Dim F As New FrmALE5()
             tCode = Code2.Text
@@ -496,6 +520,7 @@ Public Class FrmAAE67
                 Case MsgBoxResult.Ok, MsgBoxResult.Yes
                     Code2.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End Select
+            F.Dispose()
         End If
     End Sub
 

@@ -331,6 +331,8 @@ Public Class FrmALA03
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim Pt As Point = DG.PointToClient(MousePosition)
+        If DG.HitTest(Pt.X, Pt.Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
 
         ' Toggles the mark in both the database and the last grid column.
         If DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then

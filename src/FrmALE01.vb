@@ -260,6 +260,8 @@ Public Class FrmALE01
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim Pt As Point = DG.PointToClient(Control.MousePosition)
+        If DG.HitTest(Pt.X, Pt.Y).RowIndex < 0 Then Exit Sub
         ' Toggles the mark in both the database and the last grid column (SSelect): blank becomes
         ' X, and anything else becomes blank.
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then UpDateData("ACC_A", "[SSelect] = 'X'", " Where UUID = '" & DG.Item(0, DG.CurrentRow.Index).Value & "'") : DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X" Else UpDateData("ACC_A", "[SSelect] = ''", " Where UUID = '" & DG.Item(0, DG.CurrentRow.Index).Value & "'") : DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = ""

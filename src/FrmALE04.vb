@@ -290,6 +290,7 @@ Public Class FrmALE04
     Private Sub DG_Click(sender As System.Object, e As System.EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(Control.MousePosition).X, DG.PointToClient(Control.MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
 
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             UpDateData("ACC_B", "[SSelect] = 'X'", " Where UUID = '" & Replace(CStr(DG.Item(0, DG.CurrentRow.Index).Value), "'", "''") & "'")

@@ -79,6 +79,7 @@ Partial Public Class FrmAN4
         TempCon.Open()
         DataRc = New OleDb.OleDbDataAdapter("SELECT [Number], " & STable & " FROM [" & TableName & "] Where [Number] >= 0" & TSFilter & " Order By [Code]", TempCon)
         DataRc.Fill(DataSet1, TableName)
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical) : Err.Clear()
         DG.DataSource = DataSet1
         DG.DataMember = TableName
         S_Enabled()
@@ -86,6 +87,7 @@ Partial Public Class FrmAN4
         If DG.RowCount > 0 Then
             DataRc = New OleDb.OleDbDataAdapter("Select Sum([Maden]) AS SMaden, Sum([Daen]) AS SDaen FROM [" & TableName & "] Where [NoName] = 0" & TSFilter, TempCon)
             DataRc.Fill(DataSet2, TableName)
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical) : Err.Clear()
             Maden.Text = "مجموع مدين : " & DataSet2.Tables(TableName).Rows(0)("SMaden").ToString
             Daen.Text = "مجموع دائن : " & DataSet2.Tables(TableName).Rows(0)("SDaen").ToString
             Select Case NameKh
@@ -96,12 +98,16 @@ Partial Public Class FrmAN4
                         Betwen.Text = "إجمالي الربح : " & Math.Round(Math.Abs(Val(DataSet2.Tables(TableName).Rows(0)("SMaden").ToString) - Val(DataSet2.Tables(TableName).Rows(0)("SDaen").ToString)), Users_Digits)
                     ElseIf Val(DataSet2.Tables(TableName).Rows(0)("SMaden").ToString) > Val(DataSet2.Tables(TableName).Rows(0)("SDaen").ToString) Then
                         Betwen.Text = "إجمالي الخسارة : " & Math.Round(Math.Abs(Val(DataSet2.Tables(TableName).Rows(0)("SMaden").ToString) - Val(DataSet2.Tables(TableName).Rows(0)("SDaen").ToString)), Users_Digits)
+                    Else
+                        Betwen.Text = "الفرق = 0"
                     End If
                 Case "الأرباح والخسائر"
                     If Val(DataSet2.Tables(TableName).Rows(0)("SMaden").ToString) < Val(DataSet2.Tables(TableName).Rows(0)("SDaen").ToString) Then
                         Betwen.Text = "صافي الربح : " & Math.Round(Math.Abs(Val(DataSet2.Tables(TableName).Rows(0)("SMaden").ToString) - Val(DataSet2.Tables(TableName).Rows(0)("SDaen").ToString)), Users_Digits)
                     ElseIf Val(DataSet2.Tables(TableName).Rows(0)("SMaden").ToString) > Val(DataSet2.Tables(TableName).Rows(0)("SDaen").ToString) Then
                         Betwen.Text = "صافي الخسارة : " & Math.Round(Math.Abs(Val(DataSet2.Tables(TableName).Rows(0)("SMaden").ToString) - Val(DataSet2.Tables(TableName).Rows(0)("SDaen").ToString)), Users_Digits)
+                    Else
+                        Betwen.Text = "الفرق = 0"
                     End If
                 Case "الميزانية"
                     Betwen.Text = "الفرق"

@@ -169,7 +169,7 @@ Partial Public Class FrmAN4
                 For k = 0 To NewDDSet.Tables("ACC_A").Rows.Count - 1
                     T_NumRec = Add_Rec_Empty(10, "ACC_A")
                     Data_UpDate("ACC_A", "[Code] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("Code").ToString & "', " & _
-                        "[Name] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("Name").ToString & "', " & _
+                        "[Name] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("Name").ToString.Replace("'", "''") & "', " & _
                         "[CodeR] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("CodeR").ToString & "', " & _
                         "[NameR] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("NameR").ToString & "', " & _
                         "[Mos] = " & NewDDSet.Tables("ACC_A").Rows(k).Item("Mos").ToString & ", " & _
@@ -185,7 +185,7 @@ Partial Public Class FrmAN4
                         "[KindE] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("KindE").ToString & "', " & _
                         "[KindR] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("KindR").ToString & "', " & _
                         "[Date] = '" & Format(CDate(NewDDSet.Tables("ACC_A").Rows(k).Item("Date").ToString), S_Date) & "', " & _
-                        "[Note] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("Note").ToString & "', " & _
+                        "[Note] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("Note").ToString.Replace("'", "''") & "', " & _
                         "[Nationality] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("Nationality").ToString & "', " & _
                         "[Phone1] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("Phone1").ToString & "', " & _
                         "[Phone2] = '" & NewDDSet.Tables("ACC_A").Rows(k).Item("Phone2").ToString & "', " & _
@@ -675,7 +675,7 @@ Partial Public Class FrmAN4
                 gDAdapter.Fill(NewDDSet, "Stock_A")
                 Bar1.Maximum = NewDDSet.Tables("Stock_A").Rows.Count
                 For k = 0 To NewDDSet.Tables("Stock_A").Rows.Count - 1
-                    gDAdapter = New SqlDataAdapter("SELECT * FROM Stock_W Where [Code] = '" & NewDDSet.Tables("Stock_A").Rows(0).Item("GCode").ToString & "'", _
+                    gDAdapter = New SqlDataAdapter("SELECT * FROM Stock_W Where [Code] = '" & NewDDSet.Tables("Stock_A").Rows(k).Item("GCode").ToString & "'", _
                         GSQLConnection)
                     gDAdapter.Fill(gDDSet, "Stock_W")
                     If gDDSet.Tables("Stock_W").Rows.Count > 0 Then

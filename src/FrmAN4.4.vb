@@ -76,7 +76,7 @@ Partial Public Class FrmAN4
         End If
     End Sub
     Private Sub DG_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DG.KeyDown
-        On Error Resume Next
+        On Error GoTo ErrHandler
         If e.KeyCode = Keys.Enter And DG.RowCount > 0 Then
             Dim Frm As FrmAN1
             e.SuppressKeyPress = True
@@ -97,6 +97,9 @@ Partial Public Class FrmAN4
             End If
             If Is_Save(0) Then Call Flex_Ref()
         End If
+        Exit Sub
+ErrHandler:
+        MsgBox(Err.Description)
     End Sub
     Private Sub DG_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting
         Me.DG.DefaultCellStyle.BackColor = Color.LightGreen

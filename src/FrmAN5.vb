@@ -65,6 +65,7 @@ Public Class FrmAN5
         Maden.Text = 0
         Daen.Text = 0
         Rased.Text = 0
+        FRased.Text = 0
 
         Addr1.Text = ""
         Addr2.Text = ""
@@ -283,6 +284,7 @@ Public Class FrmAN5
         Else
             Call Is_Older()
             If Ok Then
+                Err.Clear()
                 Open_Net()
                 ' A new card first gets an empty row, and the full update below fills it by
                 ' Number.
@@ -318,6 +320,13 @@ Public Class FrmAN5
                         Fax.Text, Identity.Text, Addr1.Text, Addr2.Text, Addr3.Text, _
                         Addr4.Text, Addr5.Text, Addr6.Text, Users_UserName)
 
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+                    Close_Net()
+                    Ok = False
+                    Exit Sub
+                End If
+
                 Is_Save(1) = True
                 '-------------------- 
                 If LCode <> "" Then
@@ -332,13 +341,14 @@ Public Class FrmAN5
                 SCode.Focus()
                 ' From here the saved code counts as the old code for the next save.
                 LCode = SCode.Text
+                LNoName = Option1.Checked
 
                 Majed()
             Else
                 ' Ok stays False, so CmdNew and CmdExit stop instead of discarding the card. The
                 ' user sees the generated code and saves again.
                 MsgBox("رمز الزبون المدخل موجود مسبقاً ، سيتم تغييره أوتوماتيكياً ، قم بالحفظ من جديد", MsgBoxStyle.Exclamation, STitle)
-                SCode.Text = Read_SCode(tCodeR, "", "", "", True, "ACC_B")
+                SCode.Text = Read_SCode(If(CodeR.Text <> "", CodeR.Text, tCodeR), "", "", "", True, "ACC_B")
                 SCode.Focus()
                 Ok = False
             End If

@@ -351,7 +351,7 @@ Public Class FrmANA01
                        & "'", " Where [UUID] = '" & Replace(UUID, "'", "''") & "'", SCode.Text, "", 0, False)
             Dim NewCode As String = Replace(SCode.Text, "'", "''")
             Dim OldCode As String = Replace(LCode, "'", "''")
-            If Option1.Checked = True And LCheck = False And LCode <> "" Then
+            If Option1.Checked = True And LCheck = True And LCode <> "" Then
                 DataUpDate("ACC_A", "[CodeR] = '" & NewCode & "'", " Where [CodeR] = '" & OldCode & "'", LCode, "", 0, False)
             End If
             ' Rename cascade. A changed code is rewritten in every column that holds this account
@@ -421,8 +421,8 @@ Public Class FrmANA01
             MsgBox(LMessage(54), MsgBoxStyle.Exclamation, STitle)
             SCode.Focus()
             Ok = False
-            ' On a duplicate code a fresh code is proposed from tCodeR.
-            SCode.Text = Read_SCode(tCodeR, "", "", "", True, "ACC_A")
+            ' On a duplicate code a fresh code is proposed from CodeR.
+            SCode.Text = Read_SCode(CodeR.Text, "", "", "", True, "ACC_A")
         End If
 
         Close_Net()

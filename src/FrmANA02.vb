@@ -320,6 +320,7 @@ Public Class FrmANA02
         ' the same value.
         SCode.Text = SCode.Text.Trim
         Open_Net()
+        On Error GoTo Save_Error
 
         ' An empty code is generated under the parent from the previous card, or under CodeR when
         ' one is entered.
@@ -454,9 +455,9 @@ Public Class FrmANA02
                     MsgBox(LMessage(71), MsgBoxStyle.Exclamation, STitle)
                     SCode.Focus()
                     Ok = False
-                    ' A replacement code is proposed under tCodeR so the next attempt does not hit
+                    ' A replacement code is proposed under CodeR so the next attempt does not hit
                     ' the same clash.
-                    SCode.Text = Read_SCode(tCodeR, "3", "", "1", False, "ACC_A")
+                    SCode.Text = Read_SCode(CodeR.Text, "3", "", "1", False, "ACC_A")
                 ElseIf Not Oky1 Then
                     MsgBox(LMessage(63), MsgBoxStyle.Exclamation, STitle)
                     Nationality.Focus()
@@ -468,6 +469,11 @@ Public Class FrmANA02
                 End If
             End If
         End If
+        Close_Net()
+        Exit Sub
+Save_Error:
+        Ok = False
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
         Close_Net()
 
     End Sub
@@ -538,7 +544,7 @@ Public Class FrmANA02
         ' change rewrites.
         If MsgBox(LMessage(6), MsgBoxStyle.Critical + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
             Open_Net()
-            Last_UUID_History = T_UUID
+            Last_UUID_History = UUID
             History_Check(7, SCode.Text, "", SName.Text)
             '05-**(Stock_D)
             DataDelete("Stock_D", " Where [CodeA] = '" & Sql_Text(SCode.Text) & "'", SCode.Text, "", 0, False)

@@ -226,6 +226,7 @@ Public Class FrmANA03
             If Ok Then
                 Last_UUID_History = UUID
                 History_Check(9, Me.SCode.Text, "", Me.SName.Text)
+                Err.Clear()
                 If NumRec = 0 Then
                     History_Check(8, Me.SCode.Text, "", Me.SName.Text)
                     ' A new record gets an empty row first. The DataUpDate below then fills that
@@ -273,6 +274,7 @@ Public Class FrmANA03
                         DataUpDate("Stock_L", "[Code] = '" & SqlText(Me.SCode.Text) & "', [Name] = '" & SqlText(Me.SName.Text.Trim) & "'", " Where [Code] = '" & SqlText(LCode) & "'", "", "", 0, False)
                     End If
                 End If
+                If Err.Number <> 0 Then Ok = False : MsgBox(Err.Description, 16 + 0, STitle) : Close_Net() : Exit Sub
                 ' Reached only when the save went ahead, which is why Ok stays true for CmdNew and
                 ' Sub_Exit.
                 Is_Save(5) = True
@@ -287,7 +289,7 @@ Public Class FrmANA03
                 MsgBox(LMessage(74), 48 + 0, STitle)
                 Me.SCode.Focus()
                 Ok = False
-                Me.SCode.Text = Read_SCode(tCodeR, "3", "", "2", False, "ACC_A")
+                Me.SCode.Text = Read_SCode(Me.CodeR.Text, "3", "", "2", False, "ACC_A")
             End If
         End If
         Close_Net()
@@ -492,6 +494,15 @@ Public Class FrmANA03
         Me.SFindText.Text = CStr(Id_Number.SelectedIndex + 1) & "  Of  " & CStr(Id_Number.Items.Count)
     End Sub
     Private Sub MoveFirst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MoveNext.Click, MoveLast.Click, MovePrevious.Click, MoveFirst.Click
+        If CmdSave.Enabled And Users_Check(0) Then
+            Dim Answer As Integer = MsgBox(LMessage(18), MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question, STitle)
+            If Answer = MsgBoxResult.Cancel Then Exit Sub
+            Ok = True
+            Me.Cursor = Cursors.WaitCursor
+            If Answer = MsgBoxResult.Yes Then Call S_Save()
+            Me.Cursor = Cursors.Default
+            If Not Ok Then Exit Sub
+        End If
         Ok = False
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0

@@ -596,7 +596,7 @@ Public Class FrmANA11
     Private Sub Open_Form(Old As Boolean)
         On Error Resume Next
         If Old Then
-            If Check(1) Then
+            If Check(0) And Check(1) Then
                 LData = OldDG(OldDG.ColumnCount - 2, OldDG.CurrentRow.Index).Value 'äæÚ ÇáÝÇÊæÑÉ ãä ÏæÇÆ 1 Åáì ÏæÇÆ 30
                 tCodeInv = OldDG(OldDG.ColumnCount - 3, OldDG.CurrentRow.Index).Value 'ÑãÒ ÇáÝÇÊæÑÉ ãä ÏæÇÆ 1 Åáì ÏæÇÆ 30
                 T_UUID = OldDG(OldDG.ColumnCount - 4, OldDG.CurrentRow.Index).Value 'ÇáÑÞã ÇáÝÑíÏ ÇáÚÇã ááÝÇÊæÑÉ
@@ -607,7 +607,7 @@ Public Class FrmANA11
             End If
             tNoInv = OldDG(11, OldDG.CurrentRow.Index).Value 'ÑÞã ÇáäÙÇã ááÝÇÊæÑÉ
         Else
-            If Check(1) Then
+            If Check(0) And Check(1) Then
                 LData = DG(DG.ColumnCount - 2, DG.CurrentRow.Index).Value 'äæÚ ÇáÝÇÊæÑÉ ãä ÏæÇÆ 1 Åáì ÏæÇÆ 30
                 tCodeInv = DG(DG.ColumnCount - 3, DG.CurrentRow.Index).Value 'ÑãÒ ÇáÝÇÊæÑÉ ãä ÏæÇÆ 1 Åáì ÏæÇÆ 30
                 T_UUID = DG(DG.ColumnCount - 4, DG.CurrentRow.Index).Value 'ÇáÑÞã ÇáÝÑíÏ ÇáÚÇã ááÝÇÊæÑÉ
@@ -765,7 +765,7 @@ Public Class FrmANA11
     Private Sub DG_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG.CellClick
         Index = 0
         NewDG.Visible = False
-        If e.ColumnIndex = DG.ColumnCount - 1 And Check(1) Then
+        If e.ColumnIndex = DG.ColumnCount - 1 And Check(0) And Check(1) And e.RowIndex >= 0 Then
             If DG(DG.ColumnCount - 1, e.RowIndex).Value Then
                 Dim Cell As DataGridViewCell = DG.CurrentCell
                 Dim rect As Rectangle = DG.GetCellDisplayRectangle(Cell.ColumnIndex, Cell.RowIndex, True)
@@ -783,7 +783,7 @@ Public Class FrmANA11
     Private Sub OldDG_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles OldDG.CellClick
         Index = 1
         NewDG.Visible = False
-        If e.ColumnIndex = OldDG.ColumnCount - 1 And Check(1) And Not Coll Then
+        If e.ColumnIndex = OldDG.ColumnCount - 1 And Check(0) And Check(1) And Not Coll And e.RowIndex >= 0 Then
             If OldDG(OldDG.ColumnCount - 1, e.RowIndex).Value Then
                 Dim Cell As DataGridViewCell = OldDG.CurrentCell
                 Dim rect As Rectangle = OldDG.GetCellDisplayRectangle(Cell.ColumnIndex, Cell.RowIndex, True)

@@ -610,7 +610,7 @@ Public Class FrmANA12
     Private Sub Open_Form(ByVal Old As Boolean)
         On Error Resume Next
         If Old Then
-            If Check(1) Then
+            If Check(0) And Check(1) Then
                 LData = OldDG(OldDG.ColumnCount - 2, OldDG.CurrentRow.Index).Value
                 tCodeInv = OldDG(OldDG.ColumnCount - 3, OldDG.CurrentRow.Index).Value
                 T_UUID = OldDG(OldDG.ColumnCount - 4, OldDG.CurrentRow.Index).Value
@@ -621,7 +621,7 @@ Public Class FrmANA12
             End If
             tNoInv = OldDG(11, OldDG.CurrentRow.Index).Value
         Else
-            If Check(1) Then
+            If Check(0) And Check(1) Then
                 LData = DG(DG.ColumnCount - 2, DG.CurrentRow.Index).Value
                 tCodeInv = DG(DG.ColumnCount - 3, DG.CurrentRow.Index).Value
                 T_UUID = DG(DG.ColumnCount - 4, DG.CurrentRow.Index).Value
@@ -922,7 +922,7 @@ Public Class FrmANA12
     Private Sub DG_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellClick
         Index = 0
         NewDG.Visible = False
-        If e.ColumnIndex = DG.ColumnCount - 1 And Check(1) Then
+        If e.ColumnIndex = DG.ColumnCount - 1 And Check(0) And Check(1) And e.RowIndex >= 0 Then
             If DG(DG.ColumnCount - 1, e.RowIndex).Value Then
                 Dim cell As DataGridViewCell = DG.CurrentCell
                 Dim Rectangle As Rectangle = DG.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, True)
@@ -940,7 +940,7 @@ Public Class FrmANA12
     Private Sub OldDG_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles OldDG.CellClick
         Index = 1
         NewDG.Visible = False
-        If e.ColumnIndex = OldDG.ColumnCount - 1 And Check(1) And Not Coll Then
+        If e.ColumnIndex = OldDG.ColumnCount - 1 And Check(0) And Check(1) And Not Coll And e.RowIndex >= 0 Then
             If OldDG(OldDG.ColumnCount - 1, e.RowIndex).Value Then
                 Dim cell As DataGridViewCell = OldDG.CurrentCell
                 Dim Rectangle As Rectangle = OldDG.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, True)

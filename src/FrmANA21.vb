@@ -103,7 +103,7 @@ Public Class FrmANA21
     End Sub
 
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo Flex_Err
         Cursor = Cursors.WaitCursor
         TempCon.Open()
         DG.DataBindings.Clear()
@@ -151,6 +151,17 @@ Public Class FrmANA21
         End If
         TempCon.Close()
         Cursor = Cursors.Default
+        Exit Sub
+Flex_Err:
+        Dim ErrText As String = Err.Description
+        DS.Clear()
+        Maden.Text = TAccounts08(19)
+        Daen.Text = TAccounts08(20)
+        RMaden.Text = TAccounts08(21)
+        RDaen.Text = TAccounts08(22)
+        If TempCon.State = System.Data.ConnectionState.Open Then TempCon.Close()
+        Cursor = Cursors.Default
+        MsgBox(ErrText, MsgBoxStyle.Exclamation)
     End Sub
 
     Private Sub Me_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
@@ -206,6 +217,7 @@ Public Class FrmANA21
         If Not Tag Then
             Dim TypeFrm As New FrmANA01
             DG.Focus()
+            If DG.CurrentRow Is Nothing Then Exit Sub
             New_Edit(0) = P04.Enabled
             tCodeR = ""
             T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
@@ -215,6 +227,7 @@ Public Class FrmANA21
                 TypeFrm.Show(Me)
             Else
                 TypeFrm.ShowDialog(Me)
+                TypeFrm.Dispose()
             End If
         End If
     End Sub
@@ -279,6 +292,7 @@ Public Class FrmANA21
                     TypeFrm.Show(Me)
                 Else
                     TypeFrm.ShowDialog(Me)
+                    TypeFrm.Dispose()
                 End If
             End If
         End If

@@ -94,6 +94,7 @@ Public Class FrmANA22
                 " Order By Max([Code])", TempCon)
         End If
         DT1.Clear() : AAdapt.Fill(DT1)
+        If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear()
         DG.DataSource = DT1 : S_Enabled()
         Flex_Size_Caption(DG, Serial_List, Caption2_List, Width_List, Caption1_List)
         If Not Me.Tag Then
@@ -106,6 +107,7 @@ Public Class FrmANA22
             Next
         End If
 
+        Err.Clear()
         If DG.RowCount > 0 Then
             If Not Me.Tag Then
                 If Users_Check(33) Then
@@ -128,6 +130,7 @@ Public Class FrmANA22
                     AAdapt.Fill(DS, TableName)
                 End If
             End If
+            If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear()
             Maden.Text = TAccounts08(19) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString), Users_Digits), Users_Format)
             Daen.Text = TAccounts08(20) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString), Users_Digits), Users_Format)
             RMaden.Text = TAccounts08(21) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSRMaden").ToString), Users_Digits), Users_Format)
@@ -189,7 +192,7 @@ Public Class FrmANA22
 
     Private Sub P04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next
-        If Not Me.Tag Then
+        If Not Me.Tag AndAlso DG.CurrentRow IsNot Nothing Then
             Dim SFMN As New FrmANA01
             DG.Focus() : New_Edit(0) = P04.Enabled : tCodeR = "" : T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
             Is_Save(0) = False : GSearch(0) = ""

@@ -144,6 +144,7 @@ Public Class FrmANA23
         DG.DataMember = ""
         DG.ClearSelection()
         DG.DataSource = Nothing
+        On Error GoTo Flex_Err
 
         If Not Me.Tag Then
             ' In detail mode TSFilter is appended after the WHERE condition, so it must be empty
@@ -217,6 +218,12 @@ Public Class FrmANA23
 
         TempCon.Close()
 
+        Me.Cursor = Cursors.Default
+        Exit Sub
+Flex_Err:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        DS.Clear()
+        If TempCon.State = 1 Then TempCon.Close()
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -302,6 +309,7 @@ Public Class FrmANA23
 
     Private Sub P04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next
+        If DG.CurrentRow Is Nothing Then Exit Sub
         If Not Me.Tag Then
             Dim Edit As New FrmANA01
             DG.Focus()

@@ -220,7 +220,11 @@ Public Class FrmANA30
     If DG.RowCount > 0 Then
       ' The totals always exclude NoName rows and ignore the Parts/Mains choice, so they can
       ' differ from the sum of the visible rows.
-      AAdapt = New OleDbDataAdapter("Select Sum([Maden]) AS SSMaden, Sum([Daen]) AS SSDaen FROM [" & TableName & "] Where [NoName] = False" & Str & TSFilter, TempCon)
+      If Not Tag Then
+        AAdapt = New OleDbDataAdapter("Select Sum([Maden]) AS SSMaden, Sum([Daen]) AS SSDaen FROM [" & TableName & "] Where [NoName] = False" & Str & TSFilter, TempCon)
+      Else
+        AAdapt = New OleDbDataAdapter("Select Sum([GMaden]) AS SSMaden, Sum([GDaen]) AS SSDaen FROM (SELECT Sum([Maden]) AS GMaden, Sum([Daen]) AS GDaen FROM [" & TableName & "] Where [NoName] = False" & Str & " Group By [Money], [NameR], [SolM]" & TSFilter & ")", TempCon)
+      End If
       AAdapt.Fill(DS, TableName)
       Maden.Text = TAccounts09(40) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString), Users_Digits), Users_Format)
       Daen.Text = TAccounts09(41) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString), Users_Digits), Users_Format)
@@ -232,12 +236,16 @@ Public Class FrmANA30
             Betwen.Text = TAccounts09(44) & " : " & Format(Math.Round(Math.Abs(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString) - Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString)), Users_Digits), Users_Format)
           ElseIf Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString) > Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString) Then
             Betwen.Text = TAccounts09(45) & " : " & Format(Math.Round(Math.Abs(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString) - Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString)), Users_Digits), Users_Format)
+          Else
+            Betwen.Text = TAccounts09(42)
           End If
         Case "2", ""
           If Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString) < Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString) Then
             Betwen.Text = TAccounts09(35) & " : " & Format(Math.Round(Math.Abs(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString) - Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString)), Users_Digits), Users_Format)
           ElseIf Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString) > Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString) Then
             Betwen.Text = TAccounts09(36) & " : " & Format(Math.Round(Math.Abs(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString) - Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString)), Users_Digits), Users_Format)
+          Else
+            Betwen.Text = TAccounts09(42)
           End If
         Case "3" : Betwen.Text = TAccounts09(42)
       End Select
@@ -318,7 +326,7 @@ Public Class FrmANA30
       Dim BDG2 As New FrmANA01
       DG.Focus()
       ' The card opens editable only when the user may edit.
-      New_Edit(0) = P04.Enabled : tCodeR = "" : T_UUID = DG(0, DG.CurrentRow.Index).Value : Is_Save(0) = False : GSearch(0) = "" : If T_UUID = "" Then Exit Sub
+      New_Edit(0) = P04.Enabled : tCodeR = "" : T_UUID = "" : T_UUID = DG(0, DG.CurrentRow.Index).Value : Is_Save(0) = False : GSearch(0) = "" : If T_UUID = "" Then Exit Sub
       If Users_Check(10) Then
         BDG2.Show(Me)
       Else
@@ -366,6 +374,7 @@ Public Class FrmANA30
       SPrice3 = tSPrice3
       '-----------------------------------------------------------
       Me.Cursor = Cursors.WaitCursor
+      Err.Clear()
       ' DatabaseType picks the target file name: 0 uses SFile as typed, 1 appends ".DAT" and 2
       ' appends ".MDF" to the folder path. Any other value skips the carry-forward but still shows
       ' the success message.
@@ -376,10 +385,16 @@ Public Class FrmANA30
       ElseIf DatabaseType = 2 Then
         Call Rotate_Accounts(DG, FrmNDocA.Folder.Text & FrmNDocA.SFile.Text & ".MDF", TMoney, SolM, CodeGoods, TSale, FrmNDocA.SDate.Value)
       End If
+      Dim RotateFailed As Boolean = Err.Number <> 0
+      Dim RotateError As String = Err.Description
       Users_PartCode = TPartCode
       Users_PartName = TPartName
       Users_Year = Tyear
       Me.Cursor = Cursors.Default
+      If RotateFailed Then
+        MessageBox.Show(RotateError, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Exit Sub
+      End If
       MessageBox.Show(LMessage(29), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
       Me.Close()
     End If

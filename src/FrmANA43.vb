@@ -119,7 +119,9 @@ Public Class FrmANA43
         ' 0. TSFilter is appended directly, so it must be empty or begin with its own conjunction.
         AAdapt = New OleDbDataAdapter("SELECT [UUID], " & STable & " FROM [" & TableName & "] Where [Number] > 0" & TSFilter & " Order By [Code]", TempCon)
         DT1.Clear()
+        Err.Clear()
         AAdapt.Fill(DT1)
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
         DG.DataSource = DT1
         '----------------------------------
         Call S_Enabled()
@@ -127,6 +129,7 @@ Public Class FrmANA43
         '--------------------------------------------------------------------
         If DG.RowCount > 0 Then
             '--------------------------------------------------------------------
+            Err.Clear()
             If Users_Check(33) = True Then
                 ' The totals use [NoName] = False plus the current filter, not [Number] > 0, so
                 ' they can cover different rows from the grid. The setting picks whether each
@@ -137,6 +140,7 @@ Public Class FrmANA43
                 AAdapt = New OleDbDataAdapter("Select Sum([Maden] / [SolM]) AS SSMaden, Sum([Daen] / [SolM]) AS SSDaen, Sum([RMaden] / [SolM]) AS SSRMaden, Sum([RDaen] / [SolM]) AS SSRDaen FROM [" & TableName & "] Where [NoName] = False" & TSFilter, TempCon)
                 AAdapt.Fill(DS, TableName)
             End If
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
             ' If no rows match, Sum returns DBNull, its text is empty and Val turns it into 0. For
             ' example, 1234.567 with Users_Digits = 2 becomes 1234.57 before formatting.
             Maden.Text = TAccounts08(19) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString), Users_Digits), Users_Format)
@@ -201,6 +205,7 @@ Public Class FrmANA43
 
     Private Sub P04_Click(sender As Object, e As EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next
+        If DG.RowCount = 0 Then Exit Sub
         Dim FrmANA01X As New FrmANA01
         DG.Focus()
         ' The detail form allows editing only when the edit right applies and the grid has rows.

@@ -238,6 +238,7 @@ Public Class FrmANA44
 
         Dim N02 As New FrmANA01
 
+        If DG.RowCount = 0 Then Exit Sub
         DG.Focus()
 
         New_Edit(00) = P04.Enabled

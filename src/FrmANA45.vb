@@ -237,6 +237,7 @@ Public Class FrmANA45
         ' Column 3 holds the code looked up in ACC_B; apostrophes are doubled to keep the string
         ' literal intact.
         Read_To_DataSet("SELECT * FROM ACC_B Where [Code] = '" & Replace(DG.Item(3, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_B", DS)
+        T_UUID = ""
         T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
         ' Codes 10 to 12 open FrmENA1, every other code opens FrmANA04, and neither opens without
         ' a UUID.
@@ -276,6 +277,7 @@ Public Class FrmANA45
         New_Edit(0) = P04.Enabled
         tCodeR = ""
         ' Column 1 holds the account code looked up in ACC_A.
+        T_UUID = ""
         Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & Replace(DG.Item(1, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
         T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
         DS.Clear()

@@ -71,7 +71,7 @@ Public Class FrmANA67
 
     Private Sub Flex_Ref()
         '------------
-        On Error Resume Next
+        On Error GoTo Flex_Err
         '------------
         Dim TSearch As String = ""
         ' Quotes are doubled so the text fits inside a quoted SQL literal. O'Neil becomes O''Neil
@@ -167,7 +167,7 @@ Public Class FrmANA67
                 DataRc = New OleDbDataAdapter("Select Sum([Maden] * [SolM]) AS SMaden, Sum([Daen] * [SolM]) AS SDaen FROM [" & TableName & "] " & TSearch, TempCon)
                 DataRc.Fill(DataSet2, TableName)
             Else
-                DataRc = New OleDbDataAdapter("Select Sum([Maden] / [SolM]) AS SMaden, Sum([Daen] / [SolM]) AS SDaen FROM [" & TableName & "] " & TSearch, TempCon)
+                DataRc = New OleDbDataAdapter("Select Sum(IIf([SolM] = 0, 0, [Maden] / [SolM])) AS SMaden, Sum(IIf([SolM] = 0, 0, [Daen] / [SolM])) AS SDaen FROM [" & TableName & "] " & TSearch, TempCon)
                 DataRc.Fill(DataSet2, TableName)
             End If
             '---------------------------------------------------------------------
@@ -180,10 +180,17 @@ Public Class FrmANA67
             Maden.Text = "مجموع مدين : " & "0"
             Daen.Text = "مجموع دائن : " & "0"
         End If
-        ' With On Error Resume Next a failing step is skipped, so the connection is still closed
-        ' and the cursor still reset.
+        ' If a step fails, the handler below reports it and still closes the connection and
+        ' resets the cursor.
         TempCon.Close()
         '------------
+        Me.Cursor = Cursors.Default
+        Exit Sub
+Flex_Err:
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
+        DataSet2.Clear()
+        S_Enabled()
+        TempCon.Close()
         Me.Cursor = Cursors.Default
     End Sub
 

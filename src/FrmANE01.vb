@@ -327,7 +327,7 @@ Public Class FrmANE01
                                ", [UserName] = '" & Users_UserName & "'" &
                                ", [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & UUID & "'", SCode.Text, "", 0, False)
 
-            If Option1.Checked And Not OlderCA And Not LCode = "" Then DataUpDate("ACC_A", "[CodeR] = '" & SCode.Text.Replace("'", "''") & "'", " Where [CodeR] = '" & LCode.Replace("'", "''") & "'", LCode, "", 0, False)
+            If Option1.Checked And OlderCA And Not LCode = "" Then DataUpDate("ACC_A", "[CodeR] = '" & SCode.Text.Replace("'", "''") & "'", " Where [CodeR] = '" & LCode.Replace("'", "''") & "'", LCode, "", 0, False)
             ' Linked records are rewritten only for a record that existed before (LCode set) and
             ' whose code or name changed.
             If Not LCode = "" And (Not LCode = SCode.Text Or Not LName = SName.Text) Then
@@ -404,8 +404,8 @@ Public Class FrmANE01
             SCode.Focus()
             Ok = False
             ' On a duplicate code the user's entry is replaced with a freshly generated code under
-            ' tCodeR.
-            SCode.Text = Read_SCode(tCodeR, "", "", "", True, "ACC_A")
+            ' CodeR.
+            SCode.Text = Read_SCode(CodeR.Text, "", "", "", True, "ACC_A")
         End If
         Close_Net()
     End Sub

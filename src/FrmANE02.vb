@@ -316,6 +316,7 @@ Public Class FrmANE02
         SCode.Text = SCode.Text.Trim
 
         Open_Net()
+        On Error GoTo Save_Error
 
         ' An empty code is generated before validation. It comes from tCodeR when CodeR is empty,
         ' otherwise from CodeR.
@@ -470,7 +471,7 @@ Public Class FrmANE02
                 Ok = False
                 ' After a duplicate code a fresh code is written into SCode, and the card is not
                 ' saved. The user must press Save again.
-                SCode.Text = Read_SCode(tCodeR, "3", "", "1", False, "ACC_A")
+                SCode.Text = Read_SCode(CodeR.Text, "3", "", "1", False, "ACC_A")
             ElseIf Not Oky1 Then
                 MsgBox(LMessage(63), vbExclamation, STitle)
                 Nationality.Focus()
@@ -484,6 +485,11 @@ Public Class FrmANE02
 
         ' All validation and duplicate paths end here, so the connection opened above is closed on
         ' every path past Check_Sync.
+        Close_Net()
+        Exit Sub
+Save_Error:
+        Ok = False
+        MsgBox(Err.Description, vbExclamation, STitle)
         Close_Net()
     End Sub
     Private Sub CmdNew_Click(sender As Object, e As EventArgs) Handles CmdNew.Click
@@ -551,7 +557,7 @@ Public Class FrmANE02
         If MsgBox(LMessage(6), vbYesNo + vbCritical, STitle) = vbYes Then
             Open_Net()
 
-            Last_UUID_History = T_UUID
+            Last_UUID_History = UUID
             History_Check(7, SCode.Text, "", SName.Text)
 
             ' This removes every Stock_D row for this code. Stock_D is also the table whose CodeA

@@ -238,6 +238,7 @@ Public Class FrmANE03
                     ' Set before History_Check so the history entries refer to this record.
                     Last_UUID_History = UUID
                     History_Check(9, SCode.Text, "", SName.Text)
+                    Err.Clear()
                     ' A new record first gets an empty row, then every field is written by the
                     ' update below, matched on UUID.
                     If NumRec = 0 Then
@@ -313,6 +314,7 @@ Public Class FrmANE03
                         End If
                     End If
                     '=================================================================================================================
+                    If Err.Number <> 0 Then Ok = False : MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : Close_Net() : Exit Sub
                     Is_Save(5) = True
                     SCode.Focus()
                     '
@@ -327,9 +329,9 @@ Public Class FrmANE03
                     MsgBox(LMessage(74), MsgBoxStyle.Exclamation, STitle)
                     SCode.Focus()
                     Ok = False
-                    ' After a duplicate code, a fresh code is proposed under the default main
-                    ' account.
-                    SCode.Text = Read_SCode(tCodeR, "3", "", "2", False, "ACC_A")
+                    ' After a duplicate code, a fresh code is proposed under the main account
+                    ' shown.
+                    SCode.Text = Read_SCode(CodeR.Text, "3", "", "2", False, "ACC_A")
                 End If
             End If
             '========================================================================================================
@@ -546,6 +548,13 @@ Public Class FrmANE03
     End Sub
 
     Private Sub MoveFirst_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MoveFirst.Click, MoveLast.Click, MoveNext.Click, MovePrevious.Click
+        If CmdSave.Enabled = True And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), vbQuestion + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.OkCancel, STitle)
+            If T_NumRec = 2 Then Exit Sub
+            Ok = True
+            If T_NumRec = 6 Then S_Save()
+            If Not Ok Then Exit Sub
+        End If
         Ok = False
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0

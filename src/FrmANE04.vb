@@ -378,7 +378,7 @@ Public Class FrmANE04
                                "', [SP] = " & Change_To_String(SP.Checked) & _
                                ", [UserName] = '" & Sql_Text(Users_UserName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", _
                                " Where [UUID] = '" & Sql_Text(UUID) & "'", SCode.Text, "", 0, False)
-            If Option1.Checked And Not T_Old_Code And LCode <> "" Then
+            If Option1.Checked And T_Old_Code And LCode <> "" Then
                 DataUpDate("ACC_B", "[CodeR] = '" & Sql_Text(SCode.Text) & "'", " Where [CodeR] = '" & Sql_Text(LCode) & "'", LCode, "", 0, False)
             End If
             ' These updates must run after the card itself is saved and before LCode and LName are

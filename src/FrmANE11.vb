@@ -342,7 +342,7 @@ Public Class FrmANE11
             NewDG.Columns(17).Visible = False
         ElseIf tCodeInv = 8 Then
             If DT3.Rows.Count > 0 Then
-                If DT2.Rows(0)("CodeI").ToString = "" Then
+                If DT3.Rows(0)("CodeI").ToString = "" Then
                     NewDG.Columns(1).Visible = False
                     NewDG.Columns(2).Visible = False
                     NewDG.Columns(3).Visible = False
@@ -352,7 +352,7 @@ Public Class FrmANE11
                     NewDG.Columns(16).Visible = False
                     NewDG.Columns(17).Visible = False
                 End If
-                If DT2.Rows(0)("Type").ToString = "" Then
+                If DT3.Rows(0)("Type").ToString = "" Then
                     NewDG.Columns(5).Visible = False
                     NewDG.Columns(6).Visible = False
                     NewDG.Columns(9).Visible = False
@@ -634,7 +634,7 @@ Public Class FrmANE11
         Dim FrmS30 As FrmVELLANO30
 
         If Old Then
-            If Check(1) Then
+            If Check(0) And Check(1) Then
                 LData = OldDG(OldDG.ColumnCount - 2, OldDG.CurrentRow.Index).Value
                 tCodeInv = OldDG(OldDG.ColumnCount - 3, OldDG.CurrentRow.Index).Value
                 T_UUID = OldDG(OldDG.ColumnCount - 4, OldDG.CurrentRow.Index).Value
@@ -645,7 +645,7 @@ Public Class FrmANE11
             End If
             tNoInv = OldDG(11, OldDG.CurrentRow.Index).Value
         Else
-            If Check(1) Then
+            If Check(0) And Check(1) Then
                 LData = DG(DG.ColumnCount - 2, DG.CurrentRow.Index).Value
                 tCodeInv = DG(DG.ColumnCount - 3, DG.CurrentRow.Index).Value
                 T_UUID = DG(DG.ColumnCount - 4, DG.CurrentRow.Index).Value
@@ -950,7 +950,7 @@ Public Class FrmANE11
     Private Sub DG_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG.CellClick
         Index = 0
         NewDG.Visible = False
-        If e.ColumnIndex = DG.ColumnCount - 1 And Check(1) Then
+        If e.ColumnIndex = DG.ColumnCount - 1 And Check(0) And Check(1) And e.RowIndex >= 0 Then
             If CBool(DG(DG.ColumnCount - 1, e.RowIndex).Value) Then
                 Dim Cel As DataGridViewCell = DG.CurrentCell
                 Dim Rec As Rectangle = DG.GetCellDisplayRectangle(Cel.ColumnIndex, Cel.RowIndex, True)
@@ -971,7 +971,7 @@ Public Class FrmANE11
     Private Sub OldDG_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles OldDG.CellClick
         Index = 1
         NewDG.Visible = False
-        If e.ColumnIndex = OldDG.ColumnCount - 1 And Check(1) And Not Coll Then
+        If e.ColumnIndex = OldDG.ColumnCount - 1 And Check(0) And Check(1) And Not Coll And e.RowIndex >= 0 Then
             If CBool(OldDG(OldDG.ColumnCount - 1, e.RowIndex).Value) Then
                 Dim Cel As DataGridViewCell = OldDG.CurrentCell
                 Dim Rec As Rectangle = OldDG.GetCellDisplayRectangle(Cel.ColumnIndex, Cel.RowIndex, True)

@@ -369,7 +369,7 @@ Public Class FrmANE12
             NewDG.Columns(17).Visible = False
         ElseIf tCodeInv = 8 Then
             If DT3.Rows.Count > 0 Then
-                If DT2.Rows(0).Item("CodeI").ToString = "" Then
+                If DT3.Rows(0).Item("CodeI").ToString = "" Then
                     NewDG.Columns(1).Visible = False
                     NewDG.Columns(2).Visible = False
                     NewDG.Columns(3).Visible = False
@@ -379,7 +379,7 @@ Public Class FrmANE12
                     NewDG.Columns(16).Visible = False
                     NewDG.Columns(17).Visible = False
                 End If
-                If DT2.Rows(0).Item("Type").ToString = "" Then
+                If DT3.Rows(0).Item("Type").ToString = "" Then
                     NewDG.Columns(5).Visible = False
                     NewDG.Columns(6).Visible = False
                     NewDG.Columns(9).Visible = False
@@ -620,7 +620,7 @@ Public Class FrmANE12
     Private Sub Open_Form(Old As Boolean)
         On Error Resume Next
         If Old Then
-            If Check(1) Then
+            If Check(0) And Check(1) Then
                 LData = OldDG.Item(OldDG.ColumnCount - 2, OldDG.CurrentRow.Index).Value
                 tCodeInv = OldDG.Item(OldDG.ColumnCount - 3, OldDG.CurrentRow.Index).Value
                 T_UUID = OldDG.Item(OldDG.ColumnCount - 4, OldDG.CurrentRow.Index).Value
@@ -631,7 +631,7 @@ Public Class FrmANE12
             End If
             tNoInv = OldDG.Item(11, OldDG.CurrentRow.Index).Value
         Else
-            If Check(1) Then
+            If Check(0) And Check(1) Then
                 LData = DG.Item(DG.ColumnCount - 2, DG.CurrentRow.Index).Value
                 tCodeInv = DG.Item(DG.ColumnCount - 3, DG.CurrentRow.Index).Value
                 T_UUID = DG.Item(DG.ColumnCount - 4, DG.CurrentRow.Index).Value
@@ -887,7 +887,7 @@ Public Class FrmANE12
 
     Private Sub DG_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG.CellClick
         Index = 0 : NewDG.Visible = False
-        If e.ColumnIndex = DG.ColumnCount - 1 And Check(1) Then
+        If e.ColumnIndex = DG.ColumnCount - 1 And Check(0) And Check(1) And e.RowIndex >= 0 Then
             If DG.Item(DG.ColumnCount - 1, e.RowIndex).Value Then
                 Dim oCell As DataGridViewCell = DG.CurrentCell
                 Dim oRect As Rectangle = DG.GetCellDisplayRectangle(oCell.ColumnIndex, oCell.RowIndex, True)
@@ -907,7 +907,7 @@ Public Class FrmANE12
 
     Private Sub OldDG_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles OldDG.CellClick
         Index = 1 : NewDG.Visible = False
-        If e.ColumnIndex = OldDG.ColumnCount - 1 And Check(1) And Not Coll Then
+        If e.ColumnIndex = OldDG.ColumnCount - 1 And Check(0) And Check(1) And Not Coll And e.RowIndex >= 0 Then
             If OldDG.Item(OldDG.ColumnCount - 1, e.RowIndex).Value Then
                 Dim oCell As DataGridViewCell = OldDG.CurrentCell
                 Dim oRect As Rectangle = OldDG.GetCellDisplayRectangle(oCell.ColumnIndex, oCell.RowIndex, True)

@@ -107,7 +107,7 @@ Public Class FrmANE21
         End If
     End Sub
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo Flex_Err
         Cursor = Cursors.WaitCursor
         TempCon.Open()
         DG.DataBindings.Clear()
@@ -203,6 +203,11 @@ Public Class FrmANE21
         TempCon.Close()
 
         Cursor = Cursors.Default
+        Exit Sub
+Flex_Err:
+        TempCon.Close()
+        Cursor = Cursors.Default
+        MsgBox(Err.Description)
     End Sub
     Private Sub Me_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
@@ -265,6 +270,7 @@ Public Class FrmANE21
         If Not Tag Then
             Dim Fo As New FrmANE01
             DG.Focus()
+            If DG.CurrentRow Is Nothing Then Exit Sub
             New_Edit(0) = P04.Enabled
             tCodeR = ""
             'Code List,Number List,Number,Date,Money,NameR,CodeR,E_Name,E_Start,Description,تسلسل,رقم السند,قيد,تاريخ,نوع,قيمة عملة
@@ -275,6 +281,7 @@ Public Class FrmANE21
                 Fo.Show(Me)
             Else
                 Fo.ShowDialog(Me)
+                Fo.Dispose()
             End If
         End If
     End Sub
@@ -332,6 +339,7 @@ Public Class FrmANE21
                     Fo.Show(Me)
                 Else
                     Fo.ShowDialog(Me)
+                    Fo.Dispose()
                 End If
             End If
         End If

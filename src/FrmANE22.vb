@@ -107,7 +107,9 @@ Public Class FrmANE22
         End If
         ' The bound table is cleared and refilled rather than replaced, so the grid keeps the same
         ' DataTable.
-        DT1.Clear() : AAdapt.Fill(DT1) : DG.DataSource = DT1
+        DT1.Clear() : AAdapt.Fill(DT1)
+        If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear()
+        DG.DataSource = DT1
         S_Enabled()
 
         Flex_Size_Caption(DG, Serial_List, Caption2_List, Width_List, Caption1_List)
@@ -124,6 +126,7 @@ Public Class FrmANE22
         End If
 
         ' Totals come from a separate SQL sum over all matching rows, not from the grid cells.
+        Err.Clear()
         If DG.RowCount > 0 Then
             If Not Me.Tag Then
                 ' Setting 33 picks whether amounts are multiplied or divided by the rate in SolM.
@@ -142,6 +145,7 @@ Public Class FrmANE22
                     AAdapt = New OleDb.OleDbDataAdapter("Select Sum([SMaden] / [SSolM]) AS SSMaden, Sum([SDaen] / [SSolM]) AS SSDaen, Sum([SRMaden] / [SSolM]) AS SSRMaden, Sum([SRDaen] / [SSolM]) AS SSRDaen FROM (SELECT Max([SolM]) AS SSolM, " + STable + " FROM [" + TableName + "] Where [NoName] = False Group By [Money], [NameR]" + TSFilter + ")", TempCon) : AAdapt.Fill(DS, TableName)
                 End If
             End If
+            If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear()
             ' A SUM over no rows gives an empty string here, and Val turns that into 0.
             Maden.Text = TAccounts08(19) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString()), Users_Digits), Users_Format)
             Daen.Text = TAccounts08(20) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString()), Users_Digits), Users_Format)
@@ -202,7 +206,7 @@ Public Class FrmANE22
     Private Sub P04_Click(sender As Object, e As EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next
 
-        If Not Me.Tag Then
+        If Not Me.Tag AndAlso DG.RowCount > 0 Then
             ' The edit form opens for editing only if the user may open records.
             Dim FrmANE01 = New FrmANE01 : DG.Focus() : New_Edit(00) = P04.Enabled
             tCodeR = "" : T_UUID = DG.Item(00, DG.CurrentRow.Index).Value : Is_Save(00) = False : GSearch(0) = ""

@@ -123,6 +123,7 @@ Public Class FrmANE23
         DG.DataMember = ""
         DG.ClearSelection()
         DG.DataSource = Nothing
+        On Error GoTo Flex_Err
         If Not Me.Tag Then
             AAdapt = New OleDbDataAdapter("SELECT [UUID], " + STable + " FROM [" + TableName + "] Where [Number] > 0" + TSFilter + " Order By [Code]", TempCon)
         Else
@@ -171,6 +172,12 @@ Public Class FrmANE23
             RDaen2.Text = TAccounts08(36) + " : 0"
         End If
         TempCon.Close()
+        Cursor = Cursors.Default
+        Exit Sub
+Flex_Err:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        DS.Clear()
+        If TempCon.State = 1 Then TempCon.Close()
         Cursor = Cursors.Default
     End Sub
 
@@ -237,6 +244,7 @@ Public Class FrmANE23
 
     Private Sub P04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next
+        If DG.RowCount = 0 Or DG.CurrentRow Is Nothing Then Exit Sub
         If Not Me.Tag Then
             Dim Frm_New_Edit As New FrmANE01
             DG.Focus()

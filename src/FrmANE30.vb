@@ -175,10 +175,15 @@ Public Class FrmANE30
         Flex_Size_Caption(DG, Serial_List, Caption2_List, Width_List, Caption1_List)
 
         If DG.RowCount > 0 Then
-            AAdapt = New OleDb.OleDbDataAdapter("Select Sum([Maden]) AS SSMaden, Sum([Daen]) AS SSDaen FROM [" & TableName & "] Where [NoName] = False" & SX & TSFilter, TempCon)
+            If Tag Then
+                AAdapt = New OleDb.OleDbDataAdapter("Select Sum([GMaden]) AS SSMaden, Sum([GDaen]) AS SSDaen FROM (Select Sum([Maden]) AS GMaden, Sum([Daen]) AS GDaen FROM [" & TableName & "] Where [NoName] = False" & SX & " Group By [Money], [NameR], [SolM]" & TSFilter & ")", TempCon)
+            Else
+                AAdapt = New OleDb.OleDbDataAdapter("Select Sum([Maden]) AS SSMaden, Sum([Daen]) AS SSDaen FROM [" & TableName & "] Where [NoName] = False" & SX & TSFilter, TempCon)
+            End If
             AAdapt.Fill(DS, TableName)
             Maden.Text = TAccounts09(40) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString), Users_Digits), Users_Format)
             Daen.Text = TAccounts09(41) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString), Users_Digits), Users_Format)
+            Betwen.Text = TAccounts09(42)
             Select Case NameKh
                 Case "0"
                     Betwen.Text = TAccounts09(43) & " : " & Format(Math.Round(Math.Abs(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString) - Val(DS.Tables(TableName).Rows(0).Item("SSDaen").ToString)), Users_Digits), Users_Format)
@@ -262,6 +267,7 @@ Public Class FrmANE30
             DG.Focus()
             New_Edit(0) = P04.Enabled
             tCodeR = ""
+            T_UUID = ""
             T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
             Is_Save(0) = False
             GSearch(0) = ""
@@ -282,7 +288,9 @@ Public Class FrmANE30
             Left = 20
             Width = FrmMain.ToolStrip1.Width - 40
             Height = FrmMain.Height - 80
+            Err.Clear()
             Users_Year = CInt(FrmNDocE.SYear.Text)
+            If Err.Number <> 0 Then MessageBox.Show(Err.Description, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
             Users_PartCode = FrmNDocE.PartCode.Text
             Users_PartName = FrmNDocE.PartName.Text
             Checks(10) = Depreciation
@@ -314,6 +322,7 @@ Public Class FrmANE30
             Users_PartName = Temp_PartName
             Users_Year = Temp_Year
             Cursor = Cursors.Default
+            If Err.Number <> 0 Then MessageBox.Show(Err.Description, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
             MessageBox.Show(LMessage(29), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Close()
 

@@ -86,6 +86,7 @@ Partial Public Class FrmANE4
         TempCon.Open()
         DataRc = New OleDb.OleDbDataAdapter("SELECT [Number], " & STable & " FROM [" & TableName & "] Where [Number] >= 0" & TSFilter & " Order By [Code]", TempCon)
         DataRc.Fill(DataSet1, TableName)
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical) : Err.Clear()
 
         DG.DataSource = DataSet1
         DG.DataMember = TableName
@@ -96,6 +97,7 @@ Partial Public Class FrmANE4
         If DG.RowCount > 0 Then
             DataRc = New OleDb.OleDbDataAdapter("Select Sum([Maden]) AS SMaden, Sum([Daen]) AS SDaen FROM [" & TableName & "] Where [NoName] = 0" & TSFilter, TempCon)
             DataRc.Fill(DataSet2, TableName)
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical) : Err.Clear()
 
             Maden.Text = "Debits Total : " & DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString
             Daen.Text = "Credits Total : " & DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString
@@ -107,12 +109,16 @@ Partial Public Class FrmANE4
                         Betwen.Text = "Gross Gains : " & Math.Round(Math.Abs(Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString) - Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString)), CInt(Users_Digits))
                     ElseIf Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString) > Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString) Then
                         Betwen.Text = "Gross Losses : " & Math.Round(Math.Abs(Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString) - Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString)), CInt(Users_Digits))
+                    Else
+                        Betwen.Text = "Difference = 0"
                     End If
                 Case "Gains & Losses", "Income Statement"
                     If Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString) < Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString) Then
                         Betwen.Text = "Net Gains : " & Math.Round(Math.Abs(Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString) - Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString)), CInt(Users_Digits))
                     ElseIf Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString) > Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString) Then
                         Betwen.Text = "Net Losses : " & Math.Round(Math.Abs(Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString) - Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString)), CInt(Users_Digits))
+                    Else
+                        Betwen.Text = "Difference = 0"
                     End If
                 Case "Balance Sheet"
                     Betwen.Text = "Difference"

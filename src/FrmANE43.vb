@@ -121,11 +121,14 @@ Public Class FrmANE43
         ' its own connector.
         AAdapt = New OleDbDataAdapter("SELECT [UUID], " & STable & " FROM [" & TableName & "] Where [Number] > 0" & TSFilter & " Order By [Code]", TempCon)
         DT1.Clear()
+        Err.Clear()
         AAdapt.Fill(DT1)
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
         DG.DataSource = DT1
         Call S_Enabled()
         Call Flex_Size_Caption(DG, Serial_List, Caption2_List, Width_List, Caption1_List)
         If DG.RowCount > 0 Then
+            Err.Clear()
             If Users_Check(33) = True Then
                 ' The totals count rows where NoName is False, not rows where Number > 0. They can
                 ' therefore cover other rows than the grid. The option decides whether SolM
@@ -136,6 +139,7 @@ Public Class FrmANE43
                 AAdapt = New OleDbDataAdapter("Select Sum([Maden] / [SolM]) AS SSMaden, Sum([Daen] / [SolM]) AS SSDaen, Sum([RMaden] / [SolM]) AS SSRMaden, Sum([RDaen] / [SolM]) AS SSRDaen FROM [" & TableName & "] Where [NoName] = False" & TSFilter, TempCon)
                 Call AAdapt.Fill(DS, TableName)
             End If
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
             ' A sum over no rows comes back null. Val then gives 0. The value is rounded to
             ' Users_Digits, for example 1234.5678 with 2 digits gives 1234.57.
             Maden.Text = TAccounts08(19) & " : " & Format(Math.Round(Val(DS.Tables(TableName).Rows(0).Item("SSMaden").ToString), CInt(Users_Digits)), Users_Format)
@@ -195,6 +199,7 @@ Public Class FrmANE43
         On Error Resume Next
         Dim FrmT As New FrmANE01
         DG.Focus()
+        If DG.CurrentRow Is Nothing Then Exit Sub
         ' The entry opens for editing only when P04 is enabled. A double-click still opens it, but
         ' read-only.
         New_Edit(0) = P04.Enabled

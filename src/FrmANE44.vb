@@ -200,6 +200,8 @@ Public Class FrmANE44
     Private Sub P04_Click(sender As Object, e As EventArgs) Handles DG.MouseDoubleClick, P04.Click
         On Error Resume Next
 
+        If DG.CurrentRow Is Nothing Then Exit Sub
+
         With New FrmANE01
             DG.Focus()
             ' The opened entry receives whether the open button is enabled.

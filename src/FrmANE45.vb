@@ -250,6 +250,7 @@ Public Class FrmANE45
         tCodeR = ""
         tCodeInv = DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value
 
+        T_UUID = ""
         Read_To_DataSet("SELECT * FROM ACC_B Where [Code] = '" & Replace(Convert.ToString(DG(3, DG.CurrentRow.Index).Value), "'", "''") & "'", "ACC_B", DS)
         T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
 
@@ -280,6 +281,7 @@ Public Class FrmANE45
         New_Edit(0) = P04.Enabled
         tCodeR = ""
 
+        T_UUID = ""
         Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & Replace(Convert.ToString(DG(1, DG.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
         T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
 

@@ -272,7 +272,7 @@ Public Class FrmANE5
         End If
     End Sub
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo S_Save_Err
         Open_Net()
         Dim Lin As Boolean
 
@@ -371,7 +371,7 @@ Public Class FrmANE5
                     Data_UpDate("Emp_C", "[CCode] = '" & SqlText(SCode.Text) & "', [Customer] = '" & SqlText(SName.Text) & "'", " Where [CCode] <> '' And [NCustomer] = " & NumRec)
                 End If
 
-                SCode.Focus() : LCode = SCode.Text : LName = SName.Text
+                SCode.Focus() : LCode = SCode.Text : LName = SName.Text : LNoName = Option1.Checked
 
                 Majed()
             ElseIf Not Ok Then
@@ -381,13 +381,18 @@ Public Class FrmANE5
                     MsgBox("Customer code entry already exists, will be changed automatically, save again !", MsgBoxStyle.Exclamation, STitle)
                 End If
 
-                SCode.Text = Read_SCode(tCodeR, "", "", "", True, "ACC_B") : SCode.Focus() : Ok = False
+                SCode.Text = Read_SCode(If(CodeR.Text <> "", CodeR.Text, tCodeR), "", "", "", True, "ACC_B") : SCode.Focus() : Ok = False
             ElseIf Not Oky1 Then
                 MsgBox("Barcode entry already exists !", MsgBoxStyle.Exclamation, STitle)
                 Nationality.Focus() : Ok = False
             End If
         End If
 
+        Close_Net()
+        Exit Sub
+S_Save_Err:
+        Ok = False
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
         Close_Net()
     End Sub
 

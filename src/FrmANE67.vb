@@ -67,7 +67,7 @@ Public Class FrmANE67
 #End Region
 #Region "Ref Data"
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo Flex_Err
         Dim SSql As String = ""
         Me.Cursor = Cursors.WaitCursor
 
@@ -159,7 +159,7 @@ Public Class FrmANE67
                 DataRc = New OleDb.OleDbDataAdapter("Select Sum([Maden] * [SolM]) AS SMaden, Sum([Daen] * [SolM]) AS SDaen FROM [" & TableName & "] " & SSql, TempCon)
                 DataRc.Fill(DataSet2, TableName)
             Else
-                DataRc = New OleDb.OleDbDataAdapter("Select Sum([Maden] / [SolM]) AS SMaden, Sum([Daen] / [SolM]) AS SDaen FROM [" & TableName & "] " & SSql, TempCon)
+                DataRc = New OleDb.OleDbDataAdapter("Select Sum(IIf([SolM] = 0, 0, [Maden] / [SolM])) AS SMaden, Sum(IIf([SolM] = 0, 0, [Daen] / [SolM])) AS SDaen FROM [" & TableName & "] " & SSql, TempCon)
                 DataRc.Fill(DataSet2, TableName)
             End If
 
@@ -178,7 +178,13 @@ Public Class FrmANE67
 
         TempCon.Close()
         Me.Cursor = Cursors.Default
-
+        Exit Sub
+Flex_Err:
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
+        DataSet2.Clear()
+        S_Enabled()
+        TempCon.Close()
+        Me.Cursor = Cursors.Default
     End Sub
 #End Region
 #Region "Shortcut Keys"

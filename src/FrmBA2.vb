@@ -245,7 +245,7 @@ Public Class FrmBA2
     End Sub
 
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo ErrHandler
 
         ' Does nothing while Is_SP is False, so filling the combos during load does not trigger
         ' queries.
@@ -360,7 +360,13 @@ Public Class FrmBA2
         End If
 
         Me.Cursor = Cursors.Default
+        Exit Sub
 
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        If GDR IsNot Nothing AndAlso Not GDR.IsClosed Then GDR.Close()
+        If AccessDR IsNot Nothing AndAlso Not AccessDR.IsClosed Then AccessDR.Close()
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
     End Sub
 
     Private Sub DG_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting

@@ -505,6 +505,7 @@ Public Class FrmBAA1
                 ' One item is deleted from Stock_A, Stock_B by B_UUID, and Stock_C by both C_UUID
                 ' and Code. It is also deleted from Stock_D by CodeB, except rows whose CodeA is
                 ' 'AA'. Columns 0 and 1 of the grid must stay UUID and Code.
+                Err.Clear()
                 DataDelete("Stock_A", " Where [UUID] = '" & Sql_Text(Convert.ToString(DG.Item(0, row.Index).Value)) & "'", DG.Item(1, row.Index).Value, "", 0, False)
                 DataDelete("Stock_B", " Where B_UUID = '" & Sql_Text(Convert.ToString(DG.Item(0, row.Index).Value)) & "'", DG.Item(1, row.Index).Value, "", 0, False)
                 DataDelete("Stock_C", " Where C_UUID = '" & Sql_Text(Convert.ToString(DG.Item(0, row.Index).Value)) & "'", DG.Item(1, row.Index).Value, "", 0, False)
@@ -513,7 +514,12 @@ Public Class FrmBAA1
 
                 ' The deleted row is removed from the grid directly instead of re-querying, so the
                 ' list keeps its position.
-                DG.Rows.RemoveAt(row.Index)
+                If Err.Number = 0 Then
+                    DG.Rows.RemoveAt(row.Index)
+                Else
+                    MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+                    Err.Clear()
+                End If
 
                 Close_History()
             Else

@@ -175,7 +175,7 @@ Public Class FrmBAA2
             Having = Having & " And Sum([NowQty1]) < [NumLow]"
         End If
         If Having = "" And TSHaving <> "" Then
-            Having = " Having " & TSHaving
+            Having = " Having " & Mid(TSHaving, 6)
         ElseIf Having <> "" And TSHaving <> "" Then
             Having = Having & TSHaving
         End If

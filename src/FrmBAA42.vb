@@ -76,7 +76,7 @@ Public Class FrmBAA42
         ' Filter_Parts(7) supplies its own condition. This is ANDed with any TPayE picked in the
         ' combo.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Sql_Text(Users_PartName) & "' Or TPayE = '')"
         Else
             If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         End If

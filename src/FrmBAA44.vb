@@ -177,7 +177,7 @@ Public Class FrmBAA44
                         Rased2 = Math.Round(Rased2 + Val(DT2.Rows(X).Item("QtyIn").ToString) - Val(DT2.Rows(X).Item("QtyOut").ToString), 3)
                         Rased3 = Math.Round(Rased3 + (Val(DT2.Rows(X).Item("QtyIn").ToString) - Val(DT2.Rows(X).Item("QtyOut").ToString)) * NumType2, 3)
                     ElseIf DT2.Rows(X).Item("Type").ToString = SType.Items(2) Then
-                        Rased1 = Math.Round(Rased1 + (Val(DT2.Rows(X).Item("SerialIn").ToString) - Val(DT2.Rows(X).Item("SerialOut").ToString)) * NumType1, 3)
+                        Rased1 = Math.Round(Rased1 + (Val(DT2.Rows(X).Item("SerialIn").ToString) - Val(DT2.Rows(X).Item("SerialOut").ToString)) / NumType1, 3)
                         Rased2 = Math.Round(Rased2 + Val(DT2.Rows(X).Item("SerialIn").ToString) - Val(DT2.Rows(X).Item("SerialOut").ToString), 3)
                         Rased3 = Math.Round(Rased3 + Val(DT2.Rows(X).Item("QtyIn").ToString) - Val(DT2.Rows(X).Item("QtyOut").ToString), 3)
                     End If
@@ -207,9 +207,9 @@ Public Class FrmBAA44
         S1 = "" : If Not Users_Check(34) Then If DatabaseType = 1 Then S1 &= " And [SP] = False" Else S1 &= " And [SP] = 'False'"
         If Check01.Checked And SMoney.SelectedIndex > 0 Then S1 &= " And [Money] = '" & SqlText(SMoney.Text) & "'"
         If TPayE.Text <> "" Then S1 &= " And [TPayE] = '" & SqlText(TPayE.Text) & "'"
-        ' Without Users_Check(17), rows are limited to the user's part or no part when
-        ' Filter_Parts(7) is empty, and to Filter_Parts(7) otherwise.
-        If Filter_Parts(7) = "" And Not Users_Check(17) Then S1 &= " And (TPayE = '" & SqlText(Users_PartName) & "' Or TPayE = '')" Else If Not Users_Check(17) Then S1 &= Filter_Parts(7)
+        ' Unless Users_Check(17) is set and Check02 is ticked, rows are limited to the user's part
+        ' or no part when Filter_Parts(7) is empty, and to Filter_Parts(7) otherwise.
+        If Filter_Parts(7) = "" And Not (Users_Check(17) And Check02.Checked) Then S1 &= " And (TPayE = '" & SqlText(Users_PartName) & "' Or TPayE = '')" Else If Not (Users_Check(17) And Check02.Checked) Then S1 &= Filter_Parts(7)
         If Not Check03.Checked Then If DatabaseType = 1 Then S1 &= " And [Send] = True" Else S1 &= " And [Send] = 'True'"
         For i = 0 To List1.Items.Count - 1
             ' Unchecked document types in List1 and List2 are excluded.
@@ -219,9 +219,6 @@ Public Class FrmBAA44
             If Not List2.GetItemChecked(i) Then S1 &= " And [NoInvE] <> '" & SqlText(List2.Items(i).ToString) & "'"
         Next i
         If SType.Text <> "" Then S1 &= " And [Type] = '" & SqlText(SType.Text) & "'"
-        ' The account and customer filters apply only when the code matched a name, so an unknown
-        ' code is ignored.
-        If SName.Text <> "" Then S1 &= " And [Code] = '" & SqlText(SCode.Text) & "'"
         If SStock.Text <> "" Then S1 &= " And [Stock] = '" & SqlText(SStock.Text) & "'"
         If Serial.Text <> "" Then S1 &= " And [Serial] = '" & SqlText(Serial.Text) & "'"
         If Customer.Text <> "" Then S1 &= " And [CCode] = '" & SqlText(CCode.Text) & "'"
@@ -229,7 +226,10 @@ Public Class FrmBAA44
         If G_NumCode.Text <> "" Then S1 &= " And [G_NumCode] = " & G_NumCode.SelectedIndex
         ' S2 is taken before the CodeInv limit, so the opening balance counts every movement type.
         ' The movement list only keeps CodeInv up to 10, 11 to 22 without 19, and 38 to 39.
-        S2 = S1 : S1 &= " And ([CodeInv] <= 10 OR ([CodeInv] >= 11 And [CodeInv] <= 22 And [CodeInv] <> 19) Or ([CodeInv] >= 38 And [CodeInv] <= 39))"
+        ' The account filter applies only when the code matched a name, so an unknown code is
+        ' ignored. It is left out of S2: the opening-balance views hold no account code.
+        S2 = S1 : If SName.Text <> "" Then S1 &= " And [Code] = '" & SqlText(SCode.Text) & "'"
+        S1 &= " And ([CodeInv] <= 10 OR ([CodeInv] >= 11 And [CodeInv] <= 22 And [CodeInv] <> 19) Or ([CodeInv] >= 38 And [CodeInv] <= 39))"
         If SColor.Text <> "" Then S1 &= " And [Color] = '" & SqlText(SColor.Text) & "'"
         ' The opening-balance query reads G_-prefixed columns, so each of these filters is
         ' appended twice: once with the list column name and once with the G_ name.
@@ -284,7 +284,7 @@ Public Class FrmBAA44
                 If Not PassGo Then
                     CountN -= 1
                 Else
-                    If CountN = 0 Then
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 1)
                     End If
@@ -302,7 +302,7 @@ Public Class FrmBAA44
             ' Each database numbered its rows from 1, so the combined table is renumbered in Date,
             ' Number order to give one unbroken sequence. Checks(0) = True marks that this table
             ' exists.
-            If CountN > 0 Then
+            If TTi1 <> "" Then
                 CN = 1 : Checks(0) = True
                 Open_Rec(dbTemp, TDataRc, "Select * From [" & TTi1 & "] Order By [Date], [Number]")
                 While Not TDataRc.EOF
@@ -404,7 +404,7 @@ Public Class FrmBAA44
                 tMoney = DS.Tables("StockAB").Rows(0).Item("Money").ToString : If Users_Check(16) Then SMoney.Text = DS.Tables("StockAB").Rows(0).Item("Money").ToString
                 ' NumType1 and NumType2 are the unit factors used by the cascading balances in
                 ' Add_To_Ti.
-                NumType1 = DS.Tables("StockAB").Rows(0).Item("NumType").ToString : NumType2 = Val(DS.Tables("StockAB").Rows(0).Item("NoPecE").ToString)
+                NumType1 = Val(DS.Tables("StockAB").Rows(0).Item("NumType").ToString) : NumType2 = Val(DS.Tables("StockAB").Rows(0).Item("NoPecE").ToString)
                 BName.Text = DS.Tables("StockAB").Rows(0).Item("NameA").ToString() : NumCode = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
                 ' Read_SType must run before the StockAB table is cleared below.
                 SGroup.Text = DS.Tables("StockAB").Rows(0).Item("SGroup").ToString : Read_SType() : Read_Serial() : CmdOk.Enabled = True

@@ -187,12 +187,12 @@ Public Class FrmBAA45
         If Check01.Checked And SMoney.SelectedIndex > 0 Then S1 += " And [Money] = '" + Replace(SMoney.Text, "'", "''") + "'"
         If TPayE.Text <> "" Then S1 += " And [TPayE] = '" + Replace(TPayE.Text, "'", "''") + "'"
 
-        ' Without Users_Check(17), rows are limited to Filter_Parts(7), or to the user's own part
-        ' and blank parts when that filter is empty.
-        If Filter_Parts(7) = "" And Not Users_Check(17) Then
+        ' Unless Users_Check(17) is set and Check02 is ticked, rows are limited to Filter_Parts(7),
+        ' or to the user's own part and blank parts when that filter is empty.
+        If Filter_Parts(7) = "" And Not (Users_Check(17) And Check02.Checked) Then
             S1 += " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
-            If Not Users_Check(17) Then S1 += Filter_Parts(7)
+            If Not (Users_Check(17) And Check02.Checked) Then S1 += Filter_Parts(7)
         End If
 
         ' Unless Check03 is set, only rows with Send true are read.
@@ -291,8 +291,6 @@ Public Class FrmBAA45
                     TDataRc.Close()
 
                     K += 1
-                Else
-                    K -= 1
                 End If
                 ' Both old connections are closed after every database, whether or not it
                 ' connected.

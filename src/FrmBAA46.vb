@@ -190,12 +190,13 @@ Public Class FrmBAA46
 
         If Check01.Checked And SMoney.SelectedIndex > 0 Then S1 &= " And [Money] = '" & SMoney.Text & "'"
         If TPayE.Text <> "" Then S1 &= " And [TPayE] = '" & TPayE.Text.Replace("'", "''") & "'"
-        ' Users_Check(17) lifts the branch restriction. Without it, Filter_Parts(7) applies, or,
-        ' when that is empty, the user's own branch plus rows with no branch.
-        If Filter_Parts(7) = "" And Not Users_Check(17) Then
-            S1 &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+        ' Users_Check(17) with Check02 ticked lifts the branch restriction. Without it,
+        ' Filter_Parts(7) applies, or, when that is empty, the user's own branch plus rows with no
+        ' branch.
+        If Filter_Parts(7) = "" And Not (Users_Check(17) And Check02.Checked) Then
+            S1 &= " And (TPayE = '" & Users_PartName.Replace("'", "''") & "' Or TPayE = '')"
         Else
-            If Not Users_Check(17) Then S1 &= Filter_Parts(7)
+            If Not (Users_Check(17) And Check02.Checked) Then S1 &= Filter_Parts(7)
         End If
 
         ' Unless Check03 is checked, only sent invoices are included.
@@ -215,7 +216,7 @@ Public Class FrmBAA46
             If Not List2.GetItemChecked(i) = True Then S1 &= " And [NoInvE] <> '" & List2.Items(i) & "'"
         Next
 
-        S1 &= " And [Stock] = '" & SStock.Text & "'"
+        S1 &= " And [Stock] = '" & SStock.Text.Replace("'", "''") & "'"
         ' Filters by item only when SName is filled, meaning the code matched an ACC_A record. The
         ' customer filter follows the same rule with Customer.
         If Not SName.Text = "" Then S1 &= " And [Code] = '" & SCode.Text.Replace("'", "''") & "'"
@@ -262,7 +263,7 @@ Public Class FrmBAA46
                 If PassGo Then
                     ' All earlier databases write into one TTi1, created by the first database
                     ' that opens. Go counts opened databases minus failed ones.
-                    If Go = 0 Then
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 1)
                     End If
@@ -286,7 +287,7 @@ Public Class FrmBAA46
                 OldGSQLConnection.Close()
                 OldAccessConnection.Close()
             Next
-            If Go > 0 Then
+            If TTi1 <> "" Then
                 CN = 1
                 Checks(0) = True
                 ' Renumbers the combined old-year rows from 1 in Date, Number order.

@@ -98,7 +98,7 @@ Public Class FrmBAA47
         ' With no part filter and no Users_Check(17), only rows for the user's own part name or
         ' with an empty TPayE are kept. With Users_Check(17), nothing is added here.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & SqlText(Users_PartName) & "' Or TPayE = '')"
         Else
             If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         End If

@@ -86,7 +86,7 @@ Public Class FrmBAA48
         ' Without Users_Check(17), rows are limited either by Filter_Parts(7) or, when that is
         ' empty, to the user's own part or a blank part.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Sql_Text(Users_PartName) & "' Or TPayE = '')"
         Else
             If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         End If
@@ -448,6 +448,7 @@ Public Class FrmBAA48
             If i = 1 Or i = 6 Then
                 SCode.Text = ShowProductsA.DG.Item(2, ShowProductsA.DG.CurrentRow.Index).Value
             End If
+            ShowProductsA.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -462,6 +463,7 @@ Public Class FrmBAA48
             If i = 1 Or i = 6 Then
                 CCode.Text = ShowCustomerA.DG.Item(2, ShowCustomerA.DG.CurrentRow.Index).Value
             End If
+            ShowCustomerA.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -478,6 +480,7 @@ Public Class FrmBAA48
                 ' The code comes from column 1 of the lookup grid, while BName takes column 2.
                 F_Code.Text = ShowStockA.DG.Item(1, ShowStockA.DG.CurrentRow.Index).Value
             End If
+            ShowStockA.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -493,6 +496,7 @@ Public Class FrmBAA48
             If i = 1 Or i = 6 Then
                 T_Code.Text = ShowStockA.DG.Item(1, ShowStockA.DG.CurrentRow.Index).Value
             End If
+            ShowStockA.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -508,6 +512,7 @@ Public Class FrmBAA48
             If i = 1 Or i = 6 Then
                 BName.Text = ShowStockA.DG.Item(2, ShowStockA.DG.CurrentRow.Index).Value
             End If
+            ShowStockA.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If

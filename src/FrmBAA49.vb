@@ -220,7 +220,7 @@ Public Class FrmBAA49
     End Sub
     '===============================================================================
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo ErrHandler
         If Is_SP = False Then Exit Sub
         DG.DataBindings.Clear()
         DG.DataMember = ""
@@ -277,6 +277,10 @@ Public Class FrmBAA49
         End If
         '============================================================================
         Me.Cursor = Cursors.Default
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
         '==============================================================================
     End Sub
     '===================================================================================
@@ -440,6 +444,7 @@ Public Class FrmBAA49
             If i = 1 Or i = 6 Then
                 SCode.Text = Fm.DG(2, Fm.DG.CurrentRow.Index).Value
             End If
+            Fm.Dispose()
             '======================================================================================
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
@@ -459,6 +464,7 @@ Public Class FrmBAA49
             If i = 1 Or i = 6 Then
                 CCode.Text = Fm.DG(2, Fm.DG.CurrentRow.Index).Value
             End If
+            Fm.Dispose()
             '======================================================================================
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
@@ -479,6 +485,7 @@ Public Class FrmBAA49
             i = FMO.ShowDialog(Me)
             '===================================================================================
             If i = 1 Or i = 6 Then F_Code.Text = FMO.DG(1, FMO.DG.CurrentRow.Index).Value
+            FMO.Dispose()
             '============================================================================
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
@@ -499,6 +506,7 @@ Public Class FrmBAA49
             i = FMO.ShowDialog(Me)
             '==============================================================================
             If i = 1 Or i = 6 Then T_Code.Text = FMO.DG(1, FMO.DG.CurrentRow.Index).Value
+            FMO.Dispose()
             '=======================================================
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
@@ -519,6 +527,7 @@ Public Class FrmBAA49
             i = FMO.ShowDialog(Me)
             '=============================================
             If i = 1 Or i = 6 Then BName.Text = FMO.DG(2, FMO.DG.CurrentRow.Index).Value
+            FMO.Dispose()
             '===============================================================================
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()

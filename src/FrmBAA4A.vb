@@ -312,15 +312,15 @@ Public Class FrmBAA4A
             STable = Replace(STable, "G_NumCode", SG_NumCode & " AS G_NumCode")
         End If
 
-        ' This is only built when TSHaving is empty, so editing Text1 later has no effect until
-        ' P02 clears it. Val gives 0 for empty or non-numeric text, which becomes Count([Number])
+        ' This is built on each refresh from Text1, followed by any Having text from P02. Val
+        ' gives 0 for empty or non-numeric text, which becomes Count([Number])
         ' <= 0.
-        If TSHaving = "" Then TSHaving = " Having Count([Number]) <= " & Val(Text1.Text)
+        Dim THaving As String = " Having Count([Number]) <= " & Val(Text1.Text) & TSHaving
 
         ' S1 has no Order By because it is wrapped as a derived table for the totals query below,
         ' and SQL Server rejects Order By in a derived table without TOP. S3 is appended only for
         ' the grid query.
-        S1 = "SELECT Count(*) AS XX, " & STable & " FROM Stock_F_G" & SWhere & TSFilter & S2 & TSHaving
+        S1 = "SELECT Count(*) AS XX, " & STable & " FROM Stock_F_G" & SWhere & TSFilter & S2 & THaving
 
         Call Read_To_DataSet(S1 & S3, "SProducts", DS)
         DG.DataSource = DS.Tables("SProducts")
@@ -404,7 +404,7 @@ Public Class FrmBAA4A
             If SHaving <> "" Then
                 ' The filter dialog's Having text is appended after the count limit, so SHaving
                 ' has to start with its own And/Or.
-                TSHaving = " Having Count([Number]) <= " & Val(Text1.Text) & SHaving
+                TSHaving = SHaving
             Else
                 TSHaving = ""
             End If

@@ -186,8 +186,9 @@ Partial Class FrmBAA4B
             End If
             ' Val gives 0 for blank or non-numeric text, so by default only groups with at least
             ' one movement are kept.
-            If TSHaving = "" Then TSHaving = " Having Count([Number]) > " & Val(Text1.Text)
-            S1 = "SELECT Count(*) AS XX, " & STable & " FROM Stock_F_G" & SWhere & TSFilter & S2 & TSHaving
+            Dim THaving As String = TSHaving
+            If THaving = "" Then THaving = " Having Count([Number]) > " & Val(Text1.Text)
+            S1 = "SELECT Count(*) AS XX, " & STable & " FROM Stock_F_G" & SWhere & TSFilter & S2 & THaving
             ' S_Enabled reads DG.RowCount, so it must run after the new source is bound.
             Read_To_DataSet(S1 & S3, "SProducts", DS) : DG.DataSource = DS.Tables("SProducts") : S_Enabled() : Flex_Size_Caption(DG, Serial_List, Caption2_List, Width_List, Caption1_List)
             If DG.RowCount > 0 Then

@@ -354,6 +354,7 @@ Public Class FrmBAA53
                 FrmANA.Show(Me)
             Else
                 FrmANA.ShowDialog(Me)
+                FrmANA.Dispose()
             End If
         End If
         DS.Tables("ACC_B").Clear()
@@ -404,9 +405,9 @@ Public Class FrmBAA53
         End If
 
     End Sub
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
         If Is_SP = True Then
-            Call Flex_Ref()
+            BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
         End If
     End Sub
 
@@ -441,6 +442,7 @@ Public Class FrmBAA53
             If i = 1 Or i = 6 Then
                 SCode.Text = frm.DG(2, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -456,6 +458,7 @@ Public Class FrmBAA53
             If i = 1 Or i = 6 Then
                 CCode.Text = frm.DG(2, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -471,6 +474,7 @@ Public Class FrmBAA53
                 ' F_Code and T_Code take column 1 of the picker, while BName takes column 2.
                 F_Code.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -485,6 +489,7 @@ Public Class FrmBAA53
             If i = 1 Or i = 6 Then
                 T_Code.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -499,6 +504,7 @@ Public Class FrmBAA53
             If i = 1 Or i = 6 Then
                 BName.Text = frm.DG(2, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -522,6 +528,7 @@ Public Class FrmBAA53
                     FrmANA.Show(Me)
                 Else
                     FrmANA.ShowDialog(Me)
+                    FrmANA.Dispose()
                 End If
             End If
             DS.Tables("ACC_B").Clear()

@@ -294,8 +294,8 @@ Public Class FrmBAA54
         ClassReportA.Print_Crystal(DS, 50, True)
         DS.Clear()
     End Sub
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
     Private Sub SalesMan_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SalesMan.SelectedIndexChanged, TPayE.SelectedIndexChanged, SSend.SelectedIndexChanged
         If Is_SP Then Flex_Ref()

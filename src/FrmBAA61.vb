@@ -299,6 +299,8 @@ Public Class FrmBAA61
                         SSolRet.Text = TWarehouses11(21) & " : " & Math.Round(((Val(DS.Tables("Stock_F_G").Rows(0)("SSSumOut").ToString) - Val(DG.Item(DG.ColumnCount - 3, 0).Value)) * Val(DG.Item(DG.ColumnCount - 2, 0).Value)) / 100, Users_Digits)
                     ElseIf DG.Item(DG.ColumnCount - 1, 0).Value <> "" And Val(DS.Tables("Stock_F_G").Rows(0)("SSumPaid").ToString) > Val(DG.Item(DG.ColumnCount - 3, 0).Value) Then
                         SSolRet.Text = TWarehouses11(21) & " : " & Math.Round(((Val(DS.Tables("Stock_F_G").Rows(0)("SSumPaid").ToString) - Val(DG.Item(DG.ColumnCount - 3, 0).Value)) * Val(DG.Item(DG.ColumnCount - 2, 0).Value)) / 100, Users_Digits)
+                    Else
+                        SSolRet.Text = TWarehouses11(21) & " : 0"
                     End If
                 Else
                     SSolRet.Text = TWarehouses11(21) & " : 0"
@@ -443,8 +445,8 @@ Public Class FrmBAA61
             Flex_Ref()
         End If
     End Sub
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP = True Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP = True Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
     Private Sub SGroup_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SStock.SelectedIndexChanged, TPayE.SelectedIndexChanged, SalesMan.SelectedIndexChanged, SGroup.SelectedIndexChanged
         If Is_SP = True Then Flex_Ref()

@@ -59,7 +59,7 @@ Public Class FrmBAA63
         If Not Users_Check(34) Then If DatabaseType = 1 Then SS = SS & " And Stock_F_G.SP = False" Else SS = SS & " And Stock_F_G.SP = 'False'"
         If TPayE.Text <> "" Then SS = SS & " And [TPayE] = '" & Sql_Text(TPayE.Text) & "'"
         If Filter_Parts(7) = "" And Not Users_Check(17) Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Sql_Text(Users_PartName) & "' Or TPayE = '')"
         Else
             If Not Users_Check(17) Then SS = SS & Filter_Parts(7)
         End If
@@ -286,8 +286,8 @@ Public Class FrmBAA63
         If Is_SP Then Get_Fields() : Flex_Ref()
     End Sub
 
-    Private Sub List1_SelectedValueChanged(sender As System.Object, e As System.EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP Then Call Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As System.Object, e As System.EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
 
     Private Sub SGroup_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles SGroup.SelectedIndexChanged, TPayE.SelectedIndexChanged, SColor.SelectedIndexChanged, Mensure.SelectedIndexChanged, SStock.SelectedIndexChanged, SSend.SelectedIndexChanged
@@ -308,6 +308,7 @@ Public Class FrmBAA63
             Dim FrmF01 = New FrmALA01
             tName = SCode.Text : tCode = "" : i = FrmF01.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = FrmF01.DG.Item(2, FrmF01.DG.CurrentRow.Index).Value
+            FrmF01.Dispose()
         Else
             If e.KeyCode = Keys.Enter Then Call Flex_Ref()
         End If
@@ -319,6 +320,7 @@ Public Class FrmBAA63
             Dim FrmF01 = New FrmALA04
             tName = CCode.Text : tCode = "" : i = FrmF01.ShowDialog(Me)
             If i = 1 Or i = 6 Then CCode.Text = FrmF01.DG.Item(2, FrmF01.DG.CurrentRow.Index).Value
+            FrmF01.Dispose()
         Else
             If e.KeyCode = Keys.Enter Then Call Flex_Ref()
         End If
@@ -330,6 +332,7 @@ Public Class FrmBAA63
             Dim FrmF01 = New FrmBLA1
             tCode = F_Code.Text : tName = "" : tGroup = "" : i = FrmF01.ShowDialog(Me)
             If i = 1 Or i = 6 Then F_Code.Text = FrmF01.DG.Item(1, FrmF01.DG.CurrentRow.Index).Value
+            FrmF01.Dispose()
         Else
             If e.KeyCode = Keys.Enter Then Call Flex_Ref()
         End If
@@ -341,6 +344,7 @@ Public Class FrmBAA63
             Dim FrmF01 = New FrmBLA1
             tCode = T_Code.Text : tName = "" : tGroup = "" : i = FrmF01.ShowDialog(Me)
             If i = 1 Or i = 6 Then T_Code.Text = FrmF01.DG.Item(1, FrmF01.DG.CurrentRow.Index).Value
+            FrmF01.Dispose()
         Else
             If e.KeyCode = Keys.Enter Then Call Flex_Ref()
         End If
@@ -352,6 +356,7 @@ Public Class FrmBAA63
             Dim FrmF01 = New FrmBLA1
             tCode = "" : tName = BName.Text : tGroup = "" : i = FrmF01.ShowDialog(Me)
             If i = 1 Or i = 6 Then BName.Text = FrmF01.DG.Item(2, FrmF01.DG.CurrentRow.Index).Value
+            FrmF01.Dispose()
         Else
             If e.KeyCode = Keys.Enter Then Call Flex_Ref()
         End If

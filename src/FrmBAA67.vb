@@ -252,8 +252,9 @@ Public Class FrmBAA67
         DS.Clear()
     End Sub
 
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged, List1.ItemCheck
+        ' ItemCheck is raised before the new check state is stored, so the refresh is queued to run after it.
+        If Is_SP Then Me.BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
 
     Private Sub SalesMan_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SalesMan.SelectedIndexChanged

@@ -109,17 +109,17 @@ Public Class FrmBAA72
         ' Without Users_Check(17), rows are limited to the user's part name or an empty TPayE.
         ' When Filter_Parts(7) is set, it is appended as it stands instead.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            S1 &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_Check(17) = False Then
             S1 &= Filter_Parts(7)
         End If
 
-        ' CheckBox1 keeps sent rows and CheckBox2 unsent ones. If both are checked, both
-        ' conditions are appended together.
-        If CheckBox1.Checked = True And DatabaseType <> 1 Then S1 = S1 & " And [Send] = 'True'"
-        If CheckBox1.Checked = True And DatabaseType = 1 Then S1 &= " And [Send] = True"
-        If CheckBox2.Checked = True And DatabaseType <> 1 Then S1 = S1 & " And [Send] = 'False'"
-        If CheckBox2.Checked = True And DatabaseType = 1 Then S1 &= " And [Send] = False"
+        ' CheckBox1 keeps sent rows and CheckBox2 unsent ones. If both are checked, no
+        ' condition is added, so every row is kept.
+        If CheckBox1.Checked = True And CheckBox2.Checked = False And DatabaseType <> 1 Then S1 = S1 & " And [Send] = 'True'"
+        If CheckBox1.Checked = True And CheckBox2.Checked = False And DatabaseType = 1 Then S1 &= " And [Send] = True"
+        If CheckBox2.Checked = True And CheckBox1.Checked = False And DatabaseType <> 1 Then S1 = S1 & " And [Send] = 'False'"
+        If CheckBox2.Checked = True And CheckBox1.Checked = False And DatabaseType = 1 Then S1 &= " And [Send] = False"
 
         If Is_SP = False Then S1 &= " And [Number] = 0"
 

@@ -152,19 +152,19 @@ Public Class FrmBAA73
             S1 = S1 & Filter_Parts(7)
         End If
 
-        If CheckBox1.Checked And DatabaseType <> 1 Then
+        If CheckBox1.Checked And Not CheckBox2.Checked And DatabaseType <> 1 Then
             S1 = S1 & " And [Send] = 'True'"
         End If
 
-        If CheckBox1.Checked And DatabaseType = 1 Then
+        If CheckBox1.Checked And Not CheckBox2.Checked And DatabaseType = 1 Then
             S1 = S1 & " And [Send] = True"
         End If
 
-        If CheckBox2.Checked And DatabaseType <> 1 Then
+        If CheckBox2.Checked And Not CheckBox1.Checked And DatabaseType <> 1 Then
             S1 = S1 & " And [Send] = 'False'"
         End If
 
-        If CheckBox2.Checked And DatabaseType = 1 Then
+        If CheckBox2.Checked And Not CheckBox1.Checked And DatabaseType = 1 Then
             S1 = S1 & " And [Send] = False"
         End If
 
@@ -504,13 +504,14 @@ Public Class FrmBAA73
         ' With no POS printer set, the user picks one. Cancelling returns before anything is
         ' printed.
         If Report_Doc.PrinterSettings.PrinterName = "" Then
-            Dim frm As New FrmPriceA
-            frm.Tag = 1
-            If frm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                Report_Doc.PrinterSettings.PrinterName = frm.List1.Text
-            Else
-                Exit Sub
-            End If
+            Using frm As New FrmPriceA
+                frm.Tag = 1
+                If frm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+                    Report_Doc.PrinterSettings.PrinterName = frm.List1.Text
+                Else
+                    Exit Sub
+                End If
+            End Using
         End If
 
         AddHandler Report_Doc.PrintPage, AddressOf Report_PrintPage_Handler_SubTotal
@@ -566,13 +567,14 @@ Public Class FrmBAA73
 
         Report_Doc.PrinterSettings.PrinterName = POS_Printer.PrinterName1
         If Report_Doc.PrinterSettings.PrinterName = "" Then
-            Dim frm As New FrmPriceA
-            frm.Tag = 1
-            If frm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                Report_Doc.PrinterSettings.PrinterName = frm.List1.Text
-            Else
-                Exit Sub
-            End If
+            Using frm As New FrmPriceA
+                frm.Tag = 1
+                If frm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+                    Report_Doc.PrinterSettings.PrinterName = frm.List1.Text
+                Else
+                    Exit Sub
+                End If
+            End Using
         End If
 
         AddHandler Report_Doc.PrintPage, AddressOf Report_PrintPage_Handler3

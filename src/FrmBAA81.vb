@@ -64,7 +64,7 @@ Public Class FrmBAA81
                 S1 = S1 & Filter_Parts(7)
             End If
         End If
-        S1 = Replace(S1, "[TPayE]", "Stock_F.TPayE'")
+        S1 = Replace(S1, "[TPayE]", "Stock_F.TPayE")
         If Send.Checked = True Then
             If DatabaseType = 1 Then
                 S1 = S1 & " And [Send] = True"
@@ -252,10 +252,10 @@ Public Class FrmBAA81
         ClassReportA.Print_Crystal(DS, 59, True) : DS.Clear()
     End Sub
     ''' <summary>
-    ''' Only List1 refreshes on change. A change to List2 takes effect at the next refresh.
+    ''' ItemCheck fires before the new state is stored, so the refresh is queued to run after it.
     ''' </summary>
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP = True Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP = True Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
     Private Sub SalesMan_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TPayE.SelectedIndexChanged, NoInv.SelectedIndexChanged, SalesMan.SelectedIndexChanged
         If Is_SP = True Then Flex_Ref()

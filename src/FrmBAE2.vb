@@ -138,7 +138,7 @@ Public Class FrmBAE2
         End If
         ' Having is appended to and never reset here; Flex_Ref clears it before each call.
         If Having = "" And TSHaving <> "" Then
-            Having = " Having " & TSHaving
+            Having = " Having " & Mid(TSHaving, 6)
         ElseIf Having <> "" And TSHaving <> "" Then
             Having = Having & TSHaving
         End If

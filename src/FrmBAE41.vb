@@ -640,6 +640,7 @@ Public Class FrmBAE41
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 SCode.Text = FrmALE01.DG.Item(2, FrmALE01.DG.CurrentRow.Index).Value
             End If
+            FrmALE01.Dispose()
             Exit Sub
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
@@ -656,6 +657,7 @@ Public Class FrmBAE41
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 CCode.Text = FrmALE04.DG.Item(2, FrmALE04.DG.CurrentRow.Index).Value
             End If
+            FrmALE04.Dispose()
             Exit Sub
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
@@ -673,6 +675,7 @@ Public Class FrmBAE41
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 F_Code.Text = FrmBLE1.DG.Item(1, FrmBLE1.DG.CurrentRow.Index).Value
             End If
+            FrmBLE1.Dispose()
             Exit Sub
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
@@ -690,6 +693,7 @@ Public Class FrmBAE41
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 T_Code.Text = FrmBLE1.DG.Item(1, FrmBLE1.DG.CurrentRow.Index).Value
             End If
+            FrmBLE1.Dispose()
             Exit Sub
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
@@ -707,6 +711,7 @@ Public Class FrmBAE41
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 BName.Text = FrmBLE1.DG.Item(2, FrmBLE1.DG.CurrentRow.Index).Value
             End If
+            FrmBLE1.Dispose()
             Exit Sub
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()

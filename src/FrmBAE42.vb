@@ -86,7 +86,7 @@ Public Class FrmBAE42
         ' Applies only when Users_Check(17) is False. Filter_Parts(7), when set, is appended as it
         ' stands and must carry its own leading " And". When it is empty, rows are limited to the
         ' user's part or to an empty TPayE.
-        If Filter_Parts(7) = "" And Users_Check(17) = False Then SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')" Else If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
+        If Filter_Parts(7) = "" And Users_Check(17) = False Then SS = SS & " And (TPayE = '" & Sql_Text(Users_PartName) & "' Or TPayE = '')" Else If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         ' Each unchecked item excludes its invoice type. With every item checked, or an empty
         ' list, no clause is added. List2 does the same for NoInv.
         For i = 0 To List1.Items.Count - 1

@@ -276,7 +276,7 @@ Public Class FrmBAE44
                         Rased2 = Math.Round(Rased2 + Val(DT2.Rows(X).Item("QtyIn").ToString) - Val(DT2.Rows(X).Item("QtyOut").ToString), 3)
                         Rased3 = Math.Round(Rased3 + (Val(DT2.Rows(X).Item("QtyIn").ToString) - Val(DT2.Rows(X).Item("QtyOut").ToString)) * NumType2, 3)
                     ElseIf DT2.Rows(X).Item("Type").ToString = SType.Items(2) Then
-                        Rased1 = Math.Round(Rased1 + (Val(DT2.Rows(X).Item("SerialIn").ToString) - Val(DT2.Rows(X).Item("SerialOut").ToString)) * NumType1, 3)
+                        Rased1 = Math.Round(Rased1 + (Val(DT2.Rows(X).Item("SerialIn").ToString) - Val(DT2.Rows(X).Item("SerialOut").ToString)) / NumType1, 3)
                         Rased2 = Math.Round(Rased2 + Val(DT2.Rows(X).Item("SerialIn").ToString) - Val(DT2.Rows(X).Item("SerialOut").ToString), 3)
                         Rased3 = Math.Round(Rased3 + Val(DT2.Rows(X).Item("QtyIn").ToString) - Val(DT2.Rows(X).Item("QtyOut").ToString), 3)
                     End If
@@ -329,10 +329,10 @@ Public Class FrmBAE44
             S1 &= " And [TPayE] = '" & SqlText(TPayE.Text) & "'"
         Else
             ' With no part chosen, the user's own part or a blank part is required, unless
-            ' Users_Check(17) is set. Filter_Parts(7), when not empty, replaces that condition.
-            If Filter_Parts(7) = "" And Not Users_Check(17) Then
+            ' Users_Check(17) is set and Check02 is ticked. Filter_Parts(7), when not empty, replaces that condition.
+            If Filter_Parts(7) = "" And Not (Users_Check(17) And Check02.Checked) Then
                 S1 &= " And (TPayE = '" & SqlText(Users_PartName) & "' Or TPayE = '')"
-            ElseIf Not Users_Check(17) Then
+            ElseIf Not (Users_Check(17) And Check02.Checked) Then
                 S1 &= Filter_Parts(7)
             End If
         End If
@@ -353,9 +353,6 @@ Public Class FrmBAE44
         Next
 
         If SType.Text <> "" Then S1 &= " And [Type] = '" & SqlText(SType.Text) & "'"
-        ' The condition is added only when the name label is filled, that is when the code was
-        ' found. An unknown code adds no filter at all.
-        If SName.Text <> "" Then S1 &= " And [Code] = '" & SqlText(SCode.Text) & "'"
         If SStock.Text <> "" Then S1 &= " And [Stock] = '" & SqlText(SStock.Text) & "'"
         If Serial.Text <> "" Then S1 &= " And [Serial] = '" & SqlText(Serial.Text) & "'"
         If Customer.Text <> "" Then S1 &= " And [CCode] = '" & SqlText(CCode.Text) & "'"
@@ -366,6 +363,10 @@ Public Class FrmBAE44
         ' range, and colour, group and unit are added to it separately because that source names
         ' those columns with a G_ prefix.
         S2 = S1
+
+        ' The condition is added only when the name label is filled, that is when the code was
+        ' found. An unknown code adds no filter at all.
+        If SName.Text <> "" Then S1 &= " And [Code] = '" & SqlText(SCode.Text) & "'"
 
         ' Keeps codes up to 10, 11 to 22 except 19, and 38 to 39.
         S1 &= " And ([CodeInv] <= 10 OR ([CodeInv] >= 11 And [CodeInv] <= 22 And [CodeInv] <> 19) Or ([CodeInv] >= 38 And [CodeInv] <= 39))"
@@ -443,8 +444,8 @@ Public Class FrmBAE44
 
                 OldGeneralConnection(LastDatabase, False)
                 If PassGo Then
-                    ' All archives share one temp table, created only while j is 0.
-                    If j = 0 Then
+                    ' All archives share one temp table, created only while TTi1 is empty.
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 1)
                     End If
@@ -468,7 +469,7 @@ Public Class FrmBAE44
                 OldGSQLConnection.Close()
                 OldAccessConnection.Close()
             Next
-            If j > 0 Then
+            If TTi1 <> "" Then
                 CN = 1
                 Checks(0) = True
                 ' Renumbers the combined archive rows from 1, in date order across all archives.
@@ -656,7 +657,7 @@ Public Class FrmBAE44
                 ' With Users_Check(16), the item's own currency stays selected.
                 If Users_Check(16) Then SMoney.Text = DS.Tables("StockAB").Rows(0).Item("Money").ToString
 
-                NumType1 = DS.Tables("StockAB").Rows(0).Item("NumType").ToString
+                NumType1 = Val(DS.Tables("StockAB").Rows(0).Item("NumType").ToString)
                 NumType2 = Val(DS.Tables("StockAB").Rows(0).Item("NoPecE").ToString)
                 BName.Text = DS.Tables("StockAB").Rows(0).Item("NameA").ToString
                 NumCode = DS.Tables("StockAB").Rows(0).Item("UUID").ToString

@@ -176,11 +176,11 @@ Public Class FrmBAE45
         End If
 
         If TPayE.Text <> "" Then S1 &= " And [TPayE] = '" & Replace(TPayE.Text, "'", "''") & "'"
-        ' Without Users_Check(17), rows are limited to Filter_Parts(7) when it is set, otherwise
-        ' to the user's own part or an empty part.
-        If Filter_Parts(7) = "" And Users_Check(17) = False Then
+        ' Unless Users_Check(17) is set and Check02 is ticked, rows are limited to Filter_Parts(7)
+        ' when it is set, otherwise to the user's own part or an empty part.
+        If Filter_Parts(7) = "" And Not (Users_Check(17) And Check02.Checked) Then
             S1 &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
-        ElseIf Users_Check(17) = False Then
+        ElseIf Not (Users_Check(17) And Check02.Checked) Then
             S1 &= Filter_Parts(7)
         End If
 
@@ -253,9 +253,9 @@ Public Class FrmBAE45
                 Call OldGeneralConnection(LastDatabase, False)
                 If PassGo Then
 
-                    ' TTi1 is created only while Index1 is 0, meaning before any archive has been
+                    ' TTi1 is created only while it is empty, meaning before any archive has been
                     ' read.
-                    If Index1 = 0 Then
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 1)
                     End If
@@ -276,8 +276,8 @@ Public Class FrmBAE45
 
                     Index1 += 1
                 Else
-                    ' Index1 is successes minus failures. The renumbering below runs only when it
-                    ' ends positive.
+                    ' Index1 is successes minus failures. The renumbering below runs whenever TTi1
+                    ' was created.
                     Index1 -= 1
                 End If
                 ' Both old connections are closed after every archive, whether or not it opened.
@@ -286,7 +286,7 @@ Public Class FrmBAE45
             Next
 
             ' The combined archive rows are renumbered from 1 in Date, then Number, order.
-            If Index1 > 0 Then
+            If TTi1 <> "" Then
                 CN = 1
                 Checks(0) = True
                 Open_Rec(dbTemp, TDataRc, "Select * From [" & TTi1 & "] Order By [Date], [Number]")

@@ -190,12 +190,13 @@ Public Class FrmBAE46
         If TPayE.Text <> "" Then
             S1 = S1 & " And [TPayE] = '" & Replace(TPayE.Text, "'", "''") & "'"
         End If
-        ' Unless Users_Check(17) is set, TPayE is limited. When Filter_Parts(7) is empty, the
-        ' limit is the user's part name or blank; otherwise Filter_Parts(7) is used.
-        If Filter_Parts(7) = "" And Not Users_Check(17) Then
+        ' Unless Users_Check(17) is set and Check02 is ticked, TPayE is limited. When
+        ' Filter_Parts(7) is empty, the limit is the user's part name or blank; otherwise
+        ' Filter_Parts(7) is used.
+        If Filter_Parts(7) = "" And Not (Users_Check(17) And Check02.Checked) Then
             S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
-            If Not Users_Check(17) Then
+            If Not (Users_Check(17) And Check02.Checked) Then
                 S1 = S1 & Filter_Parts(7)
             End If
         End If
@@ -265,7 +266,7 @@ Public Class FrmBAE46
         If Check04.Checked Then
             Dim j As Integer = 0
             ' Loop starts at 1, so entry 0 of DataBasesList is not read here. All archive rows go
-            ' to one table, TTi1, which is created only while j is 0.
+            ' to one table, TTi1, which is created only while TTi1 is empty.
             For d As Integer = 1 To DataBasesList.Length - 1
                 LastDatabase = DataBasesList(d)
                 ' CN restarts for each archive, so Number repeats across archives until the
@@ -273,7 +274,7 @@ Public Class FrmBAE46
                 CN = 0
                 OldGeneralConnection(LastDatabase, False)
                 If PassGo Then
-                    If j = 0 Then
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 1)
                     End If
@@ -298,7 +299,7 @@ Public Class FrmBAE46
                 OldGSQLConnection.Close()
                 OldAccessConnection.Close()
             Next
-            If j > 0 Then
+            If TTi1 <> "" Then
                 CN = 1
                 Checks(0) = True
                 ' Renumbers TTi1 as 1..n in Date order, then by the old Number.

@@ -76,7 +76,7 @@ Public Class FrmBAE49
         ' With no part filter and without right 17, rows are limited to the user's own part name
         ' or a blank one.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Sql_Str(Users_PartName) & "' Or TPayE = '')"
         Else
             If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         End If
@@ -179,7 +179,7 @@ Public Class FrmBAE49
         If P06.Enabled = True Then DG.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableWithAutoHeaderText Else DG.ClipboardCopyMode = DataGridViewClipboardCopyMode.Disable
     End Sub
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo ErrHandler
         ' Every filter event lands here, so this guard is what keeps Load from running the query
         ' early.
         If Is_SP = False Then Exit Sub
@@ -232,6 +232,10 @@ Public Class FrmBAE49
             Profit.Text = TWarehouses09(20) & " : 0"
         End If
         Me.Cursor = Cursors.Default
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
     End Sub
     Private Sub DG_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting
         DG.DefaultCellStyle.BackColor = Color.Aquamarine : DG.AlternatingRowsDefaultCellStyle.BackColor = Color.White
@@ -324,6 +328,7 @@ Public Class FrmBAE49
             i = FrmALE01.ShowDialog(Me)
             ' OK and Yes both count as a pick; column 2 of the chosen row is copied.
             If i = DialogResult.OK Or i = DialogResult.Yes Then SCode.Text = FrmALE01.DG.Item(2, FrmALE01.DG.CurrentRow.Index).Value
+            FrmALE01.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -334,6 +339,7 @@ Public Class FrmBAE49
             Dim FrmALE04 As New FrmALE04 : tName = CCode.Text : tCode = ""
             i = FrmALE04.ShowDialog(Me)
             If i = DialogResult.OK Or i = DialogResult.Yes Then CCode.Text = FrmALE04.DG.Item(2, FrmALE04.DG.CurrentRow.Index).Value
+            FrmALE04.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -345,6 +351,7 @@ Public Class FrmBAE49
             i = FrmBLE1.ShowDialog(Me)
             ' Here column 1 of the chosen row is copied, while BName takes column 2.
             If i = DialogResult.OK Or i = DialogResult.Yes Then F_Code.Text = FrmBLE1.DG.Item(1, FrmBLE1.DG.CurrentRow.Index).Value
+            FrmBLE1.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -355,6 +362,7 @@ Public Class FrmBAE49
             Dim FrmBLE1 As New FrmBLE1 : tCode = T_Code.Text : tName = "" : tGroup = ""
             i = FrmBLE1.ShowDialog(Me)
             If i = DialogResult.OK Or i = DialogResult.Yes Then T_Code.Text = FrmBLE1.DG.Item(1, FrmBLE1.DG.CurrentRow.Index).Value
+            FrmBLE1.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -365,6 +373,7 @@ Public Class FrmBAE49
             Dim FrmBLE1 As New FrmBLE1 : tCode = "" : tName = BName.Text : tGroup = ""
             i = FrmBLE1.ShowDialog(Me)
             If i = DialogResult.OK Or i = DialogResult.Yes Then BName.Text = FrmBLE1.DG.Item(2, FrmBLE1.DG.CurrentRow.Index).Value
+            FrmBLE1.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If

@@ -95,7 +95,7 @@ Public Class FrmBAE4A
         ' blank one, unless Filter_Parts(7) supplies its own clause, which is appended as it
         ' stands.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & SqlText(Users_PartName) & "' Or TPayE = '')"
         ElseIf Users_Check(17) = False Then
             SS = SS & Filter_Parts(7)
         End If
@@ -316,14 +316,12 @@ Public Class FrmBAE4A
             S3 = S3 & ", " & SG_NumCode
             STable = Replace(STable, "G_NumCode", SG_NumCode & " AS G_NumCode")
         End If
-        ' Built only once and then reused, so a later change to Text1 takes effect only after P02
-        ' clears or rebuilds TSHaving. Val of an empty Text1 is 0, giving Count <= 0.
-        If TSHaving = "" Then
-            TSHaving = " Having Count([Number]) <= " & Val(Text1.Text)
-        End If
+        ' Built on each refresh from Text1, followed by any Having text from P02. Val of an empty
+        ' Text1 is 0, giving Count <= 0.
+        Dim THaving As String = " Having Count([Number]) <= " & Val(Text1.Text) & TSHaving
         ' S1 is kept without ORDER BY because it is reused below as a derived table, where SQL
         ' Server does not accept ORDER BY.
-        S1 = "SELECT Count(*) AS XX, " & STable & " FROM Stock_F_G" & SWhere & TSFilter & S2 & TSHaving
+        S1 = "SELECT Count(*) AS XX, " & STable & " FROM Stock_F_G" & SWhere & TSFilter & S2 & THaving
         Call Read_To_DataSet(S1 & S3, "SProducts", DS)
         DG.DataSource = DS.Tables("SProducts")
         S_Enabled()
@@ -414,10 +412,10 @@ Public Class FrmBAE4A
         T_NumRec = 160
         FrmFilterE.ShowDialog(Me)
         If PassGo = True Then
-            ' The filter's HAVING part is appended after the row-count limit. When it is empty,
-            ' TSHaving is cleared and Flex_Ref rebuilds the default.
+            ' The filter's HAVING part is kept in TSHaving; Flex_Ref appends it after the row-count
+            ' limit.
             If SHaving <> "" Then
-                TSHaving = " Having Count([Number]) <= " & Val(Text1.Text) & SHaving
+                TSHaving = SHaving
             Else
                 TSHaving = ""
             End If

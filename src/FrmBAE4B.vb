@@ -68,7 +68,7 @@ Public Class FrmBAE4B
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
             ' Without a part filter or right 17, rows are limited to the user's own TPayE or an
             ' empty TPayE.
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         End If
@@ -297,9 +297,10 @@ Public Class FrmBAE4B
         ' This is the default filter, built only when no dialog has set TSHaving. Val gives 0 for
         ' empty or non-numeric text. For example, Text1 = "2" keeps only groups with three or more
         ' counted movements.
-        If TSHaving = "" Then TSHaving = " Having Count([Number]) > " & Val(Text1.Text)
+        Dim SHav As String = TSHaving
+        If SHav = "" Then SHav = " Having Count([Number]) > " & Val(Text1.Text)
 
-        S1 = "SELECT Count(*) AS XX, " & STable & " FROM Stock_F_G" & SWhere & TSFilter & S2 & TSHaving
+        S1 = "SELECT Count(*) AS XX, " & STable & " FROM Stock_F_G" & SWhere & TSFilter & S2 & SHav
         Read_To_DataSet(S1 & S3, "SProducts", DS)
         DG.DataSource = DS.Tables("SProducts")
 
@@ -388,9 +389,10 @@ Public Class FrmBAE4B
     Private Sub P02_Click(sender As Object, e As EventArgs) Handles P02.Click
         T_NumRec = 160 : FrmFilterE.ShowDialog(Me)
         If PassGo = True Then
-            ' A non-empty result takes the place of the Text1 count clause. Flex_Ref only builds
-            ' that clause while TSHaving is empty.
-            TSHaving = SHaving & SFilter
+            ' The dialog's HAVING text follows the Text1 count clause; its row conditions go to
+            ' TSFilter. An empty SHaving clears TSHaving so Flex_Ref builds the default.
+            If SHaving <> "" Then TSHaving = " Having Count([Number]) > " & Val(Text1.Text) & SHaving Else TSHaving = ""
+            TSFilter = SFilter
             Call Flex_Ref()
         End If
     End Sub

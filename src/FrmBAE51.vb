@@ -365,6 +365,7 @@ Public Class FrmBAE51
             e.SuppressKeyPress = True
 
             Dim FLoad As New FrmBNE1
+            tGroup = SGroup.Text
             New_Edit(3) = P04.Enabled
             Is_Save(3) = False
             T_UUID = DG.Item(0, DG.CurrentRow.Index).Value

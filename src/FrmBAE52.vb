@@ -179,9 +179,9 @@ Public Class FrmBAE52
             If DS.Tables("Stock_F_G").Rows.Count > 0 Then
                 ' Val returns 0 for empty or non-numeric text, so a NULL sum shows as 0 after
                 ' rounding to Users_Digits.
-                Maden.Text = TWarehouses14(15) + " : " + Format(Math.Round(Val(DS.Tables("Stock_F_G").Rows(0)("SSumIn2").ToString), Users_Digits), Users_Format)
-                Daen.Text = TWarehouses14(16) + " : " + Format(Math.Round(Val(DS.Tables("Stock_F_G").Rows(0)("SSumOut").ToString), Users_Digits), Users_Format)
-                SumRet.Text = TWarehouses14(17) + " : " + Format(Math.Round(Val(DS.Tables("Stock_F_G").Rows(0)("SSprofit").ToString), Users_Digits), Users_Format)
+                Maden.Text = TWarehouses14(15) + " : " + Format(Math.Round(Val(Convert.ToString(DS.Tables("Stock_F_G").Rows(0)("SSumIn2"), System.Globalization.CultureInfo.InvariantCulture)), Users_Digits), Users_Format)
+                Daen.Text = TWarehouses14(16) + " : " + Format(Math.Round(Val(Convert.ToString(DS.Tables("Stock_F_G").Rows(0)("SSumOut"), System.Globalization.CultureInfo.InvariantCulture)), Users_Digits), Users_Format)
+                SumRet.Text = TWarehouses14(17) + " : " + Format(Math.Round(Val(Convert.ToString(DS.Tables("Stock_F_G").Rows(0)("SSprofit"), System.Globalization.CultureInfo.InvariantCulture)), Users_Digits), Users_Format)
             Else
                 Maden.Text = TWarehouses14(15) + " : 0"
                 Daen.Text = TWarehouses14(16) + " : 0"
@@ -318,8 +318,8 @@ Public Class FrmBAE52
             If Users_Check(10) = True Then Frm.Show(Me) Else Frm.ShowDialog(Me)
         End If
     End Sub
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP = True Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP = True Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
     Private Sub SGroup_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SGroup.SelectedIndexChanged, SalesMan.SelectedIndexChanged, TPayE.SelectedIndexChanged, SColor.SelectedIndexChanged, Mensure.SelectedIndexChanged, SStock.SelectedIndexChanged
         If Is_SP = True Then Flex_Ref()
@@ -339,6 +339,7 @@ Public Class FrmBAE52
             ' DialogResult 1 is OK and 6 is Yes, and either one accepts the chosen row from the
             ' picker grid.
             If i = 1 Or i = 6 Then SCode.Text = F_Items.DG(2, F_Items.DG.CurrentRow.Index).Value
+            F_Items.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -350,6 +351,7 @@ Public Class FrmBAE52
             tName = CCode.Text : tCode = ""
             i = F_Items.ShowDialog(Me)
             If i = 1 Or i = 6 Then CCode.Text = F_Items.DG(2, F_Items.DG.CurrentRow.Index).Value
+            F_Items.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -363,6 +365,7 @@ Public Class FrmBAE52
             ' The code range boxes take column 1 of the picker, while the name boxes take column
             ' 2.
             If i = 1 Or i = 6 Then F_Code.Text = F_Items.DG(1, F_Items.DG.CurrentRow.Index).Value
+            F_Items.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -374,6 +377,7 @@ Public Class FrmBAE52
             tCode = T_Code.Text : tName = "" : tGroup = ""
             i = F_Items.ShowDialog(Me)
             If i = 1 Or i = 6 Then T_Code.Text = F_Items.DG(1, F_Items.DG.CurrentRow.Index).Value
+            F_Items.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -385,6 +389,7 @@ Public Class FrmBAE52
             tCode = "" : tName = BName.Text : tGroup = ""
             i = F_Items.ShowDialog(Me)
             If i = 1 Or i = 6 Then BName.Text = F_Items.DG(2, F_Items.DG.CurrentRow.Index).Value
+            F_Items.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If

@@ -336,8 +336,9 @@ Public Class FrmBAE54
         Call ClassReportE.Print_Crystal(DS, 250, True)
         DS.Clear()
     End Sub
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP Then Call Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        ' ItemCheck fires before the new state is stored, so the refresh is queued to run after it.
+        If Is_SP Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
     Private Sub SalesMan_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SalesMan.SelectedIndexChanged, SSend.SelectedIndexChanged, TPayE.SelectedIndexChanged
         If Is_SP Then Call Flex_Ref()

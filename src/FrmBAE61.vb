@@ -341,7 +341,7 @@ Public Class FrmBAE61
 
         ' XX counts the source rows in each group. SNoName is also returned as SendS, which is the
         ' last grid column.
-        S1 = "SELECT Count(*) AS XX, " & STable & ", [SNoName] AS SendS FROM (Stock_F_G INNER JOIN Stock_A ON Stock_F_G.G_Code = Stock_A.Code) INNER JOIN ACC_B ON Stock_F_G.SalesMan = ACC_B.Name" & SWhere & TSFilter & S2 & TSHaving
+        S1 = "SELECT Count(*) AS XX, " & STable & ", [SNoName] AS SendS FROM (Stock_F_G INNER JOIN Stock_A ON Stock_F_G.G_Code = Stock_A.Code) INNER JOIN ACC_B ON Stock_F_G.SalesMan = ACC_B.Name" & SWhere & S2 & TSFilter & TSHaving
 
         Read_To_DataSet(S1 & S3, "SProducts", DS)
         DG.DataSource = DS.Tables("SProducts")
@@ -385,12 +385,14 @@ Public Class FrmBAE61
                     Label2.Text = TWarehouses11(24) & " : " & Val(DG.Item(DG.ColumnCount - 3, 0).Value) & " - " & TWarehouses11(25) & " : " & Val(DG.Item(DG.ColumnCount - 2, 0).Value) & " % - "
                     If DG.Item(DG.ColumnCount - 1, 0).Value = "" Then Label2.Text = Label2.Text & TWarehouses11(26) Else Label2.Text = Label2.Text & TWarehouses11(27)
                     ' An empty flag takes the sales total as the base, and any other value takes
-                    ' the paid total. The commission is written only when the base is above the
+                    ' the paid total. The commission is zero unless the base is above the
                     ' threshold.
                     If DG.Item(DG.ColumnCount - 1, 0).Value = "" And Val(DS.Tables("Stock_F_G").Rows(0).Item("SSSumOut").ToString()) > Val(DG.Item(DG.ColumnCount - 3, 0).Value) Then
                         SSolRet.Text = TWarehouses11(21) & " : " & Math.Round(((Val(DS.Tables("Stock_F_G").Rows(0).Item("SSSumOut").ToString()) - Val(DG.Item(DG.ColumnCount - 3, 0).Value)) * Val(DG.Item(DG.ColumnCount - 2, 0).Value)) / 100, Users_Digits)
                     ElseIf DG.Item(DG.ColumnCount - 1, 0).Value <> "" And Val(DS.Tables("Stock_F_G").Rows(0).Item("SSumPaid").ToString()) > Val(DG.Item(DG.ColumnCount - 3, 0).Value) Then
                         SSolRet.Text = TWarehouses11(21) & " : " & Math.Round(((Val(DS.Tables("Stock_F_G").Rows(0).Item("SSumPaid").ToString()) - Val(DG.Item(DG.ColumnCount - 3, 0).Value)) * Val(DG.Item(DG.ColumnCount - 2, 0).Value)) / 100, Users_Digits)
+                    Else
+                        SSolRet.Text = TWarehouses11(21) & " : " & "0"
                     End If
                 Else
                     SSolRet.Text = TWarehouses11(21) & " : " & "0"
@@ -585,8 +587,8 @@ Public Class FrmBAE61
         End If
     End Sub
 
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
 
     Private Sub SGroup_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TPayE.SelectedIndexChanged, SalesMan.SelectedIndexChanged, SGroup.SelectedIndexChanged, SStock.SelectedIndexChanged

@@ -75,7 +75,7 @@ Public Class FrmBAE63
         ' Without right 17, rows are limited to the user's own part name or a blank one, unless
         ' Filter_Parts(7) supplies its own clause.
         If Filter_Parts(7) = "" And Not Users_Check(17) Then
-            SS = SS + " And (TPayE = '" + Users_PartName + "' Or TPayE = '')"
+            SS = SS + " And (TPayE = '" + SqlText(Users_PartName) + "' Or TPayE = '')"
         Else
             If Not Users_Check(17) Then SS = SS + Filter_Parts(7)
         End If
@@ -398,8 +398,8 @@ Public Class FrmBAE63
     Private Sub Label8_CheckedChanged(sender As Object, e As EventArgs) Handles Label7.CheckedChanged, Label8.CheckedChanged, Label12.CheckedChanged, Label15.CheckedChanged
         If Is_SP Then Get_Fields() : Flex_Ref()
     End Sub
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
     Private Sub SGroup_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SGroup.SelectedIndexChanged, SStock.SelectedIndexChanged, Mensure.SelectedIndexChanged, SColor.SelectedIndexChanged, TPayE.SelectedIndexChanged, SSend.SelectedIndexChanged
         If Is_SP Then Flex_Ref()
@@ -414,6 +414,7 @@ Public Class FrmBAE63
         On Error Resume Next
         If e.KeyCode = Keys.F4 And Users_CheckL(1) Then
             Dim Myform As New FrmALE01 : tName = SCode.Text : tCode = "" : i = Myform.ShowDialog(Me) : If i = vbOK Or i = vbYes Then SCode.Text = Myform.DG.Item(2, Myform.DG.CurrentRow.Index).Value
+            Myform.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -422,6 +423,7 @@ Public Class FrmBAE63
         On Error Resume Next
         If e.KeyCode = Keys.F4 And Users_EmpChk(71) Then
             Dim Myform As New FrmALE04 : tName = CCode.Text : tCode = "" : i = Myform.ShowDialog(Me) : If i = vbOK Or i = vbYes Then CCode.Text = Myform.DG.Item(2, Myform.DG.CurrentRow.Index).Value
+            Myform.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -430,6 +432,7 @@ Public Class FrmBAE63
         On Error Resume Next
         If e.KeyCode = Keys.F4 And Users_CheckL(11) Then
             Dim Myform As New FrmBLE1 : tCode = F_Code.Text : tName = "" : tGroup = "" : i = Myform.ShowDialog(Me) : If i = vbOK Or i = vbYes Then F_Code.Text = Myform.DG.Item(1, Myform.DG.CurrentRow.Index).Value
+            Myform.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -438,6 +441,7 @@ Public Class FrmBAE63
         On Error Resume Next
         If e.KeyCode = Keys.F4 And Users_CheckL(11) Then
             Dim Myform As New FrmBLE1 : tCode = T_Code.Text : tName = "" : tGroup = "" : i = Myform.ShowDialog(Me) : If i = vbOK Or i = vbYes Then T_Code.Text = Myform.DG.Item(1, Myform.DG.CurrentRow.Index).Value
+            Myform.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -446,6 +450,7 @@ Public Class FrmBAE63
         On Error Resume Next
         If e.KeyCode = Keys.F4 And Users_CheckL(11) Then
             Dim Myform As New FrmBLE1 : tCode = "" : tName = BName.Text : tGroup = "" : i = Myform.ShowDialog(Me) : If i = vbOK Or i = vbYes Then BName.Text = Myform.DG.Item(2, Myform.DG.CurrentRow.Index).Value
+            Myform.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If

@@ -215,6 +215,10 @@ Public Class FrmBAE67
     Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
         If Is_SP = True Then Flex_Ref()
     End Sub
+    Private Sub List1_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles List1.ItemCheck
+        ' ItemCheck fires before the new state is stored, so the refresh runs after it is applied.
+        If Is_SP = True Then Me.BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
+    End Sub
     Private Sub SalesMan_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SalesMan.SelectedIndexChanged
         If Is_SP = True Then Flex_Ref()
     End Sub

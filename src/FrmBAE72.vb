@@ -166,21 +166,21 @@ Public Class FrmBAE72
         ' Without Users_Check(17), the user sees only their own party or blank-party rows.
         ' Otherwise Filter_Parts(7) is appended as is, so it must begin with " And".
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_Check(17) = False Then
             S1 = S1 & Filter_Parts(7)
         End If
-        ' Checking both CheckBox1 and CheckBox2 adds both Send conditions, which returns no rows.
-        If CheckBox1.Checked = True And DatabaseType <> 1 Then
+        ' Checking both CheckBox1 and CheckBox2 adds no Send condition, so every row is kept.
+        If CheckBox1.Checked = True And CheckBox2.Checked = False And DatabaseType <> 1 Then
             S1 = S1 & " And [Send] = 'True'"
         End If
-        If CheckBox1.Checked = True And DatabaseType = 1 Then
+        If CheckBox1.Checked = True And CheckBox2.Checked = False And DatabaseType = 1 Then
             S1 = S1 & " And [Send] = True"
         End If
-        If CheckBox2.Checked = True And DatabaseType <> 1 Then
+        If CheckBox2.Checked = True And CheckBox1.Checked = False And DatabaseType <> 1 Then
             S1 = S1 & " And [Send] = 'False'"
         End If
-        If CheckBox2.Checked = True And DatabaseType = 1 Then
+        If CheckBox2.Checked = True And CheckBox1.Checked = False And DatabaseType = 1 Then
             S1 = S1 & " And [Send] = False"
         End If
         If Is_SP = False Then

@@ -83,7 +83,7 @@ Public Class FrmBAE81
             If Users_Check(17) = False Then S1 = S1 & Filter_Parts(7)
         End If
 
-        S1 = Replace(S1, "[TPayE]", "Stock_F.TPayE'")
+        S1 = Replace(S1, "[TPayE]", "Stock_F.TPayE")
         If Send.Checked = True Then
             If DatabaseType = 1 Then
                 S1 = S1 & " And [Send] = True"
@@ -343,8 +343,8 @@ Public Class FrmBAE81
         DS.Clear()
     End Sub
 
-    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP = True Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(sender As Object, e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP = True Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
     Private Sub SalesMan_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SalesMan.SelectedIndexChanged,
     TPayE.SelectedIndexChanged, NoInv.SelectedIndexChanged

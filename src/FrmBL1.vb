@@ -92,8 +92,10 @@ Public Class FrmBL1
             GSQLCmd.Parameters.AddWithValue("@Name2", "%" & NameA.Text & "%")
             GSQLCmd.Parameters.AddWithValue("@Quality", "%" & Quality.Text & "%")
             If SGroup.Text <> "" Then GSQLCmd.Parameters.AddWithValue("@Group", SGroup.Text)
+            Err.Clear()
             GDR = GSQLCmd.ExecuteReader
             DT.Load(GDR)
+            If Err.Number <> 0 Then MsgBox(Err.Description)
             Me.DG.DataSource = DT
             GDR.Close()
             ' GSQLCmd is used again in Write_DG with only new CommandText, so the parameters of
@@ -114,8 +116,10 @@ Public Class FrmBL1
             AccessCmd.Parameters.AddWithValue("@Name2", "%" & NameA.Text & "%")
             AccessCmd.Parameters.AddWithValue("@Quality", "%" & Quality.Text & "%")
             If SGroup.Text <> "" Then AccessCmd.Parameters.AddWithValue("@Group", SGroup.Text)
+            Err.Clear()
             AccessDR = AccessCmd.ExecuteReader
             DT.Load(AccessDR)
+            If Err.Number <> 0 Then MsgBox(Err.Description)
             Me.DG.DataSource = DT
             AccessDR.Close()
             AccessCmd.Parameters.Clear()
@@ -301,6 +305,8 @@ Public Class FrmBL1
     Private Sub DG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim p As Point = DG.PointToClient(Control.MousePosition)
+        If DG.HitTest(p.X, p.Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         ' The last column is [Select]. It is marked in the table first, then in the cell, so the
         ' grid shows what was saved.
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then

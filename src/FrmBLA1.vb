@@ -402,14 +402,18 @@ Public Class FrmBLA1
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim hitType As DataGridViewHitTestType = DG.HitTest(DG.PointToClient(Control.MousePosition).X, DG.PointToClient(Control.MousePosition).Y).Type
+        If hitType <> DataGridViewHitTestType.Cell And hitType <> DataGridViewHitTestType.RowHeader Then Exit Sub
         ' The last column is SSelect in both views. A click anywhere on a row toggles its mark
         ' between "" and "X" in Stock_A and in the grid.
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
+            Err.Clear()
             UpDateData("Stock_A", "[SSelect] = 'X'", " Where [UUID] = '" & DG.Item(0, DG.CurrentRow.Index).Value & "'")
-            DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"
+            If Err.Number = 0 Then DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"
         Else
+            Err.Clear()
             UpDateData("Stock_A", "[SSelect] = ''", " Where [UUID] = '" & DG.Item(0, DG.CurrentRow.Index).Value & "'")
-            DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = ""
+            If Err.Number = 0 Then DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = ""
         End If
     End Sub
 

@@ -306,7 +306,7 @@ Public Class FrmBLA2
         If Key = "{ESC}" Then
             Me.DialogResult = Windows.Forms.DialogResult.Cancel : Me.Close()
         ElseIf Key = "{ENTER}" Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK : Me.Close()
+            If DG.RowCount > 0 Then Me.DialogResult = Windows.Forms.DialogResult.OK : Me.Close()
         ElseIf Key = "{SPACE}" Then
             Key = " "
         ElseIf Key = "{TAB}" Then
@@ -343,6 +343,7 @@ Public Class FrmBLA2
             ' SendKeys goes to the focused control, so Text1 must get focus first. Send does not
             ' wait for the keys to be handled, so TextChanged runs after SKey is set below.
             Text1.Focus()
+            If Special = "^" Or Special = "%" Then Key = Special & Key
             SendKeys.Send(Key)
             SKey = True
             ' Shift is one-shot. After one key the pending modifier is dropped and the labels
@@ -362,6 +363,7 @@ Public Class FrmBLA2
             Special = Sender.Tag
         Else
             Special = ""
+            Call Change_Kays_Text(CapsLock.Checked)
         End If
         If Special = "+" Then
             Call Change_Kays_Text(Not CapsLock.Checked)

@@ -369,13 +369,17 @@ Public Class FrmBLE1
         If DG.RowCount = 0 Then
             Exit Sub
         End If
+        Dim HitType As DataGridViewHitTestType = DG.HitTest(DG.PointToClient(Control.MousePosition).X, DG.PointToClient(Control.MousePosition).Y).Type
+        If HitType <> DataGridViewHitTestType.Cell And HitType <> DataGridViewHitTestType.RowHeader Then Exit Sub
 
         If DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
+            Err.Clear()
             UpDateData("Stock_A", "[SSelect] = 'X'", " Where [UUID] = '" & DG(0, DG.CurrentRow.Index).Value & "'")
-            DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"
+            If Err.Number = 0 Then DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"
         Else
+            Err.Clear()
             UpDateData("Stock_A", "[SSelect] = ''", " Where [UUID] = '" & DG(0, DG.CurrentRow.Index).Value & "'")
-            DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = ""
+            If Err.Number = 0 Then DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = ""
         End If
     End Sub
 End Class

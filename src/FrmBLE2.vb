@@ -376,8 +376,10 @@ Public Class FrmBLE2
             Me.DialogResult = DialogResult.Cancel
             Me.Close()
         ElseIf Key = "{ENTER}" Then
-            Me.DialogResult = DialogResult.OK
-            Me.Close()
+            If DG.RowCount > 0 Then
+                Me.DialogResult = DialogResult.OK
+                Me.Close()
+            End If
         ElseIf Key = "{SPACE}" Then
             Key = " "
         ElseIf Key = "{TAB}" Then
@@ -414,6 +416,7 @@ Public Class FrmBLE2
         ' search.
         If Key <> "{ESC}" And Key <> "{ENTER}" Then
             Text1.Focus()
+            If Special = "^" Or Special = "%" Then Key = Special & Key
             SendKeys.Send(Key)
             SKey = True
             ' A pending Shift, Ctrl or Alt lasts for one key only. After that key the captions go
@@ -432,6 +435,7 @@ Public Class FrmBLE2
             Special = Sender.Tag
         Else
             Special = ""
+            Change_Kays_Text(CapsLock.Checked)
         End If
         ' Shift shows the captions of the opposite Caps state for the next key.
         If Special = "+" Then Change_Kays_Text(Not CapsLock.Checked)

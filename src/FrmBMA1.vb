@@ -7,6 +7,7 @@ Public Class FrmBMA1
     Private bDoNotEdit As Boolean = False
     Private LastCol As Integer
     Private LastRow As Integer
+    Private bF2Key As Boolean = False
     Dim i As Integer
     Private Sub DG_Size()
         Text = TWarehouses01(94)
@@ -64,9 +65,12 @@ Public Class FrmBMA1
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-            If Asc(KeyCode) = 113 Then ' F2
+            If Asc(KeyCode) = 113 And bF2Key Then ' F2
                 Activation_Item()
+                Dim bWasChanged As Boolean = IsChanged
                 Text1.Text = DG.Item(Col, Row).Value
+                IsChanged = bWasChanged
+                Majed()
                 SendKeys.Send("{End}")
             ElseIf Asc(KeyCode) = 22 Then
                 Activation_Item()
@@ -95,12 +99,19 @@ Public Class FrmBMA1
         DataDelete("Stock_C", " Where C_UUID = '" & T_UUID & "' And [NumCode] = 0 And [Type] = '" & Tag & "' " + "And Mensure = ''", tCode, "", 0, False)
         With DG
             Dim Row As Integer
+            Dim bFailed As Boolean = False
             For Row = 0 To .RowCount - 1
                 If .Item(0, Row).Value <> "" Then
+                    Err.Clear()
                     DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & T_UUID & "', 0, '" & Replace(CStr(tCode), "'", "''") & "', '" & Replace(CStr(tName), "'", "''") & "', " & "'', '" & Replace(CStr(.Item(0, Row).Value), "'", "''") & "', '" & Tag & "', 0, '', 0, 0", tCode, "", 0, False)
+                    If Err.Number <> 0 Then bFailed = True
                 End If
             Next
-            IsChanged = False
+            If bFailed Then
+                Ok = False
+            Else
+                IsChanged = False
+            End If
             Majed()
             Close_Net()
             Me.Cursor = Cursors.Default
@@ -188,7 +199,9 @@ Public Class FrmBMA1
         On Error Resume Next
         If Not DG.RowCount > 0 Then Exit Sub
         If e.KeyCode = Keys.F2 Then
+            bF2Key = True
             pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+            bF2Key = False
         ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then 'F3
             DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
             SomethingChanged()

@@ -20,6 +20,7 @@ Public Class FrmBMA2
     Public NewEdit As Boolean
     Dim IsChanged As Boolean = False
     Dim bDoNotEdit As Boolean = False
+    Dim bF2Key As Boolean = False
     Dim LastCol As Integer
     Dim LastRow As Integer
     ''' <summary>
@@ -81,7 +82,7 @@ Public Class FrmBMA2
                     .Item(0, Row).Value = TextValue
                 End If
                 DS.Clear()
-            Else
+            ElseIf Col <> 0 Then
                 .Item(Col, Row).Value = TextValue.Trim
             End If
         End With
@@ -170,7 +171,7 @@ Public Class FrmBMA2
         With DG
             ' Enter and Escape open no editor.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then ' F2
+                If Asc(KeyCode) = 113 And bF2Key Then ' F2
                     If Col = 0 Then
                         Read_Stock(ACombo1)
                         Activation_Item(1)
@@ -196,7 +197,7 @@ Public Class FrmBMA2
                         ACombo1.Text = ""
                         ' Replays the key that opened the editor so the first typed character
                         ' reaches the editor.
-                        SendKeys.Send(CType(KeyCode, String))
+                        SendKeys.Send("{" & KeyCode & "}")
                     ElseIf Col = 1 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -207,7 +208,7 @@ Public Class FrmBMA2
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(CType(KeyCode, String))
+                        SendKeys.Send("{" & KeyCode & "}")
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -243,7 +244,14 @@ Public Class FrmBMA2
                     End If
                     ' The rate goes in unquoted as a number. Quotes in the warehouse name are
                     ' doubled.
+                    Err.Clear()
                     DataInsert("Stock_D", "[NumInv], [CodeA], [CodeB], [Date], [UPrice], [Money], [SolM], [Type]", "'" & T_UUID & "', 'BB', '" & tCode & "', '" & Format(CType(.Item(1, i).Value, Date), S_Date) & "', 0, '" & CStr(.Item(0, i).Value).Replace("'", "''") & "', " & Val(.Item(2, i).Value) & ", ''", tCode, "", 0, False)
+                    If Err.Number <> 0 Then
+                        Ok = False
+                        Close_Net()
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                     Ok = True
                 End If
             Next
@@ -420,7 +428,9 @@ Public Class FrmBMA2
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
                 With DG
+                    bF2Key = True
                     pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    bF2Key = False
                 End With
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the same column from the row above. Row 0 is excluded.

@@ -16,6 +16,10 @@ Public Class FrmBMA3
     Private Function SqlQuote(ByVal Value As Object) As String
         Return Replace(CStr(Value), "'", "''")
     End Function
+    Private Function SendKeysText(ByVal C As Char) As String
+        If "+^%~(){}[]".IndexOf(C) >= 0 Then Return "{" & C & "}"
+        Return C
+    End Function
     Private Sub Ref()
         ' Errors are skipped so a failed read or a missing table still leaves the grid usable.
         On Error Resume Next
@@ -133,13 +137,13 @@ Public Class FrmBMA3
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         ' F2 opens the editor with the cell's value; any other key opens it empty and types the key
         On Error Resume Next
-        Select Case Asc(KeyCode)
+        Select Case If(bF2Key, -1, Asc(KeyCode))
             ' Enter and Escape are moved or cancelled by the KeyDown handlers, so they must not
             ' open an editor here.
             Case 13, 27
-            ' 113 is Keys.F2, which DG_KeyDown passes as a character. The editor opens with the
+            ' -1 stands for F2 pressed in DG_KeyDown. The editor opens with the
             ' current value and the caret at the end.
-            Case 113
+            Case -1
                 With DG
                     If Col = 0 Then
                         Read_Stock(ACombo1)
@@ -163,16 +167,16 @@ Public Class FrmBMA3
                         ACombo1.Text = ""
                         ' The key that started the edit is sent again to the editor that now has
                         ' focus, so the first character is not lost.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(SendKeysText(KeyCode))
                     ElseIf Col = 1 Then
                         Read_Type(ACombo1, tCode)
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(SendKeysText(KeyCode))
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(SendKeysText(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End With
@@ -196,6 +200,7 @@ Public Class FrmBMA3
         Open_Net()
         ' Saving replaces all minimum rows of this item: the old ones are deleted first and every
         ' grid row is written again.
+        Err.Clear()
         DataDelete("Stock_C", " Where [NumCode] = 0 And [Mensure] = '' And [TPrice] = 'LOW' And [Code] = '" + SqlQuote(tCode) + "' And [C_UUID] = '" & SqlQuote(T_UUID) & "'", tCode, "", 0, False)
         With DG
             For n As Integer = 0 To .RowCount - 1
@@ -206,6 +211,12 @@ Public Class FrmBMA3
                 End If
             Next
         End With
+        If Err.Number <> 0 Then
+            Ok = False
+            Close_Net()
+            Me.Cursor = Cursors.Default
+            Return
+        End If
         '_____________________________
         IsChanged = False
         Majed()
@@ -235,6 +246,7 @@ Public Class FrmBMA3
     '_______________________________________________________________
     Public NewEdit As Boolean
     Private bDoNotEdit As Boolean = False
+    Private bF2Key As Boolean = False
     Private LastCol As Integer, LastRow As Integer, i As Integer
     Private Sub Sub_Exit()
         ' The question is asked only when there are unsaved changes and Users_Check(3) allows it.
@@ -376,7 +388,9 @@ Public Class FrmBMA3
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then  ' _____________________ To Edit Records (F2)
+                bF2Key = True
                 pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                bF2Key = False
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
                 SomethingChanged()

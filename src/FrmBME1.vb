@@ -5,6 +5,7 @@ Public Class FrmBME1
     Public NewEdit As Boolean
     Dim IsChanged As Boolean = False
     Dim bDoNotEdit As Boolean = False
+    Dim bF2Edit As Boolean = False
     Dim LastCol, LastRow, i As Integer
 
     Private Sub DG_Size()
@@ -89,9 +90,12 @@ Public Class FrmBME1
         ' 22 (Ctrl+V) opens it empty and replays the paste. Any other key starts the text with
         ' that character.
         If Not (Asc(KeyCode) = 13) And Not (Asc(KeyCode) = 27) Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 113 And bF2Edit Then
                 Activation_Item()
+                Dim bWasChanged As Boolean = IsChanged
                 Text1.Text = DG(Col, Row).Value
+                IsChanged = bWasChanged
+                Majed()
                 SendKeys.Send("{End}")
             Else
                 If Asc(KeyCode) = 22 Then
@@ -257,7 +261,9 @@ Public Class FrmBME1
             ' F2 edits, F3 copies the value from the row above, and 119 (F8) deletes the current
             ' row.
             If e.KeyCode = 113 Then
+                bF2Edit = True
                 pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                bF2Edit = False
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
                 SomethingChanged()

@@ -8,6 +8,7 @@ Public Class FrmBME2
     Dim LastCol As Integer
     Dim LastRow As Integer
     Dim i As Integer
+    Dim bF2Key As Boolean = False
     '******************************************************************************************************************************
     Private Sub DG_Size()
         Me.Text = TWarehouses01(95)
@@ -63,15 +64,14 @@ Public Class FrmBME2
         On Error Resume Next
         With DG
             ' A warehouse name is stored only if Stock_V has a row with that Name. Otherwise the
-            ' cell keeps its previous value. An empty text goes to the Else branch and clears the
-            ' cell.
+            ' cell keeps its previous value, as it does for an empty text.
             If Col = 0 And TextValue <> "" Then
                 Read_To_DataSet("SELECT * FROM [Stock_V] Where [Name] = '" & SqlText(TextValue) & "'", "Stock_V", DS)
                 If DS.Tables("Stock_V").Rows.Count > 0 Then
                     .Item(0, Row).Value = TextValue
                 End If
                 DS.Clear()
-            Else
+            ElseIf Col <> 0 Then
                 .Item(Col, Row).Value = TextValue.Trim
             End If
         End With
@@ -152,7 +152,7 @@ Public Class FrmBME2
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
                 ' 113 is the value of Keys.F2, which DG_KeyDown passes as Chr(e.KeyCode). This
                 ' path keeps the cell's current text, while other keys start with an empty editor.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 113 And bF2Key Then
                     If Col = 0 Then
                         Read_Stock(ACombo1)
                         Activation_Item(1)
@@ -180,7 +180,7 @@ Public Class FrmBME2
                         ACombo1.Text = ""
                         ' The key that opened the editor is sent again so the first typed
                         ' character lands in the combo box.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send("{" & KeyCode & "}")
                     ElseIf Col = 1 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -191,7 +191,7 @@ Public Class FrmBME2
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send("{" & KeyCode & "}")
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -227,7 +227,14 @@ Public Class FrmBME2
                         TDate.Value = Now.Date
                         .Item(1, I).Value = Format(TDate.Value, "dd/MM/yyyy")
                     End If
+                    Err.Clear()
                     DataInsert("Stock_D", "[NumInv], [CodeA], [CodeB], [Date], [UPrice], [Money], [SolM], [Type]", "'" & T_UUID & "', 'BB', '" & tCode & "', '" & Format(CDate(.Item(1, I).Value), S_Date) & "', 0, '" & SqlText(.Item(0, I).Value) & "', " & Val(.Item(2, I).Value) & ", ''", tCode, "", 0, False)
+                    If Err.Number <> 0 Then
+                        Ok = False
+                        Close_Net()
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                     ' Ok is reused here to mean at least one row was written. It selects the
                     ' SolRet value below.
                     Ok = True
@@ -445,7 +452,9 @@ Public Class FrmBME2
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
+                    bF2Key = True
                     pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    bF2Key = False
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     ' F3 copies the value of the same column from the row above. Row 0 is
                     ' excluded.

@@ -5,6 +5,7 @@ Public Class FrmBME3
     Public NewEdit As Boolean
     Dim IsChanged As Boolean = False
     Dim bDoNotEdit As Boolean = False
+    Dim bF2Edit As Boolean = False
     Dim LastCol As Integer, LastRow As Integer, i As Integer
     Private Sub DG_Size()
         Me.Text = TWarehouses01(97)
@@ -141,7 +142,7 @@ Public Class FrmBME3
         On Error Resume Next
         With DG
             If Asc(KeyCode) = 13 Or Asc(KeyCode) = 27 Then Exit Sub
-            If Asc(KeyCode) = vbKeyF2 Then
+            If bF2Edit Then
                 If Col = 0 Then
                     Read_Stock(ACombo1)
                     Activation_Item(1)
@@ -161,16 +162,16 @@ Public Class FrmBME3
                     Read_Stock(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send("{" & KeyCode & "}")
                 ElseIf Col = 1 Then
                     Read_Type(ACombo1, tCode)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send("{" & KeyCode & "}")
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send("{" & KeyCode & "}")
                     SendKeys.Send("{End}")
                 End If
             End If
@@ -337,7 +338,9 @@ EEndX:
         On Error Resume Next
         If DG.RowCount <= 0 Then Exit Sub
         If e.KeyCode = vbKeyF2 Then 'Edit Cell By Combo or Text 1
+            bF2Edit = True
             pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+            bF2Edit = False
         ElseIf e.KeyCode = vbKeyF3 And DG.CurrentCell.RowIndex > 0 Then
             ' F3 copies the value from the row above. Row 0 is excluded because it has no row
             ' above.

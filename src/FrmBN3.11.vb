@@ -33,10 +33,10 @@ Partial Public Class FrmBN3
                     Do While i < DG2.ColumnCount - 1
                         i = i + 1 : If DG2.Columns.Item(i).Visible = True Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index).Cells(i) : Exit Do
                     Loop
-                    ' The loop also ends at the last column index when that column is visible, so
-                    ' reaching it moves focus to column 0 of the next row. On the last row that
+                    ' The loop also ends at the last column index when no later column is visible, so
+                    ' focus then moves to column 0 of the next row. On the last row that
                     ' row index is out of range, and On Error Resume Next skips the move.
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 AndAlso DG2.Columns.Item(i).Visible = False Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 ElseIf DG2.CurrentRow.Index + 1 <> DG2.RowCount Then
                     DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 End If
@@ -61,6 +61,7 @@ Partial Public Class FrmBN3
         If bDoNotEdit = True Then PSetCellValue(2, LastCol, LastRow)
     End Sub
     Private Sub DG2_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles DG2.KeyPress
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(2, e.KeyChar, DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
     End Sub
     Private Sub DG2_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles DG2.CellFormatting

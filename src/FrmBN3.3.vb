@@ -24,6 +24,7 @@ Partial Public Class FrmBN3
                 Next
                 ' True selects SQL Server and False selects Access; both branches run the same
                 ' query.
+                Err.Clear()
                 If DatabaseType Then
                     Adapt = New SqlDataAdapter("SELECT * FROM [Stock_G] Where [Number] = " & NumRec & " And [TypeE] = '" & "" & "' " & "Order By [Num]", GSQLConnection)
                     Adapt.Fill(DS, "Stock_G")
@@ -32,6 +33,10 @@ Partial Public Class FrmBN3
                     AAdapt = New OleDbDataAdapter("SELECT * FROM [Stock_G] Where [Number] = " & NumRec & " And [TypeE] = '" & "" & "' " & "Order By [Num]", AccessConnection)
                     AAdapt.Fill(DS, "Stock_G")
                     DG_Size(1)
+                End If
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, MsgBoxStyle.Critical)
+                    Exit Sub
                 End If
                 ' K only counts the passes; i does the indexing.
                 For K As Integer = 1 To DS.Tables("Stock_G").Rows.Count
@@ -66,6 +71,7 @@ Partial Public Class FrmBN3
                 For Row As Integer = 0 To .RowCount - 1
                     .Rows.RemoveAt(0)
                 Next
+                Err.Clear()
                 If DatabaseType Then
                     Adapt = New SqlDataAdapter("SELECT * FROM [ACC_E] Where [Number] = " & NumQ & " Order By [Num]", GSQLConnection)
                     Adapt.Fill(DS, "ACC_E")
@@ -74,6 +80,10 @@ Partial Public Class FrmBN3
                     AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_E] Where [Number] = " & NumQ & " Order By [Num]", AccessConnection)
                     AAdapt.Fill(DS, "ACC_E")
                     DG_Size(2)
+                End If
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, MsgBoxStyle.Critical)
+                    Exit Sub
                 End If
                 For K As Integer = 1 To DS.Tables("ACC_E").Rows.Count
                     .RowCount = .RowCount + 1

@@ -30,7 +30,7 @@ Partial Public Class FrmBN3
                         AAdapt.SelectCommand.Parameters.AddWithValue("@P1", TextValue)
                         AAdapt.Fill(DS, "Stock_V")
                     End If
-                    If DS.Tables("Stock_V").Rows.Count > 0 Then
+                    If DS.Tables("Stock_V") IsNot Nothing AndAlso DS.Tables("Stock_V").Rows.Count > 0 Then
                         .Item(0, Row).Value = TextValue
                     End If
                     ' Clear empties the rows of every table in DS but keeps the tables. That is

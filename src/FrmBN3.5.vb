@@ -172,6 +172,10 @@ Partial Public Class FrmBN3
                             ' The currency table is emptied right away so the next lookup starts
                             ' with Rows(0) as its only row.
                             DS.Tables("ACC_Y").Clear()
+                        Else
+                            DG2(6, Row).Value = SMoney.Text
+                            DG2(7, Row).Value = SolM.Text
+                            DG2(8, Row).Value = RMoney.Text
                         End If
                     End If
                 End If
@@ -180,6 +184,7 @@ Partial Public Class FrmBN3
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            FrmAL1N.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -290,6 +295,7 @@ Partial Public Class FrmBN3
                 Next
 
             End If
+            FrmBL1N.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -347,22 +353,22 @@ Partial Public Class FrmBN3
                 Else
                     If Col = 0 Then
                         Read_Stock(ACombo1) : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
                     ElseIf Col = 1 Then
                         Read_SGroup(ACombo1) : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
                     ElseIf Col = 5 Then
                         Read_Serial(ACombo1, DG1(2, Row).Value) : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
                     ElseIf Col = 6 Then
                         Read_Text(ACombo1, "Stock_B", "Mensure") : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
                     ElseIf Col = 7 Then
                         Read_Text(ACombo1, "Stock_B", "Color") : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
                     ElseIf Col = 9 Then
                         Read_Type(ACombo1, DG1(2, Row).Value) : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
 
                     ElseIf Col = 13 Or Col = 14 Then
                         ' In the date columns the typed key is not replayed, so only the picker
@@ -375,7 +381,7 @@ Partial Public Class FrmBN3
                         End If
 
                     Else
-                        Activation_Item(1, 2) : Text1.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode) : System.Windows.Forms.SendKeys.Send("{End}")
+                        Activation_Item(1, 2) : Text1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode)) : System.Windows.Forms.SendKeys.Send("{End}")
                     End If
                 End If
             End If
@@ -460,6 +466,7 @@ Partial Public Class FrmBN3
         SP.Checked = False
         Note.Text = ""
         Send = False
+        Err.Clear()
         'فى حالة العرض
         If DatabaseType = True Then
             Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [Stock_F] Where [Number] = " & NumRec, GSQLConnection)
@@ -469,6 +476,11 @@ Partial Public Class FrmBN3
             AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [Stock_F] Where [Number] = " & NumRec, AccessConnection)
             AAdapt.Fill(DS, "Stock_F")
             AAdapt.Dispose()
+        End If
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description)
+            DS.Clear()
+            Exit Sub
         End If
         If DS.Tables("Stock_F").Rows.Count > 0 Then
 
@@ -517,5 +529,10 @@ Partial Public Class FrmBN3
         Ref(1) : Ref(2) : SumNumbers(1, False) : SumNumbers(2, False)
 
     End Sub
+
+    Private Function SendKeyText(ByVal C As Char) As String
+        If "+^%~(){}[]".IndexOf(C) >= 0 Then Return "{" & C & "}"
+        Return C
+    End Function
 
 End Class

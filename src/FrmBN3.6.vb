@@ -11,7 +11,7 @@ Partial Public Class FrmBN3
 	''' match is the record being edited (NumRec); otherwise False.
 	''' </summary>
 	Private Sub Is_Older()
-        On Error Resume Next
+        On Error GoTo Failed
         If DatabaseType = True Then
             GSQLCmd.Parameters.Clear()
             GSQLCmd.CommandText = "Select [Number] from [Stock_F] Where [NoInv] = 'أول المدة' And [NumInv] = @NumInv"
@@ -47,6 +47,17 @@ Partial Public Class FrmBN3
                     Ok = False
                 End If
             End If
+            AccessDR.Close()
+            AccessCmd.Parameters.Clear()
+        End If
+        Exit Sub
+Failed:
+        Ok = False
+        On Error Resume Next
+        If DatabaseType = True Then
+            GDR.Close()
+            GSQLCmd.Parameters.Clear()
+        Else
             AccessDR.Close()
             AccessCmd.Parameters.Clear()
         End If

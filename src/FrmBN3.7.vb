@@ -12,9 +12,9 @@ Partial Public Class FrmBN3
     End Function
 
     Private Sub SS_Save()
-        ' With this in place, a failing statement is skipped and the next one still runs, so later
-        ' steps go on with whatever the tables and variables hold at that point.
-        On Error Resume Next
+        ' With this in place, a failing statement stops the save, and the handler at the end
+        ' restores the cursor, closes the connection and reports the error.
+        On Error GoTo Save_Error
 
 
         Dim TxtSDate, TxtEDate As String
@@ -264,5 +264,10 @@ Partial Public Class FrmBN3
         Close_Net()
         Majed()
         Me.Cursor = Cursors.Default
+        Exit Sub
+Save_Error:
+        Me.Cursor = Cursors.Default
+        Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
     End Sub
 End Class

@@ -292,7 +292,7 @@ Partial Public Class FrmBN3
                 ' Ok is the same field S_Save uses, so a search leaves it holding the match
                 ' result.
                 Ok = InStr(DG1.Rows(Row).Cells(Col).FormattedValue, SFind)
-                If Ok Then DG1.Rows(Row).Cells(Col).Selected = True : DG1.Focus() : Exit Sub
+                If Ok Then DG1.CurrentCell = DG1.Rows(Row).Cells(Col) : DG1.Rows(Row).Cells(Col).Selected = True : DG1.Focus() : Exit Sub
 Next_Col:   Next Col
             Col = 0
             Application.DoEvents()
@@ -354,7 +354,7 @@ Next_Col:   Next Col
                 i = DG1.CurrentRow.Index
             End If
             '*******************************
-            For Row As Integer = 0 To Newxls.DG.RowCount
+            For Row As Integer = 0 To Newxls.DG.RowCount - 1
                 If DG1.RowCount = Nothing Then
                     DG1.Rows.Insert(0)
                 Else

@@ -127,6 +127,8 @@ lstep:
         On Error Resume Next
 
         If SCode.Text <> "" Then
+            SName.Text = ""
+            NumCode = 0
             Dim DS As New DataSet
             Dim Adapt As New SqlClient.SqlDataAdapter
             Dim AAdapt As New OleDb.OleDbDataAdapter

@@ -364,6 +364,7 @@ Partial Public Class FrmBNA1
             If (i = 1 Or i = 6) Then
                 B_Color.Text = FrmX.DG(1, FrmX.DG.CurrentRow.Index).Value
             End If
+            FrmX.Dispose()
         End If
     End Sub
 
@@ -385,6 +386,7 @@ Partial Public Class FrmBNA1
             If (i = 1 Or i = 6) Then
                 CodeG.Text = FrmX.DG(1, FrmX.DG.CurrentRow.Index).Value
             End If
+            FrmX.Dispose()
         End If
     End Sub
 
@@ -402,6 +404,7 @@ Partial Public Class FrmBNA1
             If (i = 1 Or i = 6) Then
                 B_Mensure.Text = FrmX.DG(1, FrmX.DG.CurrentRow.Index).Value
             End If
+            FrmX.Dispose()
         End If
     End Sub
 

@@ -26,7 +26,7 @@ Partial Public Class FrmBNA1
                     If DS.Tables("StockAB").Rows.Count = 1 Then
                         ' The Gather field's text is read as a Boolean. Items flagged this way are
                         ' refused, and the row is left unchanged.
-                        If DS.Tables("StockAB").Rows(0).Item("Gather").ToString Then
+                        If DS.Tables("StockAB").Rows(0).Item("Gather").ToString <> "" AndAlso DS.Tables("StockAB").Rows(0).Item("Gather").ToString Then
                             MsgBox(LMessage(93), MsgBoxStyle.Exclamation, STitle)
                         Else
                             .Item(0, Row).Value = DS.Tables("StockAB").Rows(0).Item("Code").ToString()
@@ -71,11 +71,11 @@ Partial Public Class FrmBNA1
                             If .Item(0, n).Value <> "" Then
                                 Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(.Item(0, n).Value), "'", "''") & "'", "StockAB", DS)
                                 If DS.Tables("StockAB").Rows.Count > 0 Then
-                                    ' FindString matches the start of an item's text without
+                                    ' FindStringExact matches an item's whole text without
                                     ' regard to case. Text that matches no listed currency falls
                                     ' back to the item's default currency.
-                                    If ACombo2.FindString(TextValue) > -1 Then
-                                        .Item(4, n).Value = TextValue
+                                    If ACombo2.FindStringExact(TextValue) > -1 Then
+                                        .Item(4, n).Value = ACombo2.Items(ACombo2.FindStringExact(TextValue))
                                     Else
                                         .Item(4, n).Value = RMoney.Items(Val(DS.Tables("StockAB").Rows(0).Item("RMoney").ToString()))
                                     End If
@@ -89,8 +89,8 @@ Partial Public Class FrmBNA1
                     Else
                         Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(.Item(0, Row).Value), "'", "''") & "'", "StockAB", DS)
                         If DS.Tables("StockAB").Rows.Count > 0 Then
-                            If ACombo2.FindString(TextValue) > -1 Then
-                                .Item(4, Row).Value = TextValue
+                            If ACombo2.FindStringExact(TextValue) > -1 Then
+                                .Item(4, Row).Value = ACombo2.Items(ACombo2.FindStringExact(TextValue))
                             Else
                                 .Item(4, Row).Value = RMoney.Items(Val(DS.Tables("StockAB").Rows(0).Item("RMoney").ToString()))
                             End If
@@ -433,6 +433,7 @@ Partial Public Class FrmBNA1
                 Next
                 Call SomethingChanged()
             End If
+            FrmALA04.Dispose()
         End If
     End Sub
 

@@ -48,9 +48,9 @@ Partial Public Class FrmBNA1
                     ' Math.Round's round-half-to-even. For example 3 × 1.25 with Users_Digits = 1
                     ' gives 3.75, which becomes 3.8. An empty quantity gives 0 through Val.
                     DG2.Item(8, Row).Value = Math.Round(Val(DG2.Item(5, Row).Value) * Val(DG2.Item(7, Row).Value), Users_Digits)
-                    ' A row is inserted only when more StockAB rows follow, which avoids adding a
-                    ' blank row after the last item.
-                    If i < DS.Tables("StockAB").Rows.Count - 1 Then
+                    ' A row is inserted only when more StockAB rows without Gather follow, which
+                    ' avoids adding a blank row after the last item.
+                    If Has_Next_Item(i) Then
                         Row = Row + 1
                         DG2.Rows.Insert(Row)
                         ' Moving CurrentCell to the new row keeps the same column, so CurrentRow
@@ -72,6 +72,7 @@ Partial Public Class FrmBNA1
             ' Res is reused here as a counter of processed selections, because the dialog result
             ' has already been tested.
             Res = 0
+            Dim Filled As Boolean = False
             Row = DG2.CurrentRow.Index
             For Each row1 As DataGridViewRow In MyFrmBL1.DG.SelectedRows()
                 ' Single quotes are doubled so the UUID stays inside the SQL string literal.
@@ -80,6 +81,10 @@ Partial Public Class FrmBNA1
                 Res += 1
                 If DS.Tables("StockAB").Rows.Count > 0 Then
                     If DS.Tables("StockAB").Rows(0).Item("Gather").ToString = False Then
+                        ' A row is inserted only when an item is actually added after another, so
+                        ' skipped selections leave no blank row.
+                        If Filled Then Row = Row + 1 : DG2.Rows.Insert(Row) : DG2.CurrentCell = DG2.Rows(Row).Cells(DG2.CurrentCell.ColumnIndex)
+                        Filled = True
                         DG2.Item(0, Row).Value = DS.Tables("StockAB").Rows(0).Item("Code").ToString
                         DG2.Item(1, Row).Value = DS.Tables("StockAB").Rows(0).Item("NameA").ToString
                         DG2.Item(4, Row).Value = RMoney.Items(Val(DS.Tables("StockAB").Rows(0).Item("RMoney").ToString))
@@ -92,14 +97,6 @@ Partial Public Class FrmBNA1
                         End If
                         DG2.Item(7, Row).Value = Get_UPrice(DG2.Item(0, Row).Value, "", DG2.Item(6, Row).Value, DG2.Item(4, Row).Value, LSolM.Text, SMoney.Text, True, "")
                         DG2.Item(8, Row).Value = Math.Round(Val(DG2.Item(5, Row).Value) * Val(DG2.Item(7, Row).Value), Users_Digits)
-                        ' Res counts every selected dialog row, even ones with no match or with
-                        ' Gather set. A new grid row is inserted only while Res is below
-                        ' SelectedRows.Count, so no blank row follows the last selection.
-                        If Res < MyFrmBL1.DG.SelectedRows.Count Then
-                            Row = Row + 1
-                            DG2.Rows.Insert(Row)
-                            DG2.CurrentCell = DG2.Rows(Row).Cells(DG2.CurrentCell.ColumnIndex)
-                        End If
                     End If
                     Application.DoEvents()
                 End If
@@ -111,6 +108,7 @@ Partial Public Class FrmBNA1
 
         End If
 
+        MyFrmBL1.Dispose()
     End Sub
 
     Private Sub pEditGrid(Index As Integer, KeyCode As Char, Col As Integer, Row As Integer)
@@ -151,26 +149,26 @@ Partial Public Class FrmBNA1
                         Read_Text_Where(ACombo2, "Stock_C", "Mensure", " Where [NumCode] > 0")
                         Activation_Item(Index, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 3 Then
                         Read_Text_Where(ACombo2, "Stock_C", "Color", " Where [NumCode] > 0")
                         Activation_Item(Index, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 Then
                         Read_TSale(ACombo2, False)
                         Activation_Item(Index, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 Then
                         Call Read_Type(ACombo2, DG2.Item(0, Row).Value)
                         Activation_Item(Index, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(Index, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -195,11 +193,11 @@ Partial Public Class FrmBNA1
                         Call Read_TypeG2(ACombo4)
                         Activation_Item(Index, 1)
                         ACombo4.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(Index, 2)
                         Text4.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -220,13 +218,25 @@ Partial Public Class FrmBNA1
                 Else
                     Activation_Item(Index, 2)
                     Text5.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If
             Exit Sub
         End If
     End Sub
+
+    Private Function Key_Text(K As Char) As String
+        If "+^%~(){}[]".IndexOf(K) >= 0 Then Return "{" & K & "}"
+        Return K.ToString
+    End Function
+
+    Private Function Has_Next_Item(i As Integer) As Boolean
+        For j As Integer = i + 1 To DS.Tables("StockAB").Rows.Count - 1
+            If DS.Tables("StockAB").Rows(j).Item("Gather").ToString = False Then Return True
+        Next
+        Return False
+    End Function
 
     Private Sub Read_TypeG1()
         TypeG1.Items.Clear()

@@ -40,7 +40,7 @@ Partial Public Class FrmBNA1
         End If
     End Sub
     Private Sub Is_Older()
-        On Error Resume Next
+        On Error GoTo QueryFailed
         Ok = True
         Oky1 = True
         Oky2 = True
@@ -93,6 +93,14 @@ Partial Public Class FrmBNA1
             End If
             DS.Tables("StockAB").Clear()
         End If
+        Exit Sub
+QueryFailed:
+        ' A failed check cannot confirm the values are unique, so none of them is accepted.
+        Ok = False
+        Oky1 = False
+        Oky2 = False
+        Oky3 = False
+        If DS.Tables.Contains("StockAB") Then DS.Tables("StockAB").Clear()
     End Sub
 
 End Class

@@ -134,6 +134,7 @@ Public Class FrmAMA01
             Last_UUID_History = T_UUID
             Ok = True
             Cursor = Cursors.WaitCursor
+            Err.Clear()
             Open_Net()
             ' Deleting first and then inserting replaces the whole set of rows for this account,
             ' so saving twice never leaves duplicates.
@@ -172,8 +173,15 @@ Public Class FrmAMA01
             DataUpDate("ACC_A", "[Identity] = '" & SqlText(VAT_No.Text.Trim) & "'", " Where [UUID] = '" & T_UUID & "'", tTPay, "", 0, False)
             DataUpDate("ACC_B", "[Identity] = '" & SqlText(VAT_No.Text.Trim) & "'", " Where [UUID] = '" & T_UUID & "'", tTPay, "", 0, False)
 
-            ' Ref falls back to Tag for the VAT number when no rows are found.
-            Tag = VAT_No.Text.Trim
+            If Err.Number <> 0 Then
+                Ok = False
+                MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+            Else
+                ' Ref falls back to Tag for the VAT number when no rows are found.
+                Tag = VAT_No.Text.Trim
+                IsChanged = False
+                Majed()
+            End If
             Close_Net()
             Cursor = Cursors.Default
         End If

@@ -115,7 +115,7 @@ Partial Public Class FrmSNA12
                     If (Sam And DG2.Item(2, j).Value <> "") Or Not Sam Then
                         ' Rows with no currency, no account, or the invoice's own currency use the
                         ' invoice rate SolM. Other rows use their own rate from column 8.
-                        If DG2.Item(7, j).Value = "" Or DG2.Item(2, j).Value = "" Or DG2.Item(7, j).Value = SMoney.Text Then Temp2 = Val(SolM.Text) Else Temp2 = Val(DG2.Item(8, j).Value)
+                        If DG2.Item(7, j).Value = "" Or DG2.Item(2, j).Value = "" Or DG2.Item(7, j).Value = SMoney.Text Or (Val(DG2.Item(8, j).Value) = 0 And Not Users_Check(33)) Then Temp2 = Val(SolM.Text) Else Temp2 = Val(DG2.Item(8, j).Value)
                         If Users_Check(33) Then Maden.Text = Val(Maden.Text) + Val(DG2.Item(0, j).Value) * Temp2 : Daen.Text = Val(Daen.Text) + Val(DG2.Item(1, j).Value) * Temp2 _
                          Else Maden.Text = Val(Maden.Text) + Val(DG2.Item(0, j).Value) / Temp2 : Daen.Text = Val(Daen.Text) + Val(DG2.Item(1, j).Value) / Temp2
                     End If

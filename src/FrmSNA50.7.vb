@@ -114,7 +114,7 @@ Partial Public Class FrmSNA50
                         If (Sam = True And DG2(2, i).Value <> "") Or Sam = False Then
                             ' Rows with no currency, no column 2, or the form's own currency use
                             ' the form rate. Other rows use their own rate from column 8.
-                            If DG2(7, i).Value = "" Or DG2(2, i).Value = "" Or DG2(7, i).Value = SMoney.Text Then
+                            If DG2(7, i).Value = "" Or DG2(2, i).Value = "" Or DG2(7, i).Value = SMoney.Text Or (Val(DG2(8, i).Value) = 0 And Users_Check(33) = False) Then
                                 Mosba3 = Val(SolM.Text)
                             Else
                                 Mosba3 = Val(DG2(8, i).Value)

@@ -295,6 +295,7 @@ Partial Public Class FrmBNE1
             ' written to the box, and its TextChanged handler then fills in the name.
             i = f2.ShowDialog(Me)
             If i = 1 Or i = 6 Then B_Color.Text = f2.DG(1, f2.DG.CurrentRow.Index).Value
+            f2.Dispose()
         End If
     End Sub
 
@@ -307,6 +308,7 @@ Partial Public Class FrmBNE1
             tCode = CodeG.Text : tName = NameG.Text : tGroup = ""
             i = f2.ShowDialog(Me)
             If i = 1 Or i = 6 Then CodeG.Text = f2.DG(1, f2.DG.CurrentRow.Index).Value
+            f2.Dispose()
         End If
     End Sub
 
@@ -319,6 +321,7 @@ Partial Public Class FrmBNE1
             tCode = B_Mensure.Text : tName = B_SMensure.Text : tGroup = ""
             i = f2.ShowDialog(Me)
             If i = 1 Or i = 6 Then B_Mensure.Text = f2.DG(1, f2.DG.CurrentRow.Index).Value
+            f2.Dispose()
         End If
     End Sub
 

@@ -9,8 +9,10 @@ Partial Public Class FrmBNE1
         Ok = False
         If sender.Name = "MoveFirst" Then
 
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
 
             If Id_Number.SelectedIndex > 0 Then

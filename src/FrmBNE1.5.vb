@@ -25,7 +25,7 @@ Partial Public Class FrmBNE1
                     If DS.Tables("StockAB").Rows.Count = 1 Then
                         ' Items whose Gather flag is true are refused with a message, and the row
                         ' is left unchanged.
-                        If CBool(DS.Tables("StockAB").Rows(0)("Gather").ToString) = True Then
+                        If DS.Tables("StockAB").Rows(0)("Gather").ToString <> "" AndAlso CBool(DS.Tables("StockAB").Rows(0)("Gather").ToString) = True Then
                             MsgBox(LMessage(93), MsgBoxStyle.Exclamation, STitle)
                         Else
                             .Item(0, Row).Value = DS.Tables("StockAB").Rows(0)("Code").ToString
@@ -72,8 +72,8 @@ Partial Public Class FrmBNE1
                                 If DS.Tables("StockAB").Rows.Count > 0 Then
                                     ' A currency that is not in the ACombo2 list is replaced by
                                     ' the item's own stored currency.
-                                    If ACombo2.FindString(TextValue) > -1 Then
-                                        .Item(4, i).Value = TextValue
+                                    If ACombo2.FindStringExact(TextValue) > -1 Then
+                                        .Item(4, i).Value = ACombo2.Items(ACombo2.FindStringExact(TextValue))
                                     Else
                                         .Item(4, i).Value = RMoney.Items(Val(DS.Tables("StockAB").Rows(0)("RMoney").ToString))
                                     End If
@@ -87,8 +87,8 @@ Partial Public Class FrmBNE1
                     Else
                         Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(.Item(0, Row).Value & "", "'", "''") & "'", "StockAB", DS)
                         If DS.Tables("StockAB").Rows.Count > 0 Then
-                            If ACombo2.FindString(TextValue) > -1 Then
-                                .Item(4, Row).Value = TextValue
+                            If ACombo2.FindStringExact(TextValue) > -1 Then
+                                .Item(4, Row).Value = ACombo2.Items(ACombo2.FindStringExact(TextValue))
                             Else
                                 .Item(4, Row).Value = RMoney.Items(Val(DS.Tables("StockAB").Rows(0)("RMoney").ToString))
                             End If
@@ -417,6 +417,7 @@ Partial Public Class FrmBNE1
             Next
             SomethingChanged()
         End If
+        NNF1.Dispose()
     End Sub
 
 End Class

@@ -42,9 +42,9 @@ Partial Public Class FrmBNE1
                         ' Users_Digits. For example, 3 × 2.125 at 2 digits gives 6.38. An empty
                         ' quantity counts as 0.
                         DG2.Item(8, Row).Value = Math.Round(Val(DG2.Item(5, Row).Value) * Val(DG2.Item(7, Row).Value), Users_Digits)
-                        ' A row is inserted only before another item follows, so the last item
-                        ' added does not leave an empty row below it.
-                        If k < DS.Tables("StockAB").Rows.Count - 1 Then
+                        ' A row is inserted only before another item without Gather follows, so
+                        ' the last item added does not leave an empty row below it.
+                        If Has_Next_Item(k) Then
                             Row = Row + 1
                             DG2.Rows.Insert(Row)
                             DG2.CurrentCell = DG2.Rows(Row).Cells(DG2.CurrentCell.ColumnIndex)
@@ -97,6 +97,7 @@ Partial Public Class FrmBNE1
                 SumNumbers()
                 SomethingChanged()
             End If
+            FrmBLE1x.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -126,15 +127,15 @@ Partial Public Class FrmBNE1
                     SendKeys.Send("{End}")
                 Else
                     If Col = 2 Then
-                        Read_Text_Where(ACombo2, "Stock_C", "Mensure", " Where [NumCode] > 0") : Activation_Item(Index, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text_Where(ACombo2, "Stock_C", "Mensure", " Where [NumCode] > 0") : Activation_Item(Index, 1) : ACombo2.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 3 Then
-                        Read_Text_Where(ACombo2, "Stock_C", "Color", " Where [NumCode] > 0") : Activation_Item(Index, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text_Where(ACombo2, "Stock_C", "Color", " Where [NumCode] > 0") : Activation_Item(Index, 1) : ACombo2.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 Then
-                        Read_TSale(ACombo2, False) : Activation_Item(Index, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_TSale(ACombo2, False) : Activation_Item(Index, 1) : ACombo2.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 Then
-                        Read_Type(ACombo2, DG2(0, Row).Value) : Activation_Item(Index, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Type(ACombo2, DG2(0, Row).Value) : Activation_Item(Index, 1) : ACombo2.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     Else
-                        Activation_Item(Index, 2) : Text2.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        Activation_Item(Index, 2) : Text2.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
             End If
@@ -149,9 +150,9 @@ Partial Public Class FrmBNE1
                     SendKeys.Send("{End}")
                 Else
                     If Col = 3 Then
-                        Read_TypeG2(ACombo4) : Activation_Item(Index, 1) : ACombo4.Text = "" : SendKeys.Send(KeyCode)
+                        Read_TypeG2(ACombo4) : Activation_Item(Index, 1) : ACombo4.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     Else
-                        Activation_Item(Index, 2) : Text4.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        Activation_Item(Index, 2) : Text4.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
             End If
@@ -164,11 +165,21 @@ Partial Public Class FrmBNE1
                 If Asc(KeyCode) = 113 Then
                     Activation_Item(Index, 2) : Text5.Text = DG5.Item(Col, Row).Value : SendKeys.Send("{End}")
                 Else
-                    Activation_Item(Index, 2) : Text5.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                    Activation_Item(Index, 2) : Text5.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                 End If
             End If
         End If
     End Sub
+    Private Function Key_Text(K As Char) As String
+        If "+^%~(){}[]".IndexOf(K) >= 0 Then Return "{" & K & "}"
+        Return K.ToString
+    End Function
+    Private Function Has_Next_Item(k As Integer) As Boolean
+        For j As Integer = k + 1 To DS.Tables("StockAB").Rows.Count - 1
+            If DS.Tables("StockAB").Rows(j)("Gather").ToString() = False Then Return True
+        Next
+        Return False
+    End Function
     ''' <summary>
     ''' The items are added in the order 0, 1, 2 so that NumG can be used as the index. With no
     ''' error handler here, an empty Stock_A table raises an error.

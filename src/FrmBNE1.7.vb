@@ -51,7 +51,7 @@ Partial Public Class FrmBNE1
     End Sub
 
     Private Sub Is_Older()
-        On Error Resume Next
+        On Error GoTo QueryFailed
         ' The flags start True, so a check that is skipped counts as passed.
         Ok = True : Oky1 = True : Oky2 = True : Oky3 = True
         Read_To_DataSet("Select [Number] From [StockAB] Where [Code] = '" & Replace(SCode.Text, "'", "''") & "'", "StockAB", DS)
@@ -108,5 +108,10 @@ Partial Public Class FrmBNE1
                 End If
             End If : DS.Tables("StockAB").Clear()
         End If
+        Exit Sub
+QueryFailed:
+        ' A failed check cannot confirm the values are unique, so none of them is accepted.
+        Ok = False : Oky1 = False : Oky2 = False : Oky3 = False
+        If DS.Tables.Contains("StockAB") Then DS.Tables("StockAB").Clear()
     End Sub
 End Class

@@ -57,9 +57,9 @@ Partial Public Class FrmBNE1
                 SumNumbers()
                 SomethingChanged()
             ElseIf i = 1 Then
-                ' i now counts processed selections. It is compared with SelectedRows.Count so
-                ' that no row is inserted after the last one.
+                ' i now counts processed selections.
                 i = 0
+                Dim Filled As Boolean = False
                 ''''''''''''''''''''''''''''''Gather Program Code Stock''''''''''''''''''''''''''''''''''''''
                 Row = DG2.CurrentRow.Index
                 For Each xrow1 As DataGridViewRow In FrmBLE1x.DG.SelectedRows
@@ -70,6 +70,10 @@ Partial Public Class FrmBNE1
                     i += 1
                     If DS.Tables("StockAB").Rows.Count > 0 Then
                         If DS.Tables("StockAB").Rows(0)("Gather").ToString() = False Then
+                            ' A row is inserted only when an item is actually added after another,
+                            ' so skipped selections leave no blank row.
+                            If Filled Then Row = Row + 1 : DG2.Rows.Insert(Row) : DG2.CurrentCell = DG2.Rows(Row).Cells(DG2.CurrentCell.ColumnIndex)
+                            Filled = True
                             DG2.Item(0, Row).Value = DS.Tables("StockAB").Rows(0)("Code").ToString()
                             DG2.Item(1, Row).Value = DS.Tables("StockAB").Rows(0)("NameA").ToString()
                             DG2.Item(4, Row).Value = RMoney.Items(CInt(Val(DS.Tables("StockAB").Rows(0)("RMoney").ToString())))
@@ -82,11 +86,6 @@ Partial Public Class FrmBNE1
                             End If
                             DG2.Item(7, Row).Value = Get_UPrice(DG2.Item(0, Row).Value, "", DG2.Item(6, Row).Value, DG2.Item(4, Row).Value, LSolM.Text, SMoney.Text, True, "")
                             DG2.Item(8, Row).Value = Math.Round(Val(DG2.Item(5, Row).Value) * Val(DG2.Item(7, Row).Value), Users_Digits)
-                            If i < FrmBLE1x.DG.SelectedRows.Count Then
-                                Row = Row + 1
-                                DG2.Rows.Insert(Row)
-                                DG2.CurrentCell = DG2.Rows(Row).Cells(DG2.CurrentCell.ColumnIndex)
-                            End If
                         End If
                         Application.DoEvents()
                     End If

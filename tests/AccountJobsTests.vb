@@ -444,4 +444,104 @@ Public Class AccountJobsTests
         Assert.True(got = "985|50", got & "; " & Report())
         Assert.Empty(Errors)
     End Sub
+    ' MenuA21/22/23 trial balances and MenuA43/44 (FrmAA?nn → FrmAN?nn): a double-click on the list opens the card of
+    ' its account; on a list that shows no account (the range 97990…97990, where none is) it opens no card, though
+    ' a card was opened from a list before.
+    <Theory>
+    <InlineData("21", 0)>
+    <InlineData("21", 1)>
+    <InlineData("22", 0)>
+    <InlineData("22", 1)>
+    <InlineData("23", 0)>
+    <InlineData("23", 1)>
+    <InlineData("43", 0)>
+    <InlineData("43", 1)>
+    <InlineData("44", 0)>
+    <InlineData("44", 1)>
+    Public Sub EmptyListOpensNoCard(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim opened As New List(Of String)
+        For Each range In {"98", "97990"}
+            DialogActions("FrmAA" & Lang() & menu) = Sub(f)
+                                                         Ctl(f, "Code1").Text = range
+                                                         Ctl(f, "Code2").Text = If(range = "98", "989", range)
+                                                         If menu = "23" Then Ctl(f, "FDate").Value = Now.Date : Ctl(f, "TDate").Value = Now.Date
+                                                         If menu = "43" Or menu = "44" Then Ctl(f, "Text1").Text = "1"
+                                                         DialogActions("FrmAN" & Lang() & menu) = Sub(r)
+                                                                                                      Dim g As DataGridView = Ctl(r, "DG")
+                                                                                                      g.GetType().GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+                                                                                                      r.Close()
+                                                                                                  End Sub
+                                                         Ctl(f, "CmdOk").PerformClick()
+                                                         f.Close()
+                                                     End Sub
+            DialogActions("FrmAN" & Lang() & "01") = Sub(c)
+                                                         opened.Add(range)
+                                                         c.Close()
+                                                     End Sub
+            Click(CType(Ctl(Main, "MenuA" & menu), ToolStripItem))
+            CloseScreens()
+        Next
+        Assert.True(String.Join(",", opened) = "98", String.Join(",", opened) & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+    ' MenuA30 final accounts grouped by report name (FrmAA?30, item 7 of its list → FrmAN?30 grouped): beside the
+    ' trading pair of 988 (9882 100 to the credit, 9883 40 to the debit) a third trading account 9871 (7 to the
+    ' credit); the list narrowed (P02) to the group of the goods sold totals 0 and 100 in its bar, that group alone.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub GroupedFinalAccountsTotalTheFilteredGroups(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Trading()
+        If Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = '9871' AND [Daen] = 7").Rows.Count = 0 Then
+            NewKindAccount("987", "H8 trade 2", "", 0)
+            NewKindAccount("9871", "H8 goods 2", "987", 0)
+            DialogActions("FrmQA" & Lang() & "2") = Sub(f)
+                                                        Ctl(f, "P05").PerformClick()
+                                                        f.Close()
+                                                    End Sub
+            DialogActions("FrmQN" & Lang() & "2") = Sub(f)
+                                                        Ctl(f, "CodeD").Text = "9881"
+                                                        TypeCell(f, 2, 0, "9871")
+                                                        TypeCell(f, 0, 0, "7")
+                                                        Ctl(f, "Send").Checked = True
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        Ctl(f, "CmdExit").PerformClick()
+                                                        If f.Visible Then f.Close()
+                                                    End Sub
+            Click(Main.MenuQ2.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "H8 voucher"))
+            CloseScreens()
+        End If
+        Dim totals As String = Nothing
+        DialogActions("FrmAA" & Lang() & "30") = Sub(f)
+                                                     Ctl(f, "Option1").Checked = True
+                                                     CType(Ctl(f, "List1"), CheckedListBox).SetItemChecked(7, True)
+                                                     DialogActions("FrmAN" & Lang() & "30") = Sub(r)
+                                                                                                  DialogActions("FrmFilter" & Lang()) = Sub(x)
+                                                                                                                                            Dim fields = CType(Ctl(x, "Field_List"), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)).ToList()
+                                                                                                                                            Dim l As CheckedListBox = Ctl(x, "List1")
+                                                                                                                                            l.SetItemChecked(fields.IndexOf("NameR"), True)
+                                                                                                                                            l.SelectedIndex = fields.IndexOf("NameR")
+                                                                                                                                            Ctl(x, "ComboBox1").SelectedIndex = 0
+                                                                                                                                            Ctl(x, "Text1").Text = "H8 goods sold"
+                                                                                                                                            Ctl(x, "OK_Button").PerformClick()
+                                                                                                                                        End Sub
+                                                                                                  Ctl(r, "P02").PerformClick()
+                                                                                                  totals = CType(Ctl(r, "Maden"), ToolStripItem).Text & "|" & CType(Ctl(r, "Daen"), ToolStripItem).Text
+                                                                                                  r.Close()
+                                                                                              End Sub
+                                                     Ctl(f, "CmdOk").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuA30)
+        CloseScreens()
+        Assert.True(totals IsNot Nothing, Report())
+        Dim parts = totals.Split("|"c)
+        Assert.True(parts(0).EndsWith(": " & Format(0, ACCOUNT.MdlConnection.Users_Format)) AndAlso parts(1).EndsWith(": " & Format(100, ACCOUNT.MdlConnection.Users_Format)), totals & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -104,7 +104,7 @@ Public Class FrmBAA41
         ' With no branch filter part and without Users_Check(17), rows are limited to the user's
         ' own branch or to rows with a blank branch.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Sql_Text(Users_PartName) & "' Or TPayE = '')"
         Else
             If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         End If
@@ -535,6 +535,7 @@ Public Class FrmBAA41
             If i = 1 Or i = 6 Then
                 SCode.Text = RDs.DG.Item(2, RDs.DG.CurrentRow.Index).Value
             End If
+            RDs.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -549,6 +550,7 @@ Public Class FrmBAA41
             If i = 1 Or i = 6 Then
                 CCode.Text = RDs.DG.Item(2, RDs.DG.CurrentRow.Index).Value
             End If
+            RDs.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -564,6 +566,7 @@ Public Class FrmBAA41
             If i = 1 Or i = 6 Then
                 F_Code.Text = RDs.DG.Item(1, RDs.DG.CurrentRow.Index).Value
             End If
+            RDs.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -579,6 +582,7 @@ Public Class FrmBAA41
             If i = 1 Or i = 6 Then
                 T_Code.Text = RDs.DG.Item(1, RDs.DG.CurrentRow.Index).Value
             End If
+            RDs.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -594,6 +598,7 @@ Public Class FrmBAA41
             If i = 1 Or i = 6 Then
                 BName.Text = RDs.DG.Item(2, RDs.DG.CurrentRow.Index).Value
             End If
+            RDs.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If

@@ -392,6 +392,7 @@ Public Class FrmBAE48
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 SCode.Text = FC.DG(2, FC.DG.CurrentRow.Index).Value
             End If
+            FC.Dispose()
 
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
@@ -410,6 +411,7 @@ Public Class FrmBAE48
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 CCode.Text = FC.DG(2, FC.DG.CurrentRow.Index).Value
             End If
+            FC.Dispose()
 
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
@@ -428,6 +430,7 @@ Public Class FrmBAE48
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 F_Code.Text = FC.DG(1, FC.DG.CurrentRow.Index).Value
             End If
+            FC.Dispose()
 
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
@@ -447,6 +450,7 @@ Public Class FrmBAE48
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 T_Code.Text = FC.DG(1, FC.DG.CurrentRow.Index).Value
             End If
+            FC.Dispose()
 
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
@@ -466,6 +470,7 @@ Public Class FrmBAE48
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 BName.Text = FC.DG(2, FC.DG.CurrentRow.Index).Value
             End If
+            FC.Dispose()
 
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()

@@ -526,13 +526,19 @@ Public Class FrmBAE1
                         ' The item is removed from Stock_A by UUID, and from Stock_B and Stock_C
                         ' by their UUID links. Stock_C is also cleared by code, and Stock_D by
                         ' CodeB except rows whose CodeA is 'AA'.
+                        Err.Clear()
                         DataDelete("Stock_A", " Where [UUID] = '" & Sql_Value(DG.Item(0, Row.Index).Value) & "'", DG.Item(1, Row.Index).Value, "", 0, False)
                         DataDelete("Stock_B", " Where B_UUID = '" & Sql_Value(DG.Item(0, Row.Index).Value) & "'", DG.Item(1, Row.Index).Value, "", 0, False)
                         DataDelete("Stock_C", " Where C_UUID = '" & Sql_Value(DG.Item(0, Row.Index).Value) & "'", DG.Item(1, Row.Index).Value, "", 0, False)
                         DataDelete("Stock_C", " Where [Code] = '" & Sql_Value(DG.Item(1, Row.Index).Value) & "'", DG.Item(1, Row.Index).Value, "", 0, False)
                         DataDelete("Stock_D", " Where [CodeB] = '" & Sql_Value(DG.Item(1, Row.Index).Value) & "' And [CodeA] <> 'AA'", DG.Item(1, Row.Index).Value, "", 0, False)
 
-                        DG.Rows.RemoveAt(Row.Index)
+                        If Err.Number = 0 Then
+                            DG.Rows.RemoveAt(Row.Index)
+                        Else
+                            MsgBox(Err.Description, vbExclamation, STitle)
+                            Err.Clear()
+                        End If
                         Close_History()
                     Else
                         MsgBox(LMessage(108), vbExclamation, STitle)

@@ -251,6 +251,44 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB44 (FrmBAA44/FrmBAE44), the movement of the item 98S for the account 981, from the day after the purchase
+    ' and the sale: the opening line carries the balance 6 (10 in, 4 out) into the period.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ItemMovementForAnAccountOpensWithTheBalance(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim got = ""
+        DialogActions("FrmBA" & Lang() & "44") =
+            Sub(f)
+                Try
+                    DialogActions("FrmBN" & Lang() & "44") =
+                        Sub(r)
+                            Try
+                                Dim g As DataGridView = Ctl(r, "DG")
+                                got = String.Join(";", g.Rows.Cast(Of DataGridViewRow).Select(Function(x) Val(CStr(x.Cells("Rased1").Value & "")).ToString()))
+                            Finally
+                                r.Close()
+                            End Try
+                        End Sub
+                    Ctl(f, "BCode").Text = "98S"
+                    Ctl(f, "SCode").Text = "981"
+                    Ctl(f, "Check09").Checked = False
+                    CType(Ctl(f, "TDate"), DateTimePicker).Value = Date.Today.AddDays(1)
+                    CType(Ctl(f, "FDate"), DateTimePicker).Value = Date.Today.AddDays(1)
+                    Ctl(f, "CmdOk").PerformClick()
+                Finally
+                    f.Close()
+                End Try
+            End Sub
+        Click(Main.MenuB44)
+        CloseScreens()
+        Assert.True(got = "6", got & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     Private Shared Function GetAll(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetAll(x)))
     End Function

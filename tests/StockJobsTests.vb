@@ -289,6 +289,69 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB44 (FrmBAA44/FrmBAE44), the movement of an item of three units (a box of 12 packs of 10 pieces): a
+    ' purchase of 240 pieces, its serial giving them as 24 packs, runs the balances to 2 boxes and 24 packs.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ItemMovementConvertsTheThirdUnit(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewAccount("98", "H8 funds")
+        NewAccount("981", "H8 cash", "98")
+        Dim code = "98U" & language, uuid = "H8-" & code
+        For Each d In Rows(CompanyPath, "SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = @p0", code).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToList()
+            Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = @p0", d)
+            Rows(CompanyPath, "DELETE FROM [Stock_G] WHERE [G_UUID] = @p0", d)
+        Next
+        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [Code] = @p0", code)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        Rows(CompanyPath, "INSERT INTO [Stock_A] ([Code], [NameA], [NameE], [GCode], [SGroup], [Quality], [Mensure], [Color], [Type1], [Type2], [NoTK], [Note], [SSelect], [NumNow1], [NumType], [Sale01], [Pur01], [SolRet], [Gather], [DefType], [SP], [UUID], [Money], [NoPec], [NoPecE]) " &
+             "VALUES (@p0, @p1, @p1, 'piece', 'H8 group', '', '', '', 'box', 'pack', '', '', '', 0, 12, 5, 3, 4, 0, 0, 0, @p2, (SELECT Min([Money]) FROM [ACC_Y]), '0', '10')", code, "H8 units " & code, uuid)
+        Rows(CompanyPath, "INSERT INTO [Stock_B] ([B_UUID], [Code], [Stock], [Mensure], [Color], [NumNow1]) VALUES (@p0, @p1, 'Main store', '', '', 0)", uuid, code)
+        Dim doc = "H8-" & code & "-" & Guid.NewGuid().ToString("N")
+        Rows(CompanyPath, "INSERT INTO [Stock_F] ([UUID], [CodeInv], [NoInv], [NoInvE], [NumB], [NumInv], [NumOrder], [Date], [Code], [Name], [CCode], [Customer], [Note], [SalesMan], [TPay], [TPayE], [Total], [SolNet], [SolRet], [SolM], [Money], [Audit], [SP], [Send], [SolH], [SolOther], [MVAT], [RMoney]) " &
+             "VALUES (@p0, 0, '', '', 1, '98U', '', @p1, '981', 'H8 cash', '', '', '', '', '', @p2, 240, 240, 0, 1, '', 0, 0, 1, 0, 0, 0, '000000000')",
+             doc, Date.Today.ToString("yyyy-MM-dd 00:00:00"), ACCOUNT.MdlConnection.Users_PartName)
+        Rows(CompanyPath, "INSERT INTO [Stock_G] ([G_UUID], [Num], [Stock], [SGroup], [Code], [Name], [Serial], [Note], [Mensure], [Color], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]) " &
+             "VALUES (@p0, 0, 'Main store', 'H8 group', @p1, @p2, '24*a', '', '', '', 'piece', '', 0, 0, 240, 1, 240, 0, 1, 0)", doc, code, "H8 units " & code)
+        Dim got = ""
+        DialogActions("FrmBA" & Lang() & "44") =
+            Sub(f)
+                Try
+                    DialogActions("FrmBN" & Lang() & "44") =
+                        Sub(r)
+                            Try
+                                Dim g As DataGridView = Ctl(r, "DG")
+                                got = String.Join(";", g.Rows.Cast(Of DataGridViewRow).Select(Function(x) String.Join("|", {"Rased1", "Rased2"}.Select(Function(c) Val(CStr(x.Cells(c).Value & "")).ToString()))))
+                            Finally
+                                r.Close()
+                            End Try
+                        End Sub
+                    Ctl(f, "BCode").Text = code
+                    Ctl(f, "Check09").Checked = True
+                    CType(Ctl(f, "FDate"), DateTimePicker).Value = Date.Today
+                    CType(Ctl(f, "TDate"), DateTimePicker).Value = Date.Today
+                    Ctl(f, "CmdOk").PerformClick()
+                Finally
+                    f.Close()
+                End Try
+            End Sub
+        ' quantities kept in the item's units (without right 11, which keeps them per serial)
+        Dim perSerial = ACCOUNT.MdlConnection.Users_Check(11)
+        ACCOUNT.MdlConnection.Users_Check(11) = False
+        Try
+            Click(Main.MenuB44)
+            CloseScreens()
+        Finally
+            ACCOUNT.MdlConnection.Users_Check(11) = perSerial
+        End Try
+        Rows(CompanyPath, "DELETE FROM [Stock_G] WHERE [G_UUID] = @p0", doc)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = @p0", doc)
+        Assert.True(got = "2|24", got & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     Private Shared Function GetAll(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetAll(x)))
     End Function

@@ -307,6 +307,7 @@ Public Class FrmALE03
         On Error Resume Next
 
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             Call UpDateData("ACC_A", "[SSelect] = 'X'", " Where UUID = '" & DG.Item(0, DG.CurrentRow.Index).Value & "'")
             DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"

@@ -271,6 +271,7 @@ Public Class FrmALA01
     Private Sub DG_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             UpDateData("ACC_A", "[SSelect] = 'X'", " Where UUID = '" & DG(0, DG.CurrentRow.Index).Value & "'")
             DG(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"

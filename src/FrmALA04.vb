@@ -267,6 +267,7 @@ Public Class FrmALA04
 
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         On Error Resume Next
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG.RowCount = 0 Then
         ElseIf DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             UpDateData("ACC_B", "[SSelect] = 'X'", " Where UUID = '" & DG.Item(0, DG.CurrentRow.Index).Value & "'")

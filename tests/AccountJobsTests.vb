@@ -544,4 +544,50 @@ Public Class AccountJobsTests
         Assert.True(parts(0).EndsWith(": " & Format(0, ACCOUNT.MdlConnection.Users_Format)) AndAlso parts(1).EndsWith(": " & Format(100, ACCOUNT.MdlConnection.Users_Format)), totals & "; " & Report())
         Assert.Empty(Errors)
     End Sub
+
+    Private Shared Function Nodes(list As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return list.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
+    End Function
+
+    ' MenuA01 (FrmAAA01/FrmAAE01), the account tree: the group 93x picked, its part 93x1 deleted from the grid (P03;
+    ' the tree keeps its node), the group → Edit (its card, closed), then the node 93x1 left in the tree → Delete:
+    ' 93x1 is gone already, so no account is deleted, neither the group edited before nor its other part 93x2.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub TreeDeleteOfAGoneAccountDeletesNoOther(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "93" & language
+        NewAccount(grp, "H29 group")
+        NewAccount(grp & "1", "H29 deleted", grp)
+        NewAccount(grp & "2", "H29 kept", grp)
+        ' a user who may delete the accounts of every part (right 27)
+        Dim right27 = ACCOUNT.MdlConnection.Users_Check(27)
+        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                     Try
+                                                         ACCOUNT.MdlConnection.Users_Check(27) = True
+                                                         Dim tree As TreeView = Ctl(f, "Tree1"), g As DataGridView = Ctl(f, "DG")
+                                                         Dim node = Function(code As String) Nodes(tree.Nodes).First(Function(n) n.Text.StartsWith(code & " "))
+                                                         tree.SelectedNode = node(grp)
+                                                         g.ClearSelection()
+                                                         For Each r As DataGridViewRow In g.Rows
+                                                             If CStr(r.Cells(1).Value) = grp & "1" Then g.CurrentCell = r.Cells(1) : r.Selected = True
+                                                         Next
+                                                         Ctl(f, "P03").PerformClick()
+                                                         DialogActions("FrmAN" & Lang() & "01") = Sub(c) c.Close()
+                                                         Ctl(f, "EditAC").PerformClick()
+                                                         Pump(1000)
+                                                         tree.SelectedNode = node(grp & "1")
+                                                         Ctl(f, "DeleteAC").PerformClick()
+                                                     Finally
+                                                         ACCOUNT.MdlConnection.Users_Check(27) = right27
+                                                         f.Close()
+                                                     End Try
+                                                 End Sub
+        Click(Main.MenuA01)
+        CloseScreens()
+        Dim left = String.Join(",", Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] LIKE @p0 ORDER BY [Code]", grp & "%").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.True(left = grp & "," & grp & "2", left & "; " & Report())
+    End Sub
 End Class

@@ -560,6 +560,7 @@ Public Class FrmAAA04
     Private Sub DG_Click(sender As Object, e As EventArgs) Handles DG.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If DG.HitTest(DG.PointToClient(MousePosition).X, DG.PointToClient(MousePosition).Y).Type <> DataGridViewHitTestType.Cell Then Exit Sub
         If DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "" Then
             Call UpDateData("ACC_B", "[SSelect] = 'X'", " Where UUID = '" & Sql_Str(DG.Item(0, DG.CurrentRow.Index).Value) & "'")
             DG.Item(DG.ColumnCount - 1, DG.CurrentRow.Index).Value = "X"

@@ -122,7 +122,7 @@ Public Class FrmAAA42
         End If
     End Sub
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo Flex_Err
         If Not Is_SP Then Exit Sub
         DG.DataBindings.Clear() : DG.DataMember = "" : DG.ClearSelection() : DG.DataSource = Nothing
         Me.Cursor = Cursors.WaitCursor
@@ -182,6 +182,10 @@ Public Class FrmAAA42
             Balance1.Visible = True : Balance2.Visible = True
         End If
         Me.Cursor = Cursors.Default
+        Exit Sub
+Flex_Err:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
     End Sub
     Private Sub DG_CellFormatting(sender As Object,
                                   e As DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting
@@ -224,7 +228,8 @@ Public Class FrmAAA42
     End Sub
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
         Header = "* " & TAccounts03(52) & " *"
-        Footer = TQty.Text & "    " & Maden.Text & "    " & Daen.Text & "    " &
+        Footer = TQty.Text
+        If Users_EmpChk(56) Then Footer = Footer & "    " & Maden.Text & "    " & Daen.Text & "    " &
                         Balance1.Text & "    " & Balance2.Text
         Call ClassPrinterA.Print_DataGridView(DG)
     End Sub

@@ -59,7 +59,7 @@ Public Class FrmAAE43
                     CN += 1
                     TDataRc.Fields("Number").Value = CN
                     TDataRc.Fields("NoName").Value = False
-                    TDataRc.Fields("UUID").Value = DT1.Rows(I)("SUUID").ToString
+                    TDataRc.Fields("UUID").Value = DT1.Rows(I)("UUID").ToString
                     TDataRc.Fields("Code").Value = DT1.Rows(I)("SCode").ToString
                     TDataRc.Fields("Name").Value = DT1.Rows(I)("Name").ToString
                     TDataRc.Fields("CodeR").Value = DT1.Rows(I)("CodeR").ToString

@@ -175,6 +175,29 @@ Public Class AccountJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuA43 and MenuA44, the same reports: each account's row carries the account's own UUID (hidden column 0,
+    ' which the result screen's open button and double-click read to open that account's card).
+    <Theory>
+    <InlineData("43", 0)>
+    <InlineData("43", 1)>
+    <InlineData("44", 0)>
+    <InlineData("44", 1)>
+    Public Sub AccountsWithAndWithoutMovementKeepTheirIds(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim grid = Shown(menu, Sub(f)
+                                   Ctl(f, "Code1").Text = "98"
+                                   Ctl(f, "Code2").Text = "985"
+                                   Ctl(f, "Text1").Text = "1"
+                               End Sub)
+        Dim code = If(menu = "43", "982", "981")
+        Dim r = grid.FirstOrDefault(Function(x) x("Code") = code)
+        Assert.True(r IsNot Nothing, "no row " & code & vbLf & Text(grid))
+        Assert.Equal(Rows(CompanyPath, "SELECT [UUID] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)(0).ToString(), r("UUID"))
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuA02 customers (FrmAA?02 → New → FrmAN?02) and MenuA03 suppliers (FrmAA?03 → New → FrmAN?03): a card under
     ' the group 98 with a name, a phone and its currency, saved → its ACC_A row marked a customer (SNoNameE 1)
     ' or a supplier (2), and the list reloaded shows it.

@@ -145,6 +145,40 @@ Public Class AccountJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuA21, MenuA22, MenuA23 for a user without the all-parts right (Users_Check(17)): its box Check02 stays off
+    ' (so the report keeps to the user's part) though the options saved by a right click on OK have it ticked.
+    <Theory>
+    <InlineData("21", 0)>
+    <InlineData("21", 1)>
+    <InlineData("22", 0)>
+    <InlineData("22", 1)>
+    <InlineData("23", 0)>
+    <InlineData("23", 1)>
+    Public Sub AllPartsBoxStaysOffWithoutTheRight(menu As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim pos = DataFile("POS.dat"), number = CInt(menu) - 109, right = ACCOUNT.MdlConnection.Users_Check(17)
+        Dim ticked As Boolean = True
+        Rows(pos, "DELETE FROM [ACC_T] WHERE [Number] = @p0", number)
+        For n = 1 To 7
+            Rows(pos, "INSERT INTO [ACC_T] ([Number], [Num], [NumK], [NumDoc], [Amount], [Note]) VALUES (@p0, @p1, 0, '', 0, 'True')", number, n)
+        Next
+        Try
+            ACCOUNT.MdlConnection.Users_Check(17) = False
+            DialogActions("FrmAA" & Lang() & menu) = Sub(f)
+                                                         ticked = Ctl(f, "Check02").Checked
+                                                         f.Close()
+                                                     End Sub
+            Click(CType(Ctl(Main, "MenuA" & menu), ToolStripItem))
+            CloseScreens()
+        Finally
+            ACCOUNT.MdlConnection.Users_Check(17) = right
+            Rows(pos, "DELETE FROM [ACC_T] WHERE [Number] = @p0", number)
+        End Try
+        Assert.False(ticked, "Check02 ticked; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuA43 accounts of few movements and MenuA44 accounts of many (FrmAA?4n → FrmAN?4n), over 98…985 with the
     ' bound 1: the sales 982, the rent 983 and the customer 985 (one voucher each) only in the first; the cash 981 (three) only in the
     ' second; with their figures and numbers of movements, and their group 98 summing the accounts listed.

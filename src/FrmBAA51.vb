@@ -333,6 +333,7 @@ Public Class FrmBAA51
             ' @@@@@@@@@@@@@@@@@@@
             Dim FrmJ As New FrmBNA1
             ' @@@@@@@@@@@@@@@@@@@
+            tGroup = SGroup.Text
             New_Edit(3) = P04.Enabled
             Is_Save(3) = False
             T_UUID = DG.Item(0, DG.CurrentRow.Index).Value

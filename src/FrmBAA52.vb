@@ -197,9 +197,9 @@ Public Class FrmBAA52
             ' and Val("") gives 0.
             Read_To_DataSet("Select Sum(SumIn2) AS SSumIn2, Sum(SumOut) AS SSumOut, Sum(Sprofit) AS SSprofit From (SELECT Count(*) AS XX, " & SS & " FROM Stock_F_G" & SWhere & " Group By [Code], [Name]" & TSHaving & ") AS STable", "Stock_F_G", DS)
             If DS.Tables("Stock_F_G").Rows.Count > 0 Then
-                Maden.Text = TWarehouses14(15) & " : " & Format(Math.Round(Val(DS.Tables("Stock_F_G").Rows(0).Item("SSumIn2").ToString), Users_Digits), Users_Format)
-                Daen.Text = TWarehouses14(16) & " : " & Format(Math.Round(Val(DS.Tables("Stock_F_G").Rows(0).Item("SSumOut").ToString), Users_Digits), Users_Format)
-                SumRet.Text = TWarehouses14(17) & " : " & Format(Math.Round(Val(DS.Tables("Stock_F_G").Rows(0).Item("SSprofit").ToString), Users_Digits), Users_Format)
+                Maden.Text = TWarehouses14(15) & " : " & Format(Math.Round(Val(Convert.ToString(DS.Tables("Stock_F_G").Rows(0).Item("SSumIn2"), System.Globalization.CultureInfo.InvariantCulture)), Users_Digits), Users_Format)
+                Daen.Text = TWarehouses14(16) & " : " & Format(Math.Round(Val(Convert.ToString(DS.Tables("Stock_F_G").Rows(0).Item("SSumOut"), System.Globalization.CultureInfo.InvariantCulture)), Users_Digits), Users_Format)
+                SumRet.Text = TWarehouses14(17) & " : " & Format(Math.Round(Val(Convert.ToString(DS.Tables("Stock_F_G").Rows(0).Item("SSprofit"), System.Globalization.CultureInfo.InvariantCulture)), Users_Digits), Users_Format)
             Else
                 Maden.Text = TWarehouses14(15) & " : 0"
                 Daen.Text = TWarehouses14(16) & " : 0"
@@ -342,11 +342,10 @@ Public Class FrmBAA52
     End Sub
 
     ''' <summary>
-    ''' Fires on selection change, not on check. List2 has no handler, so its changes apply at the
-    ''' next refresh.
+    ''' ItemCheck fires before the new state is stored, so the refresh is queued to run after it.
     ''' </summary>
-    Private Sub List1_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP = True Then Call Flex_Ref()
+    Private Sub List1_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP = True Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
 
     Private Sub SGroup_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SGroup.SelectedIndexChanged, Mensure.SelectedIndexChanged, SalesMan.SelectedIndexChanged, TPayE.SelectedIndexChanged, SStock.SelectedIndexChanged, SColor.SelectedIndexChanged
@@ -374,6 +373,7 @@ Public Class FrmBAA52
             If i = 1 Or i = 6 Then
                 SCode.Text = Frm.DG.Item(2, Frm.DG.CurrentRow.Index).Value
             End If
+            Frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -390,6 +390,7 @@ Public Class FrmBAA52
             If i = 1 Or i = 6 Then
                 CCode.Text = Frm.DG.Item(2, Frm.DG.CurrentRow.Index).Value
             End If
+            Frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -406,6 +407,7 @@ Public Class FrmBAA52
             If i = 1 Or i = 6 Then
                 F_Code.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
             End If
+            Frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -423,6 +425,7 @@ Public Class FrmBAA52
             If i = 1 Or i = 6 Then
                 T_Code.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
             End If
+            Frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If
@@ -439,6 +442,7 @@ Public Class FrmBAA52
             If i = 1 Or i = 6 Then
                 BName.Text = Frm.DG.Item(2, Frm.DG.CurrentRow.Index).Value
             End If
+            Frm.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Call Flex_Ref()
         End If

@@ -88,10 +88,10 @@ Public Class FrmBAE73
         ElseIf Not Users_Check(17) Then
             S1 &= Filter_Parts(7)
         End If
-        If CheckBox1.Checked And DatabaseType <> 1 Then S1 &= " And [Send] = 'True'"
-        If CheckBox1.Checked And DatabaseType = 1 Then S1 &= " And [Send] = True"
-        If CheckBox2.Checked And DatabaseType <> 1 Then S1 &= " And [Send] = 'False'"
-        If CheckBox2.Checked And DatabaseType = 1 Then S1 &= " And [Send] = False"
+        If CheckBox1.Checked And Not CheckBox2.Checked And DatabaseType <> 1 Then S1 &= " And [Send] = 'True'"
+        If CheckBox1.Checked And Not CheckBox2.Checked And DatabaseType = 1 Then S1 &= " And [Send] = True"
+        If CheckBox2.Checked And Not CheckBox1.Checked And DatabaseType <> 1 Then S1 &= " And [Send] = 'False'"
+        If CheckBox2.Checked And Not CheckBox1.Checked And DatabaseType = 1 Then S1 &= " And [Send] = False"
         If Not Is_SP Then S1 &= " And [Number] = 0"
         ' This runs last so that it sees the whole clause.
         If DatabaseType <> 1 Then S1 = Replace_Sql(S1)
@@ -298,13 +298,14 @@ Public Class FrmBAE73
         Printer.PrinterSettings.PrinterName = POS_Printer.PrinterName1
         ' With no receipt printer set, the user picks one. Cancelling prints nothing.
         If Printer.PrinterSettings.PrinterName = "" Then
-            Dim List As New FrmPriceE
-            List.Tag = 1
-            If List.ShowDialog(Me) = DialogResult.OK Then
-                Printer.PrinterSettings.PrinterName = List.List1.Text
-            Else
-                Exit Sub
-            End If
+            Using List As New FrmPriceE
+                List.Tag = 1
+                If List.ShowDialog(Me) = DialogResult.OK Then
+                    Printer.PrinterSettings.PrinterName = List.List1.Text
+                Else
+                    Exit Sub
+                End If
+            End Using
         End If
         ' The handler is attached only for this synchronous print and removed right after it.
         AddHandler Printer.PrintPage, AddressOf Report_PrintPage_Handler_SubTotal
@@ -343,13 +344,14 @@ Public Class FrmBAE73
         TempDG = DG
         Printer.PrinterSettings.PrinterName = POS_Printer.PrinterName1
         If Printer.PrinterSettings.PrinterName = "" Then
-            Dim List As New FrmPriceE
-            List.Tag = 1
-            If List.ShowDialog(Me) = DialogResult.OK Then
-                Printer.PrinterSettings.PrinterName = List.List1.Text
-            Else
-                Exit Sub
-            End If
+            Using List As New FrmPriceE
+                List.Tag = 1
+                If List.ShowDialog(Me) = DialogResult.OK Then
+                    Printer.PrinterSettings.PrinterName = List.List1.Text
+                Else
+                    Exit Sub
+                End If
+            End Using
         End If
         AddHandler Printer.PrintPage, AddressOf Report_PrintPage_Handler3
         Printer.Print()

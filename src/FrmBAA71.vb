@@ -114,16 +114,16 @@ Public Class FrmBAA71
         ElseIf Users_Check(17) = False Then
             S1 = S1 & Filter_Parts(7)
         End If
-        ' CheckBox1 keeps sent rows and CheckBox2 keeps unsent rows. Ticking both adds both
-        ' conditions, so no row can match.
-        If CheckBox1.Checked = True And DatabaseType <> 1 Then
+        ' CheckBox1 keeps sent rows and CheckBox2 keeps unsent rows.
+        ' Ticking both adds no condition, so every row is kept.
+        If CheckBox1.Checked = True And CheckBox2.Checked = False And DatabaseType <> 1 Then
             S1 = S1 & " And [Send] = 'True'"
-        ElseIf CheckBox1.Checked = True And DatabaseType = 1 Then
+        ElseIf CheckBox1.Checked = True And CheckBox2.Checked = False And DatabaseType = 1 Then
             S1 = S1 & " And [Send] = True"
         End If
-        If CheckBox2.Checked = True And DatabaseType <> 1 Then
+        If CheckBox2.Checked = True And CheckBox1.Checked = False And DatabaseType <> 1 Then
             S1 = S1 & " And [Send] = 'False'"
-        ElseIf CheckBox2.Checked = True And DatabaseType = 1 Then
+        ElseIf CheckBox2.Checked = True And CheckBox1.Checked = False And DatabaseType = 1 Then
             S1 = S1 & " And [Send] = False"
         End If
         If Is_SP = False Then S1 = S1 & " And [Number] = 0"

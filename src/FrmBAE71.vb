@@ -156,10 +156,10 @@ Public Class FrmBAE71
         End If
 
         '-----------------------------------------
-        If CheckBox1.Checked = True And DatabaseType <> 1 Then S1 &= " And [Send] = 'True'"
-        If CheckBox1.Checked = True And DatabaseType = 1 Then S1 &= " And [Send] = True"
-        If CheckBox2.Checked = True And DatabaseType <> 1 Then S1 &= " And [Send] = 'False'"
-        If CheckBox2.Checked = True And DatabaseType = 1 Then S1 &= " And [Send] = False"
+        If CheckBox1.Checked = True And CheckBox2.Checked = False And DatabaseType <> 1 Then S1 &= " And [Send] = 'True'"
+        If CheckBox1.Checked = True And CheckBox2.Checked = False And DatabaseType = 1 Then S1 &= " And [Send] = True"
+        If CheckBox2.Checked = True And CheckBox1.Checked = False And DatabaseType <> 1 Then S1 &= " And [Send] = 'False'"
+        If CheckBox2.Checked = True And CheckBox1.Checked = False And DatabaseType = 1 Then S1 &= " And [Send] = False"
         If Not Is_SP Then S1 &= " And [Number] = 0"
         If DatabaseType <> 1 Then S1 = Replace_Sql(S1)
     End Sub

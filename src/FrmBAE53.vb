@@ -327,6 +327,7 @@ Public Class FrmBAE53
                 M.Show(Me)
             Else
                 M.ShowDialog(Me)
+                M.Dispose()
             End If
         End If
         ' The lookup table is emptied so the next lookup does not read this row.
@@ -379,8 +380,8 @@ Public Class FrmBAE53
         End If
     End Sub
 
-    Private Sub List1_SelectedValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles List1.SelectedValueChanged
-        If Is_SP Then Flex_Ref()
+    Private Sub List1_SelectedValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles List1.ItemCheck, List2.ItemCheck
+        If Is_SP Then BeginInvoke(New MethodInvoker(AddressOf Flex_Ref))
     End Sub
 
     Private Sub SGroup_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SGroup.SelectedIndexChanged, SStock.SelectedIndexChanged, TPayE.SelectedIndexChanged, Mensure.SelectedIndexChanged, SColor.SelectedIndexChanged, SalesMan.SelectedIndexChanged
@@ -407,6 +408,7 @@ Public Class FrmBAE53
             If i = 1 Or i = 6 Then
                 SCode.Text = Fr.DG(2, Fr.DG.CurrentRow.Index).Value
             End If
+            Fr.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -421,6 +423,7 @@ Public Class FrmBAE53
             If i = 1 Or i = 6 Then
                 CCode.Text = Fr.DG(2, Fr.DG.CurrentRow.Index).Value
             End If
+            Fr.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -435,6 +438,7 @@ Public Class FrmBAE53
             If i = 1 Or i = 6 Then
                 F_Code.Text = Fr.DG(1, Fr.DG.CurrentRow.Index).Value
             End If
+            Fr.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -449,6 +453,7 @@ Public Class FrmBAE53
             If i = 1 Or i = 6 Then
                 T_Code.Text = Fr.DG(1, Fr.DG.CurrentRow.Index).Value
             End If
+            Fr.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -463,6 +468,7 @@ Public Class FrmBAE53
             If i = 1 Or i = 6 Then
                 BName.Text = Fr.DG(2, Fr.DG.CurrentRow.Index).Value
             End If
+            Fr.Dispose()
         ElseIf e.KeyCode = Keys.Enter Then
             Flex_Ref()
         End If
@@ -481,6 +487,7 @@ Public Class FrmBAE53
                     M.Show(Me)
                 Else
                     M.ShowDialog(Me)
+                    M.Dispose()
                 End If
             End If
             DS.Tables("ACC_B").Clear()

@@ -137,6 +137,36 @@ Public Class PosReportJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB72 with both send boxes ticked (sent and not sent): every shift row is kept, so the sale's group row
+    ' and its totals still show.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ShiftsWithBothSendBoxesTickedShowTheSale(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Sale()
+        Dim grid As New List(Of String), done = False
+        DialogActions("FrmBA" & Lang() & "72") = Sub(f)
+                                                     Try
+                                                         Ctl(f, "CheckBox1").Checked = True
+                                                         Ctl(f, "CheckBox2").Checked = True
+                                                         Dim g As DataGridView = Ctl(f, "DG")
+                                                         For Each r As DataGridViewRow In g.Rows
+                                                             grid.Add(String.Join("|", r.Cells.Cast(Of DataGridViewCell).Where(Function(c) c.OwningColumn.Visible).Select(Function(c) CStr(c.FormattedValue & ""))))
+                                                         Next
+                                                     Finally
+                                                         done = True
+                                                         f.Close()
+                                                     End Try
+                                                 End Sub
+        Click(Main.MenuB72)
+        WaitFor(Function() done)
+        CloseScreens()
+        Assert.True(String.Join(vbLf, grid) = "T12 Drinks|2|27.60", String.Join(vbLf, grid) & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuB71's "close the shift" (CmdClose) of the POS type chosen in the report: the shift's cash (27.6, offered
     ' in OptionsA/OptionsE) counted into the main box 9125 → a voucher of 27.6 to the main box's debit from the
     ' till 9121 (the type's cash box), a voucher of its own.

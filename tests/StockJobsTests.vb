@@ -225,6 +225,36 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB54 with the sale's invoice type (H8S, H8SE in English) unticked in the first list: the grid is read
+    ' again at once, and the sale is gone from it.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SalesInvoicesDropAnUntickedType(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim before = -1, after = -1
+        DialogActions("FrmBA" & Lang() & "54") =
+            Sub(f)
+                Try
+                    Dim g As DataGridView = Ctl(f, "DG")
+                    Dim sales = Function() g.Rows.Cast(Of DataGridViewRow).Count(Function(r) CStr(r.Cells("Code").Value & "") = "981")
+                    before = sales()
+                    Dim types As CheckedListBox = Ctl(f, "List1")
+                    types.SetItemChecked(types.Items.IndexOf("H8S" & If(language = 0, "", "E")), False)
+                    Application.DoEvents()
+                    after = sales()
+                Finally
+                    f.Close()
+                End Try
+            End Sub
+        Click(Main.MenuB54)
+        CloseScreens()
+        Assert.True(before >= 1 AndAlso after = 0, before & " -> " & after & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuB53 (FrmBAA53/FrmBAE53), the sales by cost centre: the centre 98C sold 4 worth 20, profit 8.
     <Theory>
     <InlineData(0)>

@@ -255,6 +255,49 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB61 (FrmBAA61/FrmBAE61), the sales by salesman, with the sale made by the centre H8 centre as its
+    ' salesman (given a kind, as salesmen have) and the list filtered (FrmFilterA/E) on that salesman: the sale's row (4 out) is still listed.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SalesBySalesmanFilteredOnTheSalesmanShowTheSale(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Rows(CompanyPath, "UPDATE [Stock_F] SET [SalesMan] = 'H8 centre' WHERE [CCode] = '98C'")
+        Rows(CompanyPath, "UPDATE [ACC_B] SET [KindR] = 'H8' WHERE [Code] = '98C'")
+        Dim before = -1, shown As New List(Of String)
+        DialogActions("FrmBA" & Lang() & "61") =
+            Sub(f)
+                Try
+                    Dim g As DataGridView = Ctl(f, "DG")
+                    before = g.RowCount
+                    DialogActions("FrmFilter" & Lang()) = Sub(x)
+                                                              Dim fields = CType(Ctl(x, "Field_List"), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)).ToList()
+                                                              Dim l As CheckedListBox = Ctl(x, "List1")
+                                                              l.SetItemChecked(fields.IndexOf("SalesMan"), True)
+                                                              l.SelectedIndex = fields.IndexOf("SalesMan")
+                                                              Ctl(x, "ComboBox1").SelectedIndex = 0
+                                                              Ctl(x, "Text1").Text = "H8 centre"
+                                                              Ctl(x, "OK_Button").PerformClick()
+                                                          End Sub
+                    Ctl(f, "P02").PerformClick()
+                    shown.AddRange(g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("SalesMan").Value & "") & "|" & Val(CStr(r.Cells("SQtyOut").Value & ""))))
+                Finally
+                    f.Close()
+                End Try
+            End Sub
+        Try
+            Click(Main.MenuB61)
+            CloseScreens()
+        Finally
+            Rows(CompanyPath, "UPDATE [Stock_F] SET [SalesMan] = '' WHERE [CCode] = '98C'")
+            Rows(CompanyPath, "UPDATE [ACC_B] SET [KindR] = '' WHERE [Code] = '98C'")
+        End Try
+        Assert.True(before >= 1 AndAlso String.Join(";", shown) = "H8 centre|4", before & ": " & String.Join(";", shown) & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuB53 (FrmBAA53/FrmBAE53), the sales by cost centre: the centre 98C sold 4 worth 20, profit 8.
     <Theory>
     <InlineData(0)>

@@ -118,6 +118,46 @@ Public Class AccountJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuA11 with its first detail option off and the second on (FrmAA?11 Check02/Check03 → FrmAN?11, a grid
+    ' without the invoice-flag column): Enter on the row of the 100 from 982 → the voucher card FrmQN?2 opens on
+    ' that voucher (cash 981, line 982).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub StatementRowOpensItsVoucher(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Movements()
+        Dim opened = ""
+        DialogActions("FrmAA" & Lang() & "11") = Sub(f)
+                                                     Ctl(f, "SCode").Text = "981"
+                                                     Ctl(f, "Check02").Checked = False
+                                                     Ctl(f, "Check03").Checked = True
+                                                     DialogActions("FrmAN" & Lang() & "11") =
+                                                         Sub(r)
+                                                             Try
+                                                                 DialogActions("FrmQN" & Lang() & "2") = Sub(q)
+                                                                                                             opened = Ctl(q, "CodeD").Text & "|" & CStr(CType(Ctl(q, "DG"), DataGridView).Rows(0).Cells(2).Value & "")
+                                                                                                             q.Close()
+                                                                                                         End Sub
+                                                                 Dim g As DataGridView = Ctl(r, "DG")
+                                                                 Dim row = g.Rows.Cast(Of DataGridViewRow).First(Function(x) Val(x.Cells("Maden").Value & "") = 100)
+                                                                 g.CurrentCell = row.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                                                 Key(g, Keys.Enter)
+                                                                 WaitFor(Function() opened <> "", 5)
+                                                             Finally
+                                                                 r.Close()
+                                                             End Try
+                                                         End Sub
+                                                     Ctl(f, "CmdOk").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        Click(Main.MenuA11)
+        CloseScreens()
+        Assert.True(opened = "981|982", "opened '" & opened & "'; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuA21 trial balance, MenuA22 by months, MenuA23 by periods (FrmAA?2n → FrmAN?2n), over the accounts 98…989:
     ' the cash 981 debited 180, the sales 982 credited 100, the rent 983 30, the customer 985 50, their group 98 both.
     <Theory>
@@ -646,5 +686,95 @@ Public Class AccountJobsTests
         CloseScreens()
         Dim left = String.Join(",", Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] LIKE @p0 ORDER BY [Code]", grp & "%").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
         Assert.True(left = grp & "," & grp & "2", left & "; " & Report())
+    End Sub
+
+    ' MenuA01 (FrmAA?01 → the main account's row → P04 → FrmAN?01): a main account with a sub account, its code
+    ' changed and saved → the sub account's parent code (CodeR) is the new code.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub RenamedMainAccountKeepsItsSubAccounts(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim top = "977" & language, renamed = "976" & language, part = "977" & language & "1"
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", renamed)
+        NewAccount(top, "H8 main " & language)
+        NewAccount(part, "H8 part " & language, top)
+        Dim id = Rows(CompanyPath, "SELECT [UUID] FROM [ACC_A] WHERE [Code] = @p0", top).Rows(0)(0).ToString()
+        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                     DialogActions("FrmAN" & Lang() & "01") = Sub(c)
+                                                                                                  Ctl(c, "SCode").Text = renamed
+                                                                                                  Ctl(c, "CmdSave").PerformClick()
+                                                                                                  Ctl(c, "CmdExit").PerformClick()
+                                                                                                  If c.Visible Then c.Close()
+                                                                                              End Sub
+                                                     Try
+                                                         Ctl(f, "SCode").Text = top
+                                                         Key(Ctl(f, "SCode"), Keys.Enter)
+                                                         Dim g As DataGridView = Ctl(f, "DG")
+                                                         Dim r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(0).Value & "") = id)
+                                                         g.CurrentCell = r.Cells.Cast(Of DataGridViewCell).First(Function(x) x.Visible)
+                                                         Ctl(f, "P04").PerformClick()
+                                                     Finally
+                                                         f.Close()
+                                                     End Try
+                                                 End Sub
+        Click(Main.MenuA01)
+        CloseScreens()
+        Assert.True(Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] WHERE [Code] = @p0", renamed).Rows.Count = 1, "not renamed; " & Report())
+        Dim parent = Rows(CompanyPath, "SELECT [CodeR] FROM [ACC_A] WHERE [Code] = @p0", part).Rows(0)(0).ToString()
+        Assert.True(parent = renamed, "the sub account's parent is '" & parent & "'; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuA03 (FrmAA?03 → a supplier's row → P04 → FrmAN?03): its name edited and First pressed instead of Save
+    ' → the save prompt (answered Yes) saves the edit before the first card is shown.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SupplierCardLeftByFirstIsSaved(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewAccount("98", "H8 funds")
+        Dim code = "9837" & language, name = "H8 supplier " & code
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        ' (the user's option to be asked before leaving an edited card, as New asks)
+        Dim ask = ACCOUNT.MdlConnection.Users_Check(0)
+        ACCOUNT.MdlConnection.Users_Check(0) = True
+        DialogActions("FrmAA" & Lang() & "03") =
+            Sub(f)
+                Try
+                    DialogActions("FrmAN" & Lang() & "03") = Sub(x)
+                                                                 Ctl(x, "CodeR").Text = "98" : Ctl(x, "SCode").Text = code : Ctl(x, "SName").Text = name
+                                                                 Ctl(x, "SMoney").SelectedIndex = 0
+                                                                 Ctl(x, "CmdSave").PerformClick()
+                                                                 Ctl(x, "CmdExit").PerformClick()
+                                                                 If x.Visible Then x.Close()
+                                                             End Sub
+                    Ctl(f, "P05").PerformClick()
+                    Dim id = Rows(CompanyPath, "SELECT [UUID] FROM [ACC_A] WHERE [Code] = @p0", code).Rows(0)(0).ToString()
+                    DialogActions("FrmAN" & Lang() & "03") = Sub(x)
+                                                                 Ctl(x, "SName").Text = name & " edited"
+                                                                 Ctl(x, "MoveFirst").PerformClick()
+                                                                 Ctl(x, "CmdExit").PerformClick()
+                                                                 If x.Visible Then x.Close()
+                                                             End Sub
+                    Dim g As DataGridView = Ctl(f, "DG")
+                    g.CurrentCell = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value & "") = id).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                    Ctl(f, "P04").PerformClick()
+                Finally
+                    f.Close()
+                End Try
+            End Sub
+        Try
+            Click(Main.MenuA03)
+            CloseScreens()
+        Finally
+            ACCOUNT.MdlConnection.Users_Check(0) = ask
+        End Try
+        Dim saved = Rows(CompanyPath, "SELECT [Name] FROM [ACC_A] WHERE [Code] = @p0", code)
+        Assert.True(saved.Rows.Count = 1, "no supplier " & code & "; " & Report())
+        Assert.True(saved.Rows(0)(0).ToString() = name & " edited", "the edit left by First is lost: '" & saved.Rows(0)(0).ToString() & "'; " & Report())
+        Assert.Empty(Errors)
     End Sub
 End Class

@@ -320,7 +320,7 @@ Partial Public Class FrmBNA3
                         ' Ok receives the InStr position as a Boolean. This overwrites the flag
                         ' that S_Save reports through.
                         Ok = InStr(.Rows(I).Cells(c).FormattedValue, SFind)
-                        If Ok Then .Rows(I).Cells(c).Selected = True : .Focus() : Exit Sub
+                        If Ok Then .CurrentCell = .Rows(I).Cells(c) : .Rows(I).Cells(c).Selected = True : .Focus() : Exit Sub
                     End If
                 Next
                 XX = 0

@@ -328,7 +328,7 @@ Partial Public Class FrmBNE3
                     If DG1.Columns(j).Visible = False Then Continue For
                     Ok = InStr(DG1.Rows(i).Cells(j).FormattedValue, SFind)
                     If Ok Then
-                        DG1.Rows(i).Cells(j).Selected = True : DG1.Focus() : Exit Sub
+                        DG1.CurrentCell = DG1.Rows(i).Cells(j) : DG1.Rows(i).Cells(j).Selected = True : DG1.Focus() : Exit Sub
                     End If
                 Next
                 jJ = 0 : Application.DoEvents()

@@ -49,7 +49,7 @@ Partial Public Class FrmBNA3
             ' Imported rows go below the current row and keep their spreadsheet order.
             If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
 
-            For IR = 0 To XLSF.DG.RowCount
+            For IR = 0 To XLSF.DG.RowCount - 1
                 ' For an empty grid the first row is inserted at 0 and i stays 0, so the next rows
                 ' go to 1, 2, and so on.
                 If DG1.RowCount = 0 Then

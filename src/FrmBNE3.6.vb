@@ -42,7 +42,7 @@ Partial Public Class FrmBNE3
             Else
                 i = DG1.CurrentRow.Index
             End If
-            For l = 0 To FrmExcelE.DG.RowCount
+            For l = 0 To FrmExcelE.DG.RowCount - 1
                 If DG1.RowCount = 0 Then
                     DG1.Rows.Insert(0)
                 Else

@@ -293,7 +293,7 @@ Partial Public Class FrmENE4
                 End If
 
                 ' Imported rows are inserted one after another below the current row.
-                For k As Integer = 0 To FExcel.DG.RowCount
+                For k As Integer = 0 To FExcel.DG.RowCount - 1
                     If .RowCount = 0 Then
                         .Rows.Insert(0)
                     Else

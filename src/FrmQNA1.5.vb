@@ -254,7 +254,7 @@ Next_J1:
             End If
             ' Imported rows are inserted one after another below the current row, or from row 0
             ' when the grid is empty.
-            For Ro = 0 To objExcel.DG.RowCount
+            For Ro = 0 To objExcel.DG.RowCount - 1
                 If DG.RowCount = 0 Then
                     Call DG.Rows.Insert(0)
                 Else

@@ -16,7 +16,7 @@ Partial Public Class FrmQNA2
             ' Imported rows go below the current row and keep their Excel order. An empty grid
             ' starts at row 0.
             If DG.RowCount = 0 Then i = 0 Else i = DG.CurrentRow.Index
-            For k As Integer = 0 To FrmExcelA.DG.RowCount
+            For k As Integer = 0 To FrmExcelA.DG.RowCount - 1
                 If DG.RowCount = 0 Then
                     DG.Rows.Insert(0)
                 Else

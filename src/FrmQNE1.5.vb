@@ -218,7 +218,7 @@ Partial Public Class FrmQNE1
         Me.Cursor = Windows.Forms.Cursors.WaitCursor
         ' Imported rows are inserted below the current row, in their original order.
         If DG.RowCount = 0 Then i = 0 Else i = DG.CurrentRow.Index
-        For x As Integer = 0 To MyForm.DG.RowCount
+        For x As Integer = 0 To MyForm.DG.RowCount - 1
             If DG.RowCount = 0 Then Call DG.Rows.Insert(0) Else i += 1 : Call DG.Rows.Insert(i)
             j = 0
             ' Imported columns are taken left to right and written into the visible grid columns

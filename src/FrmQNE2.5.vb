@@ -7,7 +7,7 @@ Partial Public Class FrmQNE2
         If F.ShowDialog(Me) = DialogResult.Yes Then
             Cursor = Cursors.WaitCursor
             If DG.RowCount = 0 Then i = 0 Else i = DG.CurrentRow.Index
-            For I1 = 0 To F.DG.RowCount
+            For I1 = 0 To F.DG.RowCount - 1
                 ' The first row goes at 0 in an empty grid; later rows go one below the previous,
                 ' so imported lines keep their order below the current row.
                 If DG.RowCount = 0 Then DG.Rows.Insert(0) Else i += 1 : DG.Rows.Insert(i)

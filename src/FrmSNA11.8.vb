@@ -309,7 +309,7 @@ Partial Public Class FrmSNA11
         If Rt.ShowDialog(Me) = Windows.Forms.DialogResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
             If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
-            For r As Integer = 0 To Rt.DG.RowCount
+            For r As Integer = 0 To Rt.DG.RowCount - 1
                 If DG1.RowCount = 0 Then
                     DG1.Rows.Insert(0)
                 Else

@@ -225,7 +225,7 @@ Partial Public Class FrmSNA12
             If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
             ' Values are copied in on-screen column order (DisplayIndex) into visible columns
             ' only. j counts the source columns.
-            For k As Integer = 0 To FrmExcel.DG.RowCount
+            For k As Integer = 0 To FrmExcel.DG.RowCount - 1
                 ' New rows go below the current row, and each row after that goes below the one
                 ' before it.
                 If DG1.RowCount = 0 Then DG1.Rows.Insert(0) Else i += 1 : DG1.Rows.Insert(i)

@@ -99,7 +99,7 @@ Partial Public Class FrmSNA13
             Cursor = Cursors.WaitCursor
 
             i = If(DG1.RowCount = 0, 0, DG1.CurrentRow.Index)
-            For II As Integer = 0 To MyF.DG.RowCount
+            For II As Integer = 0 To MyF.DG.RowCount - 1
 
                 If DG1.RowCount = 0 Then
                     DG1.Rows.Insert(0)

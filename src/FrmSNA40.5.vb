@@ -136,7 +136,7 @@ Partial Public Class FrmSNA40
         Me.Cursor = Cursors.WaitCursor
         ' Imported rows go in below the current row, in the order they arrive.
         If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
-        For X As Integer = 0 To Fr.DG.RowCount
+        For X As Integer = 0 To Fr.DG.RowCount - 1
             If DG1.RowCount = 0 Then DG1.Rows.Insert(0) Else i += 1 : DG1.Rows.Insert(i)
             j = 0
             ' Source columns map in display order onto visible grid columns only; j is the source

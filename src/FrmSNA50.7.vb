@@ -291,7 +291,7 @@ Partial Public Class FrmSNA50
             End If
             ' Imported cells are placed by the on-screen order of the visible columns, not by
             ' column index.
-            For R As Integer = 0 To Frm.DG.RowCount
+            For R As Integer = 0 To Frm.DG.RowCount - 1
                 If DG1.RowCount = 0 Then
                     DG1.Rows.Insert(0)
                 Else

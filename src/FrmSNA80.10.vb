@@ -37,7 +37,7 @@ Partial Public Class FrmSNA80
 
             If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
 
-            For v As Integer = 0 To XFrm.DG.RowCount
+            For v As Integer = 0 To XFrm.DG.RowCount - 1
 
                 If DG1.RowCount = 0 Then DG1.Rows.Insert(0) Else i += 1 : DG1.Rows.Insert(i)
 

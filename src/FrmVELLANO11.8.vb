@@ -237,7 +237,7 @@ Partial Public Class FrmVELLANO11
         If Frm.ShowDialog(Me) = Windows.Forms.DialogResult.Yes Then
             Cursor = Cursors.WaitCursor
             If DG1.RowCount = 0 Then I = 0 Else I = DG1.CurrentRow.Index
-            For Z As Integer = 0 To Frm.DG.RowCount
+            For Z As Integer = 0 To Frm.DG.RowCount - 1
                 If DG1.RowCount = 0 Then DG1.Rows.Insert(0) Else I += 1 : DG1.Rows.Insert(I)
                 J = 0
                 For H As Integer = 0 To DG1.ColumnCount - 1

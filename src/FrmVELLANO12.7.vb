@@ -261,7 +261,7 @@ Partial Public Class FrmVELLANO12
         If FrmE.ShowDialog(Me) = DialogResult.Yes Then
             Cursor = Cursors.WaitCursor
             If DG1.RowCount = 0 Then I = 0 Else I = DG1.CurrentRow.Index
-            For y As Integer = 0 To FrmE.DG.RowCount
+            For y As Integer = 0 To FrmE.DG.RowCount - 1
                 If DG1.RowCount = 0 Then DG1.Rows.Insert(0) Else I += 1 : DG1.Rows.Insert(I)
                 J = 0
                 For col As Integer = 0 To DG1.ColumnCount - 1

@@ -90,7 +90,7 @@ Partial Public Class FrmANE4
     End Sub
 
     Private Sub DG_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DG.KeyDown
-        On Error Resume Next
+        On Error GoTo ErrHandler
         If e.KeyCode = Keys.Enter And Me.DG.RowCount > 0 Then
             ' This stops the grid from moving to the next row before the row is read.
             e.SuppressKeyPress = True
@@ -116,6 +116,9 @@ Partial Public Class FrmANE4
                 Call Flex_Ref()
             End If
         End If
+        Exit Sub
+ErrHandler:
+        MsgBox(Err.Description)
     End Sub
 
     Private Sub DG_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting

@@ -156,9 +156,9 @@ Partial Public Class FrmBN3
                             Exit While
                         End If
                     End While
-                    ' When the scan ends at the last column, visible or not, the caret goes on to
-                    ' column 0 of the next row.
-                    If i = DG1.ColumnCount - 1 Then
+                    ' When no later column is visible, the caret goes on to column 0 of the next
+                    ' row.
+                    If i = DG1.ColumnCount - 1 AndAlso DG1.Columns.Item(i).Visible = False Then
                         ' Stock and group from the line just left are carried into the next row,
                         ' but only where those cells are blank. A run of lines for the same stock
                         ' and group then needs them typed once.
@@ -222,6 +222,7 @@ Partial Public Class FrmBN3
     ''' Every typed character starts overlay editing of the current cell.
     ''' </summary>
     Private Sub DG1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG1.KeyPress
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(1, e.KeyChar, DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex) '0=Cell  1=ComboBox
     End Sub
     Private Sub DG1_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG1.CellFormatting

@@ -197,7 +197,7 @@ Public Class FrmBMA2
                         ACombo1.Text = ""
                         ' Replays the key that opened the editor so the first typed character
                         ' reaches the editor.
-                        SendKeys.Send("{" & KeyCode & "}")
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -208,7 +208,7 @@ Public Class FrmBMA2
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send("{" & KeyCode & "}")
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

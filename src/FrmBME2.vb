@@ -180,7 +180,7 @@ Public Class FrmBME2
                         ACombo1.Text = ""
                         ' The key that opened the editor is sent again so the first typed
                         ' character lands in the combo box.
-                        SendKeys.Send("{" & KeyCode & "}")
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -191,7 +191,7 @@ Public Class FrmBME2
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send("{" & KeyCode & "}")
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

@@ -162,16 +162,16 @@ Public Class FrmBME3
                     Read_Stock(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send("{" & KeyCode & "}")
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 1 Then
                     Read_Type(ACombo1, tCode)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send("{" & KeyCode & "}")
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send("{" & KeyCode & "}")
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -353,22 +353,22 @@ Partial Public Class FrmBN3
                 Else
                     If Col = 0 Then
                         Read_Stock(ACombo1) : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Read_SGroup(ACombo1) : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 5 Then
                         Read_Serial(ACombo1, DG1(2, Row).Value) : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 Then
                         Read_Text(ACombo1, "Stock_B", "Mensure") : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_Text(ACombo1, "Stock_B", "Color") : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Read_Type(ACombo1, DG1(2, Row).Value) : Activation_Item(1, 1)
-                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode))
+                        ACombo1.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 13 Or Col = 14 Then
                         ' In the date columns the typed key is not replayed, so only the picker
@@ -381,7 +381,7 @@ Partial Public Class FrmBN3
                         End If
 
                     Else
-                        Activation_Item(1, 2) : Text1.Text = "" : System.Windows.Forms.SendKeys.Send(SendKeyText(KeyCode)) : System.Windows.Forms.SendKeys.Send("{End}")
+                        Activation_Item(1, 2) : Text1.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode)) : System.Windows.Forms.SendKeys.Send("{End}")
                     End If
                 End If
             End If
@@ -529,10 +529,5 @@ Partial Public Class FrmBN3
         Ref(1) : Ref(2) : SumNumbers(1, False) : SumNumbers(2, False)
 
     End Sub
-
-    Private Function SendKeyText(ByVal C As Char) As String
-        If "+^%~(){}[]".IndexOf(C) >= 0 Then Return "{" & C & "}"
-        Return C
-    End Function
 
 End Class

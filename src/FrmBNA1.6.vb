@@ -226,11 +226,6 @@ Partial Public Class FrmBNA1
         End If
     End Sub
 
-    Private Function Key_Text(K As Char) As String
-        If "+^%~(){}[]".IndexOf(K) >= 0 Then Return "{" & K & "}"
-        Return K.ToString
-    End Function
-
     Private Function Has_Next_Item(i As Integer) As Boolean
         For j As Integer = i + 1 To DS.Tables("StockAB").Rows.Count - 1
             If DS.Tables("StockAB").Rows(j).Item("Gather").ToString = False Then Return True

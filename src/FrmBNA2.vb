@@ -525,7 +525,7 @@ Public Class FrmBNA2
             ' character typed is not lost.
             Activation_Item()
             Text1.Text = ""
-            SendKeys.Send(KeyCode)
+            SendKeys.Send(Key_Text(KeyCode))
             SendKeys.Send("{End}")
         End If
 

@@ -155,6 +155,7 @@ Partial Public Class FrmBNA3
                 SumNumbers(2, False)
                 SomethingChanged()
             End If
+            F.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -223,6 +224,7 @@ Partial Public Class FrmBNA3
                 Next
                 SomethingChanged()
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -299,18 +301,18 @@ Partial Public Class FrmBNA3
                         Read_Stock(ACombo1)
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 1 Then
                         Read_SGroup(ACombo1)
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
 
                     ElseIf Col = 4 And Asc(KeyCode) <> 22 Then
@@ -324,26 +326,26 @@ Partial Public Class FrmBNA3
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 6 And Users_Check(35) = True Then
                         Read_Text(ACombo1, "Stock_G", "Color")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 7 And Users_Check(11) = True _
                         And Users_Check(35) = True Then
                         Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 9 Then
                         Read_Type(ACombo1, DG1.Item(2, Row).Value)
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 13 Or Col = 14 Then
                         Activation_Item(1, 3)
@@ -356,7 +358,7 @@ Partial Public Class FrmBNA3
                     Else
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
 
@@ -393,19 +395,19 @@ Partial Public Class FrmBNA3
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo2)
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
 
                     Else
                         Activation_Item(2, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
 
                     End If

@@ -169,10 +169,6 @@ Partial Public Class FrmBNE1
             End If
         End If
     End Sub
-    Private Function Key_Text(K As Char) As String
-        If "+^%~(){}[]".IndexOf(K) >= 0 Then Return "{" & K & "}"
-        Return K.ToString
-    End Function
     Private Function Has_Next_Item(k As Integer) As Boolean
         For j As Integer = k + 1 To DS.Tables("StockAB").Rows.Count - 1
             If DS.Tables("StockAB").Rows(j)("Gather").ToString() = False Then Return True

@@ -539,7 +539,7 @@ Public Class FrmBNE2
             Else
                 Activation_Item()
                 Text1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
                 SendKeys.Send("{End}")
             End If
         End If

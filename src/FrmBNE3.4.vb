@@ -147,6 +147,7 @@ Partial Public Class FrmBNE3
                 Call SumNumbers(2, False)
                 SomethingChanged()
             End If
+            tFrmDL.Dispose()
         End If
     End Sub
 
@@ -208,6 +209,7 @@ Partial Public Class FrmBNE3
                 Next item
                 SomethingChanged()
             End If
+            tFrmDL.Dispose()
         End If
     End Sub
 
@@ -264,16 +266,16 @@ Partial Public Class FrmBNE3
                         Read_Stock(ACombo1)
                         Activation_Item(Index, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Read_SGroup(ACombo1)
                         Activation_Item(Index, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then ' ^V
                         Activation_Item(Index, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     ElseIf Col = 4 And Asc(KeyCode) <> 22 Then ' ^V
                         Activation_Item(Index, 2)
@@ -283,29 +285,29 @@ Partial Public Class FrmBNE3
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(Index, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 And Users_Check(35) Then
                         Read_Text(ACombo1, "Stock_G", "Color")
                         Activation_Item(Index, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 And Users_Check(11) And Users_Check(35) Then
                         Read_Special(ACombo1, DG1(2, Row).Value, "Serial")
                         Activation_Item(Index, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Read_Type(ACombo1, DG1(2, Row).Value)
                         Activation_Item(Index, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 13 Or Col = 14 Then
                         Activation_Item(Index, 3)
                         If DG1(Col, Row).Value = "" Then TDate1.Value = SDate.Value Else TDate1.Value = CDate(DG1(Col, Row).Value)
                     Else
                         Activation_Item(Index, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -334,16 +336,16 @@ Partial Public Class FrmBNE3
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(Index, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo2)
                         Activation_Item(Index, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(Index, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

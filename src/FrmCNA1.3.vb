@@ -16,7 +16,7 @@ Partial Public Class FrmCNA1
             Else
                 Activation_Item(Index, 2)
                 TXT.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
                 SendKeys.Send("{End}")
             End If
         End If

@@ -17,7 +17,7 @@ Partial Public Class FrmCNE1
                 TextBox.Text = Dg.Item(Col, Row).Value : SendKeys.Send("{End}")
             Else
                 Call Activation_Item(Index, 2)
-                TextBox.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                TextBox.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
             End If
         End If
     End Sub

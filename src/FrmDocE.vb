@@ -118,7 +118,7 @@ Public Class FrmDocE
                     Text1.Text = ""
                     ' The typed character is replayed into Text1 so the first keystroke starts the
                     ' edit.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
             End Select
         End If

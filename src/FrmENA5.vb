@@ -321,13 +321,13 @@ Public Class FrmENA5
 
                 ' The typed key is replayed into the new editor so it becomes the first character
                 ' of a fresh value.
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             Else
                 Call Activation_Item(2)
 
                 Text1.Text = ""
 
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
                 SendKeys.Send("{End}")
             End If
         End If

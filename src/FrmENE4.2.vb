@@ -375,16 +375,16 @@ Partial Public Class FrmENE4
                     Read_Text(ACombo1, "ACC_X", "Note")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 Then
                     Read_SMoney(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -233,10 +233,10 @@ Public Class FrmENE5
                         Activation_Item(1) : ACombo1.Text = ""
                         ' The typed key is replayed into the new editor so the first character is
                         ' not lost.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(2) : Text1.Text = ""
-                        SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
             End If

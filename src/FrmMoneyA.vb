@@ -197,11 +197,11 @@ Public Class FrmMoneyA
                     ACombo1.Text = ""
                     ' Any other key opens an empty editor and resends the key, so the first
                     ' keystroke becomes its first character.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -191,11 +191,11 @@ Public Class FrmMoneyE
                     ACombo1.Text = ("")
                     ' The overlay has focus after Activation_Item, so the key that opened the
                     ' editor is typed again into it and not lost.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ("")
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -206,7 +206,7 @@ Public Class FrmPanelA
                     ACombo1.Text = ""
                     ' The key that started the edit is resent so it becomes the editor's first
                     ' character instead of being lost.
-                    System.Windows.Forms.SendKeys.Send(KeyCode)
+                    System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 2 Then
                     Activation_Item(3)
                     If .Item(Col, Row).Value = "" Then TDate.Value = Now.Date Else TDate.Value = .Item(Col, Row).Value
@@ -214,11 +214,11 @@ Public Class FrmPanelA
                     Read_SAlert(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    System.Windows.Forms.SendKeys.Send(KeyCode)
+                    System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    System.Windows.Forms.SendKeys.Send(KeyCode)
+                    System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     System.Windows.Forms.SendKeys.Send("{End}")
                 End If
             End If

@@ -193,7 +193,7 @@ Public Class FrmPanelE
                         ACombo1.Text = ""
                         ' The key that opened the editor is forwarded to it, so the first
                         ' keystroke becomes the first character of the new value.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 2 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -205,11 +205,11 @@ Public Class FrmPanelE
                         Read_SAlert(ACombo1)
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

@@ -719,7 +719,7 @@ Public Class FrmQAA7
                         Text1.Text = ""
 
                         ' إرسال المفتاح المضغوط
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                         ' نقل المؤشر إلى نهاية النص
                         SendKeys.Send("{End}")

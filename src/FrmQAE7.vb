@@ -332,7 +332,7 @@ Public Class FrmQAE7
             Else
                 Activation_Item()
                 Text1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
                 SendKeys.Send("{End}")
             End If
         End If

@@ -156,7 +156,7 @@ Partial Public Class FrmQN6
                 Else
                     Activation_Item(1, 2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If
@@ -184,16 +184,16 @@ Partial Public Class FrmQN6
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
                         ' The combo editors get the typed key without a following {End}.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 Then
                         Read_SMoney(ACombo2)
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(2, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

@@ -55,26 +55,26 @@ Partial Public Class FrmQNA2
                     Read_Text(Me.ACombo1, "ACC_X", "Note")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
 
                 ElseIf Col = 7 Then
                     Read_SMoney(Me.ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
 
                 ElseIf Col = 9 Then
                     Read_SNoInv(Me.ACombo1, ArNoInv, LCodeInv, 3)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
 
                 ElseIf Col = 11 Then
                     Read_Text(Me.ACombo1, "ACC_E", "RMoney")
 
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
 
                 ElseIf Col = 12 Then
                     Activation_Item(3)
@@ -86,7 +86,7 @@ Partial Public Class FrmQNA2
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

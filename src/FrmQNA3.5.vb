@@ -191,16 +191,16 @@ Partial Public Class FrmQNA3
                     Read_SNoInv(ACombo1, ArNoInv, LCodeInv, 3)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 4 Then
                     Read_Text(ACombo1, "ACC_X", "Note")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -329,13 +329,13 @@ Partial Public Class FrmQNA5
                     Read_SNoInv(ACombo1, ArNoInv, LCodeInv, 2)
                     ' The editor takes focus first, so the forwarded key becomes its first
                     ' character.
-                    Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                    Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 4 Then
                     Read_Text(ACombo1, "ACC_X", "Note")
-                    Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                    Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
-                    Text1.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                    Text1.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                 End If
             End If
         End If

@@ -281,11 +281,11 @@ Partial Public Class FrmQNA6
                     ACombo1.Text = ""
                     ' The key is replayed with SendKeys so it reaches the newly focused editor as
                     ' the first typed character.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(1, 2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If
@@ -321,12 +321,12 @@ Partial Public Class FrmQNA6
                     Read_Text(ACombo2, "ACC_X", "Note")
                     Activation_Item(2, 1)
                     ACombo2.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 Then
                     Read_SMoney(ACombo2)
                     Activation_Item(2, 1)
                     ACombo2.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Activation_Item(2, 3)
                     If DG2(Col, Row).Value = "" Then
@@ -337,7 +337,7 @@ Partial Public Class FrmQNA6
                 Else
                     Activation_Item(2, 2)
                     Text2.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

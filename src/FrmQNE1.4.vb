@@ -97,17 +97,17 @@ Partial Public Class FrmQNE1
                 End If : If Not Col = 12 Then SendKeys.Send("{End}")
             Else
                 If Col = 6 Then
-                    Read_Text(Me.ACombo1, "ACC_X", "Note") : Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                    Read_Text(Me.ACombo1, "ACC_X", "Note") : Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 Then
-                    Read_SMoney(Me.ACombo1) : Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                    Read_SMoney(Me.ACombo1) : Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 And Users_Check(15) Then
-                    Read_SNoInv(Me.ACombo1, ArNoInv, LCodeInv, 3) : Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                    Read_SNoInv(Me.ACombo1, ArNoInv, LCodeInv, 3) : Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 11 Then
-                    Read_Text(Me.ACombo1, "ACC_E", "RMoney") : Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                    Read_Text(Me.ACombo1, "ACC_E", "RMoney") : Activation_Item(1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 12 Then
                     Activation_Item(3) : If DG.Item(Col, Row).Value = "" Then TDate.Value = SDate.Value Else TDate.Value = DG.Item(Col, Row).Value
                 Else
-                    Activation_Item(2) : Text1.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                    Activation_Item(2) : Text1.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                 End If
             End If
         End If

@@ -589,12 +589,12 @@ Public Class FrmQNE8
                     ACombo1.Text = ""
                     ' The typed key is replayed after the combo takes focus, so the first
                     ' keystroke lands in the editor.
-                    System.Windows.Forms.SendKeys.Send(KeyCode)
+                    System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Read_MOfPay(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    System.Windows.Forms.SendKeys.Send(KeyCode)
+                    System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 0 Then
                     Activation_Item(3)
                     If DG.Item(Col, Row).Value = "" Then
@@ -605,7 +605,7 @@ Public Class FrmQNE8
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    System.Windows.Forms.SendKeys.Send(KeyCode)
+                    System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     System.Windows.Forms.SendKeys.Send("{End}")
                 End If
             End If

@@ -554,16 +554,16 @@ Public Class FrmSMA00
                     Activation_Item(1)
                     ACombo1.Text = ""
                     ' Other keys open an empty editor and replay the typed key into it.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 1 Then
                     Read_SGroup(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 ElseIf Col = 4 And Asc(KeyCode) <> 22 Then
                     Activation_Item(2)
@@ -573,41 +573,41 @@ Public Class FrmSMA00
                     Read_Text(ACombo1, "Stock_G", "Mensure")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 6 And Users_Check(35) = True Then
                     Read_Text(ACombo1, "Stock_G", "Color")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 And Users_Check(11) = True And Users_Check(35) = True Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Read_Type(ACombo1, DG1.Item(2, Row).Value)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 16 And POS_Rec.Check(6) = True Then
                     Read_Text(ACombo1, "Stock_G", "Note")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 17 And Users_Check(35) = True Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date1")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 18 And Users_Check(35) = True Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date2")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -184,17 +184,17 @@ Public Class FrmSMA06
                     Me.ACombo1.Text = ""
                     ' The combo is cleared first, then the key that opened it is replayed, so the
                     ' first keystroke replaces the old value instead of being lost.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
 
                 ElseIf Col = 2 Then
                     Read_Text_Where(Me.ACombo1, "Stock_I", "Note", " Where [Num] > 0")
                     Activation_Item(1)
                     Me.ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Me.Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

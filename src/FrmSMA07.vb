@@ -460,11 +460,11 @@ Public Class FrmSMA07
                         Activation_Item(1) : ACombo1.Text = ""
                         ' Any other key opens an empty editor and resends the typed character into
                         ' it, so typing starts editing immediately.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo1)
                         Activation_Item(1) : ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -474,7 +474,7 @@ Public Class FrmSMA07
                         End If
                     Else
                         Activation_Item(2) : Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

@@ -506,7 +506,7 @@ Public Class FrmSMA08
                         ACombo1.Text = ""
                         ' Replays the typed key into the editor so the first character is not
                         ' lost.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -516,7 +516,7 @@ Public Class FrmSMA08
                         End If
                     Else
                         Activation_Item(2) : Text1.Text = ""
-                        SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
 

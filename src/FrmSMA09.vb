@@ -413,11 +413,11 @@ Public Class FrmSMA09
                         ACombo1.Text = ""
                         ' A typed character opens an empty editor and is sent again so it becomes
                         ' the first character of the new value.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col <> 7 And Col <> 10 Then
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

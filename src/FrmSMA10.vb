@@ -269,11 +269,11 @@ Public Class FrmSMA10
                         ACombo1 = ACombo
                         Call Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col <> 7 And Col <> 10 Then
                         Call Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

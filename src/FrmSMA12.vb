@@ -252,7 +252,7 @@ Public Class FrmSMA12
                 Else
                     Call Activation_Item(2)
                     Me.Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

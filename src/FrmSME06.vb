@@ -152,17 +152,17 @@ Public Class FrmSME06
                     ACombo1.Text = ""
                     ' The editor opens empty, and the key that started the edit is re-sent so it
                     ' is not lost.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     If Col = 2 Then
                         Read_Text_Where(ACombo1, "Stock_I", "Note", " Where [Num] > 0")
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

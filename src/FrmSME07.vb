@@ -297,14 +297,14 @@ Public Class FrmSME07
             Else
                 If Col = 6 Then
                     Read_Text(ACombo1, "ACC_X", "Note") : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 Then
                     Read_SMoney(ACombo1) : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Activation_Item(3) : If DG.Item(Col, Row).Value = "" Then TDate.Value = Now.Date Else TDate.Value = DG.Item(Col, Row).Value
                 Else
-                    Activation_Item(2) : Text1.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                    Activation_Item(2) : Text1.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                 End If
             End If
         End If

@@ -492,7 +492,7 @@ Public Class FrmSME08
                     ACombo1.Text = ""
                     ' Any other key opens an empty editor and replays the key into it through
                     ' SendKeys, so the first character typed is not lost.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     If Col = 1 Then
                         Activation_Item(3)
@@ -504,7 +504,7 @@ Public Class FrmSME08
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

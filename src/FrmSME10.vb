@@ -279,11 +279,11 @@ Public Class FrmSME10
                         Read_Text(ACombo1, "ACC_K", "Type")
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col <> 7 And Col <> 10 Then
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

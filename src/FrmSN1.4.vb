@@ -66,33 +66,33 @@ Partial Public Class FrmSN1
                         ACombo1.Text = ""
                         ' Replays the typed key into the emptied list, so the keystroke that
                         ' opened the editor is kept.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 1 Then
                         Call Read_SGroup(ACombo1)
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 5 Then
                         Call Read_Serial(ACombo1, DG1.Item(2, Row).Value)
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 Then
                         Call Read_Text(ACombo1, "Stock_B", "Mensure")
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Call Read_Text(ACombo1, "Stock_B", "Color")
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Call Read_Type(ACombo1, DG1.Item(2, Row).Value)
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 16 Or Col = 17 Then
                         ' For date columns the typed key is not replayed. The picker only shows
                         ' the cell's date, or SDate when the cell is blank.
@@ -105,7 +105,7 @@ Partial Public Class FrmSN1
                     Else
                         Call Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -134,16 +134,16 @@ Partial Public Class FrmSN1
                         Call Read_Text(ACombo2, "ACC_X", "Note")
                         Call Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 Then
                         Call Read_SMoney(ACombo2)
                         Call Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Call Activation_Item(2, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
 

@@ -161,36 +161,36 @@ Partial Public Class FrmSN21
                     ACombo1.Text = ""
                     ' The typed key is sent again to the editor just shown, so the keystroke that
                     ' opened it becomes its first character.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 1 Then
                     Read_SGroup(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 5 Then
                     Read_Serial(ACombo1, DG1.Item(2, Row).Value)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 6 Then
                     Read_Text(ACombo1, "Stock_B", "Mensure")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 Then
                     Read_Text(ACombo1, "Stock_B", "Color")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Read_Type(ACombo1, DG1.Item(2, Row).Value)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -350,32 +350,32 @@ Partial Public Class FrmSN5
                     ACombo1.Text = ""
                     ' The key is sent only after Activation_Item has focused the combo, so it
                     ' lands in the editor and not in the grid.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 1 Then
                     Read_SGroup(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 5 Then
                     Read_Serial(ACombo1, DG.Item(2, Row).Value)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 6 Then
                     Read_Text(ACombo1, "Stock_B", "Mensure")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 Then
                     Read_Text(ACombo1, "Stock_B", "Color")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Read_Type(ACombo1, DG.Item(2, Row).Value)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 16 Or Col = 17 Then
                     Activation_Item(3)
                     If DG.Item(Col, Row).Value = "" Then
@@ -386,7 +386,7 @@ Partial Public Class FrmSN5
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -36,27 +36,27 @@ Partial Public Class FrmSNA11
                     SendKeys.Send("{End}")
                 Else
                     If Col = 0 Then
-                        Module02.Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
-                        Module02.Read_SGroup(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_SGroup(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then
-                        Activation_Item(1, 2) : Text1.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        Activation_Item(1, 2) : Text1.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     ElseIf Col = 4 And Asc(KeyCode) <> 22 Then
                         Activation_Item(1, 2) : Text1.Text = KeyCode : Text1.SelectionStart = Text1.Text.Length
                     ElseIf Col = 5 And Users_Check(35) Then
-                        Module02.Read_Text(ACombo1, "Stock_G", "Mensure") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_Text(ACombo1, "Stock_G", "Mensure") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 And Users_Check(35) Then
-                        Module02.Read_Text(ACombo1, "Stock_G", "Color") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_Text(ACombo1, "Stock_G", "Color") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 And Users_Check(11) And Users_Check(35) Then
-                        Module02.Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
-                        Module02.Read_Type(ACombo1, DG1.Item(2, Row).Value) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_Type(ACombo1, DG1.Item(2, Row).Value) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 17 And Users_Check(35) Then
-                        Module02.Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date1") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date1") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 18 And Users_Check(35) Then
-                        Module02.Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date2") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date2") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     Else
-                        Activation_Item(1, 2) : Text1.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        Activation_Item(1, 2) : Text1.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
             End If
@@ -79,14 +79,14 @@ Partial Public Class FrmSNA11
                     If Col <> 9 Then SendKeys.Send("{End}")
                 Else
                     If Col = 6 Then
-                        Module02.Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
-                        Module02.Read_SMoney(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Module02.Read_SMoney(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Activation_Item(2, 3)
                         If DG2.Item(Col, Row).Value = "" Then TDate2.Value = SDate.Value Else TDate2.Value = DG2.Item(Col, Row).Value
                     Else
-                        Activation_Item(2, 2) : Text2.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        Activation_Item(2, 2) : Text2.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
             End If

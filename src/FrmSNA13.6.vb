@@ -239,20 +239,20 @@ Partial Public Class FrmSNA13
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 1 Then
                         Call Read_SGroup(ACombo1)
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                         Call Activation_Item(1, 2)
                         Text1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
 
                     ElseIf Col = 4 And Not Asc(KeyCode) = 22 Then
@@ -268,28 +268,28 @@ Partial Public Class FrmSNA13
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 6 And Users_Check(35) = True Then
                         Call Read_Text(ACombo1, "Stock_G", "Color")
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 7 And Users_Check(11) = True And Users_Check(35) = True Then
                         Call Read_Special(ACombo1, DG1(2, Row).Value, "Serial")
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 9 Then
                         Call Read_Type(ACombo1, DG1(2, Row).Value)
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf (Col = 17 Or Col = 18) And CodeInv = 4 Then
                         Call Activation_Item(1, 3)
@@ -305,19 +305,19 @@ Partial Public Class FrmSNA13
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 18 And Not CodeInv = 4 And Users_Check(35) = True Then
                         Call Read_Special(ACombo1, DG1(2, Row).Value, "Date2")
                         Call Activation_Item(1, 1)
                         ACombo1.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     Else
                         Call Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                         SendKeys.Send("{End}")
                     End If
@@ -361,14 +361,14 @@ Partial Public Class FrmSNA13
                         Call Activation_Item(2, 1)
                         ACombo2.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 7 Then
                         Call Read_SMoney(ACombo2)
                         Call Activation_Item(2, 1)
                         ACombo2.Text = ""
 
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                     ElseIf Col = 9 Then
                         Call Activation_Item(2, 3)
@@ -383,7 +383,7 @@ Partial Public Class FrmSNA13
                         Call Activation_Item(2, 2)
 
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
 
                         SendKeys.Send("{End}")
                     End If

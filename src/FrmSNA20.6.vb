@@ -84,16 +84,16 @@ Partial Public Class FrmSNA20
                     ACombo1.Text = ""
                     ' The key is resent into the emptied editor so the first keystroke is not
                     ' lost.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 1 Then
                     Read_SGroup(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 ElseIf Col = 4 And Not Asc(KeyCode) = 22 Then
                     Activation_Item(2)
@@ -103,41 +103,41 @@ Partial Public Class FrmSNA20
                     Read_Text(ACombo1, "Stock_G", "Mensure")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 6 And Users_Check(35) Then
                     Read_Text(ACombo1, "Stock_G", "Color")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 And Users_Check(11) And Users_Check(35) Then
                     Read_Special(ACombo1, DG1(2, Row).Value, "Serial")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Read_Type(ACombo1, DG1(2, Row).Value)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 16 And POS_Rec.Check(6) Then
                     Read_Text(ACombo1, "Stock_G", "Note")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 17 And Users_Check(35) Then
                     Read_Special(ACombo1, DG1(2, Row).Value, "Date1")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 18 And Users_Check(35) Then
                     Read_Special(ACombo1, DG1(2, Row).Value, "Date2")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -44,12 +44,12 @@ Partial Public Class FrmSNA30
                         ' SendKeys replays the typed key into whichever control has focus. The
                         ' editor must therefore be activated before the key is sent, or the key
                         ' lands elsewhere.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo0)
                         Activation_Item(0, 1)
                         ACombo0.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         ' The typed key is not replayed into the date picker. It only opens on the
                         ' cell's date, or on SDate when the cell is empty.
@@ -62,7 +62,7 @@ Partial Public Class FrmSNA30
                     Else
                         Activation_Item(0, 2)
                         Text0.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -143,16 +143,16 @@ Partial Public Class FrmSNA30
                         Read_Stock(ACombo)
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Read_SGroup(ACombo)
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                         Activation_Item(Index, 2)
                         Text.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     ElseIf Col = 4 And Asc(KeyCode) <> 22 Then
                         Activation_Item(Index, 2)
@@ -165,27 +165,27 @@ Partial Public Class FrmSNA30
                         Read_Text(ACombo, "Stock_G", "Mensure")
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 And Users_Check(35) = True Then 'أظهار الالوان
                         Read_Text(ACombo, "Stock_G", "Color")
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 And Users_Check(11) = True And Users_Check(35) = True Then 'اظهار الموديل
                         Read_Special(ACombo, DG.Item(2, Row).Value, "Serial")
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Read_Type(ACombo, DG.Item(2, Row).Value)
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 13 Then 'اختيار الحالة من قائمة
                         Read_ProductStatus(ACombo, False)
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf (Col = 14 Or Col = 15) And ((Index = 1 And CodeInv = 16) Or (Index = 2 And CodeInv = 17)) Then
                         Activation_Item(Index, 3)
                         If DG.Item(Col, Row).Value = "" Then
@@ -197,16 +197,16 @@ Partial Public Class FrmSNA30
                         Read_Special(ACombo, DG.Item(2, Row).Value, "Date1")
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 15 And Users_Check(35) = True Then
                         Read_Special(ACombo, DG.Item(2, Row).Value, "Date2")
                         Activation_Item(Index, 1)
                         ACombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(Index, 2)
                         Text.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

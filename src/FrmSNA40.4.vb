@@ -62,17 +62,17 @@ Partial Public Class FrmSNA40
                     Read_Stock(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 1 Then
                     Read_SGroup(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
 
                 ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 ElseIf Col = 4 And Asc(KeyCode) <> 22 Then
                     Activation_Item(2)
@@ -85,46 +85,46 @@ Partial Public Class FrmSNA40
                     Read_Text(ACombo1, "Stock_G", "Mensure")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 6 And Users_Check(35) Then
                     Read_Text(ACombo1, "Stock_G", "Color")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 And Users_Check(11) And Users_Check(35) Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Read_Type(ACombo1, DG1.Item(2, Row).Value)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 13 Then
                     Read_ProductStatus(ACombo1, False)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 14 And Users_Check(35) Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date1")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 15 And Users_Check(35) Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date2")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 16 Then
                     Read_Stock(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

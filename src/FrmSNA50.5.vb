@@ -81,28 +81,28 @@ Partial Public Class FrmSNA50
                 If Col <> 17 And Col <> 18 And CodeInv > 13 Then SendKeys.Send("{End}") Else If CodeInv <= 13 Then SendKeys.Send("{End}")
             Else
                 If Col = 0 Then : Read_Stock(ACombo1) : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 1 Then : Read_SGroup(ACombo1) : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 4 And Asc(KeyCode) = 22 Then : Activation_Item(2) : Text1.Text = ""
-                    SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                    SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                 ElseIf Col = 4 And Asc(KeyCode) <> 22 Then : Activation_Item(2) : Text1.Text = KeyCode : Text1.SelectionStart = Text1.Text.Length
                 ElseIf Col = 5 And Users_Check(35) Then : Read_Text(ACombo1, "Stock_G", "Mensure") : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 6 And Users_Check(35) Then : Read_Text(ACombo1, "Stock_G", "Color") : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 And Users_Check(11) And Users_Check(35) Then : Read_Special(ACombo1, DG1(2, Row).Value, "Serial") : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then : Read_Type(ACombo1, DG1(2, Row).Value) : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf (Col = 17 Or Col = 18) And CodeInv > 13 Then
                     Activation_Item(3)
                     If DG1(Col, Row).Value = "" Then TDate1.Value = SDate.Value Else TDate1.Value = DG1(Col, Row).Value
                 ElseIf Col = 17 And CodeInv <= 13 And Users_Check(35) Then : Read_Special(ACombo1, DG1(2, Row).Value, "Date1") : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 18 And CodeInv <= 13 And Users_Check(35) Then : Read_Special(ACombo1, DG1(2, Row).Value, "Date2") : Activation_Item(1) : ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
-                Else : Activation_Item(2) : Text1.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                    SendKeys.Send(Key_Text(KeyCode))
+                Else : Activation_Item(2) : Text1.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                 End If
             End If
         End If

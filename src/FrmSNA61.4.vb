@@ -440,21 +440,21 @@ Partial Public Class FrmSNA61
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 2 Then
                         Read_Text(ACombo1, "Stock_G", "Color")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 Then
                         Read_Text(ACombo1, "Stock_G", "Type")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -489,12 +489,12 @@ Partial Public Class FrmSNA61
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo2)
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Activation_Item(2, 3)
                         If DG2.Item(Col, Row).Value = "" Then
@@ -505,7 +505,7 @@ Partial Public Class FrmSNA61
                     Else
                         Activation_Item(2, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

@@ -16,7 +16,7 @@ Partial Public Class FrmSNA80
                     SendKeys.Send("{End}")
                 Else
                     Activation_Item(1, 2) : Text1.Text = ""
-                    SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                    SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                 End If
             End If
         ElseIf Index = 1 And DG1_Type = 1 Then
@@ -85,16 +85,16 @@ Partial Public Class FrmSNA80
                             Read_Stock(ACombo1)
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf Col = 1 Then
                             Read_SGroup(ACombo1)
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                             Activation_Item(1, 2)
                             Text1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                             SendKeys.Send("{End}")
                         ElseIf Col = 4 And Not Asc(KeyCode) = 22 Then
                             Activation_Item(1, 2)
@@ -104,22 +104,22 @@ Partial Public Class FrmSNA80
                             Read_Text(ACombo1, "Stock_G", "Mensure")
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf Col = 6 And Users_Check(35) = True Then
                             Read_Text(ACombo1, "Stock_G", "Color")
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf Col = 7 And Users_Check(11) = True And Users_Check(35) = True Then
                             Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial")
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf Col = 9 Then
                             Read_Type(ACombo1, DG1.Item(2, Row).Value)
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf (Col = 17 Or Col = 18) And InvCodeInv = 0 Then
                             Activation_Item(1, 3)
                             If DG1.Item(Col, Row).Value = "" Then
@@ -131,15 +131,15 @@ Partial Public Class FrmSNA80
                             Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date1")
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf Col = 18 And InvCodeInv = 1 And Users_Check(35) = True Then
                             Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date2")
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         Else
                             Activation_Item(1, 2) : Text1.Text = ""
-                            SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                            SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                         End If
                     End If
                 End If
@@ -173,20 +173,20 @@ Partial Public Class FrmSNA80
                             Read_Text(ACombo1, "Stock_G", "Mensure")
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf Col = 2 Then
                             Read_Text(ACombo1, "Stock_G", "Color")
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         ElseIf Col = 4 Then
                             Read_Text(ACombo1, "Stock_G", "Type")
                             Activation_Item(1, 1)
                             ACombo1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                         Else
                             Activation_Item(1, 2) : Text1.Text = ""
-                            SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                            SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                         End If
                     End If
                 End If
@@ -218,11 +218,11 @@ Partial Public Class FrmSNA80
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo2) : Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Activation_Item(2, 3)
                         If DG2.Item(Col, Row).Value = "" Then
@@ -232,7 +232,7 @@ Partial Public Class FrmSNA80
                         End If
                     Else
                         Activation_Item(2, 2) : Text2.Text = ""
-                        SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
             End If

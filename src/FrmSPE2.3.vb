@@ -258,16 +258,16 @@ Partial Public Class FrmSPE2
                         Read_Text(Me.ACombo1, "Stock_J", "Note")
                         Call Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 Then
                         Read_Text(Me.ACombo1, "ACC_K", "Type")
                         Call Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col <> 7 And (.Item(7, Row).Value = "" Or .Item(7, Row).Value = "UnPaid") Then
                         Call Activation_Item(2)
                         Me.Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

@@ -297,16 +297,16 @@ Public Class FrmSPE3
                         Read_Text(ACombo1, "Stock_J", "Note")
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 Then
                         Read_Text(ACombo1, "ACC_K", "Type")
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Not Col = 7 And (.Item(7, Row).Value = "" Or .Item(7, Row).Value = "UnPaid") Then
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

@@ -42,29 +42,29 @@ Partial Public Class FrmVELLANO11
                     If Col = 0 Then
                         ' The editor is cleared and the typed key is replayed into it, so the
                         ' first keystroke becomes its first character.
-                        Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
-                        Read_SGroup(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_SGroup(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then
-                        Activation_Item(1, 2) : Text1.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        Activation_Item(1, 2) : Text1.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     ElseIf Col = 4 And Not Asc(KeyCode) = 22 Then
                         ' In column 4 a normal key is set directly as the text, with the caret
                         ' placed after it.
                         Activation_Item(1, 2) : Text1.Text = KeyCode : Text1.SelectionStart = Text1.Text.Length
                     ElseIf Col = 5 And Users_Check(35) = True Then
-                        Read_Text(ACombo1, "Stock_G", "Mensure") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo1, "Stock_G", "Mensure") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 And Users_Check(35) = True Then
-                        Read_Text(ACombo1, "Stock_G", "Color") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo1, "Stock_G", "Color") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 And Users_Check(11) = True And Users_Check(35) = True Then
-                        Read_Special(ACombo1, DG1.Rows(Row).Cells(2).Value, "Serial") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Special(ACombo1, DG1.Rows(Row).Cells(2).Value, "Serial") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
-                        Read_Type(ACombo1, DG1.Rows(Row).Cells(2).Value) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Type(ACombo1, DG1.Rows(Row).Cells(2).Value) : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 17 And Users_Check(35) = True Then
-                        Read_Special(ACombo1, DG1.Rows(Row).Cells(2).Value, "Date1") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Special(ACombo1, DG1.Rows(Row).Cells(2).Value, "Date1") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 18 And Users_Check(35) = True Then
-                        Read_Special(ACombo1, DG1.Rows(Row).Cells(2).Value, "Date2") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Special(ACombo1, DG1.Rows(Row).Cells(2).Value, "Date2") : Activation_Item(1, 1) : ACombo1.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     Else
-                        Activation_Item(1, 2) : Text1.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        Activation_Item(1, 2) : Text1.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
             End If
@@ -85,13 +85,13 @@ Partial Public Class FrmVELLANO11
                     If Not Col = 9 Then SendKeys.Send("{End}")
                 Else
                     If Col = 6 Then
-                        Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
-                        Read_SMoney(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(KeyCode)
+                        Read_SMoney(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = "" : SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Activation_Item(2, 3) : If DG2.Item(Col, Row).Value = "" Then TDate2.Value = SDate.Value Else TDate2.Value = DG2.Item(Col, Row).Value
                     Else
-                        Activation_Item(2, 2) : Text2.Text = "" : SendKeys.Send(KeyCode) : SendKeys.Send("{End}")
+                        Activation_Item(2, 2) : Text2.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")
                     End If
                 End If
             End If

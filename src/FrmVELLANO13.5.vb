@@ -202,16 +202,16 @@ Partial Public Class FrmVELLANO13
                         ACombo1.Text = ""
                         ' The typed key is replayed into the new editor so the first keystroke is
                         ' not lost.
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Read_SGroup(ACombo1)
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     ElseIf Col = 4 And Asc(KeyCode) <> 22 Then
                         Activation_Item(1, 2)
@@ -221,22 +221,22 @@ Partial Public Class FrmVELLANO13
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 And Users_Check(35) = True Then
                         Read_Text(ACombo1, "Stock_G", "Color")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 And Users_Check(11) = True And Users_Check(35) = True Then
                         Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Read_Type(ACombo1, DG1.Item(2, Row).Value)
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf (Col = 17 Or Col = 18) And CodeInv = 4 Then
                         Activation_Item(1, 3)
                         If DG1.Item(Col, Row).Value = "" Then
@@ -248,16 +248,16 @@ Partial Public Class FrmVELLANO13
                         Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date1")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 18 And CodeInv <> 4 And Users_Check(35) = True Then
                         Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date2")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -293,12 +293,12 @@ Partial Public Class FrmVELLANO13
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo2)
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Activation_Item(2, 3)
                         If DG2.Item(Col, Row).Value = "" Then
@@ -309,7 +309,7 @@ Partial Public Class FrmVELLANO13
                     Else
                         Activation_Item(2, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

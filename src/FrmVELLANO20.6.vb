@@ -98,20 +98,20 @@ Partial Public Class FrmVELLANO20
                     Read_Stock(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     If Col = 1 Then
                         Read_SGroup(ACombo1)
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         ' Char 22 is the Ctrl+V control character. It is replayed into the empty
                         ' box so the paste happens there.
                         If Col = 4 And (Asc(KeyCode) = 22) Then
                             Activation_Item(2)
                             Text1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Key_Text(KeyCode))
                             SendKeys.Send("{End}")
                         Else
                             ' For column 4 the first character is written directly rather than
@@ -125,47 +125,47 @@ Partial Public Class FrmVELLANO20
                                     Read_Text(ACombo1, "Stock_G", "Mensure")
                                     Activation_Item(1)
                                     ACombo1.Text = ""
-                                    SendKeys.Send(KeyCode)
+                                    SendKeys.Send(Key_Text(KeyCode))
                                 Else
                                     If Col = 6 And Users_Check(35) Then
                                         Read_Text(ACombo1, "Stock_G", "Color")
                                         Activation_Item(1)
                                         ACombo1.Text = ""
-                                        SendKeys.Send(KeyCode)
+                                        SendKeys.Send(Key_Text(KeyCode))
                                     Else
                                         If Col = 7 And Users_Check(11) And Users_Check(35) Then
                                             Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial")
                                             Activation_Item(1)
                                             ACombo1.Text = ""
-                                            SendKeys.Send(KeyCode)
+                                            SendKeys.Send(Key_Text(KeyCode))
                                         Else
                                             If Col = 9 Then
                                                 Read_Type(ACombo1, DG1.Item(2, Row).Value)
                                                 Activation_Item(1)
                                                 ACombo1.Text = ""
-                                                SendKeys.Send(KeyCode)
+                                                SendKeys.Send(Key_Text(KeyCode))
                                             Else
                                                 If Col = 16 And POS_Rec.Check(6) Then
                                                     Read_Text(ACombo1, "Stock_G", "Note")
                                                     Activation_Item(1)
                                                     ACombo1.Text = ""
-                                                    SendKeys.Send(KeyCode)
+                                                    SendKeys.Send(Key_Text(KeyCode))
                                                 Else
                                                     If Col = 17 And Users_Check(35) Then
                                                         Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date1")
                                                         Activation_Item(1)
                                                         ACombo1.Text = ""
-                                                        SendKeys.Send(KeyCode)
+                                                        SendKeys.Send(Key_Text(KeyCode))
                                                     Else
                                                         If Col = 18 And Users_Check(35) Then
                                                             Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date2")
                                                             Activation_Item(1)
                                                             ACombo1.Text = ""
-                                                            SendKeys.Send(KeyCode)
+                                                            SendKeys.Send(Key_Text(KeyCode))
                                                         Else
                                                             Activation_Item(2)
                                                             Text1.Text = ""
-                                                            SendKeys.Send(KeyCode)
+                                                            SendKeys.Send(Key_Text(KeyCode))
                                                             SendKeys.Send("{End}")
                                                         End If
                                                     End If

@@ -44,11 +44,11 @@ Partial Public Class FrmVELLANO30
                     If Col = 6 Then
                         Read_Text(ACombo0, "ACC_X", "Note")
                         Activation_Item(0, 1) : ACombo0.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo0)
                         Activation_Item(0, 1) : ACombo0.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Activation_Item(0, 3)
                         If DG0.Item(Col, Row).Value = "" Then
@@ -59,7 +59,7 @@ Partial Public Class FrmVELLANO30
                     Else
                         Activation_Item(0, 2)
                         Text0.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -140,16 +140,16 @@ Partial Public Class FrmVELLANO30
                         Read_Stock(TCombo)
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Read_SGroup(TCombo)
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                         Activation_Item(Index, 2)
                         Tx.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     ElseIf Col = 4 And Not Asc(KeyCode) = 22 Then
                         Activation_Item(Index, 2)
@@ -161,27 +161,27 @@ Partial Public Class FrmVELLANO30
                         Read_Text(TCombo, "Stock_G", "Mensure")
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 And Users_Check(35) Then
                         Read_Text(TCombo, "Stock_G", "Color")
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 And Users_Check(11) And Users_Check(35) Then
                         Read_Special(TCombo, DG.Item(2, Row).Value, "Serial")
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Read_Type(TCombo, DG.Item(2, Row).Value)
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 13 Then
                         Read_ProductStatus(TCombo, False)
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf (Col = 14 Or Col = 15) And ((Index = 1 And CodeInv = 16) Or (Index = 2 And CodeInv = 17)) Then
                         Activation_Item(Index, 3)
                         If DG.Item(Col, Row).Value = "" Then
@@ -193,16 +193,16 @@ Partial Public Class FrmVELLANO30
                         Read_Special(TCombo, DG.Item(2, Row).Value, "Date1")
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 15 And Users_Check(35) Then
                         Read_Special(TCombo, DG.Item(2, Row).Value, "Date2")
                         Activation_Item(Index, 1)
                         TCombo.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(Index, 2)
                         Tx.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

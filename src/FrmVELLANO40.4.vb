@@ -74,16 +74,16 @@ Partial Public Class FrmVELLANO40
                     Read_Stock(ACombo1)
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 1 Then
                     Read_SGroup(ACombo1)
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                     Call Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 ElseIf Col = 4 And Asc(KeyCode) <> 22 Then
                     Call Activation_Item(2)
@@ -93,46 +93,46 @@ Partial Public Class FrmVELLANO40
                     Read_Text(ACombo1, "Stock_G", "Mensure")
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 6 And Users_Check(35) Then
                     Read_Text(ACombo1, "Stock_G", "Color")
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 7 And Users_Check(11) And Users_Check(35) Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Serial")
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 9 Then
                     Read_Type(ACombo1, DG1.Item(2, Row).Value)
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 13 Then
                     Read_ProductStatus(ACombo1, False)
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 14 And Users_Check(35) Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date1")
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 15 And Users_Check(35) Then
                     Read_Special(ACombo1, DG1.Item(2, Row).Value, "Date2")
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 16 Then
                     Read_Stock(ACombo1)
                     Call Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                 Else
                     Call Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -156,16 +156,16 @@ Partial Public Class FrmVELLANO50
                 Read_Stock(ACombo1)
                 Activation_Item(1)
                 ACombo1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             ElseIf Col = 1 Then
                 Read_SGroup(ACombo1)
                 Activation_Item(1)
                 ACombo1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                 Activation_Item(2)
                 Text1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
                 SendKeys.Send("{End}")
             ElseIf Col = 4 And Asc(KeyCode) <> 22 Then
                 Activation_Item(2)
@@ -175,22 +175,22 @@ Partial Public Class FrmVELLANO50
                 Read_Text(ACombo1, "Stock_G", "Mensure")
                 Activation_Item(1)
                 ACombo1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             ElseIf Col = 6 And Users_Check(35) = True Then
                 Read_Text(ACombo1, "Stock_G", "Color")
                 Activation_Item(1)
                 ACombo1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             ElseIf Col = 7 And Users_Check(11) = True And Users_Check(35) = True Then
                 Read_Special(ACombo1, DG1(2, Row).Value, "Serial")
                 Activation_Item(1)
                 ACombo1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             ElseIf Col = 9 Then
                 Read_Type(ACombo1, DG1(2, Row).Value)
                 Activation_Item(1)
                 ACombo1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             ElseIf (Col = 17 Or Col = 18) And CodeInv > 13 Then
                 Activation_Item(3)
                 If DG1(Col, Row).Value = "" Then
@@ -202,16 +202,16 @@ Partial Public Class FrmVELLANO50
                 Read_Special(ACombo1, DG1(2, Row).Value, "Date1")
                 Activation_Item(1)
                 ACombo1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             ElseIf Col = 18 And CodeInv <= 13 And Users_Check(35) = True Then
                 Read_Special(ACombo1, DG1(2, Row).Value, "Date2")
                 Activation_Item(1)
                 ACombo1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
             Else
                 Activation_Item(2)
                 Text1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(Key_Text(KeyCode))
                 SendKeys.Send("{End}")
             End If
         End If

@@ -19,7 +19,7 @@ Partial Public Class FrmVELLANO80
                     ' SendKeys delivers keys to whichever control has focus when they are
                     ' processed, so the editor is activated and cleared before the key is
                     ' replayed.
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If
@@ -88,16 +88,16 @@ Partial Public Class FrmVELLANO80
                         Read_Stock(ACombo1)
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Read_SGroup(ACombo1)
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 And Asc(KeyCode) = 22 Then
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     ElseIf Col = 4 And Not (Asc(KeyCode) = 22) Then
                         Activation_Item(1, 2)
@@ -111,22 +111,22 @@ Partial Public Class FrmVELLANO80
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 And Users_Check(35) = True Then
                         Read_Text(ACombo1, "Stock_G", "Color")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 And Users_Check(11) = True And Users_Check(35) = True Then
                         Read_Special(ACombo1, DG1(2, Row).Value, "Serial")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then
                         Read_Type(ACombo1, DG1(2, Row).Value)
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf (Col = 17 Or Col = 18) And InvCodeInv = 0 Then
                         Activation_Item(1, 3)
                         If DG1(Col, Row).Value = "" Then
@@ -139,16 +139,16 @@ Partial Public Class FrmVELLANO80
                         Read_Special(ACombo1, DG1(2, Row).Value, "Date1")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 18 And InvCodeInv = 1 And Users_Check(35) = True Then
                         Read_Special(ACombo1, DG1(2, Row).Value, "Date2")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -180,21 +180,21 @@ Partial Public Class FrmVELLANO80
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 2 Then
                         Read_Text(ACombo1, "Stock_G", "Color")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 4 Then
                         Read_Text(ACombo1, "Stock_G", "Type")
                         Activation_Item(1, 1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(1, 2)
                         Text1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -231,12 +231,12 @@ Partial Public Class FrmVELLANO80
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 7 Then
                         Read_SMoney(ACombo2)
                         Activation_Item(2, 1)
                         ACombo2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 9 Then 'Pay Date
                         Activation_Item(2, 3)
                         If DG2(Col, Row).Value = "" Then
@@ -248,7 +248,7 @@ Partial Public Class FrmVELLANO80
                     Else
                         Activation_Item(2, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If

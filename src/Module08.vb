@@ -9,6 +9,13 @@ Partial Module Module08
 
     End Sub
 
+    ''' <summary>A typed character as SendKeys text: the characters SendKeys reads as keys or modifiers
+    ''' (+ ^ % ~ ( ) { } [ ]) are braced, so that the character itself is sent.</summary>
+    Public Function Key_Text(K As Char) As String
+        If "+^%~(){}[]".IndexOf(K) >= 0 Then Return "{" & K & "}"
+        Return K.ToString
+    End Function
+
     Public Sub Field_KeyPress(sender As Object, e As KeyPressEventArgs)
 
         ' Codes 8, 45 and 48-57 are backspace, minus and digits.

@@ -231,12 +231,18 @@ Public Class PosReportJobsTests
         CloseScreens()
         IO.File.Delete(other)
         Dim card = If(language = 0, "FrmSNA20", "FrmVELLANO20"), net = ""
+        ' The card is read once it has filled its figures: its Load pumps events while it lays out the group keys, before
+        ' it reads the sale, so this waits on a timer, not within that Load.
         DialogActions(card) = Sub(f)
-                                  ' the card fills its figures after it is shown (slower on a cold start)
-                                  WaitFor(Function() Val(CStr(Ctl(f, "SolNet").Text)) <> 0, 30)
-                                  net = CStr(Ctl(f, "SolNet").Text)
-                                  f.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, True)
-                                  f.Close()
+                                  Dim t As New System.Windows.Forms.Timer With {.Interval = 200}, t0 = Environment.TickCount
+                                  AddHandler t.Tick, Sub()
+                                                         If Val(CStr(Ctl(f, "SolNet").Text)) = 0 AndAlso Environment.TickCount - t0 < 30000 Then Exit Sub
+                                                         t.Stop() : t.Dispose()
+                                                         net = CStr(Ctl(f, "SolNet").Text)
+                                                         f.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, True)
+                                                         f.Close()
+                                                     End Sub
+                                  t.Start()
                               End Sub
         Dim grid As New List(Of String), totals = ""
         DialogActions("FrmBA" & Lang() & "67") = Sub(f)

@@ -202,7 +202,7 @@ Partial Public Class FrmBNA1
                         Else
                             ' J is the position of the type text in ACombo2, or -1 when the cell
                             ' is blank or the text is not found. It is stored as text in TPrice.
-                            J = ACombo2.FindString(.Item(4, i).Value)
+                            J = ACombo2.FindStringExact(.Item(4, i).Value)
                         End If
                         DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & UUID & "', 1, '" & SqlText(.Item(0, i).Value) & "', '" & SqlText(.Item(1, i).Value) & "', '" & SqlText(.Item(2, i).Value) & "', '" & SqlText(.Item(3, i).Value) & "', '" & SqlText(.Item(6, i).Value) & "', " & Val(.Item(5, i).Value) & ", '" & J & "', " & Val(.Item(7, i).Value) & ", " & Val(.Item(8, i).Value), SCode.Text, .Item(0, i).Value, 0, False)
                     End If
@@ -247,24 +247,29 @@ Partial Public Class FrmBNA1
             ' and LType1..LType3, so the type renames must run before the code rename below, and
             ' LCode must not be overwritten until this block ends.
             If LCode <> "" And Last = True Then
+                ' Each changed type is first moved to a temporary value, then to its new text, so
+                ' one rename never picks up rows another rename has just written.
                 If LType1 <> Type1.Text Then
-                    DataUpDate("Stock_A", "[TypeG1] = '" & SqlText(Type1.Text) & "'", " Where [CodeG] = '" & SqlText(LCode) & "' And [TypeG1] = '" & SqlText(LType1) & "'", "", "", 0, False)
-                    DataUpDate("Stock_C", "[Type] = '" & SqlText(Type1.Text) & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType1) & "'", "", "", 0, False)
-                    DataUpDate("Stock_D", "[Type] = '" & SqlText(Type1.Text) & "'", " Where [CodeB] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType1) & "'", "", "", 0, False)
-                    DataUpDate("Stock_G", "[Type] = '" & SqlText(Type1.Text) & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType1) & "'", "", "", 0, False)
+                    DataUpDate("Stock_A", "[TypeG1] = '" & SqlText(Chr(1) & "1") & "'", " Where [CodeG] = '" & SqlText(LCode) & "' And [TypeG1] = '" & SqlText(LType1) & "'", "", "", 0, False)
+                    DataUpDate("Stock_C", "[Type] = '" & SqlText(Chr(1) & "1") & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType1) & "'", "", "", 0, False)
+                    DataUpDate("Stock_D", "[Type] = '" & SqlText(Chr(1) & "1") & "'", " Where [CodeB] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType1) & "'", "", "", 0, False)
+                    DataUpDate("Stock_G", "[Type] = '" & SqlText(Chr(1) & "1") & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType1) & "'", "", "", 0, False)
                 End If
                 If LType2 <> Type2.Text Then
-                    DataUpDate("Stock_A", "[TypeG1] = '" & SqlText(Type2.Text) & "'", " Where [CodeG] = '" & SqlText(LCode) & "' And [TypeG1] = '" & SqlText(LType2) & "'", "", "", 0, False)
-                    DataUpDate("Stock_C", "[Type] = '" & SqlText(Type2.Text) & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType2) & "'", "", "", 0, False)
-                    DataUpDate("Stock_D", "[Type] = '" & SqlText(Type2.Text) & "'", " Where [CodeB] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType2) & "'", "", "", 0, False)
-                    DataUpDate("Stock_G", "[Type] = '" & SqlText(Type2.Text) & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType2) & "'", "", "", 0, False)
+                    DataUpDate("Stock_A", "[TypeG1] = '" & SqlText(Chr(1) & "2") & "'", " Where [CodeG] = '" & SqlText(LCode) & "' And [TypeG1] = '" & SqlText(LType2) & "'", "", "", 0, False)
+                    DataUpDate("Stock_C", "[Type] = '" & SqlText(Chr(1) & "2") & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType2) & "'", "", "", 0, False)
+                    DataUpDate("Stock_D", "[Type] = '" & SqlText(Chr(1) & "2") & "'", " Where [CodeB] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType2) & "'", "", "", 0, False)
+                    DataUpDate("Stock_G", "[Type] = '" & SqlText(Chr(1) & "2") & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType2) & "'", "", "", 0, False)
                 End If
                 If LType3 <> GCode.Text Then
-                    DataUpDate("Stock_A", "[TypeG1] = '" & SqlText(GCode.Text) & "'", " Where [CodeG] = '" & SqlText(LCode) & "' And [TypeG1] = '" & SqlText(LType3) & "'", "", "", 0, False)
-                    DataUpDate("Stock_C", "[Type] = '" & SqlText(GCode.Text) & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType3) & "'", "", "", 0, False)
-                    DataUpDate("Stock_D", "[Type] = '" & SqlText(GCode.Text) & "'", " Where [CodeB] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType3) & "'", "", "", 0, False)
-                    DataUpDate("Stock_G", "[Type] = '" & SqlText(GCode.Text) & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType3) & "'", "", "", 0, False)
+                    DataUpDate("Stock_A", "[TypeG1] = '" & SqlText(Chr(1) & "3") & "'", " Where [CodeG] = '" & SqlText(LCode) & "' And [TypeG1] = '" & SqlText(LType3) & "'", "", "", 0, False)
+                    DataUpDate("Stock_C", "[Type] = '" & SqlText(Chr(1) & "3") & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType3) & "'", "", "", 0, False)
+                    DataUpDate("Stock_D", "[Type] = '" & SqlText(Chr(1) & "3") & "'", " Where [CodeB] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType3) & "'", "", "", 0, False)
+                    DataUpDate("Stock_G", "[Type] = '" & SqlText(Chr(1) & "3") & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(LType3) & "'", "", "", 0, False)
                 End If
+                If LType1 <> Type1.Text Then Move_Type(Chr(1) & "1", Type1.Text)
+                If LType2 <> Type2.Text Then Move_Type(Chr(1) & "2", Type2.Text)
+                If LType3 <> GCode.Text Then Move_Type(Chr(1) & "3", GCode.Text)
 
                 If LCode <> SCode.Text Then
                     DataUpDate("Stock_A", "[CodeG] = '" & SqlText(SCode.Text) & "'", " Where [CodeG] = '" & SqlText(LCode) & "'", "", "", 0, False)
@@ -328,4 +333,11 @@ Skip1:
     Private Shared Function SqlText(ByVal Value As Object) As String
         Return Convert.ToString(Value).Replace("'", "''")
     End Function
+
+    Private Sub Move_Type(ByVal OldType As String, ByVal NewType As String)
+        DataUpDate("Stock_A", "[TypeG1] = '" & SqlText(NewType) & "'", " Where [CodeG] = '" & SqlText(LCode) & "' And [TypeG1] = '" & SqlText(OldType) & "'", "", "", 0, False)
+        DataUpDate("Stock_C", "[Type] = '" & SqlText(NewType) & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(OldType) & "'", "", "", 0, False)
+        DataUpDate("Stock_D", "[Type] = '" & SqlText(NewType) & "'", " Where [CodeB] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(OldType) & "'", "", "", 0, False)
+        DataUpDate("Stock_G", "[Type] = '" & SqlText(NewType) & "'", " Where [Code] = '" & SqlText(LCode) & "' And [Type] = '" & SqlText(OldType) & "'", "", "", 0, False)
+    End Sub
 End Class

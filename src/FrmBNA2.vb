@@ -439,8 +439,9 @@ Public Class FrmBNA2
         SCode.Text = MdlConnection.Users_PEquation
 
         ' Reset after SCode is set above, so the lookup text changes made during a load do not
-        ' count as user edits. Save stays disabled until something is typed or picked.
-        IsChanged = False
+        ' count as user edits. A barcode load already holds differences, so Save is enabled
+        ' then. Otherwise Save stays disabled until something is typed or picked.
+        IsChanged = (Index = 2)
         Majed()
         Cursor = Cursors.Default
     End Sub
@@ -636,7 +637,17 @@ Public Class FrmBNA2
 
         STotal = 0 : Total = 0 : SSends = 0
         Read_NumB_StockF(4, Inv_Rec.Shortcut1, Inv_Rec.NumInv, Inv_Rec.SInvQty, NumB1, NumInv)
-        History_Check(75, NumInv, Inv_Rec.Shortcut1, SName.Text & " - " & STotal & " " & Inv_Rec.Money)
+        ' The history entry takes its text at the first write below, so the document total is
+        ' summed here the way the line loop sums it.
+        For H As Integer = 0 To DG.RowCount - 1
+            If Users_Check(11) Then
+                STotal += Math.Round(Val(DG.Item(16, H).Value) * Val(DG.Item(12, H).Value), Users_Digits)
+            Else
+                STotal += Math.Round(Val(DG.Item(22, H).Value) * Val(DG.Item(16, H).Value), Users_Digits)
+            End If
+        Next
+        History_Check(75, NumInv, Inv_Rec.Shortcut1, SName.Text & " - " & Math.Round(STotal, Users_Digits) & " " & Inv_Rec.Money)
+        STotal = 0
         ' NumRec1 and T_NumRec, captured from these two Add_Empty_Rec calls, cross-link the
         ' headers: ACC_D gets NumInv = T_NumRec and Stock_F gets NumRec = NumRec1. Both headers
         ' are later updated by UUID = T_UUID.

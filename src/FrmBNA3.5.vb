@@ -185,9 +185,8 @@ Partial Public Class FrmBNA3
                                          Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
 
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    ' j is always below the row count inside the loop, so a new row is inserted
-                    ' after every item, including the last.
-                    If j < DS.Tables("StockAB").Rows.Count Then
+                    ' A new row is inserted after every item except the last.
+                    If j < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)
@@ -211,7 +210,7 @@ Partial Public Class FrmBNA3
                                              Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, SSend.SelectedIndex, 0, UUID)
 
                         Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                        ' Unlike the Yes branch, no row is added after the last selected item.
+                        ' As in the Yes branch, no row is added after the last selected item.
                         If i < F.DG.SelectedRows.Count Then
                             Row = Row + 1
                             DG1.Rows.Insert(Row)

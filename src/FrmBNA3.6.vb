@@ -52,9 +52,9 @@ Partial Public Class FrmBNA3
             For I As Integer = 0 To .RowCount - 1
                 ' An account line with no date takes the invoice date.
                 If .Item(9, I).Value = "" And .Item(2, I).Value <> "" Then .Item(9, I).Value = Format(SDate.Value, "yyyy/MM/dd")
-                ' Taken together, these two lines always leave column 11 empty.
+                ' Column 11 holds the UUID while column 10 is filled, and is cleared otherwise.
                 If Trim(.Item(10, I).Value) = "" Then .Item(11, I).Value = ""
-                If Trim(.Item(10, I).Value) <> "" Then .Item(11, I).Value = ""
+                If Trim(.Item(10, I).Value) <> "" Then .Item(11, I).Value = UUID
                 Save_Accounts_To_Vouchers(Val(.Item(0, I).Value), Val(.Item(1, I).Value), .Item(2, I).Value,
                                       .Item(3, I).Value, .Item(4, I).Value, .Item(5, I).Value,
                                       .Item(6, I).Value, .Item(7, I).Value, Val(.Item(8, I).Value), .Item(13, I).Value, NoInv, CodeInv,

@@ -167,6 +167,7 @@ Partial Public Class FrmBNA3
     End Sub
 
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -270,6 +271,8 @@ Partial Public Class FrmBNA3
         ' No menu is shown while OpenHistory is set, on an empty grid, or on a row without an item
         ' code.
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim hit As DataGridView.HitTestInfo = DG1.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And hit.RowIndex >= 0 Then DG1.CurrentCell = DG1.Item(If(hit.ColumnIndex >= 0, hit.ColumnIndex, DG1.CurrentCell.ColumnIndex), hit.RowIndex)
         If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
@@ -391,8 +394,9 @@ Partial Public Class FrmBNA3
             ACombo2.Text = DG2.Item(7, DG2.CurrentRow.Index).Value
 
         ElseIf e.KeyCode = Keys.F8 Then
-            ' Unlike F8 in DG1, this recalculates only total 2 and does not call SomethingChanged.
+            ' Unlike F8 in DG1, this recalculates only total 2.
             DG2.Rows.RemoveAt(DG2.CurrentRow.Index)
+            SomethingChanged()
             SumNumbers(2, False)
 
         ElseIf e.KeyCode = Keys.Enter Then
@@ -408,6 +412,7 @@ Partial Public Class FrmBNA3
     End Sub
 
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
 

@@ -5,7 +5,7 @@ Public Class FrmBNA4
     Dim DS As New DataSet
     Dim xlWorkBook As Excel.Workbook
     Dim xlWorkSheet As Excel.Worksheet
-    Dim xlApp As New Excel.Application
+    Dim xlApp As Excel.Application
     Private Sub Auto_Size()
         Me.Text = TWarehouses02(35) & " ..."
         Option1.Text = TWarehouses02(36)
@@ -156,6 +156,7 @@ Public Class FrmBNA4
                 SPage.Items.AddRange(Before)
             End If
         Catch ex As Exception
+            Call CleanUP()
             MsgBox(ex.Message, , STitle)
             Exit Sub
         End Try
@@ -212,6 +213,7 @@ Public Class FrmBNA4
                 End Using
             End If
         Catch Ex As Exception
+            Call CleanUP()
             MsgBox(Ex.Message, , STitle)
         End Try
         Me.Cursor = Cursors.Default
@@ -519,6 +521,7 @@ Public Class FrmBNA4
                 Next
                 Call CleanUP()
             Catch ex As Exception
+                Call CleanUP()
                 MsgBox(ex.Message, , STitle)
                 Exit Sub
             End Try

@@ -208,7 +208,10 @@ Public Class FrmBNA45
             OldDG.DataSource = Nothing
             AAdapt = New OleDb.OleDbDataAdapter("SELECT [Number], " & STable & ", [NumInv], [CodeInv], [NumCode] FROM [" & TableName1 & "] Where [Number] > 0" & TSFilter & " Order By [Number]", TempCon)
             DT1.Clear()
+            DT1.Columns.Clear()
+            Err.Clear()
             AAdapt.Fill(DT1)
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
             OldDG.DataSource = DT1
             Work = OldDG
             Flex_Size_Caption(Work, Serial_List, Caption2_List, Width_List, Caption1_List)
@@ -220,7 +223,10 @@ Public Class FrmBNA45
         DG.DataSource = Nothing
         AAdapt = New OleDb.OleDbDataAdapter("SELECT [Number], " & STable & ", [NumInv], [CodeInv], [NumCode] FROM [" & TableName & "] Where [Number] > 0" & TSFilter & " Order By [Number]", TempCon)
         DT2.Clear()
+        DT2.Columns.Clear()
+        Err.Clear()
         AAdapt.Fill(DT2)
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
         DG.DataSource = DT2
         ' Must run after DG is filled, because it checks DG.RowCount.
         S_Enabled()
@@ -258,7 +264,9 @@ Public Class FrmBNA45
             SOut = 0
             SRet = 0
             SNRet = 0
+            Err.Clear()
             AAdapt.Fill(DS, TableName)
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
             QIn = ""
             SIn = 0
             If DS.Tables(TableName).Rows.Count > 0 Then

@@ -73,7 +73,7 @@ Public Class FrmBNA46
     End Sub
 
     Private Sub Flex_Ref()
-        On Error Resume Next
+        Try
         Cursor = Cursors.WaitCursor : TempCon.Open()
         If OldDG.Visible Then
             OldDG.DataBindings.Clear() : OldDG.DataMember = "" : OldDG.ClearSelection() : OldDG.DataSource = Nothing
@@ -102,7 +102,11 @@ Public Class FrmBNA46
                 SumOut.Text = TWarehouses08(34) & " : " & Format(SOut, Users_Format) : SumRet.Text = TWarehouses08(35) & " : " & Format(SRet, Users_Format) : NH.Text = TWarehouses08(36) & " : " & Format(SNRet, Users_Format) & " %"
             End If
         End If
-        TempCon.Close() : DS.Clear() : Cursor = Cursors.Default
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        Finally
+            TempCon.Close() : DS.Clear() : Cursor = Cursors.Default
+        End Try
     End Sub
 
     Private Sub Me_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
@@ -150,8 +154,8 @@ Public Class FrmBNA46
     End Sub
 
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click
-        On Error Resume Next
         Dim Rs As New ADODB.Recordset
+        Try
 
         If dbTemp.State = 1 Then dbTemp.Close()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb")
@@ -166,6 +170,13 @@ Public Class FrmBNA46
         dbTemp.Close() : ReportCon.Open()
         DataReportAdapter = New OleDb.OleDbDataAdapter("SELECT * FROM [FrmBN11]", ReportCon) : DataReportAdapter.Fill(DataReportSet, "FrmBN11")
         DataReportAdapter = New OleDb.OleDbDataAdapter("SELECT * FROM [Save]", ReportCon) : DataReportAdapter.Fill(DataReportSet, "Save") : ReportCon.Close() : ClassReportA.Print_Crystal(DataReportSet, 43, False) : DataReportSet.Clear()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        Finally
+            If Rs.State = 1 Then Rs.Close()
+            If dbTemp.State = 1 Then dbTemp.Close()
+            ReportCon.Close() : DataReportSet.Clear()
+        End Try
     End Sub
 
     Private Sub Open_Form(ByVal Old As Boolean)

@@ -238,7 +238,7 @@ Partial Public Class FrmBNE1
                 If LCode <> "" Then DataDelete("Stock_C", " Where [C_UUID] = '" & UUID & "' And [NumCode] > 0", SCode.Text, "", 0, False)
 
                 With DG2
-                    ' Must run before the loop so ACombo2 holds the list that FindString searches.
+                    ' Must run before the loop so ACombo2 holds the list that FindStringExact searches.
                     Call Read_TSale(ACombo2, False)
 
                     For I As Integer = 0 To .RowCount - 1
@@ -247,10 +247,10 @@ Partial Public Class FrmBNE1
                             If .Item(4, I).Value = "" Then
                                 TSType = -1
                             Else
-                                ' FindString returns the first item whose text starts with the
-                                ' value, ignoring case, or -1 when none does. A blank type also
+                                ' FindStringExact returns the first item whose whole text equals
+                                ' the value, ignoring case, or -1 when none does. A blank type also
                                 ' gives -1. The index is stored in TPrice.
-                                TSType = ACombo2.FindString(.Item(4, I).Value)
+                                TSType = ACombo2.FindStringExact(.Item(4, I).Value)
                             End If
                             DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], " &
                                        "[Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & UUID & "', 1, '" &
@@ -308,26 +308,31 @@ Partial Public Class FrmBNE1
                 ' refreshed further down. Type renames come before the code rename: once CodeG,
                 ' Code or CodeB hold the new code, filters on LCode would match nothing.
                 If LCode <> "" And Is_LType = True Then
+                    ' Each changed type is first moved to a temporary value, then to its new text,
+                    ' so one rename never picks up rows another rename has just written.
                     If LType1 <> Type1.Text Then
-                        DataUpDate("Stock_A", "[TypeG1] = '" & Quote_Sql(Type1.Text) & "'", " Where [CodeG] = '" & Quote_Sql(LCode) & "' And [TypeG1] = '" & Quote_Sql(LType1) & "'", "", "", 0, False)
-                        DataUpDate("Stock_C", "[Type] = '" & Quote_Sql(Type1.Text) & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType1) & "'", "", "", 0, False)
-                        DataUpDate("Stock_D", "[Type] = '" & Quote_Sql(Type1.Text) & "'", " Where [CodeB] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType1) & "'", "", "", 0, False)
-                        DataUpDate("Stock_G", "[Type] = '" & Quote_Sql(Type1.Text) & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType1) & "'", "", "", 0, False)
+                        DataUpDate("Stock_A", "[TypeG1] = '" & Quote_Sql(Chr(1) & "1") & "'", " Where [CodeG] = '" & Quote_Sql(LCode) & "' And [TypeG1] = '" & Quote_Sql(LType1) & "'", "", "", 0, False)
+                        DataUpDate("Stock_C", "[Type] = '" & Quote_Sql(Chr(1) & "1") & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType1) & "'", "", "", 0, False)
+                        DataUpDate("Stock_D", "[Type] = '" & Quote_Sql(Chr(1) & "1") & "'", " Where [CodeB] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType1) & "'", "", "", 0, False)
+                        DataUpDate("Stock_G", "[Type] = '" & Quote_Sql(Chr(1) & "1") & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType1) & "'", "", "", 0, False)
                     End If
 
                     If LType2 <> Type2.Text Then
-                        DataUpDate("Stock_A", "[TypeG1] = '" & Quote_Sql(Type2.Text) & "'", " Where [CodeG] = '" & Quote_Sql(LCode) & "' And [TypeG1] = '" & Quote_Sql(LType2) & "'", "", "", 0, False)
-                        DataUpDate("Stock_C", "[Type] = '" & Quote_Sql(Type2.Text) & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType2) & "'", "", "", 0, False)
-                        DataUpDate("Stock_D", "[Type] = '" & Quote_Sql(Type2.Text) & "'", " Where [CodeB] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType2) & "'", "", "", 0, False)
-                        DataUpDate("Stock_G", "[Type] = '" & Quote_Sql(Type2.Text) & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType2) & "'", "", "", 0, False)
+                        DataUpDate("Stock_A", "[TypeG1] = '" & Quote_Sql(Chr(1) & "2") & "'", " Where [CodeG] = '" & Quote_Sql(LCode) & "' And [TypeG1] = '" & Quote_Sql(LType2) & "'", "", "", 0, False)
+                        DataUpDate("Stock_C", "[Type] = '" & Quote_Sql(Chr(1) & "2") & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType2) & "'", "", "", 0, False)
+                        DataUpDate("Stock_D", "[Type] = '" & Quote_Sql(Chr(1) & "2") & "'", " Where [CodeB] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType2) & "'", "", "", 0, False)
+                        DataUpDate("Stock_G", "[Type] = '" & Quote_Sql(Chr(1) & "2") & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType2) & "'", "", "", 0, False)
                     End If
 
                     If LType3 <> GCode.Text Then
-                        DataUpDate("Stock_A", "[TypeG1] = '" & Quote_Sql(GCode.Text) & "'", " Where [CodeG] = '" & Quote_Sql(LCode) & "' And [TypeG1] = '" & Quote_Sql(LType3) & "'", "", "", 0, False)
-                        DataUpDate("Stock_C", "[Type] = '" & Quote_Sql(GCode.Text) & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType3) & "'", "", "", 0, False)
-                        DataUpDate("Stock_D", "[Type] = '" & Quote_Sql(GCode.Text) & "'", " Where [CodeB] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType3) & "'", "", "", 0, False)
-                        DataUpDate("Stock_G", "[Type] = '" & Quote_Sql(GCode.Text) & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType3) & "'", "", "", 0, False)
+                        DataUpDate("Stock_A", "[TypeG1] = '" & Quote_Sql(Chr(1) & "3") & "'", " Where [CodeG] = '" & Quote_Sql(LCode) & "' And [TypeG1] = '" & Quote_Sql(LType3) & "'", "", "", 0, False)
+                        DataUpDate("Stock_C", "[Type] = '" & Quote_Sql(Chr(1) & "3") & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType3) & "'", "", "", 0, False)
+                        DataUpDate("Stock_D", "[Type] = '" & Quote_Sql(Chr(1) & "3") & "'", " Where [CodeB] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType3) & "'", "", "", 0, False)
+                        DataUpDate("Stock_G", "[Type] = '" & Quote_Sql(Chr(1) & "3") & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(LType3) & "'", "", "", 0, False)
                     End If
+                    If LType1 <> Type1.Text Then Move_Type(Chr(1) & "1", Type1.Text)
+                    If LType2 <> Type2.Text Then Move_Type(Chr(1) & "2", Type2.Text)
+                    If LType3 <> GCode.Text Then Move_Type(Chr(1) & "3", GCode.Text)
 
                     If LCode <> SCode.Text Then
                         DataUpDate("Stock_A", "[CodeG] = '" & Quote_Sql(SCode.Text) & "'", " Where [CodeG] = '" & Quote_Sql(LCode) & "'", "", "", 0, False)
@@ -412,5 +417,12 @@ Partial Public Class FrmBNE1
         If Value Is Nothing OrElse TypeOf Value Is DBNull Then Return ""
         Return Convert.ToString(Value).Replace("'", "''")
     End Function
+
+    Private Sub Move_Type(ByVal OldType As String, ByVal NewType As String)
+        DataUpDate("Stock_A", "[TypeG1] = '" & Quote_Sql(NewType) & "'", " Where [CodeG] = '" & Quote_Sql(LCode) & "' And [TypeG1] = '" & Quote_Sql(OldType) & "'", "", "", 0, False)
+        DataUpDate("Stock_C", "[Type] = '" & Quote_Sql(NewType) & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(OldType) & "'", "", "", 0, False)
+        DataUpDate("Stock_D", "[Type] = '" & Quote_Sql(NewType) & "'", " Where [CodeB] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(OldType) & "'", "", "", 0, False)
+        DataUpDate("Stock_G", "[Type] = '" & Quote_Sql(NewType) & "'", " Where [Code] = '" & Quote_Sql(LCode) & "' And [Type] = '" & Quote_Sql(OldType) & "'", "", "", 0, False)
+    End Sub
 
 End Class

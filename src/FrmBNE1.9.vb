@@ -68,6 +68,9 @@ Partial Public Class FrmBNE1
         dbTemp.Execute("Delete * From Stock_B")
         dbTemp.Execute("Delete * From Stock_C")
         dbTemp.Execute("Delete * From FrmAN11")
+        ' A report file that cannot be opened or emptied stops the print here, so stale rows are
+        ' not printed.
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : dbTemp.Close() : Exit Sub
         ' Single quotes are doubled so the UUID stays inside its SQL string literal.
         Read_To_DataSet("SELECT * FROM [Stock_A] Where [UUID] = '" & Replace(UUID, "'", "''") & "'", "Stock_A", DS)
         If DS.Tables("Stock_A").Rows.Count > 0 Then
@@ -174,7 +177,7 @@ Partial Public Class FrmBNE1
     End Sub
 
     Private Sub CmdBarCode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdBarCode.Click
-        On Error Resume Next
+        On Error GoTo ErrBarCode
         ' Cancel, text or a negative count gives 0 or less, and then nothing is printed.
         i = CInt(Val(InputBox(LMessage(30), STitle, "1")))
         If i > 0 Then
@@ -220,6 +223,13 @@ Partial Public Class FrmBNE1
             ClassReportE.Print_Crystal(DataReportSet, 233, False)
             DataReportSet.Clear()
         End If
+        Exit Sub
+ErrBarCode:
+        If dbTemp.State = ADODB.ObjectStateEnum.adStateOpen Then dbTemp.Close()
+        If ReportCon.State = System.Data.ConnectionState.Open Then ReportCon.Close()
+        DS.Clear()
+        DataReportSet.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     ''' <summary>
@@ -271,7 +281,7 @@ Partial Public Class FrmBNE1
             Open_Net()
             ' The history entry is written before the delete, while the code and name are still on
             ' the card.
-            Last_UUID_History = T_UUID
+            Last_UUID_History = UUID
             History_Check(17, SCode.Text, "", NameA.Text)
             ' Removes every Stock_D row whose CodeB equals this item code.
             DataDelete("Stock_D", " Where [CodeB] = '" & Replace(SCode.Text, "'", "''") & "'", SCode.Text, "", 0, False)

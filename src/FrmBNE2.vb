@@ -400,7 +400,7 @@ Public Class FrmBNE2
                             .Item(5, K).Value = ""
                             .Item(6, K).Value = ""
                             .Item(7, K).Value = ProductStatus1(0)
-                            .Item(8, K).Value = Format(Now.Date, "yyyy/MM/dd")
+                            .Item(8, K).Value = Format(Now.Date, "dd/MM/yyyy")
                             '
                             .Item(9, K).Value = Temp_DG.Item(11, S).Value
                             .Item(10, K).Value = Temp_DG.Item(13, S).Value
@@ -460,8 +460,9 @@ Public Class FrmBNE2
         Me.SCode.Text = Users_PEquation
         ' This must follow the SCode and SName assignments. Once Me_Load has wired their
         ' TextChanged handlers, as on a barcode reload, those assignments set IsChanged, and this
-        ' line resets it.
-        IsChanged = False
+        ' line resets it. A barcode load (Index 2) already holds differences, so Save stays
+        ' enabled then.
+        IsChanged = (Index = 2)
         Majed()
         Me.Cursor = Cursors.Default
     End Sub
@@ -642,7 +643,17 @@ Public Class FrmBNE2
             Send = 0
             '
             Read_NumB_StockF(4, Inv_Rec.Shortcut1, Inv_Rec.NumInv, Inv_Rec.SInvQty, NumB2, NumInv)
-            History_Check(75, NumInv, Inv_Rec.Shortcut2, SName.Text + " - " + CStr(STotal) + " " + Inv_Rec.Money)
+            ' The history entry takes its text at the first write below, so the document total is
+            ' summed here the way the line loop sums it.
+            For H As Integer = 0 To DG.RowCount - 1
+                If Users_Check(11) = True Then
+                    STotal = STotal + Math.Round(Val(DG.Item(16, H).Value) * Val(DG.Item(12, H).Value), Users_Digits)
+                Else
+                    STotal = STotal + Math.Round(Val(DG.Item(22, H).Value) * Val(DG.Item(16, H).Value), Users_Digits)
+                End If
+            Next
+            History_Check(75, NumInv, Inv_Rec.Shortcut2, SName.Text + " - " + CStr(Math.Round(STotal, Users_Digits)) + " " + Inv_Rec.Money)
+            STotal = 0
             '
             T_NumRec = Add_Empty_Rec(13, "Stock_F", 4, NumInv, Inv_Rec.Shortcut1, T_UUID)
             '

@@ -125,7 +125,7 @@ Partial Public Class FrmBNE3
                     '7
                     .Item(6, Jv).Value = DS.Tables("Stock_G").Rows(Jv)("Color").ToString
                     '8
-                    If Users_Check(11) Then
+                    If Users_Check(11) OrElse DS.Tables("Stock_G").Rows(Jv)("Serial").ToString.IndexOf("*") < 0 Then
                         .Item(7, Jv).Value = DS.Tables("Stock_G").Rows(Jv)("Serial").ToString
                     Else
                         ' Without permission 11 the Serial field holds two values joined by "*".

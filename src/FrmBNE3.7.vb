@@ -92,6 +92,7 @@ Partial Class FrmBNE3
     ''' Mirrors the F4 branches of DG1_KeyDown column for column. Change both together.
     ''' </summary>
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = DG1.Item(0, DG1.CurrentRow.Index).Value : Exit Sub
         If DG1.CurrentCell.ColumnIndex = 1 Then Read_SGroup(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = DG1.Item(1, DG1.CurrentRow.Index).Value : Exit Sub
         If DG1.CurrentCell.ColumnIndex = 2 Then Activation_FrmBL1(DG1.Item(2, DG1.CurrentRow.Index).Value, "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 0) : Exit Sub
@@ -142,6 +143,8 @@ Partial Class FrmBNE3
         ' No menu on an empty grid, while OpenHistory is set, or (next line) on a row without a
         ' column 2 value.
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim hit As System.Windows.Forms.DataGridView.HitTestInfo = DG1.HitTest(e.X, e.Y)
+        If e.Button = System.Windows.Forms.MouseButtons.Right And hit.RowIndex >= 0 Then DG1.CurrentCell = DG1.Item(If(hit.ColumnIndex >= 0, hit.ColumnIndex, DG1.CurrentCell.ColumnIndex), hit.RowIndex)
         If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TWarehouses03(21)
@@ -228,7 +231,7 @@ Partial Class FrmBNE3
         If e.KeyCode = Keys.F4 And DG2.CurrentCell.ColumnIndex = 6 Then Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1) : ACombo2.Text = DG2.Item(6, DG2.CurrentRow.Index).Value : Exit Sub
         If e.KeyCode = Keys.F4 And DG2.CurrentCell.ColumnIndex = 7 Then Read_SMoney(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = DG2.Item(7, DG2.CurrentRow.Index).Value : Exit Sub
         ' Deleting an account row recomputes only total 2.
-        If e.KeyCode = Keys.F8 Then DG2.Rows.RemoveAt(DG2.CurrentRow.Index) : SumNumbers(2, False) : Exit Sub
+        If e.KeyCode = Keys.F8 Then DG2.Rows.RemoveAt(DG2.CurrentRow.Index) : SomethingChanged() : SumNumbers(2, False) : Exit Sub
         If e.KeyCode = Keys.Enter Then
             e.SuppressKeyPress = True
             i = CCell(DG2, DG2.CurrentCell.ColumnIndex)
@@ -246,6 +249,7 @@ Partial Class FrmBNE3
     ''' Mirrors the F4 branches of DG2_KeyDown for columns 2, 3, 6 and 7.
     ''' </summary>
     Private Sub DG2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0) : Exit Sub
         If DG2.CurrentCell.ColumnIndex = 3 Then Activation_FrmAL01("", DG2.Item(3, DG2.CurrentRow.Index).Value, 0) : Exit Sub
         If DG2.CurrentCell.ColumnIndex = 6 Then Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1) : ACombo2.Text = DG2.Item(6, DG2.CurrentRow.Index).Value : Exit Sub

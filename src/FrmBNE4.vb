@@ -10,7 +10,7 @@ Public Class FrmBNE4
 
     Dim xlWorkBook As Microsoft.Office.Interop.Excel.Workbook
     Dim xlWorkSheet As Microsoft.Office.Interop.Excel.Worksheet
-    Dim xlApp As New Microsoft.Office.Interop.Excel.Application()
+    Dim xlApp As Microsoft.Office.Interop.Excel.Application
 
 #End Region
 
@@ -193,6 +193,7 @@ Public Class FrmBNE4
                 End If
 
             Catch ex As Exception
+                CleanUP()
                 MsgBox(ex.Message, , STitle)
             End Try
 
@@ -261,6 +262,7 @@ Public Class FrmBNE4
             End If
 
         Catch ex As Exception
+            CleanUP()
             MsgBox(ex.Message, , STitle)
         End Try
 
@@ -689,6 +691,7 @@ Public Class FrmBNE4
                 CleanUP()
 
             Catch ex As Exception
+                CleanUP()
                 MsgBox(ex.Message, , STitle)
             End Try
         End If

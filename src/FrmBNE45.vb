@@ -91,13 +91,13 @@ Public Class FrmBNE45
         If OldDG.Visible Then
             OldDG.DataBindings.Clear() : OldDG.DataMember = "" : OldDG.ClearSelection() : OldDG.DataSource = Nothing
             AAdapt = New OleDb.OleDbDataAdapter("SELECT [Number], " & STable & ", [NumInv], [CodeInv], [NumCode] FROM [" & TableName1 & "] Where [Number] > 0" & TSFilter & " Order By [Number]", TempCon)
-            DT1.Clear() : AAdapt.Fill(DT1)
+            DT1.Clear() : DT1.Columns.Clear() : Err.Clear() : AAdapt.Fill(DT1) : If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
             OldDG.DataSource = DT1 : Flex_Size_Caption(OldDG, Serial_List, Caption2_List, Width_List, Caption1_List)
         End If
 
         DG.DataBindings.Clear() : DG.DataMember = "" : DG.ClearSelection() : DG.DataSource = Nothing
         AAdapt = New OleDb.OleDbDataAdapter("SELECT [Number], " & STable & ", [NumInv], [CodeInv], [NumCode] FROM [" & TableName & "] Where [Number] > 0" & TSFilter & " Order By [Number]", TempCon)
-        DT2.Clear() : AAdapt.Fill(DT2)
+        DT2.Clear() : DT2.Columns.Clear() : Err.Clear() : AAdapt.Fill(DT2) : If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
         DG.DataSource = DT2 : S_Enabled() : Flex_Size_Caption(DG, Serial_List, Caption2_List, Width_List, Caption1_List)
         TQtyIn.Text = TWarehouses07(31) & " : 0" : SumIn.Text = TWarehouses07(32) & " : 0" : TQtyOut.Text = TWarehouses07(33) & " : 0"
         SumOut.Text = TWarehouses07(34) & " : 0" : SumRet.Text = TWarehouses07(35) & " : 0" : NH.Text = TWarehouses07(36) & " : 0 %"
@@ -111,7 +111,7 @@ Public Class FrmBNE45
             Else
                 AAdapt = New OleDb.OleDbDataAdapter("Select Sum([QtyIn]) AS SQtyIn, Sum([QtyOut]) AS SQtyOut, Sum([SolRet]) AS SumRet, Sum(IIf (([CodeInv] = 0 Or [CodeInv] = 2 Or [CodeInv] = 4 Or [CodeInv] = 10 Or [CodeInv] = 38) And [TypeE] <> 'X' And [QtyOut] = 0, [NetTotal], 0)) AS TotalIn, Sum(IIf (([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 5 Or [CodeInv] = 6 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 39) And [TypeE] <> 'X' And [QtyIn] = 0, [NetTotal], 0)) AS TotalOut From [" & TableName & "] Where [Number] > 0" & TSFilter, TempCon)
             End If
-            QOut = "" : SOut = 0 : SRet = 0 : SNRet = 0 : AAdapt.Fill(DS, TableName)
+            QOut = "" : SOut = 0 : SRet = 0 : SNRet = 0 : Err.Clear() : AAdapt.Fill(DS, TableName) : If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
             QIn = "" : SIn = 0
             If DS.Tables(TableName).Rows.Count > 0 Then
                 QIn = Math.Round(Val(DS.Tables(TableName).Rows(0)("SQtyIn").ToString), 3)

@@ -128,7 +128,7 @@ Public Class FrmButtonA
             sender.Tag = Format(ColorDialog1.Color.R, "000") & "; " & Format(ColorDialog1.Color.G, "000") & "; " & Format(ColorDialog1.Color.B, "000")
             sender.BackColor = Color.FromArgb(CInt(ColorDialog1.Color.R), CInt(ColorDialog1.Color.G), CInt(Format(ColorDialog1.Color.B, "")))
 
-            If sender.Name = "BColor1" And Me.List2.Items.Count > 0 Then
+            If sender.Name = "BColor1" And ListActive = True And Me.List2.Items.Count > 0 Then
                 Dim J As Integer
                 For J = 1 To MaxButtons
                     If Temp_POS_Rec.ButtonsText(J - 1) = Me.List2.SelectedItem Then
@@ -136,7 +136,7 @@ Public Class FrmButtonA
                         Exit For
                     End If
                 Next J
-            ElseIf sender.Name = "FColor1" And Me.List2.Items.Count > 0 Then
+            ElseIf sender.Name = "FColor1" And ListActive = True And Me.List2.Items.Count > 0 Then
                 Dim J As Integer
                 For J = 1 To MaxButtons
                     If Temp_POS_Rec.ButtonsText(J - 1) = Me.List2.SelectedItem Then
@@ -165,7 +165,7 @@ Public Class FrmButtonA
     End Sub
     Private Sub FSize1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FSize1.SelectedIndexChanged
         On Error Resume Next
-        If Me.List2.Items.Count > 0 Then
+        If ListActive = True And Me.List2.Items.Count > 0 Then
             Dim J As Integer
             For J = 1 To MaxButtons
                 If Temp_POS_Rec.ButtonsText(J - 1) = Me.List2.SelectedItem Then
@@ -185,7 +185,7 @@ Public Class FrmButtonA
     End Sub
     Private Sub Short1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Short1.SelectedIndexChanged
         On Error Resume Next
-        If Me.List2.Items.Count > 0 Then
+        If ListActive = True And Me.List2.Items.Count > 0 Then
             Dim J As Integer
             For J = 1 To MaxButtons
                 If Temp_POS_Rec.ButtonsText(J - 1) = Me.List2.SelectedItem Then
@@ -261,6 +261,13 @@ Public Class FrmButtonA
 
     Private Sub List_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles List2.SelectedIndexChanged, List1.SelectedIndexChanged
         On Error Resume Next
+        ' ListActive records which list was last selected: False for List1 and True for List2. The
+        ' up and down buttons act only on that list.
+        If sender.Name = "List1" Then
+            ListActive = False
+        Else
+            ListActive = True
+        End If
         Dim J As Integer
         For J = 1 To MaxButtons
             If Temp_POS_Rec.ButtonsText(J - 1) = sender.SelectedItem Then
@@ -277,12 +284,5 @@ Public Class FrmButtonA
                 Exit For
             End If
         Next J
-        ' ListActive records which list was last selected: False for List1 and True for List2. The
-        ' up and down buttons act only on that list.
-        If sender.Name = "List1" Then
-            ListActive = False
-        Else
-            ListActive = True
-        End If
     End Sub
 End Class

@@ -130,14 +130,14 @@ Public Class FrmButtonE
             sender.Tag = Format(ColorDialog1.Color.R, "000") & "; " & Format(ColorDialog1.Color.G, "000") & "; " & Format(ColorDialog1.Color.B, "000")
             sender.BackColor = Color.FromArgb(ColorDialog1.Color.R, ColorDialog1.Color.G, Format(ColorDialog1.Color.B))
             Dim I As Integer
-            If sender.Name = "BColor1" And List2.Items.Count > 0 Then
+            If sender.Name = "BColor1" And ListActive Then
                 For I = 1 To MaxButtons
                     If Temp_POS_Rec.ButtonsText(I - 1) = List2.SelectedItem Then
                         Temp_POS_Rec.ButtonsBColor(I - 1) = BColor1.Tag
                         Exit For
                     End If
                 Next
-            ElseIf sender.Name = "FColor1" And List2.Items.Count > 0 Then
+            ElseIf sender.Name = "FColor1" And ListActive Then
                 For I = 1 To MaxButtons
                     If Temp_POS_Rec.ButtonsText(I - 1) = List2.SelectedItem Then
                         Temp_POS_Rec.ButtonsFColor(I - 1) = FColor1.Tag
@@ -167,7 +167,7 @@ Public Class FrmButtonE
     Private Sub FSize1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FSize1.SelectedIndexChanged
         On Error Resume Next
         Dim I As Integer
-        If List2.Items.Count > 0 Then
+        If ListActive Then
             For I = 1 To MaxButtons
                 If Temp_POS_Rec.ButtonsText(I - 1) = List2.SelectedItem Then
                     Temp_POS_Rec.ButtonsFSize(I - 1) = Val(FSize1.Text)
@@ -187,7 +187,7 @@ Public Class FrmButtonE
     Private Sub Short1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Short1.SelectedIndexChanged
         On Error Resume Next
         Dim I As Integer
-        If List2.Items.Count > 0 Then
+        If ListActive Then
             For I = 1 To MaxButtons
                 If Temp_POS_Rec.ButtonsText(I - 1) = List2.SelectedItem Then
                     Temp_POS_Rec.ButtonsShort(I - 1) = Short1.Text
@@ -273,6 +273,13 @@ Public Class FrmButtonE
     ''' </summary>
     Private Sub List_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles List1.SelectedIndexChanged, List2.SelectedIndexChanged
         On Error Resume Next
+        ' This runs first, even when nothing matches, such as after a selection is cleared, so
+        ' ListActive follows the list that raised the event before the editors below are loaded.
+        If sender.Name = "List1" Then
+            ListActive = False
+        Else
+            ListActive = True
+        End If
         Dim I As Integer
         For I = 1 To MaxButtons
             If Temp_POS_Rec.ButtonsText(I - 1) = sender.SelectedItem Then
@@ -287,12 +294,5 @@ Public Class FrmButtonE
                 Exit For
             End If
         Next
-        ' This runs even when nothing matched, such as after a selection is cleared, so ListActive
-        ' still follows the list that raised the event.
-        If sender.Name = "List1" Then
-            ListActive = False
-        Else
-            ListActive = True
-        End If
     End Sub
 End Class

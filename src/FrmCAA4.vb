@@ -75,12 +75,17 @@ Public Class FrmCAA4
             For Each ROW As DataGridViewRow In DG.SelectedRows
                 ' The first row, ordered by [Number], is the base currency. Any selected row with
                 ' the same UUID is skipped with a message rather than deleted.
-                If DG.Item(0, ROW.Index).Value <> DG.Item(0, 0).Value Then
+                If DG.Item(0, ROW.Index).Value <> DT.Rows(0)("UUID") Then
                     Last_UUID_History = DG.Item(0, ROW.Index).Value
                     Call History_Check(23, DG.Item(1, ROW.Index).Value, "", DG.Item(1, ROW.Index).Value)
                     ' Single quotes are doubled so the UUID stays inside the SQL string literal.
+                    Err.Clear()
                     DataDelete("ACC_Y", " Where [UUID] = '" & Replace(DG.Item(0, ROW.Index).Value & "", "'", "''") & "'", DG.Item(1, ROW.Index).Value, "", 0, False)
-                    DG.Rows.RemoveAt(ROW.Index)
+                    If Err.Number = 0 Then
+                        DG.Rows.RemoveAt(ROW.Index)
+                    Else
+                        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                    End If
                     Call Close_History() : Application.DoEvents()
                 Else
                     MsgBox(LMessage(83), MsgBoxStyle.Exclamation, STitle)

@@ -79,13 +79,8 @@ Public Class FrmCAA4
                     Last_UUID_History = DG.Item(0, ROW.Index).Value
                     Call History_Check(23, DG.Item(1, ROW.Index).Value, "", DG.Item(1, ROW.Index).Value)
                     ' Single quotes are doubled so the UUID stays inside the SQL string literal.
-                    Err.Clear()
                     DataDelete("ACC_Y", " Where [UUID] = '" & Replace(DG.Item(0, ROW.Index).Value & "", "'", "''") & "'", DG.Item(1, ROW.Index).Value, "", 0, False)
-                    If Err.Number = 0 Then
-                        DG.Rows.RemoveAt(ROW.Index)
-                    Else
-                        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
-                    End If
+                    DG.Rows.RemoveAt(ROW.Index)
                     Call Close_History() : Application.DoEvents()
                 Else
                     MsgBox(LMessage(83), MsgBoxStyle.Exclamation, STitle)

@@ -124,10 +124,10 @@ Public Class FrmCAE4
         '----------------------------------------------------------------------
         For Each R As DataGridViewRow In DG.SelectedRows
             '----------------------------------------------
-            If DG.Item(0, R.Index).Value <> DG.Item(0, 0).Value Then
+            If DG.Item(0, R.Index).Value <> DT.Rows(0)("UUID") Then
                 '----------------------------------------------
                 Last_UUID_History = DG.Item(0, R.Index).Value
-                ' Only rows whose UUID differs from row 0's reach here. The list is ordered by
+                ' Only rows whose UUID differs from the first loaded row's reach here. DT is loaded by
                 ' [Number], so the first (base) currency is never deleted. Last_UUID_History is
                 ' set before History_Check so the history entry refers to this row.
                 Call History_Check(23, DG.Item(1, R.Index).Value, "", DG.Item(1, R.Index).Value)

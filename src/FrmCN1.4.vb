@@ -10,9 +10,9 @@ Partial Public Class FrmCN1
     ''' each writing only to its own NameN label and ListNum slot.
     ''' </summary>
     Private Sub Code5_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code5.TextChanged
-        ' Any runtime error below, such as a closed connection or an absent column, is skipped and
-        ' execution continues at the next statement. A failed lookup shows no message.
-        On Error Resume Next
+        ' Any runtime error below, such as a closed connection or an absent column, jumps to
+        ' LookupFailed, which shows the error and leaves the name and number as they were.
+        On Error GoTo LookupFailed
         ' An empty box clears the name and number without touching the database.
         If Code5.Text <> "" Then
             If DatabaseType = True Then
@@ -47,12 +47,16 @@ Partial Public Class FrmCN1
             Name5.Text = ""
             ListNum(5) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(6) and Name6.
     ''' </summary>
     Private Sub Code6_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code6.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code6.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -77,12 +81,16 @@ Partial Public Class FrmCN1
             Name6.Text = ""
             ListNum(6) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(7) and Name7.
     ''' </summary>
     Private Sub Code7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code7.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code7.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -107,12 +115,16 @@ Partial Public Class FrmCN1
             Name7.Text = ""
             ListNum(7) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(8) and Name8.
     ''' </summary>
     Private Sub Code8_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code8.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code8.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -137,12 +149,16 @@ Partial Public Class FrmCN1
             Name8.Text = ""
             ListNum(8) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(9) and Name9.
     ''' </summary>
     Private Sub Code9_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code9.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code9.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -167,12 +183,16 @@ Partial Public Class FrmCN1
             Name9.Text = ""
             ListNum(9) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(10) and Name10.
     ''' </summary>
     Private Sub Code10_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code10.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code10.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -197,12 +217,16 @@ Partial Public Class FrmCN1
             Name10.Text = ""
             ListNum(10) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(11) and Name11.
     ''' </summary>
     Private Sub Code11_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code11.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code11.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -227,12 +251,16 @@ Partial Public Class FrmCN1
             Name11.Text = ""
             ListNum(11) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(12) and Name12.
     ''' </summary>
     Private Sub Code12_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code12.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code12.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -257,12 +285,16 @@ Partial Public Class FrmCN1
             Name12.Text = ""
             ListNum(12) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(13) and Name13.
     ''' </summary>
     Private Sub Code13_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code13.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code13.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -287,12 +319,16 @@ Partial Public Class FrmCN1
             Name13.Text = ""
             ListNum(13) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Same lookup as Code5, kept in ListNum(14) and Name14.
     ''' </summary>
     Private Sub Code14_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code14.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code14.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -317,6 +353,10 @@ Partial Public Class FrmCN1
             Name14.Text = ""
             ListNum(14) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     ''' <summary>
     ''' Shared by all three title boxes. Setting Handled drops the typed apostrophe, and every other

@@ -168,9 +168,9 @@ Partial Public Class FrmCNA1
         If Not Double.TryParse(text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, number) Then
             Throw New FormatException("Invalid numeric value: " & text)
         End If
-        ' The original text is returned trimmed, not reformatted. It is only checked against the
-        ' current culture, so 12.5 goes into the SQL as "12.5".
-        Return text.Trim()
+        ' The parsed number is returned in invariant form, not as the original text, so 12.5
+        ' goes into the SQL as "12.5" under any culture.
+        Return number.ToString("R", System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
 End Class

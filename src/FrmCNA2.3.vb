@@ -2,7 +2,7 @@ Partial Public Class FrmCNA2
     Inherits System.Windows.Forms.Form
 
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo S_Save_Err
         Dim SSQL As String = "", NewRec As Boolean = False
         If Check_Sync(True) = True Then Ok = False : Exit Sub
         Open_Net()
@@ -180,9 +180,9 @@ Partial Public Class FrmCNA2
             Next Add
             For I = 1 To 100
                 Users_EmpChk(I) = ChkEmpList(I)
-                If (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_CheckL(I) = True Then
+                If (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_EmpChk(I) = True Then
                     SSP(NN) = "" : NN += 1
-                ElseIf (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_CheckL(I) = False Then
+                ElseIf (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_EmpChk(I) = False Then
                     If DatabaseType = 1 Then
                         SSP(NN) = " And [SP] = False"
                     Else
@@ -204,6 +204,11 @@ Partial Public Class FrmCNA2
                 SSP(18) = ""
             End If
         End If
+        Exit Sub
+S_Save_Err:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Ok = False
+        Close_Net()
     End Sub
 
     Private Function SqlQuote(ByVal Value As String) As String

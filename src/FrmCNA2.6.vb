@@ -124,7 +124,7 @@ Partial Public Class FrmCNA2
     End Sub
     '================================================================================
     Private Sub Read_Card(ByVal Change As Boolean)
-        On Error Resume Next
+        On Error GoTo ReadFailed
         Read_To_DataSet("SELECT * FROM [Users] Where [Number] = " & NumRec, "Users", DS)
         Read_To_DataSet("SELECT * FROM [Emp_Users] Where [Number] = " & NumRec, "Emp_Users", DS)
         Read_To_DataSet("SELECT * FROM Others Where [Number] = " & NumRec, "Others", DS)
@@ -146,6 +146,10 @@ Partial Public Class FrmCNA2
         '=================================================================================
         If DS.Tables("Others").Rows(0).Item("Text14").ToString <> "" Then
             EditDays = DS.Tables("Others").Rows(0).Item("Text14").ToString.Split(" ")
+            If EditDays.Length < 18 Then ReDim Preserve EditDays(17)
+            For I As Integer = 0 To 17
+                If EditDays(I) = "" Then EditDays(I) = "0"
+            Next I
         Else
             For I As Integer = 0 To 17
                 EditDays(I) = "0"
@@ -167,6 +171,14 @@ Partial Public Class FrmCNA2
         DS.Clear()
         List1.SelectedIndex = 0
         Checks()
+        CmdSave.Enabled = True
+        Exit Sub
+ReadFailed:
+        DS.Clear()
+        If Change Then PassW = ""
+        Label2.Enabled = False : NewPass.Enabled = False
+        CmdSave.Enabled = False
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     '================================================================================
     Private Sub Users_List_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Users_List.SelectedIndexChanged
@@ -182,7 +194,7 @@ Partial Public Class FrmCNA2
         For I As Integer = 1 To 169 : CheckList(I) = True : Next I
         For I As Integer = 1 To 100 : ChkEmpList(I) = True : Next I
 
-        Label2.Enabled = True : NewPass.Enabled = True
+        Label2.Enabled = True : NewPass.Enabled = True : CmdSave.Enabled = True
         List1.SelectedIndex = 0 : Checks() : UserName.Focus()
     End Sub
     '================================================================================
@@ -218,7 +230,7 @@ Partial Public Class FrmCNA2
     Private Sub CmdDel_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles CmdDel.MouseDown
         MyBase.OnMouseDown(e)
 
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right And NumRec = Users_Number Then
             PassW = OldPass.Text
             Label2.Enabled = True : NewPass.Enabled = True
         End If

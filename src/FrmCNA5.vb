@@ -54,11 +54,16 @@ Public Class FrmCNA5
         Else
             ' NumRec 0 means there is no row for this card yet, so an empty one is added before
             ' the update by UUID.
+            Err.Clear()
             If NumRec = 0 Then NumRec = Add_Empty_Rec(18, "ACC_X", 0, "", "", UUID)
             Last_UUID_History = UUID
             UpDateData("ACC_X", "[Note] = '" & Note.Text.Trim.Replace("'", "''") & "', [UserName] = '" & UserName.Text.Trim.Replace("'", "''") & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & UUID & "'")
-            Is_Save(6) = True : Note.Focus()
-            IsChanged = False : Majed()
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : Ok = False
+            Else
+                Is_Save(6) = True : Note.Focus()
+                IsChanged = False : Majed()
+            End If
         End If
 
         Close_Net()

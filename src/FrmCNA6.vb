@@ -81,13 +81,12 @@ Public Class FrmCNA6
         If DS.Tables("Stock_V").Rows.Count = 0 Then
             Ok = True
         Else
-            ' Only the first matching row decides; the save is allowed only when that row is this
+            ' Every matching row decides; the save is allowed only when each such row is this
             ' record itself.
-            If DS.Tables("Stock_V").Rows(0).Item("Number").ToString = NumRec Then
-                Ok = True
-            Else
-                If Not DS.Tables("Stock_V").Rows(0).Item("Number").ToString = NumRec Then Ok = False
-            End If
+            Ok = True
+            For Each Row As DataRow In DS.Tables("Stock_V").Rows
+                If Not Row.Item("Number").ToString = NumRec Then Ok = False
+            Next
         End If
         DS.Tables("Stock_V").Clear()
     End Sub

@@ -59,7 +59,7 @@ Public Class FrmCNA7
     ''' first matching row is checked.
     ''' </summary>
     Private Sub Is_Older()
-        On Error Resume Next
+        On Error GoTo Failed
         Read_To_DataSet("Select [Number] From [ACC_Z] Where [Ras] = '" + Replace(Ras.Text, "'", "''") + "'", "ACC_Z", DS)
         If DS.Tables("ACC_Z").Rows.Count = 0 Then
             Ok = True
@@ -71,6 +71,9 @@ Public Class FrmCNA7
             End If
         End If
         DS.Tables("ACC_Z").Clear()
+        Exit Sub
+Failed:
+        Ok = False
     End Sub
     Private Sub S_Save()
         On Error Resume Next

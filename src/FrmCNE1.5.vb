@@ -2,8 +2,9 @@ Partial Public Class FrmCNE1
     Inherits System.Windows.Forms.Form
 
     Private Sub Read_Card()
-        ' Any failing step below is skipped and its control keeps whatever it showed before, so a
-        ' short or empty stored field leaves stale values on screen rather than stopping the load.
+        ' Any failing step below is skipped and its control keeps whatever it showed before,
+        ' rather than stopping the load. A packed field with too few parts is padded first, so its
+        ' missing parts show empty.
         On Error Resume Next
         Dim Z() As String
         Dim K() As String
@@ -19,6 +20,7 @@ Partial Public Class FrmCNE1
         ' city subdivision and city, all separated by "|". Keep this order in step with the saving
         ' code.
         S = DS.Tables("Others").Rows(0).Item("Text01").ToString.Split("|")
+        If S.Length < 7 Then ReDim Preserve S(6)
         ' Any flag other than 0, including non-numeric text read through Val, selects ScreenType1
         ' only when it is 0.
         If Val(S(0)) = 0 Then ScreenType1.Checked = True Else ScreenType2.Checked = True
@@ -43,10 +45,12 @@ Partial Public Class FrmCNE1
         RegistrationName.Text = DS.Tables("Others").Rows(0).Item("Text16").ToString
         ' Text17 is street|additional street.
         Z = DS.Tables("Others").Rows(0).Item("Text17").ToString.Split("|")
+        If Z.Length < 2 Then ReDim Preserve Z(1)
         StreetName.Text = Z(0)
         AdditionalStreetName.Text = Z(1)
         ' Text18 is tax category|exemption reason|country subentity.
         K = DS.Tables("Others").Rows(0).Item("Text18").ToString.Split("|")
+        If K.Length < 3 Then ReDim Preserve K(2)
         TaxCategory.Text = K(0)
         TaxExemptionReason.Text = K(1)
         CountrySubentity.Text = K(2)
@@ -72,6 +76,7 @@ Partial Public Class FrmCNE1
         ' scale numbers, all separated by "|". The numeric parts go through Val, so missing or
         ' non-numeric text shows 0.
         Z = DS.Tables("Constants").Rows(0).Item("Name1").ToString.Split("|")
+        If Z.Length < 9 Then ReDim Preserve Z(8)
         Currency.Text = Z(0)
         MaxChar.Text = Val(Z(1))
         ComPort.Text = Z(2)

@@ -164,6 +164,7 @@ Partial Public Class FrmCNE1
                 Case 6, 1
                     DirectCast(sender, Object).Text = Dlg.DG(1, Dlg.DG.CurrentRow.Index).Value
             End Select
+            Dlg.Dispose()
         End If
     End Sub
     Private Sub Text1_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
@@ -225,6 +226,7 @@ Partial Public Class FrmCNE1
     End Sub
 
     Private Sub DG1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles DG1.KeyPress
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(1, e.KeyChar, DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
     End Sub
     Private Sub Text2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Text2.KeyDown
@@ -278,6 +280,7 @@ Partial Public Class FrmCNE1
     End Sub
 
     Private Sub DG2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles DG2.KeyPress
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(2, e.KeyChar, DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
     End Sub
 

@@ -23,9 +23,9 @@ Partial Public Class FrmCNE2
     End Sub
 
     Private Sub Read_Users()
-        ' Any failing statement is skipped and the loop carries on, so both lists can end up empty
-        ' or only partly filled, and no error reaches the caller.
-        On Error Resume Next
+        ' A failing statement stops the read and its error reaches the caller, so empty or
+        ' partly filled lists are not passed off as a good result.
+        On Error GoTo 0
         Users_List.Items.Clear()
         List_Id.Items.Clear()
         Read_To_DataSet("SELECT * FROM Users", "Users", DS)

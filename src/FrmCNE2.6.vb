@@ -183,7 +183,7 @@ Partial Public Class FrmCNE2
     Private Sub CmdDel_MouseDown(sender As Object, e As MouseEventArgs) Handles CmdDel.MouseDown
 
         MyBase.OnMouseDown(e)
-        If e.Button = MouseButtons.Right Then PassW = OldPass.Text : Label2.Enabled = True : NewPass.Enabled = True
+        If e.Button = MouseButtons.Right And NumRec = Users_Number Then PassW = OldPass.Text : Label2.Enabled = True : NewPass.Enabled = True
 
     End Sub
 

@@ -53,16 +53,22 @@ Public Class FrmCNE5
             Ok = False
         Else
             ' The update below matches rows by UUID, so a new card needs its row created first.
+            Err.Clear()
             If NumRec = 0 Then
                 NumRec = Add_Empty_Rec(18, "ACC_X", 0, "", "", UUID)
             End If
             Last_UUID_History = UUID
             ' Quotes are doubled so the text stays inside the SQL literals.
             UpDateData("ACC_X", "[Note] = '" & Note.Text.Trim.Replace("'", "''") & "', [UserName] = '" & UserName.Text.Trim.Replace("'", "''") & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & UUID & "'")
-            Is_Save(6) = True
-            Note.Focus()
-            IsChanged = False
-            Majed()
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                Ok = False
+            Else
+                Is_Save(6) = True
+                Note.Focus()
+                IsChanged = False
+                Majed()
+            End If
         End If
         Close_Net()
     End Sub

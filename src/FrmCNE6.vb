@@ -62,17 +62,16 @@ Public Class FrmCNE6
     End Sub
     Private Sub Is_Older()
         On Error Resume Next
-        ' A match on code or name passes only when the first matching row is this record itself.
+        ' A match on code or name passes only when every matching row is this record itself.
         ' For a new card NumRec is 0, so any match blocks the save.
         Read_To_DataSet("Select [Number] From [Stock_V] Where [Code] = '" & Replace(SCode.Text, "'", "''") & "' Or [Name] = '" & Replace(SName.Text, "'", "''") & "'", "Stock_V", DS)
         If DS.Tables("Stock_V").Rows.Count = 0 Then
             Ok = True
         Else
-            If CType(DS.Tables("Stock_V").Rows(0)("Number").ToString, Long) = NumRec Then
-                Ok = True
-            ElseIf CType(DS.Tables("Stock_V").Rows(0)("Number").ToString, Long) <> NumRec Then
-                Ok = False
-            End If
+            Ok = True
+            For Each Row As DataRow In DS.Tables("Stock_V").Rows
+                If CType(Row("Number").ToString, Long) <> NumRec Then Ok = False
+            Next
         End If
         '-----------------
         DS.Tables("Stock_V").Clear()

@@ -14,7 +14,7 @@ Public Class FrmCServer
             ElseIf RdoServerIPAddress.Checked = True Then
                 FrmCLServer.tSrvrConnectionString = "Data Source=" & TxtServerIPAddess.Text & ";Network Library=DBMSSOCN;User Id=" & txtServerUserName.Text & ";Password=" & txtServerUserPassword.Text & ";"
             ElseIf RdoServerName.Checked = True Then
-                FrmCLServer.tSrvrConnectionString = "Data Source=" & TxtServerName.Text & "\SQLExpress;Integrated Security=SSPI;User Id=" & txtServerUserName.Text & ";Password=" & txtServerUserPassword.Text & ";"
+                FrmCLServer.tSrvrConnectionString = "Data Source=" & TxtServerName.Text & "\SQLExpress;User Id=" & txtServerUserName.Text & ";Password=" & txtServerUserPassword.Text & ";"
             End If
 
             If FrmCLServer.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -49,7 +49,7 @@ Public Class FrmCServer
                 ElseIf RdoServerIPAddress.Checked = True Then
                     ConnectionString = "Data Source=" & TxtServerIPAddess.Text & ";Network Library=DBMSSOCN;User Id=" & txtServerUserName.Text & ";Password=" & txtServerUserPassword.Text & ";"
                 ElseIf RdoServerName.Checked = True Then
-                    ConnectionString = "Data Source=" & TxtServerName.Text & "\SQLExpress;Integrated Security=SSPI;User Id=" & txtServerUserName.Text & ";Password=" & txtServerUserPassword.Text & ";"
+                    ConnectionString = "Data Source=" & TxtServerName.Text & "\SQLExpress;User Id=" & txtServerUserName.Text & ";Password=" & txtServerUserPassword.Text & ";"
                 End If
 
                 tGSQLConnection.ConnectionString = ConnectionString & "Initial Catalog=" & FileName.Text & ";"
@@ -91,7 +91,7 @@ Public Class FrmCServer
                 End If
                 Cmd.CommandText = sql
                 Cmd.Parameters.Clear()
-                Cmd.Parameters.AddWithValue("?", TxtServerIPAddess.Text)
+                Cmd.Parameters.AddWithValue("?", IIf(RdoServerName.Checked, TxtServerName.Text, TxtServerIPAddess.Text))
                 Cmd.Parameters.AddWithValue("?", FileName.Text)
                 Cmd.Parameters.AddWithValue("?", txtServerUserName.Text)
                 Cmd.Parameters.AddWithValue("?", txtServerUserPassword.Text)
@@ -110,13 +110,16 @@ Public Class FrmCServer
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            PassGo = False
         Finally
             If Me.Tag = 1 Or Me.Tag = 2 Then
                 Cmd.Parameters.Clear()
                 OCn.Close()
             End If
-            Me.DialogResult = Windows.Forms.DialogResult.OK
-            Me.Close()
+            If PassGo Then
+                Me.DialogResult = Windows.Forms.DialogResult.OK
+                Me.Close()
+            End If
         End Try
     End Sub
 

@@ -402,14 +402,15 @@ Public Class FrmChange
                 ' SET FIELD = FIELD * VAUE
                 SSet = Field_List.Text & " = " & Field_List.Text & " * " & Val(Text1.Text)
             Case "= الحقل ÷ قيمة"
-                ' A zero divisor is replaced by 1 and written back into Text1. That write fires
-                ' TextChanged again, which builds the clause with / 1.
-                If Val(Text1.Text) = 0.0 Then
-                    Text1.Text = 1
+                ' A zero divisor is built into the clause as 1 without changing Text1, so the
+                ' user can keep typing a value such as 0.5.
+                Dim dv As Double = Val(Text1.Text)
+                If dv = 0.0 Then
+                    dv = 1
                 End If
-                Label5.Text = List1.Text & " = " & List1.Text & " ÷ " & Val(Text1.Text)
+                Label5.Text = List1.Text & " = " & List1.Text & " ÷ " & dv
                 ' SET FIELD = FIELD / VAUE
-                SSet = Field_List.Text & " = " & Field_List.Text & " / " & Val(Text1.Text)
+                SSet = Field_List.Text & " = " & Field_List.Text & " / " & dv
             Case "= قيمة - الحقل"
                 ' The reversed forms put the typed value on the left. Entering 100 gives [Field] =
                 ' 100 - [Field].
@@ -507,7 +508,7 @@ Public Class FrmChange
 
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        On Error Resume Next
+        On Error GoTo ErrHandler
         Dim ax As String
         Dim cx As Integer
         ' Only Yes applies the change. No and Cancel both leave the dialog open with nothing
@@ -553,6 +554,14 @@ Public Class FrmChange
             Me.DialogResult = Windows.Forms.DialogResult.Yes
             Me.Close()
         End If
+        Exit Sub
+ErrHandler:
+        If DatabaseType Then
+            If GDR IsNot Nothing AndAlso Not GDR.IsClosed Then GDR.Close()
+        Else
+            If AccessDR IsNot Nothing AndAlso Not AccessDR.IsClosed Then AccessDR.Close()
+        End If
+        MsgBox(Err.Description, vbCritical, STitle)
     End Sub
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel

@@ -1057,6 +1057,8 @@ Public Class FrmChangeA
     Private Sub Text1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text1.TextChanged,
         List3.SelectedIndexChanged
         Field_List3.SelectedIndex = List3.SelectedIndex
+        ' While List2 is visible, List2_SelectedIndexChanged builds SSet.
+        If List2.Visible = True Then Exit Sub
 
         ' The cases match on caption text, so the TAdditional07 captions act as the operation
         ' keys. 3 sets a value, 4 adds or appends, 5 is field minus value, 6 multiplies, 7 is
@@ -1086,7 +1088,7 @@ Public Class FrmChangeA
                     ' Val reads the leading number and stops at the first other character. "12.5"
                     ' gives 12.5, "" gives 0, and "1.5.2" gives 1.5. A plain set is not rounded.
                     Label5.Text = List1.Text & " = " & Val(Text1.Text)
-                    SSet = Field_List.Text & " = " & Val(Text1.Text)
+                    SSet = Field_List.Text & " = " & Str(Val(Text1.Text))
                     Exit Select
 
                 End If
@@ -1105,7 +1107,7 @@ Public Class FrmChangeA
 
                     Label5.Text = List1.Text & " = " & List3.Text & " + " & Val(Text1.Text)
                     ' Arithmetic results are rounded in SQL to Users_Digits decimals.
-                    SSet = Field_List.Text & " = Round(" & Field_List3.Text & " + " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                    SSet = Field_List.Text & " = Round(" & Field_List3.Text & " + " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                     Exit Select
 
                 End If
@@ -1113,7 +1115,7 @@ Public Class FrmChangeA
             Case TAdditional07(5)
 
                 Label5.Text = List1.Text & " = " & List3.Text & " - " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " - " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " - " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(6)
@@ -1121,29 +1123,30 @@ Public Class FrmChangeA
                 Label5.Text = List1.Text & " = " & List3.Text & " × " & Val(Text1.Text)
                 ' With Users_Digits = 2, multiplying a [Pur01] of 10 by 1.075 builds "[Pur01] =
                 ' Round([Pur01] * 1.075, 2)", which gives 10.75.
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " * " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " * " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(7)
 
                 ' A zero divisor is replaced with 1 before the formula is built, so field / 0 is
-                ' never produced. Empty text also becomes 1, which makes the formula field / 1.
-                If Val(Text1.Text) = 0 Then Text1.Text = 1
+                ' never produced. Empty text also counts as 1, which makes the formula field / 1.
+                Dim Divisor As Double = Val(Text1.Text)
+                If Divisor = 0 Then Divisor = 1
 
-                Label5.Text = List1.Text & " = " & List3.Text & " ÷ " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " / " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                Label5.Text = List1.Text & " = " & List3.Text & " ÷ " & Divisor
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " / " & Str(Divisor) & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(8)
 
                 Label5.Text = List1.Text & " = " & Val(Text1.Text) & " - " & List3.Text
-                SSet = Field_List.Text & " = Round(" & Val(Text1.Text) & " - " & Field_List3.Text & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Str(Val(Text1.Text)) & " - " & Field_List3.Text & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(9)
 
                 Label5.Text = List1.Text & " = " & Val(Text1.Text) & " ÷ " & List3.Text
-                SSet = Field_List.Text & " = Round(" & Val(Text1.Text) & " / " & Field_List3.Text & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Str(Val(Text1.Text)) & " / " & Field_List3.Text & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(10)
@@ -1311,7 +1314,7 @@ Public Class FrmChangeA
                     If Types_List.Text = "N" Then
 
                         Label5.Text = List1.Text & " = " & Val(Text1.Text)
-                        SSet = Field_List.Text & " = " & Val(Text1.Text)
+                        SSet = Field_List.Text & " = " & Str(Val(Text1.Text))
                         Exit Select
 
                     End If
@@ -1345,7 +1348,7 @@ Public Class FrmChangeA
                     If Types_List.Text = "N" Then
 
                         Label5.Text = List1.Text & " = " & List3.Text & " + " & Val(Text1.Text)
-                        SSet = Field_List.Text & " = Round(" & Field_List3.Text & " + " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                        SSet = Field_List.Text & " = Round(" & Field_List3.Text & " + " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                         Exit Select
 
                     End If
@@ -1357,7 +1360,7 @@ Public Class FrmChangeA
                 List3.Visible = True
 
                 Label5.Text = List1.Text & " = " & List3.Text & " - " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " - " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " - " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                 Exit Select
 
 
@@ -1366,7 +1369,7 @@ Public Class FrmChangeA
                 List3.Visible = True
 
                 Label5.Text = List1.Text & " = " & List3.Text & " × " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " * " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " * " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(7)
@@ -1376,7 +1379,7 @@ Public Class FrmChangeA
                 If Val(Text1.Text) = 0 Then Text1.Text = 1
 
                 Label5.Text = List1.Text & " = " & List3.Text & " ÷ " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " / " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " / " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(8)
@@ -1384,7 +1387,7 @@ Public Class FrmChangeA
                 List3.Visible = True
 
                 Label5.Text = List1.Text & " = " & Val(Text1.Text) & " - " & List3.Text
-                SSet = Field_List.Text & " = Round(" & Val(Text1.Text) & " - " & Field_List3.Text & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Str(Val(Text1.Text)) & " - " & Field_List3.Text & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(9)
@@ -1392,7 +1395,7 @@ Public Class FrmChangeA
                 List3.Visible = True
 
                 Label5.Text = List1.Text & " = " & Val(Text1.Text) & " ÷ " & List3.Text
-                SSet = Field_List.Text & " = Round(" & Val(Text1.Text) & " / " & Field_List3.Text & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Str(Val(Text1.Text)) & " / " & Field_List3.Text & ", " & Users_Digits & ")"
                 Exit Select
 
             Case TAdditional07(10)
@@ -1406,6 +1409,27 @@ Public Class FrmChangeA
         End Select
 
     End Sub
+
+    Private Function Prefix_Outside_Quotes(ByVal SText As String, ByVal OldText As String, ByVal NewText As String) As String
+        ' Replaces OldText with NewText only outside '...' literals; a doubled apostrophe stays inside the literal.
+        Dim Result As String = ""
+        Dim InQuote As Boolean = False
+        Dim I As Integer = 1
+        Do While I <= Len(SText)
+            If Mid(SText, I, 1) = "'" Then
+                InQuote = Not InQuote
+                Result &= "'"
+                I += 1
+            ElseIf Not InQuote And Mid(SText, I, Len(OldText)) = OldText Then
+                Result &= NewText
+                I += Len(OldText)
+            Else
+                Result &= Mid(SText, I, 1)
+                I += 1
+            End If
+        Loop
+        Return Result
+    End Function
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         On Error Resume Next
@@ -1444,11 +1468,11 @@ Public Class FrmChangeA
                 ' * 2, 2)", and finally "Stock_B.[Pur01] = Round(StockAB.[Pur01] * 2, 2)".
                 ' Swapping the last two replaces would turn the target into
                 ' Stock_B.StockAB.[Pur01].
-                SSet = Replace(SSet, "[B_", "Stock_B.")
-                SSet = Replace(SSet, "[", "StockAB.[")
-                SSet = Replace(SSet, "Stock_B.", "Stock_B.[")
+                SSet = Prefix_Outside_Quotes(SSet, "[B_", "Stock_B.")
+                SSet = Prefix_Outside_Quotes(SSet, "[", "StockAB.[")
+                SSet = Prefix_Outside_Quotes(SSet, "Stock_B.", "Stock_B.[")
 
-                S = Replace(S, "[", "StockAB.[")
+                S = Prefix_Outside_Quotes(S, "[", "StockAB.[")
 
                 ' The filter becomes a FROM clause that joins StockAB to Stock_B by UUID. The join
                 ' is appended with And, so SFilter must already hold a WHERE condition. For

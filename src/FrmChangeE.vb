@@ -720,6 +720,9 @@ Public Class FrmChangeE
     End Sub
     '----------------------------------------------------------------------------------------
     Private Sub Text1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text1.TextChanged, List3.SelectedIndexChanged
+        If List2.Visible = True Then
+            Exit Sub
+        End If
         Field_List3.SelectedIndex = List3.SelectedIndex
         Select Case ComboBox1.Text
             Case TAdditional07(3)
@@ -736,7 +739,7 @@ Public Class FrmChangeE
                     ' Val reads the leading number only. Example: "12.5abc" gives 12.5, and "" or
                     ' "-" gives 0.
                     Label5.Text = List1.Text & " = " & Val(Text1.Text)
-                    SSet = Field_List.Text & " = " & Val(Text1.Text)
+                    SSet = Field_List.Text & " = " & Str(Val(Text1.Text))
                 End If
             Case TAdditional07(4)
                 If Types_List.Text = "S" Then
@@ -746,27 +749,28 @@ Public Class FrmChangeE
                     Label5.Text = List1.Text & " = " & List3.Text & " + " & Val(Text1.Text)
                     ' Numeric results are rounded to Users_Digits places. Example: field 10, value
                     ' 3, divide, two digits gives Round(10 / 3, 2) = 3.33.
-                    SSet = Field_List.Text & " = Round(" & Field_List3.Text & " + " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                    SSet = Field_List.Text & " = Round(" & Field_List3.Text & " + " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                 End If
             Case TAdditional07(5)
                 Label5.Text = List1.Text & " = " & List3.Text & " - " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " - " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " - " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
             Case TAdditional07(6)
                 Label5.Text = List1.Text & " = " & List3.Text & " × " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " * " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " * " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
             Case TAdditional07(7)
                 ' A zero divisor is replaced with 1, so field ÷ value never divides by zero. Value
                 ' ÷ field has no such guard, so the field's stored values decide that case.
-                If Val(Text1.Text) = 0 Then Text1.Text = 1
-                Label5.Text = List1.Text & " = " & List3.Text & " ÷ " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " / " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                Dim Divisor As Double = Val(Text1.Text)
+                If Divisor = 0 Then Divisor = 1
+                Label5.Text = List1.Text & " = " & List3.Text & " ÷ " & Divisor
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " / " & Str(Divisor) & ", " & Users_Digits & ")"
             Case TAdditional07(8)
                 ' Reverse subtraction: the typed value minus the field.
                 Label5.Text = List1.Text & " = " & Val(Text1.Text) & " - " & List3.Text
-                SSet = Field_List.Text & " = Round(" & Val(Text1.Text) & " - " & Field_List3.Text & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Str(Val(Text1.Text)) & " - " & Field_List3.Text & ", " & Users_Digits & ")"
             Case TAdditional07(9)
                 Label5.Text = List1.Text & " = " & Val(Text1.Text) & " ÷ " & List3.Text
-                SSet = Field_List.Text & " = Round(" & Val(Text1.Text) & " / " & Field_List3.Text & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Str(Val(Text1.Text)) & " / " & Field_List3.Text & ", " & Users_Digits & ")"
             Case TAdditional07(10)
                 Label5.Text = List1.Text & " = '" & Text1.Text & "' + " & List3.Text
                 ' Prepend puts the typed text before the operand column, with + as string
@@ -827,7 +831,7 @@ Public Class FrmChangeE
                         SSet = Field_List.Text & " = '" & Replace(Text1.Text, "'", "''") & "'"
                     ElseIf Types_List.Text = "N" Then
                         Label5.Text = List1.Text & " = " & Val(Text1.Text)
-                        SSet = Field_List.Text & " = " & Val(Text1.Text)
+                        SSet = Field_List.Text & " = " & Str(Val(Text1.Text))
                     End If
                 End If
             Case TAdditional07(4)
@@ -842,38 +846,59 @@ Public Class FrmChangeE
                         SSet = Field_List.Text & " = " & Field_List3.Text & " + '" & Replace(Text1.Text, "'", "''") & "'"
                     ElseIf Types_List.Text = "N" Then
                         Label5.Text = List1.Text & " = " & List3.Text & " + " & Val(Text1.Text)
-                        SSet = Field_List.Text & " = Round(" & Field_List3.Text & " + " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                        SSet = Field_List.Text & " = Round(" & Field_List3.Text & " + " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
                     End If
                 End If
             Case TAdditional07(5)
                 List3.Visible = True
                 Label5.Text = List1.Text & " = " & List3.Text & " - " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " - " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " - " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
             Case TAdditional07(6)
                 List3.Visible = True
                 Label5.Text = List1.Text & " = " & List3.Text & " × " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " * " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " * " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
             Case TAdditional07(7)
                 List3.Visible = True
                 ' Same zero-divisor rule as in Text1_TextChanged. The assignment re-enters that
                 ' handler, which rebuilds SSet with 1.
                 If Val(Text1.Text) = 0 Then Text1.Text = 1
                 Label5.Text = List1.Text & " = " & List3.Text & " ÷ " & Val(Text1.Text)
-                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " / " & Val(Text1.Text) & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Field_List3.Text & " / " & Str(Val(Text1.Text)) & ", " & Users_Digits & ")"
             Case TAdditional07(8)
                 List3.Visible = True
                 Label5.Text = List1.Text & " = " & Val(Text1.Text) & " - " & List3.Text
-                SSet = Field_List.Text & " = Round(" & Val(Text1.Text) & " - " & Field_List3.Text & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Str(Val(Text1.Text)) & " - " & Field_List3.Text & ", " & Users_Digits & ")"
             Case TAdditional07(9)
                 List3.Visible = True
                 Label5.Text = List1.Text & " = " & Val(Text1.Text) & " ÷ " & List3.Text
-                SSet = Field_List.Text & " = Round(" & Val(Text1.Text) & " / " & Field_List3.Text & ", " & Users_Digits & ")"
+                SSet = Field_List.Text & " = Round(" & Str(Val(Text1.Text)) & " / " & Field_List3.Text & ", " & Users_Digits & ")"
             Case TAdditional07(10)
                 List3.Visible = True
                 Label5.Text = List1.Text & " = '" & Text1.Text & "' + " & List3.Text
                 SSet = Field_List.Text & " = '" & Replace(Text1.Text, "'", "''") & "' + " & Field_List3.Text
         End Select
     End Sub
+    '----------------------------------------------------------------------------------------
+    Private Function Prefix_Outside_Quotes(ByVal SText As String, ByVal OldText As String, ByVal NewText As String) As String
+        ' Replaces OldText with NewText only outside '...' literals; a doubled apostrophe stays inside the literal.
+        Dim Result As String = ""
+        Dim InQuote As Boolean = False
+        Dim I As Integer = 1
+        Do While I <= Len(SText)
+            If Mid(SText, I, 1) = "'" Then
+                InQuote = Not InQuote
+                Result &= "'"
+                I += 1
+            ElseIf Not InQuote And Mid(SText, I, Len(OldText)) = OldText Then
+                Result &= NewText
+                I += Len(OldText)
+            Else
+                Result &= Mid(SText, I, 1)
+                I += 1
+            End If
+        Loop
+        Return Result
+    End Function
     '----------------------------------------------------------------------------------------
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         On Error Resume Next
@@ -897,15 +922,15 @@ Public Class FrmChangeE
                     Dim SFilter23 As String = SFilter
                     ' Rewrites the SET clause for Stock_B. Example: "[B_Pur01] = Round([Pur01] +
                     ' 5, 2)" becomes "Stock_B.Pur01] = Round([Pur01] + 5, 2)" after this line.
-                    SSet = Replace(SSet, "[B_", "Stock_B.")
+                    SSet = Prefix_Outside_Quotes(SSet, "[B_", "Stock_B.")
                     ' This must run before Stock_B names get their bracket back. Otherwise they
                     ' would also be prefixed with StockAB. The example becomes "Stock_B.Pur01] =
                     ' Round(StockAB.[Pur01] + 5, 2)".
-                    SSet = Replace(SSet, "[", "StockAB.[")
+                    SSet = Prefix_Outside_Quotes(SSet, "[", "StockAB.[")
                     ' This restores the bracket on Stock_B names, giving "Stock_B.[Pur01] =
                     ' Round(StockAB.[Pur01] + 5, 2)".
-                    SSet = Replace(SSet, "Stock_B.", "Stock_B.[")
-                    SFilter23 = Replace(SFilter23, "[", "StockAB.[")
+                    SSet = Prefix_Outside_Quotes(SSet, "Stock_B.", "Stock_B.[")
+                    SFilter23 = Prefix_Outside_Quotes(SFilter23, "[", "StockAB.[")
                     ' The join condition is appended with "And", so SFilter must already carry its
                     ' own condition for this clause to read correctly.
                     SFilter23 = " From StockAB " & SFilter23 & " And StockAB.[UUID] = Stock_B.[B_UUID]"

@@ -233,7 +233,7 @@ Public Class FrmCollA
             SalesMan = DS.Tables("Stock_F").Rows(i).Item("SalesMan").ToString
             ' Both dates pass through R_Date, so only the formatted dates are compared. A
             ' different date resets PayTime to 1 and stamps FPay.
-            If Format(CDate(DS.Tables("Stock_F").Rows(i).Item("LastDate").ToString), R_Date) = Format(FPay.Value, R_Date) Then
+            If Format(CDate(DS.Tables("Stock_F").Rows(i).Item("FPay").ToString), R_Date) = Format(FPay.Value, R_Date) Then
                 F_PayTime = Val(DS.Tables("Stock_F").Rows(i).Item("PayTime").ToString)
             Else
                 F_PayTime = 1

@@ -163,7 +163,7 @@ Public Class FrmEAA2
                         R1 = Val(SolM.Text) / Val(DT2.Rows(X)("E_SolM").ToString)
                     End If
                     If DT2.Rows(X)("E_Money").ToString = tMoney Then
-                        Rased += Val(DT2.Rows(X)("E_Maden").ToString) - Val(DT2.Rows(X)("E_Daen").ToString)
+                        Rased += (Val(DT2.Rows(X)("E_Maden").ToString) - Val(DT2.Rows(X)("E_Daen").ToString)) * R1
                     Else
                         Rased += (Val(DT2.Rows(X)("E_Maden").ToString) - Val(DT2.Rows(X)("E_Daen").ToString)) * R1
                     End If
@@ -336,9 +336,9 @@ Public Class FrmEAA2
                             Rased = Rased + Val(DT1.Rows(n)("E_Maden").ToString) - Val(DT1.Rows(n)("E_Daen").ToString)
                         Else
                             If Users_Check(33) Then
-                                R1 = Val(DT1.Rows(n)("E_SolM").ToString) / Val(SolM.Text)
+                                R1 = Val(DT1.Rows(n)("E_SolM").ToString) / If(SMoney.SelectedIndex = 0, tSolM, Val(SolM.Text))
                             Else
-                                R1 = Val(SolM.Text) / Val(DT1.Rows(n)("E_SolM").ToString)
+                                R1 = If(SMoney.SelectedIndex = 0, tSolM, Val(SolM.Text)) / Val(DT1.Rows(n)("E_SolM").ToString)
                             End If
                             Rased += (Val(DT1.Rows(n)("E_Maden").ToString) - Val(DT1.Rows(n)("E_Daen").ToString)) * R1
                         End If
@@ -357,9 +357,9 @@ Public Class FrmEAA2
                                 Rased = Rased + Val(DT1.Rows(n)("E_Maden").ToString) - Val(DT1.Rows(n)("E_Daen").ToString)
                             Else
                                 If Users_Check(33) Then
-                                    R1 = Val(DT1.Rows(n)("E_SolM").ToString) / Val(SolM.Text)
+                                    R1 = Val(DT1.Rows(n)("E_SolM").ToString) / If(SMoney.SelectedIndex = 0, tSolM, Val(SolM.Text))
                                 Else
-                                    R1 = Val(SolM.Text) / Val(DT1.Rows(n)("E_SolM").ToString)
+                                    R1 = If(SMoney.SelectedIndex = 0, tSolM, Val(SolM.Text)) / Val(DT1.Rows(n)("E_SolM").ToString)
                                 End If
                                 Rased += (Val(DT1.Rows(n)("E_Maden").ToString) - Val(DT1.Rows(n)("E_Daen").ToString)) * R1
                             End If
@@ -383,7 +383,7 @@ Public Class FrmEAA2
         TTi1 = ""
         Checks(2) = False
         If Check05.Checked Then
-            ' All archives are written into the single table TTi1, which is created when T is 0.
+            ' All archives are written into the single table TTi1, created by the first that opens.
             ' The loop starts at 1, so DataBasesList(0) is never read here.
             Dim T = 0
             For k = 1 To DataBasesList.Length - 1
@@ -394,7 +394,7 @@ Public Class FrmEAA2
                 Rased = 0
                 OldGeneralConnection(LastDatabase, False)
                 If PassGo Then
-                    If T = 0 Then
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 2)
                     End If
@@ -420,7 +420,7 @@ Public Class FrmEAA2
             Next
             ' Each archive numbered its rows from 1, so the rows are renumbered 1..n across all
             ' archives in order of date and then the old number.
-            If T > 0 Then
+            If TTi1 <> "" Then
                 CN = 1
                 Checks(2) = True
                 Open_Rec(dbTemp, TDataRc, "Select * From [" & TTi1 & "] Order By [Date], [Number]")

@@ -326,6 +326,7 @@ Public Class FrmEAA3
             IN1.Show(Me)
         Else
             IN1.ShowDialog(Me)
+            IN1.Dispose()
         End If
         If Is_Save(24) Then Call Flex_Ref()
     End Sub
@@ -396,11 +397,12 @@ Public Class FrmEAA3
 
                 For i = 0 To Form1.DG.RowCount - 1
                     CardG_Code = "" : CardG_Color = "" : CardG_Mensure = ""
+                    Err.Clear()
                     TCol = Users_EmpCode1
                     ' Column settings are 1-based, while grid columns are 0-based.
                     CardG_Code = Form1.DG.Item(TCol - 1, i).Value.ToString
                     TCol = Users_EmpDate1
-                    CardG_Date1 = Format(CDate(Form1.DG.Item(TCol - 1, i).Value.ToString), "dd/MM/yyyy")
+                    CardG_Date1 = CDate(Form1.DG.Item(TCol - 1, i).Value.ToString).Date
 
                     ' There are two sheet layouts. Different column settings mean check-in and
                     ' check-out sit in separate columns on one row. Equal settings mean one time
@@ -415,6 +417,8 @@ Public Class FrmEAA3
                         CardG_Mensure = ""
                         CardG_Color = Format(CDate(Form1.DG.Item(TCol - 1, i).Value.ToString).Hour, "00") + ":" + Format(CDate(Form1.DG.Item(TCol - 1, i).Value.ToString).Minute, "00")
                     End If
+                    ' A row whose code, date or time cell cannot be read is passed over.
+                    If Err.Number <> 0 Then DS.Clear() : Continue For
 
 
                     ' Only codes with [Allow] = 1 in ACC_B are imported. Rows for other codes are
@@ -447,8 +451,10 @@ Public Class FrmEAA3
                         Call Read_Shift(LShift, TComp_No, TS1Cost, TCost)
 
                         If CardG_Mensure <> "" Then
+                            Err.Clear()
                             TT_Date = CardG_Date1 & " " & CardG_Color
                             NTT_Date = CardG_Date1 & " " & CardG_Mensure
+                            If Err.Number <> 0 Then DS.Clear() : Continue For
                             ' A check-out earlier in the day than the check-in is treated as an
                             ' overnight shift, so a day (1440 minutes) is wrapped. For example, in
                             ' 22:00 (1320) and out 06:00 (360) gives 1440 - 1320 + 360 = 480
@@ -596,6 +602,7 @@ Public Class FrmEAA3
 
             New_Edit(24) = P04.Enabled
             Is_Save(24) = False
+            tNoInv = Shift.Text
             T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
             If Users_Check(10) Then
                 IN1.Show(Me)

@@ -233,8 +233,12 @@ Public Class FrmEAA4
                 Last_UUID_History = DG.Item(0, cell.Index).Value
                 '
                 Read_To_DataSet("SELECT * FROM Emp_B Where UUID = '" & T_UUID & "'", "Emp_B", DS)
-                tTPay = DS.Tables("Emp_B").Rows(0)("Name1").ToString
                 Read_To_DataSet("SELECT * FROM ACC_D Where UUID = '" & T_UUID & "'", "ACC_D", DS)
+                If DS.Tables("Emp_B").Rows.Count = 0 Or DS.Tables("ACC_D").Rows.Count = 0 Then
+                    DS.Clear()
+                    Continue For
+                End If
+                tTPay = DS.Tables("Emp_B").Rows(0)("Name1").ToString
                 tNoInv = DS.Tables("ACC_D").Rows(0)("NoInv").ToString
                 ' The history entry takes its amount from ACC_D, so it has to be written before
                 ' the ACC_D delete below.

@@ -257,6 +257,10 @@ Public Class FrmEAA5
                     ' NumRec2 of the salary row holds the voucher UUID. From here T_UUID names the
                     ' voucher until it is reset to the salary UUID below.
                     Call Read_To_DataSet("SELECT * FROM ACC_D Where UUID = '" & Replace(T_UUID, "'", "''") & "'", "ACC_D", DS)
+                    If DS.Tables("ACC_D").Rows.Count = 0 Then
+                        DS.Clear()
+                        Continue For
+                    End If
                     tNoInv = DS.Tables("ACC_D").Rows(0).Item("NoInv").ToString
                     ' History is written before the voucher is deleted, because it needs the
                     ' voucher's amount and currency.

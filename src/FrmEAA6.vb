@@ -259,6 +259,7 @@ Public Class FrmEAA6
                 End If
                 T_UUID = DG(0, I.Index).Value
                 Last_UUID_History = DG(0, I.Index).Value
+                Err.Clear()
                 ' The history text is read from Emp_B and ACC_D before any delete, because those
                 ' rows are removed below.
                 Call Read_To_DataSet("SELECT * FROM Emp_B INNER JOIN Emp_C ON Emp_B.UUID = Emp_C.C_UUID " &
@@ -267,6 +268,10 @@ Public Class FrmEAA6
 
                 Call Read_To_DataSet("SELECT * FROM ACC_D Where UUID = '" & T_UUID & "'", "ACC_D", DS)
                 tNoInv = DS.Tables("ACC_D").Rows(0)("NoInv").ToString
+                If Err.Number <> 0 Then
+                    DS.Clear()
+                    Continue For
+                End If
 
                 Call History_Check(165, tTPay, tNoInv, DS.Tables("Emp_B").Rows(0)("Customer").ToString + " - " +
                                    DS.Tables("ACC_D").Rows(0)("Maden").ToString + " " +

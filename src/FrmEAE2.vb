@@ -154,9 +154,9 @@ Public Class FrmEAE2
                                 R1 = Val(SolM.Text) / Val(DT2.Rows(X).Item("E_SolM").ToString)
                             End If
                         End If
-                        ' The running balance is kept in the account's currency. Entries already
-                        ' in tMoney are added unscaled.
-                        If DT2.Rows(X).Item("E_Money").ToString = tMoney Then
+                        ' With the first SMoney item selected, the running balance is kept in the
+                        ' account's currency and entries already in tMoney are added unscaled.
+                        If DT2.Rows(X).Item("E_Money").ToString = tMoney And SMoney.SelectedIndex = 0 Then
                             Rased += Val(DT2.Rows(X).Item("E_Maden").ToString) - Val(DT2.Rows(X).Item("E_Daen").ToString)
                         Else
                             Rased += (Val(DT2.Rows(X).Item("E_Maden").ToString) - Val(DT2.Rows(X).Item("E_Daen").ToString)) * R1
@@ -329,9 +329,9 @@ Public Class FrmEAE2
                             Rased = Rased + Val(DT1.Rows(n).Item("E_Maden").ToString) - Val(DT1.Rows(n).Item("E_Daen").ToString)
                         Else
                             If Users_Check(33) Then
-                                R1 = Val(DT1.Rows(n).Item("E_SolM").ToString) / Val(SolM.Text)
+                                R1 = Val(DT1.Rows(n).Item("E_SolM").ToString) / If(SMoney.SelectedIndex = 0, tSolM, Val(SolM.Text))
                             Else
-                                R1 = Val(SolM.Text) / Val(DT1.Rows(n).Item("E_SolM").ToString)
+                                R1 = If(SMoney.SelectedIndex = 0, tSolM, Val(SolM.Text)) / Val(DT1.Rows(n).Item("E_SolM").ToString)
                             End If
                             Rased += (Val(DT1.Rows(n).Item("E_Maden").ToString) - Val(DT1.Rows(n).Item("E_Daen").ToString)) * R1
                         End If
@@ -347,9 +347,9 @@ Public Class FrmEAE2
                             Rased = Rased + Val(DT1.Rows(n).Item("E_Maden").ToString) - Val(DT1.Rows(n).Item("E_Daen").ToString)
                         Else
                             If Users_Check(33) Then
-                                R1 = Val(DT1.Rows(n).Item("E_SolM").ToString) / Val(SolM.Text)
+                                R1 = Val(DT1.Rows(n).Item("E_SolM").ToString) / If(SMoney.SelectedIndex = 0, tSolM, Val(SolM.Text))
                             Else
-                                R1 = Val(SolM.Text) / Val(DT1.Rows(n).Item("E_SolM").ToString)
+                                R1 = If(SMoney.SelectedIndex = 0, tSolM, Val(SolM.Text)) / Val(DT1.Rows(n).Item("E_SolM").ToString)
                             End If
                             Rased += (Val(DT1.Rows(n).Item("E_Maden").ToString) - Val(DT1.Rows(n).Item("E_Daen").ToString)) * R1
                         End If
@@ -384,11 +384,11 @@ Public Class FrmEAE2
                 CN = 0
                 Rased = 0.0
                 OldGeneralConnection(LastDatabase, False)
-                ' Ik goes up for each database opened and down for each one that fails. A new
-                ' table is made whenever Ik is 0, and the rows are renumbered only if Ik ends
-                ' above 0.
+                ' Ik goes up for each database opened and down for each one that fails. The
+                ' table is made for the first database opened, and the rows are renumbered
+                ' only if that table was made.
                 If PassGo Then
-                    If Ik = 0 Then
+                    If TTi1 = "" Then
                         TTi1 = Get_TableName()
                         Create_Tables(TTi1, 2)
                     End If
@@ -415,7 +415,7 @@ Public Class FrmEAE2
             Next
             ' Rows from several databases repeat the same Numbers, so the table is renumbered 1..n
             ' in Date, Number order.
-            If Ik > 0 Then
+            If TTi1 <> "" Then
                 CN = 1
                 Checks(2) = True
                 Open_Rec(dbTemp, TDataRc, "Select * From [" & TTi1 & "] Order By [Date], [Number]")

@@ -313,7 +313,7 @@ Public Class FrmEAE3
         T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
         ' Show returns at once. Is_Save(24) is therefore read right away in the modeless case, and
         ' only the modal case waits for the save.
-        If Users_Check(10) = True Then FS.Show(Me) Else FS.ShowDialog(Me)
+        If Users_Check(10) = True Then FS.Show(Me) Else FS.ShowDialog(Me) : FS.Dispose()
         If Is_Save(24) = True Then Flex_Ref()
     End Sub
 
@@ -384,10 +384,11 @@ Public Class FrmEAE3
                 For I As Integer = 0 To FS.DG.RowCount - 1
                     CardG_Code = ""
                     CardG_Color = "" : CardG_Mensure = ""
+                    Err.Clear()
                     ' The column settings are 1-based, while grid columns are 0-based, hence the -
                     ' 1.
                     CardG_Code = FS.DG.Item(Users_EmpCode1 - 1, I).Value.ToString
-                    CardG_Date1 = Format(CDate(FS.DG.Item(Users_EmpDate1 - 1, I).Value.ToString), "dd/MM/yyyy")
+                    CardG_Date1 = CDate(FS.DG.Item(Users_EmpDate1 - 1, I).Value.ToString).Date
                     ' Different in and out columns mean the sheet row holds both times. When they
                     ' are the same column, each row is one punch with only hour:minute kept, and
                     ' an empty CardG_Mensure sends it to the pairing branch below.
@@ -399,6 +400,8 @@ Public Class FrmEAE3
                         CardG_Color = Format(CDate(FS.DG.Item(Users_EmpHou1 - 1, I).Value.ToString).Hour, "00") & ":" & _
                                       Format(CDate(FS.DG.Item(Users_EmpHou1 - 1, I).Value.ToString).Minute, "00")
                     End If
+                    ' A row whose code, date or time cell cannot be read is passed over.
+                    If Err.Number <> 0 Then DS.Clear() : Continue For
                     ' Only codes present in ACC_B with Allow = 1 are imported; sheet rows for
                     ' other codes are passed over without a message.
                     Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & CardG_Code.Replace("'", "''") & "' And [Allow] = 1", "ACC_B", DS)
@@ -429,7 +432,9 @@ Public Class FrmEAE3
                         ' carry over from row to row unless Read_Shift sets them.
                         Read_Shift(CardG_MaxW, SShift, Rate2, Rate22)
                         If CardG_Mensure <> "" Then
+                            Err.Clear()
                             TimeG1 = CDate(CardG_Date1 & " " & CardG_Color) : TimeG2 = CDate(CardG_Date1 & " " & CardG_Mensure)
+                            If Err.Number <> 0 Then DS.Clear() : Continue For
                             ' When the out time is earlier than the in time, the shift is taken to
                             ' cross midnight and a day (1440 minutes) is added. For example, in at
                             ' 22:00 (1320) and out at 06:00 (360) gives 360 + 1440 - 1320 = 480
@@ -605,6 +610,7 @@ Public Class FrmEAE3
 
             New_Edit(24) = P04.Enabled
             Is_Save(24) = False
+            tNoInv = Shift.Text
             T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
             If Users_Check(10) = True Then FS.Show(Me) Else FS.ShowDialog(Me)
             If Is_Save(24) = True Then Flex_Ref()

@@ -314,17 +314,22 @@ Public Class FrmEAE5
                         ' NumRec2 holds the UUID of the ACC_D voucher that paid this entry. From
                         ' here on, T_UUID refers to that voucher.
                         T_UUID = DS.Tables("Emp_B").Rows(0).Item("NumRec2").ToString
-                        Call Read_To_DataSet("SELECT * FROM ACC_D Where UUID = '" & T_UUID & "'", "ACC_D", DS)
-                        tNoInv = DS.Tables("ACC_D").Rows(0).Item("NoInvE").ToString
-                        ' The history entry is written while the voucher row still exists, because
-                        ' it needs NoInvE, Maden and Money from it.
-                        Call History_Check(161, tTPay, tNoInv, DS.Tables("ACC_D").Rows(0).Item("Maden").ToString & " " & DS.Tables("ACC_D").Rows(0).Item("Money").ToString)
+                        If T_UUID <> "" Then
+                            Call Read_To_DataSet("SELECT * FROM ACC_D Where UUID = '" & T_UUID & "'", "ACC_D", DS)
+                            tNoInv = DS.Tables("ACC_D").Rows(0).Item("NoInvE").ToString
+                            ' The history entry is written while the voucher row still exists, because
+                            ' it needs NoInvE, Maden and Money from it.
+                            Call History_Check(161, tTPay, tNoInv, DS.Tables("ACC_D").Rows(0).Item("Maden").ToString & " " & DS.Tables("ACC_D").Rows(0).Item("Money").ToString)
 
-                        ' Account balances are reversed before the voucher row is deleted. Stock_D
-                        ' rows are tied to the voucher through NumInv.
-                        Call RemoveVouchersAccountsBalance(T_UUID, 0, "")
-                        Call DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                        Call DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                            ' Account balances are reversed before the voucher row is deleted. Stock_D
+                            ' rows are tied to the voucher through NumInv.
+                            Call RemoveVouchersAccountsBalance(T_UUID, 0, "")
+                            Call DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                            Call DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                        Else
+                            tNoInv = ""
+                            Call History_Check(161, tTPay, tNoInv, "")
+                        End If
 
                         ' T_UUID switches back to the salary entry's own UUID for the Emp_C and
                         ' Emp_B updates.

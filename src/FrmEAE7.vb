@@ -257,7 +257,7 @@ Public Class FrmEAE7
             '=========================================================================================
             Dim F_Obj As New FrmENE7
             '=========================================================================================
-            New_Edit(25) = Me.P04.Enabled
+            New_Edit(25) = Me.P03.Enabled
             ' Reset before the dialog opens, so only a save made in this dialog triggers the row
             ' refresh.
             Is_Save(25) = False

@@ -64,16 +64,18 @@ Public Class FrmEIA3
             Last_UUID_History = ""
             Call History_Check(152, "", "", "*")
             File_R = File.OpenText(FrmMain.OpenFileDialog1.FileName)
+            If File_R Is Nothing Then Cursor = Cursors.Default : Call Close_Net() : Exit Sub
             While File_R.EndOfStream = False
                 gStr = File_R.ReadLine
                 ' Each field is cut from fixed columns using Mid(start, length). The positions
                 ' come from the Users_Emp* settings.
                 S_Code = Mid(gStr, Users_EmpHou1, Users_EmpHou2)
                 CardG_Code = Val(Mid(gStr, Users_EmpCode1, Users_EmpCode2))
+                Err.Clear()
                 CardG_Date1 = Mid(gStr, Users_EmpDate1, Users_EmpDate2)
                 ' Both ends are inclusive. Lines outside the range are skipped without touching
                 ' DS.
-                If CardG_Date1 >= FDate.Value And CardG_Date1 <= TDate.Value Then
+                If Err.Number = 0 And CardG_Date1 >= FDate.Value And CardG_Date1 <= TDate.Value Then
                     ' Only employees with Allow = 1 are imported.
                     Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & CardG_Code & "' And [Allow] = 1", "ACC_B", DS)
                     If DS.Tables("ACC_B").Rows.Count > 0 Then
@@ -83,6 +85,7 @@ Public Class FrmEIA3
                         Hour_Out = Val(DS.Tables("ACC_B").Rows(0).Item("Phone3").ToString)
                         ' The shift column follows the weekday: Saturday uses Text01, and so on
                         ' through Friday, which uses Text07.
+                        T_Shift = ""
                         If CardG_Date1.DayOfWeek = DayOfWeek.Saturday Then
                             T_Shift = DS.Tables("Employee").Rows(0).Item("Text01").ToString
                         ElseIf CardG_Date1.DayOfWeek = DayOfWeek.Sunday Then

@@ -26,6 +26,9 @@ Public Class FrmEIE3
             If Mid(FileName.Text, 3, 1) <> "\" Then
                 FileName.Text = Mid(FileName.Text, 1, 1) + ":\" + FrmMain.OpenFileDialog1.SafeFileName.ToUpper
             End If
+        Else
+            CmdOk.Enabled = False
+            FileName.Text = "File Name"
         End If
     End Sub
 
@@ -58,12 +61,14 @@ Public Class FrmEIE3
             Last_UUID_History = ""
             History_Check(152, "", "", "*")
             Dim D_Obj = File.OpenText(FrmMain.OpenFileDialog1.FileName)
+            If D_Obj Is Nothing Then Me.Cursor = Cursors.Default : Close_Net() : Exit Sub
             While D_Obj.EndOfStream = False
                 gStr = D_Obj.ReadLine()
                 ' Each line has fixed-position fields. Start and length come from the Users_Emp
                 ' settings and are used as Mid(line, start, length).
                 TTime = Mid(gStr, Users_EmpHou1, Users_EmpHou2)
                 CardG_Code = Val(Mid(gStr, Users_EmpCode1, Users_EmpCode2))
+                If Not IsDate(Mid(gStr, Users_EmpDate1, Users_EmpDate2)) Then Continue While
                 CardG_Date1 = Mid(gStr, Users_EmpDate1, Users_EmpDate2)
                 If CardG_Date1 >= FDate.Value And CardG_Date1 <= TDate.Value Then
                     Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & CardG_Code & "' And [Allow] = 1", "ACC_B", DS)
@@ -71,6 +76,7 @@ Public Class FrmEIE3
                         tNumInv = DS.Tables("ACC_B").Rows(0).Item("Number").ToString
                         CardG_Name = DS.Tables("ACC_B").Rows(0).Item("Name").ToString
                         Read_To_DataSet("SELECT * FROM [Employee] Where [Code] = '" & CardG_Code & "'", "Employee", DS)
+                        ShiftCode = ""
                         Balance = Val(DS.Tables("ACC_B").Rows(0).Item("Phone3").ToString())
                         If CardG_Date1.DayOfWeek = DayOfWeek.Saturday Then
                             ShiftCode = DS.Tables("Employee").Rows(0).Item("Text01").ToString

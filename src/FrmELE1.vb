@@ -195,6 +195,7 @@ Public Class FrmELE1
         T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
         Ni = T_UUID
         F.ShowDialog(Me)
+        F.Dispose()
         If Is_Save(23) = True Then Call Write_DG()
     End Sub
     Private Sub P05_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P05.Click
@@ -204,6 +205,7 @@ Public Class FrmELE1
         New_Edit(23) = True
         T_UUID = ""
         F.ShowDialog(Me)
+        F.Dispose()
         If Is_Save(23) = True Then Call Flex_Ref()
     End Sub
     Private Sub P06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P06.Click

@@ -163,7 +163,7 @@ Partial Public Class FrmENA1
     ''' whether to go on.
     ''' </summary>
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         If Check_Sync(True) = True Then Ok = False : Exit Sub
         Dim KindR, SNoName, Text09 As String
         ' Code and name are trimmed before the duplicate checks, so " A1" and "A1" count as the
@@ -255,6 +255,10 @@ Partial Public Class FrmENA1
                 MsgBox(LMessage(112), vbExclamation + vbOKOnly, STitle) : SName.Focus() : Ok = False
             End If
         End If : Close_Net()
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net()
+        MsgBox(Err.Description, vbExclamation + vbOKOnly, STitle)
     End Sub
     Private Sub CmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdNew.Click
         Ok = True

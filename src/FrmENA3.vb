@@ -103,6 +103,7 @@ Public Class FrmENA3
             Shift.Text = DS.Tables("Emp_A").Rows(0)("Shift").ToString
             UserName.Text = DS.Tables("Emp_A").Rows(0)("UserName").ToString
             SDate.Value = DS.Tables("Emp_A").Rows(0)("Date").ToString
+            Shift.Text = DS.Tables("Emp_A").Rows(0)("Shift").ToString
             Hour1.Value = SDate.Value & " " & DS.Tables("Emp_A").Rows(0)("Hour1").ToString
             Hour2.Value = SDate.Value & " " & DS.Tables("Emp_A").Rows(0)("Hour2").ToString
             Times.Text = DS.Tables("Emp_A").Rows(0)("Times").ToString
@@ -369,6 +370,7 @@ Public Class FrmENA3
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(CCode.Text, "'", "''") & "' And [Allow] = 1", "ACC_B", DS)
             If DS.Tables("ACC_B").Rows.Count > 0 Then
                 Read_To_DataSet("SELECT * FROM [Employee] Where [Code] = '" & Replace(CCode.Text, "'", "''") & "'", "Employee", DS)
+                Text01 = "" : Text02 = "" : Text03 = "" : Text04 = "" : Text05 = "" : Text06 = "" : Text07 = ""
                 NCustomer = DS.Tables("ACC_B").Rows(0)("UUID").ToString
                 Customer.Text = DS.Tables("ACC_B").Rows(0)("Name").ToString
                 tExtra = Val(DS.Tables("ACC_B").Rows(0)("Phone3").ToString)
@@ -501,6 +503,7 @@ Public Class FrmENA3
             If i = vbOK Or i = vbYes Then
                 CCode.Text = D.DG.Item(1, D.DG.CurrentRow.Index).Value
             End If
+            D.Dispose()
         End If
     End Sub
 
@@ -517,6 +520,7 @@ Public Class FrmENA3
             If i = vbOK Or i = vbYes Then
                 CCode.Text = D.DG.Item(1, D.DG.CurrentRow.Index).Value
             End If
+            D.Dispose()
         End If
     End Sub
 

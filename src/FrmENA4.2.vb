@@ -344,6 +344,7 @@ Partial Public Class FrmENA4
                 Next
                 SomethingChanged()
             End If
+            FrmELL1.Dispose()
         End If
     End Sub
     Private Sub pEditGrid(KeyCode As Char, Col As Integer, Row As Integer)

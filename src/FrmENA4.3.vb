@@ -47,7 +47,7 @@ Partial Public Class FrmENA4
                     ' blank grid rows sit between them.
                     Call DataInsert("Emp_C", "[C_UUID], [NumP], [Money], [RMoney], [SolM], [NCustomer], [CCode], [Customer], [SRate], [SHour], [SPaid], [Wages], [Extra], [Rased1], [Rased2], [Note]",
                                     "'" & UUID & "', " & j & ", '" & Replace(.Item(7, i).Value, "'", "''") & "', '" & Replace(.Item(10, i).Value, "'", "''") & "', " & Val(.Item(8, i).Value) & ", 0, '" & Replace(.Item(0, i).Value, "'", "''") & "', '" & Replace(.Item(1, i).Value, "'", "''") & "', " &
-                                    Val(.Item(3, i).Value) & ", " & Val(.Item(4, i).Value) & ", 0, " & Val(.Item(6, i).Value) & ", " & Val(.Item(5, i).Value) & ", " & Val(.Item(2, i).Value) & ", " & DS.Tables("ACC_B").Rows(0)("Rased").ToString & ", '" & Replace(.Item(9, i).Value, "'", "''") & "'",
+                                    Val(.Item(3, i).Value) & ", " & Val(.Item(4, i).Value) & ", 0, " & Val(.Item(6, i).Value) & ", " & Val(.Item(5, i).Value) & ", " & Val(.Item(2, i).Value) & ", " & If(DS.Tables("ACC_B").Rows.Count > 0, DS.Tables("ACC_B").Rows(0)("Rased").ToString, "0") & ", '" & Replace(.Item(9, i).Value, "'", "''") & "'",
                                     ACC_D_NumRec, ACC_D_NoInv, 0, False)
                     ' The lookup result is cleared so that Rows(0) on the next line belongs to
                     ' that line's code.

@@ -38,11 +38,14 @@ Partial Public Class FrmENA4
                 Else
                     Read_To_DataSet($"Select ACC_B.Code, ACC_B.Name, ACC_B.Rased, ACC_B.Mos, Employee.Salary, ACC_B.Phone2, Employee.Text01, Employee.Text02, Employee.Text03, Employee.Text04, Employee.Text05, Employee.Text06, Employee.Text07, Employee.Text08, Employee.Text09, ACC_B.Money, ACC_B.RMoney From ACC_B INNER JOIN Employee ON ACC_B.Code = Employee.Code Where ACC_B.Allow = 1{SMos} Group By ACC_B.Code, ACC_B.Name, ACC_B.Rased, ACC_B.Mos, Employee.Salary, ACC_B.Phone2, Employee.Text01, Employee.Text02, Employee.Text03, Employee.Text04, Employee.Text05, Employee.Text06, Employee.Text07, Employee.Text08, Employee.Text09, ACC_B.Money, ACC_B.RMoney Order By ACC_B.Name", "Emp_A", DS)
                 End If
+                Me.Enabled = False
                 For by As Integer = 0 To DS.Tables("Emp_A").Rows.Count - 1
                     With DG
                         .RowCount += 1
                         i += 1
                         IWork = 0
+                        Days = Val(DaysWork.Text)
+                        CardG_Date1 = SDate.Value
                         .Item(0, i).Value = DS.Tables("Emp_A").Rows(by).Item("Code").ToString
                         .Item(1, i).Value = DS.Tables("Emp_A").Rows(by).Item("Name").ToString
                         .Item(2, i).Value = DS.Tables("Emp_A").Rows(by).Item("Rased").ToString
@@ -68,9 +71,8 @@ Partial Public Class FrmENA4
                             End If
                         ElseIf DS.Tables("Emp_A").Rows(by).Item("Mos").ToString = 3 Then
                             ' This reassigns the shared CardG_Date1 and Days for a Mos 3 row. Both
-                            ' stay changed for every later row in this loop, so a Mos 2 row that
-                            ' follows divides by this month's working days, not by DaysWork. The
-                            ' date is built in day/month/year order.
+                            ' are reset at the start of each row, so a Mos 2 row that follows
+                            ' still divides by DaysWork. The date is built in day/month/year order.
                             CardG_Date1 = "01/" & Month_Week.Text & "/" & SYear.Text
                             ' Days becomes the days of the month less the weekend days named in
                             ' Text01 to Text07. A 30-day month holding 8 such days gives 22, so
@@ -120,11 +122,12 @@ Partial Public Class FrmENA4
                         ' The table is emptied after each employee, so Rows(0) on the next pass
                         ' can only come from that employee's lookup.
                         DS.Tables("ACC_Y").Clear()
-                        ' This keeps the form painting during a long load. Other events, including
-                        ' clicks, can run at this point.
+                        ' This keeps the form painting during a long load. The form is disabled
+                        ' while loading, so clicks and keys are not handled at this point.
                         Application.DoEvents()
                     End With
                 Next
+                Me.Enabled = True
                 ' This clears every table in DS, including Emp_A, so it has to come after the
                 ' loop.
                 DS.Clear()

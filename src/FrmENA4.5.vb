@@ -152,6 +152,7 @@ Partial Public Class FrmENA4
     End Sub
     '-----------------------------------------------------------
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
+        If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse DG.CurrentCell Is Nothing Then Exit Sub
         If DG.CurrentCell.ColumnIndex = 0 Then
             Call Activation_FrmEL1(DG.Item(0, DG.CurrentRow.Index).Value, "", 0) 'كود الحساب 
         ElseIf DG.CurrentCell.ColumnIndex = 1 Then 'البحث عن اسم الحساب في جدول الحسابات الفرعية 
@@ -190,18 +191,20 @@ Partial Public Class FrmENA4
         ' There is no right-click menu on an empty grid, in history mode, or on a row without an
         ' account code.
         If DG.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG.Item(0, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim hitRow As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If hitRow < 0 Then Exit Sub
+        If DG.Item(0, hitRow).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' ContextMenuStrip.Show does not wait for a choice, so T_UUID and tCode are filled
             ' before any menu command reads them.
-            Call Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(DG.Item(0, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_B", DS)
+            Call Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(DG.Item(0, hitRow).Value & "", "'", "''") & "'", "ACC_B", DS)
             If DS.Tables("ACC_B").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
             End If
             ' This clears every table in DS, not only ACC_B.
             DS.Clear()
-            tCode = DG.Item(0, DG.CurrentRow.Index).Value
+            tCode = DG.Item(0, hitRow).Value
         End If
 
     End Sub

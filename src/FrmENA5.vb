@@ -295,9 +295,9 @@ Public Class FrmENA5
 
         If Asc(KeyCode) = 13 Or Asc(KeyCode) = 27 Then Exit Sub
 
-        ' 113 comes from DG_KeyDown as F2. It opens the editor with the current value and the
+        ' 0 comes from DG_KeyDown as F2. It opens the editor with the current value and the
         ' cursor at the end.
-        If Asc(KeyCode) = 113 Then
+        If Asc(KeyCode) = 0 Then
             If Col = 10 Then
                 Read_Text(ACombo1, "ACC_X", "Note")
 
@@ -405,6 +405,7 @@ Public Class FrmENA5
         If DS.Tables("Emp_B").Rows(0).Item("Code3").ToString <> "" Then
             Code3.Text = DS.Tables("Emp_B").Rows(0).Item("Code3").ToString
         End If
+        Call Code2_TextChanged(Code2, EventArgs.Empty) : Call Code3_TextChanged(Code3, EventArgs.Empty)
 
         ACC_D_NumRec = DS.Tables("Emp_B").Rows(0).Item("Name1").ToString
 
@@ -606,7 +607,7 @@ Public Class FrmENA5
                             "', [Name3] = '" & ACC_D_NoInv2 &
                             "', [Note] = '" & Note.Text.Trim().Replace("'", "''") &
                             "', [UserName] = '" & Users_UserName &
-                            "', [LastDate] = '" & Format(SDate.Value, S_Date) &
+                            "', [LastDate] = '" & Format(Now.Date, S_Date) &
                             "'", " Where [UUID] = '" & UUID & "'", ACC_D_NumRec, ACC_D_NoInv2, 0, False)
         End With
 
@@ -766,7 +767,7 @@ Public Class FrmENA5
                     Ok = 0 <> InStr(DG.Rows(i).Cells(j).FormattedValue, SFind)
 
                     If Ok = True Then
-                        DG.Rows(i).Cells(j).Selected = True
+                        DG.CurrentCell = DG.Rows(i).Cells(j)
 
                         DG.Focus()
 
@@ -897,7 +898,7 @@ Public Class FrmENA5
                             Ok = 0 <> InStr(DG.Rows(i).Cells(j).FormattedValue, SFind)
 
                             If Ok = True Then
-                                DG.Rows(i).Cells(j).Selected = True
+                                DG.CurrentCell = DG.Rows(i).Cells(j)
 
                                 DG.Focus()
 
@@ -1033,7 +1034,7 @@ Public Class FrmENA5
     Private Sub Code2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Code2.KeyDown
         On Error Resume Next
 
-        Dim FrmNA01 As New FrmALA01
+        Dim FrmNA01 As FrmALA01
 
         ' Enter moves on as Tab.
         If e.KeyCode = 13 Then
@@ -1042,6 +1043,8 @@ Public Class FrmENA5
             ' F4 (115) opens the account picker when allowed and not in history mode. A result of
             ' 1 (OK) or 6 (Yes) takes the code in column 1 of the chosen row.
             If e.KeyCode = 115 And Users_CheckL(1) = True And OpenHistory = False Then
+                FrmNA01 = New FrmALA01
+
                 tCode = Code2.Text
                 tName = Name2.Text
 
@@ -1050,18 +1053,22 @@ Public Class FrmENA5
                 If i = 1 Or i = 6 Then
                     Code2.Text = FrmNA01.DG.Item(1, FrmNA01.DG.CurrentRow.Index).Value
                 End If
+
+                FrmNA01.Dispose()
             End If
         End If
     End Sub
     Private Sub Code3_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Code3.KeyDown
         On Error Resume Next
 
-        Dim FrmNA01 As New FrmALA01
+        Dim FrmNA01 As FrmALA01
 
         If e.KeyCode = 13 Then
             SendKeys.Send("{TAB}")
         Else
             If e.KeyCode = 115 And Users_CheckL(1) = True And OpenHistory = False Then
+                FrmNA01 = New FrmALA01
+
                 tCode = Code3.Text
                 tName = Name3.Text
 
@@ -1070,6 +1077,8 @@ Public Class FrmENA5
                 If i = 1 Or i = 6 Then
                     Code3.Text = FrmNA01.DG.Item(1, FrmNA01.DG.CurrentRow.Index).Value
                 End If
+
+                FrmNA01.Dispose()
             End If
         End If
     End Sub
@@ -1150,7 +1159,7 @@ Public Class FrmENA5
 
         If DG.RowCount > 0 Then
             If e.KeyCode = 113 Then
-                Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                Call pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             Else
                 ' F4 (115) on the note column opens the list of stored notes.
                 If e.KeyCode = 115 And DG.CurrentCell.ColumnIndex = 10 Then

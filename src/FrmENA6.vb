@@ -87,8 +87,8 @@ Public Class FrmENA6
             SPaid.Text = DS.Tables("Emp_C").Rows(0)("SPaid").ToString
             Code2.Text = DS.Tables("Emp_B").Rows(0)("Code2").ToString
             Code3.Text = DS.Tables("Emp_B").Rows(0)("Code3").ToString
-            ' CCode_TextChanged copies the employee's RMoney into Code2 when it is set. Because
-            ' Code2 was loaded first, a non-empty RMoney replaces the stored advances account.
+            ' CCode_TextChanged copies the employee's RMoney into Code2 when it is set. The stored
+            ' Code2 and Customer are put back after the lookup is run again below.
             CCode.Text = DS.Tables("Emp_C").Rows(0)("CCode").ToString
             Customer.Text = DS.Tables("Emp_C").Rows(0)("Customer").ToString
             ' Emp_B keeps the voucher numbers in its name columns. Name1 holds ACC_D_NumRec, Name2
@@ -114,10 +114,9 @@ Public Class FrmENA6
         Else
             Text = TEmployees06(27) & " / " & Users_UserName & " - " & LCommand(2)
         End If
-        ' SMos is rebuilt here, after CCode was reloaded above. The employee lookup that CCode
-        ' triggered therefore used the filter left from the previous card, which is empty on first
-        ' load. TableType 0, 1 and 2 select day, week and month. The filter admits ACC_B rows
-        ' whose Mos is 0 or matches that layout.
+        ' SMos is rebuilt here, after CCode was reloaded above, so the employee lookup is run
+        ' again below with this card's filter. TableType 0, 1 and 2 select day, week and month.
+        ' The filter admits ACC_B rows whose Mos is 0 or matches that layout.
         If TableType = 0 Then
             SMos = " And (ACC_B.Mos = 0 Or ACC_B.Mos = 1)"
             Label2.Text = TEmployees06(7) & " : "
@@ -141,6 +140,11 @@ Public Class FrmENA6
             SMos = SMos & " And ACC_B.SP = False"
         Else
             SMos = SMos & " And ACC_B.SP = 'False'"
+        End If
+        CCode_TextChanged(CCode, EventArgs.Empty)
+        If DS.Tables("Emp_B").Rows.Count > 0 Then
+            Code2.Text = DS.Tables("Emp_B").Rows(0)("Code2").ToString
+            Customer.Text = DS.Tables("Emp_C").Rows(0)("Customer").ToString
         End If
         NewEdit = Check_For_Edit("Emp_B", NumRec, NewEdit, True, SDate.Value, Tag, 16, Send.Checked, NoInv.Text, True)
         DS.Clear()

@@ -169,6 +169,7 @@ Partial Public Class FrmENE1
                 ' which refreshes the name.
                 RMoney.Text = FrmALE.DG.Item(1, FrmALE.DG.CurrentRow.Index).Value
             End If
+            FrmALE.Dispose()
         End If
     End Sub
 

@@ -71,8 +71,8 @@ Public Class FrmENE2
     End Sub
     Private Sub Auto_Size()
         On Error Resume Next
-        ' Set visibility before the first refresh. Flex_Ref, the resize handler and FormClosing
-        ' all branch on OldDG.Visible.
+        ' Set visibility before the first refresh. Flex_Ref and the resize handler branch on
+        ' Check(2), and FormClosing branches on OldDG.Visible.
         OldDG.Visible = Check(2)
         C_Labels() : Get_Fields()
         Me.Top = 20 : Me.Left = 20
@@ -80,7 +80,7 @@ Public Class FrmENE2
         Me.Height = FrmMain.Height - 40
     End Sub
     Private Sub Me_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
-        If OldDG.Visible Then
+        If Check(2) Then
             ' With the earlier-period grid shown, DG sits 10 pixels below it and loses its height
             ' plus a 66-pixel margin. Without it, the margin is 56.
             DG.Height = Me.Height - ToolStrip1.Height - GroupBox1.Height - SubTotal.Height - OldDG.Height - 66
@@ -120,7 +120,7 @@ Public Class FrmENE2
         On Error Resume Next
         Me.Cursor = Cursors.WaitCursor
         TempCon.Open()
-        If OldDG.Visible Then
+        If Check(2) Then
             OldDG.DataBindings.Clear() : OldDG.DataMember = "" : OldDG.ClearSelection() : OldDG.DataSource = Nothing
             ' STable is a column list spliced into the query. TSFilter is appended after "[Number]
             ' > 0", so it must be empty or begin with an "And" clause.

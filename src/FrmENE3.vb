@@ -110,6 +110,7 @@ Public Class FrmENE3
             UserName.Text = DS.Tables("Emp_A").Rows(0).Item("UserName").ToString
 
             SDate.Value = CDate(DS.Tables("Emp_A").Rows(0).Item("Date").ToString)
+            Shift.Text = DS.Tables("Emp_A").Rows(0).Item("Shift").ToString
 
             Hour1.Value = SDate.Value & " " & DS.Tables("Emp_A").Rows(0).Item("Hour1").ToString
             Hour2.Value = SDate.Value & " " & DS.Tables("Emp_A").Rows(0).Item("Hour2").ToString
@@ -449,6 +450,7 @@ Public Class FrmENE3
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = " + "'" + CCode.Text.Replace("'", "''") + "'" + " And [Allow] = 1", "ACC_B", DS)
             If DS.Tables("ACC_B").Rows.Count > 0 Then
                 Read_To_DataSet("SELECT * FROM [" + "Employee" + "] Where [Code] = '" + CCode.Text.Replace("'", "''") + "'", "Employee", DS)
+                Text01 = "" : Text02 = "" : Text03 = "" : Text04 = "" : Text05 = "" : Text06 = "" : Text07 = ""
                 NCustomer = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
                 Customer.Text = DS.Tables("ACC_B").Rows(0).Item("Name").ToString
 
@@ -604,6 +606,7 @@ Public Class FrmENE3
                 ' lookup.
                 CCode.Text = FrmC2A2.DG.Item(1, FrmC2A2.DG.CurrentRow.Index).Value
             End If
+            FrmC2A2.Dispose()
         End If
     End Sub
     Private Sub Customer_KeyDown(sender As Object, e As KeyEventArgs) Handles Customer.KeyDown
@@ -619,6 +622,7 @@ Public Class FrmENE3
             If i = vbOK Or i = vbYes Then
                 CCode.Text = FrmC2A2.DG.Item(1, FrmC2A2.DG.CurrentRow.Index).Value
             End If
+            FrmC2A2.Dispose()
         End If
     End Sub
     Private Sub Label11_MouseDown(sender As Object, e As MouseEventArgs) Handles Label11.MouseDown, Label1.MouseDown

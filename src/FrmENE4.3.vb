@@ -52,7 +52,9 @@ Partial Public Class FrmENE4
                     ' Rased is read from the first ACC_B row matching the line's code. DS is
                     ' cleared after each line so the next lookup never sees this row.
                     Call Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(CStr(.Item(0, Row).Value), "'", "''") & "'", "ACC_B", DS)
-                    Call DataInsert("Emp_C", "[C_UUID], [NumP], [Money], [RMoney], [SolM], [NCustomer], [CCode], [Customer], [SRate], [SHour], [SPaid], [Wages], [Extra], [Rased1], [Rased2], [Note]", "'" & UUID & "', " & j & ", '" & Replace(CStr(.Item(7, Row).Value), "'", "''") & "', '" & Replace(CStr(.Item(10, Row).Value), "'", "''") & "', " & Val(.Item(8, Row).Value) & ", 0, '" & Replace(CStr(.Item(0, Row).Value), "'", "''") & "', '" & Replace(CStr(.Item(1, Row).Value), "'", "''") & "', " & Val(.Item(3, Row).Value) & ", " & Val(.Item(4, Row).Value) & ", 0, " & Val(.Item(6, Row).Value) & ", " & Val(.Item(5, Row).Value) & ", " & Val(.Item(2, Row).Value) & ", " & DS.Tables("ACC_B").Rows(0).Item("Rased").ToString & ", '" & Replace(CStr(.Item(9, Row).Value), "'", "''") & "'", ACC_D_NumRec, ACC_D_NoInv, 0, False)
+                    Dim LineRased As String = "0"
+                    If DS.Tables("ACC_B").Rows.Count > 0 Then LineRased = DS.Tables("ACC_B").Rows(0).Item("Rased").ToString
+                    Call DataInsert("Emp_C", "[C_UUID], [NumP], [Money], [RMoney], [SolM], [NCustomer], [CCode], [Customer], [SRate], [SHour], [SPaid], [Wages], [Extra], [Rased1], [Rased2], [Note]", "'" & UUID & "', " & j & ", '" & Replace(CStr(.Item(7, Row).Value), "'", "''") & "', '" & Replace(CStr(.Item(10, Row).Value), "'", "''") & "', " & Val(.Item(8, Row).Value) & ", 0, '" & Replace(CStr(.Item(0, Row).Value), "'", "''") & "', '" & Replace(CStr(.Item(1, Row).Value), "'", "''") & "', " & Val(.Item(3, Row).Value) & ", " & Val(.Item(4, Row).Value) & ", 0, " & Val(.Item(6, Row).Value) & ", " & Val(.Item(5, Row).Value) & ", " & Val(.Item(2, Row).Value) & ", " & LineRased & ", '" & Replace(CStr(.Item(9, Row).Value), "'", "''") & "'", ACC_D_NumRec, ACC_D_NoInv, 0, False)
                     DS.Clear()
                     j += 1
                 End If
@@ -321,6 +323,7 @@ Partial Public Class FrmENE4
             Cursor = Cursors.Default
 
         End If
+        FExcel.Dispose()
     End Sub
 
     Private Sub CmdXls1_Click(sender As Object, e As EventArgs) Handles CmdXls1.Click
@@ -335,7 +338,7 @@ Partial Public Class FrmENE4
         If PassGo Then
             Call Get_Fields()
             Call DG_Size()
-            DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
+            If DG.RowCount > 0 Then DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
         End If
     End Sub
 

@@ -32,6 +32,7 @@ Partial Public Class FrmENE4
                 Else
                     Read_To_DataSet("Select ACC_B.Code, ACC_B.Name, ACC_B.Rased, ACC_B.Mos, Employee.Salary, ACC_B.Phone2, Employee.Text01, Employee.Text02, Employee.Text03, Employee.Text04, Employee.Text05, Employee.Text06, Employee.Text07, Employee.Text08, Employee.Text09, ACC_B.Money, ACC_B.RMoney From ACC_B INNER JOIN Employee ON ACC_B.Code = Employee.Code Where ACC_B.Allow = 1" & SMos & " Group By ACC_B.Code, ACC_B.Name, ACC_B.Rased, ACC_B.Mos, Employee.Salary, ACC_B.Phone2, Employee.Text01, Employee.Text02, Employee.Text03, Employee.Text04, Employee.Text05, Employee.Text06, Employee.Text07, Employee.Text08, Employee.Text09, ACC_B.Money, ACC_B.RMoney Order By ACC_B.Name", "Emp_A", DS)
                 End If
+                Me.Enabled = False
                 For r As Integer = 0 To DS.Tables("Emp_A").Rows.Count - 1 Step 1
                     ' i starts at -1, so grid row i always matches data row r.
                     DG.RowCount += 1 : i += 1 : SThour = 0
@@ -73,6 +74,8 @@ Partial Public Class FrmENE4
                             ' Fixed divisor used when working days or daily hours are zero.
                             DG(3, i).Value = Math.Round(Val(DS.Tables("Emp_A").Rows(r).Item("Salary").ToString) / 208, Users_Digits)
                         End If
+                        ' Later weekly rows read SHour and CardG_Date1 as set before the loop.
+                        SHour = Val(DaysWork.Text) : CardG_Date1 = SDate.Value
                     End If
                     If OptionsE.Check4.Checked Then
                         ' Summed minutes become hours, plus the hours credited for days off.
@@ -109,9 +112,11 @@ Partial Public Class FrmENE4
                         DG(8, i).Value = DS.Tables("ACC_Y").Rows(0).Item("SolM").ToString
                     End If
                     DG(10, i).Value = DS.Tables("Emp_A").Rows(r).Item("RMoney").ToString
-                    ' DoEvents keeps the form responsive while long lists load.
+                    ' DoEvents keeps the form painting while long lists load. The form is
+                    ' disabled while loading, so clicks and keys are not handled here.
                     DS.Tables("ACC_Y").Clear() : Application.DoEvents()
                 Next
+                Me.Enabled = True
                 ' Drops Emp_A so the next run starts from an empty table.
                 DS.Clear()
                 ' Fifty empty rows follow the filled ones.

@@ -136,6 +136,7 @@ Partial Public Class FrmENE4
     End Sub
 
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
+        If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse DG.CurrentCell Is Nothing Then Exit Sub
         If DG.CurrentCell.ColumnIndex = 0 Then
             Activation_FrmEL1(DG.Item(0, DG.CurrentRow.Index).Value, "", 0)
         ElseIf DG.CurrentCell.ColumnIndex = 1 Then
@@ -172,11 +173,14 @@ Partial Public Class FrmENE4
         On Error Resume Next
         ' No context menu is shown while OpenHistory is set or when the row has no code.
         If DG.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG.Item(0, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim tRow As Integer = DG.CurrentRow.Index
+        Dim hit As DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = MouseButtons.Right And hit.RowIndex >= 0 Then tRow = hit.RowIndex
+        If DG.Item(0, tRow).Value = "" Then Exit Sub
 
         If e.Button = MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
-            Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(Convert.ToString(DG.Item(0, DG.CurrentRow.Index).Value), "'", "''") & "'", "ACC_B", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(Convert.ToString(DG.Item(0, tRow).Value), "'", "''") & "'", "ACC_B", DS)
             If DS.Tables("ACC_B").Rows.Count > 0 Then
                 ' If no ACC_B row matches, T_UUID keeps its previous value while tCode is still
                 ' updated.
@@ -184,7 +188,7 @@ Partial Public Class FrmENE4
             End If
             ' This clears every table in DS, not only ACC_B.
             DS.Clear()
-            tCode = DG.Item(0, DG.CurrentRow.Index).Value
+            tCode = DG.Item(0, tRow).Value
         End If
     End Sub
 

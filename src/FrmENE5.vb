@@ -217,9 +217,9 @@ Public Class FrmENE5
         ' editor.
         If Col = 7 Or Col = 10 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' 113 is the code of Keys.F2 as passed from DG_KeyDown. F2 edits the existing
+                ' 0 is the code that DG_KeyDown passes for Keys.F2. F2 edits the existing
                 ' value, while any other key starts empty.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 10 Then
                         Read_Text(ACombo1, "ACC_X", "Note")
                         Activation_Item(1) : ACombo1.Text = DG.Item(Col, Row).Value
@@ -286,6 +286,7 @@ Public Class FrmENE5
         Code2.Text = DS.Tables("Emp_B").Rows(0).Item("Code2").ToString
         ' A blank stored cash account keeps the Users_CBox default set above.
         If DS.Tables("Emp_B").Rows(0).Item("Code3").ToString <> "" Then Code3.Text = DS.Tables("Emp_B").Rows(0).Item("Code3").ToString
+        Call Code2_TextChanged(Code2, EventArgs.Empty) : Call Code3_TextChanged(Code3, EventArgs.Empty)
 
         ACC_D_NumRec = DS.Tables("Emp_B").Rows(0).Item("Name1").ToString
         TableType = CInt(DS.Tables("Emp_B").Rows(0).Item("NumCode2").ToString)
@@ -396,7 +397,7 @@ Public Class FrmENE5
         ' Maden and Daen are both set to the SPaid total, matching the two equal lines posted per
         ' row.
         Call DataUpDate("ACC_D", "[NumRec] = '" & SqlText(ACC_D_NumRec) & "', [Date] = '" & Format(SDate.Value, S_Date) & "', [NumB] = " & ACC_D_NumB & ", [Code] = 11, [NoInv] = '" & SqlText(ACC_D_NoInv2) & "', [SSendE] = '', [NoInvE] = '" & SqlText(ACC_D_NoInvE2) & "', [Maden] = " & Val(SPaid.Text) & ", [Daen] = " & Val(SPaid.Text) & ", [Money] = '" & SqlText(Users_LMoney) & "', [NumInv] = " & NumRec & ", [SolM] = " & SolM & ", [NameD] = '" & SqlText(NoInv.Text.Trim) & "', [Note] = '" & SqlText(Note.Text.Trim) & "', [Send] = " & Change_To_String(Send.Checked) & ", Audit = " & Change_To_String(Audit.Checked) & ", [UserName] = '" & SqlText(Users_UserName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & SqlText(Q_UUID) & "'", ACC_D_NumRec, ACC_D_NoInv2, 0, False)
-        Call DataUpDate("Emp_B", "[NumCode3] = 0, [SWeek] = " & SWeek & ", [NumCode1] = " & SDay & ", [SMonth] = " & SMonth & ", [NumRec2] = '" & SqlText(Q_UUID) & "', [NoInv] = '" & SqlText(NoInv.Text) & "', [SYear] = " & Val(SYear.Text) & ", [SSum] = " & Val(SSum.Text) & ", [SPaid] = " & Val(SPaid.Text) & ", [SQty] = " & Val(SQty.Text) & ", [Name1] = '" & SqlText(ACC_D_NumRec) & "', [NumCode2] = " & TableType & ", [Code2] = '" & SqlText(Code2.Text) & "', [Name2] = '" & SqlText(ACC_D_NoInv1) & "', [Code3] = '" & SqlText(Code3.Text) & "', [Name3] = '" & SqlText(ACC_D_NoInv2) & "', [Note] = '" & SqlText(Note.Text.Trim) & "', [UserName] = '" & SqlText(Users_UserName) & "', [LastDate] = '" & Format(SDate.Value, S_Date) & "'", " Where [UUID] = '" & SqlText(UUID) & "'", ACC_D_NumRec, ACC_D_NoInv2, 0, False)
+        Call DataUpDate("Emp_B", "[NumCode3] = 0, [SWeek] = " & SWeek & ", [NumCode1] = " & SDay & ", [SMonth] = " & SMonth & ", [NumRec2] = '" & SqlText(Q_UUID) & "', [NoInv] = '" & SqlText(NoInv.Text) & "', [SYear] = " & Val(SYear.Text) & ", [SSum] = " & Val(SSum.Text) & ", [SPaid] = " & Val(SPaid.Text) & ", [SQty] = " & Val(SQty.Text) & ", [Name1] = '" & SqlText(ACC_D_NumRec) & "', [NumCode2] = " & TableType & ", [Code2] = '" & SqlText(Code2.Text) & "', [Name2] = '" & SqlText(ACC_D_NoInv1) & "', [Code3] = '" & SqlText(Code3.Text) & "', [Name3] = '" & SqlText(ACC_D_NoInv2) & "', [Note] = '" & SqlText(Note.Text.Trim) & "', [UserName] = '" & SqlText(Users_UserName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & SqlText(UUID) & "'", ACC_D_NumRec, ACC_D_NoInv2, 0, False)
         ' The grid is reloaded from the stored rows, so the balance column reflects the new
         ' payments.
         Call Ref()
@@ -496,7 +497,7 @@ Public Class FrmENE5
                     ' InStr returns a position. Any nonzero value counts as found.
                     Ok = InStr(.Cells(ix).FormattedValue, SFind)
                     If Ok Then
-                        .Cells(ix).Selected = True : DG.Focus() : Exit Sub
+                        DG.CurrentCell = .Cells(ix) : DG.Focus() : Exit Sub
                     End If
                 Next ix
                 ColNo = 0 : Application.DoEvents()
@@ -579,7 +580,7 @@ Public Class FrmENE5
                         If DG.Columns(ix).Visible = False Then Continue For
                         Ok = InStr(.Cells(ix).FormattedValue, SFind)
                         If Ok Then
-                            .Cells(ix).Selected = True : DG.Focus() : Exit Sub
+                            DG.CurrentCell = .Cells(ix) : DG.Focus() : Exit Sub
                         End If
                     Next ix
                     ColNo = 0
@@ -685,6 +686,7 @@ Public Class FrmENE5
             ' A dialog result of 1 (OK) or 6 (Yes) takes the code from column 1 of the picker's
             ' current row.
             If i = 1 Or i = 6 Then Code2.Text = FrmA.DG.Item(1, FrmA.DG.CurrentRow.Index).Value
+            FrmA.Dispose()
         End If
     End Sub
     Private Sub Code3_KeyDown(sender As Object, e As KeyEventArgs) Handles Code3.KeyDown
@@ -695,6 +697,7 @@ Public Class FrmENE5
             Dim FrmA As FrmALE01 = New FrmALE01
             tCode = Code3.Text : tName = Name3.Text : i = FrmA.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code3.Text = FrmA.DG.Item(1, FrmA.DG.CurrentRow.Index).Value
+            FrmA.Dispose()
         End If
     End Sub
 
@@ -742,7 +745,7 @@ Public Class FrmENE5
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                Call pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 10 Then
                 Read_Text(ACombo1, "ACC_X", "Note") : Activation_Item(1) : ACombo1.Text = DG.Item(10, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.Enter Then

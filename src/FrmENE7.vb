@@ -148,12 +148,12 @@ Public Class FrmENE7
                 If LShift <> "" And LShift <> Shift.Text Then
                     DataUpDate("Emp_A", "[Shift] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Shift] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
                     DataUpDate("Employee", "[Text01] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text01] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
-                    DataUpDate("Employee", "[Text01] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text02] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
-                    DataUpDate("Employee", "[Text01] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text03] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
-                    DataUpDate("Employee", "[Text01] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text04] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
-                    DataUpDate("Employee", "[Text01] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text05] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
-                    DataUpDate("Employee", "[Text01] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text06] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
-                    DataUpDate("Employee", "[Text01] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text07] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
+                    DataUpDate("Employee", "[Text02] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text02] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
+                    DataUpDate("Employee", "[Text03] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text03] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
+                    DataUpDate("Employee", "[Text04] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text04] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
+                    DataUpDate("Employee", "[Text05] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text05] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
+                    DataUpDate("Employee", "[Text06] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text06] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
+                    DataUpDate("Employee", "[Text07] = '" & Shift.Text.Replace("'", "''") & "'", " Where [Text07] = '" & LShift.Replace("'", "''") & "'", "", "", 0, False)
                 End If
                 ' The saved name becomes the new baseline, so a second save only propagates a
                 ' further rename.

@@ -6,7 +6,7 @@ Imports MySql.Data.MySqlClient
 Public Class FrmExcelA
     Private xlWorkBook As Excel.Workbook
     Private xlWorkSheet As Excel.Worksheet
-    Private xlApp As New Excel.Application
+    Private xlApp As Excel.Application
 
     Private Sub C_Labels()
         Call SetDoubleBuffered(DG)
@@ -34,19 +34,24 @@ Public Class FrmExcelA
 
             Me.SName.Items.Clear()
             SFile.Text = FrmMain.OpenFileDialog1.FileName
-            xlApp = New Excel.Application
-            xlWorkBook = xlApp.Workbooks.Open(SFile.Text)
-            ' The loop variable is the xlWorkSheet field, so it still holds the last sheet
-            ' afterwards and CleanUP releases it.
-            For Each xlWorkSheet In xlWorkBook.Worksheets
-                Me.SName.Items.Add(xlWorkSheet.Name)
-            Next xlWorkSheet
-            ' SName is sorted, so this picks the alphabetically first name, not the workbook's
-            ' first sheet.
-            SName.Text = SName.Items(0)
-            ' Excel is closed and released as soon as the names are listed; CmdOk reads the sheet
-            ' again from the path and name.
-            CleanUP()
+            Try
+                xlApp = New Excel.Application
+                xlWorkBook = xlApp.Workbooks.Open(SFile.Text)
+                ' The loop variable is the xlWorkSheet field, so it still holds the last sheet
+                ' afterwards and CleanUP releases it.
+                For Each xlWorkSheet In xlWorkBook.Worksheets
+                    Me.SName.Items.Add(xlWorkSheet.Name)
+                Next xlWorkSheet
+                ' SName is sorted, so this picks the alphabetically first name, not the workbook's
+                ' first sheet.
+                SName.Text = SName.Items(0)
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, STitle)
+            Finally
+                ' Excel is closed and released as soon as the names are listed; CmdOk reads the sheet
+                ' again from the path and name.
+                CleanUP()
+            End Try
         End If
 
 

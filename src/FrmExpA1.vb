@@ -233,9 +233,10 @@ Public Class FrmExpA1
     ''' then reconnects to the working database.
     ''' </summary>
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-        ' A failing step does not stop the run. The swap back and reconnect at the end still
-        ' execute.
-        On Error Resume Next
+        ' A failing step stops the run. The roles are still swapped back and the working
+        ' database reconnected.
+        Dim ErrText As String = ""
+        On Error GoTo ExportFailed
         If MsgBox(LMessage(36), vbYesNo + vbQuestion, STitle) = vbYes Then
             Me.Cursor = Cursors.WaitCursor
             CmdServer.Enabled = False : Mos = DatabaseType
@@ -254,7 +255,7 @@ Public Class FrmExpA1
                                                         "DB_PASSWORD_PLACEHOLDER;Data Source=" & DataName & ";")
                 tAccessConnection.Open()
             ElseIf tDatabaseType = 2 Then
-                tMySQLConnection.ConnectionString = tSrvrConnectionString & "Database=" & DataName & ";"
+                tMySQLConnection.ConnectionString = SrvrConnectionString & "Database=" & DataName & ";"
                 tMySQLConnection.Open()
             End If
             If DatabaseType = 0 Then
@@ -384,13 +385,40 @@ Public Class FrmExpA1
                                                         "DB_PASSWORD_PLACEHOLDER;Data Source=" & DataName & ";")
                 AccessConnection.Open()
             ElseIf DatabaseType = 2 Then
-                MySQLConnection.ConnectionString = tSrvrConnectionString & "Database=" & DataName & ";"
+                MySQLConnection.ConnectionString = SrvrConnectionString & "Database=" & DataName & ";"
                 MySQLConnection.Open()
             End If
             Me.Cursor = Cursors.Default
             MessageBox.Show("تمت عملية التصدير بنجاح", STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             CmdOk.Enabled = True : CmdCancel.Enabled = True : CmdServer.Enabled = True : Me.Close()
         End If
+        Exit Sub
+ExportFailed:
+        ErrText = Err.Description
+        Resume ExportRestore
+ExportRestore:
+        On Error Resume Next
+        ' Cancel is disabled only once the roles have been swapped.
+        If Not CmdCancel.Enabled Then
+            Mos = tDatabaseType : tDatabaseType = DatabaseType : DatabaseType = Mos
+            GSQLConnection.Close() : AccessConnection.Close() : MySQLConnection.Close()
+            tGSQLConnection.Close() : tAccessConnection.Close() : tMySQLConnection.Close()
+            If DatabaseType = 0 Then
+                GSQLConnection.ConnectionString = SrvrConnectionString & "Initial Catalog=" & DataName & ";"
+                GSQLConnection.Open()
+            ElseIf DatabaseType = 1 Then
+                AccessConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=" & _
+                                                        "DB_PASSWORD_PLACEHOLDER;Data Source=" & DataName & ";")
+                AccessConnection.Open()
+            ElseIf DatabaseType = 2 Then
+                MySQLConnection.ConnectionString = SrvrConnectionString & "Database=" & DataName & ";"
+                MySQLConnection.Open()
+            End If
+        End If
+        DS.Clear() : tDS.Clear()
+        Me.Cursor = Cursors.Default
+        MessageBox.Show(ErrText, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        CmdOk.Enabled = True : CmdCancel.Enabled = True : CmdServer.Enabled = True
     End Sub
     Private Sub CmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancel.Click
         Me.Close()

@@ -116,9 +116,9 @@ Public Class FrmExpE1
     End Sub
 
     Private Sub Add_To_Data(ByVal NumRec As Integer, ByVal S As String, ByVal Y As Integer)
-        ' An error while building or running one statement skips just that statement. The record
+        ' An error while building or running the statement skips it and is reported. The record
         ' then keeps whatever it held before, such as the empty record from Add_Rec_Empty.
-        On Error Resume Next
+        On Error GoTo UpdateFailed
         ' A record number of 0 writes nothing.
         If NumRec = 0 Then Exit Sub
         Select Case S
@@ -264,6 +264,9 @@ Public Class FrmExpE1
                                         "[UserName] = '" & SqlText(tDS.Tables("Stock_V").Rows(Y).Item("UserName").ToString) & "'" & ", " & _
                                         "[LastDate] = '" & Format(CDate(tDS.Tables("Stock_V").Rows(Y).Item("LastDate").ToString), S_Date) & "'", " Where [Number] = " & NumRec)
         End Select
+        Exit Sub
+UpdateFailed:
+        MessageBox.Show(S & " " & NumRec & ": " & Err.Description, STitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Sub
 
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
@@ -291,7 +294,7 @@ Public Class FrmExpE1
                 tAccessConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=MyPassowrd;Data Source=" & DataName & ";")
                 tAccessConnection.Open()
             ElseIf tDatabaseType = 2 Then
-                tMySQLConnection.ConnectionString = tSrvrConnectionString & "Database=" & DataName & ";"
+                tMySQLConnection.ConnectionString = SrvrConnectionString & "Database=" & DataName & ";"
                 tMySQLConnection.Open()
             End If
             If DatabaseType = 0 Then
@@ -416,7 +419,7 @@ Public Class FrmExpE1
                 AccessConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=MyPassowrd;Data Source=" & DataName & ";")
                 AccessConnection.Open()
             ElseIf DatabaseType = 2 Then
-                MySQLConnection.ConnectionString = tSrvrConnectionString & "Database=" & DataName & ";"
+                MySQLConnection.ConnectionString = SrvrConnectionString & "Database=" & DataName & ";"
                 MySQLConnection.Open()
             End If
 

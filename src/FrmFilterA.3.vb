@@ -14,19 +14,19 @@ Partial Public Class FrmFilterA
         ComboBox1.Items.Add(TAdditional02(3))
         ComboBox1.Items.Add(TAdditional02(4))
         ' Only types N, S, Q, D and R get four more operators, and S alone gets one more.
-        If Types_List.Items(List1.SelectedIndex) = "N" Or Types_List.Items(List1.SelectedIndex) = "S" Or Types_List.Items(List1.SelectedIndex) = "Q" Or Types_List.Items(List1.SelectedIndex) = "D" Or Types_List.Items(List1.SelectedIndex) = "R" Then
+        If List1.SelectedIndex >= 0 AndAlso (Types_List.Items(List1.SelectedIndex) = "N" Or Types_List.Items(List1.SelectedIndex) = "S" Or Types_List.Items(List1.SelectedIndex) = "Q" Or Types_List.Items(List1.SelectedIndex) = "D" Or Types_List.Items(List1.SelectedIndex) = "R") Then
             ComboBox1.Items.Add(TAdditional02(5))
             ComboBox1.Items.Add(TAdditional02(6))
             ComboBox1.Items.Add(TAdditional02(7))
             ComboBox1.Items.Add(TAdditional02(8))
         End If
-        If Types_List.Items(List1.SelectedIndex) = "S" Then
+        If List1.SelectedIndex >= 0 AndAlso Types_List.Items(List1.SelectedIndex) = "S" Then
             ComboBox1.Items.Add(TAdditional02(9))
         End If
         ' Works only because Equality_List was moved to this row above, so the stored operator is
         ' shown.
         ComboBox1.Text = Equality_List.Text
-        Read_List2(List1.SelectedIndex)
+        If List1.SelectedIndex >= 0 Then Read_List2(List1.SelectedIndex)
     End Sub
 
     Private Sub List2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles List2.SelectedIndexChanged

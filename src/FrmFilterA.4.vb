@@ -123,9 +123,9 @@ Partial Public Class FrmFilterA
                     ' The due date is [Date] moved forward by [PayTime] days. For example, a
                     ' PayTime of 30 compares against the date 30 days after [Date].
                     If DatabaseType = 1 Then
-                        SFilter += "And DateAdd('d', [PayTime], [Date])"
+                        SFilter += " And DateAdd('d', [PayTime], [Date])"
                     Else
-                        SFilter += "And DateAdd(Day, [PayTime], [Date])"
+                        SFilter += " And DateAdd(Day, [PayTime], [Date])"
                     End If
                 ElseIf (T_NumRec = 6 Or T_NumRec = 9 Or T_NumRec = 10 Or T_NumRec = 12 Or T_NumRec = 13 Or T_NumRec = 17 Or T_NumRec = 19 Or T_NumRec = 21 Or T_NumRec = 22 Or T_NumRec = 24 Or T_NumRec = 26 Or T_NumRec = 27 Or T_NumRec = 29 Or T_NumRec = 30 Or T_NumRec = 35 Or T_NumRec = 36 Or T_NumRec = 39 Or T_NumRec = 41 Or T_NumRec = 49 Or T_NumRec = 52 Or T_NumRec = 54 Or T_NumRec = 55 Or T_NumRec = 56 Or T_NumRec = 64 Or T_NumRec = 70) And Field_List.Items(I) = "SendS" Then
                     If DatabaseType = 1 Then
@@ -185,9 +185,9 @@ Partial Public Class FrmFilterA
                 ElseIf (T_NumRec = 39 Or T_NumRec = 41) And Field_List.Items(I) = "DueDate" Then
                     ' These reports take the day offset from [NumCode] instead of [PayTime].
                     If DatabaseType = 1 Then
-                        SFilter += "And DateAdd('d', [NumCode], [Date])"
+                        SFilter += " And DateAdd('d', [NumCode], [Date])"
                     Else
-                        SFilter += "And DateAdd(Day, [NumCode], [Date])"
+                        SFilter += " And DateAdd(Day, [NumCode], [Date])"
                     End If
                 ElseIf T_NumRec = 42 And Field_List.Items(I) = "ACC_B.SRMoney" Then
                     SFilter += " And (Select [Name] from [ACC_A] AS X Where X.Code = ACC_B.Rmoney)"
@@ -997,7 +997,7 @@ Partial Public Class FrmFilterA
                 ' Numeric types pass through Val, which reads leading digits and ignores the rest.
                 ' For example, "12abc" becomes 12, and text with no leading number becomes 0.
                 If Types_List.Items(I) = "N" Or Types_List.Items(I) = "Q" Then
-                    SValue = Val(Value_List.Items(I))
+                    SValue = Val(Value_List.Items(I)).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 ElseIf Types_List.Items(I) = "D" And DatabaseType <> 1 Then
                     ' CDate reads the text using the current culture and throws when the text is
                     ' not a date. R_Date fixes the output layout, so the SQL does not depend on

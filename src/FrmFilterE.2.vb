@@ -14,13 +14,13 @@ Partial Public Class FrmFilterE
 
         ' Entries 5 to 8 are offered only for types N, S, Q, D and R, and entry 9 only for S.
         ' Other types get just entries 3 and 4.
-        If Types_List.Items(List1.SelectedIndex) = "N" Or Types_List.Items(List1.SelectedIndex) = "S" Or Types_List.Items(List1.SelectedIndex) = "Q" Or Types_List.Items(List1.SelectedIndex) = "D" Or Types_List.Items(List1.SelectedIndex) = "R" Then
+        If List1.SelectedIndex >= 0 AndAlso (Types_List.Items(List1.SelectedIndex) = "N" Or Types_List.Items(List1.SelectedIndex) = "S" Or Types_List.Items(List1.SelectedIndex) = "Q" Or Types_List.Items(List1.SelectedIndex) = "D" Or Types_List.Items(List1.SelectedIndex) = "R") Then
             ComboBox1.Items.Add(TAdditional02(5))
             ComboBox1.Items.Add(TAdditional02(6))
             ComboBox1.Items.Add(TAdditional02(7))
             ComboBox1.Items.Add(TAdditional02(8))
         End If
-        If Types_List.Items(List1.SelectedIndex) = "S" Then
+        If List1.SelectedIndex >= 0 AndAlso Types_List.Items(List1.SelectedIndex) = "S" Then
             ComboBox1.Items.Add(TAdditional02(9))
         End If
         ' This relies on Equality_List having been moved to the same row above, so it shows the

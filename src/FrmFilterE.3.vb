@@ -125,11 +125,11 @@ Partial Public Class FrmFilterE
                     If MdlConnection.DatabaseType = 1 Then
                         ' The due date is [Date] plus PayTime days. A PayTime of 30 compares the
                         ' date thirty days after [Date].
-                        MdlConnection.SFilter = MdlConnection.SFilter & "And DateAdd('d', [PayTime], [Date])"
+                        MdlConnection.SFilter = MdlConnection.SFilter & " And DateAdd('d', [PayTime], [Date])"
                     Else
                         ' SQL Server's DATEADD takes the datepart Day as a bare keyword, where
                         ' Access takes the quoted 'd'.
-                        MdlConnection.SFilter = MdlConnection.SFilter & "And DateAdd(Day, [PayTime], [Date])"
+                        MdlConnection.SFilter = MdlConnection.SFilter & " And DateAdd(Day, [PayTime], [Date])"
                     End If
                 ElseIf (MdlConnection.T_NumRec = 106 Or MdlConnection.T_NumRec = 109 Or MdlConnection.T_NumRec = 110 Or MdlConnection.T_NumRec = 112 Or MdlConnection.T_NumRec = 113 Or MdlConnection.T_NumRec = 117 Or MdlConnection.T_NumRec = 119 Or MdlConnection.T_NumRec = 121 Or MdlConnection.T_NumRec = 122 Or MdlConnection.T_NumRec = 124 Or MdlConnection.T_NumRec = 126 Or MdlConnection.T_NumRec = 127 Or MdlConnection.T_NumRec = 129 Or MdlConnection.T_NumRec = 130 Or MdlConnection.T_NumRec = 135 Or MdlConnection.T_NumRec = 136 Or MdlConnection.T_NumRec = 139 Or MdlConnection.T_NumRec = 141 Or MdlConnection.T_NumRec = 149 Or MdlConnection.T_NumRec = 152 Or MdlConnection.T_NumRec = 154 Or MdlConnection.T_NumRec = 155 Or MdlConnection.T_NumRec = 156 Or MdlConnection.T_NumRec = 164 Or MdlConnection.T_NumRec = 170) And Field_List.Items(i) = "SendS" Then
                     If MdlConnection.DatabaseType = 1 Then
@@ -192,9 +192,9 @@ Partial Public Class FrmFilterE
                 ElseIf (MdlConnection.T_NumRec = 139 Or MdlConnection.T_NumRec = 141) And Field_List.Items(i) = "DueDate" Then
                     If MdlConnection.DatabaseType = 1 Then
                         ' Here the day count comes from NumCode instead of PayTime.
-                        MdlConnection.SFilter = MdlConnection.SFilter & "And DateAdd('d', [NumCode], [Date])"
+                        MdlConnection.SFilter = MdlConnection.SFilter & " And DateAdd('d', [NumCode], [Date])"
                     Else
-                        MdlConnection.SFilter = MdlConnection.SFilter & "And DateAdd(Day, [NumCode], [Date])"
+                        MdlConnection.SFilter = MdlConnection.SFilter & " And DateAdd(Day, [NumCode], [Date])"
                     End If
                 ElseIf (MdlConnection.T_NumRec = 142) And Field_List.Items(i) = "ACC_B.SRMoney" Then
                     ' Report 142 uses the same ACC_A name lookup as report 104's SRMoney, under
@@ -951,7 +951,7 @@ Partial Public Class FrmFilterE
                 ' example, "3.5 kg" gives 3.5, and "abc" or an empty value gives 0. The result is
                 ' stored in the String S_Value and emitted without quotes.
                 If Types_List.Items(i) = "N" Or Types_List.Items(i) = "Q" Then
-                    S_Value = Val(Value_List.Items(i))
+                    S_Value = Val(Value_List.Items(i)).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 ElseIf Types_List.Items(i) = "D" And MdlConnection.DatabaseType <> 1 Then
                     ' Dates are rendered with the R_Date pattern and quoted for SQL Server. CDate
                     ' throws on text it cannot read as a date. That exception ends the handler

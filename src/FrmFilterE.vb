@@ -136,8 +136,8 @@ Partial Public Class FrmFilterE
                 List2.Text = Value_List.Text
             Case "Stock", "Sstock"
                 Read_To_DataSet("SELECT * FROM Stock_V", "Stock_V", DS)
-                For i = 0 To DS.Tables("Stock_V").Rows.Count - 1
-                    List2.Items.Add(DS.Tables("Stock_V").Rows(i).Item("Name").ToString)
+                For r As Integer = 0 To DS.Tables("Stock_V").Rows.Count - 1
+                    List2.Items.Add(DS.Tables("Stock_V").Rows(r).Item("Name").ToString)
                 Next
                 DS.Clear()
                 Text1.Visible = False

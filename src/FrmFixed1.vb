@@ -1022,7 +1022,7 @@ Public Class FrmFixed1
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         On Error Resume Next
 
-        If List1.Items.Count > 1 And List1.SelectedIndex < List1.Items.Count - 1 Then
+        If List1.Items.Count > 1 And List1.SelectedIndex > -1 And List1.SelectedIndex < List1.Items.Count - 1 Then
             Dim T As String
             Dim I As String
             Dim A As String
@@ -1122,7 +1122,7 @@ Public Class FrmFixed1
                             ' On a 101 match the note is read from the following row, so this
                             ' depends on the Order By placing that row right after it. A 101 match
                             ' in the last row has no following row.
-                            If DS.Tables.Item("ACC_T").Rows(LI).Item("NumDoc").ToString = mTag.NoInv And DS.Tables.Item("ACC_T").Rows(LI).Item("Num").ToString = 101 Then
+                            If LI < DS.Tables.Item("ACC_T").Rows.Count - 1 And DS.Tables.Item("ACC_T").Rows(LI).Item("NumDoc").ToString = mTag.NoInv And DS.Tables.Item("ACC_T").Rows(LI).Item("Num").ToString = 101 Then
                                 S = DS.Tables.Item("ACC_T").Rows(LI + 1).Item("Note").ToString
                                 Exit For
                             End If

@@ -974,7 +974,7 @@ Public Class FrmFixed2
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         On Error Resume Next
         ' The last entry cannot move down.
-        If List1.Items.Count > 1 And List1.SelectedIndex < List1.Items.Count - 1 Then
+        If List1.Items.Count > 1 And List1.SelectedIndex > -1 And List1.SelectedIndex < List1.Items.Count - 1 Then
             Dim Sl As String = CType(List1.SelectedIndex, String)
             Dim tx1 As String = CType(List1.SelectedItem, String)
             Dim tx2 As String = CType(List2.SelectedItem, String)
@@ -1061,10 +1061,15 @@ Public Class FrmFixed2
                                 Nt = CType(DS.Tables("ACC_T").Rows(J)("Note").ToString, String) : Exit For
                             ElseIf DS.Tables("ACC_T").Rows(J)("NumDoc").ToString = uptag.NoInv And _
                             CType(DS.Tables("ACC_T").Rows(J)("Num").ToString, Double) = 102 Then
-                                ' Takes the Note of the row before the 102 match. Ordering by NumK
+                                ' Takes the Note of the row before the 102 match when that row is a
+                                ' 101 row of the same NumK. Ordering by NumK
                                 ' then Num puts a 101 row of the same NumK, when there is one,
                                 ' directly before its 102 row, and this lookup depends on that.
-                                Nt = CType(DS.Tables("ACC_T").Rows(J - 1)("Note").ToString, String) : Exit For
+                                If J > 0 AndAlso DS.Tables("ACC_T").Rows(J - 1)("NumK").ToString = DS.Tables("ACC_T").Rows(J)("NumK").ToString AndAlso _
+                                CType(DS.Tables("ACC_T").Rows(J - 1)("Num").ToString, Double) = 101 Then
+                                    Nt = CType(DS.Tables("ACC_T").Rows(J - 1)("Note").ToString, String)
+                                End If
+                                Exit For
                             End If
                         Next J : DS.Clear()
                     End If

@@ -514,7 +514,7 @@ TheEnd:
 
         On Error Resume Next
 
-        Dim X, xx, Y, Z, N As String
+        Dim X, xx, Y, Z, N As String, C As Boolean
 
         If List1.Items.Count > 1 And List1.SelectedIndex > 0 Then
             X = List1.SelectedIndex
@@ -522,6 +522,7 @@ TheEnd:
             Z = List2.SelectedItem
             xx = List3.SelectedItem
             N = List4.SelectedItem
+            C = List1.GetItemChecked(List1.SelectedIndex)
             ' The hidden lists are moved before List1. Setting List1.SelectedIndex at the end then
             ' finds them already at the new index, and the text boxes show the moved column.
             List2.Items.RemoveAt(X)
@@ -536,9 +537,9 @@ TheEnd:
             List1.Items.RemoveAt(X)
             List1.Items.Insert(X - 1, Y)
             List1.SelectedIndex = X - 1
-            ' Reinserting an item drops its check mark. It is restored from the width, so after a
-            ' move a column shows checked exactly when its width is above 0.
-            If Val(xx) > 0 Then
+            ' Reinserting an item drops its check mark. It is restored from the state saved
+            ' before the move.
+            If C Then
                 List1.SetItemChecked(X - 1, True)
             End If
         End If
@@ -552,7 +553,7 @@ TheEnd:
 
         On Error Resume Next
 
-        Dim X, xx, Y, Z, N As String
+        Dim X, xx, Y, Z, N As String, C As Boolean
 
         If List1.Items.Count > 1 And List1.SelectedIndex < List1.Items.Count - 1 Then
             X = List1.SelectedIndex
@@ -560,6 +561,7 @@ TheEnd:
             Z = List2.SelectedItem
             xx = List3.SelectedItem
             N = List4.SelectedItem
+            C = List1.GetItemChecked(List1.SelectedIndex)
             List2.Items.RemoveAt(X)
             List2.Items.Insert(X + 1, Z)
             List2.SelectedIndex = X + 1
@@ -572,8 +574,8 @@ TheEnd:
             List1.Items.RemoveAt(X)
             List1.Items.Insert(X + 1, Y)
             List1.SelectedIndex = X + 1
-            ' As in Button3_Click, the check mark is restored from the width.
-            If Val(xx) > 0 Then
+            ' As in Button3_Click, the check mark is restored from the saved state.
+            If C Then
                 List1.SetItemChecked(X + 1, True)
             End If
         End If

@@ -110,10 +110,18 @@ Public Class FrmHisAA
          DG.ClipboardCopyMode = DataGridViewClipboardCopyMode.Disable
       End If
    End Sub
+   Private Function Plain_Table(ByVal S As String) As Boolean
+      If S = "" Then Return False
+      For Each C As Char In S
+         If Not (Char.IsLetterOrDigit(C) OrElse C = "_"c) Then Return False
+      Next
+      Return True
+   End Function
    Private Sub Flex_Ref()
       On Error Resume Next
       ' This returns without reloading until Me_Load has finished setting the filters.
       If Is_SP = False Then Exit Sub
+      If Not Plain_Table(HTable.Text) Then Exit Sub
       ' Bindings and source are dropped before the new DataTable is bound.
       DG.DataBindings.Clear() : DG.DataMember = "" : DG.ClearSelection()
       DG.DataSource = Nothing : Me.Cursor = Cursors.WaitCursor
@@ -214,6 +222,7 @@ Public Class FrmHisAA
       On Error Resume Next
       MyBase.OnMouseDown(e) : Dim SS As String
       If e.Button <> Windows.Forms.MouseButtons.Right Then Exit Sub
+      If Not Plain_Table(HTable.Text) Then Exit Sub
       ' Right-click only. It proposes the oldest LastDate in the table and today as the purge
       ' range. After a second confirmation, it deletes every row of the selected table whose
       ' LastDate lies in the range chosen in OptionsA. A left-click refreshes through P07_Click
@@ -247,11 +256,11 @@ Public Class FrmHisAA
       If OptionsA.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
          If MsgBox(LMessage(6), MsgBoxStyle.Critical + MsgBoxStyle.YesNo, STitle) _
                = MsgBoxResult.Yes Then
-            Me.Cursor = Cursors.Default : Application.DoEvents()
+            Me.Cursor = Cursors.WaitCursor : Application.DoEvents()
             If MdlConnection.DatabaseType = 1 Then
-               SS = "Delete From " + HTable.Text + " Where [LastDate] Between '" _
-                        + Format(OptionsA.FDate.Value, R_Date) + "'" _
-                        + " And '" + Format(OptionsA.TDate.Value, R_Date) + "'"
+               SS = "Delete From " + HTable.Text + " Where [LastDate] Between #" _
+                        + Format(OptionsA.FDate.Value, R_Date) + "#" _
+                        + " And #" + Format(OptionsA.TDate.Value, R_Date) + "#"
                ' A long timeout of 1000 seconds lets a large range be deleted in one statement.
                His_AccessCmd = New OleDb.OleDbCommand(SS, His_AccessConnection) : His_AccessCmd.CommandTimeout = 1000
                His_AccessCmd.ExecuteNonQuery()
@@ -294,7 +303,7 @@ Public Class FrmHisAA
    End Sub
    Private Sub DG_MouseDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DG.MouseDoubleClick
       ' Double-click and Enter open a document only when SycVer is True.
-      If SycVer Then Open_Form()
+      If SycVer And DG.CurrentRow IsNot Nothing Then Open_Form()
    End Sub
 
    Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
@@ -327,6 +336,7 @@ Public Class FrmHisAA
    Private Sub S_Send_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles S_Send.Click
       On Error Resume Next
       If DG.RowCount <= 0 Then Exit Sub
+      If Not Plain_Table(HTable.Text) Then Exit Sub
       T_NumRec = Val(DG(0, DG.CurrentRow.Index).Value)
       If T_NumRec <= 0 Then Exit Sub
       ' Only rows already marked exported with X can be reset.
@@ -357,6 +367,7 @@ Send_End:   DS.Clear() : OpenHistory = False
    Private Sub Open_Form()
       On Error Resume Next
       Dim XX As Boolean = True
+      If Not Plain_Table(HTable.Text) Then Exit Sub
       ' Rows whose SCommand starts with one of these texts, or equals one of the texts below, are
       ' never replayed. The " - *" patterns use VB Like, so "Order Delivery - 15" matches.
       If DG(8, DG.CurrentRow.Index).Value Like "تسليم الطلب - *" Then XX = False

@@ -125,10 +125,19 @@ Public Class FrmHisEA
         End If
     End Sub
 
+    Private Function Plain_Table(ByVal S As String) As Boolean
+        If S = "" Then Return False
+        For Each C As Char In S
+            If Not (Char.IsLetterOrDigit(C) OrElse C = "_"c) Then Return False
+        Next
+        Return True
+    End Function
+
     Private Sub Flex_Ref()
         On Error Resume Next
         ' Keeps change events raised during Me_Load from querying with half-filled filters.
         If Is_SP = False Then Exit Sub
+        If Not Plain_Table(HTable.Text) Then Exit Sub
         DG.DataBindings.Clear()
         DG.DataMember = ""
         DG.ClearSelection()
@@ -242,6 +251,7 @@ Public Class FrmHisEA
         MyBase.OnMouseDown(e)
         ' The purge runs on a right click of P07. A left click falls through to P07_Click.
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            If Not Plain_Table(HTable.Text) Then Exit Sub
             If DatabaseType = 1 Then
                 His_AccessDR = Nothing
                 His_AccessCmd.CommandType = Data.CommandType.Text
@@ -265,13 +275,13 @@ Public Class FrmHisEA
             OptionsA.Tag = 17
             If OptionsA.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 If MsgBox(LMessage(6), MsgBoxStyle.Critical + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
-                    Cursor = Cursors.Default
+                    Cursor = Cursors.WaitCursor
                     Application.DoEvents()
                     If DatabaseType = 1 Then
                         ' The purge removes every row of the selected history table within the
                         ' dialog's range, regardless of the grid filters. The grid keeps showing
                         ' old rows until the next refresh.
-                        His_AccessCmd = New OleDb.OleDbCommand("Delete From " & HTable.Text & " Where [LastDate] Between '" & Format(OptionsA.FDate.Value, R_Date) & "' And " & "'" & Format(OptionsA.TDate.Value, R_Date) & "'", His_AccessConnection)
+                        His_AccessCmd = New OleDb.OleDbCommand("Delete From " & HTable.Text & " Where [LastDate] Between #" & Format(OptionsA.FDate.Value, R_Date) & "# And " & "#" & Format(OptionsA.TDate.Value, R_Date) & "#", His_AccessConnection)
                         His_AccessCmd.CommandTimeout = 1000
                         His_AccessCmd.ExecuteNonQuery()
                     Else
@@ -311,7 +321,7 @@ Public Class FrmHisEA
 
     Private Sub DG_MouseDoubleClick(sender As Object, e As EventArgs) Handles DG.MouseDoubleClick
         ' Replay from the grid runs only when SycVer is True.
-        If SycVer = True Then Call Open_Form()
+        If SycVer = True And DG.CurrentRow IsNot Nothing Then Call Open_Form()
     End Sub
 
     Private Sub DG_MouseDown(sender As Object, e As MouseEventArgs) Handles DG.MouseDown
@@ -356,6 +366,7 @@ Public Class FrmHisEA
     Private Sub S_Send_Click(sender As Object, e As EventArgs) Handles S_Send.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        If Not Plain_Table(HTable.Text) Then Exit Sub
         T_NumRec = Val(DG(0, DG.CurrentRow.Index).Value)
         If T_NumRec <= 0 Then Exit Sub
 
@@ -392,6 +403,7 @@ Public Class FrmHisEA
         On Error Resume Next
         Dim YShowF As Boolean
         YShowF = True
+        If Not Plain_Table(HTable.Text) Then Exit Sub
         ' Grid rows are SerialNo 0 rows whose SCommand holds a label. The rows after them carry
         ' the statements executed below. The labels listed here turn replay off, and each is given
         ' in both languages because the test is on the stored text. Patterns ending in " - *"

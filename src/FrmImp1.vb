@@ -54,15 +54,17 @@ Public Class FrmImp1
                         Directory.CreateDirectory(Application.StartupPath + "\BackUp\" + sDir)
                     End If
                     ' The backup goes into a staging folder, StartupPath\BackUp\sDir, as sDir.BAK.
-                    Call Database_BackUp(Application.StartupPath + "\BackUp\" + sDir + "\" + sDir + ".BAK")
+                    bError = Database_BackUp(Application.StartupPath + "\BackUp\" + sDir + "\" + sDir + ".BAK")
 
-                    ' The archive is written beside the staging folder, not inside it. With
-                    ' includeBaseDirectory False the .BAK sits at the archive root.
-                    ZipFile.CreateFromDirectory(Application.StartupPath + "\BackUp\" + sDir, Application.StartupPath + "\BackUp\" + sDir + ".ZIP", CompressionLevel.Optimal, False)
-                    ' Directory.Delete here is not recursive, so the folder must be emptied first.
-                    File.Delete(Application.StartupPath + "\BackUp\" + sDir + "\" + sDir + ".BAK")
-                    Directory.Delete(Application.StartupPath + "\BackUp\" + sDir)
-                    File.Move(Application.StartupPath + "\BackUp\" + sDir + ".ZIP", FrmMain.SaveFileDialog1.FileName)
+                    If bError = False Then
+                        ' The archive is written beside the staging folder, not inside it. With
+                        ' includeBaseDirectory False the .BAK sits at the archive root.
+                        ZipFile.CreateFromDirectory(Application.StartupPath + "\BackUp\" + sDir, Application.StartupPath + "\BackUp\" + sDir + ".ZIP", CompressionLevel.Optimal, False)
+                        ' Directory.Delete here is not recursive, so the folder must be emptied first.
+                        File.Delete(Application.StartupPath + "\BackUp\" + sDir + "\" + sDir + ".BAK")
+                        Directory.Delete(Application.StartupPath + "\BackUp\" + sDir)
+                        File.Move(Application.StartupPath + "\BackUp\" + sDir + ".ZIP", FrmMain.SaveFileDialog1.FileName)
+                    End If
                 Catch ex As Exception
                     MessageBox.Show(LMessage(13) & vbNewLine & "Exception message :" + vbNewLine + vbTab + ex.Message, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     bError = True

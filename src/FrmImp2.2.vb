@@ -333,10 +333,10 @@ Partial Public Class FrmImp2
                                         "[UFNum2] = " & TDataRc1.Fields("UFNum2").Value & ", " & _
                                         "[UNumIn1] = " & TDataRc1.Fields("UNumIn1").Value & ", " & _
                                         "[UNumIn2] = " & TDataRc1.Fields("UNumIn2").Value & ", " & _
-                                        "[UNumOut1] = " & TDataRc1.Fields("NumOut1").Value & ", " & _
-                                        "[UNumOut2] = " & TDataRc1.Fields("NumOut2").Value & ", " & _
-                                        "[UNumNow1] = " & TDataRc1.Fields("NumNow1").Value & ", " & _
-                                        "[UNumNow2] = " & TDataRc1.Fields("NumNow2").Value & ", " & _
+                                        "[UNumOut1] = " & TDataRc1.Fields("UNumOut1").Value & ", " & _
+                                        "[UNumOut2] = " & TDataRc1.Fields("UNumOut2").Value & ", " & _
+                                        "[UNumNow1] = " & TDataRc1.Fields("UNumNow1").Value & ", " & _
+                                        "[UNumNow2] = " & TDataRc1.Fields("UNumNow2").Value & ", " & _
                                         "[NH] = " & TDataRc1.Fields("NH").Value & ", " & _
                                         "[VAT] = " & TDataRc1.Fields("VAT").Value & ", " & _
                                         "[Gift] = " & TDataRc1.Fields("Gift").Value & ", " & _

@@ -110,6 +110,7 @@ Partial Public Class FrmImp2
                         ' The customer's FRased is placed in MSolM just before the add and applies
                         ' only to that customer. A non-numeric FRased raises an error in CDbl,
                         ' which is skipped.
+                        MSolM = 0
                         MSolM = CDbl(TDataRc1.Fields("FRased").Value)
                         T_NumRec = Add_Rec_Empty(19, "ACC_B")
                         Add_To_Data(T_NumRec, "ACC_B")
@@ -886,6 +887,10 @@ Partial Public Class FrmImp2
                 Data_Delete("Stock_M", "")
                 Data_Delete("Stock_V", "")
                 Data_Delete("Stock_W", "")
+                Data_Delete("Stock_N", "")
+                Data_Delete("Stock_O", "")
+                Data_Delete("Stock_Q", "")
+                Data_Delete("Stock_R", "")
                 '----------------------------------------------------------------------------------------------------
                 Dim JE As Object
 
@@ -903,13 +908,16 @@ Partial Public Class FrmImp2
                     ' The data file is compacted into Compact_db1.mdb, the original is deleted,
                     ' and the result is compacted back under the original name. The file keeps its
                     ' path.
+                    Err.Clear()
                     JE.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName, _
                     "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb")
 
-                    File.Delete(DataName)
+                    If Err.Number = 0 Then
+                        File.Delete(DataName)
 
-                    JE.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb", _
-                    "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName)
+                        JE.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb", _
+                        "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName)
+                    End If
 
                     File.Delete(Application.StartupPath & "\Compact_db1.mdb")
 

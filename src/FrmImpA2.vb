@@ -34,13 +34,17 @@ Public Class FrmImpA2
             ' value, or a list shorter than the indexes read below, throws into the Catch. The
             ' Catch resets FileName, so the run button ends up disabled.
             Dim tSlin As String() = MdlConnection.DR("ServerName").Split("|")
-            If MdlConnection.DR("ServerIPAddress") <> "" And Val(MdlConnection.DR("SType")) <> 0 And MdlConnection.DR("UserName") <> "" And MdlConnection.DR("UserPassword") <> "" Then
+            ' On the import tab the server address is shown only while server import is on.
+            If MdlConnection.DR("ServerIPAddress") <> "" And Val(MdlConnection.DR("SType")) <> 0 And MdlConnection.DR("UserName") <> "" And MdlConnection.DR("UserPassword") <> "" And (Oky = 1 OrElse (tSlin.Length > 7 AndAlso tSlin(7) = "1")) Then
                 FileName.Text = MdlConnection.DR("ServerIPAddress")
                 MdlConnection.tS_Date = "yyyy-MM-dd"
                 MdlConnection.tR_Date = "yyyy-MM-dd"
             Else
                 FileName.Text = ""
             End If
+            ' The check box handlers below save through the same command and connection.
+            MdlConnection.DR.Close()
+            MdlConnection.OCn.Close()
             If Oky = 1 Then
                 CmdExport11.Enabled = True
                 ' A value without "|" skips the restore and keeps the boxes as they are.
@@ -179,8 +183,9 @@ Public Class FrmImpA2
         End If
     End Sub
     Private Sub CmdImport11_Click(sender As Object, e As EventArgs) Handles CmdImport11.Click
-        ' With Resume Next, a failing statement does not stop the handler, so the cursor reset,
-        ' Close_Net and re-enabling TabControl1 are still reached at the end.
+        ' With Resume Next, a failing statement up to the import does not stop the handler. A
+        ' failure from the copy on is shown, and the cursor reset, Close_Net and re-enabling
+        ' TabControl1 are still reached.
         On Error Resume Next
         ' A True result cancels the import before anything is changed.
         If MdlConnection.Check_Sync(True) Then
@@ -256,10 +261,15 @@ Public Class FrmImpA2
                         If File.Exists(Application.StartupPath & "\Compact_db1.mdb") Then
                             File.Delete(Application.StartupPath & "\Compact_db1.mdb")
                         End If
+                        Err.Clear()
                         JRO.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MdlConnection.DataName, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb")
-                        File.Delete(MdlConnection.DataName)
-                        JRO.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MdlConnection.DataName)
-                        File.Delete(Application.StartupPath & "\Compact_db1.mdb")
+                        If Err.Number = 0 AndAlso File.Exists(Application.StartupPath & "\Compact_db1.mdb") Then
+                            File.Delete(MdlConnection.DataName)
+                            JRO.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MdlConnection.DataName)
+                            If File.Exists(MdlConnection.DataName) Then
+                                File.Delete(Application.StartupPath & "\Compact_db1.mdb")
+                            End If
+                        End If
                         GeneralConnection(MdlConnection.DataName, False)
                     Else
                         ' Recovery is switched to SIMPLE so the log can be shrunk. Both files are
@@ -284,6 +294,7 @@ Public Class FrmImpA2
             ' The import runs on a copy, leaving the chosen file untouched. File.Copy does not
             ' overwrite, so any earlier copy is deleted first, and the copy is removed after the
             ' import.
+            On Error GoTo Import_Failed
             tPath = Dest_FileName()
             If File.Exists(tPath) Then File.Delete(tPath)
             File.Copy(FrmMain.OpenFileDialog1.FileName, tPath)
@@ -313,14 +324,27 @@ Public Class FrmImpA2
             TabControl1.Enabled = True
             Me.Close()
         End If
+        Exit Sub
+Import_Failed:
+        If MdlConnection.tAccessConnection.State = ConnectionState.Open Then
+            MdlConnection.tAccessConnection.Close()
+        End If
+        If MdlConnection.tSQLiteConnection.State = ConnectionState.Open Then
+            MdlConnection.tSQLiteConnection.Close()
+        End If
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, , MdlConnection.STitle)
+        Close_Net()
+        TabControl1.Enabled = True
     End Sub
     ''' <summary>
-    ''' Imports every file directly in C:\InBox and deletes each one afterwards, whether the import
-    ''' succeeded or threw. Only .MDB (Jet) and .Bak (SQLite) are opened; any other file is deleted
-    ''' without import.
+    ''' Imports every file directly in C:\InBox and deletes each one after a successful import. A
+    ''' file whose import threw stays, and the error is shown. Only .MDB (Jet) and .BAK (SQLite), in
+    ''' any case, are opened; any other file is deleted without import.
     ''' </summary>
     Private Sub CmdImport12_Click(sender As Object, e As EventArgs) Handles CmdImport12.Click
         Dim tPath As String
+        Dim Any_Failed As Boolean = False
         If MdlConnection.Check_Sync(True) Then
             Exit Sub
         End If
@@ -351,9 +375,8 @@ Public Class FrmImpA2
                 Try
                     If File.Exists(tPath) Then File.Delete(tPath)
                     File.Copy(tFileItem, tPath)
-                    ' GetExtension keeps the file's own casing. Under the default Option Compare
-                    ' Binary, a lowercase .mdb or .bak matches neither branch.
-                    If Path.GetExtension(tFileItem) = ".MDB" Then
+                    ' The extension test ignores case.
+                    If Path.GetExtension(tFileItem).ToUpper() = ".MDB" Then
                         MdlConnection.tAccessConnection = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=DB_PASSWORD_PLACEHOLDER;Data Source=" & tPath & ";")
                         MdlConnection.tS_Date = "dd/MM/yyyy"
                         MdlConnection.tR_Date = "MM/dd/yyyy"
@@ -363,15 +386,14 @@ Public Class FrmImpA2
                             MdlConnection.tAccessCmd.CommandType = CommandType.Text
                             MdlConnection.tAccessCmd.Connection = MdlConnection.tAccessConnection
                             ' Reading [Constants] rejects files of the wrong layout. The throw
-                            ' reaches the Catch, which still deletes the inbox file, so a rejected
-                            ' file is not retried.
+                            ' reaches the Catch, which shows it and keeps the inbox file.
                             MdlConnection.tAccessCmd.CommandText = "SELECT * FROM [Constants]"
                             MdlConnection.tAccessDR = MdlConnection.tAccessCmd.ExecuteReader
                             MdlConnection.tAccessDR.Close()
                             Import_From_AlMotawar(1)
                         End If
                         MdlConnection.tAccessConnection.Close()
-                    ElseIf Path.GetExtension(tFileItem) = ".Bak" Then
+                    ElseIf Path.GetExtension(tFileItem).ToUpper() = ".BAK" Then
                         MdlConnection.tSQLiteConnection.ConnectionString = "Data Source=" & tPath & ";Version=3;"
                         MdlConnection.tS_Date = "yyyy-MM-dd"
                         MdlConnection.tR_Date = "yyyy-MM-dd"
@@ -388,9 +410,10 @@ Public Class FrmImpA2
                     End If
                     File.Delete(tFileItem)
                 Catch ex As Exception
-                    ' Errors are not reported here. The source file is dropped and any open source
-                    ' connection is closed before the next file.
-                    File.Delete(tFileItem)
+                    ' The error is shown, the source file stays, and any open source connection is
+                    ' closed before the next file.
+                    Any_Failed = True
+                    MsgBox(ex.Message, , MdlConnection.STitle)
                     If MdlConnection.tAccessConnection.State = ConnectionState.Open Then
                         MdlConnection.tAccessConnection.Close()
                     End If
@@ -400,7 +423,7 @@ Public Class FrmImpA2
                 End Try
             Next
             Me.Cursor = Cursors.Default
-            MessageBox.Show(MdlConnection.LMessage(202), MdlConnection.STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If Not Any_Failed Then MessageBox.Show(MdlConnection.LMessage(202), MdlConnection.STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Close_Net()
             TabControl1.Enabled = True
             Me.Close()
@@ -412,6 +435,7 @@ Public Class FrmImpA2
     ''' </summary>
     Private Sub CmdImport21_Click(sender As Object, e As EventArgs) Handles CmdImport21.Click
         Dim tPath As String
+        Dim Any_Failed As Boolean = False
         If MdlConnection.Check_Sync(True) Then
             Exit Sub
         End If
@@ -440,7 +464,7 @@ Public Class FrmImpA2
                 Try
                     If File.Exists(tPath) Then File.Delete(tPath)
                     File.Copy(tFileItem, tPath)
-                    If Path.GetExtension(tFileItem) = ".MDB" Then
+                    If Path.GetExtension(tFileItem).ToUpper() = ".MDB" Then
                         MdlConnection.tAccessConnection = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=DB_PASSWORD_PLACEHOLDER;Data Source=" & tPath & ";")
                         MdlConnection.tS_Date = "dd/MM/yyyy"
                         MdlConnection.tR_Date = "MM/dd/yyyy"
@@ -455,7 +479,7 @@ Public Class FrmImpA2
                             Import_From_AlMotawar(2)
                         End If
                         MdlConnection.tAccessConnection.Close()
-                    ElseIf Path.GetExtension(tFileItem) = ".Bak" Then
+                    ElseIf Path.GetExtension(tFileItem).ToUpper() = ".BAK" Then
                         MdlConnection.tSQLiteConnection.ConnectionString = "Data Source=" & tPath & ";Version=3;"
                         MdlConnection.tS_Date = "yyyy-MM-dd"
                         MdlConnection.tR_Date = "yyyy-MM-dd"
@@ -469,12 +493,13 @@ Public Class FrmImpA2
                             Import_From_AlMotawar(2)
                         End If
                         MdlConnection.tSQLiteConnection.Close()
-                    ElseIf Path.GetExtension(tFileItem) = ".txt" Then
+                    ElseIf Path.GetExtension(tFileItem).ToUpper() = ".TXT" Then
                         Import_From_Text_File(tPath)
                     End If
                     File.Delete(tFileItem)
                 Catch ex As Exception
-                    File.Delete(tFileItem)
+                    Any_Failed = True
+                    MsgBox(ex.Message, , MdlConnection.STitle)
                     If MdlConnection.tAccessConnection.State = ConnectionState.Open Then
                         MdlConnection.tAccessConnection.Close()
                     End If
@@ -484,7 +509,7 @@ Public Class FrmImpA2
                 End Try
             Next
             Me.Cursor = Cursors.Default
-            MessageBox.Show(MdlConnection.LMessage(202), MdlConnection.STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If Not Any_Failed Then MessageBox.Show(MdlConnection.LMessage(202), MdlConnection.STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Close_Net()
             TabControl1.Enabled = True
             Me.Close()
@@ -519,9 +544,18 @@ Public Class FrmImpA2
                 End Using
             End Using
             For Each line As String In lines
-                ' The parsing expects the DOS-style listing layout: date, time, then either <DIR>
-                ' or the size, with the name last. Subdirectories are skipped.
-                Dim tokens As String() = line.Split(New Char() {" "c}, 9, StringSplitOptions.RemoveEmptyEntries)
+                ' A DOS-style line starts with a date: date, time, then either <DIR> or the size,
+                ' with the name last, so it is split into at most four parts. Any other line is
+                ' read as a Unix-style listing split into at most nine parts, where a leading "d"
+                ' marks a folder and shorter lines such as "total" are skipped. In both cases the
+                ' last element is the whole name. Subdirectories are skipped.
+                Dim tokens As String() = line.Split(New Char() {" "c}, 4, StringSplitOptions.RemoveEmptyEntries)
+                If tokens.Length > 0 AndAlso Not Char.IsDigit(tokens(0)(0)) Then
+                    tokens = line.Split(New Char() {" "c}, 9, StringSplitOptions.RemoveEmptyEntries)
+                    If tokens.Length < 9 OrElse tokens(0).StartsWith("d") Then Continue For
+                ElseIf tokens.Length < 4 Then
+                    Continue For
+                End If
                 Dim name As String = tokens(tokens.Length - 1)
                 If tokens(2).ToUpper = "<DIR>" Then
                 Else
@@ -560,7 +594,7 @@ Public Class FrmImpA2
                     Dim deleteRequest As FtpWebRequest = WebRequest.Create(fileUrl)
                     deleteRequest.Method = WebRequestMethods.Ftp.DeleteFile
                     deleteRequest.Credentials = credentials
-                    deleteRequest.GetResponse()
+                    deleteRequest.GetResponse().Close()
                 End If
             Next
             RTmp = ""
@@ -571,7 +605,7 @@ Public Class FrmImpA2
     End Function
     ''' <summary>
     ''' With Check35 on, the server folder is downloaded into C:\InBox, and every file there is
-    ''' opened as SQLite whatever its extension. This includes files left from earlier runs. Unlike
+    ''' opened as SQLite whatever its extension. This includes files left from earlier runs. As on
     ''' the inbox tabs, a file is deleted only after a successful import, and each failure is shown.
     ''' </summary>
     Private Sub CmdImport31_Click(sender As Object, e As EventArgs) Handles CmdImport31.Click

@@ -31,14 +31,18 @@ Public Class FrmImpE2
         Try
             Dim ArrInfo() As String = DR.Item("ServerName").Split("|")
             ' The server address is shown only when address, SType, user name and password are all
-            ' set. Otherwise FileName falls back to "File Name".
-            If DR.Item("ServerIPAddress") <> "" And Val(DR.Item("SType")) <> 0 And DR.Item("UserName") <> "" And DR.Item("UserPassword") <> "" Then
+            ' set and, on the import tab, server import is on. Otherwise FileName falls back to
+            ' "File Name".
+            If DR.Item("ServerIPAddress") <> "" And Val(DR.Item("SType")) <> 0 And DR.Item("UserName") <> "" And DR.Item("UserPassword") <> "" And (Oky = 1 OrElse (ArrInfo.Length > 7 AndAlso ArrInfo(7) = "1")) Then
                 FileName.Text = DR.Item("ServerIPAddress")
                 tS_Date = "yyyy-MM-dd"
                 tR_Date = "yyyy-MM-dd"
             Else
                 FileName.Text = ""
             End If
+            ' The check box handlers below save through the same command and connection.
+            DR.Close()
+            OCn.Close()
 
             If Oky = 1 Then
                 CmdExport11.Enabled = True
@@ -230,7 +234,7 @@ Public Class FrmImpE2
     Private Sub CmdImport11_Click(sender As System.Object, e As System.EventArgs) Handles CmdImport11.Click
         Dim Tmp_TextFile As String
         ' With On Error Resume Next, any failing statement is skipped and the next one runs. The
-        ' steps below therefore continue even after an earlier one fails.
+        ' steps up to the import therefore continue even after an earlier one fails.
         On Error Resume Next
 
         ' A True result from Check_Sync stops the action before anything changes.
@@ -313,9 +317,9 @@ Public Class FrmImpE2
                             File.Delete(Application.StartupPath & "\Compact_db1.mdb")
                         End If
                         Obj.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb")
-                        File.Delete(DataName)
+                        If File.Exists(Application.StartupPath & "\Compact_db1.mdb") Then File.Delete(DataName)
                         Obj.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName)
-                        File.Delete(Application.StartupPath & "\Compact_db1.mdb")
+                        If File.Exists(DataName) Then File.Delete(Application.StartupPath & "\Compact_db1.mdb")
                         GeneralConnection(DataName, False)
                     Else
                         ' SIMPLE recovery lets the log shrink. Data and log files are shrunk to a
@@ -341,6 +345,7 @@ Public Class FrmImpE2
 
             ' The import works on a copy, so the chosen file is never opened in place. The copy is
             ' deleted afterwards.
+            On Error GoTo Import_Failed
             Tmp_TextFile = Dest_FileName()
             If File.Exists(Tmp_TextFile) Then
                 File.Delete(Tmp_TextFile)
@@ -372,9 +377,22 @@ Public Class FrmImpE2
             TabControl1.Enabled = True
             Me.Close()
         End If
+        Exit Sub
+Import_Failed:
+        If tAccessConnection.State = ConnectionState.Open Then
+            tAccessConnection.Close()
+        End If
+        If tSQLiteConnection.State = ConnectionState.Open Then
+            tSQLiteConnection.Close()
+        End If
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, 0, STitle)
+        Close_Net()
+        TabControl1.Enabled = True
     End Sub
     Private Sub CmdImport12_Click(sender As System.Object, e As System.EventArgs) Handles CmdImport12.Click
         Dim tString As String
+        Dim Any_Failed As Boolean = False
         Dim File_List As IEnumerator(Of String)
 
         If Check_Sync(True) = True Then
@@ -420,9 +438,9 @@ Public Class FrmImpE2
                         End If
                         File.Copy(Str_Data, tString)
 
-                        ' The extension test is case-sensitive. Only ".MDB" and ".Bak" are
+                        ' The extension test ignores case. Only .MDB and .BAK files are
                         ' imported here.
-                        If Path.GetExtension(Str_Data) = ".MDB" Then
+                        If Path.GetExtension(Str_Data).ToUpper() = ".MDB" Then
                             tAccessConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=YOUR_DB_PASSWORD;Data Source=" & tString & ";")
                             tS_Date = "dd/MM/yyyy"
                             tR_Date = "MM/dd/yyyy"
@@ -441,7 +459,7 @@ Public Class FrmImpE2
                             End If
 
                             tAccessConnection.Close()
-                        ElseIf Path.GetExtension(Str_Data) = ".Bak" Then
+                        ElseIf Path.GetExtension(Str_Data).ToUpper() = ".BAK" Then
                             tSQLiteConnection.ConnectionString = "Data Source=" & tString & ";Version=3;"
                             tS_Date = "yyyy-MM-dd"
                             tR_Date = "yyyy-MM-dd"
@@ -461,11 +479,12 @@ Public Class FrmImpE2
                             tSQLiteConnection.Close()
                         End If
 
-                        ' Every file found in the inbox is deleted after its turn, whether it was
-                        ' imported, skipped for its extension or failed.
+                        ' A file found in the inbox is deleted after its turn, whether it was
+                        ' imported or skipped for its extension. A file that failed stays.
                         File.Delete(Str_Data)
                     Catch ex As Exception
-                        File.Delete(Str_Data)
+                        Any_Failed = True
+                        MsgBox(ex.Message, 0, STitle)
                         If tAccessConnection.State = ConnectionState.Open Then
                             tAccessConnection.Close()
                         End If
@@ -481,7 +500,7 @@ Public Class FrmImpE2
             End Try
 
             Me.Cursor = Cursors.Default
-            MessageBox.Show(LMessage(202), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If Not Any_Failed Then MessageBox.Show(LMessage(202), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Close_Net()
             TabControl1.Enabled = True
             Me.Close()
@@ -489,6 +508,7 @@ Public Class FrmImpE2
     End Sub
     Private Sub CmdImport21_Click(sender As System.Object, e As System.EventArgs) Handles CmdImport21.Click
         Dim tString As String
+        Dim Any_Failed As Boolean = False
         Dim File_List As IEnumerator(Of String)
 
         If Check_Sync(True) = True Then
@@ -533,7 +553,7 @@ Public Class FrmImpE2
                         End If
                         File.Copy(Str_Data, tString)
 
-                        If Path.GetExtension(Str_Data) = ".MDB" Then
+                        If Path.GetExtension(Str_Data).ToUpper() = ".MDB" Then
                             tAccessConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=YOUR_DB_PASSWORD;Data Source=" & tString & ";")
                             tS_Date = "dd/MM/yyyy"
                             tR_Date = "MM/dd/yyyy"
@@ -552,7 +572,7 @@ Public Class FrmImpE2
                             End If
 
                             tAccessConnection.Close()
-                        ElseIf Path.GetExtension(Str_Data) = ".Bak" Then
+                        ElseIf Path.GetExtension(Str_Data).ToUpper() = ".BAK" Then
                             tSQLiteConnection.ConnectionString = "Data Source=" & tString & ";Version=3;"
                             tS_Date = "yyyy-MM-dd"
                             tR_Date = "yyyy-MM-dd"
@@ -570,13 +590,14 @@ Public Class FrmImpE2
                             End If
 
                             tSQLiteConnection.Close()
-                        ElseIf Path.GetExtension(Str_Data) = ".txt" Then
+                        ElseIf Path.GetExtension(Str_Data).ToUpper() = ".TXT" Then
                             Import_From_Text_File(tString)
                         End If
 
                         File.Delete(Str_Data)
                     Catch ex As Exception
-                        File.Delete(Str_Data)
+                        Any_Failed = True
+                        MsgBox(ex.Message, 0, STitle)
                         If tAccessConnection.State = ConnectionState.Open Then
                             tAccessConnection.Close()
                         End If
@@ -592,7 +613,7 @@ Public Class FrmImpE2
             End Try
 
             Me.Cursor = Cursors.Default
-            MessageBox.Show(LMessage(202), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If Not Any_Failed Then MessageBox.Show(LMessage(202), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Close_Net()
             TabControl1.Enabled = True
             Me.Close()
@@ -631,11 +652,19 @@ Public Class FrmImpE2
             End If
 
             For Each line As String In lines
-                ' Splitting on spaces into at most nine parts keeps the last field whole in a
-                ' nine-field listing, so the last element is taken as the entry name. In a listing
-                ' that shows date, time, then "<DIR>" or a size, the third field tells folders
-                ' apart, and folders are skipped.
-                Dim Line1 As String() = line.Split(New [Char]() {" "c}, 9, StringSplitOptions.RemoveEmptyEntries)
+                ' A line that starts with a date shows date, time, then "<DIR>" or a size, then the
+                ' name, so it is split into at most four parts and the third field tells folders
+                ' apart. Any other line is read as a Unix-style listing split into at most nine
+                ' parts, where a leading "d" marks a folder and shorter lines such as "total" are
+                ' skipped. In both cases the last element is the whole entry name, and folders are
+                ' skipped.
+                Dim Line1 As String() = line.Split(New [Char]() {" "c}, 4, StringSplitOptions.RemoveEmptyEntries)
+                If Line1.Length > 0 AndAlso Not Char.IsDigit(Line1(0)(0)) Then
+                    Line1 = line.Split(New [Char]() {" "c}, 9, StringSplitOptions.RemoveEmptyEntries)
+                    If Line1.Length < 9 OrElse Line1(0).StartsWith("d") Then Continue For
+                ElseIf Line1.Length < 4 Then
+                    Continue For
+                End If
                 Dim Name As String = Line1(Line1.Length - 1)
 
                 If Line1(2).ToUpper = "<DIR>" Then
@@ -679,7 +708,7 @@ Public Class FrmImpE2
                 deleteRequest.Method = WebRequestMethods.Ftp.DeleteFile
                 deleteRequest.Credentials = credentials
 
-                deleteRequest.GetResponse()
+                deleteRequest.GetResponse().Close()
             Next
 
             ' Callers treat an empty string as success and anything else as an error message to

@@ -352,6 +352,12 @@ Public Class FrmKey
                 Key = "{{}"
             ElseIf Key = "}" Then
                 Key = "{}}"
+            ElseIf Key = "~" Then
+                Key = "{~}"
+            ElseIf Key = "[" Then
+                Key = "{[}"
+            ElseIf Key = "]" Then
+                Key = "{]}"
             End If
         End If
         If Key <> "{ESC}" And Key <> "{ENTER}" Then
@@ -378,8 +384,8 @@ Public Class FrmKey
     End Sub
 
     ''' <summary>
-    ''' Clicking any modifier while one is armed disarms it, whatever key was clicked. Only arming
-    ''' Shift relabels the keys, showing the opposite of the CapsLock state.
+    ''' Clicking any modifier while one is armed disarms it, whatever key was clicked. Arming
+    ''' Shift shows the opposite of the CapsLock state; otherwise the labels match CapsLock.
     ''' </summary>
     Private Sub Key_Special(Sender As Button, e As EventArgs)
         If Special = "" Then
@@ -389,6 +395,8 @@ Public Class FrmKey
         End If
         If Special = "+" Then
             Change_Kays_Text(Not CapsLock.Checked)
+        Else
+            Change_Kays_Text(CapsLock.Checked)
         End If
     End Sub
 

@@ -173,10 +173,15 @@ Partial Public Class FrmMain
         Else
             Cmd.CommandText = "Update [ConnectionToServer] Set [Lang] = 0"
         End If
-        Cmd.Connection = OCn
-        Cmd.ExecuteNonQuery()
-        ' The connection is closed before the interface is rebuilt.
-        OCn.Close()
+        Try
+            Cmd.Connection = OCn
+            Cmd.ExecuteNonQuery()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        Finally
+            ' The connection is closed before the interface is rebuilt.
+            OCn.Close()
+        End Try
 
         Call Majeda()
         ' Keep this call between Majeda and UnMajeda.

@@ -33,6 +33,7 @@ Partial Public Class FrmMain
             Def_Open = False
             Check_Version()
             PassGo = Open_DatabaseAccess(OCn, Application.StartupPath & "\DataBase.Mdb")
+            If PassGo Then
             ' Only the first matching row is read. If there is none, DataName keeps its current
             ' value.
             Cmd.CommandText = "Select * From [Files] Where [Type] = True And [SType] = " & DatabaseType
@@ -45,6 +46,7 @@ Partial Public Class FrmMain
             End If
             DR.Close()
             OCn.Close()
+            End If
             ' PassGo is reset so that it reflects only what GeneralConnection reports.
             PassGo = False
             If Not DataName = "" Then
@@ -63,11 +65,13 @@ Partial Public Class FrmMain
                         TTT.Clear()
                     End If
                     If PassGo Then
+                        Timer1.Enabled = False
                         If xLang = 0 Then
                             FrmPassA.ShowDialog(Me)
                         Else
                             FrmPassE.ShowDialog(Me)
                         End If
+                        Timer1.Enabled = True
                         ' The password dialog sets PassGo, and False closes the databases again.
                         If PassGo = False Then
                             CloseAllDatabases(True, True, False, True)
@@ -101,9 +105,9 @@ Partial Public Class FrmMain
             Dim T_Days As Integer
             For I = 0 To DS.Tables("Panel").Rows.Count - 1
                 T_Alert = CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear
-                ' Only day-of-year is compared, so the year is ignored: a date of 20 March with
+                ' The whole dates are compared, so the year counts: a date of 20 March with
                 ' today 10 March gives 10.
-                T_Days = T_Alert - Now.Date.DayOfYear
+                T_Days = CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).Date.Subtract(Now.Date).Days
                 Dim T_Valu As Integer = Val(DS.Tables("Panel").Rows(I).Item("Alert").ToString)
                 Select Case DS.Tables("Panel").Rows(I).Item("SAlert").ToString
                     Case LOthers1(59), LOthers2(59)
@@ -113,15 +117,15 @@ Partial Public Class FrmMain
                         If Not T_Valu < T_Days Then
                             If Label1.Text = "" Then
                                 If xLang = 0 Then
-                                    Label1.Text = "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers1(63) & " " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " " & LOthers1(64)
+                                    Label1.Text = "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers1(63) & " " & T_Days & " " & LOthers1(64)
                                 Else
-                                    Label1.Text = "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers2(63) & " " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " " & LOthers2(64)
+                                    Label1.Text = "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers2(63) & " " & T_Days & " " & LOthers2(64)
                                 End If
                             Else
                                 If xLang = 0 Then
-                                    Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers1(63) & " " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " " & LOthers1(64)
+                                    Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers1(63) & " " & T_Days & " " & LOthers1(64)
                                 Else
-                                    Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers2(63) & " " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " " & LOthers2(64)
+                                    Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers2(63) & " " & T_Days & " " & LOthers2(64)
                                 End If
                             End If
                         End If
@@ -131,15 +135,15 @@ Partial Public Class FrmMain
                         If Not T_Valu > Math.Abs(T_Days) Then
                             If Label1.Text = "" Then
                                 If xLang = 0 Then
-                                    Label1.Text = "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers1(63) & " " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " " & LOthers1(64)
+                                    Label1.Text = "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers1(63) & " " & T_Days & " " & LOthers1(64)
                                 Else
-                                    Label1.Text = "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers2(63) & " " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " " & LOthers2(64)
+                                    Label1.Text = "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers2(63) & " " & T_Days & " " & LOthers2(64)
                                 End If
                             Else
                                 If xLang = 0 Then
-                                    Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers1(63) & " " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " " & LOthers1(64)
+                                    Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers1(63) & " " & T_Days & " " & LOthers1(64)
                                 Else
-                                    Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers2(63) & " " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " " & LOthers2(64)
+                                    Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(I).Item("SDesc").ToString & " '' - " & DS.Tables("Panel").Rows(I).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(I).Item("Date").ToString) & " " & LOthers2(63) & " " & T_Days & " " & LOthers2(64)
                                 End If
                             End If
                         End If

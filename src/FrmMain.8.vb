@@ -123,6 +123,7 @@ Partial Public Class FrmMain
                     ' connection is closed here and reopened by GeneralConnection once compaction
                     ' ends.
                     AccessConnection.Close()
+                    Try
                     ' A Compact_db1.mdb left over from an earlier run would make the compaction
                     ' fail, so it is removed first. The same file name is used again for the
                     ' history and POS files.
@@ -140,11 +141,14 @@ Partial Public Class FrmMain
                     '============================================
                     IO.File.Delete(Application.StartupPath & "\Compact_db1.mdb")
                     '============================================
+                    Finally
                     GeneralConnection(DataName, False)
+                    End Try
                     ' The history database is compacted only when its file exists. It goes through
                     ' the same two-pass compaction as the main file.
                     If IO.File.Exists(His_DataName) Then
                         His_AccessConnection.Close()
+                        Try
                         If IO.File.Exists(Application.StartupPath & "\Compact_db1.mdb") Then IO.File.Delete(Application.StartupPath & "\Compact_db1.mdb")
                         jetEngine.CompactDatabase(("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & His_DataName), _
                         ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb"))
@@ -154,7 +158,9 @@ Partial Public Class FrmMain
                         jetEngine.CompactDatabase(("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb"), _
                         ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & His_DataName))
                         '============================================
+                        Finally
                         His_GeneralConnection(True)
+                        End Try
                     End If
                 Else
                     ' The SQL Server files are shrunk in four steps. Recovery is set to SIMPLE so
@@ -198,7 +204,8 @@ Partial Public Class FrmMain
                 '======================================================================================================
                 POSCon.Close()
                 ' POSCon is closed just above so that POS.DAT can be compacted. The reopen below
-                ' runs only if every step in between succeeds.
+                ' runs whether or not the steps in between succeed.
+                Try
                 If IO.File.Exists(Application.StartupPath & "\Compact_db1.mdb") Then IO.File.Delete(Application.StartupPath & "\Compact_db1.mdb")
                 jetEngine.CompactDatabase(("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\POS.DAT"), _
                 ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb"))
@@ -207,7 +214,9 @@ Partial Public Class FrmMain
                 '============================================
                 My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Compact_db1.mdb", "POS.DAT")
                 '======================================================================================================
+                Finally
                 POSCon.Open()
+                End Try
                 '======================================================================================================
                 '----------------Delete Old File-------------------
                 '======================================================================================================

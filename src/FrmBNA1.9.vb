@@ -79,6 +79,9 @@ Partial Public Class FrmBNA1
         dbTemp.Execute("Delete * From Stock_B")
         dbTemp.Execute("Delete * From Stock_C")
         dbTemp.Execute("Delete * From FrmAN11")
+        ' A report file that cannot be opened or emptied stops the print here, so stale rows are
+        ' not printed.
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : dbTemp.Close() : Exit Sub
 
         Read_To_DataSet("SELECT * FROM [Stock_A] Where [UUID] = '" & UUID & "'", "Stock_A", DS)
         If DS.Tables("Stock_A").Rows.Count > 0 Then
@@ -197,7 +200,7 @@ Partial Public Class FrmBNA1
     End Sub
 
     Private Sub CmdBarCode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdBarCode.Click
-        On Error Resume Next
+        On Error GoTo ErrBarCode
 
         ' i is the label count. Val gives 0 for text that is not a number, so that ends the click
         ' here. i is a form field, also used by the print loops.
@@ -256,7 +259,13 @@ Partial Public Class FrmBNA1
         ClassReportA.Print_Crystal(DataReportSet, 33, False)
 
         DataReportSet.Clear()
-
+        Exit Sub
+ErrBarCode:
+        If dbTemp.State = 1 Then dbTemp.Close()
+        If ReportCon.State = System.Data.ConnectionState.Open Then ReportCon.Close()
+        DS.Clear()
+        DataReportSet.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Sub CmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdNew.Click
@@ -315,7 +324,7 @@ Partial Public Class FrmBNA1
             Open_Net()
 
             ' The history entry is written before the delete.
-            Last_UUID_History = T_UUID
+            Last_UUID_History = UUID
             History_Check(17, SCode.Text, "", NameA.Text)
 
             ' Quotes in the code are doubled so the value stays inside the SQL string.

@@ -517,7 +517,7 @@ Public Class FrmBNA2
 
         If Asc(KeyCode) = 13 Or Asc(KeyCode) = 27 Then
             Exit Sub
-        ElseIf Asc(KeyCode) = 113 Then
+        ElseIf Asc(KeyCode) = 0 Then
             Activation_Item()
             Text1.Text = DG.Item(Col, Row).Value
             SendKeys.Send("{End}")
@@ -1056,7 +1056,7 @@ Public Class FrmBNA2
         End If
 
         If e.KeyCode = Keys.F2 Then
-            pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+            pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F8 Then
             DG.Rows.RemoveAt(DG.CurrentRow.Index)
         ElseIf e.KeyCode = Keys.Enter Then

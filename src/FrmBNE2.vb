@@ -531,9 +531,9 @@ Public Class FrmBNE2
         If Col <> 12 And Users_Check(11) = False Then Exit Sub
         ' 
         If Asc(KeyCode) <> System.Windows.Forms.Keys.Enter And Asc(KeyCode) <> System.Windows.Forms.Keys.Escape Then
-            ' 113 is the code of F2, passed from DG_KeyDown, and opens the editor with the current
+            ' Chr(0) stands for F2, passed from DG_KeyDown, and opens the editor with the current
             ' value. Any other key opens it empty and replays that key into it.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 Activation_Item()
                 Text1.Text = DG.Item(Col, Row).Value
                 SendKeys.Send("{End}")
@@ -1052,7 +1052,7 @@ Public Class FrmBNE2
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then         'Edit Grid
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F8 Then
                 DG.Rows.RemoveAt(DG.CurrentRow.Index)
                 '

@@ -100,15 +100,15 @@ Partial Public Class FrmBNE1
         End If
     End Sub
     ''' <summary>
-    ''' Index names the grid (2, 4 or 5). Enter (13) and Escape (27) open no editor. Code 113 opens
-    ''' the editor holding the cell's current value. Any other character opens it empty and resends
-    ''' that character as the first one typed.
+    ''' Index names the grid (2, 4 or 5). Enter (13) and Escape (27) open no editor. Chr(0), passed
+    ''' for F2, opens the editor holding the cell's current value. Any other character opens it
+    ''' empty and resends that character as the first one typed.
     ''' </summary>
     Private Sub pEditGrid(Index As Integer, KeyCode As Char, Col As Integer, Row As Integer)
         On Error Resume Next
         If Index = 2 Then
             If Not (Asc(KeyCode) = 13) And Not (Asc(KeyCode) = 27) Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 2 Then
                         Read_Text_Where(ACombo2, "Stock_C", "Mensure", " Where [NumCode] > 0") : Activation_Item(Index, 1) : ACombo2.Text = DG2.Item(Col, Row).Value
                     ElseIf Col = 3 Then
@@ -140,7 +140,7 @@ Partial Public Class FrmBNE1
             End If
         ElseIf Index = 4 Then
             If Not (Asc(KeyCode) = 13) And Not (Asc(KeyCode) = 27) Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 3 Then
                         Read_TypeG2(ACombo4) : Activation_Item(Index, 1) : ACombo4.Text = DG4.Item(Col, Row).Value
                     Else
@@ -161,7 +161,7 @@ Partial Public Class FrmBNE1
             If Col = 0 Then Exit Sub
             If Not DG5.Item(4, Row).Value Then Exit Sub
             If Not (Asc(KeyCode) = 13) And Not (Asc(KeyCode) = 27) Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     Activation_Item(Index, 2) : Text5.Text = DG5.Item(Col, Row).Value : SendKeys.Send("{End}")
                 Else
                     Activation_Item(Index, 2) : Text5.Text = "" : SendKeys.Send(Key_Text(KeyCode)) : SendKeys.Send("{End}")

@@ -133,12 +133,14 @@ Public Class FrmBNE46
             AAdapt = New OleDbDataAdapter("SELECT [Number], " + STable + ", [NumInv], [CodeInv], [NumCode] FROM [" + TableName1 + "] Where [Number] > 0" + TSFilter + " Order By [Number]", TempCon)
             ' Fill appends rows, so the table is cleared first; otherwise each refresh would
             ' repeat the rows.
-            DT1.Clear() : AAdapt.Fill(DT1) : OldDG.DataSource = DT1
+            DT1.Clear() : Err.Clear() : AAdapt.Fill(DT1) : If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
+            OldDG.DataSource = DT1
             Flex_Size_Caption(OldDG, Serial_List, Caption2_List, Width_List, Caption1_List)
         End If
         DG.DataBindings.Clear() : DG.DataMember = "" : DG.ClearSelection() : DG.DataSource = Nothing
         AAdapt = New OleDbDataAdapter("SELECT [Number], " + STable + ", [NumInv], [CodeInv], [NumCode] FROM [" + TableName + "] Where [Number] > 0" + TSFilter + " Order By [Number]", TempCon)
-        DT2.Clear() : AAdapt.Fill(DT2) : DG.DataSource = DT2
+        DT2.Clear() : Err.Clear() : AAdapt.Fill(DT2) : If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
+        DG.DataSource = DT2
 
         S_Enabled()
         Flex_Size_Caption(DG, Serial_List, Caption2_List, Width_List, Caption1_List)
@@ -164,7 +166,7 @@ Public Class FrmBNE46
             QOut = "" : SOut = 0 : SRet = 0 : SNRet = 0
             ' DS keeps a table named TableName. It is cleared at the end of this method, so on the
             ' next refresh Rows(0) holds the latest sums.
-            AAdapt.Fill(DS, TableName)
+            Err.Clear() : AAdapt.Fill(DS, TableName) : If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical)
             QIn = "" : SIn = 0
             If DS.Tables(TableName).Rows.Count > 0 Then
                 ' A Sum over no matching rows returns DBNull; its ToString is empty, and Val of
@@ -252,6 +254,9 @@ Public Class FrmBNE46
         If dbTemp.State = ConnectionState.Open Then dbTemp.Close()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Application.StartupPath + "\Report\Report.mdb")
         dbTemp.Execute("Delete * From [Save]") : dbTemp.Execute("Delete * From FrmBN11")
+        ' A report file that cannot be opened or emptied stops the print here, so stale rows are
+        ' not printed.
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical) : dbTemp.Close() : Exit Sub
         If Open_Rec(dbTemp, SaveRs, "Select * From [Save]") = 0 Then SaveRs.AddNew() : SaveRs.Fields("FDate").Value = F_Date : SaveRs.Fields("TDate").Value = T_Date : SaveRs.Fields("SMoney").Value = SMoney.Text : SaveRs.Fields("SName").Value = NameI.Text : SaveRs.Fields("Text01").Value = TQtyIn.Text : SaveRs.Fields("Text02").Value = TQtyOut.Text : SaveRs.Fields("Text03").Value = SumIn.Text : SaveRs.Fields("Text04").Value = SumOut.Text : SaveRs.Fields("Text05").Value = SumRet.Text : SaveRs.Fields("Text06").Value = NH.Text : SaveRs.Update()
         SaveRs.Close() : DS.Clear() : dbTemp.Close() : dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Application.StartupPath + "\Temp\Temp.mdb")
 

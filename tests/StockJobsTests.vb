@@ -85,6 +85,42 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The item card: an item saved with the units Piece and Box, a line of it in each unit, then the two units
+    ' swapped on the card and saved again → each line follows its own unit (Piece ↔ Box), not both the same.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ItemCardSwapsItsTwoUnits(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewGroup()
+        Dim code = "98W" & language, lines = "H8W" & language
+        Rows(CompanyPath, "DELETE FROM [Stock_G] WHERE [G_UUID] = @p0", lines)
+        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [B_UUID] IN (SELECT [UUID] FROM [Stock_A] WHERE [Code] = @p0)", code)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    DialogActions("FrmBN" & Lang() & "1") = Sub(c)
+                                                                                                FillItem(c, code, "H8 units " & language)
+                                                                                                Ctl(c, "Type2").Text = "Box"
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                Rows(CompanyPath, "INSERT INTO [Stock_G] ([G_UUID], [Code], [Type], [Gather]) VALUES (@p0, @p1, 'Piece', 0)", lines, code)
+                                                                                                Rows(CompanyPath, "INSERT INTO [Stock_G] ([G_UUID], [Code], [Type], [Gather]) VALUES (@p0, @p1, 'Box', 0)", lines, code)
+                                                                                                Ctl(c, "Type1").Text = "Box"
+                                                                                                Ctl(c, "Type2").Text = "Piece"
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                Ctl(c, "CmdExit").PerformClick()
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        CloseScreens()
+        Dim types = Rows(CompanyPath, "SELECT [Type] FROM [Stock_G] WHERE [G_UUID] = @p0 ORDER BY [Type]", lines).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToList()
+        Rows(CompanyPath, "DELETE FROM [Stock_G] WHERE [G_UUID] = @p0", lines)
+        Assert.Equal("Box|Piece", String.Join("|", types))
+        Assert.Empty(Errors)
+    End Sub
+
     ' Once a run: the item 98S of the group (through the item card), a purchase type and a sale type (MenuZ501),
     ' the cost centre 98C (MenuA04's card), then through their cards (MenuI12 → FrmSA?12 → New → FrmSN?12,
     ' MenuI11 → FrmSA?11 → New → FrmSN?11), a purchase of 10 at 3 from the account 981 and a sale of 4 at 5 to it

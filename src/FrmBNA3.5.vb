@@ -230,7 +230,7 @@ Partial Public Class FrmBNA3
 
     ''' <summary>
     ''' Opens the in-cell editor for a key pressed on DG1 (Index 1) or DG2 (Index 2). Codes 13 and
-    ''' 27 (Enter, Escape) open nothing. Code 113 opens the editor with the cell's current value.
+    ''' 27 (Enter, Escape) open nothing. Code 0 (F2) opens the editor with the cell's current value.
     ''' Any other key opens it empty and replays the key into it.
     ''' </summary>
     Private Sub pEditGrid(ByVal Index As Integer, ByVal KeyCode As Char,
@@ -238,7 +238,7 @@ Partial Public Class FrmBNA3
         On Error Resume Next
         If Index = 1 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         ' Each list is loaded before Activation_Item shows and focuses the editor,
                         ' and the text is set after it. SendKeys goes to the focused control, so
@@ -366,7 +366,7 @@ Partial Public Class FrmBNA3
         ElseIf Index = 2 Then
 
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)

@@ -21,9 +21,9 @@ Partial Public Class FrmBNA3
             Activation_FrmBL1("", "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1)
 
         ElseIf e.KeyCode = Keys.F2 Then
-            ' F2 reaches pEditGrid as Chr(113), the character for Keys.F2, through the same path
-            ' KeyPress uses for typed characters.
-            pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            ' F2 reaches pEditGrid as Chr(0), which no typed character passes, through the same
+            ' path KeyPress uses for typed characters.
+            pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
 
         ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
             DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value
@@ -368,7 +368,7 @@ Partial Public Class FrmBNA3
         On Error Resume Next
         If DG2.RowCount <= 0 Then Exit Sub
         If e.KeyCode = Keys.F2 Then
-            pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+            pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
 
         ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
             DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value

@@ -220,8 +220,8 @@ Partial Public Class FrmBNE3
         If Index = 1 Then
             ' Enter (13) and Escape (27) open no editor.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' Code 113 opens the editor loaded with the cell's current value.
-                If Asc(KeyCode) = 113 Then   ' F2
+                ' Code 0 (F2) opens the editor loaded with the cell's current value.
+                If Asc(KeyCode) = 0 Then   ' F2
                     If Col = 0 Then
                         Read_Stock(ACombo1)
                         Activation_Item(Index, 1)
@@ -260,7 +260,7 @@ Partial Public Class FrmBNE3
                     ' they use the picker.
                     If Col <> 13 And Col <> 14 Then SendKeys.Send("{End}")
                 Else
-                    ' Any key other than 113 opens the editor empty and replays the key with
+                    ' Any key other than F2 opens the editor empty and replays the key with
                     ' SendKeys, so the first keystroke lands in the editor.
                     If Col = 0 Then
                         Read_Stock(ACombo1)
@@ -316,7 +316,7 @@ Partial Public Class FrmBNE3
 
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then   ' F2
+                If Asc(KeyCode) = 0 Then   ' F2
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(Index, 1)

@@ -13,7 +13,7 @@ Partial Class FrmBNE3
         If e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 2 Then Activation_FrmBL1(DG1.Item(2, DG1.CurrentRow.Index).Value, "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1) : Exit Sub
         If e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 3 Then Activation_FrmBL1("", DG1.Item(3, DG1.CurrentRow.Index).Value, DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1) : Exit Sub
         If e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 4 Then Activation_FrmBL1("", "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1) : Exit Sub
-        If e.KeyCode = Keys.F2 Then pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex) : Exit Sub
+        If e.KeyCode = Keys.F2 Then pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex) : Exit Sub
         ' Copies the same column from the row above. Row 0 has no row above and is skipped.
         If e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value : SomethingChanged() : Exit Sub
         ' The combo list is filled and shown before the cell's current value is put into its text.
@@ -224,7 +224,7 @@ Partial Class FrmBNE3
     Private Sub DG2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DG2.KeyDown
         On Error Resume Next
         If DG2.RowCount <= 0 Then Exit Sub
-        If e.KeyCode = Keys.F2 Then pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex) : Exit Sub
+        If e.KeyCode = Keys.F2 Then pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex) : Exit Sub
         If e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value : SomethingChanged() : Exit Sub
         If e.KeyCode = Keys.F4 And DG2.CurrentCell.ColumnIndex = 2 Then Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0) : Exit Sub
         If e.KeyCode = Keys.F4 And DG2.CurrentCell.ColumnIndex = 3 Then Activation_FrmAL01("", DG2.Item(3, DG2.CurrentRow.Index).Value, 0) : Exit Sub

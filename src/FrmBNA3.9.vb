@@ -7,6 +7,8 @@ Partial Public Class FrmBNA3
         On Error Resume Next
         ' No menu on an empty grid or while OpenHistory is set.
         If DG2.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim hit As DataGridView.HitTestInfo = DG2.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And hit.RowIndex >= 0 Then DG2.CurrentCell = DG2.Item(If(hit.ColumnIndex >= 0, hit.ColumnIndex, DG2.CurrentCell.ColumnIndex), hit.RowIndex)
         ' Rows with an empty code in column 2 get no menu.
         If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
 

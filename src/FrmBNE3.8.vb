@@ -4,6 +4,8 @@ Partial Public Class FrmBNE3
     Private Sub DG2_MouseDown(sender As Object, e As MouseEventArgs) Handles DG2.MouseDown
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim hit As DataGridView.HitTestInfo = DG2.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And hit.RowIndex >= 0 Then DG2.CurrentCell = DG2.Item(If(hit.ColumnIndex >= 0, hit.ColumnIndex, DG2.CurrentCell.ColumnIndex), hit.RowIndex)
         ' A line with an empty code in column 2 has no account to open, so no menu is shown.
         If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then

@@ -81,7 +81,7 @@ Partial Public Class FrmBNA3
                     .Item(4, i).Value = DS.Tables("Stock_G").Rows(i).Item("BarCode").ToString
                     .Item(5, i).Value = DS.Tables("Stock_G").Rows(i).Item("Mensure").ToString
                     .Item(6, i).Value = DS.Tables("Stock_G").Rows(i).Item("Color").ToString
-                    If Users_Check(11) Then
+                    If Users_Check(11) OrElse DS.Tables("Stock_G").Rows(i).Item("Serial").ToString.IndexOf("*") < 0 Then
                         .Item(7, i).Value = DS.Tables("Stock_G").Rows(i).Item("Serial").ToString
                     Else
                         ' Example: "AB12*5" has "*" at index 4, so column 7 gets Mid(s, 1, 4) =

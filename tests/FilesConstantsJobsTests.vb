@@ -73,6 +73,44 @@ Public Class FilesConstantsJobsTests
         Assert.True(left = If(n = "5", 1, 0), left & " rows left after deleting; " & Report())
         Assert.Empty(Errors)
     End Sub
+
+    ' MenuC4 → the currency list (FrmCAA4/FrmCAE4) → New → a second currency saved; the list sorted by a column
+    ' header so that the other currency is on top → the base currency (the first by [Number]) selected and
+    ' deleted → it is refused and stays.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub CurrencyListKeepsTheBaseCurrencyWhenSorted(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim value = "H38 C4" & language
+        Dim first = Rows(CompanyPath, "SELECT [UUID] FROM [ACC_Y] ORDER BY [Number] LIMIT 1")
+        Assert.True(first.Rows.Count = 1, "no base currency; " & Report())
+        Dim baseUUID = CStr(first.Rows(0)(0))
+        DialogActions("FrmCA" & Lang() & "4") =
+            Sub(list)
+                DialogActions("FrmCN" & Lang() & "4") = Sub(f)
+                                                            Ctl(f, "Money").Text = value : Ctl(f, "SolM").Text = "2"
+                                                            Ctl(f, "CmdSave").PerformClick()
+                                                            Ctl(f, "CmdExit").PerformClick()
+                                                        End Sub
+                Ctl(list, "P04").PerformClick()
+                Dim g As DataGridView = Ctl(list, "DG")
+                g.Sort(g.Columns(0), ComponentModel.ListSortDirection.Ascending)
+                If CStr(g.Rows(0).Cells(0).Value & "") = baseUUID Then g.Sort(g.Columns(0), ComponentModel.ListSortDirection.Descending)
+                g.ClearSelection()
+                For Each r As DataGridViewRow In g.Rows
+                    If CStr(r.Cells(0).Value & "") = baseUUID Then g.CurrentCell = r.Cells(1) : r.Selected = True
+                Next
+                Ctl(list, "P02").PerformClick()
+                list.Close()
+            End Sub
+        Click(Main.MenuC4)
+        CloseScreens()
+        Dim kept = Rows(CompanyPath, "SELECT [UUID] FROM [ACC_Y] WHERE [UUID] = @p0", baseUUID).Rows.Count
+        Rows(CompanyPath, "DELETE FROM [ACC_Y] WHERE [Money] = @p0", value)
+        Assert.True(kept = 1, "the base currency was deleted; " & Report())
+    End Sub
     ' The next file dialog that FrmMain shows (Mono's dialog form, reused from one showing to the next and so
     ' not always listed in OpenForms) answered as a user would: the file name typed, the first file type
     ' chosen, then Save/Open.

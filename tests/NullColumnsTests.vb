@@ -175,6 +175,29 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB3 → the opening-stock card (FrmBNA3/FrmBNE3): a lowercase q typed on a line's barcode cell opens the
+    ' cell's editor holding the q ('q' is 113, the key code of F2, which opens the editor on the cell's value).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub OpeningStockTakesALowercaseQ(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim typed As String = Nothing
+        DialogActions("FrmBN" & Lang() & "3") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG1")
+                                                    g.CurrentCell = g(4, 0)
+                                                    g.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New KeyPressEventArgs("q"c)})
+                                                    typed = Ctl(f, "Text1").Text
+                                                    Key(Ctl(f, "Text1"), Keys.Escape)
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuB3)
+        CloseScreens()
+        Assert.True(typed = "q", "the editor holds '" & typed & "'; " & Report())
+    End Sub
+
     ' In Arabic, an opening-stock card saved (MenuB3, as above) → MenuB41 (FrmBAA41), the kinds ticked as it opens:
     ' the document's opening line, 7 in (the document kept its kind, NoInv).
     <Fact>

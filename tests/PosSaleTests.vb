@@ -147,6 +147,42 @@ Public Class PosSaleTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuZ502 (the style manager) → its key layout (CmdButtons → FrmButtonA/FrmButtonE): a shown key selected, then a
+    ' hidden one, and a shortcut picked → the hidden key takes the shortcut and the shown key keeps its own.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub KeyLayoutGivesTheShortcutToTheHiddenKeySelected(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim shownBefore As String = Nothing, shownAfter As String = Nothing, hiddenAfter As String = Nothing, pick As String = Nothing
+        DialogActions("FrmZN" & Lang() & "502") = Sub(f)
+                                                      DialogActions("FrmButton" & Lang()) = Sub(b)
+                                                                                                Dim l1 As ListBox = Ctl(b, "List1"), l2 As ListBox = Ctl(b, "List2")
+                                                                                                ' a shown key made hidden when none is
+                                                                                                If l1.Items.Count = 0 AndAlso l2.Items.Count > 1 Then l2.SelectedIndex = l2.Items.Count - 1 : Ctl(b, "Button1").PerformClick()
+                                                                                                If l1.Items.Count > 0 AndAlso l2.Items.Count > 0 Then
+                                                                                                    Dim shortOf = Function(t As Object) ACCOUNT.MdlConnection.Temp_POS_Rec.ButtonsShort(Array.IndexOf(ACCOUNT.MdlConnection.Temp_POS_Rec.ButtonsText, CStr(t)))
+                                                                                                    l2.SelectedIndex = 0
+                                                                                                    shownBefore = shortOf(l2.SelectedItem)
+                                                                                                    l1.SelectedIndex = 0
+                                                                                                    pick = {"X", "Y", "Z"}.First(Function(k) k <> shownBefore AndAlso k <> shortOf(l1.SelectedItem))
+                                                                                                    CType(Ctl(b, "Short1"), ComboBox).SelectedItem = pick
+                                                                                                    shownAfter = shortOf(l2.SelectedItem)
+                                                                                                    hiddenAfter = shortOf(l1.SelectedItem)
+                                                                                                End If
+                                                                                                Ctl(b, "CmdCancel").PerformClick()
+                                                                                            End Sub
+                                                      Ctl(f, "CmdButtons").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                      If f.Visible Then f.Close()
+                                                  End Sub
+        Click(Main.MenuZ502)
+        CloseScreens()
+        Assert.True(pick IsNot Nothing, "the key layout has no shown and hidden keys; " & Report())
+        Assert.True(hiddenAfter = pick AndAlso shownAfter = shownBefore, "the hidden key's shortcut is '" & hiddenAfter & "', the shown key's '" & shownAfter & "' (was '" & shownBefore & "'); " & Report())
+    End Sub
+
     ' The POS card: the items by code (Option2), then paid in cash (CmdPCash → FrmSMA03, the full amount).
     Private Sub PayCash(f As Form, codes() As String)
         Ctl(f, "Option2").Checked = True

@@ -256,7 +256,7 @@ Partial Public Class FrmCN1
     ''' own index.
     ''' </summary>
     Private Sub Code1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code1.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code1.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -287,9 +287,13 @@ Partial Public Class FrmCN1
             Name1.Text = ""
             ListNum(1) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     Private Sub Code2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code2.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code2.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -314,9 +318,13 @@ Partial Public Class FrmCN1
             Name2.Text = ""
             ListNum(2) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     Private Sub Code3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code3.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code3.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -341,9 +349,13 @@ Partial Public Class FrmCN1
             Name3.Text = ""
             ListNum(3) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
     Private Sub Code4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code4.TextChanged
-        On Error Resume Next
+        On Error GoTo LookupFailed
         If Code4.Text <> "" Then
             If DatabaseType = True Then
                 tAdapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
@@ -368,5 +380,9 @@ Partial Public Class FrmCN1
             Name4.Text = ""
             ListNum(4) = 0
         End If
+        Exit Sub
+LookupFailed:
+        tDS.Clear()
+        MessageBox.Show(Err.Description)
     End Sub
 End Class

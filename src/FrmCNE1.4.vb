@@ -12,7 +12,7 @@ Partial Public Class FrmCNE1
         ' Next, the member calls on it that follow are then skipped.
         Dim Dg As Object = Controls.Find("DG" & Index, True).FirstOrDefault(), TextBox As Object = Controls.Find("Text" & Index, True).FirstOrDefault()
         If Not Asc(KeyCode) = Keys.Enter And Not Asc(KeyCode) = Keys.Escape Then
-            If Asc(KeyCode) = Keys.F2 Then
+            If Asc(KeyCode) = 0 Then
                 Call Activation_Item(Index, 2)
                 TextBox.Text = Dg.Item(Col, Row).Value : SendKeys.Send("{End}")
             Else

@@ -203,7 +203,7 @@ Partial Public Class FrmCNE1
         On Error Resume Next
         If DG1.RowCount > 0 Then
             If CInt(e.KeyCode) = Keys.F2 Then
-                pEditGrid(1, Chr(CInt(e.KeyCode)), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.Enter Then
                 ' SuppressKeyPress also stops KeyPress, so Enter never reaches pEditGrid through
                 ' DG1_KeyPress.
@@ -261,7 +261,7 @@ Partial Public Class FrmCNE1
         On Error Resume Next
         If DG2.RowCount > 0 Then
             If CInt(e.KeyCode) = Keys.F2 Then
-                pEditGrid(2, Chr(CInt(e.KeyCode)), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+                pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.Enter Then
                 e.SuppressKeyPress = True                   'Block the Enter Key Press in the grid
                 i = CCell(DG2, DG2.CurrentCell.ColumnIndex)

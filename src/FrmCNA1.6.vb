@@ -162,6 +162,7 @@ Partial Public Class FrmCNA1
             If R = Windows.Forms.DialogResult.OK Or R = Windows.Forms.DialogResult.Yes Then
                 sender.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown

@@ -8,9 +8,9 @@ Partial Public Class FrmCNA1
     Inherits System.Windows.Forms.Form
 
     Private Sub Read_Card()
-        ' Any failing line, such as a missing row, a split with too few parts or an unconvertible
-        ' value, is skipped and the next line still runs, so that control keeps whatever it showed
-        ' before.
+        ' Any failing line, such as a missing row or an unconvertible value, is skipped and the
+        ' next line still runs, so that control keeps whatever it showed before. A packed field
+        ' with too few parts is padded first, so its missing parts show empty.
         On Error Resume Next
         ' The old logo is cleared first so the previous branch's image does not remain when this
         ' branch has no logo or loading it fails.
@@ -22,6 +22,7 @@ Partial Public Class FrmCNA1
         Read_To_DataSet("SELECT * FROM Constants Where [Number] = " & NumRec, "Constants", DS)
         '************************ OTHERS ************************
         Dim S() As String = DS.Tables("Others").Rows(0).Item("Text01").ToString().Split("|")
+        If S.Length < 7 Then ReDim Preserve S(6)
         ' Text01 is bar-separated: screen type, ID, scheme ID, postal zone, building number,
         ' subdivision and city. Val gives 0 for an empty or non-numeric first part, which selects
         ' ScreenType1.
@@ -51,9 +52,11 @@ Partial Public Class FrmCNA1
         Text13.Text = DS.Tables("Others").Rows(0).Item("Text13").ToString()
         RegistrationName.Text = DS.Tables("Others").Rows(0).Item("Text16").ToString()
         Dim J1() As String = DS.Tables("Others").Rows(0).Item("Text17").ToString().Split("|")
+        If J1.Length < 2 Then ReDim Preserve J1(1)
         StreetName.Text = J1(0)
         AdditionalStreetName.Text = J1(1)
         Dim VAT() As String = DS.Tables("Others").Rows(0).Item("Text18").ToString().Split("|")
+        If VAT.Length < 3 Then ReDim Preserve VAT(2)
         TaxCategory.Text = VAT(0)
         TaxExemptionReason.Text = VAT(1)
         CountrySubentity.Text = VAT(2)
@@ -76,6 +79,7 @@ Partial Public Class FrmCNA1
         ' Name1 is bar-separated: currency, max characters, two COM ports, scale command and four
         ' scale positions. Val turns empty or non-numeric parts into 0.
         Dim Curr() As String = DS.Tables("Constants").Rows(0).Item("Name1").ToString().Split("|")
+        If Curr.Length < 9 Then ReDim Preserve Curr(8)
         Currency.Text = Curr(0)
         MaxChar.Text = Val(Curr(1))
         ComPort.Text = Curr(2)

@@ -25,9 +25,9 @@ Partial Public Class FrmCNA2
 
     End Sub
     Private Sub Read_Users()
-        ' Any failing statement is skipped and the next one runs, so a failed read leaves the
-        ' lists empty or partly filled rather than raising an error.
-        On Error Resume Next
+        ' A failing statement stops the read and its error reaches the caller, so empty or
+        ' partly filled lists are not passed off as a good result.
+        On Error GoTo 0
         Users_List.Items.Clear()
         List_Id.Items.Clear()
         Read_To_DataSet("SELECT * FROM Users", "Users", DS)

@@ -2,7 +2,7 @@ Partial Public Class FrmCNE2
     Inherits System.Windows.Forms.Form
 
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo S_Save_Err
         Dim CheckStr, SP, ff, ss As String
         Dim Cx As Boolean
         CheckStr = ""
@@ -100,10 +100,10 @@ Partial Public Class FrmCNE2
             Next Wi
             For Wi As Integer = 1 To 100
                 Users_EmpChk(Wi) = ChkEmpList(Wi)
-                If (Wi = 7 Or Wi = 57 Or Wi = 67 Or Wi = 77 Or Wi = 86) And Users_CheckL(Wi) Then
+                If (Wi = 7 Or Wi = 57 Or Wi = 67 Or Wi = 77 Or Wi = 86) And Users_EmpChk(Wi) Then
                     SSP(J) = ""
                     J += 1
-                ElseIf (Wi = 7 Or Wi = 57 Or Wi = 67 Or Wi = 77 Or Wi = 86) And Not Users_CheckL(Wi) Then
+                ElseIf (Wi = 7 Or Wi = 57 Or Wi = 67 Or Wi = 77 Or Wi = 86) And Not Users_EmpChk(Wi) Then
                     If DatabaseType = 1 Then SSP(J) = " And [SP] = False" Else SSP(J) = " And [SP] = 'False'"
                     J += 1
                 End If
@@ -121,5 +121,10 @@ Partial Public Class FrmCNE2
                 SSP(18) = ""
             End If
         End If
+        Exit Sub
+S_Save_Err:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Ok = False
+        Close_Net()
     End Sub
 End Class

@@ -102,7 +102,7 @@ Partial Public Class FrmCNE2
 
     Private Sub Read_Card(Change As Boolean)
 
-        On Error Resume Next
+        On Error GoTo ReadFailed
         Read_To_DataSet("SELECT * FROM [Users] Where [Number] = " & NumRec, "Users", DS) '                                                           جدول البرامج
         Read_To_DataSet("SELECT * FROM [Emp_Users] Where [Number] = " & NumRec, "Emp_Users", DS) '                                                   جدول البرامج
         Read_To_DataSet("SELECT * FROM Others Where [Number] = " & NumRec, "Others", DS) '                                                           جدول البرامج
@@ -120,6 +120,10 @@ Partial Public Class FrmCNE2
         Next
         If DS.Tables("Others").Rows(0).Item("Text14").ToString <> "" Then
             EditDays = DS.Tables("Others").Rows(0).Item("Text14").ToString.Split(" "c)
+            If EditDays.Length < 18 Then ReDim Preserve EditDays(17)
+            For I As Integer = 0 To 17
+                If EditDays(I) = "" Then EditDays(I) = "0"
+            Next
         Else
             For I As Integer = 0 To 17
                 EditDays(I) = "0"
@@ -130,6 +134,14 @@ Partial Public Class FrmCNE2
         DS.Clear()
         List1.SelectedIndex = 0
         Checks()
+        CmdSave.Enabled = True
+        Exit Sub
+ReadFailed:
+        DS.Clear()
+        If Change Then PassW = ""
+        Label2.Enabled = False : NewPass.Enabled = False
+        CmdSave.Enabled = False
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Sub Users_List_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Users_List.SelectedIndexChanged
@@ -144,7 +156,7 @@ Partial Public Class FrmCNE2
         OldPass.Clear() : NewPass.Clear()
         For I As Integer = 1 To 169 : CheckList(I) = True : Next
         For I As Integer = 1 To 100 : ChkEmpList(I) = True : Next
-        Label2.Enabled = True : NewPass.Enabled = True
+        Label2.Enabled = True : NewPass.Enabled = True : CmdSave.Enabled = True
         List1.SelectedIndex = 0
         Checks() : UserName.Focus()
 

@@ -103,13 +103,12 @@ Public Class FrmCNA3
         If DS.Tables("Stock_W").Rows.Count = 0 Then
             Ok = True
         Else
-            ' The match passes when it is this card's own row. Any other row with the same code or
-            ' name is treated as a duplicate.
-            If DS.Tables("Stock_W").Rows(0).Item("Number").ToString = NumRec Then
-                Ok = True
-            Else
-                If DS.Tables("Stock_W").Rows(0).Item("Number").ToString <> NumRec Then Ok = False
-            End If
+            ' The match passes when every matching row is this card's own row. Any other row with
+            ' the same code or name is treated as a duplicate.
+            Ok = True
+            For Each Row As DataRow In DS.Tables("Stock_W").Rows
+                If Row.Item("Number").ToString <> NumRec Then Ok = False
+            Next
         End If
         DS.Tables("Stock_W").Clear()
     End Sub

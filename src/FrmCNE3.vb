@@ -118,13 +118,12 @@ Public Class FrmCNE3
         If DS.Tables("Stock_W").Rows.Count = 0 Then
             Ok = True
         Else
-            ' Only the first row matching the code or the name is compared with NumRec. A match on
-            ' this same record counts as no duplicate.
-            If DS.Tables("Stock_W").Rows(0).Item("Number").ToString = NumRec Then
-                Ok = True
-            ElseIf Not DS.Tables("Stock_W").Rows(0).Item("Number").ToString = NumRec Then
-                Ok = False
-            End If
+            ' Every row matching the code or the name is compared with NumRec. A match on this
+            ' same record counts as no duplicate.
+            Ok = True
+            For Each Row As DataRow In DS.Tables("Stock_W").Rows
+                If Not Row.Item("Number").ToString = NumRec Then Ok = False
+            Next
         End If
         DS.Tables("Stock_W").Clear()
     End Sub

@@ -61,7 +61,7 @@ Public Class FrmCNE7
     ''' Sets Ok when no row has this name, or only the row being edited has it.
     ''' </summary>
     Private Sub Is_Older()
-        On Error Resume Next
+        On Error GoTo Failed
         Read_To_DataSet("Select [Number] From [ACC_Z] Where [Ras] = '" & Replace(Ras.Text, "'", "''") & "'",
                             "ACC_Z", DS)
         If DS.Tables("ACC_Z").Rows.Count = 0 Then
@@ -72,6 +72,9 @@ Public Class FrmCNE7
             Ok = False
         End If
         DS.Tables("ACC_Z").Clear()
+        Exit Sub
+Failed:
+        Ok = False
     End Sub
 
     Private Sub S_Save()

@@ -111,6 +111,48 @@ Public Class FilesConstantsJobsTests
         Rows(CompanyPath, "DELETE FROM [ACC_Y] WHERE [Money] = @p0", value)
         Assert.True(kept = 1, "the base currency was deleted; " & Report())
     End Sub
+
+    ' MenuC6 (FrmCAA6/FrmCAE6 → FrmCNA6/FrmCNE6): two warehouses added, the first opened again and given the
+    ' second one's name under its own code → refused: still one warehouse of that name.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub WarehouseRenamedToAnotherOnesNameIsRefused(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim first = "H39 first " & language, second = "H39 second " & language
+        Dim count = Function() Rows(CompanyPath, "SELECT [Name] FROM [Stock_V] WHERE [Name] = @p0", second).Rows.Count
+        Rows(CompanyPath, "DELETE FROM [Stock_V] WHERE [Name] = @p0 OR [Name] = @p1", first, second)
+        Dim afterRename = -1
+        DialogActions("FrmCA" & Lang() & "6") =
+            Sub(list)
+                For Each w In {({"971" & language, first}), ({"972" & language, second})}
+                    DialogActions("FrmCN" & Lang() & "6") = Sub(f)
+                                                                Ctl(f, "SCode").Text = w(0) : Ctl(f, "SName").Text = w(1)
+                                                                Ctl(f, "CmdSave").PerformClick()
+                                                                Ctl(f, "CmdExit").PerformClick()
+                                                            End Sub
+                    Ctl(list, "P05").PerformClick()
+                Next
+                Dim g As DataGridView = Ctl(list, "DG")
+                For Each r As DataGridViewRow In g.Rows
+                    If CStr(r.Cells(2).Value & "") = first Then g.CurrentCell = r.Cells(1)
+                Next
+                DialogActions("FrmCN" & Lang() & "6") = Sub(f)
+                                                            Ctl(f, "SName").Text = second
+                                                            Ctl(f, "CmdSave").PerformClick()
+                                                            afterRename = count()
+                                                            Discard(f)
+                                                        End Sub
+                Ctl(list, "P04").PerformClick()
+                list.Close()
+            End Sub
+        Click(Main.MenuC6)
+        CloseScreens()
+        Rows(CompanyPath, "DELETE FROM [Stock_V] WHERE [Name] = @p0 OR [Name] = @p1", first, second)
+        Assert.True(afterRename = 1, afterRename & " warehouses of that name after the rename; " & Report())
+        Assert.Empty(Errors)
+    End Sub
     ' The next file dialog that FrmMain shows (Mono's dialog form, reused from one showing to the next and so
     ' not always listed in OpenForms) answered as a user would: the file name typed, the first file type
     ' chosen, then Save/Open.
@@ -231,6 +273,37 @@ Public Class FilesConstantsJobsTests
         Assert.False(CBool(r("U2")), "the right taken away was saved")
         Assert.True(CBool(r("U169")))
         Assert.True(user().Rows.Count = 0, "not deleted; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+    ' MenuC2 (FrmCNA2/FrmCNE2): the signed-in user's own card, the employee right of the second group's seventh
+    ' box (employee right 57, the customers' hidden records) taken away → saved: the customers' filter hides
+    ' them; given back → saved: no filter.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub OwnEmployeeRightSetsTheCustomersFilter(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim without As String = Nothing, withIt As String = Nothing
+        DialogActions("FrmCN" & Lang() & "2") = Sub(f)
+                                                    Try
+                                                        For Each given In {False, True}
+                                                            Dim ids As ListBox = Ctl(f, "List_Id")
+                                                            CType(Ctl(f, "Users_List"), ListBox).SelectedIndex = ids.Items.IndexOf(CStr(ACCOUNT.MdlConnection.Users_Number))
+                                                            Ctl(f, "List1").SelectedIndex = 1
+                                                            Ctl(f, "Check7").Checked = given
+                                                            Ctl(f, "CmdSave").PerformClick()
+                                                            If given Then withIt = ACCOUNT.MdlConnection.SSP(14) Else without = ACCOUNT.MdlConnection.SSP(14)
+                                                        Next
+                                                        Ctl(f, "CmdExit").PerformClick()
+                                                    Finally
+                                                        If f.Visible Then Discard(f)
+                                                    End Try
+                                                End Sub
+        Click(Main.MenuC2)
+        CloseScreens()
+        Assert.Equal(" And [SP] = False", without)
+        Assert.Equal("", withIt)
         Assert.Empty(Errors)
     End Sub
     ' A mouse double-click on a control of FrmMain (its MouseDoubleClick handlers run).

@@ -178,9 +178,9 @@ Public Class FrmMoneyA
         On Error Resume Next
         ' Enter and Escape never open an editor.
         If (Asc(KeyCode) <> 13) And (Asc(KeyCode) <> 27) Then
-            ' 113 is Keys.F2 as passed from DG_KeyDown. The editor opens with the cell's current
+            ' Chr(0) is F2 as passed from DG_KeyDown. The editor opens with the cell's current
             ' value and the caret at its end.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_SMoney(ACombo1)
                     Activation_Item(1)
@@ -399,7 +399,7 @@ Public Class FrmMoneyA
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
                 Else
                     If (e.KeyCode = Keys.F4) And (.CurrentCell.ColumnIndex = 0) Then
                         Read_SMoney(ACombo1)

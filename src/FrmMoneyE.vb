@@ -170,10 +170,10 @@ Public Class FrmMoneyE
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
-        ' Enter and Escape never open an editor. 113 is the value of Keys.F2, which DG_KeyDown
-        ' passes in as Chr(e.KeyCode).
+        ' Enter and Escape never open an editor. Chr(0) is F2, which DG_KeyDown
+        ' passes in.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_SMoney(ACombo1)
                     Activation_Item(1)
@@ -400,7 +400,7 @@ Public Class FrmMoneyE
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                    pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 0 Then
                     Read_SMoney(ACombo1)
                     Activation_Item(1)

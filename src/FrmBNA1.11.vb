@@ -7,7 +7,7 @@ Partial Public Class FrmBNA1
         On Error Resume Next
         If DG2.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+                pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
                 DG2(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value
                 SomethingChanged()
@@ -185,7 +185,7 @@ Partial Public Class FrmBNA1
         On Error Resume Next
         If DG4.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(4, Chr(e.KeyCode), DG4.CurrentCell.ColumnIndex, DG4.CurrentCell.RowIndex)
+                pEditGrid(4, Chr(0), DG4.CurrentCell.ColumnIndex, DG4.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG4.CurrentCell.RowIndex > 0 Then
                 DG4(DG4.CurrentCell.ColumnIndex, DG4.CurrentRow.Index).Value = DG4(DG4.CurrentCell.ColumnIndex, DG4.CurrentRow.Index - 1).Value
                 SomethingChanged()
@@ -294,7 +294,7 @@ Partial Public Class FrmBNA1
         On Error Resume Next
         If DG5.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(5, Chr(e.KeyCode), DG5.CurrentCell.ColumnIndex, DG5.CurrentCell.RowIndex)
+                pEditGrid(5, Chr(0), DG5.CurrentCell.ColumnIndex, DG5.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG5.CurrentCell.RowIndex > 0 And DG5.CurrentCell.ColumnIndex > 0 Then
                 DG5(DG5.CurrentCell.ColumnIndex, DG5.CurrentRow.Index).Value = DG5(DG5.CurrentCell.ColumnIndex, DG5.CurrentRow.Index - 1).Value
                 SomethingChanged()

@@ -117,9 +117,9 @@ Partial Public Class FrmBNA1
         If Index = 2 Then
             ' Enter (13) and Escape (27) never open an editor.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' Code 113 opens the editor holding the cell's current value. Any other key opens
+                ' Code 0 (F2 from DG_KeyDown) opens the editor holding the cell's current value. Any other key opens
                 ' an empty editor and replays that key as its first character.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 2 Then
                         Read_Text_Where(ACombo2, "Stock_C", "Mensure", " Where [NumCode] > 0")
                         ' Mode 1 is paired with the combo editor and mode 2 with the text-box
@@ -178,7 +178,7 @@ Partial Public Class FrmBNA1
 
         If Index = 4 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 3 Then
                         Call Read_TypeG2(ACombo4)
                         Activation_Item(Index, 1)
@@ -211,7 +211,7 @@ Partial Public Class FrmBNA1
             If Col = 0 Then Exit Sub
             If Not DG5.Item(4, Row).Value Then Exit Sub
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     Activation_Item(Index, 2)
                     Text5.Text = DG5.Item(Col, Row).Value
                     SendKeys.Send("{End}")

@@ -9,7 +9,7 @@ Partial Public Class FrmCNA1
         Dim TXT As Object = Controls.Find("Text" & Index, True).FirstOrDefault
 
         If Not (Asc(KeyCode) = 13 Or Asc(KeyCode) = 27) Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 Activation_Item(Index, 2)
                 TXT.Text = DG.Item(Col, Row).Value
                 SendKeys.Send("{End}")

@@ -202,7 +202,7 @@ Partial Public Class FrmCNA1
         On Error Resume Next
         If DG1.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.Enter Then
                 ' This stops the grid's own move down, so only the CCell move below applies.
                 e.SuppressKeyPress = True
@@ -259,7 +259,7 @@ Partial Public Class FrmCNA1
         On Error Resume Next
         If DG2.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+                pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.Enter Then
                 e.SuppressKeyPress = True
                 i = CCell(DG2, DG2.CurrentCell.ColumnIndex)

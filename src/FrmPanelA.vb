@@ -180,7 +180,7 @@ Public Class FrmPanelA
             ' Keys.Enter (13) and Keys.Escape (27) equal the carriage-return and escape character
             ' codes, so these presses open no editor.
             If Asc(KeyCode) = System.Windows.Forms.Keys.Enter Or Asc(KeyCode) = System.Windows.Forms.Keys.Escape Then Exit Sub
-            If Asc(KeyCode) = System.Windows.Forms.Keys.F2 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 1 Then
                     Read_Text(ACombo1, "Panel", "Type")
                     Activation_Item(1)
@@ -371,7 +371,7 @@ Public Class FrmPanelA
         If DG.RowCount <= 0 Then Exit Sub
         With DG
             If e.KeyCode = Keys.F2 Then
-                Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                Call pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                 ' F3 copies the same column from the row above. It does nothing on the first row.
                 .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index).Value = .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index - 1).Value

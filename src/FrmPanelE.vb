@@ -163,7 +163,7 @@ Public Class FrmPanelE
             ' Enter and Escape are handled by the KeyDown handlers, so they must not open an
             ' editor here.
             If Asc(KeyCode) <> Keys.Enter And Asc(KeyCode) <> Keys.Escape Then
-                If Asc(KeyCode) = Keys.F2 Then 'Editing Mode
+                If Asc(KeyCode) = 0 Then 'Editing Mode
                     If Col = 1 Then
                         Read_Text(ACombo1, "Panel", "Type")
                         Activation_Item(1)
@@ -369,7 +369,7 @@ Public Class FrmPanelE
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    Call pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then 'Take the Value of the First in upper Row
                     .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index).Value = .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index - 1).Value
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 1 Then 'اختر نوع الصنف

@@ -699,7 +699,7 @@ Public Class FrmQAA7
 
                 Select Case Asc(KeyCode)
 
-                    Case Keys.F2
+                    Case 0
 
                         ' تنشيط
                         Activation_Item()
@@ -1184,7 +1184,7 @@ Public Class FrmQAA7
             If e.KeyCode = Keys.F2 Then
 
                 ' تحرير
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
 
                 ' تحقق مما إذا كان المستخدم قد ضغط على الزر F4 و العمود يساوي 7
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 7 Then

@@ -323,9 +323,9 @@ Public Class FrmQAE7
         ' be edited.
         If Col < 6 Or Col > 10 Then Exit Sub
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' 113 is the F2 key code passed by DG_KeyDown. F2 edits the existing value; any other
+            ' Chr(0) is F2 as passed by DG_KeyDown. F2 edits the existing value; any other
             ' key starts empty and replays the typed character into the editor.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 Activation_Item()
                 Text1.Text = DG.Item(Col, Row).Value
                 SendKeys.Send("{End}")
@@ -552,7 +552,7 @@ Public Class FrmQAE7
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 7 Then
                     Activation_FrmAL01(.Item(7, .CurrentRow.Index).Value, "", 0)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 8 Then

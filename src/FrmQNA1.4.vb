@@ -175,10 +175,10 @@ Partial Public Class FrmQNA1
 
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
-        ' Enter (13) and Escape (27) never open an editor. Code 113 opens one holding the cell's
+        ' Enter (13) and Escape (27) never open an editor. Code 0 (F2 from DG_KeyDown) opens one holding the cell's
         ' current text. Any other key opens an empty editor and replays that key into it.
         If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 6 Then
                     Read_Text(ACombo1, "ACC_X", "Note")
                     Activation_Item(1)

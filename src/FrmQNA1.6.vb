@@ -238,7 +238,7 @@ Partial Public Class FrmQNA1
         On Error Resume Next
         If DG.RowCount <= 0 Then Exit Sub
         If e.KeyCode = Keys.F2 Then
-            Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+            Call pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
             DG(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
             SomethingChanged()

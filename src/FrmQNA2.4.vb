@@ -14,7 +14,7 @@ Partial Public Class FrmQNA2
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 6 Then
                     Read_Text(Me.ACombo1, "ACC_X", "Note")
                     Activation_Item(1)

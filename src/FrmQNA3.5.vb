@@ -168,7 +168,7 @@ Partial Public Class FrmQNA3
         ' Enter and Escape are ignored here and open no editor.
         If Not Asc(KeyCode) = Keys.Enter And Not Asc(KeyCode) = Keys.Escape Then
             ' F2 opens the editor with the cell's current value and moves the caret to the end.
-            If Asc(KeyCode) = Keys.F2 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     ' Column 0 gets a pick list of invoice numbers, and column 4 gets a pick list
                     ' of notes from ACC_X. Other columns get the plain text box.

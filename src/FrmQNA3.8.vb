@@ -189,7 +189,7 @@ Partial Public Class FrmQNA3
         If DG.RowCount = 0 Then Exit Sub
 
         If e.KeyCode = Keys.F2 Then
-            pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+            pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
 
         ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
             ' Copies the cell above in the same column. The first row has no row above and is

@@ -306,8 +306,8 @@ Partial Public Class FrmQNA5
         On Error Resume Next
         If Col = 2 Then Exit Sub
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' Code 113 edits the current cell value; any other key starts from empty text.
-            If Asc(KeyCode) = 113 Then
+            ' Code 0 (F2 from DG_KeyDown) edits the current cell value; any other key starts from empty text.
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     ' The type list is loaded before the combo is shown, so the parallel lists
                     ' match what the user sees.

@@ -252,7 +252,7 @@ Partial Public Class FrmQNA6
         End If
     End Sub
     ''' <summary>
-    ''' Opens the editor for a cell from a key press. Character code 113 opens the editor holding
+    ''' Opens the editor for a cell from a key press. Code 0 (F2 from DG_KeyDown) opens the editor holding
     ''' the cell's current text. Any other key opens it empty and replays that key into it.
     ''' </summary>
     Private Sub pEditGrid(ByVal Index As Integer, ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
@@ -262,7 +262,7 @@ Partial Public Class FrmQNA6
             If Col = 5 Or Col = 6 Or Col = 7 Or Col = 9 Then Exit Sub
             ' Codes 13 and 27 never open an editor.
             If Asc(KeyCode) = 13 Or Asc(KeyCode) = 27 Then Exit Sub
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_SNoInv()
                     Activation_Item(1, 1)
@@ -291,7 +291,7 @@ Partial Public Class FrmQNA6
             End If
         ElseIf Index = 2 Then
             If Asc(KeyCode) = 13 Or Asc(KeyCode) = 27 Then Exit Sub
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 6 Then
                     Read_Text(ACombo2, "ACC_X", "Note")
                     Activation_Item(2, 1)

@@ -423,7 +423,7 @@ Partial Public Class FrmQNA6
         On Error Resume Next
         If DG1.RowCount <= 0 Then Exit Sub
         If e.KeyCode = Keys.F2 Then
-            pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
             ' Copies the value from the cell above; the row guard keeps row 0 from reading a row
             ' that does not exist.

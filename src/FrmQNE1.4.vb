@@ -78,9 +78,9 @@ Partial Public Class FrmQNE1
         On Error Resume Next
         ' Enter (13) and Escape (27) open no editor.
         If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-            ' Code 113 opens the editor holding the cell's current value. Any other key opens it
+            ' Code 0 (F2 from DG_KeyDown) opens the editor holding the cell's current value. Any other key opens it
             ' empty and replays that key into it.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 6 Then
                     Read_Text(Me.ACombo1, "ACC_X", "Note") : Activation_Item(1) : ACombo1.Text = DG.Item(Col, Row).Value
                 ElseIf Col = 7 Then

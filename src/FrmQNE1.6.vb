@@ -233,7 +233,7 @@ Partial Public Class FrmQNE1
         '************************************
         On Error Resume Next
         If DG.RowCount <= 0 Then Exit Sub
-        If e.KeyCode = Keys.F2 Then pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+        If e.KeyCode = Keys.F2 Then pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
         ' F2 Edit
         '****************************************
         If e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then

@@ -202,9 +202,9 @@ Partial Public Class FrmQNE3
         If Col = 2 Then Exit Sub
         ' Character codes 13 and 27 never open an editor.
         If Asc(KeyCode) = 13 Or Asc(KeyCode) = 27 Then Exit Sub
-        ' Character code 113 opens the editor holding the cell's current value. Any other key
+        ' Code 0 (F2 from DG_KeyDown) opens the editor holding the cell's current value. Any other key
         ' opens it empty and sends the key on, so typing replaces the cell.
-        If Asc(KeyCode) = 113 Then
+        If Asc(KeyCode) = 0 Then
             If Col = 0 Then
                 ' Column 0 lists document numbers, column 4 lists stored notes from ACC_X, and
                 ' every other column gets a plain text box.

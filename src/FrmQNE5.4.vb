@@ -246,9 +246,9 @@ Partial Public Class FrmQNE5
         If Col = 2 Then Exit Sub
         ' Codes 13 and 27 open no editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' Code 113 opens the editor with the cell's current text and the caret at the end. Any
+            ' Code 0 (F2 from DG_KeyDown) opens the editor with the cell's current text and the caret at the end. Any
             ' other key opens it empty and types that key into it.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     ' Column 0 lists document types, and column 4 lists stored notes from ACC_X.
                     Read_SNoInv(ACombo1, ArNoInv, LCodeInv, 2) : Activation_Item(1)

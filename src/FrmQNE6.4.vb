@@ -284,7 +284,7 @@ Partial Public Class FrmQNE6
             If Col = 5 Or Col = 6 Or Col = 7 Or Col = 9 Then Exit Sub
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
 
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
 
                     If Col = 0 Then
                         Read_SNoInv()
@@ -315,7 +315,7 @@ Partial Public Class FrmQNE6
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
 
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
 
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")

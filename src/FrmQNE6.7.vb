@@ -114,9 +114,9 @@ Partial Public Class FrmQNE6
 
             If e.KeyCode = Keys.F2 Then        ' Edit Cell
 
-                ' pEditGrid receives Chr(e.KeyCode) here, while the KeyPress path passes the typed
+                ' pEditGrid receives Chr(0) for F2 here, while the KeyPress path passes the typed
                 ' character.
-                pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+                pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
 
             ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
                 DG2(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value   ' Retrive to above Cell Value

@@ -558,8 +558,8 @@ Public Class FrmQNE8
         If (Col >= 5 And Col <= 7) Or Col = 11 Then Exit Sub
         ' Enter and Escape are handled by the KeyDown handlers.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' 113 is Keys.F2, which DG_KeyDown passes in through Chr.
-            If Asc(KeyCode) = 113 Then
+            ' Chr(0) is F2, which DG_KeyDown passes in.
+            If Asc(KeyCode) = 0 Then
                 If Col = 3 Then
                     Read_SNoInv(ACombo1, ArNoInv, LCodeInv, 0)
                     Activation_Item(1)
@@ -1218,7 +1218,7 @@ Public Class FrmQNE8
         On Error Resume Next
         If DG.RowCount <= 0 Then
         ElseIf e.KeyCode = Keys.F2 Then
-            pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+            pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
             DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
         ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 0 Then

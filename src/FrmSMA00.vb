@@ -504,9 +504,9 @@ Public Class FrmSMA00
 
         ' Enter (13) and Escape (27) never open an editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' 113 is the F2 key code passed from DG1_KeyDown. The editor opens with the current
+            ' Chr(0) is F2 as passed from DG1_KeyDown. The editor opens with the current
             ' value and the caret moves to the end.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_Stock(ACombo1)
                     Activation_Item(1)
@@ -1120,7 +1120,7 @@ Public Class FrmSMA00
             If CodeInv = 8 And POS_Rec.Check(23) = True Then Exit Sub
 
             If e.KeyCode = Keys.F2 And POS_Rec.Check(11) = True Then
-                pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 0 And POS_Rec.Check(11) = True Then
                 Read_Stock(ACombo1)
                 Activation_Item(1)

@@ -154,10 +154,10 @@ Public Class FrmSMA06
                           ByVal Row As Integer)
 
         On Error Resume Next
-        ' KeyCode = 113 (F2)
+        ' KeyCode = Chr(0) (F2)
 
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     ' The list is refilled from stored descriptions each time the editor opens.
                     Read_Text_Where(Me.ACombo1, "Stock_I", "SDesc", " Where [Num] > 0")
@@ -428,7 +428,7 @@ Public Class FrmSMA06
             If .RowCount > 0 Then
 
                 If e.KeyCode = Keys.F2 Then
-                    pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
 
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     SomethingChanged()

@@ -431,9 +431,9 @@ Public Class FrmSMA07
         With DG
             ' Enter and Esc never open an editor; they are left for navigation.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then ' <Enter> + <Esc>
-                ' F2 arrives here as Chr(Keys.F2) from DG_KeyDown. It opens the editor with the
+                ' F2 arrives here as Chr(0) from DG_KeyDown. It opens the editor with the
                 ' cell's current value and puts the caret at the end.
-                If Asc(KeyCode) = 113 Then ' F2
+                If Asc(KeyCode) = 0 Then ' F2
                     ' ----------------------------------------------------------------------------------------
                     If Col = 6 Then
                         Read_Text(ACombo1, "ACC_X", "Note")
@@ -711,7 +711,7 @@ Public Class FrmSMA07
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 2 Then

@@ -482,8 +482,8 @@ Public Class FrmSMA08
         With DG
             ' 13 is Enter and 27 is Escape; neither opens an editor.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' 113 is the value DG_KeyDown passes for Keys.F2.
-                If Asc(KeyCode) = 113 Then
+                ' Chr(0) is the value DG_KeyDown passes for Keys.F2.
+                If Asc(KeyCode) = 0 Then
                     If Col = 14 Then
                         Activation_Item(1)
                         ACombo1.Text = .Item(Col, Row).Value
@@ -996,7 +996,7 @@ Public Class FrmSMA08
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value =
                         DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value

@@ -379,9 +379,9 @@ Public Class FrmSMA09
 
         With DG
             If Not Asc(KeyCode) = Keys.Enter And Not Asc(KeyCode) = Keys.Escape Then
-                ' 113 is Keys.F2. F2 opens the editor with the cell's current value and moves to
+                ' Chr(0) is F2 from DG_KeyDown. F2 opens the editor with the cell's current value and moves to
                 ' the end.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
 
                     If Col = 1 Then
                         Activation_Item(3)
@@ -1218,7 +1218,7 @@ Public Class FrmSMA09
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    Call pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     ' F3 copies the value from the same column in the row above.
                     .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index).Value = .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index - 1).Value

@@ -236,7 +236,7 @@ Public Class FrmSMA10
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
             With DG
                 Dim ACombo As ComboBox
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         Call Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -782,7 +782,7 @@ Public Class FrmSMA10
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                Call pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
                 Call SomethingChanged()

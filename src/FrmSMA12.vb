@@ -242,7 +242,7 @@ Public Class FrmSMA12
             ' Column 0 holds captions and is never edited.
             If Col = 0 Then Exit Sub
             If Not Asc(KeyCode) = vbKeyReturn And Not Asc(KeyCode) = vbKeyEscape Then
-                If Asc(KeyCode) = vbKeyF2 Then
+                If Asc(KeyCode) = 0 Then
                     Call Activation_Item(2)
                     ' F2 edits the existing value. Any other key starts empty and the key is
                     ' replayed into the box, so the first character typed is not lost.
@@ -357,7 +357,7 @@ Public Class FrmSMA12
         With Me.DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    Call pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 1 Then
                     ' F4 opens the lookup with the current cell's text as the filter.
                     Call Activation_FrmAL01(.Item(1, .CurrentRow.Index).Value, "", 0)

@@ -123,10 +123,10 @@ Public Class FrmSME06
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
-        ' Enter (13) and Escape (27) never open an editor. 113 is Keys.F2, which DG_KeyDown passes
-        ' as Chr(e.KeyCode).
+        ' Enter (13) and Escape (27) never open an editor. Chr(0) is Keys.F2, which DG_KeyDown passes
+        ' in.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     ' Suggestions come from every saved row with Num > 0, not only rows of this
                     ' record.
@@ -371,7 +371,7 @@ Public Class FrmSME06
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 SomethingChanged()
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value

@@ -280,10 +280,10 @@ Public Class FrmSME07
         ' Enter and Escape never open an editor, because the grid and editor KeyDown handlers deal
         ' with them.
         If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-            ' DG_KeyDown passes F2 as Chr(113), and F2 opens the editor holding the cell's current
+            ' DG_KeyDown passes F2 as Chr(0), and F2 opens the editor holding the cell's current
             ' value. Any other key opens the editor empty and resends the typed character so it
             ' lands in the editor.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 6 Then
                     Read_Text(ACombo1, "ACC_X", "Note") : Activation_Item(1) : ACombo1.Text = DG.Item(Col, Row).Value
                 ElseIf Col = 7 Then
@@ -491,7 +491,7 @@ Public Class FrmSME07
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the value from the same column of the row above.
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value

@@ -466,9 +466,9 @@ Public Class FrmSME08
         On Error Resume Next
         If Col = 12 Then Exit Sub
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' 113 is the F2 key code passed by DG_KeyDown. F2 keeps the cell's text and puts the
+            ' Chr(0) is F2 as passed by DG_KeyDown. F2 keeps the cell's text and puts the
             ' caret at its end.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 14 Then
                     Activation_Item(1)
                     ACombo1.Text = DG.Item(Col, Row).Value
@@ -946,7 +946,7 @@ Public Class FrmSME08
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the same column from the row above.
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value

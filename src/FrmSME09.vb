@@ -314,10 +314,10 @@ Public Class FrmSME09
         With DG
             ' Enter and Escape never open an editor.
             If Not (Asc(KeyCode) = 13 Or Asc(KeyCode) = 27) Then
-                ' 113 is the F2 key code that DG_KeyDown passes as a character. F2 edits the
+                ' Chr(0) is the character DG_KeyDown passes for F2. F2 edits the
                 ' current value with the caret at the end. Any other key clears the cell and
                 ' replays the key into the overlay through SendKeys.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -993,7 +993,7 @@ Public Class FrmSME09
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
                 SomethingChanged()

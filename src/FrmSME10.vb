@@ -248,7 +248,7 @@ Public Class FrmSME10
         On Error Resume Next
         With DG
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then 'F2
+                If Asc(KeyCode) = 0 Then 'F2
                     If Col = 1 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -807,7 +807,7 @@ Public Class FrmSME10
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index).Value = .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index - 1).Value
                     SomethingChanged()

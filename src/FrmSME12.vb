@@ -186,12 +186,12 @@ Public Class FrmSME12
         On Error Resume Next
         ' Column 0 holds the role labels and is never edited.
         If Col = 0 Then Exit Sub
-        ' Enter and Escape do nothing here. 113 arrives from DG_KeyDown as F2 and edits the
+        ' Enter and Escape do nothing here. 0 arrives from DG_KeyDown as F2 and edits the
         ' existing value. Any other character starts an empty editor and is replayed into it
         ' through SendKeys.
         Select Case Asc(KeyCode)
             Case 13, 27
-            Case 113
+            Case 0
                 Call Activation_Item(2)
                 Text1.Text = DG(Col, Row).Value
                 SendKeys.Send("{End}")
@@ -284,7 +284,7 @@ Public Class FrmSME12
             ' 113 is F2, which edits in place. 115 is F4, which opens the account lookup for the
             ' code or name column.
             If e.KeyCode = 113 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = 115 And DG.CurrentCell.ColumnIndex = 1 Then
                 Call Activation_FrmAL01(DG.Item(1, DG.CurrentRow.Index).Value, "", 0)
             ElseIf e.KeyCode = 115 And DG.CurrentCell.ColumnIndex = 2 Then

@@ -65,9 +65,9 @@ Partial Public Class FrmSNA11
                 Activation_FrmBL1("", "", DG1(1, DG1.CurrentRow.Index).Value, 0, 1)
                 '------------------------------------------------------------------------------------------------------
             ElseIf e.KeyCode = Keys.F2 Then
-                ' Chr(Keys.F2) is Chr(113), the character "q"; it goes in the slot that KeyPress
+                ' F2 passes Chr(0) in the slot that KeyPress
                 ' fills with the typed character.
-                pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
                 '------------------------------------------------------------------------------------------------------
             ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
                 DG1(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value

@@ -3,7 +3,7 @@ Partial Public Class FrmSNA11
 
     ''' <summary>
     ''' Opens the lookup or text editor over a cell. Index 1 is DG1 and Index 2 is DG2. Enter (13)
-    ''' and Escape (27) open nothing. Code 113 starts the editor with the cell's value, and any
+    ''' and Escape (27) open nothing. Code 0 (F2 from DG_KeyDown) starts the editor with the cell's value, and any
     ''' other key starts it empty and replays that key into it.
     ''' </summary>
     Private Sub pEditGrid(ByVal Index As Integer, ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
@@ -12,7 +12,7 @@ Partial Public Class FrmSNA11
             ' DG1 columns 13, 14 and 19 to 23 are never edited from here.
             If Col = 13 Or Col = 14 Or (Col >= 19 And Col < 24) Then Exit Sub
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Module02.Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = DG1.Item(Col, Row).Value
                     ElseIf Col = 1 Then
@@ -62,7 +62,7 @@ Partial Public Class FrmSNA11
             End If
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Module02.Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1) : ACombo2.Text = DG2.Item(Col, Row).Value
                     ElseIf Col = 7 Then

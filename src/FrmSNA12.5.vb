@@ -365,7 +365,7 @@ Partial Public Class FrmSNA12
             ElseIf Asc(KeyCode) <> Keys.Enter And Asc(KeyCode) <> Keys.Escape Then
                 ' F2 opens the editor holding the cell's current value. Any other key opens it
                 ' empty and replays the key through SendKeys so it lands in the editor.
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Read_Stock(ACombo1)
                         Activation_Item(1, 1)
@@ -463,7 +463,7 @@ Partial Public Class FrmSNA12
             End If
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> Keys.Enter And Asc(KeyCode) <> Keys.Escape Then
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)

@@ -16,8 +16,8 @@ Partial Public Class FrmSNA13
         ElseIf e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 4 Then
             Activation_FrmBL1("", "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1) : Exit Sub
         ElseIf e.KeyCode = Keys.F2 Then
-            ' Keys.F2 is 113, so pEditGrid receives Chr(113) as the key that opened the edit.
-            pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex) : Exit Sub
+            ' For F2, pEditGrid receives Chr(0) as the key that opened the edit.
+            pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex) : Exit Sub
         ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
             DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value
             SomethingChanged() : Exit Sub

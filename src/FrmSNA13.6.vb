@@ -165,7 +165,7 @@ Partial Public Class FrmSNA13
 
             ' Enter (13) and Escape (27) open no editor in either grid.
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                If Asc(KeyCode) = 113 Then ' الضغط على زر F2
+                If Asc(KeyCode) = 0 Then ' الضغط على زر F2
                     If Col = 0 Then
                         Call Read_Stock(ACombo1)
                         Call Activation_Item(1, 1)
@@ -326,7 +326,7 @@ Partial Public Class FrmSNA13
 
         ElseIf Index = 2 Then
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Call Read_Text(ACombo2, "ACC_X", "Note")
                         Call Activation_Item(2, 1)

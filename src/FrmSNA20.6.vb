@@ -14,7 +14,7 @@ Partial Public Class FrmSNA20
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Opens a lookup list or the text box over a DG1 cell. Code 113 opens it with the cell's
+    ''' Opens a lookup list or the text box over a DG1 cell. Code 0 (F2 from DG_KeyDown) opens it with the cell's
     ''' current value; any other key opens it empty and replays that key into it.
     ''' </summary>
     Private Sub pEditGrid(KeyCode As Char, Col As Integer, Row As Integer)
@@ -33,7 +33,7 @@ Partial Public Class FrmSNA20
         If ((Not Col = 8 And Users_Check(11)) Or (Not Col = 7 And Not Col = 8 And Not Col = 24 And Not Users_Check(11))) And POS_Rec.Check(23) And CodeInv = 8 And Not Users_CheckL(0) Then Exit Sub
         ' Codes 13 (Enter) and 27 (Escape) open no editor.
         If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_Stock(ACombo1)
                     Activation_Item(1)

@@ -6,10 +6,10 @@ Partial Public Class FrmSNA30
         ' to its caller.
         On Error Resume Next
         If Index = 0 Then
-            ' Enter (13) and Escape (27) open no editor. Code 113 opens the editor holding the
+            ' Enter (13) and Escape (27) open no editor. Code 0 (F2 from DG_KeyDown) opens the editor holding the
             ' cell's current value. Any other key opens it empty and replays that key.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo0, "ACC_X", "Note")
                         Activation_Item(0, 1)
@@ -79,7 +79,7 @@ Partial Public Class FrmSNA30
             Dim TDate As Object = Me.Controls.Find("TDate" & Index, True).FirstOrDefault()
             Dim ACombo As Object = Me.Controls.Find("ACombo" & Index, True).FirstOrDefault()
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Read_Stock(ACombo)
                         Activation_Item(Index, 1)

@@ -24,7 +24,7 @@ Partial Public Class FrmSNA30
             ElseIf e.KeyCode = Keys.F1 And DG.CurrentCell.ColumnIndex = 4 Then
                 Activation_FrmBL1(Val(sender.Tag), "", "", DG.Item(1, DG.CurrentRow.Index).Value, 0, 1)
             ElseIf e.KeyCode = Keys.F2 Then
-                pEditGrid(Val(sender.Tag), Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Val(sender.Tag), Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the cell above into the current cell, so row 0 is excluded.
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value

@@ -170,7 +170,7 @@ Partial Public Class FrmSNA30
         On Error Resume Next
         If DG0.RowCount <= 0 Then Exit Sub
         If e.KeyCode = Keys.F2 Then 'Edit
-            pEditGrid(0, Chr(e.KeyCode), DG0.CurrentCell.ColumnIndex, DG0.CurrentCell.RowIndex)
+            pEditGrid(0, Chr(0), DG0.CurrentCell.ColumnIndex, DG0.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG0.CurrentCell.RowIndex > 0 Then 'Copy^
             DG0.Item(DG0.CurrentCell.ColumnIndex, DG0.CurrentRow.Index).Value = DG0.Item(DG0.CurrentCell.ColumnIndex, DG0.CurrentRow.Index - 1).Value
             SomethingChanged()

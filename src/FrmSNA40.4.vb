@@ -2,7 +2,7 @@ Partial Public Class FrmSNA40
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Character codes 13 and 27 leave the cell unedited. Code 113 opens an editor holding the
+    ''' Character codes 13 and 27 leave the cell unedited. Code 0 (F2 from DG_KeyDown) opens an editor holding the
     ''' cell's current value; any other key opens an empty editor and passes the key on to it.
     ''' </summary>
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Int32, ByVal Row As Int32)
@@ -10,7 +10,7 @@ Partial Public Class FrmSNA40
         ' Activation_Item(1) always goes with ACombo1 and Activation_Item(2) with Text1, so each
         ' branch fills the list before the editor it shows.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_Stock(ACombo1)
                     Activation_Item(1)

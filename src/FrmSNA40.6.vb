@@ -247,7 +247,7 @@ Partial Public Class FrmSNA40
         ElseIf e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 4 Then
             Activation_FrmBL1("", "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1)
         ElseIf e.KeyCode = Keys.F2 Then
-            pEditGrid(Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            pEditGrid(Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
             ' F3 copies the cell above into the current cell; the first row has nothing above it
             ' and is skipped.

@@ -85,7 +85,7 @@ Partial Public Class FrmSNA50
             Activation_FrmBL1("", "", DG1(1, DG1.CurrentRow.Index).Value, 0, 1)
 
         ElseIf e.KeyCode = Keys.F2 Then
-            pEditGrid(Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            pEditGrid(Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
             DG1(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value
             SomethingChanged()

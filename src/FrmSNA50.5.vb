@@ -57,9 +57,9 @@ Partial Public Class FrmSNA50
         If Col = 13 Or Col = 14 Or Col >= 19 Then Exit Sub
         ' Codes 13 and 27 do not open an editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' Code 113 opens the editor with the cell's current value. Any other key starts an
+            ' Code 0 (F2 from DG_KeyDown) opens the editor with the cell's current value. Any other key starts an
             ' empty editor and replays the key into it.
-            If Asc(KeyCode) = 113 Then 'Full Edite
+            If Asc(KeyCode) = 0 Then 'Full Edite
                 If Col = 0 Then : Read_Stock(ACombo1) : Activation_Item(1) : ACombo1.Text = DG1(Col, Row).Value
                 ElseIf Col = 1 Then : Read_SGroup(ACombo1) : Activation_Item(1) : ACombo1.Text = DG1(Col, Row).Value
                 ElseIf Col = 5 And Users_Check(35) Then : Read_Text(ACombo1, "Stock_G", "Mensure") : Activation_Item(1) : ACombo1.Text = DG1(Col, Row).Value

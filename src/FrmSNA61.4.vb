@@ -414,7 +414,7 @@ Partial Public Class FrmSNA61
             ' Columns 7 and 8 of the items grid are never opened for editing here.
             If Col = 7 Or Col = 8 Then Exit Sub
             If Asc(KeyCode) <> Keys.Return And Asc(KeyCode) <> Keys.Escape Then
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(1, 1)
@@ -461,7 +461,7 @@ Partial Public Class FrmSNA61
             End If
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> Keys.Return And Asc(KeyCode) <> Keys.Escape Then
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)

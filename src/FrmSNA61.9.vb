@@ -12,7 +12,7 @@ Partial Public Class FrmSNA61
         ' With no rows there is no current cell, so every key below would have nothing to act on.
         If DG2.RowCount <= 0 Then Exit Sub
         If e.KeyCode = Keys.F2 Then
-            pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+            pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
             DG2(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value
             SomethingChanged()

@@ -264,10 +264,10 @@ Partial Public Class FrmSNA63
         If Col = 7 Or Col = 8 Then Exit Sub
         ' Key codes 13 and 27 open no editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' Code 113 opens the editor with the cell's current value and the caret at the end.
+            ' Code 0 (F2 from DG_KeyDown) opens the editor with the cell's current value and the caret at the end.
             ' Any other key opens it empty and replays that key, so the keystroke becomes the
             ' first character.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 1 Then
                     Read_Text(ACombo1, "Stock_G", "Mensure")
                     Activation_Item(1)

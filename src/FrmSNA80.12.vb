@@ -148,7 +148,7 @@ Partial Public Class FrmSNA80
         ElseIf e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 4 And DG1_Type = 1 Then
             Activation_FrmBL1("", "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1)
         ElseIf e.KeyCode = Keys.F2 Then
-            pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
             ' F3 repeats the value of the same column from the row above. The first row has
             ' nothing above it, so it is excluded.

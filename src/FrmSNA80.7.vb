@@ -4,11 +4,11 @@ Partial Public Class FrmSNA80
     Private Sub pEditGrid(ByVal Index As Integer, ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         ' On Error Resume Next
         If Index = 1 And DG1_Type = 0 Then
-            ' Enter (13) and Escape (27) never open an editor. Code 113 opens one holding the
+            ' Enter (13) and Escape (27) never open an editor. Code 0 (F2 from DG_KeyDown) opens one holding the
             ' cell's current value. Any other key opens an empty editor and replays the key into
             ' it.
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     ' In this file, mode 1 is followed by ACombo, mode 2 by the text box and mode
                     ' 3 by the date picker.
                     Activation_Item(1, 2)
@@ -28,7 +28,7 @@ Partial Public Class FrmSNA80
                 Exit Sub
             Else
                 If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                    If Asc(KeyCode) = 113 Then
+                    If Asc(KeyCode) = 0 Then
                         If Col = 0 Then
                             ' Each list is filled before the combo is shown and its text set, so
                             ' the text is matched against the new items.
@@ -150,7 +150,7 @@ Partial Public Class FrmSNA80
                 Exit Sub
             Else
                 If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                    If Asc(KeyCode) = 113 Then
+                    If Asc(KeyCode) = 0 Then
                         If Col = 1 Then
                             Read_Text(ACombo1, "Stock_G", "Mensure")
                             Activation_Item(1, 1)
@@ -193,7 +193,7 @@ Partial Public Class FrmSNA80
             End If
         ElseIf Index = 2 Then
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)

@@ -42,7 +42,7 @@ Partial Public Class FrmVELLANO11
             Activation_FrmBL1("", "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1)
 
         ElseIf e.KeyCode = Keys.F2 Then
-            pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
             ' F3 copies the value from the row above. RowIndex > 0 keeps row 0 out, since it has
             ' no row above.

@@ -12,9 +12,9 @@ Partial Public Class FrmVELLANO11
             If Col = 13 Or Col = 14 Or (Col >= 19 And Col < 24) Then Exit Sub
             ' Enter and Escape are not handled here and leave the grid as it is.
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = Keys.Escape Then
-                ' When the key code equals Keys.F2, the editor opens holding the cell's current
+                ' When the key code is 0 (F2 from DG_KeyDown), the editor opens holding the cell's current
                 ' value. Any other key opens it empty and replays that key.
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = DG1.Item(Col, Row).Value
                     ElseIf Col = 1 Then
@@ -70,7 +70,7 @@ Partial Public Class FrmVELLANO11
             End If
         ElseIf Index = 2 Then
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = Keys.Escape Then
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1) : ACombo2.Text = DG2.Item(Col, Row).Value
                     ElseIf Col = 7 Then

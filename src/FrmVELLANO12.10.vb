@@ -194,8 +194,8 @@ Partial Public Class FrmVELLANO12
         On Error Resume Next
         If DG2.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                ' Chr(Keys.F2) is Chr(113), and that character is what pEditGrid receives.
-                pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+                ' For F2, pEditGrid receives Chr(0).
+                pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the value from the same column one row up. Row 0 has no row above it,
                 ' so it is excluded.

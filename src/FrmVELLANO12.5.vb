@@ -310,9 +310,9 @@ Partial Public Class FrmVELLANO12
             ' In DG1, columns 13, 14 and 19 to 23 cannot be edited from the keyboard.
             If Col = 13 Or Col = 14 Or (Col >= 19 And Col < 24) Then Exit Sub
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' Key code 113 opens the editor with the cell's current value. Any other key opens
+                ' Code 0 (F2 from DG_KeyDown) opens the editor with the cell's current value. Any other key opens
                 ' it empty and replays that key into it through SendKeys.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Read_Stock(ACombo1)
                         Activation_Item(1, 1)
@@ -394,7 +394,7 @@ Partial Public Class FrmVELLANO12
             End If
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)

@@ -24,9 +24,8 @@ Partial Public Class FrmVELLANO13
                 Exit Sub
             End If
             If e.KeyCode = Keys.F2 Then
-                ' Chr(e.KeyCode) passes the key code as a character, so F2 (Keys value 113)
-                ' reaches pEditGrid as Chr(113).
-                pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                ' F2 reaches pEditGrid as Chr(0).
+                pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
                 Exit Sub
             End If
             ' The guard on RowIndex keeps the first row out, since it has no row above to copy

@@ -556,7 +556,7 @@ Partial Public Class FrmVELLANO20
             ElseIf e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 2 And POS_Rec.Check(11) Then : Activation_FrmBL1(1, DG1(2, DG1.CurrentRow.Index).Value, "", DG1(1, DG1.CurrentRow.Index).Value, 0, 1)
             ElseIf e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 3 And POS_Rec.Check(11) Then : Activation_FrmBL1(1, "", DG1(3, DG1.CurrentRow.Index).Value, DG1(1, DG1.CurrentRow.Index).Value, 0, 1)
             ElseIf e.KeyCode = Keys.F1 And DG1.CurrentCell.ColumnIndex = 4 And POS_Rec.Check(11) Then : Activation_FrmBL1(1, "", "", DG1(1, DG1.CurrentRow.Index).Value, 0, 1)
-            ElseIf e.KeyCode = Keys.F2 And POS_Rec.Check(11) Then : pEditGrid(Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            ElseIf e.KeyCode = Keys.F2 And POS_Rec.Check(11) Then : pEditGrid(Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 And POS_Rec.Check(11) Then
                 ' F3 copies the value from the cell above. Row 0 is excluded by the RowIndex test.
                 DG1(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value

@@ -26,9 +26,9 @@ Partial Public Class FrmVELLANO20
 
         ' Enter (13) and Escape (27) never open an editor.
         If (Asc(KeyCode) <> 13) And (Asc(KeyCode) <> 27) Then
-            ' Code 113 opens the editor holding the cell's current value. Any other key starts an
+            ' Code 0 (F2 from DG_KeyDown) opens the editor holding the cell's current value. Any other key starts an
             ' empty editor and replays that key into it.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_Stock(ACombo1)
                     Activation_Item(1)

@@ -13,9 +13,9 @@ Partial Public Class FrmVELLANO30
         If Index = 0 Then
             ' Enter (13) and Escape (27) never open an editor.
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                ' Code 113 carries the cell's current value into the editor; any other key opens
+                ' Code 0 (F2 from DG_KeyDown) carries the cell's current value into the editor; any other key opens
                 ' it empty and replays the key into it.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo0, "ACC_X", "Note")
                         Activation_Item(0, 1)
@@ -75,7 +75,7 @@ Partial Public Class FrmVELLANO30
             Dim TTDate As Object = Controls.Find("TDate" & Index, True).FirstOrDefault
             Dim TCombo As Object = Controls.Find("ACombo" & Index, True).FirstOrDefault
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         ' The list is filled before Activation_Item and before its Text is set.
                         ' Mode 1 is always paired with the combo, 2 with the text box and 3 with

@@ -24,8 +24,8 @@ Partial Public Class FrmVELLANO30
             ElseIf e.KeyCode = Keys.F1 And CDGV.CurrentCell.ColumnIndex = 4 Then
                 Activation_FrmBL1(Val(sender.Tag), "", "", CDGV.Item(1, CDGV.CurrentRow.Index).Value, 0, 1)
             ElseIf e.KeyCode = Keys.F2 Then
-                ' Chr(Keys.F2) is Chr(113), which is "q".
-                Call pEditGrid(Val(sender.Tag), Chr(e.KeyCode), CDGV.CurrentCell.ColumnIndex, CDGV.CurrentCell.RowIndex)
+                ' For F2, pEditGrid receives Chr(0).
+                Call pEditGrid(Val(sender.Tag), Chr(0), CDGV.CurrentCell.ColumnIndex, CDGV.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And CDGV.CurrentCell.RowIndex > 0 Then
                 CDGV.Item(CDGV.CurrentCell.ColumnIndex, CDGV.CurrentRow.Index).Value = CDGV.Item(CDGV.CurrentCell.ColumnIndex, CDGV.CurrentRow.Index - 1).Value
                 SomethingChanged()

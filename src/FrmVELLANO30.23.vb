@@ -263,7 +263,7 @@ Partial Public Class FrmVELLANO30
         If DG0.RowCount > 0 Then
 
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(0, Chr(e.KeyCode), DG0.CurrentCell.ColumnIndex, DG0.CurrentCell.RowIndex)
+                pEditGrid(0, Chr(0), DG0.CurrentCell.ColumnIndex, DG0.CurrentCell.RowIndex)
 
             ElseIf e.KeyCode = Keys.F3 And DG0.CurrentCell.RowIndex > 0 Then
 

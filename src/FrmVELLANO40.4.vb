@@ -18,9 +18,9 @@ Partial Public Class FrmVELLANO40
         On Error Resume Next
         ' Key codes 13 and 27 never open an editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' Code 113 opens the editor with the cell's current value. Any other key opens it
+            ' Code 0 (F2 from DG_KeyDown) opens the editor with the cell's current value. Any other key opens it
             ' empty and replays that key into it.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 0 Then
                 ' Each list-backed column fills ACombo1 before Activation_Item(1) and only then
                 ' sets the text, so the current value is matched against the new list.
                 If Col = 0 Then

@@ -308,7 +308,7 @@ Partial Public Class FrmVELLANO40
                 Exit Sub
             End If
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
 
             ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the cell directly above. It is skipped on the first row.

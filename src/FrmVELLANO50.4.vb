@@ -94,9 +94,9 @@ Partial Public Class FrmVELLANO50
         If Col >= 19 Then Exit Sub
         ' Enter (13) and Escape (27) never open an editor.
         If Asc(KeyCode) = 13 Or Asc(KeyCode) = 27 Then Exit Sub
-        ' Code 113 opens the editor preloaded with the cell's current value; any other key opens
+        ' Code 0 (F2 from DG_KeyDown) opens the editor preloaded with the cell's current value; any other key opens
         ' it empty and forwards the key.
-        If Asc(KeyCode) = 113 Then
+        If Asc(KeyCode) = 0 Then
             If Col = 0 Then
                 Read_Stock(ACombo1)
                 Activation_Item(1)

@@ -440,10 +440,10 @@ Partial Public Class FrmVELLANO61
             If Col = 7 Or Col = 8 Then
                 Return
             End If
-            ' Enter (13) and Escape (27) open nothing. Code 113 opens the editor holding the
+            ' Enter (13) and Escape (27) open nothing. Code 0 (F2 from DG_KeyDown) opens the editor holding the
             ' cell's current text. Any other key opens it empty and replays the key into it.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(1, 1)
@@ -491,7 +491,7 @@ Partial Public Class FrmVELLANO61
 
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)

@@ -8,7 +8,7 @@ Partial Public Class FrmVELLANO61
         With DG2
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    pEditGrid(2, Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    pEditGrid(2, Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     ' F3 copies the value from the same column in the row above. The RowIndex > 0
                     ' test keeps row 0 out.

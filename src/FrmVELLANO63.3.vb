@@ -244,10 +244,10 @@ Partial Public Class FrmVELLANO63
         ' editor.
         If Col = 7 Or Col = 8 Then Exit Sub
         If Asc(KeyCode) = 13 Or Asc(KeyCode) = 27 Then Exit Sub
-        ' Key code 113 opens the editor with the cell's current value and moves to its end. Any
+        ' Code 0 (F2 from DG_KeyDown) opens the editor with the cell's current value and moves to its end. Any
         ' other key opens an empty editor and sends the key on, so it becomes the first character
         ' typed.
-        If Asc(KeyCode) = 113 Then
+        If Asc(KeyCode) = 0 Then
             If Col = 1 Then
                 Read_Text(ACombo1, "Stock_G", "Mensure")
                 Activation_Item(1)

@@ -424,7 +424,7 @@ Partial Public Class FrmVELLANO63
         On Error Resume Next
         If DG1.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the value from the same column in the row above, so it is ignored on
                 ' the first row.

@@ -121,7 +121,7 @@ Partial Public Class FrmVELLANO80
                 Activation_FrmBL1("", "", DG1.Item(1, DG1.CurrentRow.Index).Value, 0, 1)
 
             ElseIf e.KeyCode = System.Windows.Forms.Keys.F2 Then
-                pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
             ElseIf e.KeyCode = System.Windows.Forms.Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
                 ' Copies the same column from the row above. Row 0 has nothing to copy.
                 DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value : SomethingChanged()

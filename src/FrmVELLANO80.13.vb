@@ -298,7 +298,7 @@ Partial Public Class FrmVELLANO80
         If DG2.RowCount > 0 Then
 
             If e.KeyCode = Keys.F2 Then
-                Call pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+                Call pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
 
             ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
 

@@ -7,9 +7,9 @@ Partial Public Class FrmVELLANO80
         On Error Resume Next
         If Index = 1 And DG1_Type = 0 Then
             If Not (Asc(KeyCode) = 13) And Not (Asc(KeyCode) = 27) Then '13=Enter,27=Esc
-                ' Code 113 opens the editor filled with the cell's current value. Any other
+                ' Code 0 (F2 from DG_KeyDown) opens the editor filled with the cell's current value. Any other
                 ' key opens it empty and replays that key into it.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     Activation_Item(1, 2)
                     Text1.Text = DG1(Col, Row).Value
                     SendKeys.Send("{End}")
@@ -27,7 +27,7 @@ Partial Public Class FrmVELLANO80
             ' These columns never open an editor in this grid layout.
             If Col = 13 Or Col = 14 Or (Col >= 19 And Col < 24) Then Return
             If Not (Asc(KeyCode) = 13) And Not (Asc(KeyCode) = 27) Then '13=Enter,27=Esc
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Read_Stock(ACombo1)
                         Activation_Item(1, 1)
@@ -157,7 +157,7 @@ Partial Public Class FrmVELLANO80
             ' Columns 7 and 8 never open an editor in this layout.
             If Col = 7 Or Col = 8 Then Return
             If Not (Asc(KeyCode) = 13) And Not (Asc(KeyCode) = 27) Then '13=Enter,27=Esc
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         Read_Text(ACombo1, "Stock_G", "Mensure")
                         Activation_Item(1, 1)
@@ -201,7 +201,7 @@ Partial Public Class FrmVELLANO80
             End If
         ElseIf Index = 2 Then
             If Not (Asc(KeyCode) = 13) And Not (Asc(KeyCode) = 27) Then '13=Enter,27=Esc
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 6 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)

@@ -51,6 +51,36 @@ Public Class VoucherJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuQ1 → New → the journal card: a lowercase q typed on a note cell that holds a note starts a new note, as any
+    ' other letter does (q is 113, the code of F2, which opens the old note to be edited).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub JournalGridTakesTypedQAsALetter(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim shown As String = Nothing
+        DialogActions("FrmQA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "1") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    g(6, 0).Value = "old note"
+                                                    g.CurrentCell = g(6, 0)
+                                                    g.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New KeyPressEventArgs("q"c)})
+                                                    shown = Ctl(f, "ACombo1").Text
+                                                    Key(Ctl(f, "ACombo1"), Keys.Escape)
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuQ1)
+        CloseScreens()
+        Assert.True(shown IsNot Nothing, "the journal card did not open; " & Report())
+        Assert.DoesNotContain("old note", shown)
+        Assert.Empty(Errors)
+    End Sub
+
     ' A posted journal voucher through MenuQ1: amount from dr to cr.
     Private Sub PostJournal(dr As String, cr As String, amount As String)
         DialogActions("FrmQA" & Lang() & "1") = Sub(f)

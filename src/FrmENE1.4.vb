@@ -191,7 +191,7 @@ Partial Public Class FrmENE1
         Return Value.Replace("'", "''")
     End Function
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         ' When Check_Sync reports True, nothing is saved and Ok is False, so callers that wait on
         ' Ok do not go on.
         If Check_Sync(True) Then
@@ -305,6 +305,10 @@ Partial Public Class FrmENE1
             End If
         End If
         Call Close_Net()
+        Exit Sub
+SaveFailed:
+        Ok = False : Call Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     Private Sub CmdNew_Click(sender As System.Object, e As System.EventArgs) Handles CmdNew.Click
         Ok = True

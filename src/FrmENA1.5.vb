@@ -143,6 +143,7 @@ Partial Public Class FrmENA1
                         ' the name lookup.
                         RMoney.Text = FrmALA01.DG.Item(1, FrmALA01.DG.CurrentRow.Index).Value
                 End Select
+                FrmALA01.Dispose()
             End If
         End If
     End Sub

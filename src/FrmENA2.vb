@@ -57,7 +57,7 @@ Public Class FrmENA2
     End Sub
     Private Sub Me_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
         ' When OldDG is shown, DG is placed 10 pixels below it and shrinks by its height.
-        If OldDG.Visible Then DG.Height = Me.Height - ToolStrip1.Height - GroupBox1.Height - SubTotal.Height - OldDG.Height - 66 : DG.Top = OldDG.Top + OldDG.Height + 10 Else DG.Height = Me.Height - ToolStrip1.Height - GroupBox1.Height - SubTotal.Height - 56
+        If Check(2) Then DG.Height = Me.Height - ToolStrip1.Height - GroupBox1.Height - SubTotal.Height - OldDG.Height - 66 : DG.Top = OldDG.Top + OldDG.Height + 10 Else DG.Height = Me.Height - ToolStrip1.Height - GroupBox1.Height - SubTotal.Height - 56
         ' The three totals share the status strip equally. For example, a width of 900 gives 300
         ' each.
         Maden.Width = SubTotal.Width / 3 : Daen.Width = SubTotal.Width / 3 : Rased.Width = SubTotal.Width / 3
@@ -81,7 +81,7 @@ Public Class FrmENA2
         On Error Resume Next
         Me.Cursor = Cursors.WaitCursor
         TempCon.Open()
-        If OldDG.Visible Then
+        If Check(2) Then
             OldDG.DataBindings.Clear() : OldDG.DataMember = "" : OldDG.ClearSelection() : OldDG.DataSource = Nothing
             ' The select list must end with [NumInv], [Code], [NumCode] in this order, because
             ' Open_Form and the hidden widths in Get_Fields both depend on it. TSFilter is

@@ -353,7 +353,7 @@ Partial Public Class FrmENA4
         If Col = 2 Then Exit Sub
         ' Enter (13) and Escape (27) open no editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            If Asc(KeyCode) = 113 Then ' F2
+            If Asc(KeyCode) = 0 Then ' F2
                 If Col = 9 Then
                     Read_Text(ACombo1, "ACC_X", "Note")
                     Activation_Item(1)

@@ -89,9 +89,9 @@ Partial Public Class FrmENA4
             Else
 
                 If e.KeyCode = Keys.F2 Then
-                    ' F2 opens the editor the same way a typed key does, passing the key code as a
-                    ' character.
-                    Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                    ' F2 opens the editor the same way a typed key does, passing Chr(0), which no
+                    ' typed key gives.
+                    Call pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
 
                 ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                     ' F3 copies the same column from the row above, which is why it needs RowIndex

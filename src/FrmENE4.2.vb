@@ -352,9 +352,9 @@ Partial Public Class FrmENE4
 
         ' Codes 13 and 27 do not open an editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' Code 113 opens the editor with the cell's current value and the cursor at the end.
-            ' Any other key opens it blank and replays that key into it.
-            If Asc(KeyCode) = 113 Then
+            ' Code 0 (F2, from DG_KeyDown) opens the editor with the cell's current value and the
+            ' cursor at the end. Any other key opens it blank and replays that key into it.
+            If Asc(KeyCode) = 0 Then
 
                 If Col = 9 Then
                     Read_Text(ACombo1, "ACC_X", "Note")

@@ -141,6 +141,13 @@ Public Class FrmENE6
         Else
             SMos = SMos & " And ACC_B.SP = 'False'"
         End If
+        ' The employee lookup is run again with this card's SMos; the stored Code2 and Customer
+        ' are put back after it.
+        CCode_TextChanged(CCode, EventArgs.Empty)
+        If DS.Tables("Emp_B").Rows.Count > 0 Then
+            Code2.Text = DS.Tables("Emp_B").Rows(0).Item("Code2").ToString
+            Customer.Text = DS.Tables("Emp_C").Rows(0).Item("Customer").ToString
+        End If
         ' Check_For_Edit is called with True when a card is shown, and with False before leaving
         ' it (new card, navigation, close). NewEdit takes the result.
         NewEdit = Check_For_Edit("Emp_B", NumRec, NewEdit, True, SDate.Value, Tag, 16, Send.Checked, NoInv.Text, True)

@@ -258,6 +258,7 @@ NextFind:
                 Call SumNumbers()
                 Cursor = Cursors.Default
             End If
+            .Dispose()
         End With
     End Sub
 
@@ -269,7 +270,7 @@ NextFind:
     Private Sub CmdFields_Click(sender As Object, e As EventArgs) Handles CmdFields.Click
         T_NumRec = 44 : FrmFixedA.ShowDialog(Me)
         If PassGo Then
-            Call Get_Fields() : Call DG_Size() : DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
+            Call Get_Fields() : Call DG_Size() : If DG.RowCount > 0 Then DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
         End If
     End Sub
 

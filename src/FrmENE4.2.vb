@@ -342,6 +342,7 @@ Partial Public Class FrmENE4
                 Next
                 SomethingChanged()
             End If
+            Frm.Dispose()
         End If
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
@@ -476,9 +477,8 @@ Partial Public Class FrmENE4
             Label2.Text = TEmployees04(6) & " : "
             SMos = " And (ACC_B.Mos = 0 Or ACC_B.Mos = 3)"
             Me.Month_Week.Text = SMonth
-            ' The first of the month is built as text, so CDate parses it with the current
-            ' culture's date order.
-            CardG_Date1 = CDate("01/" & SMonth & "/" & SYear.Text)
+            ' The first of the month is built from the year and month numbers.
+            CardG_Date1 = DateSerial(Val(SYear.Text), SMonth, 1)
 
             ' For example, a 30-day month with 8 weekend days gives 22 working days.
             Me.DaysWork.Text = Days_In_Month(CardG_Date1) - Sum_WeekEnd(CardG_Date1)

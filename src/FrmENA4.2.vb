@@ -478,8 +478,8 @@ Partial Public Class FrmENA4
             Label2.Text = TEmployees04(6) & " : "
             SMos = " And (ACC_B.Mos = 0 Or ACC_B.Mos = 3)"
             Month_Week.Text = SMonth
-            ' The first of the sheet's month, as day/month/year.
-            CardG_Date1 = "01/" & SMonth & "/" & SYear.Text
+            ' The first of the sheet's month.
+            CardG_Date1 = DateSerial(Val(SYear.Text), SMonth, 1)
             ' Working days are the month's days less its weekend days, so a 30-day month with 8
             ' weekend days gives 22.
             DaysWork.Text = Days_In_Month(CardG_Date1) - Sum_WeekEnd(CardG_Date1)

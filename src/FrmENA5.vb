@@ -460,9 +460,9 @@ Public Class FrmENA5
 
                     Month_Week.Text = SMonth
 
-                    ' The date is built day first as 01/month/year. Working days are the month's
-                    ' days less its weekend days; for example, 30 less 8 gives 22.
-                    CardG_Date1 = "01/" & SMonth & "/" & SYear.Text
+                    ' The date is the first of the month. Working days are the month's days less
+                    ' its weekend days; for example, 30 less 8 gives 22.
+                    CardG_Date1 = DateSerial(Val(SYear.Text), SMonth, 1)
 
                     DaysWork.Text = Days_In_Month(CardG_Date1) - Sum_WeekEnd(CardG_Date1)
                 End If

@@ -324,9 +324,9 @@ Public Class FrmENE5
             Label2.Text = TEmployees05(6) & " : "
             SMos = " And (ACC_B.Mos = 0 Or ACC_B.Mos = 3)"
             Month_Week.Text = SMonth
-            ' The date string is built day first, and working days are the month's days minus its
+            ' The date is the first of the month, and working days are the month's days minus its
             ' weekend days.
-            CardG_Date1 = "01/" & SMonth & "/" & SYear.Text
+            CardG_Date1 = DateSerial(Val(SYear.Text), SMonth, 1)
             DaysWork.Text = Days_In_Month(CardG_Date1) - Sum_WeekEnd(CardG_Date1)
         End If
         ' With DatabaseType 1 the boolean is written bare. Otherwise it is compared as the text

@@ -129,10 +129,8 @@ Public Class FrmENA6
             Label2.Text = TEmployees06(6) & " : "
             SMos = " And (ACC_B.Mos = 0 Or ACC_B.Mos = 3)"
             Month_Week.Text = SMonth
-            ' Only the monthly layout sets CardG_Date1. The string is built day first, so it
-            ' parses as the first of the month only under a day-first culture. For example, SMonth
-            ' 3 gives "01/3/" followed by the year.
-            CardG_Date1 = CDate("01/" & SMonth & "/" & SYear.Text)
+            ' Only the monthly layout sets CardG_Date1, to the first of the month.
+            CardG_Date1 = DateSerial(Val(SYear.Text), SMonth, 1)
         End If
         ' DatabaseType 1 compares SP with a Boolean literal. Other databases compare it with the
         ' quoted text 'False'.

@@ -132,7 +132,7 @@ Public Class FrmENE6
             Label2.Text = TEmployees06(6) & " : "
             SMos = " And (ACC_B.Mos = 0 Or ACC_B.Mos = 3)"
             Month_Week.Text = SMonth
-            CardG_Date1 = CDate("01/" & SMonth & "/" & SYear.Text)
+            CardG_Date1 = DateSerial(Val(SYear.Text), SMonth, 1)
         End If
         ' DatabaseType 1 takes a boolean literal; the other database compares against the text
         ' 'False'.

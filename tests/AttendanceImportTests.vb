@@ -106,6 +106,87 @@ Public Class AttendanceImportTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuE7 → the shift list (FrmEAA7/FrmEAE7) → New → the shift card (FrmENA7/FrmENE7): a shift saved, then renamed
+    ' and saved again → an employee whose Monday (Text03) was that shift has the new name there, his Saturday (Text01)
+    ' as it was.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub RenamedShiftFollowsItsDay(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim e1 = "974" & language & "1", s1 = "H42 Early " & language, s2 = "H42 Late " & language
+        NewEmployee(e1, "H42 Employee " & e1)
+        Rows(CompanyPath, "UPDATE [Employee] SET [Text01] = '', [Text03] = @p1 WHERE [Code] = @p0", e1, s1)
+        NewShift(s1, s2)
+        Dim got = Rows(CompanyPath, "SELECT [Text01], [Text03] FROM [Employee] WHERE [Code] = @p0", e1)
+        Assert.Equal("|" & s2, got.Rows(0)("Text01") & "|" & got.Rows(0)("Text03"))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuE3 → the attendance list → New → the attendance card (FrmENA3/FrmENE3): a day three days back, the employee
+    ' (whose every weekday has one shift) given another shift, saved; then the list → Edit on that row → the card shows
+    ' the shift saved, not the weekday's.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SavedShiftIsShownAgain(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim e1 = "975" & language & "1", s1 = "H42 Day " & language, s2 = "H42 Night " & language
+        Dim day = Now.Date.AddDays(-3), shown As String = Nothing
+        NewShift(s1) : NewShift(s2)
+        NewEmployee(e1, "H42 Employee " & e1)
+        Rows(CompanyPath, "UPDATE [Employee] SET [Text01] = @p1, [Text02] = @p1, [Text03] = @p1, [Text04] = @p1, [Text05] = @p1, [Text06] = @p1, [Text07] = @p1 WHERE [Code] = @p0", e1, s1)
+        DialogActions("FrmEA" & Lang() & "3") = Sub(f)
+                                                    DialogActions("FrmEN" & Lang() & "3") = Sub(c)
+                                                                                                Ctl(c, "SDate").Value = day
+                                                                                                Ctl(c, "CCode").Text = e1
+                                                                                                Ctl(c, "Shift").Text = s2
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                Ctl(c, "CmdExit").PerformClick()
+                                                                                                If c.Visible Then c.Close()
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    DialogActions("FrmEN" & Lang() & "3") = Sub(c)
+                                                                                                shown = Ctl(c, "Shift").Text
+                                                                                                c.Close()
+                                                                                            End Sub
+                                                    Ctl(f, "FDate").Value = day : Ctl(f, "TDate").Value = day
+                                                    Ctl(f, "CCode").Text = e1
+                                                    Key(f, Keys.F5)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    If g.RowCount > 0 Then g.CurrentCell = g(1, 0) : Ctl(f, "P04").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuE3)
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [Shift] FROM [Emp_A] WHERE [CCode] = @p0", e1)
+        Assert.True(saved.Rows.Count = 1, "no attendance saved; " & Report())
+        Assert.Equal(s2 & "|" & s2, saved.Rows(0)(0) & "|" & shown)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuE7 → the shift list → New → the shift card: a shift saved under each name in turn (a later name renames it).
+    Private Sub NewShift(ParamArray names() As String)
+        Rows(CompanyPath, "DELETE FROM [Emp_S] WHERE [Shift] IN (@p0, @p1)", names(0), names(names.Length - 1))
+        DialogActions("FrmEA" & Lang() & "7") = Sub(f)
+                                                    Ctl(f, "P04").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "7") = Sub(f)
+                                                    For Each n In names
+                                                        Ctl(f, "Shift").Text = n
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                    Next
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE7)
+        Assert.True(WaitFor(Function() Rows(CompanyPath, "SELECT [Shift] FROM [Emp_S] WHERE [Shift] = @p0", names(names.Length - 1)).Rows.Count > 0), "shift " & names(names.Length - 1) & " not saved; " & Report())
+        CloseScreens()
+    End Sub
+
     ' MenuC1 (FrmCNA1/FrmCNE1): the daily file's kind and the import columns (code, date, in, out: position and,
     ' for a text file, length), saved.
     Private Sub Layout(kind As String, cols() As Integer)

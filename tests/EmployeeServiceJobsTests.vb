@@ -252,6 +252,60 @@ Public Class EmployeeServiceJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuE1 an employee whose own advances account (RMoney) is one account; MenuE6 (FrmEA?6 → New → FrmEN?6) an
+    ' advance to him posted to another, saved; the list → Edit (P04) on it → the card shows the account saved.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub AdvanceKeepsItsAccountWhenOpened(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "98" & (language + 7), own = grp & "1", other = grp & "2", cash = grp & "3", emp = "H42A" & language
+        NewAccount(grp, "H42 Staff " & grp)
+        NewAccount(own, "H42 Own advances " & grp, grp)
+        NewAccount(other, "H42 Other advances " & grp, grp)
+        NewAccount(cash, "H42 Cash " & grp, grp)
+        NewCard(Main.MenuE1, "FrmEA" & Lang() & "1", "FrmEN" & Lang() & "1", Sub(f)
+                                                                              Ctl(f, "SCode").Text = emp : Ctl(f, "SName").Text = "H42 Worker " & language
+                                                                              Ctl(f, "SMoney").SelectedIndex = 0 : Ctl(f, "Option1").Checked = True
+                                                                              Ctl(f, "RMoney").Text = own
+                                                                          End Sub)
+        DialogActions("FrmEA" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "CCode").Text = emp
+                                                    Ctl(f, "Code2").Text = other : Ctl(f, "Code3").Text = cash
+                                                    Ctl(f, "SPaid").Text = "50"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE6)
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [UUID] FROM [Emp_B] WHERE [Code2] = @p0", other)
+        Assert.True(saved.Rows.Count = 1, "no advance saved; " & Report())
+        Dim shown As String = Nothing
+        DialogActions("FrmEA" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    DialogActions("FrmEN" & Lang() & "6") = Sub(c)
+                                                                                                shown = Ctl(c, "Code2").Text
+                                                                                                c.Close()
+                                                                                            End Sub
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    For Each r As DataGridViewRow In g.Rows.Cast(Of DataGridViewRow).ToList()
+                                                        If CStr(r.Cells(0).Value) = saved.Rows(0)(0).ToString() Then g.CurrentCell = r.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible) : Ctl(f, "P04").PerformClick() : Exit For
+                                                    Next
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuE6)
+        CloseScreens()
+        Assert.Equal(other, shown)
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuE7 (FrmEA?7 → New → FrmEN?7) a shift of 08:00 to 16:00 with overtime at 1.5 → listed with its 480 minutes;
     ' MenuE1 an employee on that shift every day; MenuE3 (FrmEA?3 → FrmEN?3) a day of 540 minutes for him → the
     ' attendance row names the shift and counts the hour over it as 30 more minutes of overtime (60 at 1.5, less 60).

@@ -254,9 +254,9 @@ Public Class FrmCollE
             Send = DS.Tables("Stock_F").Rows(i).Item("Send").ToString()
             SalesMan = DS.Tables("Stock_F").Rows(i).Item("SalesMan").ToString()
 
-            ' PayTime is kept only when LastDate falls on FPay's date. Otherwise it is reset to 1
-            ' and FPay is stored on the invoice.
-            If Format(CDate(DS.Tables("Stock_F").Rows(i).Item("LastDate").ToString), MdlConnection.R_Date) = Format(FPay.Value, MdlConnection.R_Date) Then
+            ' PayTime is kept only when the invoice's stored FPay falls on FPay's date. Otherwise it
+            ' is reset to 1 and FPay is stored on the invoice.
+            If Format(CDate(DS.Tables("Stock_F").Rows(i).Item("FPay").ToString), MdlConnection.R_Date) = Format(FPay.Value, MdlConnection.R_Date) Then
                 F_PayTime = Val(DS.Tables("Stock_F").Rows(i).Item("PayTime").ToString())
             Else
                 F_PayTime = 1

@@ -3,7 +3,7 @@ Imports Microsoft.Office.Interop
 Public Class FrmExcelE
     Dim xlWorkBook As Excel.Workbook
     Dim xlWorkSheet As Excel.Worksheet
-    Dim xlApp As New Excel.Application
+    Dim xlApp As Excel.Application
     Private Sub C_Labels()
         SetDoubleBuffered(DG)
         Text = TAdditional08(0)
@@ -31,19 +31,24 @@ Public Class FrmExcelE
             SName.Items.Clear()
             SFile.Text = FrmMain.OpenFileDialog1.FileName
 
-            xlApp = New Excel.Application
-            'Open selected file to list its sheet names
-            xlWorkBook = xlApp.Workbooks.Open(SFile.Text)
+            Try
+                xlApp = New Excel.Application
+                'Open selected file to list its sheet names
+                xlWorkBook = xlApp.Workbooks.Open(SFile.Text)
 
-            For Each xlWorkSheet In xlWorkBook.Worksheets
-                SName.Items.Add(xlWorkSheet.Name)
-            Next
-            ' SName is sorted, so Items(0) is the alphabetically first sheet, not the workbook's
-            ' first. Setting Text also fires SName.TextChanged, which enables CmdOk.
-            SName.Text = SName.Items(0)
-            ' Excel is closed once the sheet names are listed, so later reading has only the path
-            ' and the sheet name to go on.
-            CleanUP()
+                For Each xlWorkSheet In xlWorkBook.Worksheets
+                    SName.Items.Add(xlWorkSheet.Name)
+                Next
+                ' SName is sorted, so Items(0) is the alphabetically first sheet, not the workbook's
+                ' first. Setting Text also fires SName.TextChanged, which enables CmdOk.
+                SName.Text = SName.Items(0)
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, STitle)
+            Finally
+                ' Excel is closed once the sheet names are listed, so later reading has only the path
+                ' and the sheet name to go on.
+                CleanUP()
+            End Try
         End If
     End Sub
     Private Sub SFile_TextChanged(sender As Object, e As EventArgs) Handles SFile.TextChanged,

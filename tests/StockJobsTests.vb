@@ -121,6 +121,36 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB1 → the item list → P13 → the bulk change (FrmChangeA/FrmChangeE): text typed for the first field (a
+    ' name), then the price class picked instead, a field whose value comes from a list → the change shown (and the
+    ' one OK writes) sets the price class picked in the list, not the empty text of the box the pick clears.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub BulkChangeToAListedFieldTakesTheListedValue(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim preview As String = Nothing, expected As String = Nothing
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    DialogActions("FrmChange" & Lang()) = Sub(c)
+                                                                                              Dim fields As ListBox = Ctl(c, "Field_List")
+                                                                                              Ctl(c, "List1").SelectedIndex = fields.Items.IndexOf("[NameA]")
+                                                                                              Ctl(c, "Text1").Text = "H8 typed"
+                                                                                              Ctl(c, "List1").SelectedIndex = fields.Items.IndexOf("[RMoney]")
+                                                                                              preview = Ctl(c, "Label5").Text
+                                                                                              expected = Ctl(c, "List1").Text & " = '" & Ctl(c, "List2").Text & "'"
+                                                                                              Ctl(c, "Cancel_Button").PerformClick()
+                                                                                          End Sub
+                                                    Ctl(f, "P13").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        CloseScreens()
+        Assert.True(expected IsNot Nothing, "no bulk change screen; " & Report())
+        Assert.Equal(expected, preview)
+        Assert.Empty(Errors)
+    End Sub
+
     ' Once a run: the item 98S of the group (through the item card), a purchase type and a sale type (MenuZ501),
     ' the cost centre 98C (MenuA04's card), then through their cards (MenuI12 → FrmSA?12 → New → FrmSN?12,
     ' MenuI11 → FrmSA?11 → New → FrmSN?11), a purchase of 10 at 3 from the account 981 and a sale of 4 at 5 to it

@@ -268,6 +268,28 @@ Public Class ListLayoutTests
         Assert.Empty(Errors)
     End Sub
 
+    ' FrmKey: Shift clicked to arm it, then clicked again to disarm it → the keys show their unshifted labels again
+    ' (the first key of row one is back to its own label), as the characters they type are unshifted.
+    <Fact>
+    Public Sub PosKeyboardShiftClickedTwiceShowsTheUnshiftedKeys()
+        SignedIn()
+        ACCOUNT.MdlConnection.Read_TKeyboard()
+        Dim before As String = Nothing, armed As String = Nothing, after As String = Nothing
+        OpenScreen("FrmKey", Sub(f)
+                                 Dim keys = f.Controls.OfType(Of Button)().ToList()
+                                 Dim first = keys.First(Function(b) CStr(b.Tag) = "T0")
+                                 Dim shift = keys.First(Function(b) CStr(b.Tag) = "+")
+                                 before = first.Text
+                                 shift.PerformClick()
+                                 armed = first.Text
+                                 shift.PerformClick()
+                                 after = first.Text
+                             End Sub)
+        Assert.NotEqual(before, armed)
+        Assert.Equal(before, after)
+        Assert.Empty(Errors)
+    End Sub
+
     ' Every list layout gives the Arabic screen and its English twin (Table_Number + 100) the same fields at the
     ' same places, except a field's own English form (NoInvE for NoInv...).
     <Fact>

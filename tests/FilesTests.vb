@@ -84,4 +84,25 @@ Public Class FilesTests
         Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [Users]").Rows.Count)
         Assert.Empty(Errors)
     End Sub
+
+    ' MenuF4 when the compaction of the company file fails (here the side file's name, Compact_db1.mdb, is taken by a
+    ' folder): the error is shown, and the company file and POS.dat are open again afterwards, not left closed.
+    <Fact>
+    Public Sub MaintainReopensTheFileWhenCompactionFails()
+        SignedIn()
+        Dim side = DataFile("Compact_db1.mdb")
+        IO.Directory.CreateDirectory(side)
+        Try
+            Messages.Clear()
+            Click(Main.MenuF4)
+        Finally
+            IO.Directory.Delete(side)
+        End Try
+        Assert.Contains(Messages, Function(m) m <> ACCOUNT.MdlConnection.LMessage(2))
+        Assert.True(IO.File.Exists(CompanyPath))
+        Assert.Equal(ConnectionState.Open, ACCOUNT.MdlConnection.POSCon.State)
+        Assert.Equal(ConnectionState.Open, ACCOUNT.MdlConnection.AccessConnection.State)
+        Assert.Equal(1, Rows(CompanyPath, "SELECT * FROM [Users]").Rows.Count)
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -270,9 +270,10 @@ UpdateFailed:
     End Sub
 
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-        ' With Resume Next a failing step is skipped and the export carries on. The success
-        ' message below therefore shows whether or not every table was written.
-        On Error Resume Next
+        ' A failing step stops the run. The types are still swapped back and the working
+        ' database reconnected.
+        Dim ErrText As String = ""
+        On Error GoTo ExportFailed
         Dim I, Y, YY, YYY, YYYY, YYYYY As Integer
         If MsgBox(LMessage(36), MsgBoxStyle.YesNo + MsgBoxStyle.Question, STitle) = MsgBoxResult.Yes Then
             Cursor = Cursors.WaitCursor
@@ -429,6 +430,32 @@ UpdateFailed:
             ' Closing raises FormClosing, which restores S_Date.
             CmdServer.Enabled = True : Me.Close()
         End If
+        Exit Sub
+ExportFailed:
+        ErrText = Err.Description
+        Resume ExportRestore
+ExportRestore:
+        On Error Resume Next
+        ' Cancel is disabled only once the types have been swapped.
+        If Not CmdCancel.Enabled Then
+            Mos = tDatabaseType : tDatabaseType = DatabaseType : DatabaseType = Mos
+            GSQLConnection.Close() : AccessConnection.Close() : MySQLConnection.Close()
+            tGSQLConnection.Close() : tAccessConnection.Close() : tMySQLConnection.Close()
+            If DatabaseType = 0 Then
+                GSQLConnection.ConnectionString = SrvrConnectionString & "Initial Catalog=" & DataName & ";"
+                GSQLConnection.Open()
+            ElseIf DatabaseType = 1 Then
+                AccessConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=MyPassowrd;Data Source=" & DataName & ";")
+                AccessConnection.Open()
+            ElseIf DatabaseType = 2 Then
+                MySQLConnection.ConnectionString = SrvrConnectionString & "Database=" & DataName & ";"
+                MySQLConnection.Open()
+            End If
+        End If
+        DS.Clear() : tDS.Clear()
+        Cursor = Cursors.Default
+        MessageBox.Show(ErrText, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        CmdOk.Enabled = True : CmdCancel.Enabled = True : CmdServer.Enabled = True
     End Sub
 
     Private Sub CmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancel.Click

@@ -113,8 +113,9 @@ Public Class FrmExpA1
     ''' </summary>
     Private Sub Add_To_Data(ByVal NumRec As Integer, ByVal S As String, ByVal Y As Integer)
         ' If reading or converting any column fails, for example CDate on an empty LastDate, the
-        ' whole statement is skipped. The target record then keeps its previous or empty values.
-        On Error Resume Next
+        ' whole statement is skipped and reported. The target record then keeps its previous or
+        ' empty values.
+        On Error GoTo UpdateFailed
         If NumRec = 0 Then Exit Sub
         Select Case S
             Case "ACC_A"
@@ -227,6 +228,9 @@ Public Class FrmExpA1
                             "', [UserName] = '" & SqlText(tDS.Tables("Stock_V").Rows(Y).Item("UserName")) & "', [LastDate] = '" & _
                             Format(CDate(tDS.Tables("Stock_V").Rows(Y).Item("LastDate").ToString), S_Date) & "'", " Where [Number] = " & NumRec)
         End Select
+        Exit Sub
+UpdateFailed:
+        MessageBox.Show(S & " " & NumRec & ": " & Err.Description, STitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Sub
     ''' <summary>
     ''' Copies the checked tables from the working database to the chosen target after confirmation,

@@ -42,8 +42,8 @@ Public Class FrmExpA1
                     tSrvrConnectionString = "Data Source=" + DR.Item("ServerIPAddress") + ";Network Library=" & _
                                             "DBMSSOCN;User Id=" & DR.Item("UserName") & ";Password=" & DR.Item("UserPassword") & ";"
                 Else
-                    tSrvrConnectionString = "Data Source=" + DR.Item("ServerIPAddress") + "\SQLExpress;Integrated " & _
-                                            "Security=SSPI;User Id=" & DR.Item("UserName") & ";Password=" & DR.Item("UserPassword") & ";"
+                    tSrvrConnectionString = "Data Source=" + DR.Item("ServerIPAddress") + "\SQLExpress;User Id=" & _
+                                            DR.Item("UserName") & ";Password=" & DR.Item("UserPassword") & ";"
                 End If
                 ' The catalog is appended here, so tSrvrConnectionString itself stays without a
                 ' database name and can be reused against another catalog.

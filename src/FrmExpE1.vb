@@ -55,7 +55,7 @@ Public Class FrmExpE1
                     ' password.
                     tSrvrConnectionString = "Data Source=" + DR("ServerIPAddress") + ";Network Library=" & "DBMSSOCN;User Id=" & DR("UserName") & ";Password=" & DR("UserPassword") & ";"
                 Else
-                    tSrvrConnectionString = "Data Source=" + DR("ServerIPAddress") + "\SQLExpress;Integrated " & "Security=SSPI;User Id=" & DR("UserName") & ";Password=" & DR("UserPassword") & ";"
+                    tSrvrConnectionString = "Data Source=" + DR("ServerIPAddress") + "\SQLExpress;User Id=" & DR("UserName") & ";Password=" & DR("UserPassword") & ";"
                 End If
                 ' The server part ends in a semicolon, so a catalog can be appended.
                 ' tSrvrConnectionString keeps only the server part because CmdOk_Click appends the

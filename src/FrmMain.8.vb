@@ -13,11 +13,15 @@ Partial Public Class FrmMain
         ' after the dialog closes.
         CloseAllDatabases(True, True, False, True)
         Majeda()
+        ' Timer1 waits while the file is chosen and its password asked, so that it builds no
+        ' reminders and starts no sync for a file that is not signed in yet.
+        Timer1.Enabled = False
         If xLang = 0 Then
             FrmOpenA.ShowDialog(Me)
         Else
             FrmOpenE.ShowDialog(Me)
         End If
+        Timer1.Enabled = True
         If DataName <> "" Then Open_AC()
     End Sub
 

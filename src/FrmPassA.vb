@@ -120,9 +120,9 @@ Public Class FrmPassA
             End If
         Next Add
         For I As Integer = 1 To 100
-            If (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_CheckL(I) = True Then
+            If (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_EmpChk(I) = True Then
                 SSP(NN) = "" : NN += 1
-            ElseIf (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_CheckL(I) = False Then
+            ElseIf (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_EmpChk(I) = False Then
                 If DatabaseType = 1 Then
                     SSP(NN) = " And [SP] = False"
                 Else

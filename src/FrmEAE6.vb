@@ -234,10 +234,12 @@ Public Class FrmEAE6
                     ' before any row is deleted.
                     T_UUID = DG.Item(0, Row.Index).Value
                     Last_UUID_History = DG.Item(0, Row.Index).Value
+                    Err.Clear()
                     Read_To_DataSet("SELECT * FROM Emp_B INNER JOIN Emp_C ON Emp_B.UUID = Emp_C.C_UUID Where UUID = '" & T_UUID & "'", "Emp_B", DS)
                     tTPay = DS.Tables("Emp_B").Rows(0)("Name1").ToString
                     Read_To_DataSet("SELECT * FROM ACC_D Where UUID = '" & T_UUID & "'", "ACC_D", DS)
                     tNoInv = DS.Tables("ACC_D").Rows(0)("NoInvE").ToString
+                    If Err.Number <> 0 Then DS.Clear() : Continue For
                     History_Check(165, tTPay, tNoInv, DS.Tables("Emp_B").Rows(0)("Customer").ToString & " - " & DS.Tables("ACC_D").Rows(0)("Maden").ToString & " " & DS.Tables("ACC_D").Rows(0)("Money").ToString)
                     ' Balances are reversed while the ACC_D row still exists.
                     RemoveVouchersAccountsBalance(T_UUID, 0, "")

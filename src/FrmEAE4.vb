@@ -316,12 +316,14 @@ Public Class FrmEAE4
                 ' in NumRec2, and last the entry row with its Emp_C and Stock_I children. Name1,
                 ' Name3, NumRec2 and Name2 are all read from this row, so it has to be loaded
                 ' before anything is removed.
+                Err.Clear()
                 Read_To_DataSet("SELECT * FROM Emp_B Where UUID = '" & T_UUID & "'", "Emp_B", DS)
                 tTPay = DS.Tables("Emp_B").Rows(0).Item("Name1").ToString
 
                 '********************************************************************
                 Read_To_DataSet("SELECT * FROM ACC_D Where UUID = '" & T_UUID & "'", "ACC_D", DS)
                 tNoInv = DS.Tables("ACC_D").Rows(0).Item("NoInvE").ToString
+                If Err.Number <> 0 Then DS.Clear() : Continue For
                 History_Check(157, tTPay, tNoInv, DS.Tables("ACC_D").Rows(0).Item("Maden").ToString & " " & DS.Tables("ACC_D").Rows(0).Item("Money").ToString)
                 ' This runs before the ACC_D rows are deleted, while the voucher rows still exist.
                 RemoveVouchersAccountsBalance(T_UUID, 0, "")

@@ -278,6 +278,7 @@ Public Class FrmELA1
         T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
         Ni = T_UUID
         FG.ShowDialog(Me)
+        FG.Dispose()
         If Is_Save(23) Then Write_DG()
     End Sub
 
@@ -291,6 +292,7 @@ Public Class FrmELA1
         ' anywhere.
         T_UUID = ""
         FG.ShowDialog(Me)
+        FG.Dispose()
         If Is_Save(23) Then Flex_Ref()
     End Sub
 

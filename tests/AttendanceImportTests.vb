@@ -243,4 +243,88 @@ Public Class AttendanceImportTests
                       KeepFileDialog()
                   End Sub
     End Sub
+
+    ' MenuE3 → P11 → the spreadsheet picker: a sheet whose second row has a code and times but no date → the first
+    ' row's punch is saved and the dateless row is passed over, not saved under the first row's date.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SpreadsheetRowWithoutDateIsPassedOver(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim e1 = "974" & language & "1"
+        Layout("Excel File", {1, 0, 2, 0, 3, 0, 4, 0})
+        NewEmployee(e1, "H41 Employee " & e1)
+        ImportSheet("h41 no date " & language & ".xlsx", {{e1, "05/12/2026", "08:00", "16:00"}, {e1, Nothing, "09:00", "17:00"}})
+        Dim got = Rows(CompanyPath, "SELECT [Date], [Hour1], [Hour2] FROM [Emp_A] WHERE [CCode] = @p0", e1)
+        Dim dump = String.Join("; ", got.Rows.Cast(Of DataRow).Select(Function(r) r("Date").ToString() & " " & r("Hour1") & "-" & r("Hour2")))
+        Assert.True(got.Rows.Count = 1, got.Rows.Count & " rows: " & dump & "; " & Report())
+        Assert.Equal("08:00-16:00", got.Rows(0)("Hour1") & "-" & got.Rows(0)("Hour2"))
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuE3 → P11 → the spreadsheet picker on a machine whose dates are month first (en-US): date cells of 2 and
+    ' 3 December → each punch saved on its own day, day and month not swapped.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SpreadsheetDatesKeepTheirDayOnMonthFirstMachine(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim e1 = "975" & language & "1"
+        Layout("Excel File", {1, 0, 2, 0, 3, 0, 4, 0})
+        NewEmployee(e1, "H41 Employee " & e1)
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            ImportSheet("h41 month first " & language & ".xlsx", {{e1, New Date(2026, 12, 2), "08:00", "16:00"}, {e1, New Date(2026, 12, 3), "08:30", "16:30"}})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Dim got = Rows(CompanyPath, "SELECT [Date], [Hour1], [Hour2] FROM [Emp_A] WHERE [CCode] = @p0 ORDER BY [Hour1]", e1)
+        Dim dump = String.Join("; ", got.Rows.Cast(Of DataRow).Select(Function(r) r("Date").ToString() & " " & r("Hour1") & "-" & r("Hour2")))
+        Assert.True(got.Rows.Count = 2, got.Rows.Count & " rows: " & dump & "; " & Report())
+        Assert.Equal(New Date(2026, 12, 2), CDate(got.Rows(0)("Date")).Date)
+        Assert.Equal(New Date(2026, 12, 3), CDate(got.Rows(1)("Date")).Date)
+        Assert.Empty(Errors)
+    End Sub
+
+    ' A sheet of punches (code, date, in, out under a heading row) saved, then read in through MenuE3 → P11 → the
+    ' spreadsheet picker. Nothing leaves a cell empty; a Date goes in as a date cell (a number with a date format).
+    Private Sub ImportSheet(name As String, punches As Object(,))
+        Dim sheet = Path.Combine(Path.GetTempPath(), name)
+        GC.KeepAlive(GetType(Microsoft.Office.Interop.Excel.Application))
+        Dim xl As Object = CreateObject("Excel.Application")
+        Dim wb As Object = xl.Workbooks.Add()
+        Dim ws As Object = wb.Worksheets(1)
+        Dim heads = {"Code", "Date", "In", "Out"}
+        For c = 0 To 3
+            ws.Cells(1, c + 1) = heads(c)
+            For r = 0 To punches.GetLength(0) - 1
+                If TypeOf punches(r, c) Is Date Then
+                    ws.Cells(r + 2, c + 1) = CDate(punches(r, c)).ToOADate() : ws.Cells(r + 2, c + 1).NumberFormat = "yyyy-mm-dd"
+                ElseIf punches(r, c) IsNot Nothing Then
+                    ws.Cells(r + 2, c + 1) = punches(r, c)
+                End If
+            Next
+        Next
+        If File.Exists(sheet) Then File.Delete(sheet)
+        wb.SaveAs(sheet)
+        wb.Close()
+        xl.Quit()
+        Messages.Clear()
+        DialogActions("FrmEA" & Lang() & "3") = Sub(f)
+                                                    DialogActions("FrmExcel" & Lang()) = Sub(x)
+                                                                                             AnswerFileDialog(Main.OpenFileDialog1, sheet)
+                                                                                             Ctl(x, "CmdEdit").PerformClick()
+                                                                                             Ctl(x, "CmdOk").PerformClick()
+                                                                                             Ctl(x, "CmdSave").PerformClick()
+                                                                                         End Sub
+                                                    Ctl(f, "P11").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuE3)
+        KeepFileDialog()
+        CloseScreens()
+    End Sub
 End Class

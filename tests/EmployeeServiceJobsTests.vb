@@ -378,4 +378,76 @@ Public Class EmployeeServiceJobsTests
         Assert.Equal(shift & "|540|30|0", String.Join("|", day.Rows(0).ItemArray.Select(Function(v) If(TypeOf v Is String, CStr(v), CStr(Val(v.ToString()))))))
         Assert.Empty(Errors)
     End Sub
+
+    ' MenuE1 an employee on a monthly salary; MenuE4 his wage sheet, not paid; MenuE5 (FrmEA?5) the sheet selected and
+    ' its payment cancelled (P03) → there is no payment to cancel: no error, the sheet stays as it was.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub CancellingAnUnpaidWageSheetLeavesIt(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "97" & (language + 5), wages = grp & "1", payable = grp & "2", emp = "H41U" & language
+        NewAccount(grp, "H41 Staff " & grp)
+        NewAccount(wages, "H41 Wages " & grp, grp)
+        NewAccount(payable, "H41 Payable " & grp, grp)
+        Messages.Clear()
+        DialogActions("FrmEA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "SCode").Text = emp : Ctl(f, "SName").Text = "H41 Worker " & language
+                                                    Ctl(f, "SMoney").SelectedIndex = 0 : Ctl(f, "Option1").Checked = True
+                                                    Ctl(f, "E_Salary").Text = "1000"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE1)
+        CloseScreens()
+        DialogActions("FrmEA" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    DialogActions("Options" & Lang()) = Sub(o)
+                                                                                          Ctl(o, "Check4").Checked = False
+                                                                                          Ctl(o, "BtnOK").PerformClick()
+                                                                                      End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmEN" & Lang() & "4") = Sub(f)
+                                                    Ctl(f, "Code1").Text = wages : Ctl(f, "Code2").Text = payable
+                                                    Ctl(f, "CmdAdd").PerformClick()
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    Dim r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(0).Value) = emp)
+                                                    For Each o In g.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Index <> r.Index AndAlso Not x.IsNewRow).Reverse().ToList()
+                                                        g.Rows.Remove(o)
+                                                    Next
+                                                    TypeIn(f, "DG", "Text1", 4, 0, "1")
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuE4)
+        CloseScreens()
+        Dim sheet = Rows(CompanyPath, "SELECT [UUID] FROM [Emp_B] WHERE [Code1] = @p0", wages)
+        Assert.True(sheet.Rows.Count = 1, "no wage sheet; " & Report())
+        Dim cancelled = False
+        DialogActions("FrmEA" & Lang() & "5") = Sub(f)
+                                                    Ctl(f, "NumCode2").SelectedIndex = 1
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    For Each r As DataGridViewRow In g.Rows.Cast(Of DataGridViewRow).ToList()
+                                                        If CStr(r.Cells(0).Value) = sheet.Rows(0)(0).ToString() Then
+                                                            g.ClearSelection() : g.CurrentCell = r.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible) : r.Selected = True
+                                                            Ctl(f, "P03").PerformClick() : cancelled = True : Exit For
+                                                        End If
+                                                    Next
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuE5)
+        CloseScreens()
+        Assert.True(cancelled, "the sheet was not listed; " & Report())
+        Assert.True(Rows(CompanyPath, "SELECT * FROM [Emp_B] WHERE [UUID] = @p0", sheet.Rows(0)(0).ToString()).Rows.Count = 1, "the sheet is gone; " & Report())
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -151,6 +151,48 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB1 → the item list filtered to a new item of the group → P13 → the bulk change: the first sale price set
+    ' to 7.5, OK (Yes) → P13 again: the first warehouse purchase price (B_Pur01) set to 4, OK → the item's Stock_A row
+    ' holds the sale price and its Stock_B row the purchase price, both written through StockAB.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub BulkChangeWritesTheFilteredItems(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewGroup()
+        Dim code = "98U" & language
+        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [B_UUID] IN (SELECT [UUID] FROM [Stock_A] WHERE [Code] = @p0)", code)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        Dim change = Sub(field As String, value As String)
+                         DialogActions("FrmChange" & Lang()) = Sub(c)
+                                                                   Ctl(c, "List1").SelectedIndex = CType(Ctl(c, "Field_List"), ListBox).Items.IndexOf(field)
+                                                                   Ctl(c, "Text1").Text = value
+                                                                   Ctl(c, "OK_Button").PerformClick()
+                                                               End Sub
+                     End Sub
+        DialogActions("FrmBA" & Lang() & "1") = Sub(f)
+                                                    DialogActions("FrmBN" & Lang() & "1") = Sub(c)
+                                                                                                FillItem(c, code, "H8 bulk " & language)
+                                                                                                Ctl(c, "CmdSave").PerformClick()
+                                                                                                Ctl(c, "CmdExit").PerformClick()
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    Ctl(f, "SCode").Text = code
+                                                    Key(Ctl(f, "SCode"), Keys.Enter)
+                                                    change("[Sale01]", "7.5")
+                                                    Ctl(f, "P13").PerformClick()
+                                                    change("[B_Pur01]", "4")
+                                                    Ctl(f, "P13").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuB1)
+        CloseScreens()
+        Assert.Equal("7.5", String.Join("|", Rows(CompanyPath, "SELECT [Sale01] FROM [Stock_A] WHERE [Code] = @p0", code).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+        Assert.Equal("4", String.Join("|", Rows(CompanyPath, "SELECT [Pur01] FROM [Stock_B] WHERE [B_UUID] IN (SELECT [UUID] FROM [Stock_A] WHERE [Code] = @p0)", code).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+        Assert.Empty(Errors)
+    End Sub
+
     ' Once a run: the item 98S of the group (through the item card), a purchase type and a sale type (MenuZ501),
     ' the cost centre 98C (MenuA04's card), then through their cards (MenuI12 → FrmSA?12 → New → FrmSN?12,
     ' MenuI11 → FrmSA?11 → New → FrmSN?11), a purchase of 10 at 3 from the account 981 and a sale of 4 at 5 to it

@@ -111,7 +111,7 @@ Public Class FrmDocA
         With DG
 
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     Activation_Item(2)
                     Text1.Text = .Item(Col, Row).Value
                     SendKeys.Send("{End}")
@@ -346,7 +346,7 @@ Public Class FrmDocA
                 PSetCellValue(LastCol, LastRow)
                 DG.Focus()
                 SendKeys.Send("{Up}")
-                Load_Picx1(DG.CurrentRow.Index + 1)
+                Load_Picx1(Math.Max(DG.CurrentRow.Index - 1, 0))
 
             Case Keys.Down
                 PSetCellValue(LastCol, LastRow)
@@ -365,7 +365,7 @@ Public Class FrmDocA
             If .RowCount > 0 Then
 
                 If e.KeyCode = Keys.F2 Then ' TEXT EDIT
-                    pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
 
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index).Value = .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index - 1).Value

@@ -105,11 +105,10 @@ Public Class FrmDocE
     Private Sub pEditGrid(KeyCode As Char, Col As Integer, Row As Integer)
         On Error Resume Next
 
-        ' Enter and Escape never open the editor. 113 is the F2 key code, passed in through
-        ' Chr(e.KeyCode) from DG_KeyDown.
+        ' Enter and Escape never open the editor. F2 is passed in as Chr(0) from DG_KeyDown.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
             Select Case Asc(KeyCode)
-                Case 113 ' F2
+                Case 0 ' F2
                     Activation_Item(2)
                     Text1.Text = CStr(DG.Item(Col, Row).Value)
                     SendKeys.Send("{End}")
@@ -311,7 +310,7 @@ Public Class FrmDocE
                 PSetCellValue(LastCol, LastRow)
                 DG.Focus()
                 SendKeys.Send("{Up}")
-                Load_Picx1(DG.CurrentRow.Index + 1)
+                Load_Picx1(Math.Max(DG.CurrentRow.Index - 1, 0))
             Case Keys.Down
                 PSetCellValue(LastCol, LastRow)
                 DG.Focus()
@@ -325,7 +324,7 @@ Public Class FrmDocE
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the value from the row above into the current cell.
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value

@@ -149,9 +149,9 @@ Partial Public Class FrmFilterA
 
             Case "Stock", "Sstock"
                 Call Read_To_DataSet("SELECT * FROM Stock_V", "Stock_V", DS)
-                For i = 0 To DS.Tables("Stock_V").Rows.Count - 1
-                    List2.Items.Add(DS.Tables("Stock_V").Rows(i).Item("Name").ToString)
-                Next i
+                For r As Integer = 0 To DS.Tables("Stock_V").Rows.Count - 1
+                    List2.Items.Add(DS.Tables("Stock_V").Rows(r).Item("Name").ToString)
+                Next r
                 DS.Clear()
 
                 ' Control handling for Date

@@ -406,6 +406,44 @@ Public Class AccountJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' An account card's documents (CmdImage → FrmDocA/E): a lowercase q typed on a described row starts a new text, as
+    ' any other letter does (the editor opens empty), and does not act as F2 (the editor on the row's old text).
+    <Theory>
+    <InlineData(0, "9871")>
+    <InlineData(1, "9872")>
+    Public Sub DocumentGridTakesATypedQ(language As Integer, code As String)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewAccount(code, "H43 documents " & code)
+        Dim typed As String = Nothing
+        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                     Ctl(f, "SCode").Text = code
+                                                     Key(Ctl(f, "SCode"), Keys.Enter)
+                                                     Dim g As DataGridView = Ctl(f, "DG")
+                                                     g.CurrentCell = g.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value & "") = code)).Cells(1)
+                                                     Ctl(f, "P04").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions("FrmAN" & Lang() & "01") = Sub(f)
+                                                     DialogActions("FrmDoc" & Lang()) = Sub(d)
+                                                                                            Dim g As DataGridView = Ctl(d, "DG")
+                                                                                            g.Item(0, 0).Value = "H43 old"
+                                                                                            g.CurrentCell = g.Item(0, 0)
+                                                                                            g.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New KeyPressEventArgs("q"c)})
+                                                                                            typed = CType(Ctl(d, "Text1"), TextBox).Text
+                                                                                            g.Item(0, 0).Value = ""
+                                                                                            d.Close()
+                                                                                        End Sub
+                                                     Ctl(f, "CmdImage").PerformClick()
+                                                     Ctl(f, "CmdExit").PerformClick()
+                                                     If f.Visible Then f.Close()
+                                                 End Sub
+        Click(Main.MenuA01)
+        CloseScreens()
+        Assert.True(typed IsNot Nothing AndAlso typed = "", "editor held """ & typed & """; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuA13 (FrmAAA13/FrmAAE13, the statements of the customers and suppliers listed): the list narrowed to the
     ' customer 985, its statement printed (P03) → the report's rows (Report.mdb FrmAN11, which the report viewer
     ' shows) hold its voucher (its shortcut in the language shown): 50 to its credit.

@@ -408,6 +408,50 @@ Public Class FilesConstantsJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The toolbar editor (FrmFixed1/FrmFixed2) with two buttons (MenuC4, MenuC5) opened again and its move-down button
+    ' pressed with no entry picked (as it opens), then saved → the Tools rows are as they were: the same names in the
+    ' same places with the same commands and icons.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ToolbarMoveDownWithNothingPickedKeepsTheToolbar(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim editor = "FrmFixed" & (language + 1)
+        Dim pos = DataFile("POS.dat")
+        Dim layout = Function() String.Join(" / ", Rows(pos, "SELECT [Serial_Number], [Tool_Name], [ToolTipText], [Image] FROM [Tools] ORDER BY [Serial_Number]").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1) & " " & r(2) & " " & r(3)))
+        Dim edit = Sub(a As Action(Of Form))
+                       DialogActions(editor) = Sub(f)
+                                                   a(f)
+                                                   Ctl(f, "CmdOk").PerformClick()
+                                               End Sub
+                       DoubleClick(Ctl(Main, "ToolStrip1"))
+                       Assert.True(WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = editor AndAlso f.Visible), 10))
+                   End Sub
+        edit(Sub(f)
+                 Dim t As TreeView = Ctl(f, "Tree1")
+                 For Each m In {"MenuC4", "MenuC5"}
+                     t.SelectedNode = t.Nodes.Find(m, True)(0)
+                     Ctl(f, "Button2").PerformClick()
+                 Next
+             End Sub)
+        Dim was = layout()
+        edit(Sub(f) Ctl(f, "Button4").PerformClick())
+        Dim now = layout()
+        ' The buttons removed again.
+        edit(Sub(f)
+                 Dim l As ListBox = Ctl(f, "List1")
+                 For n = 1 To l.Items.Count
+                     l.SelectedIndex = 0
+                     Ctl(f, "Button1").PerformClick()
+                 Next
+             End Sub)
+        CloseScreens()
+        Assert.Contains("MenuC5", was)
+        Assert.Equal(was, now)
+        Assert.Empty(Errors)
+    End Sub
+
     ' The reminders panel (FrmPanelA/FrmPanelE, a double-click on FrmMain's panel): a reminder typed in the grid
     ' and saved → a Panel row in the company file; the panel opened again lists it.
     <Theory>

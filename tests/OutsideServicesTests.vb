@@ -78,7 +78,8 @@ Public Class OutsideServicesTests
         Dim printed As String = Nothing
         WaitFor(Function()
                     printed = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= since).OrderBy(Function(p) IO.File.GetLastWriteTime(p)).LastOrDefault(), Nothing)
-                    Return printed IsNot Nothing
+                    ' cups-pdf writes the file as it goes: it is read once it is whole
+                    Return printed IsNot Nothing AndAlso IO.File.ReadAllText(printed, Text.Encoding.GetEncoding(28591)).TrimEnd().EndsWith("%%EOF")
                 End Function, 30)
         Assert.True(printed IsNot Nothing, "no PDF in " & folder & "; " & Report())
         ' as many pages as the preview showed, each the picture of its page

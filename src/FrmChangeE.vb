@@ -879,27 +879,6 @@ Public Class FrmChangeE
         End Select
     End Sub
     '----------------------------------------------------------------------------------------
-    Private Function Prefix_Outside_Quotes(ByVal SText As String, ByVal OldText As String, ByVal NewText As String) As String
-        ' Replaces OldText with NewText only outside '...' literals; a doubled apostrophe stays inside the literal.
-        Dim Result As String = ""
-        Dim InQuote As Boolean = False
-        Dim I As Integer = 1
-        Do While I <= Len(SText)
-            If Mid(SText, I, 1) = "'" Then
-                InQuote = Not InQuote
-                Result &= "'"
-                I += 1
-            ElseIf Not InQuote And Mid(SText, I, Len(OldText)) = OldText Then
-                Result &= NewText
-                I += Len(OldText)
-            Else
-                Result &= Mid(SText, I, 1)
-                I += 1
-            End If
-        Loop
-        Return Result
-    End Function
-    '----------------------------------------------------------------------------------------
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         On Error Resume Next
         ' A True result from Check_Sync stops before anything is written.

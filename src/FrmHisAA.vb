@@ -110,13 +110,6 @@ Public Class FrmHisAA
          DG.ClipboardCopyMode = DataGridViewClipboardCopyMode.Disable
       End If
    End Sub
-   Private Function Plain_Table(ByVal S As String) As Boolean
-      If S = "" Then Return False
-      For Each C As Char In S
-         If Not (Char.IsLetterOrDigit(C) OrElse C = "_"c) Then Return False
-      Next
-      Return True
-   End Function
    Private Sub Flex_Ref()
       On Error Resume Next
       ' This returns without reloading until Me_Load has finished setting the filters.

@@ -125,14 +125,6 @@ Public Class FrmHisEA
         End If
     End Sub
 
-    Private Function Plain_Table(ByVal S As String) As Boolean
-        If S = "" Then Return False
-        For Each C As Char In S
-            If Not (Char.IsLetterOrDigit(C) OrElse C = "_"c) Then Return False
-        Next
-        Return True
-    End Function
-
     Private Sub Flex_Ref()
         On Error Resume Next
         ' Keeps change events raised during Me_Load from querying with half-filled filters.

@@ -16,6 +16,38 @@ Partial Module Module08
         Return K.ToString
     End Function
 
+    ''' <summary>SText with OldText replaced by NewText only outside '...' literals; a doubled apostrophe stays
+    ''' inside the literal (FrmChangeA/FrmChangeE).</summary>
+    Public Function Prefix_Outside_Quotes(ByVal SText As String, ByVal OldText As String, ByVal NewText As String) As String
+        Dim Result As String = ""
+        Dim InQuote As Boolean = False
+        Dim I As Integer = 1
+        Do While I <= Len(SText)
+            If Mid(SText, I, 1) = "'" Then
+                InQuote = Not InQuote
+                Result &= "'"
+                I += 1
+            ElseIf Not InQuote And Mid(SText, I, Len(OldText)) = OldText Then
+                Result &= NewText
+                I += Len(OldText)
+            Else
+                Result &= Mid(SText, I, 1)
+                I += 1
+            End If
+        Loop
+        Return Result
+    End Function
+
+    ''' <summary>True for a table name of letters, digits and underscores only, as the history screens
+    ''' (FrmHisAA/FrmHisEA) put the table box's text into their SQL.</summary>
+    Public Function Plain_Table(ByVal S As String) As Boolean
+        If S = "" Then Return False
+        For Each C As Char In S
+            If Not (Char.IsLetterOrDigit(C) OrElse C = "_"c) Then Return False
+        Next
+        Return True
+    End Function
+
     Public Sub Field_KeyPress(sender As Object, e As KeyPressEventArgs)
 
         ' Codes 8, 45 and 48-57 are backspace, minus and digits.

@@ -170,25 +170,34 @@ Public Class VoucherJobsTests
         PostJournal(dr, cr, "100")
         Assert.True(Val(Balance(dr)("Rased").ToString()) = 100, "the journal left no balance; " & Report())
         Messages.Clear()
-        Dim listed As Boolean, newBalance As String = Nothing
+        Dim listed As Boolean, newBalance As String = Nothing, done As Boolean
+        ' The list is read once its Load has filled it: Ref pumps events for each row it adds, so this waits on a
+        ' timer, not within that Load.
         DialogActions("FrmQA" & Lang() & "7") = Sub(f)
                                                     Dim g As DataGridView = Ctl(f, "DG")
-                                                    Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(1).Value) = dr)
-                                                    listed = r IsNot Nothing AndAlso Val(r.Cells(3).Value) = 100
-                                                    If r IsNot Nothing Then
-                                                        TypeCell(f, 7, r.Index, off)
-                                                        TypeCell(f, 6, r.Index, "40")
-                                                        newBalance = CStr(r.Cells(11).Value)
-                                                        Ctl(f, "CmdSave").PerformClick()
-                                                        ' a second adjustment in the same session: the credit account by 30
-                                                        r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(1).Value) = cr)
-                                                        TypeCell(f, 7, r.Index, off)
-                                                        TypeCell(f, 6, r.Index, "30")
-                                                        Ctl(f, "CmdSave").PerformClick()
-                                                    End If
-                                                    f.Close()
+                                                    Dim t As New System.Windows.Forms.Timer With {.Interval = 200}, t0 = Environment.TickCount
+                                                    AddHandler t.Tick, Sub()
+                                                                           If (f.Cursor IsNot Cursors.Default OrElse Not g.Rows.Cast(Of DataGridViewRow).Any(Function(x) CStr(x.Cells(1).Value) = cr)) AndAlso Environment.TickCount - t0 < 30000 Then Exit Sub
+                                                                           t.Stop() : t.Dispose()
+                                                                           Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(1).Value) = dr)
+                                                                           listed = r IsNot Nothing AndAlso Val(r.Cells(3).Value) = 100
+                                                                           If r IsNot Nothing Then
+                                                                               TypeCell(f, 7, r.Index, off)
+                                                                               TypeCell(f, 6, r.Index, "40")
+                                                                               newBalance = CStr(r.Cells(11).Value)
+                                                                               Ctl(f, "CmdSave").PerformClick()
+                                                                               ' a second adjustment in the same session: the credit account by 30
+                                                                               r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(1).Value) = cr)
+                                                                               TypeCell(f, 7, r.Index, off)
+                                                                               TypeCell(f, 6, r.Index, "30")
+                                                                               Ctl(f, "CmdSave").PerformClick()
+                                                                           End If
+                                                                           f.Close() : done = True
+                                                                       End Sub
+                                                    t.Start()
                                                 End Sub
         Click(Main.MenuQ7)
+        WaitFor(Function() done, 60)
         CloseScreens()
         Assert.True(listed, "MenuQ7 does not list " & dr & " with its 100; " & Report())
         ' The new balance shown, and the voucher saved: the account credited and the offset account debited by 40

@@ -16,10 +16,6 @@ Public Class FrmBMA3
     Private Function SqlQuote(ByVal Value As Object) As String
         Return Replace(CStr(Value), "'", "''")
     End Function
-    Private Function SendKeysText(ByVal C As Char) As String
-        If "+^%~(){}[]".IndexOf(C) >= 0 Then Return "{" & C & "}"
-        Return C
-    End Function
     Private Sub Ref()
         ' Errors are skipped so a failed read or a missing table still leaves the grid usable.
         On Error Resume Next
@@ -167,16 +163,16 @@ Public Class FrmBMA3
                         ACombo1.Text = ""
                         ' The key that started the edit is sent again to the editor that now has
                         ' focus, so the first character is not lost.
-                        SendKeys.Send(SendKeysText(KeyCode))
+                        SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 1 Then
                         Read_Type(ACombo1, tCode)
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(SendKeysText(KeyCode))
+                        SendKeys.Send(Key_Text(KeyCode))
                     Else
                         Activation_Item(2)
                         Text1.Text = ""
-                        SendKeys.Send(SendKeysText(KeyCode))
+                        SendKeys.Send(Key_Text(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End With

@@ -105,7 +105,7 @@ Public Class FrmNDocA
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
 
-        On Error Resume Next
+        On Error GoTo ErrHandler
         Me.Cursor = Cursors.WaitCursor
 
         If DatabaseType = 1 Then
@@ -225,6 +225,13 @@ Public Class FrmNDocA
         End If
 
         Me.Cursor = Cursors.Default
+        Exit Sub
+
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Close_DataBaseAccess(OCn)
+        GeneralConnection(DataName, False)
 
     End Sub
 

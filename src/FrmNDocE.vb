@@ -140,9 +140,10 @@ Public Class FrmNDocE
         If DatabaseType = 0 Then
             If CreateDatabase(SFile.Text, Folder.Text) Then
                 ' GeneralConnection sets PassGo. The loop repeats until the newly created file
-                ' accepts a connection, so Create_Tables_Data has a live target.
+                ' accepts a connection or the user cancels, so Create_Tables_Data has a live target.
                 PassGo = False : While Not PassGo
                     GeneralConnection(SFile.Text, False)
+                    If Not PassGo AndAlso MsgBox(Folder.Text & SFile.Text, MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : GeneralConnection(DataName, False) : Me.Cursor = Cursors.Default : Exit Sub
                 End While
                 Create_Tables_Data(False, False)
                 ' SType matches DatabaseType. Here FileName keeps only the bare name, while the
@@ -166,6 +167,7 @@ Public Class FrmNDocE
                                           Application.StartupPath & "\Data.dat", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Folder.Text & SFile.Text & ".DAT")
             PassGo = False : While Not PassGo
                 GeneralConnection(Folder.Text & SFile.Text & ".DAT", False)
+                If Not PassGo AndAlso MsgBox(Folder.Text & SFile.Text & ".DAT", MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : GeneralConnection(DataName, False) : Me.Cursor = Cursors.Default : Exit Sub
             End While
             Cmd.CommandText = "INSERT INTO [Files] ([DataName], [FileName], [Type], [SType]) Values ('" & Replace(SName.Text, "'", "''") & "', '" & Replace(Folder.Text & SFile.Text, "'", "''") & ".DAT', False, 1)" : Cmd.ExecuteNonQuery()
             OCn.Close()
@@ -178,6 +180,7 @@ Public Class FrmNDocE
             If CreateDatabase(SFile.Text, Folder.Text) Then
                 PassGo = False : While PassGo = False
                     GeneralConnection(SFile.Text, False)
+                    If Not PassGo AndAlso MsgBox(Folder.Text & SFile.Text, MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : GeneralConnection(DataName, False) : Me.Cursor = Cursors.Default : Exit Sub
                 End While
                 Create_Tables_Data(False, False)
                 Cmd.CommandText = "INSERT INTO [Files] ([DataName], [FileName], [Type], [SType]) Values ('" & Replace(SName.Text, "'", "''") & "', '" & Replace(Folder.Text & SFile.Text, "'", "''") & ".MDF', False, 2)" : Cmd.ExecuteNonQuery()

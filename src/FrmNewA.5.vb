@@ -15,7 +15,7 @@ Partial Public Class FrmNewA
     End Sub
 
     Private Sub HistoryUpdate()
-        On Error Resume Next
+        On Error GoTo ErrHandler
         PassGo = Open_DatabaseAccess(OCn, Application.StartupPath & "\DataBase.Mdb")
         Cmd.Connection = OCn
         Cmd.CommandType = CommandType.Text
@@ -32,5 +32,9 @@ Partial Public Class FrmNewA
         ' With no WHERE clause, every ConnectionHistory row receives the same path.
         Cmd.ExecuteNonQuery()
         OCn.Close()
+        Exit Sub
+ErrHandler:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Close_DataBaseAccess(OCn)
     End Sub
 End Class

@@ -108,9 +108,10 @@ Public Class FrmNewH
                     ' Copies the History.dat template from the startup folder to the target path.
                     C1.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\History.dat", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Folder.Text)
                     HistoryVer = False
-                    ' Keeps retrying until HistoryVer becomes True.
+                    ' Keeps retrying until HistoryVer becomes True or the user cancels.
                     Do Until HistoryVer
                         His_GeneralConnection(False)
+                        If Not HistoryVer AndAlso MsgBox(LMessage(181), vbExclamation + vbRetryCancel, STitle) = vbCancel Then Exit Do
                     Loop
                 End If
             Else
@@ -124,10 +125,11 @@ Public Class FrmNewH
                     HistoryVer = False
                     Do Until HistoryVer
                         His_GeneralConnection(False)
+                        If Not HistoryVer AndAlso MsgBox(LMessage(181), vbExclamation + vbRetryCancel, STitle) = vbCancel Then Exit Do
                     Loop
                     ' Tables are created only for a database made here, and only after the
                     ' connection succeeds.
-                    If Nn Then Create_Tables_History()
+                    If Nn And HistoryVer Then Create_Tables_History()
                 End If
             End If
         End If

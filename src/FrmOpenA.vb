@@ -139,7 +139,7 @@ Public Class FrmOpenA
 
     Private Sub DG_DoubleClick(sender As Object, e As EventArgs) Handles DG.DoubleClick
         Dim DataNames As String
-        If DG.RowCount > 0 And DG.CurrentCell.ColumnIndex = 1 Then
+        If DG.RowCount > 0 AndAlso DG.CurrentCell.ColumnIndex = 1 Then
             DataNames = DG(1, DG.CurrentRow.Index).Value
             ' InputBox returns an empty string on cancel, so an empty entry leaves the name
             ' unchanged.
@@ -156,7 +156,7 @@ Public Class FrmOpenA
                 Close_DataBaseAccess(OCn)
                 DG(1, DG.CurrentRow.Index).Value = DataNames
             End If
-        ElseIf DG.RowCount > 0 And DG.CurrentCell.ColumnIndex = 3 Then
+        ElseIf DG.RowCount > 0 AndAlso DG.CurrentCell.ColumnIndex = 3 Then
             ' The grid cell is toggled first, and its new value is what gets written to [Type].
             If DG(3, DG.CurrentRow.Index).Value Then
                 DG(3, DG.CurrentRow.Index).Value = False
@@ -207,10 +207,11 @@ Public Class FrmOpenA
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@FileName", DataName)
                 Cmd.Parameters.AddWithValue("@Id", DG(0, DG.CurrentRow.Index).Value)
+                Err.Clear()
                 Cmd.ExecuteNonQuery()
+                If Err.Number = 0 Then DG(2, DG.CurrentRow.Index).Value = DataName
                 Cmd.Parameters.Clear()
                 Close_DataBaseAccess(OCn)
-                DG(2, DG.CurrentRow.Index).Value = DataName
             End If
         Else
             If DatabaseType = 1 Then
@@ -233,10 +234,11 @@ Public Class FrmOpenA
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@FileName", DataName)
                 Cmd.Parameters.AddWithValue("@Id", DG(0, DG.CurrentRow.Index).Value)
+                Err.Clear()
                 Cmd.ExecuteNonQuery()
+                If Err.Number = 0 Then DG(2, DG.CurrentRow.Index).Value = DataName
                 Cmd.Parameters.Clear()
                 Close_DataBaseAccess(OCn)
-                DG(2, DG.CurrentRow.Index).Value = DataName
             End If
         End If
         DataName = ""
@@ -268,8 +270,9 @@ Public Class FrmOpenA
                     End If
                 End If
                 Cmd.CommandText = "Delete From [Files] Where [Id] = " & DG(0, s.Index).Value
+                Err.Clear()
                 Cmd.ExecuteNonQuery()
-                DG.Rows.RemoveAt(s.Index)
+                If Err.Number = 0 Then DG.Rows.RemoveAt(s.Index)
             Next
             Close_DataBaseAccess(OCn)
             DataName = ""

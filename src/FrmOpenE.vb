@@ -137,7 +137,7 @@ Public Class FrmOpenE
         Dim Name As String
         ' Double-clicking column 1 renames the entry and double-clicking column 3 flips its flag.
         ' Other columns do nothing.
-        If DG.RowCount > 0 And DG.CurrentCell.ColumnIndex = 1 Then
+        If DG.RowCount > 0 AndAlso DG.CurrentCell.ColumnIndex = 1 Then
             Name = DG(1, DG.CurrentRow.Index).Value
             Name = InputBox(LMessage(4), STitle, Name)
             ' An empty result from InputBox, which is also what Cancel returns, leaves the name
@@ -150,7 +150,7 @@ Public Class FrmOpenE
                 Close_DataBaseAccess(OCn)
                 DG(1, DG.CurrentRow.Index).Value = Name
             End If
-        ElseIf DG.RowCount > 0 And DG.CurrentCell.ColumnIndex = 3 Then
+        ElseIf DG.RowCount > 0 AndAlso DG.CurrentCell.ColumnIndex = 3 Then
             ' The cell is flipped first and the new value is written afterwards, so the stored
             ' flag matches what the grid shows.
             If CBool(DG(3, DG.CurrentRow.Index).Value) Then

@@ -61,9 +61,9 @@ Public Class FrmPrice
                 ' an earlier row.
                 DS.Tables("ACC_Y").Clear()
             End If
-            ' Conversion factor from item currency to document currency, itself rounded, e.g. 3 /
-            ' 1.5 = 2, or 1 / 3 with 2 digits = 0.33.
-            MSolM = Math.Round(MSolM / tSolM, Users_Digits)
+            ' Conversion factor from item currency to document currency, kept unrounded, e.g. 3 /
+            ' 1.5 = 2, or 1 / 3; each converted price is rounded when shown.
+            MSolM = MSolM / tSolM
             Dim W1 As String
             ' W1 picks the column set: "1" reads Sale11..Sale16 and Pur11..Pur16, "0" reads
             ' Sale01..Sale06 and Pur01..Pur06.

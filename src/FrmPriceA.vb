@@ -81,7 +81,7 @@ Public Class FrmPriceA
                 End If
 
                 'أسعار البيع
-                If Users_CheckL(18) = True Then
+                If Users_CheckL(18) = True And MP1 <> "" Then
                     'slB1 slB2 slB3 slB4 slB5 slB6 slB7
                     MPrice = Val(DS.Tables("StockAB").Rows(0)(MPriceV & "Sale" & MP1 & "1").ToString) * MSolM
                     ' Each entry is the column value times MSolM, rounded to Users_Digits. A base
@@ -112,7 +112,7 @@ Public Class FrmPriceA
                 End If
 
                 'أسعار الشراء
-                If Users_CheckL(17) = True Then
+                If Users_CheckL(17) = True And MP1 <> "" Then
                     'slA1 slA2 slA3 slA4 slA5 slA6 slA7
                     MPrice = Val(DS.Tables("StockAB").Rows(0)(MPriceV & "Pur" & MP1 & "1").ToString) * MSolM
                     List1.Items.Add(UnitPrice1(12) & " = " & Math.Round(MPrice, Users_Digits))  'slA1
@@ -140,14 +140,14 @@ Public Class FrmPriceA
                     ' count. UPrice is listed without MSolM because the rows are already limited
                     ' to tMoney.
                     Read_To_DataSet("Select * FROM [Stock_D] Where [CodeA] = '" & Replace(tCode, "'", "''") & "' And [CodeB] = '" & Replace(gStr, "'", "''") & "' And [Type] = '" & Replace(gStr1, "'", "''") & "' And [Money] = '" & Replace(tMoney, "'", "''") & "' Order By [Date] DESC", "Stock_D", DS)
-                    If DS.Tables("Stock_D").Rows.Count > 0 Then
+                    If DS.Tables("Stock_D").Rows.Count > 0 AndAlso DS.Tables("Stock_D").Rows(0)("UPrice").ToString <> "" Then
                         MPrice = DS.Tables("Stock_D").Rows(0)("UPrice").ToString
                         List1.Items.Add(UnitPrice1(1) & " = " & Math.Round(MPrice, Users_Digits))  'الأخير
                     End If
                 Else
                     If tCode <> "" And Users_Check(11) = False Then
                         Read_To_DataSet("Select * FROM [Stock_D] Where [CodeA] = '" & Replace(tCode, "'", "''") & "' And [CodeB] = '" & Replace(gStr, "'", "''") & "' And [Money] = '" & Replace(tMoney, "'", "''") & "' Order By [Date] DESC", "Stock_D", DS)
-                        If DS.Tables("Stock_D").Rows.Count > 0 Then
+                        If DS.Tables("Stock_D").Rows.Count > 0 AndAlso DS.Tables("Stock_D").Rows(0)("UPrice").ToString <> "" Then
                             MPrice = DS.Tables("Stock_D").Rows(0)("UPrice").ToString
                             List1.Items.Add(UnitPrice1(1) & " = " & Math.Round(MPrice, Users_Digits))  'الأخير
                         End If

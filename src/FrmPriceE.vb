@@ -81,7 +81,7 @@ Public Class FrmPriceE
                 ' ----------------------------------------------------------------------------------
                 '      Sale
                 ' ----------------------------------------------------------------------------------
-                If Users_CheckL(18) Then
+                If xT <> "" And Users_CheckL(18) Then
                     ' Columns are named prefix, kind, xT, tier, such as "Sale01", "Sale11" or
                     ' "B_Sale01". Every price is multiplied by MSolM.
                     P = Val(DS.Tables("StockAB").Rows(0).Item(xN & "Sale" & xT & "1").ToString) * MSolM
@@ -111,7 +111,7 @@ Public Class FrmPriceE
                 ' ----------------------------------------------------------------------------------
                 '     Purchase
                 ' ----------------------------------------------------------------------------------
-                If Users_CheckL(17) Then
+                If xT <> "" And Users_CheckL(17) Then
                     P = Val(DS.Tables("StockAB").Rows(0).Item(xN & "Pur" & xT & "1").ToString) * MSolM
                     List1.Items.Add(UnitPrice2(12) & " = " & Math.Round(P, Users_Digits)) ' س.شراء 1
                     P = Val(DS.Tables("StockAB").Rows(0).Item(xN & "Pur" & xT & "2").ToString) * MSolM
@@ -125,7 +125,7 @@ Public Class FrmPriceE
                     P = Val(DS.Tables("StockAB").Rows(0).Item(xN & "Pur" & xT & "6").ToString) * MSolM
                     List1.Items.Add(UnitPrice2(17) & " = " & Math.Round(P, Users_Digits)) ' س.شراء 6
                     ' Val(xT)+1 makes "PurF11"/"PurF12" for xT "0" and "PurF21"/"PurF22" for xT
-                    ' "1". Val("") is 0, so an empty xT also gives "PurF11".
+                    ' "1".
                     P = Val(DS.Tables("StockAB").Rows(0).Item(xN & "PurF" & Val(xT) + 1 & "1").ToString) * MSolM
                     List1.Items.Add(UnitPrice2(18) & " = " & Math.Round(P, Users_Digits)) ' س.شراء متوسط
                     P = Val(DS.Tables("StockAB").Rows(0).Item(xN & "PurF" & Val(xT) + 1 & "2").ToString) * MSolM

@@ -110,7 +110,7 @@ Public Class FrmQA6
 
 #Region " Refresh "
     Private Sub Flex_Ref()
-        On Error Resume Next
+        On Error GoTo ErrRef
         Cursor = Cursors.WaitCursor
         Reading_Record(SWhere)
 
@@ -154,6 +154,15 @@ Public Class FrmQA6
             Daen.Text = "عدد الأوراق المالية : 0"
         End If
         Cursor = Cursors.Default
+        Exit Sub
+ErrRef:
+        If DatabaseType Then
+            If GDR IsNot Nothing Then GDR.Close()
+        Else
+            If AccessDR IsNot Nothing Then AccessDR.Close()
+        End If
+        Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 #End Region
 
@@ -200,6 +209,7 @@ Public Class FrmQA6
         Cursor = Cursors.WaitCursor : Open_Net()
         Dim Row As DataGridViewRow
         For Each Row In DG.SelectedRows
+            Err.Clear()
             T_NumRec = CInt(DG(0, Row.Index).Value)
             If DatabaseType Then
                 Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_S] Where [Number] = " & T_NumRec, GSQLConnection)
@@ -209,6 +219,7 @@ Public Class FrmQA6
                 AAdapt.Fill(DS, "ACC_S")
             End If
             Dim I As Integer : tNumInv = DS.Tables("ACC_S").Rows(0)("NumRec").ToString()
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : DS.Clear() : Exit For
             If CBool(DS.Tables("ACC_S").Rows(0)("Send").ToString()) Then
                 If DatabaseType Then
                     Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_T] Where [Number] = " & T_NumRec, GSQLConnection) : Adapt.Fill(DS, "ACC_T")
@@ -308,7 +319,7 @@ Public Class FrmQA6
 
     '*****************************************
     Private Sub P11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P11.Click
-        On Error Resume Next
+        On Error GoTo ErrNum
         Dim MSame As String : MSame = "" : Dim I As Integer : Dim I1, NumB As Integer
         If MsgBox("إنتبه ! أنت على وشك ترقيم لا يمكنك الرجوع عنه ، فهل أنت متأكد من الترقيم ؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) <> MsgBoxResult.Yes Then Exit Sub
         Cursor = Cursors.WaitCursor : Open_Net() : I1 = 1
@@ -346,6 +357,10 @@ Public Class FrmQA6
             Next
             DS.Tables("ACC_D").Clear() : DS.Tables("ACC_E").Clear() : Application.DoEvents() : I1 = I1 + 1
         Next
+        DS.Clear() : Call Flex_Ref() : Close_Net() : Cursor = Cursors.Default
+        Exit Sub
+ErrNum:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
         DS.Clear() : Call Flex_Ref() : Close_Net() : Cursor = Cursors.Default
     End Sub
 

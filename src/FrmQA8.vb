@@ -145,11 +145,11 @@ Public Class FrmQA8
                 GDR.Close()
                 GSQLCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter & " And [SPay] = " & "'" & "مسدد" & "'"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                Paid.Text = "المسدد : " & Math.Round(GDR("SMaden"), Users_Digits)
+                Paid.Text = "المسدد : " & Math.Round(If(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits)
                 GDR.Close()
                 GSQLCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter & " And [SPay] <> " & "'" & "مسدد" & "'"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                Balance.Text = "المتبقي : " & Math.Round(GDR("SMaden"), Users_Digits)
+                Balance.Text = "المتبقي : " & Math.Round(If(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits)
                 GDR.Close()
             Else
                 AccessCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter
@@ -158,11 +158,11 @@ Public Class FrmQA8
                 AccessDR.Close()
                 AccessCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter & " And [SPay] = " & "'" & "مسدد" & "'"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                Paid.Text = "المسدد : " & Math.Round(AccessDR("SMaden"), Users_Digits)
+                Paid.Text = "المسدد : " & Math.Round(If(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits)
                 AccessDR.Close()
                 AccessCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter & " And [SPay] <> " & "'" & "مسدد" & "'"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                Balance.Text = "المتبقي : " & Math.Round(AccessDR("SMaden"), Users_Digits)
+                Balance.Text = "المتبقي : " & Math.Round(If(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits)
                 AccessDR.Close()
             End If
         Else
@@ -229,6 +229,7 @@ Public Class FrmQA8
                 AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_F] Where [Number] = " & T_NumRec, AccessConnection)
                 AAdapt.Fill(DS, "ACC_F")
             End If
+            If DS.Tables("ACC_F").Rows.Count = 0 Then DS.Clear() : Continue For
             tNumInv = DS.Tables("ACC_F").Rows(0).Item("NumRec").ToString
             If CBool(DS.Tables("ACC_F").Rows(0).Item("Send").ToString) = True Then
                 If DatabaseType Then
@@ -264,11 +265,11 @@ Public Class FrmQA8
                 GDR.Close()
                 GSQLCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter & " And [SPay] = " & "'" & "مسدد" & "'"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                Paid.Text = "المسدد : " & Math.Round(GDR("SMaden"), Users_Digits)
+                Paid.Text = "المسدد : " & Math.Round(If(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits)
                 GDR.Close()
                 GSQLCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter & " And [SPay] <> " & "'" & "مسدد" & "'"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                Balance.Text = "المتبقي : " & Math.Round(GDR("SMaden"), Users_Digits)
+                Balance.Text = "المتبقي : " & Math.Round(If(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits)
                 GDR.Close()
             Else
                 AccessCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter
@@ -277,11 +278,11 @@ Public Class FrmQA8
                 AccessDR.Close()
                 AccessCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter & " And [SPay] = " & "'" & "مسدد" & "'"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                Paid.Text = "المسدد : " & Math.Round(AccessDR("SMaden"), Users_Digits)
+                Paid.Text = "المسدد : " & Math.Round(If(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits)
                 AccessDR.Close()
                 AccessCmd.CommandText = "Select Sum([SolPay]) AS SMaden From [ACC_F]" & SWhere & TSFilter & " And [SPay] <> " & "'" & "مسدد" & "'"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                Balance.Text = "المتبقي : " & Math.Round(AccessDR("SMaden"), Users_Digits)
+                Balance.Text = "المتبقي : " & Math.Round(If(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits)
                 AccessDR.Close()
             End If
         Else

@@ -370,7 +370,7 @@ Public Class FrmQAA3
             Me.Cursor = Cursors.Default : S_Enabled() : Close_Net()
             ' The totals are recomputed from the last SWhere rather than by a full refresh, so the
             ' remaining grid rows keep their place.
-            If DG.RowCount > 0 Then
+            If DG.RowCount > 0 And Not Is_Action Then
                 TQty.Text = TVoucher03(18) & " : " & DG.Rows.Count
                 If Users_Check(33) Then
                     Read_To_DataSet("Select Sum([Maden] * E_SolM) AS SMaden, Sum([Daen] * E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere, "ACC_D", DS)
@@ -386,7 +386,7 @@ Public Class FrmQAA3
                 End If
                 DS.Clear()
             Else
-                If DG.RowCount > 0 And Is_Action Then
+                If Is_Action Then
                     Flex_Ref()
                 Else
                     TQty.Text = TVoucher03(18) & " : 0"

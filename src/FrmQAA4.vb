@@ -84,7 +84,7 @@ Public Class FrmQAA4
         ' With Users_Check(17) set there is no branch restriction. Otherwise Filter_Parts(2)
         ' applies, or the user's own branch plus blank branches when Filter_Parts(2) is empty.
         If Filter_Parts(2) = "" And Users_Check(17) = False Then
-            SS &= " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            SS &= " And (NameD = '" & Sql_Str(Users_PartName) & "' Or NameD = '')"
         Else
             If Users_Check(17) = False Then
                 SS &= Filter_Parts(2)
@@ -334,9 +334,11 @@ Public Class FrmQAA4
         tCodeR = ""
 
         ' Column 5 depends on the field order from Get_Fields.
+        T_UUID = ""
         Call Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & DG(5, DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
         T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
         DS.Clear()
+        If T_UUID = "" Then Exit Sub
 
         Is_Save(0) = False
         GSearch(0) = ""

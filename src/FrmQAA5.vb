@@ -569,8 +569,9 @@ Public Class FrmQAA5
                     tNoInv = MF.NoInv2.Text
                 End If
                 Dim Me_Amount As Double
-                ' This overwrites the form-level Doc_Rec, so a later P11 on this screen uses the
-                ' record read here.
+                ' This local record shadows the form-level Doc_Rec, so a later P11 on this screen
+                ' still uses the screen's own record.
+                Dim Doc_Rec As Doc_Recs
                 Read_Doc_Rec(0, tNoInv, tCodeInv + 2, Doc_Rec)
                 ' A non-empty Name3 on the dialog replaces the counter account read from Doc_Rec.
                 If MF.Name3.Text <> "" Then Doc_Rec.Code2 = MF.Code3.Text
@@ -666,7 +667,7 @@ Public Class FrmQAA5
                     ' NumDoc1 carries the last value other than "Document" forward to the rows
                     ' after it.
                     If DG2(13, Rex).Value <> "Document" Then NumDoc1 = DG2(13, Rex).Value
-                    Save_Accounts_To_Vouchers(Val(DG2(0, Rex).Value), Val(DG2(1, Rex).Value), DG2(2, Rex).Value, DG2(3, Rex).Value, DG2(4, Rex).Value, DG2(5, Rex).Value, DG2(6, Rex).Value, DG2(7, Rex).Value, Val(DG2(8, Rex).Value), "Document", NumDoc1, 44, DG2(10, Rex).Value, DG2(11, Rex).Value, Val(DG2(12, Rex).Value), DG2(9, Rex).Value, T_UUID, N_NumDoc, NoInv, Doc_Rec.Money, SolM, Doc_Rec.Check(0), "", 0, DG2(14, Rex).Value, 7)
+                    Save_Accounts_To_Vouchers(Val(DG2(0, Rex).Value), Val(DG2(1, Rex).Value), DG2(2, Rex).Value, DG2(3, Rex).Value, DG2(4, Rex).Value, DG2(5, Rex).Value, DG2(6, Rex).Value, DG2(7, Rex).Value, Val(DG2(8, Rex).Value), "Document", NumDoc1, 44, DG2(10, Rex).Value, DG2(11, Rex).Value, Val(DG2(12, Rex).Value), DG2(9, Rex).Value, T_UUID, N_NumDoc, tNoInv, Doc_Rec.Money, SolM, Doc_Rec.Check(0), "", 0, DG2(14, Rex).Value, 7)
                     ' A row in the voucher currency, or with no account or currency, uses SolM.
                     ' Other rows use their own rate from column 8.
                     If DG2(7, Rex).Value = "" Or DG2(2, Rex).Value = "" Or DG2(7, Rex).Value = Doc_Rec.Money Then

@@ -236,6 +236,10 @@ Public Class FrmQAA6
                     T_UUID = DG.Item(0, ItemRow.Index).Value
                     Last_UUID_History = DG.Item(0, ItemRow.Index).Value
                     Read_To_DataSet("SELECT * FROM [ACC_S] Where UUID = '" & T_UUID & "'", "ACC_S", DS)
+                    If DS.Tables("ACC_S").Rows.Count = 0 Then
+                        DS.Clear()
+                        Continue For
+                    End If
                     tTPay = DS.Tables("ACC_S").Rows(0)("NumInv").ToString
                     tNoInv = DS.Tables("ACC_S").Rows(0)("NoInv").ToString
                     History_Check(54, tTPay, tNoInv, DS.Tables("ACC_S").Rows(0)("Total").ToString & " " & DS.Tables("ACC_S").Rows(0)("Money").ToString)

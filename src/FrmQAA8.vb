@@ -430,7 +430,7 @@ Public Class FrmQAA8
                     SPaid.Text = TVoucher07(20) & " : 0"
                 End If
                 DS.Clear()
-            ElseIf DG.RowCount > 0 And XRef Then
+            ElseIf XRef Then
                 Flex_Ref()
             Else
                 TQty.Text = TVoucher07(18) & " : 0"

@@ -340,11 +340,11 @@ Public Class FrmQAE3
             If Users_Check(33) Then
                 Read_To_DataSet("Select Sum([Maden] * E_SolM) AS SMaden, Sum([Daen] * E_SolM) AS SDaen" &
                                 " From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" &
-                                SWhere, "ACC_D", DS)
+                                SWhere & TSFilter, "ACC_D", DS)
             Else
                 Read_To_DataSet("Select Sum([Maden] / E_SolM) AS SMaden, Sum([Daen] / E_SolM) AS SDaen" &
                                 " From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" &
-                                SWhere, "ACC_D", DS)
+                                SWhere & TSFilter, "ACC_D", DS)
             End If
 
             If DS.Tables("ACC_D").Rows.Count > 0 Then
@@ -531,7 +531,7 @@ Public Class FrmQAE3
                 DS.Clear()
 
             Else
-                If DG.RowCount > 0 And N1 Then
+                If N1 Then
                     Flex_Ref()
                 Else
                     TQty.Text = TVoucher03(18) & " : " & 0

@@ -375,9 +375,11 @@ Public Class FrmQAE4
         tCodeR = ""
         ' Column 5 is taken as the account code. This holds only while Get_Fields keeps UUID at
         ' column 0 and layout 149 puts the code fifth after it.
-        Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & DG.Item(5, DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
+        T_UUID = ""
+        Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & Sql_Text(DG.Item(5, DG.CurrentRow.Index).Value.ToString) & "'", "ACC_A", DS)
         T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
         DS.Clear()
+        If T_UUID = "" Then Exit Sub
         Is_Save(0) = False
         GSearch(0) = ""
         If T_NumRec <> 0 Then

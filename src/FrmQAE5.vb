@@ -624,7 +624,7 @@ Public Class FrmQAE5
                         For_Doc_Flex = DG2(13, I).Value
                     End If
 
-                    Save_Accounts_To_Vouchers(Val(DG2(0, I).Value), Val(DG2(1, I).Value), DG2(2, I).Value, DG2(3, I).Value, DG2(4, I).Value, DG2(5, I).Value, DG2(6, I).Value, DG2(7, I).Value, Val(DG2(8, I).Value), "Document", For_Doc_Flex, 44, DG2(10, I).Value, DG2(11, I).Value, CByte(Val(DG2(12, I).Value)), DG2(9, I).Value, T_UUID, TS, NoInv, Doc_Rec.Money, SolM, Doc_Rec.Check(0), "", 0, DG2(14, I).Value, 7)
+                    Save_Accounts_To_Vouchers(Val(DG2(0, I).Value), Val(DG2(1, I).Value), DG2(2, I).Value, DG2(3, I).Value, DG2(4, I).Value, DG2(5, I).Value, DG2(6, I).Value, DG2(7, I).Value, Val(DG2(8, I).Value), "Document", For_Doc_Flex, 44, DG2(10, I).Value, DG2(11, I).Value, CByte(Val(DG2(12, I).Value)), DG2(9, I).Value, T_UUID, TS, tNoInv, Doc_Rec.Money, SolM, Doc_Rec.Check(0), "", 0, DG2(14, I).Value, 7)
 
                     If DG2(7, I).Value = "" Or DG2(2, I).Value = "" Or DG2(7, I).Value = Doc_Rec.Money Then
                         CurrencyM = SolM

@@ -246,6 +246,10 @@ Public Class FrmQAE6
                     T_UUID = DG.Item(0, row.Index).Value
                     Last_UUID_History = DG.Item(0, row.Index).Value
                     Read_To_DataSet("SELECT * FROM [ACC_S] Where UUID = '" & T_UUID & "'", "ACC_S", DS)
+                    If (DS.Tables("ACC_S").Rows.Count = 0) Then
+                        DS.Clear()
+                        Continue For
+                    End If
                     tTPay = DS.Tables("ACC_S").Rows(0)("NumInv").ToString
                     tNoInv = DS.Tables("ACC_S").Rows(0)("NoInvE").ToString
                     History_Check(54, tTPay, tNoInv, DS.Tables("ACC_S").Rows(0)("Total").ToString & " " & DS.Tables("ACC_S").Rows(0)("Money").ToString)

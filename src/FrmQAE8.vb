@@ -78,9 +78,9 @@ Public Class FrmQAE8
         ' result is compared with the shown text. Access needs nested IIf, other databases use
         ' CASE.
         If D_SolM.Text <> "" And DatabaseType = 1 Then
-            S1 = S1 & " And (IIf (Stock_D.SolM = 0, '" & MethodOfPay2(0) & "', IIf(Stock_D.SolM = 1, '" & MethodOfPay2(1) & "', IIf(Stock_D.SolM = 2, '" & MethodOfPay2(2) & "', IIf(Stock_D.SolM = 3, '" & MethodOfPay2(3) & "', '" & MethodOfPay2(4) & "'))))) = '" & D_SolM.Text & "'"
+            S1 = S1 & " And (IIf (Stock_D.SolM = 0, '" & MethodOfPay2(0) & "', IIf(Stock_D.SolM = 1, '" & MethodOfPay2(1) & "', IIf(Stock_D.SolM = 2, '" & MethodOfPay2(2) & "', IIf(Stock_D.SolM = 3, '" & MethodOfPay2(3) & "', '" & MethodOfPay2(4) & "'))))) = '" & SqlText(D_SolM.Text) & "'"
         Else
-            If D_SolM.Text <> "" And DatabaseType <> 1 Then S1 = S1 & " And (CASE Stock_D.SolM WHEN 0 THEN '" & MethodOfPay2(0) & "' WHEN 1 THEN '" & MethodOfPay2(1) & "' WHEN 2 THEN '" & MethodOfPay2(2) & "' WHEN 3 THEN '" & MethodOfPay2(3) & "' ELSE '" & MethodOfPay2(4) & "' END) = '" & D_SolM.Text & "'"
+            If D_SolM.Text <> "" And DatabaseType <> 1 Then S1 = S1 & " And (CASE Stock_D.SolM WHEN 0 THEN '" & MethodOfPay2(0) & "' WHEN 1 THEN '" & MethodOfPay2(1) & "' WHEN 2 THEN '" & MethodOfPay2(2) & "' WHEN 3 THEN '" & MethodOfPay2(3) & "' ELSE '" & MethodOfPay2(4) & "' END) = '" & SqlText(D_SolM.Text) & "'"
         End If
         ' Permissions 97 and 98 each narrow Send, and every condition is joined with And. Without
         ' 97 only unsent vouchers show, and without 98 only sent ones show. Without both, or with

@@ -190,25 +190,25 @@ Public Class FrmQL5
                 GSQLCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق قبض'"
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
-                Maden.Text = "إجمالي  القبض : " & Math.Round(GDR.Item("SMaden"), Users_Digits)
+                Maden.Text = "إجمالي  القبض : " & Math.Round(IIf(IsDBNull(GDR.Item("SMaden")), 0, GDR.Item("SMaden")), Users_Digits)
                 GDR.Close()
 
                 GSQLCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق دفع'"
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
-                Daen.Text = "إجمالي الدفع : " & Math.Round(GDR.Item("SMaden"), Users_Digits)
+                Daen.Text = "إجمالي الدفع : " & Math.Round(IIf(IsDBNull(GDR.Item("SMaden")), 0, GDR.Item("SMaden")), Users_Digits)
                 GDR.Close()
             Else
                 AccessCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق قبض'"
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
-                Maden.Text = "إجمالي  القبض : " & Math.Round(AccessDR.Item("SMaden"), Users_Digits)
+                Maden.Text = "إجمالي  القبض : " & Math.Round(IIf(IsDBNull(AccessDR.Item("SMaden")), 0, AccessDR.Item("SMaden")), Users_Digits)
                 AccessDR.Close()
 
                 AccessCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق دفع'"
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
-                Daen.Text = "إجمالي الدفع : " & Math.Round(AccessDR.Item("SMaden"), Users_Digits)
+                Daen.Text = "إجمالي الدفع : " & Math.Round(IIf(IsDBNull(AccessDR.Item("SMaden")), 0, AccessDR.Item("SMaden")), Users_Digits)
                 AccessDR.Close()
             End If
         Else

@@ -122,7 +122,7 @@ Partial Public Class FrmQN5
                 End If
             End If
 
-            NumP = 2
+            NumP = 2 : Inv = False
             Add_Rec(Code2.Text, Name2.Text, NumCode2, False)
 
         ElseIf NumQ > 0 And NoInv.Text = "أوراق قبض" Then
@@ -142,7 +142,7 @@ Partial Public Class FrmQN5
 
             ' Receivable notes mirror the payable case: the Code2 line comes first with True and
             ' the Code1 line second with False.
-            NumP = 1
+            NumP = 1 : Inv = False
             Add_Rec(Code2.Text, Name2.Text, NumCode2, True)
 
             NumP = 2 : Inv = True

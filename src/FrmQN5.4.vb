@@ -41,7 +41,7 @@ Partial Public Class FrmQN5
             Adapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] Like '%' + @Code + '%'", GSQLConnection)
             Adapt.SelectCommand.Parameters.AddWithValue("@Code", Me.Code1.Text)
             Adapt.Fill(DS, "ACC_A")
-            Adapt = New SqlDataAdapter("SELECT * FROM [ACC_B] Where [CCode] Like '%' + @CCode + '%'", GSQLConnection)
+            Adapt = New SqlDataAdapter("SELECT * FROM [ACC_B] Where [Code] Like '%' + @CCode + '%'", GSQLConnection)
             Adapt.SelectCommand.Parameters.AddWithValue("@CCode", Me.CCode.Text)
             Adapt.Fill(DS, "ACC_B")
         Else

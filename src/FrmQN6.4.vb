@@ -226,10 +226,10 @@ Partial Public Class FrmQN6
                 .Item(4, 1).Value = "كشف أوراق مالية /" & NoInv.Text & "/ رقم " & NumInv.Text
                 .Item(5, 1).Value = ""
                 .Item(8, 1).Value = RMoney.Text
-                .Item(9, 0).Value = 0
-                .Item(10, 0).Value = ""
-                .Item(11, 0).Value = ""
-                .Item(12, 0).Value = 0
+                .Item(9, 1).Value = 0
+                .Item(10, 1).Value = ""
+                .Item(11, 1).Value = ""
+                .Item(12, 1).Value = 0
             End If
             If CH = True And NoInv.Text <> "تظهير" And NoInv.Text <> "إعادة من التظهير" Then
                 'Remove Old Rows

@@ -124,9 +124,9 @@ Partial Public Class FrmQN6
                     ' The document balance changes only when posting. Receivable papers go to the
                     ' debit account (Code1) and payable papers to the credit account (Code2).
                     ' Other kinds still get an ACC_T row.
-                    If Send And DS.Tables("ACC_K").Rows(0).Item("NoInv").ToString = "أوراق قبض" Then
+                    If Send AndAlso DS.Tables("ACC_K").Rows.Count > 0 AndAlso DS.Tables("ACC_K").Rows(0).Item("NoInv").ToString = "أوراق قبض" Then
                         Add_Doc_Balance(NoInv.Text, SDate.Value, Val(SolM.Text), Val(.Item(10, r).Value), Val(.Item(7, r).Value), NumQ, Code1.Text, Name1.Text, NumCode1)
-                    ElseIf Send And DS.Tables("ACC_K").Rows(0).Item("NoInv").ToString = "أوراق دفع" Then
+                    ElseIf Send AndAlso DS.Tables("ACC_K").Rows.Count > 0 AndAlso DS.Tables("ACC_K").Rows(0).Item("NoInv").ToString = "أوراق دفع" Then
                         Add_Doc_Balance(NoInv.Text, SDate.Value, Val(SolM.Text), Val(.Item(10, r).Value), Val(.Item(7, r).Value), NumQ, Code2.Text, Name2.Text, NumCode2)
                     End If
 

@@ -395,6 +395,7 @@ Partial Public Class FrmQN6
             SendKeys.Send("{Enter}")
         ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
             '---------
+            If DG1.CurrentCell Is Nothing Then Exit Sub
             Col = DG1.CurrentCell.ColumnIndex + 1
             '-----------
             For j = DG1.CurrentRow.Index To DG1.RowCount - 1
@@ -402,6 +403,7 @@ Partial Public Class FrmQN6
                     If DG1.Columns(i).Visible = False Then Continue For
                     Ok = InStr(DG1.Rows(j).Cells(i).FormattedValue, SFind)
                     If Ok Then
+                        DG1.CurrentCell = DG1.Rows(j).Cells(i)
                         DG1.Rows(j).Cells(i).Selected = True
                         DG1.Focus()
                         Return

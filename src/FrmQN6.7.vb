@@ -22,7 +22,7 @@ Partial Public Class FrmQN6
             End If
             ' No match clears both the name and NumCode2. NumCode2 = 0 is the no-account state
             ' that Name2_KeyDown tests before letting Enter tab.
-            If AC.Tables("ACC_A").Rows.Count > 0 Then NumCode2 = CInt(AC.Tables("ACC_A").Rows(0).Item("Number").ToString) : Name2.Text = AC.Tables("ACC_A").Rows(0).Item("Name").ToString Else Name2.Text = "" : NumCode2 = 0
+            If AC.Tables.Contains("ACC_A") AndAlso AC.Tables("ACC_A").Rows.Count > 0 Then NumCode2 = CInt(AC.Tables("ACC_A").Rows(0).Item("Number").ToString) : Name2.Text = AC.Tables("ACC_A").Rows(0).Item("Name").ToString Else Name2.Text = "" : NumCode2 = 0
             AC.Clear()
         Else
             Name2.Text = ""
@@ -102,6 +102,7 @@ Partial Public Class FrmQN6
             ' A result of 1 or 6 means OK or Yes. Column 1 of the picker grid holds the account
             ' code.
             If i = 1 Or i = 6 Then Code1.Text = AC.DG.Item(1, AC.DG.CurrentRow.Index).Value
+            AC.Dispose()
         End If
     End Sub
 
@@ -115,6 +116,7 @@ Partial Public Class FrmQN6
         If (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode1 = 0) And Users_CheckL(1) = True Then
             tCode = Code1.Text : tName = Name1.Text : i = AC.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code1.Text = AC.DG.Item(1, AC.DG.CurrentRow.Index).Value
+            AC.Dispose()
         End If
     End Sub
 
@@ -127,6 +129,7 @@ Partial Public Class FrmQN6
             ' Writing the code raises Code2_TextChanged, which fills Name2 and NumCode2 from the
             ' database.
             If i = 1 Or i = 6 Then Code2.Text = AC.DG.Item(1, AC.DG.CurrentRow.Index).Value
+            AC.Dispose()
         End If
     End Sub
 
@@ -137,6 +140,7 @@ Partial Public Class FrmQN6
         If (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode2 = 0) And Users_CheckL(1) = True Then
             tCode = Code2.Text : tName = Name2.Text : i = AC.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code2.Text = AC.DG.Item(1, AC.DG.CurrentRow.Index).Value
+            AC.Dispose()
         End If
     End Sub
 
@@ -152,7 +156,7 @@ Partial Public Class FrmQN6
                         i = i + 1
                         If DG1.Columns(i).Visible Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index).Cells(i) : Exit While
                     End While
-                    If i = DG1.ColumnCount - 1 Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
+                    If i = DG1.ColumnCount - 1 And Not DG1.Columns(i).Visible Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
                 Else
                     If Not DG1.CurrentRow.Index + 1 = DG1.RowCount Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
                 End If
@@ -269,7 +273,7 @@ Partial Public Class FrmQN6
                         i = i + 1
                         If DG1.Columns(i).Visible Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index).Cells(i) : Exit While
                     End While
-                    If i = DG1.ColumnCount - 1 Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
+                    If i = DG1.ColumnCount - 1 And Not DG1.Columns(i).Visible Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
                 Else
                     ' On the last row the cursor stays where it is.
                     If Not DG1.CurrentRow.Index + 1 = DG1.RowCount Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
@@ -301,6 +305,7 @@ Partial Public Class FrmQN6
 
     Private Sub DG1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG1.KeyPress
         ' Every typed character goes to pEditGrid, so typing on a cell starts editing it.
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(1, e.KeyChar, DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
     End Sub
 

@@ -40,7 +40,7 @@ Partial Public Class FrmQN6
                             Exit While
                         End If
                     End While
-                    If i = DG2.ColumnCount - 1 Then
+                    If i = DG2.ColumnCount - 1 AndAlso DG2.Columns().Item(i).Visible = False AndAlso DG2.CurrentRow.Index + 1 <> DG2.RowCount Then
                         DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                     End If
                 Else
@@ -95,6 +95,7 @@ Partial Public Class FrmQN6
         If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
+            T_NumRec = 0
             If DatabaseType = True Then
                 GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = @Code"
                 GSQLCmd.Parameters.Clear()
@@ -115,8 +116,7 @@ Partial Public Class FrmQN6
                 AccessCmd.Parameters.AddWithValue("@Code", CStr(DG2.Item(2, DG2.CurrentRow.Index).Value))
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
-                ' If no account has this code, T_NumRec is not assigned and keeps whatever value
-                ' it held before.
+                ' If no account has this code, T_NumRec is not assigned and stays 0.
                 If AccessDR.HasRows = True Then T_NumRec = AccessDR.Item("Number")
                 AccessDR.Close()
                 AccessCmd.Parameters.Clear()

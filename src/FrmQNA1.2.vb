@@ -184,9 +184,9 @@ Partial Public Class FrmQNA1
                 End If
                 If DS.Tables("ACC_E").Rows(i).Item("NumDoc").ToString <> "" Then
                     ' ArNoInv and ACombo1 are used as parallel lists, so the index found by
-                    ' SNumInv selects the display text in ACombo1. If FindString finds nothing it
+                    ' SNumInv selects the display text in ACombo1. If FindStringExact finds nothing it
                     ' returns -1, which clears both selections.
-                    ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_E").Rows(i).Item("SNumInv").ToString)
+                    ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_E").Rows(i).Item("SNumInv").ToString)
                     ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                     .Item(9, R).Value = ACombo1.Text
                     .Item(10, R).Value = DS.Tables("ACC_E").Rows(i).Item("SNumDoc").ToString

@@ -80,6 +80,10 @@ Partial Public Class FrmQNA1
                 .Item(16, Row).Value = ""
                 .Item(17, Row).Value = ""
             ElseIf Col = 9 And ACombo1.FindString(TextValue) > -1 And Users_Check(15) Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' A different document type makes the old document number and column 14
                 ' meaningless, so they are cleared.
                 If .Item(9, Row).Value <> TextValue Then
@@ -87,7 +91,7 @@ Partial Public Class FrmQNA1
                     .Item(14, Row).Value = ""
                 End If
                 .Item(9, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 ' ArNoInv and LCodeInv are read by ACombo1's selected index, so all three lists
                 ' must hold their items in the same order.
                 .Item(15, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)
@@ -350,6 +354,7 @@ Partial Public Class FrmQNA1
                 Next
                 SomethingChanged()
             End If
+            FF.Dispose()
 
         End If
     End Sub
@@ -400,6 +405,7 @@ Partial Public Class FrmQNA1
                 Next
                 SomethingChanged()
             End If
+            V.Dispose()
 
         End If
     End Sub

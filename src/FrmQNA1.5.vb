@@ -294,7 +294,7 @@ Next_J1:
         If PassGo = True Then
             Get_Fields()
             Call DG_Size()
-            DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
+            If DG.RowCount > 0 Then DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
         End If
     End Sub
 

@@ -33,7 +33,7 @@ Partial Public Class FrmQNA3
                 Application.DoEvents()
                 ' Finds the row's series in ArNoInv and selects the same position in ACombo1, so
                 ' column 0 shows the combo text for that series.
-                ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_E").Rows(I).Item("SNumInv").ToString)
+                ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_E").Rows(I).Item("SNumInv").ToString)
                 ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                 .Item(0, I).Value = ACombo1.Text
                 .Item(2, I).Value = 0
@@ -48,13 +48,17 @@ Partial Public Class FrmQNA3
                 .Item(8, I).Value = DS.Tables("ACC_E").Rows(I).Item("Type").ToString
                 .Item(9, I).Value = DS.Tables("ACC_E").Rows(I).Item("NumCode").ToString
 
-                ' Switches database only when the row's NumCode is set and differs from the one in
-                ' use. Updating DataName stops later rows with the same NumCode from switching
-                ' again. bTemp records the switch so it can be undone after the loop.
+                ' Switches database when the row's NumCode is set and differs from the one in
+                ' use, and back to the main database when NumCode is empty. Updating DataName
+                ' stops later rows with the same NumCode from switching again. bTemp records the
+                ' switch so it can be undone after the loop.
                 If DataName <> .Item(9, I).Value And .Item(9, I).Value <> "" Then
                     DataName = CStr(.Item(9, I).Value)
                     bTemp = True
                     Check_DatabaseName(DataName, True)
+                ElseIf .Item(9, I).Value = "" And DataName <> MdlConnection.DataName Then
+                    DataName = MdlConnection.DataName
+                    GeneralConnection(MdlConnection.DataName, False)
                 End If
 
                 ' Column 8 picks the source table: 0 is Stock_F, 1 is ACC_K and 2 is Stock_L.

@@ -122,7 +122,7 @@ Partial Public Class FrmQNA3
                         ' shows the text that was posted.
                         If .Item(4, t).Value = "" And Note.Text.Trim <> "" Then
                             .Item(4, t).Value = Note.Text
-                        Else
+                        ElseIf .Item(4, t).Value = "" Then
                             .Item(4, t).Value = .Item(0, t).Value & " - " & .Item(1, t).Value
                         End If
                         Save_Accounts_To_Vouchers(Daen, Maden, SCode.Text, SName.Text, CCode.Text, Customer.Text, .Item(4, t).Value, SMoney.Text, Val(SolM.Text), RMoney.Text.Trim, .Item(7, t).Value, Val(.Item(5, t).Value), .Item(1, t).Value, .Item(6, t).Value, Val(.Item(8, t).Value), SDate.Value, UUID, SNumRec.Text, NoInv, SMoney.Text, SolM.Text, Send.Checked, CodeD.Text, IsTaxInvoice, .Item(9, t).Value, CodeInv)

@@ -4,8 +4,8 @@ Partial Public Class FrmQNA3
     Inherits Form
 
     Private Sub CmdPrint_Click(sender As Object, e As EventArgs) Handles CmdPrint.Click
-        ' Any failing step is skipped silently, so a report can still print with some of its rows
-        ' missing.
+        ' A failing step before the report is read stops the print with a message, so no report
+        ' prints with stale or missing rows.
         On Error Resume Next
         Dim Rec As New Recordset
 
@@ -88,11 +88,18 @@ Partial Public Class FrmQNA3
                 .Update()
             End With
         End If
+        Dim ErrNum As Integer = Err.Number
+        Dim ErrText As String = Err.Description
         Rec.Close()
         dbTemp.Close()
 
         ' This clears every table in DS, including the ACC_Y rows copied at 22.
         DS.Clear()
+
+        If ErrNum <> 0 Then
+            MsgBox(ErrText, MsgBoxStyle.Critical, STitle)
+            Exit Sub
+        End If
 
         ReportCon.Open()
         DataReportAdapter = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_D]", ReportCon)    'Creating DataAdapter instance

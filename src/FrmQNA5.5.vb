@@ -75,6 +75,7 @@ Partial Public Class FrmQNA5
             ' A nonzero NumQ marks that the voucher header already exists. SS_Save only creates
             ' one when NumQ is still 0.
             NumQ = DS.Tables("ACC_D").Rows(0).Item("Number").ToString
+            ACC_D_NumB = DS.Tables("ACC_D").Rows(0).Item("NumB").ToString
         End If
 
         If DS.Tables("ACC_K").Rows.Count > 0 Then

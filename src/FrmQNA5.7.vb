@@ -93,18 +93,21 @@ Partial Public Class FrmQNA5
             ' Results 1 and 6 are DialogResult.OK and Yes. Column 1 of the picked row is the code,
             ' and assigning it runs the lookup again.
             If i = 1 Or i = 6 Then Code1.Text = DirectryFrm.DG.Item(1, DirectryFrm.DG.CurrentRow.Index).Value
+            DirectryFrm.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Return And Name1.Text = "")) And Users_EmpChk(51) And Doc_Rec.TableType = 1 And Not OpenHistory Then
             Dim DirectryFrm As New FrmALA02
             tCode = Code1.Text
             tName = Name1.Text
             i = DirectryFrm.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code1.Text = DirectryFrm.DG.Item(1, DirectryFrm.DG.CurrentRow.Index).Value
+            DirectryFrm.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Return And Name1.Text = "")) And Users_EmpChk(61) And Doc_Rec.TableType = 2 And Not OpenHistory Then
             Dim DirectryFrm As New FrmALA03
             tCode = Code1.Text
             tName = Name1.Text
             i = DirectryFrm.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code1.Text = DirectryFrm.DG.Item(1, DirectryFrm.DG.CurrentRow.Index).Value
+            DirectryFrm.Dispose()
         End If
 	End Sub
     Private Sub Code2_KeyDown(sender As Object, e As KeyEventArgs) Handles Code2.KeyDown
@@ -117,6 +120,7 @@ Partial Public Class FrmQNA5
             tName = Name2.Text
             i = DirectryFrm.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code2.Text = DirectryFrm.DG.Item(1, DirectryFrm.DG.CurrentRow.Index).Value
+            DirectryFrm.Dispose()
         End If
 	End Sub
     Private Sub Code3_KeyDown(sender As Object, e As KeyEventArgs) Handles Code3.KeyDown
@@ -130,6 +134,7 @@ Partial Public Class FrmQNA5
             tName = Name3.Text
             i = DirectryFrm.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code3.Text = DirectryFrm.DG.Item(1, DirectryFrm.DG.CurrentRow.Index).Value
+            DirectryFrm.Dispose()
         End If
 	End Sub
     Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown
@@ -142,6 +147,7 @@ Partial Public Class FrmQNA5
             tName = Customer.Text
             i = DirectryFrm.ShowDialog(Me)
             If i = 1 Or i = 6 Then CCode.Text = DirectryFrm.DG.Item(1, DirectryFrm.DG.CurrentRow.Index).Value
+            DirectryFrm.Dispose()
         End If
 	End Sub
     Private Sub Text1_KeyDown(sender As Object, e As KeyEventArgs) Handles Text1.KeyDown
@@ -250,6 +256,7 @@ Partial Public Class FrmQNA5
         End If
     End Sub
     Private Sub DG_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG.CellDoubleClick
+        If DG.CurrentCell Is Nothing Then Exit Sub
         If DG.CurrentCell.ColumnIndex = 0 Then
             Read_SNoInv(ACombo1, ArNoInv, LCodeInv, 2)
             Activation_Item(1)

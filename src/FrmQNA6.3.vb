@@ -21,7 +21,7 @@ Partial Public Class FrmQNA6
             If OpenHistory = False And UUID <> "" Then
                 Read_To_DataSet("SELECT * FROM [ACC_T] Where T_UUID = '" & UUID.Replace("'", "''") & "' Order By Num", "ACC_T", DS)
             ElseIf OpenHistory = False And UUID = "" Then
-                Read_To_DataSet("SELECT * FROM [Stock_V] Where [Number] = 0", "ACC_E", DS)
+                Read_To_DataSet("SELECT * FROM [Stock_V] Where [Number] = 0", "ACC_T", DS)
             Else
                 Read_To_His_DataSet("SELECT * FROM [ACC_T] Where T_UUID <> '0' Order By [Num]", "ACC_T", DS)
             End If
@@ -179,7 +179,7 @@ Partial Public Class FrmQNA6
                 End If
                 DGV(0, Row).Value = TextValue
                 ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
-                DGV(12, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)
+                DGV(0, Row).Tag = ArNoInv.Items(ACombo1.SelectedIndex)
             Else
                 If (Col = 1 Or Col = 2 Or Col = 3 Or Col = 4) And TextValue <> "" Then
                     If DGV(14, Row).Value <> DataName And DGV(14, Row).Value <> "" Then Check_DatabaseName(DGV(14, Row).Value, True)
@@ -360,7 +360,7 @@ Partial Public Class FrmQNA6
                                 ' * 4 / 2 = 200.
                                 Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(DGV(8, Row).Value), Users_Digits)
                             Else
-                                Text2.Text = Math.Round((Val(Betwen.Text) * Val(SolM.Text)) * Val(DGV(8, Row).Value), Users_Digits)
+                                Text2.Text = Math.Round(Val(Betwen.Text) * Val(DGV(8, Row).Value) / Val(SolM.Text), Users_Digits)
                             End If
                         End If
                     End If

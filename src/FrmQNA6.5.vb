@@ -59,6 +59,7 @@ Partial Public Class FrmQNA6
             Dim NumDocInvN As String = "", TP As String = ""
             For I = 0 To .RowCount - 1
                 TP = .Item(13, I).Value
+                NumDocInvN = ""
                 ' A row with an account but no date gets the voucher date, written back into the
                 ' grid before it is saved.
                 If .Item(9, I).Value = "" And .Item(2, I).Value <> "" Then
@@ -335,7 +336,7 @@ Y:      Close_Net()
         If MdlConnection.PassGo Then
             Get_Fields()
             DG_Size(1)
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 #End Region

@@ -149,6 +149,7 @@ Partial Public Class FrmQNA6
         tTPay = NumInv.Text
         T_UUID = UUID
         Frm_Doc.ShowDialog(Me)
+        Frm_Doc.Dispose()
     End Sub
     '-----------------------------------------------------------------------------Exit
     Private Sub Sub_Exit()
@@ -350,6 +351,7 @@ Partial Public Class FrmQNA6
             ' Accepts only a dialog result of 1 (OK) or 6 (Yes), and takes column 1 of the row
             ' selected in the lookup.
             If i = 1 Or i = 6 Then Code1.Text = FrmALA.DG.Item(1, FrmALA.DG.CurrentRow.Index).Value
+            FrmALA.Dispose()
         End If
     End Sub
     Private Sub Code2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Code2.KeyDown
@@ -361,6 +363,7 @@ Partial Public Class FrmQNA6
             tCode = Code2.Text
             i = FrmALA.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code2.Text = FrmALA.DG.Item(1, FrmALA.DG.CurrentRow.Index).Value
+            FrmALA.Dispose()
         End If
     End Sub
     '-------------------------------------------------------------------------------------------------------------------------------------

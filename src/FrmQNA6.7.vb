@@ -200,8 +200,8 @@ Partial Public Class FrmQNA6
             ' Apostrophes are doubled so that a code containing one stays inside the SQL string
             ' literal.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
-            ' If no account matches, T_UUID keeps whatever value it held before.
-            If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
+            ' If no account matches, T_UUID is left empty.
+            If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString Else T_UUID = ""
             ' The table is cleared so that the next read into DS starts empty.
             DS.Clear()
             tCode = DG2.Item(2, DG2.CurrentRow.Index).Value

@@ -202,9 +202,9 @@ Partial Public Class FrmQNE1
             ' A non-empty NumDoc marks a line linked to an invoice. Columns 13 to 17 then take the
             ' stored link values. Unlinked lines get 0 or blank there.
             If DS.Tables("ACC_E").Rows(I).Item("NumDoc").ToString <> "" Then
-                ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_E").Rows(I).Item("SNumInv").ToString)
+                ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_E").Rows(I).Item("SNumInv").ToString)
                 ' ArNoInv and ACombo1 are read as parallel lists. The index matched in one selects
-                ' the display text in the other. If FindString finds nothing, the index is -1.
+                ' the display text in the other. If FindStringExact finds nothing, the index is -1.
                 ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                 DGC.Item(9, IDRow).Value = ACombo1.Text
                 DGC.Item(10, IDRow).Value = DS.Tables("ACC_E").Rows(I).Item("SNumDoc").ToString

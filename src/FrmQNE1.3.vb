@@ -386,6 +386,7 @@ Partial Public Class FrmQNE1
                 Next
                 SomethingChanged()
             End If
+            FrmALE01.Dispose()
         End If
     End Sub
 
@@ -436,6 +437,7 @@ Partial Public Class FrmQNE1
                 Next
                 SomethingChanged()
             End If
+            FrmALE04.Dispose()
         End If
     End Sub
 

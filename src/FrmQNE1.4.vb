@@ -37,23 +37,29 @@ Partial Public Class FrmQNE1
             ' Column 17 then takes the dialog's LastDataBase text, and the main connection is
             ' reopened on DataName only when that text is not empty.
             If aName.ShowDialog(Me) = DialogResult.OK Then SomethingChanged() : Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & Replace(aName.DG.Item(0, aName.DG.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_F", DS) : Read_From_Invoices_Documents(DG, Row, DS, "Stock_F", Val(SolM.Text), 0, 3) : If aName.LastDataBase.Text = "" Then DG.Item(17, Row).Value = "" Else GeneralConnection(DataName, False) : DG.Item(17, Row).Value = aName.LastDataBase.Text
+            aName.Dispose()
         ElseIf (Val(DG.Item(13, Row).Value) = 0 Or Val(DG.Item(13, Row).Value) = 2) And Users_CheckL(51) Then
             Dim aName As New FrmSLE12 With {.Tag = DG.Item(17, Row).Value.ToString}
             If aName.ShowDialog(Me) = DialogResult.OK Then SomethingChanged() : Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & Replace(aName.DG.Item(0, aName.DG.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_F", DS) : Read_From_Invoices_Documents(DG, Row, DS, "Stock_F", Val(SolM.Text), 0, 3) : If aName.LastDataBase.Text = "" Then DG.Item(17, Row).Value = "" Else GeneralConnection(DataName, False) : DG.Item(17, Row).Value = aName.LastDataBase.Text
+            aName.Dispose()
         ElseIf (Val(DG.Item(13, Row).Value) >= 4 And Val(DG.Item(13, Row).Value) <= 6) And Users_CheckL(71) Then
             Dim aName As New FrmSLE13 With {.Tag = DG.Item(17, Row).Value.ToString}
             If aName.ShowDialog(Me) = DialogResult.OK Then SomethingChanged() : Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & Replace(aName.DG.Item(0, aName.DG.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_F", DS) : Read_From_Invoices_Documents(DG, Row, DS, "Stock_F", Val(SolM.Text), 0, 3) : If aName.LastDataBase.Text = "" Then DG.Item(17, Row).Value = "" Else GeneralConnection(DataName, False) : DG.Item(17, Row).Value = aName.LastDataBase.Text
+            aName.Dispose()
         ElseIf (Val(DG.Item(13, Row).Value) >= 23 And Val(DG.Item(13, Row).Value) <= 26) And Users_CheckL(121) Then
             Dim aName As New FrmSLE61 With {.Tag = DG.Item(17, Row).Value.ToString}
             If aName.ShowDialog(Me) = DialogResult.OK Then SomethingChanged() : Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & Replace(aName.DG.Item(0, aName.DG.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_F", DS) : Read_From_Invoices_Documents(DG, Row, DS, "Stock_F", Val(SolM.Text), 0, 3) : If aName.LastDataBase.Text = "" Then DG.Item(17, Row).Value = "" Else GeneralConnection(DataName, False) : DG.Item(17, Row).Value = aName.LastDataBase.Text
+            aName.Dispose()
         ElseIf (Val(DG.Item(13, Row).Value) >= 33 And Val(DG.Item(13, Row).Value) <= 37) And Users_CheckL(121) Then
             Dim aName As New FrmSLE70 With {.Tag = DG.Item(17, Row).Value.ToString}
             If aName.ShowDialog(Me) = DialogResult.OK Then SomethingChanged() : Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & Replace(aName.DG.Item(0, aName.DG.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_F", DS) : Read_From_Invoices_Documents(DG, Row, DS, "Stock_F", Val(SolM.Text), 0, 3) : If aName.LastDataBase.Text = "" Then DG.Item(17, Row).Value = "" Else GeneralConnection(DataName, False) : DG.Item(17, Row).Value = aName.LastDataBase.Text
+            aName.Dispose()
         ElseIf (Val(DG.Item(13, Row).Value) >= 51 And Val(DG.Item(13, Row).Value) <= 52) And Users_EmpChk(81) Then
             ' This form takes type codes 51 and 52 rebased to 0 and 1. It reads its result from
             ' Stock_L, not Stock_F.
             Dim aName As New FrmSLE80 : tCodeInv = Val(DG.Item(13, Row).Value) - 51 : aName.Tag = DG.Item(17, Row).Value.ToString
             If aName.ShowDialog(Me) = DialogResult.OK Then SomethingChanged() : Read_To_DataSet("SELECT * FROM [Stock_L] Where [UUID] = '" & Replace(aName.DG.Item(0, aName.DG.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_L", DS) : Read_From_Invoices_Documents(DG, Row, DS, "Stock_L", Val(SolM.Text), 0, 3) : If aName.LastDataBase.Text = "" Then DG.Item(17, Row).Value = "" Else GeneralConnection(DataName, False) : DG.Item(17, Row).Value = aName.LastDataBase.Text
+            aName.Dispose()
         End If : DS.Clear()
     End Sub
     Private Sub Activation_FrmQL5(ByVal SNumDoc As String, ByVal Row As Integer)

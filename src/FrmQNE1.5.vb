@@ -139,6 +139,7 @@ Partial Public Class FrmQNE1
                         Maden.Text = Val(Maden.Text) + Val(DG.Item(0, Row).Value) * Cost
                         Daen.Text = Val(Daen.Text) + Val(DG.Item(1, Row).Value) * Cost
                     Else
+                        If Cost = 0 Then Cost = Val(SolM.Text)
                         Maden.Text = Val(Maden.Text) + Val(DG.Item(0, Row).Value) / Cost
                         Daen.Text = Val(Daen.Text) + Val(DG.Item(1, Row).Value) / Cost
                     End If

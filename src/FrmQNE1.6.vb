@@ -63,8 +63,8 @@ Partial Public Class FrmQNE1
             '*************************** 
         ElseIf e.KeyCode = Keys.Menu And Users_CheckL(0) = True Then
             ' Holding Alt underlines the two labels to show that they can be clicked.
-            Label2.Font = New Font(Label2.Font, FontStyle.Underline)
-            Label24.Font = New Font(Label24.Font, FontStyle.Underline)
+            If Not Label2.Font.Underline Then Label2.Font = New Font(Label2.Font, FontStyle.Underline)
+            If Not Label24.Font.Underline Then Label24.Font = New Font(Label24.Font, FontStyle.Underline)
         End If
     End Sub
 
@@ -155,6 +155,8 @@ Partial Public Class FrmQNE1
                 ' switches to the found one.
                 Check_For_Edit("ACC_D", NumRec, NewEdit, False, SDate.Value, Tag, 0, True, NameD.Text, True)
                 UUID = DS.Tables("ACC_D").Rows(0)("UUID").ToString
+                Id_Number.SelectedIndex = Id_Number.FindString(UUID)
+                ShowPosition()
                 DS.Clear()
                 NewEdit = New_Edit(10)
                 Fill_Card(True)
@@ -438,14 +440,14 @@ Partial Public Class FrmQNE1
         GSearch(0) = ""
         Is_Save(0) = False
         ' Users_Check(10) selects a modeless window. Otherwise the form opens modally.
-        If Users_Check(10) = True Then FAAE01.Show(Me) Else FAAE01.ShowDialog(Me)
+        If Users_Check(10) = True Then FAAE01.Show(Me) Else FAAE01.ShowDialog(Me) : FAAE01.Dispose()
         '*********************************************** 
     End Sub
 
     Private Sub MoveAC_Click(sender As Object, e As System.EventArgs) Handles MoveAC.Click
         '*********************************************** 
         Dim FAAE11 As New FrmAAE11
-        If Users_Check(10) = True Then FAAE11.Show(Me) Else FAAE11.ShowDialog(Me)
+        If Users_Check(10) = True Then FAAE11.Show(Me) Else FAAE11.ShowDialog(Me) : FAAE11.Dispose()
     End Sub
 
     Private Sub Label5_Click(sender As Object, e As System.EventArgs) Handles Label5.Click
@@ -458,6 +460,7 @@ Partial Public Class FrmQNE1
         tTPay = SNumRec.Text
         GFF.Tag = "ACC_D"
         GFF.ShowDialog(Me)
+        GFF.Dispose()
         '****************************************************
     End Sub
 

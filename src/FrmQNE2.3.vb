@@ -164,18 +164,20 @@ Partial Public Class FrmQNE2
             If i = 6 Then
                 Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
+                Dim Wrote As Boolean = False
                 For s As Int32 = 0 To DS.Tables("ACC_A").Rows.Count - 1
                     ' Rows whose NoName is True are skipped and do not use a grid line.
                     If DS.Tables("ACC_A").Rows.Item(s).Item("NoName").ToString() = False Then
-                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, s, 0)
-                        ' A new line is inserted only after a written row that is not the last.
+                        ' A new line is inserted before each written row except the first.
                         ' The current line takes the first account and no blank line is left at
                         ' the end.
-                        If s < DS.Tables("ACC_A").Rows.Count - 1 Then
+                        If Wrote Then
                             Row = Row + 1
                             DG.Rows.Insert(Row)
                             DG.CurrentCell = DG.Rows.Item(Row).Cells(DG.CurrentCell.ColumnIndex)
                         End If
+                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, s, 0)
+                        Wrote = True
                     End If
                     ' DoEvents keeps the form painting during long selections, but grid events can
                     ' run between iterations.

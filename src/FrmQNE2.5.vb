@@ -148,7 +148,7 @@ Partial Public Class FrmQNE2
             CmdNew.PerformClick() ' Hot key for New
         ElseIf e.KeyCode = Keys.F10 And CmdSave.Enabled Then
             CmdSave.PerformClick() ' Hot key for Save
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG.CurrentCell IsNot Nothing Then
             ' The search starts one column right of the current cell, then from column 0 on later
             ' rows. It skips hidden columns, is case-sensitive, and stops at the first match
             ' without wrapping.
@@ -157,7 +157,7 @@ Partial Public Class FrmQNE2
                 For J As Integer = k To DG.ColumnCount - 1
                     If DG.Columns(J).Visible = False Then Continue For
                     Ok = InStr(DG.Rows(I).Cells(J).FormattedValue, SFind, CompareMethod.Binary) <> 0
-                    If Ok Then DG.Rows(I).Cells(J).Selected = True : DG.Focus() : Exit Sub
+                    If Ok Then DG.CurrentCell = DG.Rows(I).Cells(J) : DG.Rows(I).Cells(J).Selected = True : DG.Focus() : Exit Sub
                 Next
                 k = 0
             Next
@@ -259,6 +259,7 @@ Partial Public Class FrmQNE2
             tCode = CodeD.Text : tName = SNameD.Text : i = CInt(p.ShowDialog(Me))
             ' Only a result of 1 (OK) or 6 (Yes) takes the code from column 1 of the picked row.
             If i = 1 Or i = 6 Then CodeD.Text = p.DG(1, p.DG.CurrentRow.Index).Value
+            p.Dispose()
         End If
     End Sub
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown

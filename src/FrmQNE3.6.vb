@@ -53,7 +53,7 @@ Partial Public Class FrmQNE3
         DataUpDate("ACC_D", "[Code] = " & CodeInv &
                             ", [NumB] = " & NumB.Text &
                             ", [NumCodeD] = " & NumCodeD &
-                            ", [NumRec] = '" & SNumRec.Text.Trim &
+                            ", [NumRec] = '" & SNumRec.Text.Trim.Replace("'", "''") &
                             "', [Date] = '" & Format(SDate.Value, S_Date) &
                             "', [NoInv] = '" & NoInv &
                             "', [SSendE] = ''" &
@@ -61,11 +61,11 @@ Partial Public Class FrmQNE3
                             "', [Maden] = " & Cred &
                             ", [Daen] = " & Deb &
                             ", [Betwen] = " & Cred - Deb &
-                            ", [Money] = '" & SMoney.Text.Trim &
+                            ", [Money] = '" & SMoney.Text.Trim.Replace("'", "''") &
                             "', [SolM] = " & Val(SolM.Text) &
-                            ", [CodeD] = '" & CodeD.Text.Trim &
-                            "', [NameD] = '" & NameD.Text.Trim &
-                            "', [Note] = '" & Notes.Text.Trim &
+                            ", [CodeD] = '" & CodeD.Text.Trim.Replace("'", "''") &
+                            "', [NameD] = '" & NameD.Text.Trim.Replace("'", "''") &
+                            "', [Note] = '" & Notes.Text.Trim.Replace("'", "''") &
                             "', [SP] = " & Change_To_String(SP.Checked) &
                             ", [Audit] = " & Change_To_String(Audit.Checked) &
                             ", [Send] = " & Change_To_String(Send.Checked) &
@@ -102,7 +102,7 @@ Partial Public Class FrmQNE3
 
                         If .Item(4, n).Value = "" And Note.Text.Trim <> "" Then
                             .Item(4, n).Value = Note.Text
-                        Else
+                        ElseIf .Item(4, n).Value = "" Then
                             .Item(4, n).Value = .Item(0, n).Value & " - " & .Item(1, n).Value
                         End If
 
@@ -185,8 +185,8 @@ Partial Public Class FrmQNE3
 
         '=======
         DataInsert("Stock_D", "[NumInv], [CodeA], [CodeB], [Date], [UPrice], [Money], [SolM], [Type]",
-                   "'" & UUID & "', 'AA', '" & D_CodeB.Text.Trim & "', '" & Format(D_Date.Value, S_Date) & "', 0, " &
-                          "'" & D_Money.Text & "', " & D_SolM.SelectedIndex & ", ''",
+                   "'" & UUID & "', 'AA', '" & D_CodeB.Text.Trim.Replace("'", "''") & "', '" & Format(D_Date.Value, S_Date) & "', 0, " &
+                          "'" & D_Money.Text.Replace("'", "''") & "', " & D_SolM.SelectedIndex & ", ''",
                    SNumRec.Text, NoInv, 0, False)
         '=======
         Cursor = Cursors.Default

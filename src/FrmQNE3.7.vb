@@ -10,6 +10,7 @@ Partial Public Class FrmQNE3
         ' ADODB Open is only valid on a closed connection, so any connection left open by an
         ' earlier print is closed first.
         If dbTemp.State = ConnectionState.Open Then dbTemp.Close()
+        Err.Clear()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb")
         ' The report database is emptied on every print, so the report shows only this voucher's
         ' rows.
@@ -17,6 +18,10 @@ Partial Public Class FrmQNE3
         dbTemp.Execute("Delete * From ACC_D")
         dbTemp.Execute("Delete * From ACC_E")
         dbTemp.Execute("Delete * From Stock_D")
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+            Exit Sub
+        End If
         '-------------------------
         Read_To_DataSet("SELECT * FROM [ACC_Y] Where [Money] = '" & Replace(SMoney.Text, "'", "''") & "'", "ACC_Y", DS)
         If DS.Tables("ACC_Y").Rows.Count > 0 Then

@@ -98,6 +98,7 @@ Partial Public Class FrmQNE5
             DG.Rows.Insert(DG.CurrentRow.Index + 1)
             DG.CurrentCell = DG.Rows(DG.CurrentRow.Index).Cells(DG.CurrentCell.ColumnIndex)
         End If
+        SumNumbers()
         SomethingChanged()
     End Sub
 

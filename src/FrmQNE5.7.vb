@@ -96,16 +96,19 @@ Partial Public Class FrmQNE5
             ' Code1, which triggers the name lookup.
             i = F1.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code1.Text = F1.DG.Item(1, F1.DG.CurrentRow.Index).Value
+            F1.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And Name1.Text = "")) And Users_EmpChk(51) And Doc_Rec.TableType = 1 And Not OpenHistory Then
             Dim F1 As New FrmALE02
             tCode = Code1.Text : tName = Name1.Text
             i = F1.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code1.Text = F1.DG.Item(1, F1.DG.CurrentRow.Index).Value
+            F1.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And Name1.Text = "")) And Users_EmpChk(61) And Doc_Rec.TableType = 2 And Not OpenHistory Then
             Dim F1 As New FrmALE03
             tCode = Code1.Text : tName = Name1.Text
             i = F1.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code1.Text = F1.DG.Item(1, F1.DG.CurrentRow.Index).Value
+            F1.Dispose()
         End If
     End Sub
 
@@ -118,6 +121,7 @@ Partial Public Class FrmQNE5
             tCode = Code2.Text : tName = Name2.Text
             i = F1.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code2.Text = F1.DG.Item(1, F1.DG.CurrentRow.Index).Value
+            F1.Dispose()
         End If
     End Sub
 
@@ -132,6 +136,7 @@ Partial Public Class FrmQNE5
             tCode = Code3.Text : tName = Name3.Text
             i = F1.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code3.Text = F1.DG.Item(1, F1.DG.CurrentRow.Index).Value
+            F1.Dispose()
         End If
     End Sub
     Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown
@@ -143,6 +148,7 @@ Partial Public Class FrmQNE5
             tCode = CCode.Text : tName = Customer.Text
             i = F1.ShowDialog(Me)
             If i = 1 Or i = 6 Then CCode.Text = F1.DG.Item(1, F1.DG.CurrentRow.Index).Value
+            F1.Dispose()
         End If
     End Sub
 

@@ -26,7 +26,7 @@ Partial Public Class FrmQNE6
             If OpenHistory = False And UUID <> "" Then
                 Call Read_To_DataSet("SELECT * FROM [ACC_T] Where T_UUID = '" & Replace(UUID, "'", "''") & "' Order By Num", "ACC_T", DS)
             ElseIf OpenHistory = False And UUID = "" Then
-                Call Read_To_DataSet("SELECT * FROM [Stock_V] Where [Number] = 0", "ACC_E", DS)
+                Call Read_To_DataSet("SELECT * FROM [Stock_V] Where [Number] = 0", "ACC_T", DS)
             Else
                 Call Read_To_His_DataSet("SELECT * FROM [ACC_T] Where T_UUID <> '0' Order By [Num]", "ACC_T", DS)
             End If
@@ -193,7 +193,7 @@ Partial Public Class FrmQNE6
                     End If
                     .Item(0, Row).Value = TextValue
                     ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
-                    .Item(12, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)
+                    .Item(0, Row).Tag = ArNoInv.Items(ACombo1.SelectedIndex)
                 ElseIf (Col = 1 Or Col = 2 Or Col = 3 Or Col = 4) And TextValue <> "" Then
                     ' Lookups run against the database named in column 14 when it differs from
                     ' DataName. The same test at the end switches back, and column 14 is not
@@ -386,7 +386,7 @@ Partial Public Class FrmQNE6
                             ElseIf Users_Check(33) = True Then
                                 Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(.Item(8, Row).Value), Users_Digits)
                             Else
-                                Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                Text2.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(SolM.Text), Users_Digits)
                             End If
                         End If
                         .Item(Col, Row).Value = Val(Text2.Text)

@@ -54,6 +54,7 @@ Partial Public Class FrmQNE6
         NumP = 1
         For I = 0 To DD.RowCount - 1
             STr = DD.Item(13, I).Value
+            STr2 = ""
             ' A row with an account but no date gets the form date, since column 9 goes through
             ' CDate below.
             If DD.Item(9, I).Value = "" And DD.Item(2, I).Value <> "" Then
@@ -315,7 +316,7 @@ Partial Public Class FrmQNE6
         If PassGo Then
             Get_Fields()
             DG_Size(1)
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 

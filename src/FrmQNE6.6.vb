@@ -4,20 +4,26 @@ Partial Public Class FrmQNE6
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdPrint.Click
-        ' Any failing step here is skipped silently and the method goes on to the next statement,
-        ' including the report call.
+        ' Most failing steps here are skipped silently and the method goes on to the next statement.
+        ' If the report database cannot be opened or emptied, the method stops before the report call.
         On Error Resume Next
         Dim NameProj As String = DataName
         Dim OtherDB As Boolean = False
         Dim RS As New ADODB.Recordset
         NumP = 1
         If dbTemp.State = 1 Then dbTemp.Close()
+        Err.Clear()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb")
         ' The report tables are emptied first, so each print holds only this voucher's header and
         ' documents.
         dbTemp.Execute("Delete * From ACC_K")
         dbTemp.Execute("Delete * From ACC_S")
         dbTemp.Execute("Delete * From ACC_T")
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, vbCritical, STitle)
+            If dbTemp.State = 1 Then dbTemp.Close()
+            Exit Sub
+        End If
 
         Read_To_DataSet("SELECT * FROM [ACC_S] Where [UUID] = '" & Replace(UUID, "'", "''") & "'", "ACC_S", DS)
         If DS.Tables("ACC_S").Rows.Count > 0 Then

@@ -178,6 +178,8 @@ Partial Public Class FrmQNE6
     End Sub
 
     Private Sub DG2_CellDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.RowCount = 0 Then Exit Sub
+
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(CStr(DG2(2, DG2.CurrentRow.Index).Value), "", 0)
 

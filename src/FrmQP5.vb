@@ -43,7 +43,7 @@ Public Class FrmQP5
                 AAdapt.Fill(DS, "ACC_A")
             End If
             With DS.Tables("ACC_A")
-                If .Rows.Count > 0 Then
+                If DS.Tables.Contains("ACC_A") AndAlso .Rows.Count > 0 Then
                     BtnOK.Enabled = True
                     NumCode2 = Val(.Rows(0)("Number").ToString)
                     Name2.Text = .Rows(0)("Name").ToString
@@ -70,6 +70,7 @@ Public Class FrmQP5
             Dim G As Integer = F.ShowDialog(Me)
             ' 1 and 6 are the OK and Yes results. Setting the code re-runs the TextChanged lookup.
             If G = 1 Or G = 6 Then Code2.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
+            F.Dispose()
         End If
     End Sub
     Private Sub Code2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Code2.KeyPress

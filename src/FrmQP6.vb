@@ -50,7 +50,7 @@ Public Class FrmQP6
                 AAdapt.SelectCommand.Parameters.AddWithValue("@Code", Code2.Text)
                 AAdapt.Fill(DS, "ACC_A")
             End If
-            If DS.Tables("ACC_A").Rows.Count > 0 Then
+            If DS.Tables.Contains("ACC_A") AndAlso DS.Tables("ACC_A").Rows.Count > 0 Then
                 BtnOK.Enabled = True
                 ' Val gives 0 for a non-numeric Number.
                 NumCode2 = Val(DS.Tables("ACC_A").Rows(0).Item("Number").ToString)

@@ -136,7 +136,11 @@ Partial Public Class FrmReceiptA
         ' Print raises PrintPage on this thread before returning, so the handler can be removed
         ' right after. If PrinterName1 names no installed printer, Print throws
         ' InvalidPrinterException.
-        PrintDocument1.Print()
+        Try
+            PrintDocument1.Print()
+        Catch ex As Printing.InvalidPrinterException
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, STitle)
+        End Try
         RemoveHandler PrintDocument1.PrintPage, AddressOf Invoice_PrintPage_Handler
     End Sub
 
@@ -294,8 +298,8 @@ Partial Public Class FrmReceiptA
         FrmMain.OpenFileDialog1.InitialDirectory = Application.StartupPath
         FrmMain.OpenFileDialog1.ShowDialog()
         If FrmMain.OpenFileDialog1.FileName <> "" Then
-            ' SafeFileName holds only the file name, without the folder picked in the dialog.
-            POS_Printer.FileName = FrmMain.OpenFileDialog1.SafeFileName
+            ' FileName holds the full path, including the folder picked in the dialog.
+            POS_Printer.FileName = FrmMain.OpenFileDialog1.FileName
             Cmd_Del.Enabled = True
             Logo.Load(POS_Printer.FileName)
         End If

@@ -284,9 +284,9 @@ Partial Public Class FrmReceiptE
         ' FileName is cleared before the dialog opens, so cancelling leaves it empty and the
         ' current logo stays.
         If FrmMain.OpenFileDialog1.FileName <> "" Then
-            ' Only the file name is kept, without its folder, so Logo.Load must be able to reach
-            ' the image by that name alone.
-            POS_Printer.FileName = FrmMain.OpenFileDialog1.SafeFileName
+            ' The full path is kept, with its folder, so Logo.Load can reach the image wherever
+            ' it was chosen.
+            POS_Printer.FileName = FrmMain.OpenFileDialog1.FileName
             Cmd_Del.Enabled = True
             Logo.Load(POS_Printer.FileName)
         End If

@@ -98,9 +98,9 @@ Partial Public Class FrmReceiptE
     ''' [Num] values are fixed; changing one moves the setting to a different row.
     ''' </summary>
     Private Sub Save()
-        ' With On Error Resume Next, an update that raises an error is skipped and the rest still
-        ' run. A single Save can therefore store only some of the rows.
-        On Error Resume Next
+        ' An update that raises an error stops the Save and the error goes back to the caller, so
+        ' later rows and Add_Some_Data are not run. Rows written before the error stay saved.
+        On Error GoTo 0
         '-99,1	
         If InvLang.Checked = True Then
             ' Row 1 holds two settings: the InvLang flag in [NumK] and the first printer name in

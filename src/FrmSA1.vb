@@ -178,7 +178,7 @@ Public Class FrmSA1
         If Users_CheckL(71) = True Then NoInv.Items.Add("إدخال أمانات")
         Call Read_Text(SalesMan, "Stock_F", "SalesMan")
         Call Get_Dates(FDate.Value, TDate.Value, "Stock_F")
-        Call Auto_Size() : NoInv.Text = NoInv.Items.Item(1)
+        Call Auto_Size() : If NoInv.Items.Count > 1 Then NoInv.Text = NoInv.Items.Item(1)
         TSFilter = "" : Is_SP = True : Call Flex_Ref()
     End Sub
     Private Sub FrmSA1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

@@ -185,7 +185,7 @@ Public Class FrmSA21
     End Sub
     '--------------------------------------------------------
     Private Sub P03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P03.Click
-        On Error Resume Next
+        On Error GoTo Err_Delete
         If Users_Check(1) Then
             T_NumRec = MsgBox("هل أنت متأكد من الحذف ؟", MsgBoxStyle.YesNo + MsgBoxStyle.Critical, STitle)
         Else
@@ -240,6 +240,7 @@ Public Class FrmSA21
 
                 DG.Rows.RemoveAt(SelectedCell.Index)
             Next
+            On Error Resume Next
             Me.Cursor = Cursors.Default : S_Enabled() : Close_Net()
             If DG.RowCount > 0 Then
                 TQty.Text = "عدد الفواتير : " & CStr(DG.Rows.Count)
@@ -254,6 +255,11 @@ Public Class FrmSA21
                 TQty.Text = "عدد الفواتير : 0" : STotal.Text = "إجمالي الفواتير : 0"
             End If
         End If
+        Exit Sub
+Err_Delete:
+        DS.Clear() : Me.Cursor = Cursors.Default : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Flex_Ref()
     End Sub
     '---------------------------------------------------------
     Private Sub P04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P04.Click, DG.MouseDoubleClick
@@ -347,7 +353,7 @@ Public Class FrmSA21
                         Data_UpDate("ACC_E", "[Note] = '" & Sql_Text(gStr1) & "'", " Where [Number] = " & CStr(tNumInv) & " And [Num] = 4")
                     ElseIf CDbl(DS.Tables("ACC_E").Rows(J)("Num").ToString()) = 5 And Users_Check(17) Then
                         gStr1 = "ضريبة القيمة المضافة عن فاتورة مبيعات نقدية رقم " & sNumInv
-                        Data_UpDate("ACC_E", "[Note] = '" & Sql_Text(gStr1) & "'", " Where [Number] = " & CStr(tNumInv) & " And [Num] = 7")
+                        Data_UpDate("ACC_E", "[Note] = '" & Sql_Text(gStr1) & "'", " Where [Number] = " & CStr(tNumInv) & " And [Num] = 5")
                     End If
                 Next J
                 DS.Tables("ACC_D").Clear() : DS.Tables("ACC_E").Clear() : Application.DoEvents() : NumB = NumB + 1

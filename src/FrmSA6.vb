@@ -197,7 +197,7 @@ Public Class FrmSA6
         End If
     End Sub
     Private Sub P03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P03.Click
-        On Error Resume Next
+        On Error GoTo Err_Delete
         If Users_Check(1) Then
             T_NumRec = MsgBox("هل أنت متأكد من الحذف ؟", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, STitle)
         Else
@@ -270,6 +270,12 @@ Public Class FrmSA6
                 STotal.Text = "إجمالي الفواتير : 0"
             End If
         End If
+        Exit Sub
+Err_Delete:
+        Cursor = Cursors.Default
+        DS.Clear()
+        Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
     Private Sub P04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next
@@ -344,7 +350,7 @@ Public Class FrmSA6
     End Sub
 
     Private Sub P11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P11.Click
-        On Error Resume Next
+        On Error GoTo Err_Number
         Dim NoInvH As String = "", I As Integer, NumBH As Integer
         If MsgBox("إنتبه ! أنت على وشك ترقيم لا يمكنك الرجوع عنه ، فهل أنت متأكد من الترقيم ؟", MsgBoxStyle.Question + _
                   MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
@@ -426,6 +432,12 @@ Public Class FrmSA6
             Close_Net()
             Cursor = Cursors.Default
         End If
+        Exit Sub
+Err_Number:
+        Cursor = Cursors.Default
+        DS.Clear()
+        Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Sub SalesMan_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalesMan.SelectedIndexChanged, NoInv.SelectedIndexChanged

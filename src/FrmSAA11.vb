@@ -442,7 +442,11 @@ Public Class FrmSAA11
     Private Sub P10_Click(sender As System.Object, e As System.EventArgs) Handles P10.Click
         F_Date = Me.FDate.Value
         T_Date = Me.TDate.Value
-        Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        If Users_Check(32) = False Then
+            Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        Else
+            Read_To_DataSet("Select Stock_F_G.* FROM Stock_F_G LEFT JOIN [Stock_H] ON Stock_F_G.UUID = Stock_H.H_UUID" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        End If
         ClassReportA.Print_Crystal(DS, 67, True)
         DS.Clear()
     End Sub
@@ -458,6 +462,7 @@ Public Class FrmSAA11
 
         Me.Cursor = Cursors.WaitCursor
         Open_Net()
+        Try
         If Inv_Rec.NumInv = "" Then
             Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
         Else
@@ -517,8 +522,10 @@ Public Class FrmSAA11
 
         DS.Clear()
         Flex_Ref()
-        Close_Net()
-        Me.Cursor = Cursors.Default
+        Finally
+            Close_Net()
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click

@@ -254,22 +254,27 @@ Public Class FrmSAA12
                 ElseIf Check_For_PartName(DG.Item(24, Row_Aus.Index).Value, True) = False Then
                     MsgBox(LMessage(229), MsgBoxStyle.Exclamation, STitle)
                 Else
+                    Err.Clear()
                     T_UUID = DG.Item(0, Row_Aus.Index).Value
                     Last_UUID_History = DG.Item(0, Row_Aus.Index).Value
                     Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
                     tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString
                     tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInv").ToString
-                    Call History_Check(73, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0).Item("Name").ToString & " - " & DS.Tables("Stock_F").Rows(0).Item("SolNet").ToString & " " & DS.Tables("Stock_F").Rows(0).Item("Money").ToString)
-                    Call RemoveItemsAndAccountsBalance(T_UUID, 0, 0, True)
-                    Call RemoveContractLink(T_UUID, "")
-                    DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    DataDelete("Stock_F", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    DataDelete("Stock_H", " Where H_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    DataDelete("Stock_I", " Where I_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    DataDelete("Stock_J", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    If Err.Number = 0 Then Call History_Check(73, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0).Item("Name").ToString & " - " & DS.Tables("Stock_F").Rows(0).Item("SolNet").ToString & " " & DS.Tables("Stock_F").Rows(0).Item("Money").ToString)
+                    If Err.Number = 0 Then Call RemoveItemsAndAccountsBalance(T_UUID, 0, 0, True)
+                    If Err.Number = 0 Then Call RemoveContractLink(T_UUID, "")
+                    If Err.Number = 0 Then DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    If Err.Number = 0 Then DataDelete("Stock_F", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    If Err.Number = 0 Then DataDelete("Stock_H", " Where H_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    If Err.Number = 0 Then DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    If Err.Number = 0 Then DataDelete("Stock_I", " Where I_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    If Err.Number = 0 Then DataDelete("Stock_J", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
                     Application.DoEvents()
-                    DG.Rows.RemoveAt(Row_Aus.Index)
+                    If Err.Number = 0 Then
+                        DG.Rows.RemoveAt(Row_Aus.Index)
+                    Else
+                        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                    End If
                     Call Close_History()
                     DS.Clear()
                 End If
@@ -377,6 +382,7 @@ Public Class FrmSAA12
                 Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" + Users_PartName + "' Order by [Date], [Number]", "Stock_F", DS)
             End If
             For R As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1
+                Err.Clear()
                 T_UUID = DS.Tables("Stock_F").Rows(R).Item("UUID").ToString
                 RowNoInv = DS.Tables("Stock_F").Rows(R).Item("NoInv").ToString
                 Count_Inv = DS.Tables("Stock_F").Rows(R).Item("NumInv").ToString
@@ -403,13 +409,17 @@ Public Class FrmSAA12
                         Call Read_NumB_ACC_D(13, "", "", "", NumRec, 0, "")
                         tNumInv = Add_Empty_Rec(25, "ACC_D", 13, NumInv, RowNoInv, T_UUID)
                     End If
-                    DataUpDate("ACC_D", "[NumInv] = " & T_NumRec & ", [NumB] = " & NumRec & ", [Date] = '" & Format(CDate(DS.Tables("Stock_F").Rows(R).Item("Date").ToString), S_Date) & "', [NoInv] = '" & DS.Tables("Stock_F").Rows(R).Item("NoInv").ToString.Replace("'", "''") & "', [NoInvE] = '" & DS.Tables("Stock_F").Rows(R).Item("NoInvE").ToString.Replace("'", "''") & "', [Money] = '" & DS.Tables("Stock_F").Rows(R).Item("Money").ToString.Replace("'", "''") & "', [SolM] = " & Val(DS.Tables("Stock_F").Rows(R).Item("SolM").ToString).ToString(Globalization.CultureInfo.InvariantCulture) & ", [Note] = '" & DS.Tables("Stock_F").Rows(R).Item("Note").ToString.Replace("'", "''") & "', [NameD] = '" & DS.Tables("Stock_F").Rows(R).Item("TPayE").ToString.Replace("'", "''") & "', [SP] = " & Change_To_String(CType(DS.Tables("Stock_F").Rows(R).Item("SP").ToString, Boolean)), " Where [UUID] = '" & T_UUID.Replace("'", "''") & "'", NumInv, RowNoInv, 0, False)
+                    If Err.Number = 0 Then DataUpDate("ACC_D", "[NumInv] = " & T_NumRec & ", [NumB] = " & NumRec & ", [Date] = '" & Format(CDate(DS.Tables("Stock_F").Rows(R).Item("Date").ToString), S_Date) & "', [NoInv] = '" & DS.Tables("Stock_F").Rows(R).Item("NoInv").ToString.Replace("'", "''") & "', [NoInvE] = '" & DS.Tables("Stock_F").Rows(R).Item("NoInvE").ToString.Replace("'", "''") & "', [Money] = '" & DS.Tables("Stock_F").Rows(R).Item("Money").ToString.Replace("'", "''") & "', [SolM] = " & Val(DS.Tables("Stock_F").Rows(R).Item("SolM").ToString).ToString(Globalization.CultureInfo.InvariantCulture) & ", [Note] = '" & DS.Tables("Stock_F").Rows(R).Item("Note").ToString.Replace("'", "''") & "', [NameD] = '" & DS.Tables("Stock_F").Rows(R).Item("TPayE").ToString.Replace("'", "''") & "', [SP] = " & Change_To_String(CType(DS.Tables("Stock_F").Rows(R).Item("SP").ToString, Boolean)), " Where [UUID] = '" & T_UUID.Replace("'", "''") & "'", NumInv, RowNoInv, 0, False)
                 Else
                     tNumInv = CInt(DS.Tables("ACC_D").Rows(0).Item("Number").ToString)
-                    DataUpDate("ACC_D", "NumRec = '" & NumInv.Replace("'", "''") & "', NumInv = " & T_NumRec & ", [Note] = '" & DS.Tables("Stock_F").Rows(R).Item("Note").ToString.Replace("'", "''") & "'", " Where [UUID] = '" & T_UUID.Replace("'", "''") & "'", Count_Inv, RowNoInv, 0, False)
+                    If Err.Number = 0 Then DataUpDate("ACC_D", "NumRec = '" & NumInv.Replace("'", "''") & "', NumInv = " & T_NumRec & ", [Note] = '" & DS.Tables("Stock_F").Rows(R).Item("Note").ToString.Replace("'", "''") & "'", " Where [UUID] = '" & T_UUID.Replace("'", "''") & "'", Count_Inv, RowNoInv, 0, False)
                 End If
-                DataUpDate("ACC_E", "[SNumDoc] = '" & NumInv.Replace("'", "''") & "'", " Where [Type] = 0 And [NumDoc] = '" & T_UUID.Replace("'", "''") & "'", Count_Inv, RowNoInv, 0, False)
-                DataUpDate("Stock_F", "[NumB] = " & NumB & ", [NumInv] = '" & NumInv.Replace("'", "''") & "', [NumRec] = " & tNumInv, " Where [UUID] = '" & T_UUID.Replace("'", "''") & "'", Count_Inv, RowNoInv, 0, False)
+                If Err.Number = 0 Then DataUpDate("ACC_E", "[SNumDoc] = '" & NumInv.Replace("'", "''") & "'", " Where [Type] = 0 And [NumDoc] = '" & T_UUID.Replace("'", "''") & "'", Count_Inv, RowNoInv, 0, False)
+                If Err.Number = 0 Then DataUpDate("Stock_F", "[NumB] = " & NumB & ", [NumInv] = '" & NumInv.Replace("'", "''") & "', [NumRec] = " & tNumInv, " Where [UUID] = '" & T_UUID.Replace("'", "''") & "'", Count_Inv, RowNoInv, 0, False)
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                    Exit For
+                End If
                 DS.Tables("ACC_D").Clear()
                 NumB += 1
                 Application.DoEvents()

@@ -466,6 +466,7 @@ Next_AA_MS:
         '...................
         Cursor = Cursors.WaitCursor
         Call Open_Net()
+        On Error GoTo P11_Err
         '.................
 
         If Inv_Rec.NumInv = "" Then
@@ -528,11 +529,17 @@ Next_AA_MS:
             '...................
         Next
         '......................
+P11_End:
+        On Error Resume Next
         DS.Clear()
         Call Flex_Ref()
         '.............
         Call Close_Net()
         Cursor = Cursors.Default
+        Exit Sub
+P11_Err:
+        MsgBox(Err.Description, vbCritical, STitle)
+        Resume P11_End
     End Sub
 
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click

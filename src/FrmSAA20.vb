@@ -379,7 +379,11 @@ Public Class FrmSAA20
     End Sub
     Private Sub P13_Click(sender As Object, e As EventArgs) Handles P13.Click
         F_Date = FDate.Value : T_Date = TDate.Value
-        Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        If Not Users_Check(32) Then
+            Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        Else
+            Read_To_DataSet("Select Stock_F_G.* FROM Stock_F_G LEFT JOIN [Stock_H] ON Stock_F_G.UUID = Stock_H.H_UUID" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        End If
         ClassReportA.Print_Crystal(DS, 75, True)
         DS.Clear()
     End Sub
@@ -444,13 +448,18 @@ Public Class FrmSAA20
     Private Sub DG_MouseDown(sender As Object, e As MouseEventArgs) Handles DG.MouseDown
         'On Error Resume Next
         If DG.RowCount = 0 Then Return
-        If e.Button = MouseButtons.Right Then T_UUID = CStr(DG(0, DG.CurrentRow.Index).Value) : CMnu.Show(MousePosition.X, MousePosition.Y)
+        If e.Button = MouseButtons.Right Then
+            Dim RowIndex As Integer = DG.HitTest(e.X, e.Y).RowIndex
+            If RowIndex < 0 Then RowIndex = DG.CurrentRow.Index
+            T_UUID = CStr(DG(0, RowIndex).Value) : CMnu.Show(MousePosition.X, MousePosition.Y)
+        End If
     End Sub
     Private Sub EditLabel_Click(sender As Object, e As EventArgs) Handles EditLabel.Click
         'On Error Resume Next
         If T_UUID = "" Then Return
         Dim IDate As String = Format(Now.Date, "dd/MM/yyyy")
         IDate = InputBox(EditLabel.Text & " ...", STitle, IDate, -1, -1)
+        If IDate.Trim <> "" And Not IsDate(IDate.Trim) Then Return
         If IDate.Trim <> "" Then
             IDate = Format(CDate(IDate.Trim), "dd/MM/yyyy")
             Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & T_UUID & "'", "Stock_F", DS)

@@ -195,6 +195,7 @@ Public Class FrmSAA30
                 '-----------------------------------------------------------------------------------------------------------------------------------
                 T_UUID = DG.Item(0, row.Index).Value : Last_UUID_History = DG.Item(0, row.Index).Value
                 Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                 tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString : tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInv").ToString
                 If CodeInv = 18 Then
                     History_Check(87, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0).Item("Note").ToString & " - " & DS.Tables("Stock_F").Rows(0).Item("Total").ToString)

@@ -363,12 +363,18 @@ Public Class FrmSAA40
                 End If
             End If
             '
+            Err.Clear()
             T_UUID = DG(0, Row.Index).Value
             Last_UUID_History = DG(0, Row.Index).Value
             Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & Replace(T_UUID, "'", "''") & "'", "Stock_F", DS)
 
             tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString
             tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInv").ToString
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                DS.Clear()
+                GoTo Labels_2021
+            End If
             History_Check(92, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0).Item("Note").ToString & " - " & DS.Tables("Stock_F").Rows(0).Item("Total").ToString)
             ' 
             RemoveItemsAndAccountsBalance(T_UUID, 0, 0, True)

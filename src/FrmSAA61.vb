@@ -519,7 +519,11 @@ Public Class FrmSAA61
         T_Date = TDate.Value
         ' The report reuses the WHERE clause from the last refresh, so it matches the list shown,
         ' not any unapplied filter edits.
-        Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        If Users_Check(32) And IsUpload Then
+            Read_To_DataSet("Select Stock_F_G.* FROM [Stock_F_G] LEFT JOIN [Stock_H] ON Stock_F_G.UUID = Stock_H.H_UUID" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        Else
+            Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        End If
         If CodeInv = 24 Or CodeInv = 26 Then
             ClassReportA.Print_Crystal(DS, 90, True)
             DS.Clear()

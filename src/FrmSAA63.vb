@@ -278,6 +278,7 @@ Public Class FrmSAA63
                     T_UUID = DG(0, Row_Green.Index).Value
                     Last_UUID_History = DG(0, Row_Green.Index).Value
                     Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                    If DS.Tables("Stock_F") Is Nothing OrElse DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                     tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString
                     tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInv").ToString
                     History_Check(105, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0).Item("Name").ToString & " - " & DS.Tables("Stock_F").Rows(0).Item("SolNet").ToString & " " & DS.Tables("Stock_F").Rows(0).Item("Money").ToString)

@@ -37,7 +37,7 @@ Public Class FrmSAA80
         If DatabaseType = 1 Then S1 = " Where [Date] >= #" & Format(FDate.Value, R_Date) & "# And [Date] <= #" & Format(TDate.Value, R_Date) & "#" Else S1 = " Where [Date] >= '" & Format(FDate.Value, R_Date) & "' And [Date] <= '" & Format(TDate.Value, R_Date) & "'"
         S1 = S1 & " And [Code] Like '%" & Replace(SCode.Text, "'", "''") & "%' And [Name] Like '%" & Replace(SName.Text, "'", "''") & "%' And [Note] Like '%" & Replace(Note.Text, "'", "''") & "%' And [CCode] Like '%" & Replace(CCode.Text, "'", "''") & "%' And [Customer] Like '%" & Replace(Customer.Text, "'", "''") & "%' And [NumInv] Like '%" & Replace(NumInv.Text, "'", "''") & "%' And [NoInv] = '" & NoInv & "' And [NCustomer] = " & CodeInv & SSP(17)
         If SalesMan.Text <> "" Then S1 = S1 & " And [SalesMan] = '" & Replace(SalesMan.Text, "'", "''") & "'"
-        If Filter_Parts(8) = "" And Not Users_EmpChk(90) Then S1 = S1 & " And (SalesMan = '" & Users_PartName & "' Or SalesMan = '')" Else If Not Users_EmpChk(90) Then S1 = S1 & Filter_Parts(8)
+        If Filter_Parts(8) = "" And Not Users_EmpChk(90) Then S1 = S1 & " And (SalesMan = '" & Replace(Users_PartName, "'", "''") & "' Or SalesMan = '')" Else If Not Users_EmpChk(90) Then S1 = S1 & Filter_Parts(8)
 
         If Not Users_EmpChk(87) And Not DatabaseType = 1 Then S1 = S1 & " And [Send] = 'False'"
         If Not Users_EmpChk(87) And DatabaseType = 1 Then S1 = S1 & " And [Send] = False"

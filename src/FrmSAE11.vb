@@ -447,7 +447,11 @@ Public Class FrmSAE11
     Private Sub P10_Click(sender As Object, e As EventArgs) Handles P10.Click
 
         F_Date = FDate.Value : T_Date = TDate.Value
-        Read_To_DataSet("SELECT * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        If Not Users_Check(32) Then
+            Read_To_DataSet("SELECT * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        Else
+            Read_To_DataSet("SELECT Stock_F_G.* FROM Stock_F_G LEFT JOIN [Stock_H] ON Stock_F_G.UUID = Stock_H.H_UUID" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        End If
 
         Print_Crystal(DS, 267, True)
         DS.Clear()

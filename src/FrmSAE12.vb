@@ -373,9 +373,11 @@ Public Class FrmSAE12
                 T_UUID = DG.Item(0, CurrentRow.Index).Value
                 Last_UUID_History = DG.Item(0, CurrentRow.Index).Value
                 '
+                Err.Clear()
                 Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
                 '
                 tTPay = DS.Tables("Stock_F").Rows(0)("NumInv").ToString : tNoInv = DS.Tables("Stock_F").Rows(0)("NoInvE").ToString
+                If Err.Number <> 0 Then DS.Clear() : GoTo NEXTI
                 ' The history entry is written before the deletes, because it reads the invoice
                 ' row that DataDelete removes.
                 History_Check(73, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0)("Name").ToString & " - " & DS.Tables("Stock_F").Rows(0)("SolNet").ToString & " " & DS.Tables("Stock_F").Rows(0)("Money").ToString)
@@ -390,6 +392,7 @@ Public Class FrmSAE12
                 DataDelete("Stock_J", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
                 Application.DoEvents()
                 '
+                If Err.Number <> 0 Then Close_History() : DS.Clear() : GoTo NEXTI
                 DG.Rows.RemoveAt(CurrentRow.Index) : Close_History() : DS.Clear()
 NEXTI:
             Next
@@ -443,6 +446,7 @@ NEXTI:
             FSNE12.Show(Me)
         Else
             FSNE12.ShowDialog(Me)
+            FSNE12.Dispose()
         End If
         '
         If Is_Save(8) Then Flex_Ref()
@@ -460,6 +464,7 @@ NEXTI:
             FSNE12.Show(Me)
         Else
             FSNE12.ShowDialog(Me)
+            FSNE12.Dispose()
         End If
         '
         If Is_Save(8) Then Flex_Ref()
@@ -627,6 +632,7 @@ NEXTI:
                 FSNE12.Show(Me)
             Else
                 FSNE12.ShowDialog(Me)
+                FSNE12.Dispose()
             End If
             '
             If Is_Save(8) Then Flex_Ref()

@@ -236,6 +236,7 @@ Public Class FrmSAE13
         If T_NumRec = 6 Then
             Me.Cursor = Cursors.WaitCursor
             Open_Net()
+            On Error GoTo Delete_Error
             For Each Row As DataGridViewRow In DG.SelectedRows
                 If Check_For_Quarter(DG.Item(25, Row.Index).Value) = True Then
                     MsgBox(LMessage(235), MsgBoxStyle.Exclamation, STitle)
@@ -265,6 +266,7 @@ Public Class FrmSAE13
                     DS.Clear()
                 End If
             Next
+            On Error Resume Next
             Me.Cursor = Cursors.Default
             S_Enabled()
             Close_Net()
@@ -288,6 +290,13 @@ Public Class FrmSAE13
                 SBalance.Text = TInvoices03(19) & " : 0"
             End If
         End If
+        Exit Sub
+Delete_Error:
+        Me.Cursor = Cursors.Default
+        Close_Net()
+        DS.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Flex_Ref()
     End Sub
     Private Sub P04_Click(sender As Object, e As EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next
@@ -359,6 +368,7 @@ Public Class FrmSAE13
             Dim NumB As Integer = 1, tNumB As Integer, NumInv As String, Reg As String, NumInvE As String, CodeG As Integer, NumGroupNo As String
             Me.Cursor = Cursors.WaitCursor
             Open_Net()
+            On Error GoTo Renumber_Error
             If Inv_Rec.NumInv = "" Then
                 Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
             Else
@@ -400,11 +410,19 @@ Public Class FrmSAE13
 
                 NumB += 1 : Application.DoEvents()
             Next
+            On Error Resume Next
             DS.Clear()
             Flex_Ref()
             Close_Net()
             Me.Cursor = Cursors.Default
         End If
+        Exit Sub
+Renumber_Error:
+        Me.Cursor = Cursors.Default
+        Close_Net()
+        DS.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Flex_Ref()
     End Sub
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click
         If Check_Sync(True) = True Then Exit Sub

@@ -382,7 +382,7 @@ Public Class FrmSAE20
         BackUp_Database_Invoices_Access(NoInv)
     End Sub
     Private Sub P13_Click(sender As Object, e As EventArgs) Handles P13.Click
-        F_Date = FDate.Value : T_Date = TDate.Value : Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS) : ClassReportE.Print_Crystal(DS, 275, True) : DS.Clear()
+        F_Date = FDate.Value : T_Date = TDate.Value : Read_To_DataSet("Select Stock_F_G.* FROM Stock_F_G" & If(Users_Check(32), " LEFT JOIN [Stock_H] ON Stock_F_G.UUID = Stock_H.H_UUID", "") & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS) : ClassReportE.Print_Crystal(DS, 275, True) : DS.Clear()
     End Sub
     Private Sub P14_Click(sender As Object, e As EventArgs) Handles P14.Click
         ' Toggles between all invoices and only sent invoices not yet uploaded.

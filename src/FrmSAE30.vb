@@ -621,7 +621,7 @@ Public Class FrmSAE30
                 ' NumB receives the plain counter, while NumInv receives the full formatted
                 ' number.
                 DataUpDate("Stock_F", "[NumB] = " & N_Num & ", [NumInv] = '" & NewInv &
-                           "', [NumRec] = " & tNumInv, " Where [UUID] = '" & T_UUID & "'", NewInvN, NoInvN, 0, False)
+                           "'" & If(CodeInv = 16 Or CodeInv = 17, ", [NumRec] = " & tNumInv, ""), " Where [UUID] = '" & T_UUID & "'", NewInvN, NoInvN, 0, False)
                 System.Windows.Forms.Application.DoEvents()
 
                 N_Num += 1

@@ -594,7 +594,11 @@ Public Class FrmSAE61
     Private Sub P10_Click(sender As Object, e As EventArgs) Handles P10.Click
         F_Date = FDate.Value
         T_Date = TDate.Value
-        Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        If Not Users_Check(32) Or (Not CodeInv = 24 And Not CodeInv = 26) Then
+            Read_To_DataSet("Select * FROM Stock_F_G" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        Else
+            Read_To_DataSet("Select Stock_F_G.* FROM Stock_F_G LEFT JOIN [Stock_H] ON Stock_F_G.UUID = Stock_H.H_UUID" & SWhere & TSFilter & " Order By [Date], [NumB]", "Stock_F_G", DS)
+        End If
         If CodeInv = 24 Or CodeInv = 26 Then
 
             ClassReportE.Print_Crystal(DS, 290, True)

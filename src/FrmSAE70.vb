@@ -258,6 +258,7 @@ Public Class FrmSAE70
                     Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'",
                     "Stock_F", DS)
 
+                    If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                     tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString
                     tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInvE").ToString
 

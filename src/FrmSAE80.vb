@@ -377,6 +377,7 @@ Public Class FrmSAE80
                 Last_UUID_History = CStr(DG.Item(0, R.Index).Value)
 
                 Read_To_DataSet("SELECT * FROM [Stock_L] Where UUID = '" + T_UUID + "'", "Stock_L", DS)
+                If DS.Tables("Stock_L").Rows.Count = 0 Then Continue For
                 tTPay = DS.Tables("Stock_L").Rows(0).Item("NumInv").ToString
                 tNoInv = DS.Tables("Stock_L").Rows(0).Item("NoInvE").ToString
 

@@ -220,7 +220,7 @@ Public Class FrmSLA11
         If DatabaseType <> 1 Then STable = "[NumB], [NumInv], CASE [Ssend] WHEN '0' THEN '" + ProductStatus1(0) + "' WHEN '1' THEN '" + ProductStatus1(1) +
                                            "' WHEN '2' THEN '" + ProductStatus1(2) + "' WHEN '3' THEN '" + ProductStatus1(3) + "' ELSE '" + ProductStatus1(4) + "' END AS Ssend, [Name], [Customer], [Note], [SolNet], [SolNet] - [SolPay] AS Balance, [Date]"
 
-        Read_To_DataTable("SELECT" + Limit + " [UUID], " + STable + " FROM Stock_F" + SWhere + " Order By [Date], [NumB]", DT)
+        Read_To_DataTable("SELECT" + Limit + " [UUID], " + STable + " FROM Stock_F" + SWhere + If(DatabaseType <> 1, Replace_Sql(TSFilter), TSFilter) + " Order By [Date], [NumB]", DT)
 
         ' GSearch(5) keeps the same search returning only UUIDs, with the extra TSFilter from P02
         ' appended.

@@ -204,9 +204,9 @@ Public Class FrmSLA12
             STable = "[NumB], [NumInv], CASE [Ssend] WHEN '0' THEN '" & ProductStatus1(0) & "' WHEN '1' THEN '" & ProductStatus1(1) & "' WHEN '2' THEN '" & ProductStatus1(2) & "' WHEN '3' THEN '" & ProductStatus1(3) & "' ELSE '" & ProductStatus1(4) & "' END AS Ssend, [Name], [Customer], [Note], [SolNet], [SolNet] - [SolPay] AS Balance, [Date]"
         End If
 
-        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & " Order By [Date], [NumB]", DT)
+        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & IIf(DatabaseType <> 1, Replace_Sql(TSFilter), TSFilter) & " Order By [Date], [NumB]", DT)
 
-        ' Unlike the grid query above, this UUID query also appends TSFilter from the filter
+        ' Like the grid query above, this UUID query also appends TSFilter from the filter
         ' dialog.
         GSearch(6) = "SELECT" & Limit & " [UUID] FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]"
 

@@ -180,7 +180,7 @@ Public Class FrmSLA61
         ' This column order must match the grid indexes used in Write_DG and in the header and
         ' width settings below. Column 0 is UUID, which is hidden but read by P04.
         STable = "[NumB], [NumInv], [Name], [Customer], [Note], [SolNet], [SolNet] - [SolPay] AS Balance, [Date]"
-        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & " Order By [Date], [NumB]", DT)
+        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]", DT)
         ' Keeps the same WHERE plus TSFilter, selecting only UUID, in GSearch(18).
         GSearch(18) = "SELECT" & Limit & " [UUID] FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]"
         If DatabaseType <> 1 Then GSearch(18) = Replace_Sql(GSearch(18))

@@ -224,7 +224,7 @@ Public Class FrmSLA70
         Call Reading_Record(SWhere) : STable = "[NumB], [NumInv], [Name], [Customer], [Note], [SolNet], [SolNet] - [SolPay] AS Balance, [Date]"
         ''-----------------------------------------------------------------------------------------------------------------------------
         Call Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable _
-                               & " FROM Stock_F" & SWhere _
+                               & " FROM Stock_F" & SWhere & If(DatabaseType <> 1, Replace_Sql(TSFilter), TSFilter) _
                                & " Order By [Date], [NumB]", DT)
         ' GSearch(20) holds the UUIDs in grid order, plus TSFilter from the P02 filter screen.
         GSearch(20) = "SELECT" & Limit & " [UUID] FROM Stock_F" & SWhere & TSFilter _

@@ -164,8 +164,8 @@ Public Class FrmSLA80
         Reading_Record(SWhere)
         STable = "[NumB], [NumInv], [Name], [Customer], [Note], [SolNet], [SolNet] - [SolD] AS Balance, [Date]"
         ' Column 0 (UUID) is hidden below but is read by P04_Click to find the invoice to open.
-        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_L" & SWhere & " Order By [Date], [NumB]", DT)
-        ' This UUID-only query also appends TSFilter, which the grid query above does not.
+        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_L" & SWhere & TSFilter & " Order By [Date], [NumB]", DT)
+        ' This UUID-only query appends TSFilter as well, like the grid query above.
         GSearch(21) = "SELECT" & Limit & " [UUID] FROM Stock_L" & SWhere & TSFilter & " Order By [Date], [NumB]"
         If DatabaseType <> 1 Then GSearch(21) = Replace_Sql(GSearch(21))
         DG.DataSource = DT

@@ -236,9 +236,9 @@ Public Class FrmSLE11
                                    "' ELSE '" & ProductStatus2(4) & "' END AS Ssend, [Name], [Customer], [Note], [SolNet], [SolNet] - [SolPay] AS Balance, [Date]"
         End If
 
-        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & " Order By [Date], [NumB]", DT)
-        ' TSFilter from P02 is added only to the query kept in GSearch(5). The grid query on the
-        ' line above does not use it.
+        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]", DT)
+        ' TSFilter from P02 is added both to the grid query on the line above and to the query
+        ' kept in GSearch(5).
         GSearch(5) = "SELECT" & Limit & " [UUID] FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]"
         If DatabaseType <> 1 Then GSearch(5) = Replace_Sql(GSearch(5))
         DG.DataSource = DT

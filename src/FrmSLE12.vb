@@ -247,7 +247,7 @@ Public Class FrmSLE12
         Else
             STable = "[NumB], [NumInv], CASE [Ssend] WHEN '0' THEN '" + ProductStatus2(0) + "' WHEN '1' THEN '" + ProductStatus2(1) + "' WHEN '2' THEN '" + ProductStatus2(2) + "' WHEN '3' THEN '" + ProductStatus2(3) + "' ELSE '" + ProductStatus2(4) + "' END AS Ssend, [Name], [Customer], [Note], [SolNet], [SolNet] - [SolPay] AS Balance, [Date]"
         End If
-        Read_To_DataTable("SELECT" + Limit + " [UUID], " + STable + " FROM Stock_F" + SWhere + " Order By [Date], [NumB]", DT)
+        Read_To_DataTable("SELECT" + Limit + " [UUID], " + STable + " FROM Stock_F" + SWhere + TSFilter + " Order By [Date], [NumB]", DT)
 
         GSearch(6) = "SELECT" + Limit + " [UUID] FROM Stock_F" + SWhere + TSFilter + " Order By [Date], [NumB]"
         If Not DatabaseType = 1 Then

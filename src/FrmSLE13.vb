@@ -145,7 +145,7 @@ Public Class FrmSLE13
         Else
             STable = "[NumB], [NumInv], CASE [Ssend] WHEN '0' THEN '" & ProductStatus2(0) & "' WHEN '1' THEN '" & ProductStatus2(1) & "' WHEN '2' THEN '" & ProductStatus2(2) & "' WHEN '3' THEN '" & ProductStatus2(3) & "' ELSE '" & ProductStatus2(4) & "' END AS Ssend, [Name], [Customer], [Note], [SolNet], [SolNet] - [SolPay] AS Balance, [Date]"
         End If
-        Call Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & " Order By [Date], [NumB]", DT)
+        Call Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]", DT)
         GSearch(7) = "SELECT" & Limit & " [UUID] FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]"
         If DatabaseType <> DatabaseTypeEnum.Access Then GSearch(7) = Replace_Sql(GSearch(7))
         DG.DataSource = DT

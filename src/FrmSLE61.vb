@@ -286,7 +286,7 @@ Public Class FrmSLE61
 #Disable Warning IDE1006 ' تنسيق التسمية
         ' The UUID is selected first so it lands in hidden column 0, which P04 reads. Write_DG
         ' relies on columns 1 to 8 keeping this order.
-        Call Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & " Order By [Date], [NumB]", DT)
+        Call Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]", DT)
         ' GSearch(18) holds the same filter with TSFilter appended, and selects only the UUID.
         GSearch(18) = "SELECT" & Limit & " [UUID] FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]"
         If DatabaseType <> 1 Then GSearch(18) = Replace_Sql(GSearch(18))

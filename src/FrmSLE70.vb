@@ -189,7 +189,7 @@ Public Class FrmSLE70
         Cursor = Cursors.WaitCursor
         Reading_Record(SWhere)
         STable = "[NumB], [NumInv], [Name], [Customer], [Note], [SolNet], [SolNet] - [SolPay] AS Balance, [Date]"
-        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & " Order By [Date], [NumB]", DT)
+        Read_To_DataTable("SELECT" & Limit & " [UUID], " & STable & " FROM Stock_F" & SWhere & If(DatabaseType <> 1, Replace_Sql(TSFilter), TSFilter) & " Order By [Date], [NumB]", DT)
         '
         GSearch(20) = "SELECT" & Limit & " [UUID] FROM Stock_F" & SWhere & TSFilter & " Order By [Date], [NumB]"
         If DatabaseType <> 1 Then
@@ -333,6 +333,7 @@ Public Class FrmSLE70
         T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
         Ni = T_UUID
         Form08.ShowDialog(Me)
+        Form08.Dispose()
         If Is_Save(31) Then Write_DG()
     End Sub
     Private Sub P05_Click(sender As Object, e As EventArgs) Handles P05.Click
@@ -346,6 +347,7 @@ Public Class FrmSLE70
         tNoInv = NoInv
         tCodeInv = CodeInv
         Form08.ShowDialog(Me)
+        Form08.Dispose()
         If Is_Save(31) Then
             Flex_Ref()
         End If

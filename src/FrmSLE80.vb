@@ -260,7 +260,7 @@ Public Class FrmSLE80
         ' with UUID at 0.
         STable = "[NumB], [NumInv], [Name], [Customer], [Note], [SolNet], [SolNet] - [SolD] AS Balance, [Date]"
 
-        Call Read_To_DataTable("SELECT" + Limit + " [UUID], " + STable + " FROM Stock_L" + SWhere + " Order By [Date], [NumB]", DT)
+        Call Read_To_DataTable("SELECT" + Limit + " [UUID], " + STable + " FROM Stock_L" + SWhere + TSFilter + " Order By [Date], [NumB]", DT)
         ' The UUID list kept in GSearch(21) also carries TSFilter from the filter dialog.
         GSearch(21) = "SELECT" + Limit + " [UUID] FROM Stock_L" + SWhere + TSFilter + " Order By [Date], [NumB]"
         If DatabaseType <> 1 Then

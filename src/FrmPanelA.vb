@@ -45,7 +45,7 @@ Public Class FrmPanelA
             .Columns(1).Width = 150
             .Columns(2).Width = 100
             .Columns(3).Width = 80
-            .Columns(3).Width = 80
+            .Columns(4).Width = 80
             .Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         End With
     End Sub

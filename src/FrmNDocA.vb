@@ -146,9 +146,11 @@ Public Class FrmNDocA
                 If CreateDatabase(SFile.Text, Folder.Text) = True Then
 
                     PassGo = False
-                    ' Retries until the new database accepts a connection; tables are only created
-                    ' after that.
-                    Do While PassGo = False : GeneralConnection(SFile.Text, False) : Loop
+                    ' Retries until the new database accepts a connection or the user cancels;
+                    ' tables are only created after that.
+                    Do While PassGo = False : GeneralConnection(SFile.Text, False)
+                        If PassGo = False AndAlso MsgBox(Folder.Text & SFile.Text, MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : GeneralConnection(DataName, False) : Me.Cursor = Cursors.Default : Exit Sub
+                    Loop
                     Create_Tables_Data(False, False)
 
                     ' SType records the database type (0, 1 or 2). The server row stores only the
@@ -199,7 +201,9 @@ Public Class FrmNDocA
                 If CreateDatabase(SFile.Text, Folder.Text) = True Then
 
                     PassGo = False
-                    Do While PassGo = False : GeneralConnection(SFile.Text, False) : Loop
+                    Do While PassGo = False : GeneralConnection(SFile.Text, False)
+                        If PassGo = False AndAlso MsgBox(Folder.Text & SFile.Text, MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : GeneralConnection(DataName, False) : Me.Cursor = Cursors.Default : Exit Sub
+                    Loop
                     Create_Tables_Data(False, False)
 
                     Cmd.CommandText = "INSERT INTO [Files] ([DataName], [FileName], [Type], [SType]) Values (?, ?, False, 2)"

@@ -107,7 +107,7 @@ Public Class FrmNDocE
     End Sub
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
-        On Error Resume Next
+        On Error GoTo ErrHandler
         Me.Cursor = Cursors.WaitCursor
         If DatabaseType = 1 Then
             ' Access files end in .DAT, both SQL Server types in .MDF. An existing file with the
@@ -196,6 +196,12 @@ Public Class FrmNDocE
         ' closed and the dialog stays open.
         OCn.Close()
         Me.Cursor = Cursors.Default
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Close_DataBaseAccess(OCn)
+        GeneralConnection(DataName, False)
     End Sub
 
     ''' <summary>

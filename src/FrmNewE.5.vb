@@ -17,8 +17,7 @@ Partial Public Class FrmNewE
         End If
     End Sub
     Private Sub HistoryUpdate()
-        ' A failing step, including the open, is skipped silently and the next line still runs.
-        On Error Resume Next
+        On Error GoTo ErrHandler
         PassGo = Open_DatabaseAccess(OCn, Application.StartupPath & "\DataBase.Mdb")
         Cmd.Connection = OCn
         Cmd.CommandType = CommandType.Text
@@ -31,5 +30,9 @@ Partial Public Class FrmNewE
         If DatabaseType = 2 Then Cmd.CommandText = "UPDATE ConnectionHistory SET [HistoryPath] = ('" & Microsoft.VisualBasic.Strings.Replace(Folder.Text & "History" & ".MDF", "'", "''") & "')"
         Cmd.ExecuteNonQuery()
         OCn.Close()
+        Exit Sub
+ErrHandler:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Close_DataBaseAccess(OCn)
     End Sub
 End Class

@@ -42,9 +42,10 @@ Partial Public Class FrmNewA
 
                     HistoryVer = False
                     HistoryUpdate()
-                    ' Retries the connection until HistoryVer becomes True.
+                    ' Retries the connection until HistoryVer becomes True or the user cancels.
                     Do While HistoryVer = False
                         His_GeneralConnection(False)
+                        If HistoryVer = False AndAlso MsgBox(LMessage(181), MsgBoxStyle.Exclamation + MsgBoxStyle.RetryCancel, STitle) = MsgBoxResult.Cancel Then Exit Do
                     Loop
                 Else
                     ' If no MDF exists, a new database is created and its tables are built. If the
@@ -67,6 +68,7 @@ Partial Public Class FrmNewA
                         HistoryUpdate()
                         Do While HistoryVer = False
                             His_GeneralConnection(False)
+                            If HistoryVer = False AndAlso MsgBox(LMessage(181), MsgBoxStyle.Exclamation + MsgBoxStyle.RetryCancel, STitle) = MsgBoxResult.Cancel Then Exit Do
                         Loop
 
                         If CreateTables = True Then
@@ -113,9 +115,11 @@ Partial Public Class FrmNewA
 
                     If PassGo = True Then
                         PassGo = False
-                        ' Keeps reconnecting until GeneralConnection sets PassGo to True.
+                        ' Keeps reconnecting until GeneralConnection sets PassGo to True or the user
+                        ' cancels.
                         Do While PassGo = False
                             GeneralConnection(SFile.Text, False)
+                            If PassGo = False AndAlso MsgBox(Folder.Text & SFile.Text, MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : Me.Cursor = Cursors.Default : Exit Sub
                         Loop
 
                         If CreateTables = True Then
@@ -155,6 +159,7 @@ Partial Public Class FrmNewA
                         Do While PassGo = False
                             GeneralConnection(Folder.Text & SFile.Text & ".DAT", False)
                             CreateTables = True
+                            If PassGo = False AndAlso MsgBox(Folder.Text & SFile.Text & ".DAT", MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : Me.Cursor = Cursors.Default : Exit Sub
                         Loop
 
                     End If
@@ -187,6 +192,7 @@ Partial Public Class FrmNewA
                                 PassGo = False
                                 Do While PassGo = False
                                     GeneralConnection(Folder.Text & SFile.Text & ".MDF", False)
+                                    If PassGo = False AndAlso MsgBox(Folder.Text & SFile.Text & ".MDF", MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : Me.Cursor = Cursors.Default : Exit Sub
                                 Loop
 
                                 If CreateTables = True Then

@@ -32,6 +32,7 @@ Partial Public Class FrmNewE
                 HistoryUpdate()
                 While False = HistoryVer
                     His_GeneralConnection(False)
+                    If False = HistoryVer AndAlso MsgBox(LMessage(181), MsgBoxStyle.Exclamation + MsgBoxStyle.RetryCancel, STitle) = MsgBoxResult.Cancel Then Exit While
                 End While
 
             Else
@@ -55,6 +56,7 @@ Partial Public Class FrmNewE
 
                     While False = HistoryVer
                         His_GeneralConnection(False)
+                        If False = HistoryVer AndAlso MsgBox(LMessage(181), MsgBoxStyle.Exclamation + MsgBoxStyle.RetryCancel, STitle) = MsgBoxResult.Cancel Then Exit While
                     End While
                     If IsCreated Then
                         Module03.Create_Tables_History()
@@ -95,6 +97,7 @@ Partial Public Class FrmNewE
                     PassGo = False
                     While False = PassGo
                         GeneralConnection(SFile.Text, False)
+                        If False = PassGo AndAlso MsgBox(Folder.Text + SFile.Text, MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : Me.Cursor = Cursors.Default : Exit Sub
                     End While
                     If IsCreated Then
                         Module03.Create_Tables_Data(False, False)
@@ -122,6 +125,7 @@ Partial Public Class FrmNewE
                 While False = PassGo
                     GeneralConnection(Folder.Text + SFile.Text + ".DAT", False)
                     IsCreated = True
+                    If False = PassGo AndAlso MsgBox(Folder.Text + SFile.Text + ".DAT", MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : Me.Cursor = Cursors.Default : Exit Sub
                 End While
             End If
 
@@ -148,6 +152,7 @@ Partial Public Class FrmNewE
                     PassGo = False
                     While False = PassGo
                         GeneralConnection(Folder.Text + SFile.Text + ".MDF", False)
+                        If False = PassGo AndAlso MsgBox(Folder.Text + SFile.Text + ".MDF", MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, STitle) = MsgBoxResult.Cancel Then OCn.Close() : Me.Cursor = Cursors.Default : Exit Sub
                     End While
                     If IsCreated Then
                         Module03.Create_Tables_Data(False, False)

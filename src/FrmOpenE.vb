@@ -192,9 +192,10 @@ Public Class FrmOpenE
                 PassGo = Open_DatabaseAccess(OCn, Application.StartupPath + "\DataBase.Mdb")
                 Cmd.Connection = OCn
                 Cmd.CommandText = "UPDATE [Files] SET FileName = '" & Replace(DataName, "'", "''") & "' Where [Id] = " & DG(0, DG.CurrentRow.Index).Value
+                Err.Clear()
                 Cmd.ExecuteNonQuery()
+                If Err.Number = 0 Then DG(2, DG.CurrentRow.Index).Value = DataName
                 Close_DataBaseAccess(OCn)
-                DG(2, DG.CurrentRow.Index).Value = DataName
             End If
         Else
             If DatabaseType = 1 Then
@@ -214,9 +215,10 @@ Public Class FrmOpenE
                 PassGo = Open_DatabaseAccess(OCn, Application.StartupPath + "\DataBase.Mdb")
                 Cmd.Connection = OCn
                 Cmd.CommandText = "UPDATE [Files] SET FileName = '" & Replace(DataName, "'", "''") & "' Where [Id] = " & DG(0, DG.CurrentRow.Index).Value
+                Err.Clear()
                 Cmd.ExecuteNonQuery()
+                If Err.Number = 0 Then DG(2, DG.CurrentRow.Index).Value = DataName
                 Close_DataBaseAccess(OCn)
-                DG(2, DG.CurrentRow.Index).Value = DataName
             End If
         End If
         ' DataName is only used as scratch space here and is cleared so it is not taken as an
@@ -245,8 +247,9 @@ Public Class FrmOpenE
                     End If
                 End If
                 Cmd.CommandText = "Delete From [Files] Where [Id] = " & DG(0, Row.Index).Value
+                Err.Clear()
                 Cmd.ExecuteNonQuery()
-                DG.Rows.RemoveAt(Row.Index)
+                If Err.Number = 0 Then DG.Rows.RemoveAt(Row.Index)
             Next
             Close_DataBaseAccess(OCn)
             DataName = ""

@@ -148,7 +148,7 @@ Public Class FrmPrice
                     AAdapt.SelectCommand.Parameters.AddWithValue("@Money", tMoney & "")
                     AAdapt.Fill(DS, "Stock_D")
                 End If
-                If DS.Tables("Stock_D").Rows.Count > 0 Then
+                If DS.Tables("Stock_D").Rows.Count > 0 AndAlso DS.Tables("Stock_D").Rows(0).Item("UPrice").ToString <> "" Then
                     ' UPrice is shown without MSolM or VAT, since the query already limits it to
                     ' rows in tMoney.
                     WPrice = DS.Tables("Stock_D").Rows(0).Item("UPrice").ToString

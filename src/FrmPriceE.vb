@@ -139,7 +139,7 @@ Public Class FrmPriceE
                     ' Right 11 narrows the history to rows of type gStr1. The other branch accepts
                     ' any type. Date DESC makes row 0 the most recent price.
                     Read_To_DataSet("Select * FROM [Stock_D] Where [CodeA] = '" & Replace(tCode, "'", "''") & "' And [CodeB] = '" & Replace(gStr, "'", "''") & "' And [Type] = '" & Replace(gStr1, "'", "''") & "' And [Money] = '" & Replace(tMoney, "'", "''") & "' Order By [Date] DESC", "Stock_D", DS)
-                    If DS.Tables("Stock_D").Rows.Count > 0 Then
+                    If DS.Tables("Stock_D").Rows.Count > 0 AndAlso DS.Tables("Stock_D").Rows(0).Item("UPrice").ToString <> "" Then
                         ' The history is filtered on tMoney, so this price is shown without MSolM
                         ' conversion.
                         P = DS.Tables("Stock_D").Rows(0).Item("UPrice").ToString
@@ -147,7 +147,7 @@ Public Class FrmPriceE
                     End If
                 ElseIf tCode <> "" And Users_Check(11) = False Then
                     Read_To_DataSet("Select * FROM [Stock_D] Where [CodeA] = '" & Replace(tCode, "'", "''") & "' And [CodeB] = '" & Replace(gStr, "'", "''") & "' And [Money] = '" & Replace(tMoney, "'", "''") & "' Order By [Date] DESC", "Stock_D", DS)
-                    If DS.Tables("Stock_D").Rows.Count > 0 Then
+                    If DS.Tables("Stock_D").Rows.Count > 0 AndAlso DS.Tables("Stock_D").Rows(0).Item("UPrice").ToString <> "" Then
                         P = DS.Tables("Stock_D").Rows(0).Item("UPrice").ToString
                         List1.Items.Add(UnitPrice2(1) & " = " & Math.Round(P, Users_Digits)) ' س.اخر شراء
                     End If

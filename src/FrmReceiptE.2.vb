@@ -139,7 +139,11 @@ Partial Public Class FrmReceiptE
         ' printer's default page settings apply.
         ppReceipt.PrinterSettings.PrinterName = POS_Printer.PrinterName1
         AddHandler ppReceipt.PrintPage, AddressOf Invoice_PrintPage_Handler
-        ppReceipt.Print()
+        Try
+            ppReceipt.Print()
+        Catch ex As InvalidPrinterException
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, STitle)
+        End Try
         ' The handler is removed after Print returns, so this document never holds it beyond one
         ' print.
         RemoveHandler ppReceipt.PrintPage, AddressOf Invoice_PrintPage_Handler

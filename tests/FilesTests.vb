@@ -45,6 +45,24 @@ Public Class FilesTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuF2 → FrmOpenA/E with the SQL Server list chosen, empty here: a double-click on the empty grid does nothing.
+    <Fact>
+    Public Sub DoubleClickOnAnEmptyFileListDoesNothing()
+        SignedIn()
+        Click(Main.MenuF3)
+        DialogActions("FrmOpen" & Lang()) = Sub(f)
+                                                Ctl(f, "Option1").Checked = True
+                                                Try
+                                                    GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(f, "DG"), {EventArgs.Empty})
+                                                Finally
+                                                    Ctl(f, "Option2").Checked = True
+                                                    f.Close()
+                                                End Try
+                                            End Sub
+        Click(Main.MenuF2)
+        Assert.Empty(Errors)
+    End Sub
+
     ' The login hands the user's rights to the menus (UnMajeda): a user with only right 1 (account cards) sees the
     ' accounts menu with that item alone, and no stock menu; the file's administrator is not the one signed in.
     <Fact>

@@ -33,7 +33,7 @@ Partial Public Class FrmQNE3
                 Application.DoEvents()
                 ' ArNoInv, ACombo1 and LCodeInv are used as parallel lists: one index picks the
                 ' same invoice type in each, so the index found in ArNoInv is copied to ACombo1.
-                ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_E").Rows(RowI).Item("SNumInv").ToString)
+                ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_E").Rows(RowI).Item("SNumInv").ToString)
                 ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                 .Item(0, RowI).Value = ACombo1.Text
                 .Item(2, RowI).Value = 0
@@ -48,12 +48,16 @@ Partial Public Class FrmQNE3
                 .Item(8, RowI).Value = DS.Tables("ACC_E").Rows(RowI).Item("Type").ToString
                 .Item(9, RowI).Value = DS.Tables("ACC_E").Rows(RowI).Item("NumCode").ToString
                 ' A row whose NumCode names another database switches the connection before its
-                ' document is read. X records that a switch happened, so the original connection
-                ' can be restored once after the loop.
+                ' document is read, and a row with no NumCode switches back to DataName. X records
+                ' that a switch happened, so the original connection can be restored once after
+                ' the loop.
                 If ShopI <> .Item(9, RowI).Value And .Item(9, RowI).Value <> "" Then
                     ShopI = .Item(9, RowI).Value
                     X = True
                     Check_DatabaseName(ShopI, True)
+                ElseIf .Item(9, RowI).Value = "" And ShopI <> DataName Then
+                    ShopI = DataName
+                    GeneralConnection(DataName, False)
                 End If
                 ' Appending "" turns an empty cell into an empty string before quotes are doubled.
                 Dim DocUUID As String = Replace(.Item(6, RowI).Value & "", "'", "''")

@@ -107,7 +107,7 @@ Partial Class FrmQNA5
                 Application.DoEvents()
                 ' ArNoInv and ACombo1 are parallel lists filled by Read_SNoInv. The index found by
                 ' SNumInv in one selects the display text in the other.
-                ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_E").Rows(I).Item("SNumInv").ToString)
+                ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_E").Rows(I).Item("SNumInv").ToString)
                 ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                 .Item(0, I).Value = ACombo1.Text
                 ' Column 2 starts at 0 before Read_From_Invoices_Documents is called for this row.
@@ -123,12 +123,16 @@ Partial Class FrmQNA5
                 .Item(8, I).Value = DS.Tables("ACC_E").Rows(I).Item("Type").ToString
                 .Item(9, I).Value = DS.Tables("ACC_E").Rows(I).Item("NumCode").ToString
                 ' DataName1 tracks the database now connected, so Check_DatabaseName runs only
-                ' when a row names a different, non-empty database. Consecutive rows from the same
-                ' database reuse the connection.
+                ' when a row names a different, non-empty database, and a row with no database
+                ' switches back to DataName. Consecutive rows from the same database reuse the
+                ' connection.
                 If DataName1 <> .Item(9, I).Value And .Item(9, I).Value <> "" Then
                     DataName1 = .Item(9, I).Value
                     DChange = True
                     Call Check_DatabaseName(DataName1, True)
+                ElseIf .Item(9, I).Value = "" And DataName1 <> DataName Then
+                    DataName1 = DataName
+                    Call GeneralConnection(DataName, False)
                 End If
 
                 ' Type 0 rows read an invoice from Stock_F and type 2 rows read a journal entry

@@ -153,7 +153,7 @@ Partial Public Class FrmQNA2
             ' Only lines with a document number get their linked invoice columns. ArNoInv and
             ' ACombo1 share indexes, so the matching combo text goes in column 9.
             If DS.Tables("ACC_E").Rows(Index).Item("NumDoc").ToString <> "" Then
-                ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_E").Rows(Index).Item("SNumInv").ToString)
+                ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_E").Rows(Index).Item("SNumInv").ToString)
                 ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                 DG.Item(9, Index).Value = ACombo1.Text
                 DG.Item(10, Index).Value = DS.Tables("ACC_E").Rows(Index).Item("SNumDoc").ToString

@@ -270,6 +270,7 @@ Partial Public Class FrmQNE3
     End Sub
 
     Private Sub DG_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG.CellDoubleClick
+        If DG.RowCount = 0 OrElse DG.CurrentCell Is Nothing Then Exit Sub
         If DG.CurrentCell.ColumnIndex = 0 Then
             Read_SNoInv(ACombo1, ArNoInv, LCodeInv, 3)
             Activation_Item(1)

@@ -353,7 +353,8 @@ Public Class FrmQNA8
     ''' <summary>
     ''' Opens the account picker chosen by Cash_Rec.TableType, behind that table's permission. The
     ''' tCode and tName globals prefill the picker. A result of 6 (Yes) or 1 (OK) loads the chosen
-    ''' account into the current row, unless that account is flagged NoName.
+    ''' account into the current row, or into Row while an editor's value is being committed,
+    ''' unless that account is flagged NoName.
     ''' </summary>
     Private Sub Activation_FrmAL01(ByVal ttCode As String, ByVal ttName As String, ByVal Row As Integer)
         On Error Resume Next
@@ -363,7 +364,7 @@ Public Class FrmQNA8
             tName = ttName
             i = FrmALA01.ShowDialog(Me)
             If (i = 6 Or i = 1) Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & FrmALA01.DG.Item(0, FrmALA01.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                 If DS.Tables("ACC_A").Rows.Count > 0 Then
                     If Not CBool(DS.Tables("ACC_A").Rows(0)("NoName").ToString()) Then Read_From_ACC_A(DG, Row, DS, SMoney.Text, 0, 2)
@@ -378,7 +379,7 @@ Public Class FrmQNA8
             tName = ttName
             i = FrmALA02.ShowDialog(Me)
             If (i = 6 Or i = 1) Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & FrmALA02.DG.Item(0, FrmALA02.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                 If DS.Tables("ACC_A").Rows.Count > 0 Then
                     If Not CBool(DS.Tables("ACC_A").Rows(0)("NoName").ToString()) Then Read_From_ACC_A(DG, Row, DS, SMoney.Text, 0, 2)
@@ -394,7 +395,7 @@ Public Class FrmQNA8
             tName = ttName
             i = FrmALA03.ShowDialog(Me)
             If (i = 6 Or i = 1) Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & FrmALA03.DG.Item(0, FrmALA03.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                 If DS.Tables("ACC_A").Rows.Count > 0 Then
                     If Not CBool(DS.Tables("ACC_A").Rows(0)("NoName").ToString()) Then Read_From_ACC_A(DG, Row, DS, SMoney.Text, 0, 2)
@@ -605,7 +606,7 @@ Public Class FrmQNA8
                     If Row > 0 Then
                         If (DG.Item(1, Row).Value = DG.Item(1, Row - 1).Value) And (DG.Item(9, Row).Value = DG.Item(9, Row - 1).Value) And
                     (DG.Item(19, Row).Value = DG.Item(19, Row - 1).Value) And (DG.Item(20, Row).Value = DG.Item(20, Row - 1).Value) And (DG.Item(21, Row).Value = DG.Item(21, Row - 1).Value) And (DG.Item(22, Row).Value = DG.Item(22, Row - 1).Value) And (Val(DG.Item(17, Row).Value) = 0) Then
-                            UUID = DG.Item(17, Row).Tag.ToString
+                            UUID = DG.Item(17, Row - 1).Tag.ToString
                             Number = Val(DG.Item(17, Row - 1).Value)
                             DG.Item(17, Row).Tag = DG.Item(17, Row - 1).Tag
                             DG.Item(17, Row).Value = Val(DG.Item(17, Row - 1).Value)
@@ -728,7 +729,7 @@ Public Class FrmQNA8
                         aMaden = 0
                         aBetwen = -aDaen
                     End If
-                    DataUpDate("ACC_D", "[NumB] = " & aNumB & ", [Code] = " & CodeInv & ", [NumRec] = '" & SqlText(aTPay) & "', [NumCodeD] = " & aNumCodeD & ", [Date] = '" & Format(TDate.Value, S_Date) & "', [NoInv] = '" & SqlText(NoInv) & "', [SSendE] = '', [NoInvE] = '" & SqlText(Cash_Rec.Shortcut2) & "', [Maden] = " & aMaden & ", [Daen] = " & aDaen & ", [Betwen] = " & aBetwen & ", [Money] = '" & SqlText(SMoney.Text.Trim()) & "', [SolM] = " & Val(SolM.Text) & ", [CodeD] = '" & SqlText(sCodeD) & "', [NameD] = '" & SqlText(NameD.Text) & "', [Note] = '" & SqlText(DG.Item(12, Row).Value.Trim()) & "', " & "[SP] = " & Change_To_String(SP.Checked) & ", " & "[Audit] = " & Change_To_String(Audit.Checked) & ", " & "[Send] = " & Change_To_String(Send.Checked) & ", " & "[UserName] = '" & SqlText(Users_UserName) & "', " & "[LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & SqlText(UUID) & "'", aTPay, NoInv, 0, False)
+                    DataUpDate("ACC_D", "[NumB] = " & aNumB & ", [Code] = " & CodeInv & ", [NumRec] = '" & SqlText(aTPay) & "', [NumCodeD] = " & aNumCodeD & ", [Date] = '" & Format(TDate.Value, S_Date) & "', [NoInv] = '" & SqlText(NoInv) & "', [SSendE] = '', [NoInvE] = '" & SqlText(Cash_Rec.Shortcut2) & "', [Maden] = " & aMaden & ", [Daen] = " & aDaen & ", [Betwen] = " & aBetwen & ", [Money] = '" & SqlText(SMoney.Text.Trim()) & "', [SolM] = " & Val(SolM.Text) & ", [CodeD] = '" & SqlText(sCodeD) & "', [NameD] = '" & SqlText(NameD.Text) & "', [Note] = '" & SqlText((DG.Item(12, Row).Value & "").Trim()) & "', " & "[SP] = " & Change_To_String(SP.Checked) & ", " & "[Audit] = " & Change_To_String(Audit.Checked) & ", " & "[Send] = " & Change_To_String(Send.Checked) & ", " & "[UserName] = '" & SqlText(Users_UserName) & "', " & "[LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & SqlText(UUID) & "'", aTPay, NoInv, 0, False)
                     Dim aRowCount As Integer
                     ' The two Cash_Rec flags are folded into one code. Both off gives -1, only
                     ' Check(3) gives 0, only Check(2) gives 1, and both on gives 2.

@@ -254,6 +254,7 @@ Public Class FrmQNE8
     Private Sub PSetCellValue(ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         With DG
+            Dim OldValue As String = Convert.ToString(.Item(Col, Row).Value)
             If Text1.Visible Then
                 If Col = 8 And Users_Check(33) Then
                     ' A zero row rate is replaced by 1 so the limit below never divides by zero.
@@ -308,6 +309,14 @@ Public Class FrmQNE8
             ElseIf ACombo1.Visible Then
                 Check_Wafa(ACombo1.Text, Col, Row)
                 ACombo1.Visible = False
+            End If
+            ' A changed value marks its row for saving, as SomethingChanged does for the pickers.
+            If Convert.ToString(.Item(Col, Row).Value) <> OldValue Then
+                If Not IsChanged Then
+                    IsChanged = True
+                    Majed()
+                End If
+                If .Item(23, Row).Value = "" Then .Item(23, Row).Value = "X"
             End If
             ' Cleared on every path so DG_CellClick stops committing.
             bDoNotEdit = False
@@ -648,7 +657,7 @@ Public Class FrmQNE8
                             ' row's voucher. It takes over that row's number and Tag, so both rows
                             ' are saved together as one entry.
                             If .Item(1, Row).Value = .Item(1, Row - 1).Value And .Item(9, Row).Value = .Item(9, Row - 1).Value And .Item(19, Row).Value = .Item(19, Row - 1).Value And .Item(20, Row).Value = .Item(20, Row - 1).Value And .Item(21, Row).Value = .Item(21, Row - 1).Value And .Item(22, Row).Value = .Item(22, Row - 1).Value And Val(.Item(17, Row).Value) = 0 Then
-                                UUID = .Item(17, Row).Tag.ToString
+                                UUID = .Item(17, Row - 1).Tag.ToString
                                 NoD = Val(.Item(17, Row - 1).Value)
                                 .Item(17, Row).Tag = .Item(17, Row - 1).Tag
                                 .Item(17, Row).Value = Val(.Item(17, Row - 1).Value)
@@ -686,9 +695,8 @@ Public Class FrmQNE8
 
                         Dim tTotal As Double = 0
                         DS.Clear()
-                        ' TDate doubles as a date holder during the save. The grid's dd/MM/yyyy
-                        ' text is assigned to its Value, which converts it by the current
-                        ' culture's rules.
+                        ' TDate doubles as a date holder during the save. Column 0's dd/MM/yyyy
+                        ' text is read by that pattern, whatever the culture's own date order.
                         TDate.Value = Now.Date
 
                         ' Sums the Payment column over every row that already carries this voucher
@@ -718,7 +726,7 @@ Public Class FrmQNE8
                         If .Item(0, Row).Value = "" Then
                             .Item(0, Row).Value = Format(TDate.Value, "dd/MM/yyyy")
                         End If
-                        TDate.Value = .Item(0, Row).Value
+                        TDate.Value = Date.ParseExact(Convert.ToString(.Item(0, Row).Value), "dd/MM/yyyy", Globalization.CultureInfo.CurrentCulture)
 
                         Dim PayDys As String = 0
                         ' CaseCode is Val of column 27 turned into text, so an empty cell becomes
@@ -1226,7 +1234,7 @@ Public Class FrmQNE8
             If DG.Item(0, DG.CurrentRow.Index).Value = "" Then
                 TDate.Value = Now.Date
             Else
-                TDate.Value = DG.Item(0, DG.CurrentRow.Index).Value
+                TDate.Value = Date.ParseExact(Convert.ToString(DG.Item(0, DG.CurrentRow.Index).Value), "dd/MM/yyyy", Globalization.CultureInfo.CurrentCulture)
             End If
         ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 1 Then
             Activation_FrmAL01(DG.Item(1, DG.CurrentRow.Index).Value, "", 0)
@@ -1330,7 +1338,7 @@ Public Class FrmQNE8
             If DG.Item(0, DG.CurrentRow.Index).Value = "" Then
                 TDate.Value = Now.Date
             Else
-                TDate.Value = DG.Item(0, DG.CurrentRow.Index).Value
+                TDate.Value = Date.ParseExact(Convert.ToString(DG.Item(0, DG.CurrentRow.Index).Value), "dd/MM/yyyy", Globalization.CultureInfo.CurrentCulture)
             End If
         ElseIf DG.CurrentCell.ColumnIndex = 1 Then
             Activation_FrmAL01(DG.Item(1, DG.CurrentRow.Index).Value, "", 0)

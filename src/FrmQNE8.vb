@@ -400,8 +400,8 @@ Public Class FrmQNE8
             i = F1.ShowDialog(Me)
             ' Both OK and Yes count as a choice. The field i is reused to hold the result.
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Yes Then
-                ' Callers pass 0, so the row is always replaced by the current row.
-                Row = DG.CurrentRow.Index
+                ' The current row, or the passed Row while an editor's value is being committed.
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 ' Column 0 of the picker's grid holds the chosen UUID. Accounts flagged NoName are
                 ' not loaded.
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & Quote_Value(F1.DG.Item(0, F1.DG.CurrentRow.Index).Value) & "'", "ACC_A", DS)
@@ -420,7 +420,7 @@ Public Class FrmQNE8
             tName = ttName
             i = F2.ShowDialog(Me)
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Yes Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & Quote_Value(F2.DG.Item(0, F2.DG.CurrentRow.Index).Value) & "'", "ACC_A", DS)
                 If DS.Tables("ACC_A").Rows.Count > 0 Then
                     If Not CBool(DS.Tables("ACC_A").Rows(0).Item("NoName").ToString) Then
@@ -437,7 +437,7 @@ Public Class FrmQNE8
             tName = ttName
             i = F3.ShowDialog(Me)
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Yes Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & Quote_Value(F3.DG.Item(0, F3.DG.CurrentRow.Index).Value) & "'", "ACC_A", DS)
                 If DS.Tables("ACC_A").Rows.Count > 0 Then
                     If Not CBool(DS.Tables("ACC_A").Rows(0).Item("NoName").ToString) Then
@@ -796,7 +796,7 @@ Public Class FrmQNE8
                             BBetween = -Daen
                         End If
 
-                        DataUpDate("ACC_D", "[NumB] = " & TNumB & ", [Code] = " & CodeInv & ", [NumRec] = '" & Quote_Value(SS) & "', [NumCodeD] = " & tTCodeD & ", [Date] = '" & Format(TDate.Value, S_Date) & "', [NoInv] = '" & Quote_Value(NoInv) & "', [SSendE] = '', [NoInvE] = '" & Quote_Value(Cash_Rec.Shortcut2) & "', [Maden] = " & Maden & ", [Daen] = " & Daen & ", [Betwen] = " & BBetween & ", [Money] = '" & Quote_Value(SMoney.Text.Trim) & "', [SolM] = " & Val(SolM.Text) & ", [CodeD] = '" & Quote_Value(CaseCode) & "', [NameD] = '" & Quote_Value(NameD.Text) & "', [Note] = '" & .Item(12, Row).Value.Trim.Replace("'", "''") & "', " & "[SP] = " & Change_To_String(SP.Checked) & ", " & "[Audit] = " & Change_To_String(Audit.Checked) & ", " & "[Send] = " & Change_To_String(Send.Checked) & ", " & "[UserName] = '" & Quote_Value(Users_UserName) & "', " & "[LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & Quote_Value(UUID) & "'", SS, NoInv, 0, False)
+                        DataUpDate("ACC_D", "[NumB] = " & TNumB & ", [Code] = " & CodeInv & ", [NumRec] = '" & Quote_Value(SS) & "', [NumCodeD] = " & tTCodeD & ", [Date] = '" & Format(TDate.Value, S_Date) & "', [NoInv] = '" & Quote_Value(NoInv) & "', [SSendE] = '', [NoInvE] = '" & Quote_Value(Cash_Rec.Shortcut2) & "', [Maden] = " & Maden & ", [Daen] = " & Daen & ", [Betwen] = " & BBetween & ", [Money] = '" & Quote_Value(SMoney.Text.Trim) & "', [SolM] = " & Val(SolM.Text) & ", [CodeD] = '" & Quote_Value(CaseCode) & "', [NameD] = '" & Quote_Value(NameD.Text) & "', [Note] = '" & (.Item(12, Row).Value & "").Trim.Replace("'", "''") & "', " & "[SP] = " & Change_To_String(SP.Checked) & ", " & "[Audit] = " & Change_To_String(Audit.Checked) & ", " & "[Send] = " & Change_To_String(Send.Checked) & ", " & "[UserName] = '" & Quote_Value(Users_UserName) & "', " & "[LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & Quote_Value(UUID) & "'", SS, NoInv, 0, False)
 
                         ' tSCount encodes Cash_Rec.Check(2) and Check(3): neither gives -1, only
                         ' Check(3) gives 0, only Check(2) gives 1, both give 2.

@@ -229,6 +229,7 @@ Public Class FrmQNA8
     Private Sub PSetCellValue(ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         With DG
+            Dim OldValue As String = Convert.ToString(.Item(Col, Row).Value)
             If Text1.Visible = True Then
                 If (Col = 8) And (Users_Check(33)) Then
                     ' A row rate of 0 is replaced by 1 so the conversion below never divides by
@@ -282,6 +283,11 @@ Public Class FrmQNA8
             ElseIf ACombo1.Visible = True Then
                 Check_Wafa(ACombo1.Text, Col, Row)
                 ACombo1.Visible = False
+            End If
+            ' A changed value marks its row for saving, as SomethingChanged does for the pickers.
+            If Convert.ToString(.Item(Col, Row).Value) <> OldValue Then
+                If Not IsChanged Then IsChanged = True : Majed()
+                If .Item(23, Row).Value = "" Then .Item(23, Row).Value = "X"
             End If
         End With
         bDoNotEdit = False

@@ -434,7 +434,7 @@ Public Class FrmQA5
             Adapt.Fill(DS, "ACC_K")
             Adapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] Like '%" & Replace(Code1.Text, "'", "''") & "%'", GSQLConnection)
             Adapt.Fill(DS, "ACC_A")
-            Adapt = New SqlDataAdapter("SELECT * FROM [ACC_B] Where [CCode] Like '%" & Replace(CCode.Text, "'", "''") & "%'", GSQLConnection)
+            Adapt = New SqlDataAdapter("SELECT * FROM [ACC_B] Where [Code] Like '%" & Replace(CCode.Text, "'", "''") & "%'", GSQLConnection)
             Adapt.Fill(DS, "ACC_B")
         Else
             AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_K]" & SWhere & TSFilter & _

@@ -203,17 +203,17 @@ Public Class FrmQA5
                 ' payable sums, and are rounded to Users_Digits.
                 GSQLCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق قبض'"
                 GDR = GSQLCmd.ExecuteReader() : GDR.Read()
-                Maden.Text = "إجمالي  القبض : " & Math.Round(GDR("SMaden"), Users_Digits) : GDR.Close()
+                Maden.Text = "إجمالي  القبض : " & Math.Round(IIf(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits) : GDR.Close()
                 GSQLCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق دفع'"
                 GDR = GSQLCmd.ExecuteReader() : GDR.Read()
-                Daen.Text = "إجمالي الدفع : " & Math.Round(GDR("SMaden"), Users_Digits) : GDR.Close()
+                Daen.Text = "إجمالي الدفع : " & Math.Round(IIf(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits) : GDR.Close()
             Else
                 AccessCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق قبض'"
                 AccessDR = AccessCmd.ExecuteReader() : AccessDR.Read()
-                Maden.Text = "إجمالي  القبض : " & Math.Round(AccessDR("SMaden"), Users_Digits) : AccessDR.Close()
+                Maden.Text = "إجمالي  القبض : " & Math.Round(IIf(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits) : AccessDR.Close()
                 AccessCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق دفع'"
                 AccessDR = AccessCmd.ExecuteReader() : AccessDR.Read()
-                Daen.Text = "إجمالي الدفع : " & Math.Round(AccessDR("SMaden"), Users_Digits) : AccessDR.Close()
+                Daen.Text = "إجمالي الدفع : " & Math.Round(IIf(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits) : AccessDR.Close()
             End If
         Else
             TQty.Text = "عدد المستندات : 0"
@@ -346,17 +346,17 @@ Public Class FrmQA5
                 If DatabaseType Then
                     GSQLCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق قبض'"
                     GDR = GSQLCmd.ExecuteReader() : GDR.Read()
-                    Maden.Text = "إجمالي  القبض : " & Math.Round(GDR("SMaden"), Users_Digits) : GDR.Close()
+                    Maden.Text = "إجمالي  القبض : " & Math.Round(IIf(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits) : GDR.Close()
                     GSQLCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق دفع'"
                     GDR = GSQLCmd.ExecuteReader() : GDR.Read()
-                    Daen.Text = "إجمالي الدفع : " & Math.Round(GDR("SMaden"), Users_Digits) : GDR.Close()
+                    Daen.Text = "إجمالي الدفع : " & Math.Round(IIf(IsDBNull(GDR("SMaden")), 0, GDR("SMaden")), Users_Digits) : GDR.Close()
                 Else
                     AccessCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق قبض'"
                     AccessDR = AccessCmd.ExecuteReader() : AccessDR.Read()
-                    Maden.Text = "إجمالي  القبض : " & Math.Round(AccessDR("SMaden"), Users_Digits) : AccessDR.Close()
+                    Maden.Text = "إجمالي  القبض : " & Math.Round(IIf(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits) : AccessDR.Close()
                     AccessCmd.CommandText = "Select Sum([Amount]) AS SMaden From [ACC_K]" & SWhere & TSFilter & " And [NoInv] = 'أوراق دفع'"
                     AccessDR = AccessCmd.ExecuteReader() : AccessDR.Read()
-                    Daen.Text = "إجمالي الدفع : " & Math.Round(AccessDR("SMaden"), Users_Digits) : AccessDR.Close()
+                    Daen.Text = "إجمالي الدفع : " & Math.Round(IIf(IsDBNull(AccessDR("SMaden")), 0, AccessDR("SMaden")), Users_Digits) : AccessDR.Close()
                 End If
             Else
                 TQty.Text = "عدد المستندات : 0"

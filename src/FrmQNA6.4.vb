@@ -134,6 +134,7 @@ Partial Public Class FrmQNA6
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            frmA5.Dispose()
         End If
     End Sub
     Private Sub Activation_FrmAL04(ByVal ttCode As String, ByVal ttName As String, ByVal Row As Integer)
@@ -155,6 +156,7 @@ Partial Public Class FrmQNA6
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            frmA5.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -249,6 +251,7 @@ Partial Public Class FrmQNA6
                 SumNumbers(1, False)
                 SumNumbers(2, False)
             End If
+            frmA5.Dispose()
         End If
     End Sub
     ''' <summary>

@@ -155,6 +155,7 @@ Partial Public Class FrmQNE6
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            G.Dispose()
         End If
     End Sub
 
@@ -180,6 +181,7 @@ Partial Public Class FrmQNE6
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            GKV.Dispose()
         End If
     End Sub
 
@@ -274,6 +276,7 @@ Partial Public Class FrmQNE6
                 SumNumbers(1, False)
                 SumNumbers(2, False)
             End If
+            QL5.Dispose()
         End If
     End Sub
 

@@ -125,6 +125,7 @@ Partial Public Class FrmQNE6
         tTPay = NumInv.Text
         T_UUID = UUID
         F.ShowDialog(Me)
+        F.Dispose()
     End Sub
 
     Private Sub Sub_Exit()
@@ -319,6 +320,7 @@ Partial Public Class FrmQNE6
                 ' grid.
                 Code1.Text = E01.DG(1, E01.DG.CurrentRow.Index).Value
             End If
+            E01.Dispose()
         End If
     End Sub
 
@@ -333,6 +335,7 @@ Partial Public Class FrmQNE6
             If i = vbOK Or i = vbYes Then
                 Code2.Text = E01.DG(1, E01.DG.CurrentRow.Index).Value
             End If
+            E01.Dispose()
         End If
     End Sub
 

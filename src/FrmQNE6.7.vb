@@ -253,8 +253,10 @@ Partial Public Class FrmQNE6
             ' Single quotes are doubled for the SQL literal, so A'1 becomes A''1.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
             If DS.Tables("ACC_A").Rows.Count > 0 Then
-                ' If no account matches, T_UUID keeps its previous value.
                 T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
+            Else
+                ' If no account matches, T_UUID is left empty.
+                T_UUID = ""
             End If
             ' DS is shared by every query in this form, so it is emptied after each read.
             DS.Clear()

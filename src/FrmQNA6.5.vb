@@ -316,6 +316,7 @@ Y:      Close_Net()
                         ' match. This also overwrites the form-level Ok used by saving.
                         Ok = InStr(.Rows(I).Cells(J).FormattedValue, SFind)
                         If Ok Then
+                            .CurrentCell = .Rows(I).Cells(J)
                             .Rows(I).Cells(J).Selected = True
                             .Focus()
                             Exit Sub

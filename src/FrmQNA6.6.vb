@@ -193,6 +193,7 @@ Partial Public Class FrmQNA6
                     ' Sub_Exit reset before they use it.
                     Ok = InStr(DG1.Rows(jRow).Cells(jCol).FormattedValue, SFind)
                     If Ok Then
+                        DG1.CurrentCell = DG1.Rows(jRow).Cells(jCol)
                         DG1.Rows(jRow).Cells(jCol).Selected = True
                         DG1.Focus()
                         Exit Sub

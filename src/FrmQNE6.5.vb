@@ -300,6 +300,7 @@ Partial Public Class FrmQNE6
                 ' This writes the same Ok field that S_Save reads.
                 Ok = InStr(DG1.Rows(I).Cells(X).FormattedValue, SFind) <> 0
                 If Ok Then
+                    DG1.CurrentCell = DG1.Rows(I).Cells(X)
                     DG1.Rows(I).Cells(X).Selected = True
                     DG1.Focus()
                     Exit Sub

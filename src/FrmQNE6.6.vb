@@ -171,6 +171,7 @@ Partial Public Class FrmQNE6
                         ' True.
                         Ok = InStr(DG1.Rows(I).Cells(J).FormattedValue, SFind)
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(I).Cells(J)
                             DG1.Rows(I).Cells(J).Selected = True
                             DG1.Focus()
                             Exit Sub

@@ -8,7 +8,7 @@ Partial Public Class FrmQNA6
     '-----------------------------------------------------------------------------Print
     Private Sub CmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdPrint.Click
         ' Any failing statement is skipped and the next one runs, so a failed copy does not stop
-        ' the report from printing.
+        ' the report from printing. If the report file cannot be opened or emptied, it stops there.
         On Error Resume Next
         Dim SData As String = DataName, tCh As Boolean = False
         Dim dbRec As ADODB.Recordset = New ADODB.Recordset
@@ -17,10 +17,16 @@ Partial Public Class FrmQNA6
         ' The three report tables are emptied first so the report shows only this voucher; State 1
         ' means the connection is already open.
         If dbTemp.State = 1 Then dbTemp.Close()
+        Err.Clear()
         dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Report\Report.mdb")
         dbTemp.Execute("Delete * From ACC_K")
         dbTemp.Execute("Delete * From ACC_S")
         dbTemp.Execute("Delete * From ACC_T")
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+            If dbTemp.State = 1 Then dbTemp.Close()
+            Exit Sub
+        End If
 
         Read_To_DataSet("SELECT * FROM [ACC_S] Where [UUID] = '" & UUID & "'", "ACC_S", DS)
         If DS.Tables("ACC_S").Rows.Count > 0 Then

@@ -81,6 +81,47 @@ Public Class VoucherJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuQ6 → its first type's list → New → the card (FrmQNA6/FrmQNE6) at voucher rate 2, rates applied by division
+    ' (option 33 off): a debit line of 100 in another currency at rate 4 counts 50, so "=" typed as the credit of a
+    ' second such line enters 100 (50 × 4 / 2).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub PapersVoucherBalancesForeignLine(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim typed As String = Nothing, left As String = Nothing, opt = ACCOUNT.MdlConnection.Users_Check(33)
+        DialogActions("FrmQA" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "6") = Sub(f)
+                                                    CType(Ctl(f, "TabControl1"), TabControl).SelectedIndex = 1
+                                                    Ctl(f, "SolM").Text = "2"
+                                                    Dim g As DataGridView = Ctl(f, "DG2")
+                                                    For r = 0 To 1
+                                                        g(2, r).Value = "H9" & r : g(7, r).Value = "H9 Money" : g(8, r).Value = 4
+                                                    Next
+                                                    g(0, 0).Value = 100
+                                                    g.CurrentCell = g(1, 1)
+                                                    Key(g, Keys.F2)
+                                                    Ctl(f, "Text2").Text = "="
+                                                    Key(Ctl(f, "Text2"), Keys.Enter)
+                                                    typed = CStr(g(1, 1).Value) : left = Ctl(f, "Betwen").Text
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Try
+            ACCOUNT.MdlConnection.Users_Check(33) = False
+            Click(Main.MenuQ6.DropDownItems.OfType(Of ToolStripMenuItem).First())
+            CloseScreens()
+        Finally
+            ACCOUNT.MdlConnection.Users_Check(33) = opt
+        End Try
+        Assert.True(typed IsNot Nothing, "the card did not open; " & Report())
+        Assert.Equal({100.0, 0.0}, {Val(typed), Val(left)})
+    End Sub
+
     ' A posted journal voucher through MenuQ1: amount from dr to cr.
     Private Sub PostJournal(dr As String, cr As String, amount As String)
         DialogActions("FrmQA" & Lang() & "1") = Sub(f)

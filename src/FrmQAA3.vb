@@ -238,12 +238,11 @@ Public Class FrmQAA3
             TQty.Text = TVoucher03(18) & " : " & DG.Rows.Count
             ' With right 33 amounts are multiplied by E_SolM, otherwise divided. For example,
             ' Maden 100 with E_SolM 4 sums to 400 or 25, then is rounded to Users_Digits. The sums
-            ' use SWhere only, so a P02 filter narrows the grid but not these totals. Val turns a
-            ' null sum into 0.
+            ' use the grid's own filter (SWhere and TSFilter). Val turns a null sum into 0.
             If Users_Check(33) Then
-                Read_To_DataSet("Select Sum([Maden] * E_SolM) AS SMaden, Sum([Daen] * E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere, "ACC_D", DS)
+                Read_To_DataSet("Select Sum([Maden] * E_SolM) AS SMaden, Sum([Daen] * E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere & TSFilter, "ACC_D", DS)
             Else
-                Read_To_DataSet("Select Sum([Maden] / E_SolM) AS SMaden, Sum([Daen] / E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere, "ACC_D", DS)
+                Read_To_DataSet("Select Sum([Maden] / E_SolM) AS SMaden, Sum([Daen] / E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere & TSFilter, "ACC_D", DS)
             End If
             If DS.Tables("ACC_D").Rows.Count > 0 Then
                 Maden.Text = TVoucher03(19) & " : " & Format(Math.Round(Val(DS.Tables("ACC_D").Rows(0)("SMaden").ToString), Users_Digits), Users_Format)
@@ -368,14 +367,14 @@ Public Class FrmQAA3
                 End If
             Next
             Me.Cursor = Cursors.Default : S_Enabled() : Close_Net()
-            ' The totals are recomputed from the last SWhere rather than by a full refresh, so the
+            ' The totals are recomputed from the last filter rather than by a full refresh, so the
             ' remaining grid rows keep their place.
             If DG.RowCount > 0 And Not Is_Action Then
                 TQty.Text = TVoucher03(18) & " : " & DG.Rows.Count
                 If Users_Check(33) Then
-                    Read_To_DataSet("Select Sum([Maden] * E_SolM) AS SMaden, Sum([Daen] * E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere, "ACC_D", DS)
+                    Read_To_DataSet("Select Sum([Maden] * E_SolM) AS SMaden, Sum([Daen] * E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere & TSFilter, "ACC_D", DS)
                 Else
-                    Read_To_DataSet("Select Sum([Maden] / E_SolM) AS SMaden, Sum([Daen] / E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere, "ACC_D", DS)
+                    Read_To_DataSet("Select Sum([Maden] / E_SolM) AS SMaden, Sum([Daen] / E_SolM) AS SDaen From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" & SWhere & TSFilter, "ACC_D", DS)
                 End If
                 If DS.Tables("ACC_D").Rows.Count > 0 Then
                     Maden.Text = TVoucher03(19) & " : " & Format(Math.Round(Val(DS.Tables("ACC_D").Rows(0)("SMaden").ToString), Users_Digits), Users_Format)

@@ -135,7 +135,7 @@ Public Class FrmQAE3
         ' Users without right 40 see only their own part or rows with no part, unless
         ' Filter_Parts(2) supplies a part filter.
         If Filter_Parts(2) = "" And Not Users_CheckL(40) Then
-            S1 &= " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S1 &= " And (NameD = '" & Sql_Text(Users_PartName) & "' Or NameD = '')"
         Else
             If Not Users_CheckL(40) Then
                 S1 &= Filter_Parts(2)
@@ -509,16 +509,16 @@ Public Class FrmQAE3
 
             Close_Net()
 
-            If DG.RowCount > 0 Then
+            If DG.RowCount > 0 And Not N1 Then
                 TQty.Text = TVoucher03(18) & " : " & DG.Rows.Count
                 If Users_Check(33) Then
                     Read_To_DataSet("Select Sum([Maden] * E_SolM) AS SMaden, Sum([Daen] * E_SolM) AS SDaen" &
                                     " From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" &
-                                    SWhere, "ACC_D", DS)
+                                    SWhere & TSFilter, "ACC_D", DS)
                 Else
                     Read_To_DataSet("Select Sum([Maden] / E_SolM) AS SMaden, Sum([Daen] / E_SolM) AS SDaen" &
                                     " From ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv" &
-                                    SWhere, "ACC_D", DS)
+                                    SWhere & TSFilter, "ACC_D", DS)
                 End If
 
                 If DS.Tables("ACC_D").Rows.Count > 0 Then
@@ -669,10 +669,10 @@ Public Class FrmQAE3
         ' NoInvE. Only the current user's part is renumbered, in Date and Number order.
         If Cash_Rec.NumInv = "" Then
             Read_To_DataSet("Select * From [ACC_D] Where [Code] = " _
-                            & CodeInv & " And [NameD] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_D", DS)
+                            & CodeInv & " And [NameD] = '" & Sql_Text(Users_PartName) & "' Order by [Date], [Number]", "ACC_D", DS)
         Else
             Read_To_DataSet("Select * From [ACC_D] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "')" _
-                            & " And [NameD] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_D", DS)
+                            & " And [NameD] = '" & Sql_Text(Users_PartName) & "' Order by [Date], [Number]", "ACC_D", DS)
         End If
 
         Dim Upd_Inv As String

@@ -335,7 +335,7 @@ Public Class FrmQAA4
 
         ' Column 5 depends on the field order from Get_Fields.
         T_UUID = ""
-        Call Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & DG(5, DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
+        Call Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & Sql_Str(DG(5, DG.CurrentRow.Index).Value) & "'", "ACC_A", DS)
         T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
         DS.Clear()
         If T_UUID = "" Then Exit Sub

@@ -108,7 +108,7 @@ Public Class FrmQAE4
         ' Without a part filter and without right 17, only the user's own part and lines with a
         ' blank part are shown. Right 17 lifts the part restriction in both cases.
         If Filter_Parts(2) = "" And Not Users_Check(17) Then
-            SS = SS & " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            SS = SS & " And (NameD = '" & Sql_Text(Users_PartName) & "' Or NameD = '')"
         Else
             If Not Users_Check(17) Then SS = SS & Filter_Parts(2)
         End If

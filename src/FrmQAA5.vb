@@ -335,6 +335,10 @@ Public Class FrmQAA5
                 End If
                 T_UUID = DG(0, R.Index).Value : Last_UUID_History = DG(0, R.Index).Value
                 Read_To_DataSet("SELECT * FROM [ACC_K] Where UUID = '" & T_UUID & "'", "ACC_K", DS)
+                If DS.Tables("ACC_K").Rows.Count = 0 Then
+                    DS.Clear()
+                    Continue For
+                End If
                 tTPay = DS.Tables("ACC_K").Rows(0).Item("NumDoc").ToString
                 tNoInv = DS.Tables("ACC_K").Rows(0).Item("NoInv").ToString
                 History_Check(50, tTPay, tNoInv, DS.Tables("ACC_K").Rows(0).Item("Name1").ToString &

@@ -93,7 +93,7 @@ Public Class FrmQAE5
             S1 = S1 & " And [SPay] = '" & Sql_Text(SPay.Text) & "'"
         End If
         If Filter_Parts(3) = "" And Not Users_CheckL(50) Then
-            S1 = S1 & " And (SPay = '" & Users_PartName & "' Or SPay = '')"
+            S1 = S1 & " And (SPay = '" & Sql_Text(Users_PartName) & "' Or SPay = '')"
         Else
             If Not Users_CheckL(50) Then S1 = S1 & Filter_Parts(3)
         End If
@@ -310,6 +310,10 @@ Public Class FrmQAE5
                 T_UUID = DG.Item(0, Row.Index).Value
                 Last_UUID_History = DG.Item(0, Row.Index).Value
                 Read_To_DataSet("SELECT * FROM [ACC_K] Where UUID = '" & T_UUID & "'", "ACC_K", DS)
+                If DS.Tables("ACC_K").Rows.Count = 0 Then
+                    DS.Clear()
+                    Continue For
+                End If
                 tTPay = DS.Tables("ACC_K").Rows(0)("NumDoc").ToString
                 tNoInv = DS.Tables("ACC_K").Rows(0)("NoInvE").ToString
                 History_Check(50, tTPay, tNoInv, DS.Tables("ACC_K").Rows(0)("Name1").ToString & " - " & DS.Tables("ACC_K").Rows(0)("Amount").ToString & " " & DS.Tables("ACC_K").Rows(0)("Money").ToString)
@@ -447,9 +451,9 @@ Public Class FrmQAE5
             Me.Cursor = Cursors.WaitCursor
             Open_Net()
             If Doc_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [ACC_K] Where [NCustomer] = " & CodeInv & " And [SPay] = '" & Users_PartName & "' Order by [FDate], [Number]", "ACC_K", DS)
+                Read_To_DataSet("Select * From [ACC_K] Where [NCustomer] = " & CodeInv & " And [SPay] = '" & Sql_Text(Users_PartName) & "' Order by [FDate], [Number]", "ACC_K", DS)
             Else
-                Read_To_DataSet("Select * From [ACC_K] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [SPay] = '" & Users_PartName & "' Order by [FDate], [Number]", "ACC_K", DS)
+                Read_To_DataSet("Select * From [ACC_K] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [SPay] = '" & Sql_Text(Users_PartName) & "' Order by [FDate], [Number]", "ACC_K", DS)
             End If
             Dim TS As String, TC As String, TP As String
             For I As Integer = 0 To DS.Tables("ACC_K").Rows.Count - 1
@@ -525,6 +529,8 @@ Public Class FrmQAE5
                     tNoInv = FrmEdit.NoInv2.Text
                 End If
 
+                ' A local record, so the form's own Doc_Rec stays for a later P11.
+                Dim Doc_Rec As Doc_Recs
                 Read_Doc_Rec(0, tNoInv, CInt(tCodeInv + 2), Doc_Rec)
 
                 If FrmEdit.Name3.Text <> "" Then Doc_Rec.Code2 = FrmEdit.Code3.Text

@@ -52,7 +52,7 @@ Public Class FrmQAA6
         S1 = S1 & " And [NumInv] Like '%" & Replace(NumInv.Text, "'", "''") & "%' And [Note] Like '%" & Replace(Note.Text, "'", "''") & "%' And [NoInv] = '" & NoInv & "'" & SSP(4)
         If Name1.Text <> "" Then S1 = S1 & " And [Name1] = '" & Replace(Name1.Text, "'", "''") & "'"
         If Filter_Parts(4) = "" And Users_CheckL(50) = False Then
-            S1 = S1 & " And (Name1 = '" & Users_PartName & "' Or Name1 = '')"
+            S1 = S1 & " And (Name1 = '" & Replace(Users_PartName, "'", "''") & "' Or Name1 = '')"
         Else
             If Users_CheckL(50) = False Then S1 = S1 & Filter_Parts(4)
         End If
@@ -350,9 +350,9 @@ Public Class FrmQAA6
             Cursor = Cursors.WaitCursor
             Open_Net()
             If Doc_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [ACC_S] Where [CodeInv] = " & CodeInv & " And [Name1] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_S", DS)
+                Read_To_DataSet("Select * From [ACC_S] Where [CodeInv] = " & CodeInv & " And [Name1] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "ACC_S", DS)
             Else
-                Read_To_DataSet("Select * From [ACC_S] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [Name1] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_S", DS)
+                Read_To_DataSet("Select * From [ACC_S] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [Name1] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "ACC_S", DS)
             End If
             For I As Integer = 0 To DS.Tables("ACC_S").Rows.Count - 1
                 Dim xNoInv As String, xNumRec As String

@@ -63,7 +63,7 @@ Public Class FrmQAE6
         S1 = S1 & " And [NumInv] Like '%" & Replace(NumInv.Text, "'", "''") & "%' And [Note] Like '%" & Replace(Note.Text, "'", "''") & "%' And [NoInv] = '" & NoInv & "'" & SSP(4)
         If (Name1.Text <> "") Then S1 = S1 & " And [Name1] = '" & Replace(Name1.Text, "'", "''") & "'"
         If (Filter_Parts(4) = "" And Users_CheckL(50) = False) Then
-            S1 = S1 & " And (Name1 = '" & Users_PartName & "' Or Name1 = '')"
+            S1 = S1 & " And (Name1 = '" & Replace(Users_PartName, "'", "''") & "' Or Name1 = '')"
         ElseIf Users_CheckL(50) = False Then
             S1 = S1 & Filter_Parts(4)
         End If
@@ -358,9 +358,9 @@ Public Class FrmQAE6
             Me.Cursor = Cursors.WaitCursor
             Open_Net()
             If (Doc_Rec.NumInv = "") Then
-                Read_To_DataSet("Select * From [ACC_S] Where [CodeInv] = " & CodeInv & " And [Name1] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_S", DS)
+                Read_To_DataSet("Select * From [ACC_S] Where [CodeInv] = " & CodeInv & " And [Name1] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "ACC_S", DS)
             Else
-                Read_To_DataSet("Select * From [ACC_S] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [Name1] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_S", DS)
+                Read_To_DataSet("Select * From [ACC_S] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [Name1] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "ACC_S", DS)
             End If
             Dim NumInv, RowNoInv, NumInv1 As String
             For N1 = 0 To DS.Tables("ACC_S").Rows.Count - 1

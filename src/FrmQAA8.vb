@@ -258,18 +258,17 @@ Public Class FrmQAA8
         If Me.DG.RowCount > 0 Then
             TQty.Text = TVoucher07(18) & " : " & DG.Rows.Count
             ' Right 33 multiplies by SolM and otherwise divides, e.g. SolNet 100 with SolM 2 gives
-            ' 200 or 50. These totals use SWhere only, so the filter chosen through P02 (TSFilter)
-            ' does not affect them.
+            ' 200 or 50. These totals use the grid's own filter (SWhere and TSFilter).
             If Users_Check(33) Then
                 Read_To_DataSet("Select Sum(Stock_F.SolNet * Stock_F.SolM) AS STotal, " & _
                                 "Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) * ACC_D_E.SolM) AS SPaid " & _
                                 "From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) " & _
-                                "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere, "ACC_D", DS)
+                                "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter, "ACC_D", DS)
             Else
                 Read_To_DataSet("Select Sum(Stock_F.SolNet / Stock_F.SolM) AS STotal, " & _
                                 "Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) / ACC_D_E.SolM) AS SPaid " & _
                                 "From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) " & _
-                                "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere, "ACC_D", DS)
+                                "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter, "ACC_D", DS)
             End If
             If DS.Tables("ACC_D").Rows.Count > 0 Then
                 ' A sum over no rows comes back as DBNull, whose text is empty, and Val turns that
@@ -415,12 +414,12 @@ Public Class FrmQAA8
                     Read_To_DataSet("Select Sum(Stock_F.SolNet * Stock_F.SolM) AS STotal, " & _
                                     "Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) * ACC_D_E.SolM) AS SPaid " & _
                                     "From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) " & _
-                                    "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere, "ACC_D", DS)
+                                    "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter, "ACC_D", DS)
                 Else
                     Read_To_DataSet("Select Sum(Stock_F.SolNet / Stock_F.SolM) AS STotal, " & _
                                     "Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) / ACC_D_E.SolM) AS SPaid " & _
                                     "From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) " & _
-                                    "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere, "ACC_D", DS)
+                                    "INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter, "ACC_D", DS)
                 End If
                 If DS.Tables("ACC_D").Rows.Count > 0 Then
                     STotal.Text = TVoucher07(19) & " : " & Format(Math.Round(Val(DS.Tables("ACC_D").Rows(0).Item("STotal").ToString), Users_Digits), Users_Format)

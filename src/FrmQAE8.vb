@@ -70,7 +70,7 @@ Public Class FrmQAE8
         ' With no part filter and no permission 100, the list is limited to the user's own part
         ' plus vouchers with a blank NameD.
         If Filter_Parts(2) = "" And Not Users_EmpChk(100) Then
-            S1 = S1 & " And (ACC_D_E.NameD = '" & Users_PartName & "' Or ACC_D_E.NameD = '')"
+            S1 = S1 & " And (ACC_D_E.NameD = '" & SqlText(Users_PartName) & "' Or ACC_D_E.NameD = '')"
         Else
             If Not Users_EmpChk(100) Then S1 = S1 & Filter_Parts(2)
         End If
@@ -181,9 +181,9 @@ Public Class FrmQAE8
             ' This counts grid rows, not vouchers. A voucher joined to several Stock_D rows is
             ' listed, and summed, once per row.
             TQty.Text = TVoucher07(18) & " : " & CStr(DG.Rows.Count)
-            ' The totals query uses SWhere only, so the TSFilter from P02 does not narrow them.
+            ' The totals query uses the grid's own filter (SWhere and TSFilter).
             ' Users_Check(33) picks between multiplying and dividing each amount by its SolM.
-            If Users_Check(33) Then Read_To_DataSet("Select Sum(Stock_F.SolNet * Stock_F.SolM) AS STotal, Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) * ACC_D_E.SolM) AS SPaid From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere, "ACC_D", DS) Else Read_To_DataSet("Select Sum(Stock_F.SolNet / Stock_F.SolM) AS STotal, Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) / ACC_D_E.SolM) AS SPaid From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere, "ACC_D", DS)
+            If Users_Check(33) Then Read_To_DataSet("Select Sum(Stock_F.SolNet * Stock_F.SolM) AS STotal, Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) * ACC_D_E.SolM) AS SPaid From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter, "ACC_D", DS) Else Read_To_DataSet("Select Sum(Stock_F.SolNet / Stock_F.SolM) AS STotal, Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) / ACC_D_E.SolM) AS SPaid From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter, "ACC_D", DS)
             If DS.Tables("ACC_D").Rows.Count > 0 Then
                 ' When no row matches, Sum gives null, ToString gives "", and Val("") is 0, so the
                 ' label shows 0 rather than failing.
@@ -267,8 +267,8 @@ Public Class FrmQAE8
                 Else
                     tTPay = DG.Item(9, rowCell.Index).Value : T_UUID = DG.Item(0, rowCell.Index).Value : Last_UUID_History = DG.Item(0, rowCell.Index).Value : History_Check(63, tTPay, Cash_Rec.Shortcut2, DG.Item(5, rowCell.Index).Value & " - " & DG.Item(12, rowCell.Index).Value & " " & DG.Item(13, rowCell.Index).Value)
                     ' When this returns "Add New ACC_D", the records are kept and H is set. The
-                    ' row still leaves the grid, and H makes the code below reload the list, while
-                    ' rows remain, instead of recomputing totals.
+                    ' row still leaves the grid, and H makes the code below reload the list instead
+                    ' of recomputing totals.
                     If RemoveVouchersAccountsBalance(T_UUID, 0, "") <> "Add New ACC_D" Then
                         DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, NoInv, 0, False)
                         DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, NoInv, 0, False)
@@ -285,7 +285,7 @@ Public Class FrmQAE8
             S_Enabled() : Close_Net()
             If DG.RowCount > 0 And Not H Then
                 TQty.Text = TVoucher07(18) & " : " & CStr(DG.Rows.Count)
-                If Users_Check(33) Then Read_To_DataSet("Select Sum(Stock_F.SolNet * Stock_F.SolM) AS STotal, Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) * ACC_D_E.SolM) AS SPaid From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere, "ACC_D", DS) Else Read_To_DataSet("Select Sum(Stock_F.SolNet / Stock_F.SolM) AS STotal, Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) / ACC_D_E.SolM) AS SPaid From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere, "ACC_D", DS)
+                If Users_Check(33) Then Read_To_DataSet("Select Sum(Stock_F.SolNet * Stock_F.SolM) AS STotal, Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) * ACC_D_E.SolM) AS SPaid From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter, "ACC_D", DS) Else Read_To_DataSet("Select Sum(Stock_F.SolNet / Stock_F.SolM) AS STotal, Sum((ACC_D_E.E_Maden + ACC_D_E.E_Daen) / ACC_D_E.SolM) AS SPaid From (ACC_D_E LEFT JOIN Stock_D ON ACC_D_E.UUID = Stock_D.NumInv) INNER JOIN Stock_F ON ACC_D_E.NumDoc = Stock_F.UUID" & SWhere & TSFilter, "ACC_D", DS)
                 If DS.Tables("ACC_D").Rows.Count > 0 Then
                     STotal.Text = TVoucher07(19) & " : " & Format(Math.Round(Val(DS.Tables("ACC_D").Rows(0).Item("STotal").ToString), Users_Digits), Users_Format)
                     SPaid.Text = TVoucher07(20) & " : " & Format(Math.Round(Val(DS.Tables("ACC_D").Rows(0).Item("SPaid").ToString), Users_Digits), Users_Format)
@@ -295,7 +295,7 @@ Public Class FrmQAE8
                 End If
                 DS.Clear()
             Else
-                If DG.RowCount > 0 And H Then
+                If H Then
                     Flex_Ref()
                 Else
                     TQty.Text = TVoucher07(18) & " : 0" : STotal.Text = TVoucher07(19) & " : 0" : SPaid.Text = TVoucher07(20) & " : 0"
@@ -354,7 +354,7 @@ Public Class FrmQAE8
             History_Check(64, "", "", "") : Dim J, K As String : Cursor = Cursors.WaitCursor : Open_Net()
             ' Renumbering ignores every screen filter. It covers all Num = 1 records of the user's
             ' own part, in Date then Number order, even without permission 100.
-            If Cash_Rec.NumInv = "" Then Read_To_DataSet("Select * From ACC_D_E Where [Code] = " & CodeInv & " And [NameD] = '" & Users_PartName & "' And [Num] = 1 Order by [Date], [Number]", "ACC_D", DS) Else Read_To_DataSet("Select * From ACC_D_E Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [NameD] = '" & Users_PartName & "' And [Num] = 1 Order by [Date], [Number]", "ACC_D", DS)
+            If Cash_Rec.NumInv = "" Then Read_To_DataSet("Select * From ACC_D_E Where [Code] = " & CodeInv & " And [NameD] = '" & SqlText(Users_PartName) & "' And [Num] = 1 Order by [Date], [Number]", "ACC_D", DS) Else Read_To_DataSet("Select * From ACC_D_E Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [NameD] = '" & SqlText(Users_PartName) & "' And [Num] = 1 Order by [Date], [Number]", "ACC_D", DS)
             For i As Integer = 0 To DS.Tables("ACC_D").Rows.Count - 1
                 T_UUID = DS.Tables("ACC_D").Rows(i).Item("UUID").ToString : J = DS.Tables("ACC_D").Rows(i).Item("NoInv").ToString : K = DS.Tables("ACC_D").Rows(i).Item("NumRec").ToString
                 ' NumRec is [Users_Year] & Users_PartCode & Cash_Rec.NumInv & counter, and SInvQty

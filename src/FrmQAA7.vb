@@ -415,16 +415,8 @@ Public Class FrmQAA7
                     ' تحقق مما إذا كان النص البرمجي يحتوي على رمز المساواة
                     If Text1.Text = "=" Then
 
-                        ' تحقق مما إذا كان نوع الرصيد مدين
-                        If DG.Item(5, Row).Value = MdlConnection.BalanceType1(2) Then
-
-                            ' الرصيد الحالي
-                            Text1.Text = Val(DG.Item(3, Row).Value)
-                        Else
-
-                            ' سالب الرصيد الحالي
-                            Text1.Text = -Val(DG.Item(3, Row).Value)
-                        End If
+                        ' الرصيد الحالي، مديناً كان أو دائناً
+                        Text1.Text = Val(DG.Item(3, Row).Value)
                     End If
 
                     ' مبلغ التسوية
@@ -664,9 +656,6 @@ Public Class FrmQAA7
             ' تحقق مما إذا تم اختيار حساب من شاشة قائمة الحسابات
             If i = 6 Or i = 1 Then
 
-                ' السطر الحالي
-                Row = DG.CurrentRow.Index
-
                 ' تم تغيير شيئ ما
                 SomethingChanged()
 
@@ -677,6 +666,9 @@ Public Class FrmQAA7
                 DG.Item(8, Row).Value = FrmALA01.DG.Item(2, FrmALA01.DG.CurrentRow.Index).Value
 
             End If
+
+            ' تحرير الشاشة
+            FrmALA01.Dispose()
 
         End If
 
@@ -792,7 +784,10 @@ Public Class FrmQAA7
         End If
 
         ' هل تريد حفظ السجل الحالي
-        If MsgBox(MdlConnection.LMessage(25), MsgBoxStyle.Question + MsgBoxStyle.YesNo, MdlConnection.STitle) <> MsgBoxResult.Yes Then Exit Sub
+        If MsgBox(MdlConnection.LMessage(25), MsgBoxStyle.Question + MsgBoxStyle.YesNo, MdlConnection.STitle) <> MsgBoxResult.Yes Then
+            Ok = False
+            Exit Sub
+        End If
 
         ' مؤشر الانتظار
         Cursor = Cursors.WaitCursor
@@ -805,6 +800,14 @@ Public Class FrmQAA7
 
         ' قراءة رقم السند
         Read_NumB_ACC_D(0, NoInv, "", "000000", NumB, NumCodeD, SNumRec)
+
+        ' مجموع المدين لهذا السند قبل تسجيله في السجل
+        Maden = 0
+        For R As Integer = 0 To DG.RowCount - 1
+            If Val(DG.Item(6, R).Value) <> 0 And DG.Item(7, R).Value <> "" And Val(DG.Item(10, R).Value) <> 0 And (DG.Item(5, R).Value = MdlConnection.BalanceType1(2) Or DG.Item(5, R).Value = MdlConnection.BalanceType1(3)) Then
+                If MdlConnection.Users_Check(33) Then Maden = Math.Round(Maden + Math.Abs(Val(DG.Item(6, R).Value)) * Val(DG.Item(10, R).Value), MdlConnection.Users_Digits) Else Maden = Math.Round(Maden + Math.Abs(Val(DG.Item(6, R).Value)) / Val(DG.Item(10, R).Value), MdlConnection.Users_Digits)
+            End If
+        Next
 
         ' تسجيل العملية في السجل
         History_Check(36, SNumRec, MdlConnection.OperationType1(0), Maden & " " & SMoney.Text)
@@ -827,8 +830,8 @@ Public Class FrmQAA7
             ' حفظ قيود التسوية
             For X = 0 To .RowCount - 1
 
-                ' تجاوز السطور التي ليس لها مبلغ تسوية أو حساب تسوية
-                If Val(.Item(6, X).Value) = 0 Or .Item(7, X).Value = "" Then
+                ' تجاوز السطور التي ليس لها مبلغ تسوية أو حساب تسوية أو سعر تعادل
+                If Val(.Item(6, X).Value) = 0 Or .Item(7, X).Value = "" Or Val(.Item(10, X).Value) = 0 Then
 
                     ' تجاوز السطر
                     Continue For
@@ -1190,13 +1193,13 @@ Public Class FrmQAA7
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 7 Then
 
                 ' فتح شاشة قائمة الحسابات
-                Activation_FrmAL01(DG.Item(7, DG.CurrentRow.Index).Value, "", 0)
+                Activation_FrmAL01(DG.Item(7, DG.CurrentRow.Index).Value, "", DG.CurrentRow.Index)
 
                 'تحقق مما إذا كان المستخدم قد ضغط على الزر F4 و العمود يساوي 8
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 8 Then
 
                 ' فتح شاشة قائمة الحسابات
-                Activation_FrmAL01("", DG.Item(8, DG.CurrentRow.Index).Value, 0)
+                Activation_FrmAL01("", DG.Item(8, DG.CurrentRow.Index).Value, DG.CurrentRow.Index)
 
                 'تحقق مما إذا كان المستخدم قد ضغط على الزر F8
             ElseIf e.KeyCode = Keys.F8 Then
@@ -1240,11 +1243,11 @@ Public Class FrmQAA7
         If DG.CurrentCell.ColumnIndex = 7 Then
 
             ' فتح شاشة قائمة الحسابات
-            Activation_FrmAL01(DG.Item(7, DG.CurrentRow.Index).Value, "", 0)
+            Activation_FrmAL01(DG.Item(7, DG.CurrentRow.Index).Value, "", DG.CurrentRow.Index)
         ElseIf DG.CurrentCell.ColumnIndex = 8 Then
 
             ' فتح شاشة قائمة الحسابات
-            Activation_FrmAL01("", DG.Item(8, DG.CurrentRow.Index).Value, 0)
+            Activation_FrmAL01("", DG.Item(8, DG.CurrentRow.Index).Value, DG.CurrentRow.Index)
         End If
     End Sub
 

@@ -197,14 +197,10 @@ Public Class FrmQAE7
         With DG
             If Text1.Visible Then
                 If Col = 6 Then
-                    ' Typing "=" sets the adjustment to the whole old balance. It is positive for
-                    ' BalanceType2(2) and negated for any other type.
+                    ' Typing "=" sets the adjustment to the whole old balance, positive for either
+                    ' balance type, so the new balance becomes zero.
                     If Text1.Text = "=" Then
-                        If .Item(5, Row).Value = BalanceType2(2) Then
-                            Text1.Text = Val(.Item(3, Row).Value)
-                        Else
-                            Text1.Text = -Val(.Item(3, Row).Value)
-                        End If
+                        Text1.Text = Val(.Item(3, Row).Value)
                     End If
                     .Item(Col, Row).Value = Val(Text1.Text)
                     ' An empty or zero exchange rate is filled from the currency's rate in ACC_Y;
@@ -308,12 +304,11 @@ Public Class FrmQAE7
             tCode = ttCode : tName = ttName
             i = frm.ShowDialog(Me)
             If i = DialogResult.OK Or i = DialogResult.Yes Then
-                ' The Row argument is replaced by the current row, so callers may pass 0.
-                Row = DG.CurrentRow.Index
                 SomethingChanged()
                 DG.Item(7, Row).Value = frm.DG.Item(1, frm.DG.CurrentRow.Index).Value
                 DG.Item(8, Row).Value = frm.DG.Item(2, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         End If
     End Sub
     '--------------------------------------------------------------------------------------------
@@ -367,7 +362,8 @@ Public Class FrmQAE7
     '---------------------------------------------------------------------------------
     Private Sub S_Save()
         On Error Resume Next
-        ' A failed sync check clears Ok so CmdExit_Click keeps the form open.
+        ' A failed sync check, or No to the save question, clears Ok so CmdExit_Click keeps the
+        ' form open.
         If Check_Sync(True) Then
             Ok = False
             Exit Sub
@@ -379,6 +375,13 @@ Public Class FrmQAE7
             Open_Net()
             '-------------------------------------------------------------------------
             Read_NumB_ACC_D(0, NoInv, "", "000000", NumB, NumCodeD, SNumRec)
+            ' The debit total of this voucher, summed as Add_Rec sums it, for the history entry.
+            Maden = 0
+            For R As Integer = 0 To DG.RowCount - 1
+                If Val(DG.Item(6, R).Value) <> 0 And DG.Item(7, R).Value <> "" And Val(DG.Item(10, R).Value) <> 0 And (DG.Item(5, R).Value = BalanceType2(2) Or DG.Item(5, R).Value = BalanceType2(3)) Then
+                    If Users_Check(33) Then Maden = Math.Round(Maden + Math.Abs(Val(DG.Item(6, R).Value)) * Val(DG.Item(10, R).Value), Users_Digits) Else Maden = Math.Round(Maden + Math.Abs(Val(DG.Item(6, R).Value)) / Val(DG.Item(10, R).Value), Users_Digits)
+                End If
+            Next
             History_Check(36, SNumRec, OperationType2(0), Maden & " " & SMoney.Text)
             ' The header record is created empty first so its UUID exists for the entries. Its
             ' totals are filled in only after every entry is written.
@@ -389,8 +392,8 @@ Public Class FrmQAE7
             NumP = 1
             With DG
                 For I As Integer = 0 To .RowCount - 1 Step 1
-                    ' Rows with a zero adjustment or an empty offsetting code are skipped.
-                    If Val(.Item(6, I).Value) <> 0 And .Item(7, I).Value <> "" Then
+                    ' Rows with a zero adjustment, an empty offsetting code or no rate are skipped.
+                    If Val(.Item(6, I).Value) <> 0 And .Item(7, I).Value <> "" And Val(.Item(10, I).Value) <> 0 Then
                         ' Each adjusted row posts two entries of the same amount, one debit and
                         ' one credit, so the voucher's debit and credit totals stay equal. With
                         ' balance type BalanceType2(2), a positive adjustment debits the
@@ -429,6 +432,8 @@ Public Class FrmQAE7
             ' posted twice.
             Ref()
             Cursor = Windows.Forms.Cursors.Default
+        Else
+            Ok = False
         End If
     End Sub
     '---------------------------------------------------------------------------
@@ -456,7 +461,7 @@ Public Class FrmQAE7
             Dim Answer As Integer = MsgBox(LMessage(17), vbQuestion + vbYesNoCancel, STitle)
             If Answer = vbCancel Then Exit Sub
             ' Ok starts True so that answering No closes the form; S_Save sets it False when the
-            ' sync check fails.
+            ' sync check fails or its own question is answered No.
             Ok = True
             Cursor = Windows.Forms.Cursors.WaitCursor
             If Answer = vbYes Then S_Save()
@@ -554,9 +559,9 @@ Public Class FrmQAE7
                 If e.KeyCode = Keys.F2 Then
                     pEditGrid(Chr(0), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 7 Then
-                    Activation_FrmAL01(.Item(7, .CurrentRow.Index).Value, "", 0)
+                    Activation_FrmAL01(.Item(7, .CurrentRow.Index).Value, "", .CurrentRow.Index)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 8 Then
-                    Activation_FrmAL01("", .Item(8, .CurrentRow.Index).Value, 0)
+                    Activation_FrmAL01("", .Item(8, .CurrentRow.Index).Value, .CurrentRow.Index)
                 ElseIf e.KeyCode = Keys.F8 Then
                     ' Removes the row from the grid only, which leaves it out of the voucher.
                     .Rows.RemoveAt(.CurrentRow.Index)
@@ -580,9 +585,9 @@ Public Class FrmQAE7
     Private Sub DG_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
         With DG
             If .CurrentCell.ColumnIndex = 7 Then
-                Activation_FrmAL01(.Item(7, .CurrentRow.Index).Value, "", 0)
+                Activation_FrmAL01(.Item(7, .CurrentRow.Index).Value, "", .CurrentRow.Index)
             ElseIf .CurrentCell.ColumnIndex = 8 Then
-                Activation_FrmAL01("", .Item(8, .CurrentRow.Index).Value, 0)
+                Activation_FrmAL01("", .Item(8, .CurrentRow.Index).Value, .CurrentRow.Index)
             End If
         End With
     End Sub

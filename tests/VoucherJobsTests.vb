@@ -259,6 +259,49 @@ Public Class VoucherJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuQ7: "=" typed as the adjustment of an account with a credit balance of 100 settles it → 0 shown as its new
+    ' balance; saved → the account debited by 100 against the offset account.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub BalanceAdjustmentSettlesACreditBalance(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "97" & language, dr = grp & "1", cr = grp & "2", off = grp & "3"
+        NewAccount(grp, "H47 Funds " & grp)
+        NewAccount(dr, "H47 Debit " & dr, grp)
+        NewAccount(cr, "H47 Credit " & cr, grp)
+        NewAccount(off, "H47 Offset " & off, grp)
+        PostJournal(dr, cr, "100")
+        Dim newBalance As String = Nothing, done As Boolean
+        DialogActions("FrmQA" & Lang() & "7") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    Dim t As New System.Windows.Forms.Timer With {.Interval = 200}, t0 = Environment.TickCount
+                                                    AddHandler t.Tick, Sub()
+                                                                           Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) CStr(x.Cells(1).Value) = cr)
+                                                                           If (f.Cursor IsNot Cursors.Default OrElse r Is Nothing) AndAlso Environment.TickCount - t0 < 30000 Then Exit Sub
+                                                                           t.Stop() : t.Dispose()
+                                                                           If r IsNot Nothing Then
+                                                                               TypeCell(f, 7, r.Index, off)
+                                                                               TypeCell(f, 6, r.Index, "=")
+                                                                               newBalance = CStr(r.Cells(11).Value)
+                                                                               Ctl(f, "CmdSave").PerformClick()
+                                                                           End If
+                                                                           f.Close() : done = True
+                                                                       End Sub
+                                                    t.Start()
+                                                End Sub
+        Click(Main.MenuQ7)
+        WaitFor(Function() done, 60)
+        CloseScreens()
+        Assert.True(newBalance IsNot Nothing, "MenuQ7 does not list " & cr & "; " & Report())
+        Assert.Equal(0.0, Val(newBalance))
+        Dim line = Rows(CompanyPath, "SELECT [Maden], [Daen] FROM [ACC_E] WHERE [Code] = @p0 AND [E_UUID] IN (SELECT [E_UUID] FROM [ACC_E] WHERE [Code] = @p1)", cr, off)
+        Assert.True(line.Rows.Count = 1, line.Rows.Count & " adjustment lines; " & Report())
+        Assert.Equal("100|0", Val(line.Rows(0)("Maden").ToString()) & "|" & Val(line.Rows(0)("Daen").ToString()))
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuQ5 → the new file's own cheque type (مستند مالي / Financial Document, its cheques kept on 13) → its list
     ' (FrmQAA5/FrmQAE5) → New → the cheque card (FrmQNA5/FrmQNE5): 500 from a customer, saved as the type has it
     ' (posted) → the list's "move" (P12) → FrmQNA4/FrmQNE4: the new file's own movement type (حم / FM) to the bank

@@ -55,7 +55,7 @@ Public Class FrmQAA1
         ' With no part filter and without right 30, the user sees only rows of their own part name
         ' or rows with a blank part name.
         If Filter_Parts(2) = "" And Not Users_CheckL(30) Then
-            S1 &= " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S1 &= " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If Not Users_CheckL(30) Then S1 &= Filter_Parts(2)
         End If
@@ -232,7 +232,7 @@ Public Class FrmQAA1
             Cursor = Cursors.WaitCursor
             Open_Net()
             '-----------------------------------------------------------------------
-            Read_To_DataSet("SELECT * FROM [ACC_D] Where [NameD] = '" & Users_PartName & "' Order By [Date], [Number]", "ACC_D", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_D] Where [NameD] = '" & Replace(Users_PartName, "'", "''") & "' Order By [Date], [Number]", "ACC_D", DS)
             Dim D1 As String, N1 As String
             For I = 0 To DS.Tables("ACC_D").Rows.Count - 1
                 T_UUID = DS.Tables("ACC_D").Rows(I).Item("" & "UUID" & "").ToString

@@ -44,7 +44,7 @@ Public Class FrmQAA2
         If NameD.Text <> "" Then S1 &= " And [NameD] = '" & NameD.Text.Replace("'", "''") & "'"
         ' Without permission 40, rows are limited to the user's own branch or rows with no branch.
         If Filter_Parts(2) = "" And Users_CheckL(40) = False Then
-            S1 &= " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S1 &= " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If Users_CheckL(40) = False Then S1 &= Filter_Parts(2)
         End If
@@ -235,9 +235,9 @@ Public Class FrmQAA2
         ' With no NumInv prefix, vouchers are chosen by Code instead of by NoInv or NoInvE. Either
         ' way only the user's branch is renumbered, in date order.
         If Cash_Rec.NumInv = "" Then
-            Call Read_To_DataSet("Select * From [ACC_D] Where [Code] = " & CodeInv & " And [NameD] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_D", DS)
+            Call Read_To_DataSet("Select * From [ACC_D] Where [Code] = " & CodeInv & " And [NameD] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "ACC_D", DS)
         Else
-            Call Read_To_DataSet("Select * From [ACC_D] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [NameD] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_D", DS)
+            Call Read_To_DataSet("Select * From [ACC_D] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [NameD] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "ACC_D", DS)
         End If
         Dim sNoInv As String, sNumRec As String
         For IR As Integer = 0 To DS.Tables("ACC_D").Rows.Count - 1

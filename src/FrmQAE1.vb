@@ -55,7 +55,7 @@ Public Class FrmQAE1
         ' A user without right 30 and with no department filter sees only their own department
         ' plus rows with an empty NameD.
         If Filter_Parts(2) = "" And Users_CheckL(30) = False Then
-            S1 += " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S1 += " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If Users_CheckL(30) = False Then S1 += Filter_Parts(2)
         End If
@@ -234,7 +234,7 @@ Public Class FrmQAE1
             Call Open_Net()
             ' Renumbering covers every record of the user's own department, ordered by Date and
             ' Number. The grid filter does not limit it.
-            Read_To_DataSet("SELECT * FROM [ACC_D] Where [NameD] = '" & Users_PartName & "' Order By [Date], [Number]", "ACC_D", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_D] Where [NameD] = '" & Replace(Users_PartName, "'", "''") & "' Order By [Date], [Number]", "ACC_D", DS)
             Dim T_NumRec As String : Dim T_CodeD As String
             For i As Integer = 0 To DS.Tables("ACC_D").Rows.Count - 1
                 T_UUID = DS.Tables("ACC_D").Rows(i).Item("UUID").ToString

@@ -69,7 +69,7 @@ Public Class FrmQAE2
         ' Without right 40 and with no part filter, a user sees only their own branch plus rows
         ' with a blank NameD. With right 40 no branch clause is added.
         If Filter_Parts(2) = "" And Not Users_CheckL(40) Then
-            S1 = S1 & " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S1 = S1 & " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If Not Users_CheckL(40) Then S1 = S1 & Filter_Parts(2)
         End If
@@ -299,9 +299,9 @@ Public Class FrmQAE2
             ' Renumbering covers every voucher of this code, or of this NoInv/NoInvE, in the
             ' user's branch. It ignores the dates and other filters on screen.
             If Cash_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [ACC_D] Where [Code] = " & CodeInv & " And [NameD] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_D", DS)
+                Read_To_DataSet("Select * From [ACC_D] Where [Code] = " & CodeInv & " And [NameD] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "ACC_D", DS)
             Else
-                Read_To_DataSet("Select * From [ACC_D] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [NameD] = '" & Users_PartName & "' Order by [Date], [Number]", "ACC_D", DS)
+                Read_To_DataSet("Select * From [ACC_D] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [NameD] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "ACC_D", DS)
             End If
 
             Dim NN, NRec As String

@@ -11,6 +11,7 @@ Partial Public Class FrmQNA5
             ' A type not found in the list empties the whole row, so no amounts from an earlier
             ' type remain.
             If Col = 0 And ACombo1.FindString(TextValue) = -1 Then
+                .Item(0, Row).Value = ""
                 .Item(1, Row).Value = ""
                 .Item(2, Row).Value = ""
                 .Item(3, Row).Value = ""
@@ -22,6 +23,7 @@ Partial Public Class FrmQNA5
                 .Item(9, Row).Value = ""
                 .Item(10, Row).Value = ""
             ElseIf Col = 0 And ACombo1.FindString(TextValue) > -1 Then
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(ACombo1.FindString(TextValue)))
                 ' Changing the type drops the number and column 6, which belonged to the old type.
                 If .Item(0, Row).Value <> TextValue Then
                     .Item(1, Row).Value = "" : .Item(6, Row).Value = ""
@@ -58,6 +60,7 @@ Partial Public Class FrmQNA5
             TextValue <> "" Then
                 ' Column 9 names the database the row's invoice came from; the connection switches
                 ' to it for the search and returns to DataName afterwards.
+                Dim RowData As String = Convert.ToString(.Item(9, Row).Value)
                 If .Item(9, Row).Value <> DataName And .Item(9, Row).Value <> "" Then
                     Check_DatabaseName(.Item(9, Row).Value, True)
                 End If
@@ -89,7 +92,7 @@ Partial Public Class FrmQNA5
                         End If
                         DS.Clear()
                 End Select
-                If .Item(9, Row).Value <> DataName And .Item(9, Row).Value <> "" Then
+                If RowData <> DataName And RowData <> "" Then
                     GeneralConnection(DataName, False)
                 End If
             Else

@@ -6,13 +6,14 @@ Partial Public Class FrmQNE5
         ' leaves the row partly updated.
         On Error Resume Next
         With DG
-            ' An unknown type clears columns 1 to 10 of the row but leaves column 0 as it was.
+            ' An unknown type clears the whole row.
             If Col = 0 And ACombo1.FindString(TextValue) = -1 Then
-                .Item(1, Row).Value = "" : .Item(2, Row).Value = "" : .Item(3, Row).Value = ""
+                .Item(0, Row).Value = "" : .Item(1, Row).Value = "" : .Item(2, Row).Value = "" : .Item(3, Row).Value = ""
                 .Item(4, Row).Value = "" : .Item(5, Row).Value = "" : .Item(6, Row).Value = ""
                 .Item(7, Row).Value = "" : .Item(8, Row).Value = "" : .Item(9, Row).Value = ""
                 .Item(10, Row).Value = ""
             ElseIf Col = 0 And ACombo1.FindString(TextValue) > -1 Then
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(ACombo1.FindString(TextValue)))
                 ' The invoice number and column 6 are cleared only when the type really changes.
                 ' Picking the same type again keeps the invoice already loaded.
                 If .Item(0, Row).Value <> TextValue Then .Item(1, Row).Value = "" : .Item(6, Row).Value = ""
@@ -37,6 +38,7 @@ Partial Public Class FrmQNE5
             ElseIf Col = 1 And .Item(0, Row).Value <> "" And TextValue <> "" Then
                 ' When column 9 names another database, the connection is switched before the
                 ' query runs. It is switched back to DataName once the lookup has finished.
+                Dim RowData As String = Convert.ToString(.Item(9, Row).Value)
                 If .Item(9, Row).Value <> DataName And .Item(9, Row).Value <> "" Then Check_DatabaseName(.Item(9, Row).Value, True)
                 Select Case Val(.Item(8, Row).Value)
                     Case 0
@@ -57,7 +59,7 @@ Partial Public Class FrmQNE5
                         Else : DS.Clear() : Call Activation_FrmSL1(TextValue, Row)
                         End If : DS.Clear()
                 End Select
-                If .Item(9, Row).Value <> DataName And .Item(9, Row).Value <> "" Then
+                If RowData <> DataName And RowData <> "" Then
                     GeneralConnection(DataName, False)
                 End If
             Else : .Item(Col, Row).Value = TextValue.Trim

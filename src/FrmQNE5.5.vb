@@ -66,6 +66,7 @@ Partial Class FrmQNE5
         ' whether a voucher header must be created.
         If DS.Tables("ACC_D").Rows.Count > 0 Then
             NumQ = DS.Tables("ACC_D").Rows(0)("Number").ToString
+            ACC_D_NumB = DS.Tables("ACC_D").Rows(0)("NumB").ToString
         End If
         If DS.Tables("ACC_K").Rows.Count > 0 Then
             NoInv = DS.Tables("ACC_K").Rows(0)("NoInv").ToString

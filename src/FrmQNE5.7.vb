@@ -250,6 +250,7 @@ Partial Public Class FrmQNE5
     End Sub
 
     Private Sub DG_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG.CellDoubleClick
+        If DG.CurrentCell Is Nothing Then Exit Sub
         If DG.CurrentCell.ColumnIndex = 0 Then
             Read_SNoInv(ACombo1, ArNoInv, LCodeInv, 2)
             Activation_Item(1)

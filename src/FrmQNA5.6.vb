@@ -73,6 +73,7 @@ Partial Public Class FrmQNA5
             ' and keeps the same column.
             DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(DG.CurrentCell.ColumnIndex)
         End If
+        SumNumbers()
         SomethingChanged()
 
     End Sub

@@ -357,4 +357,40 @@ Public Class VoucherJobsTests
         Assert.Equal(bank0 + 500, Val(Balance("12")("Maden").ToString()))
         Assert.Empty(Errors)
     End Sub
+
+    ' MenuQ5 → the new file's own cheque type → New → the cheque card, a row inserted in its documents grid: the start of
+    ' a type's name typed into the type cell shows that type's whole name; a name no type has empties the cell.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ChequeCardTypeCellTakesOnlyListedTypes(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim item = Main.MenuQ5.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = If(language = 0, "مستند مالي", "Financial Document"))
+        Dim first As String = Nothing, typed As New List(Of String)
+        DialogActions("FrmQA" & Lang() & "5") = Sub(f)
+                                                    DialogActions("FrmQN" & Lang() & "5") = Sub(c)
+                                                                                                Ctl(c, "TabControl1").SelectedTab = Ctl(c, "TabPage3")
+                                                                                                Ctl(c, "CmdInsert").PerformClick()
+                                                                                                Dim g As DataGridView = Ctl(c, "DG"), t As ComboBox = Ctl(c, "ACombo1")
+                                                                                                For Each name In {Nothing, "no such type"}
+                                                                                                    g.CurrentCell = g(0, 0)
+                                                                                                    Key(g, Keys.F4)
+                                                                                                    If first Is Nothing Then first = t.GetItemText(t.Items(0))
+                                                                                                    t.Text = If(name, first.Substring(0, first.Length - 1))
+                                                                                                    Key(t, Keys.Enter)
+                                                                                                    typed.Add(CStr(g(0, 0).Value))
+                                                                                                Next
+                                                                                                ' left without saving, as the answer No to its question does
+                                                                                                c.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(c, True)
+                                                                                                c.Close()
+                                                                                            End Sub
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Assert.Equal({first, ""}, typed)
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -261,6 +261,10 @@ Partial Public Class FrmQNA2
                 .Item(16, Row).Value = ""
                 .Item(17, Row).Value = ""
             ElseIf Col = 9 And ACombo1.FindString(TextValue) > -1 Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' Changing the kind clears the document number and column 14, because they
                 ' belonged to the old kind.
                 If .Item(9, Row).Value <> TextValue Then
@@ -268,7 +272,7 @@ Partial Public Class FrmQNA2
                     .Item(14, Row).Value = ""
                 End If
                 .Item(9, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 .Item(15, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)
                 .Item(13, Row).Value = LCodeInv.Items(ACombo1.SelectedIndex)
                 ' Codes 51/52 map to 2 (Stock_L), 44/45 to 1 (ACC_K), and anything else to 0

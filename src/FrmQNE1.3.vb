@@ -100,6 +100,10 @@ Partial Public Class FrmQNE1
                 .Item(17, Row).Value = ""
 
             ElseIf Col = 9 And ACombo1.FindString(TextValue) > -1 And Users_Check(15) Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' Changing to a different kind clears the previously linked number and column 14,
                 ' because they belonged to the old kind.
                 If .Item(9, Row).Value <> TextValue Then
@@ -107,7 +111,7 @@ Partial Public Class FrmQNE1
                     .Item(14, Row).Value = ""
                 End If
                 .Item(9, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 ' ArNoInv and LCodeInv are read at the same index as ACombo1, so all three lists
                 ' must hold their items in the same order.
                 .Item(15, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)

@@ -253,6 +253,10 @@ Partial Public Class FrmQNE2
                 .Item(16, Row).Value = ""
                 .Item(17, Row).Value = ""
             ElseIf Col = 9 And ACombo1.FindString(TextValue) > -1 Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' Picking a different source clears the document number, because a number from the
                 ' old source would not match the new one.
                 If .Item(9, Row).Value <> TextValue Then
@@ -260,7 +264,7 @@ Partial Public Class FrmQNE2
                     .Item(14, Row).Value = ""
                 End If
                 .Item(9, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 ' ACombo1, ArNoInv and LCodeInv are read at the same index, so the three lists
                 ' must stay in the same order.
                 .Item(15, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)

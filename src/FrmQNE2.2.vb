@@ -146,7 +146,7 @@ Partial Public Class FrmQNE2
                 If DS.Tables("ACC_E").Rows(I).Item("NumDoc").ToString <> "" Then
                     ' ArNoInv and ACombo1 share indexes, so the index found by source number
                     ' selects the matching display text.
-                    ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_E").Rows(I).Item("SNumInv").ToString)
+                    ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_E").Rows(I).Item("SNumInv").ToString)
                     ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                     .Item(9, I).Value = ACombo1.Text
                     .Item(10, I).Value = DS.Tables("ACC_E").Rows(I).Item("SNumDoc").ToString

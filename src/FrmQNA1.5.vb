@@ -157,6 +157,7 @@ Err_:   Call Close_Net()
                         Maden.Text = Val(Maden.Text) + Val(DG.Item(0, r).Value) * SolM1
                         Daen.Text = Val(Daen.Text) + Val(DG.Item(1, r).Value) * SolM1
                     Else
+                        If SolM1 = 0 Then SolM1 = Val(SolM.Text)
                         Maden.Text = Val(Maden.Text) + Val(DG.Item(0, r).Value) / SolM1
                         Daen.Text = Val(Daen.Text) + Val(DG.Item(1, r).Value) / SolM1
                     End If

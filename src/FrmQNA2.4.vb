@@ -365,6 +365,7 @@ Partial Public Class FrmQNA2
                         Maden.Text = Val(Maden.Text) + (Val(DG.Item(0, C).Value) * ASuM)
                         Daen.Text = Val(Daen.Text) + (Val(DG.Item(1, C).Value) * ASuM)
                     Else
+                        If ASuM = 0 Then ASuM = Val(SolM.Text)
                         Maden.Text = Val(Maden.Text) + (Val(DG.Item(0, C).Value) / ASuM)
                         Daen.Text = Val(Daen.Text) + (Val(DG.Item(1, C).Value) / ASuM)
                     End If

@@ -347,6 +347,7 @@ Partial Public Class FrmQNE2
                             Maden.Text = Val(Maden.Text) + Val(.Item(0, j).Value) * LSOL
                             Daen.Text = Val(Daen.Text) + Val(.Item(1, j).Value) * LSOL
                         Else
+                            If LSOL = 0 Then LSOL = Val(SolM.Text)
                             Maden.Text = Val(Maden.Text) + Val(.Item(0, j).Value) / LSOL
                             Daen.Text = Val(Daen.Text) + Val(.Item(1, j).Value) / LSOL
                         End If

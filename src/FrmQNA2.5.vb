@@ -79,7 +79,7 @@ Partial Public Class FrmQNA2
             DG_Size()
             ' After the grid is rebuilt, the old current cell may be hidden. Focus is reset to row
             ' 0.
-            DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
+            If DG.RowCount > 0 Then DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
         End If
     End Sub
     Private Sub CmdPrint_Click(sender As Object, e As EventArgs) Handles CmdPrint.Click

@@ -242,7 +242,7 @@ Partial Public Class FrmQNE1
     End Sub
     Private Sub CmdFields_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdFields.Click
         T_NumRec = 107 : FrmFixedE.ShowDialog(Me)
-        If PassGo = True Then Call Get_Fields() : Call DG_Size() : DG.CurrentCell = DG.Item(CCell(DG, -1), 0)
+        If PassGo = True Then Call Get_Fields() : Call DG_Size() : If DG.RowCount > 0 Then DG.CurrentCell = DG.Item(CCell(DG, -1), 0)
     End Sub
     Private Sub CmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdPrint.Click
 

@@ -65,7 +65,7 @@ Partial Public Class FrmQNE2
             DG_Size()
             ' Moves to the cell of row 0 that CCell(DG, -1) returns, the same one Enter uses when
             ' moving to a new row.
-            DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
+            If DG.RowCount > 0 Then DG.CurrentCell = DG.Rows(0).Cells(CCell(DG, -1))
         End If
     End Sub
     Private Sub CmdPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdPrint.Click

@@ -65,7 +65,7 @@ Partial Public Class FrmQNA1
             CmdNew.PerformClick()
         ElseIf e.KeyCode = Keys.F10 And CmdSave.Enabled = True Then
             CmdSave.PerformClick()
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG.CurrentCell IsNot Nothing Then
             ' The search starts at the cell after the current one and runs to the end of the grid
             ' without wrapping. If nothing matches, the selection stays where it was.
             Dim iNextCol As Integer = DG.CurrentCell.ColumnIndex + 1
@@ -74,6 +74,7 @@ Partial Public Class FrmQNA1
                     If DG.Columns(iCol).Visible = False Then Continue For
                     Ok = InStr(DG.Rows(iRow).Cells(iCol).FormattedValue, SFind) <> 0
                     If Ok = True Then
+                        DG.CurrentCell = DG.Rows(iRow).Cells(iCol)
                         DG.Rows(iRow).Cells(iCol).Selected = True
                         DG.Focus()
                         Exit Sub

@@ -171,7 +171,7 @@ Partial Public Class FrmQNA2
             CmdNew.PerformClick()
         ElseIf e.KeyCode = Keys.F10 And CmdSave.Enabled Then
             CmdSave.PerformClick()
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG.CurrentCell IsNot Nothing Then
             ' The search starts at the column after the current cell. It then scans each later row
             ' from column 0. It skips hidden columns and does not wrap to the top.
             Dim k As Integer = DG.CurrentCell.ColumnIndex + 1
@@ -181,6 +181,7 @@ Partial Public Class FrmQNA2
                     ' InStr returns 0 when SFind is not in the cell's displayed text.
                     Ok = InStr(DG.Rows(i).Cells(j).FormattedValue, SFind) <> 0
                     If Ok Then
+                        DG.CurrentCell = DG.Rows(i).Cells(j)
                         DG.Rows(i).Cells(j).Selected = True
                         DG.Focus()
                         Exit Sub

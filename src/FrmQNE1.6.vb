@@ -40,7 +40,7 @@ Partial Public Class FrmQNE1
         ElseIf e.KeyCode = Keys.F10 And CmdSave.Enabled = True Then
             CmdSave.PerformClick()
             '**************************** 
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG.CurrentCell IsNot Nothing Then
             ' The search starts one column right of the current cell, so pressing F11 again finds
             ' the next match. From the second row on, S is 0 and each row is scanned from its
             ' first column. The search does not wrap back to the top.
@@ -50,6 +50,7 @@ Partial Public Class FrmQNE1
                     If DG.Columns(i).Visible = False Then Continue For
                     Ok = InStr(DG.Rows(CRow).Cells(i).FormattedValue, SFind) <> 0
                     If Ok = True Then
+                        DG.CurrentCell = DG.Rows(CRow).Cells(i)
                         DG.Rows(CRow).Cells(i).Selected = True
                         DG.Focus()
                         Exit Sub

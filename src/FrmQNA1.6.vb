@@ -86,8 +86,8 @@ Partial Public Class FrmQNA1
         ElseIf e.KeyCode = Keys.F12 Then
             CmdExit.PerformClick()
         ElseIf e.KeyCode = Keys.Menu And Users_CheckL(0) = True Then
-            Label2.Font = New Font(Label2.Font, FontStyle.Underline)
-            Label24.Font = New Font(Label24.Font, FontStyle.Underline)
+            If Not Label2.Font.Underline Then Label2.Font = New Font(Label2.Font, FontStyle.Underline)
+            If Not Label24.Font.Underline Then Label24.Font = New Font(Label24.Font, FontStyle.Underline)
         End If
     End Sub
     Private Sub Me_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load

@@ -193,9 +193,9 @@ Partial Public Class FrmQNA2
             CmdExit.PerformClick()
         ElseIf e.KeyCode = Keys.Menu And Users_CheckL(0) Then
             ' Pressing Alt underlines these labels when Users_CheckL(0) allows it.
-            Label2.Font = New Font(Label2.Font, FontStyle.Underline)
-            Label24.Font = New Font(Label24.Font, FontStyle.Underline)
-            Label3.Font = New Font(Label3.Font, FontStyle.Underline)
+            If Not Label2.Font.Underline Then Label2.Font = New Font(Label2.Font, FontStyle.Underline)
+            If Not Label24.Font.Underline Then Label24.Font = New Font(Label24.Font, FontStyle.Underline)
+            If Not Label3.Font.Underline Then Label3.Font = New Font(Label3.Font, FontStyle.Underline)
         End If
     End Sub
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load

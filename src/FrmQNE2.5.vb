@@ -164,9 +164,9 @@ Partial Public Class FrmQNE2
         ElseIf e.KeyCode = Keys.F12 Then
             CmdExit.PerformClick() ' Hot key for Exit
         ElseIf e.KeyCode = Keys.Menu And Users_CheckL(0) Then
-            Label2.Font = New Font(Label2.Font, FontStyle.Underline)
-            Label24.Font = New Font(Label24.Font, FontStyle.Underline)
-            Label3.Font = New Font(Label3.Font, FontStyle.Underline)
+            If Not Label2.Font.Underline Then Label2.Font = New Font(Label2.Font, FontStyle.Underline)
+            If Not Label24.Font.Underline Then Label24.Font = New Font(Label24.Font, FontStyle.Underline)
+            If Not Label3.Font.Underline Then Label3.Font = New Font(Label3.Font, FontStyle.Underline)
         End If
     End Sub
     Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -167,6 +167,8 @@ Partial Public Class FrmQNA1
                     ' Runs for the record being left, before UUID is replaced with the found one.
                     Call Check_For_Edit("ACC_D", NumRec, NewEdit, False, SDate.Value, Me.Tag, 0, True, NameD.Text, True)
                     UUID = DS.Tables("ACC_D").Rows(0).Item("UUID").ToString
+                    Id_Number.SelectedIndex = Id_Number.FindString(UUID)
+                    Call ShowPosition()
                     DS.Clear()
                     NewEdit = New_Edit(10)
                     Call Fill_Card(True)

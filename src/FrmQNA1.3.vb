@@ -311,18 +311,20 @@ Partial Public Class FrmQNA1
                 ' where the cursor is.
                 Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
+                Dim Wrote As Boolean = False
                 For j As Integer = 0 To DS.Tables("ACC_A").Rows.Count - 1
                     If DS.Tables("ACC_A").Rows(j)("NoName").ToString = False Then
-                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, j, 0)
-                        ' A new row is inserted after each filled record except the last, so no
+                        ' A new row is inserted before each filled record except the first, so no
                         ' empty row is left at the end.
-                        If j < DS.Tables("ACC_A").Rows.Count - 1 Then
+                        If Wrote Then
                             Row = Row + 1
                             DG.Rows.Insert(Row)
                             ' Moving the current cell keeps the next record, and any later
                             ' CurrentRow read, on the inserted row.
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)
                         End If
+                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, j, 0)
+                        Wrote = True
                     End If
                     ' DoEvents keeps the screen painting during long loads, but it also lets other
                     ' grid events run mid-loop.

@@ -160,18 +160,19 @@ Partial Public Class FrmQNA2
             If i = 6 Then
                 Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
+                Dim Wrote As Boolean = False
                 For i As Integer = 0 To DS.Tables("ACC_A").Rows.Count - 1
                     ' Records flagged NoName are not copied into the grid.
                     If DS.Tables("ACC_A").Rows(i)("NoName").ToString = False Then
-                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, i, 0)
-                        ' A row is inserted only between records, so the last record fills the
-                        ' current row and no blank row is added after it. The current cell follows
-                        ' the newest row.
-                        If i < DS.Tables("ACC_A").Rows.Count - 1 Then
+                        ' A row is inserted only between written records, so no blank row is
+                        ' added after the last one. The current cell follows the newest row.
+                        If Wrote Then
                             Row += 1
                             DG.Rows.Insert(Row, New Object() {})
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)
                         End If
+                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, i, 0)
+                        Wrote = True
                     End If
                     Application.DoEvents()
                 Next i

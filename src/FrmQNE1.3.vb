@@ -346,19 +346,21 @@ Partial Public Class FrmQNE1
             If i = 6 Then
                 Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
-                ' The first record fills the current row. A new row is inserted below it only
-                ' while more records follow, so no empty trailing row is added. Records flagged
+                ' The first record fills the current row. A new row is inserted below it before
+                ' each further record written, so no empty trailing row is added. Records flagged
                 ' NoName are skipped.
+                Dim Wrote As Boolean = False
                 For i As Integer = 0 To DS.Tables("ACC_A").Rows.Count - 1
                     If Not CBool(DS.Tables("ACC_A").Rows(i).Item("NoName").ToString) Then
-                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, i, 0)
-                        If i < (DS.Tables("ACC_A").Rows.Count - 1) Then
+                        If Wrote Then
                             Row = Row + 1
                             DG.Rows.Insert(Row)
                             ' Moving the current cell to the inserted row keeps DG.CurrentRow on
                             ' the latest filled row.
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)
                         End If
+                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, i, 0)
+                        Wrote = True
                     End If
                     Application.DoEvents()
                 Next

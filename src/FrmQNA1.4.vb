@@ -46,6 +46,7 @@ Partial Public Class FrmQNA1
                         DG.Item(17, Row).Value = .LastDataBase.Text
                     End If
                 End If
+                .Dispose()
             End With
         ElseIf (Val(Me.DG.Item(13, Row).Value) = 0 Or Val(Me.DG.Item(13, Row).Value) = 2) And Users_CheckL(51) Then
             With New FrmSLA12
@@ -62,6 +63,7 @@ Partial Public Class FrmQNA1
                         DG.Item(17, Row).Value = .LastDataBase.Text
                     End If
                 End If
+                .Dispose()
             End With
         ElseIf Val(Me.DG.Item(13, Row).Value) >= 4 And Val(Me.DG.Item(13, Row).Value) <= 6 And Users_CheckL(71) Then
             With New FrmSLA13
@@ -78,6 +80,7 @@ Partial Public Class FrmQNA1
                         DG.Item(17, Row).Value = .LastDataBase.Text
                     End If
                 End If
+                .Dispose()
             End With
         ElseIf Val(Me.DG.Item(13, Row).Value) >= 23 And Val(Me.DG.Item(13, Row).Value) <= 26 And Users_CheckL(121) Then
             With New FrmSLA61
@@ -94,6 +97,7 @@ Partial Public Class FrmQNA1
                         DG.Item(17, Row).Value = .LastDataBase.Text
                     End If
                 End If
+                .Dispose()
             End With
         ElseIf Val(Me.DG.Item(13, Row).Value) >= 33 And Val(Me.DG.Item(13, Row).Value) <= 37 And Users_CheckL(121) Then
             With New FrmSLA70
@@ -110,6 +114,7 @@ Partial Public Class FrmQNA1
                         DG.Item(17, Row).Value = .LastDataBase.Text
                     End If
                 End If
+                .Dispose()
             End With
         ElseIf Val(Me.DG.Item(13, Row).Value) >= 51 And Val(Me.DG.Item(13, Row).Value) <= 52 And Users_EmpChk(81) Then
             With New FrmSLA80
@@ -130,6 +135,7 @@ Partial Public Class FrmQNA1
                         DG.Item(17, Row).Value = .LastDataBase.Text
                     End If
                 End If
+                .Dispose()
             End With
         End If
         ' This runs even when no dialog opened, so the next read starts from empty tables.

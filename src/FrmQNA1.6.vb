@@ -384,6 +384,7 @@ Partial Public Class FrmQNA1
             FrmEditAC.Show(Me)
         Else
             FrmEditAC.ShowDialog(Me)
+            FrmEditAC.Dispose()
         End If
     End Sub
     Private Sub MoveAC_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MoveAC.Click
@@ -392,6 +393,7 @@ Partial Public Class FrmQNA1
             _Frm.Show(Me)
         Else
             _Frm.ShowDialog(Me)
+            _Frm.Dispose()
         End If
     End Sub
 #End Region
@@ -405,6 +407,7 @@ Partial Public Class FrmQNA1
             ' only its Tag directly.
             F_Date = SDate.Value : tNoInv = OperationType1(0) : T_UUID = UUID : tTPay = SNumRec.Text : FrmMoney.Tag = "ACC_D"
             FrmMoney.ShowDialog(Me)
+            FrmMoney.Dispose()
         End If
     End Sub
 #End Region

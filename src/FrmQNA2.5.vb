@@ -297,6 +297,7 @@ Partial Public Class FrmQNA2
             ' CodeD.
             i = FrmALA01.ShowDialog(Me)
             If i = 1 Or i = 6 Then CodeD.Text = FrmALA01.DG(1, FrmALA01.DG.CurrentRow.Index).Value
+            FrmALA01.Dispose()
         End If
     End Sub
     Private Sub Text1_KeyDown(sender As Object, e As KeyEventArgs) Handles Text1.KeyDown

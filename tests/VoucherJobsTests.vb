@@ -122,6 +122,36 @@ Public Class VoucherJobsTests
         Assert.Equal({100.0, 0.0}, {Val(typed), Val(left)})
     End Sub
 
+    ' MenuQ1 → New → the journal card: with a search text set, F11 goes to the first note holding it and F11 again to
+    ' the next one, not to the same note once more.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub JournalF11FindsTheNextNote(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim second As Boolean, opened As Boolean
+        DialogActions("FrmQA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "1") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    g(6, 1).Value = "rent" : g(6, 3).Value = "rent"
+                                                    g.CurrentCell = g(6, 0)
+                                                    f.GetType().GetField("SFind", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, "rent")
+                                                    Key(f, Keys.F11) : Key(f, Keys.F11)
+                                                    opened = True : second = g(6, 3).Selected
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuQ1)
+        CloseScreens()
+        Assert.True(opened, "the journal card did not open; " & Report())
+        Assert.True(second, "F11 again did not go on to the next note")
+        Assert.Empty(Errors)
+    End Sub
+
     ' A posted journal voucher through MenuQ1: amount from dr to cr.
     Private Sub PostJournal(dr As String, cr As String, amount As String)
         DialogActions("FrmQA" & Lang() & "1") = Sub(f)

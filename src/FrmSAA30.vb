@@ -316,7 +316,7 @@ Public Class FrmSAA30
                     DS.Tables("ACC_D").Clear()
                 End If
                 '----------------------------------------------------------------------------------------------------------------------------------
-                DataUpDate("Stock_F", "[NumB] = " & NumB & ", [NumInv] = '" & NewN & "', [NumRec] = " & tNumInv, " Where [UUID] = '" & T_UUID & "'", DocNumInv, DocNo, 0, False)
+                DataUpDate("Stock_F", "[NumB] = " & NumB & ", [NumInv] = '" & NewN & "'" & If(CodeInv = 16 Or CodeInv = 17, ", [NumRec] = " & tNumInv, ""), " Where [UUID] = '" & T_UUID & "'", DocNumInv, DocNo, 0, False)
                 System.Windows.Forms.Application.DoEvents() : NumB += 1
             Next
             DS.Clear() : Flex_Ref() : Close_Net() : Cursor = Cursors.Default ' ≈Õ—«”

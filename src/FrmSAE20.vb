@@ -465,14 +465,19 @@ Public Class FrmSAE20
     End Sub
     Private Sub DG_MouseDown(sender As Object, e As MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next : If DG.RowCount = 0 Then Exit Sub
-        ' T_UUID is taken from CurrentRow and then used by EditLabel_Click.
-        If e.Button = System.Windows.Forms.MouseButtons.Right Then T_UUID = DG.Item(0, DG.CurrentRow.Index).Value : CMnu.Show(MousePosition.X, MousePosition.Y)
+        ' T_UUID is taken from the clicked row (CurrentRow when off the rows) and then used by EditLabel_Click.
+        If e.Button = System.Windows.Forms.MouseButtons.Right Then
+            Dim RowIndex As Integer = DG.HitTest(e.X, e.Y).RowIndex
+            If RowIndex < 0 Then RowIndex = DG.CurrentRow.Index
+            T_UUID = DG.Item(0, RowIndex).Value : CMnu.Show(MousePosition.X, MousePosition.Y)
+        End If
     End Sub
 
     Private Sub EditLabel_Click(sender As Object, e As EventArgs) Handles EditLabel.Click
         On Error Resume Next : If T_UUID = "" Then Exit Sub
-        ' An empty answer cancels. The entry is reformatted to dd/MM/yyyy before use.
+        ' An empty answer, or one that is no date, cancels. The entry is reformatted to dd/MM/yyyy before use.
         Dim S As String = Format(Now.Date, "dd/MM/yyyy") : S = InputBox(EditLabel.Text & " ...", STitle, S) : If S.Trim = "" Then Exit Sub
+        If Not IsDate(S.Trim) Then Exit Sub
         S = Format(CDate(S.Trim), "dd/MM/yyyy")
         Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & T_UUID & "'", "Stock_F", DS)
         tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString() : tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInvE").ToString()

@@ -352,6 +352,7 @@ Public Class FrmSLA70
         Ni = T_UUID
         ''--------------------------------------------
         NewFrm.ShowDialog(Me)
+        NewFrm.Dispose()
         If Is_Save(31) = True Then
             Call Write_DG()
         End If
@@ -367,6 +368,7 @@ Public Class FrmSLA70
         tNoInv = NoInv
         tCodeInv = CodeInv
         NewFrm.ShowDialog(Me)
+        NewFrm.Dispose()
         If Is_Save(31) = True Then
             Call Flex_Ref()
         End If

@@ -123,7 +123,7 @@ Public Class FrmSLA80
         If Filter_Parts(8) = "" And Not Users_EmpChk(90) Then
             ' Without permission 90 and with no part filter, users see only their own invoices and
             ' those with no salesman.
-            S1 = S1 & " And (SalesMan = '" & Users_PartName & "' Or SalesMan = '')"
+            S1 = S1 & " And (SalesMan = '" & Replace(Users_PartName, "'", "''") & "' Or SalesMan = '')"
         Else
             If Not Users_EmpChk(90) Then S1 = S1 & Filter_Parts(8)
         End If

@@ -177,7 +177,7 @@ Public Class FrmSLE80
         ' Without permission 90 and with no Filter_Parts(8), a user sees only rows with their own
         ' salesperson name or none.
         If Filter_Parts(8) = "" And Not Users_EmpChk(90) Then
-            S1 = S1 & " And (SalesMan = '" & Users_PartName & "' Or SalesMan = '')"
+            S1 = S1 & " And (SalesMan = '" & Replace(Users_PartName, "'", "''") & "' Or SalesMan = '')"
         Else
             If Not Users_EmpChk(90) Then
                 S1 = S1 & Filter_Parts(8)

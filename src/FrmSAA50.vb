@@ -291,6 +291,7 @@ Public Class FrmSAA50
                 T_UUID = DG(0, ROW.Index).Value
                 Last_UUID_History = DG(0, ROW.Index).Value
                 Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                 tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString
                 tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInv").ToString
                 ' The history entry is written from the record before any delete runs. After the

@@ -395,6 +395,7 @@ Public Class FrmSAA61
                             T_UUID = DG(0, row.Index).Value
                             Last_UUID_History = DG(0, row.Index).Value
                             Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                            If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                             '--------------------------------------------------------
                             tTPay = DS.Tables("Stock_F").Rows(0)("NumInv").ToString
                             tNoInv = DS.Tables("Stock_F").Rows(0)("NoInv").ToString

@@ -342,6 +342,7 @@ Public Class FrmSAA70
                     T_UUID = DG.Item(0, r.Index).Value
                     Last_UUID_History = DG.Item(0, r.Index).Value
                     Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                    If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                     tTPay = DS.Tables("Stock_F").Rows(0)!NumInv.ToString
                     tNoInv = DS.Tables("Stock_F").Rows(0)!NoInv.ToString
                     ' History is written before the delete, while the row can still be read.

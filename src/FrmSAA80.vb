@@ -140,6 +140,7 @@ Public Class FrmSAA80
                 If Check_For_Quarter(DG.Item(3, DR.Index).Value) Then MsgBox(LMessage(235), 48, STitle) : Continue For
                 If Not Check_For_PartName(DG.Item(20, DR.Index).Value, True) Then MsgBox(LMessage(229), 48, STitle) : Continue For
                 T_UUID = DG.Item(0, DR.Index).Value : Last_UUID_History = DG.Item(0, DR.Index).Value : Read_To_DataSet("SELECT * FROM [Stock_L] Where UUID = '" & T_UUID & "'", "Stock_L", DS)
+                If DS.Tables("Stock_L").Rows.Count = 0 Then Continue For
                 tTPay = DS.Tables("Stock_L").Rows(0)("NumInv").ToString : tNoInv = DS.Tables("Stock_L").Rows(0)("NoInv").ToString
                 Read_To_DataSet("SELECT * FROM [Stock_I] Where Num = -9 And I_UUID = '" & T_UUID & "'", "Stock_I", DS)
                 If DS.Tables("Stock_I").Rows.Count > 0 Then

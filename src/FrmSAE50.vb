@@ -304,6 +304,7 @@ Public Class FrmSAE50
                 T_UUID = DG.Item(0, Row.Index).Value
                 Last_UUID_History = DG.Item(0, Row.Index).Value
                 Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                 tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString
                 tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInvE").ToString
                 History_Check(96, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0).Item("Name").ToString & " - " & DS.Tables("Stock_F").Rows(0).Item("SolNet").ToString & " " & DS.Tables("Stock_F").Rows(0).Item("Money").ToString)

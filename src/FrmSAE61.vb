@@ -456,6 +456,7 @@ Public Class FrmSAE61
                 ' The Stock_F row is read first because its values feed the history entry and the
                 ' deletes, and it no longer exists after the Stock_F delete.
                 Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
 
                 tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString
                 tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInvE").ToString

@@ -278,6 +278,7 @@ Public Class FrmSAE63
                 '**************************************************************************************
                 T_UUID = DG.Item(0, row.Index).Value : Last_UUID_History = DG.Item(0, row.Index).Value
                 Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                 tTPay = DS.Tables("Stock_F").Rows(0)("NumInv").ToString
                 tNoInv = DS.Tables("Stock_F").Rows(0)("NoInvE").ToString
                 History_Check(105, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0)("Name").ToString & " - " & DS.Tables("Stock_F").Rows(0)("SolNet").ToString & " " & DS.Tables("Stock_F").Rows(0)("Money").ToString)

@@ -254,6 +254,26 @@ Public Class ListLayoutTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuI30 (FrmSAA30/FrmSAE30): a stock count (kind 18, no voucher of its own) renumbered from its list (P11, Yes)
+    ' keeps NumRec 0, whatever voucher number an earlier job left in tNumInv.
+    <Theory>
+    <InlineData("FrmSAA30")>
+    <InlineData("FrmSAE30")>
+    Public Sub RenumberedStockCountKeepsNoVoucher(screen As String)
+        SignedIn()
+        Dim language = If(screen.StartsWith("FrmSAE"), 1, 0)
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim uuid = NewDocument(18, "9418")
+        ACCOUNT.MdlConnection.tNoInv = "" : ACCOUNT.MdlConnection.tCodeInv = 18 : ACCOUNT.MdlConnection.tColor = "200, 220, 255"
+        ACCOUNT.MdlConnection.tNumInv = 77
+        OpenScreen(screen, Sub(f) Ctl(f, "P11").PerformClick())
+        Dim numRec = Rows(CompanyPath, "SELECT [NumRec], [NumInv] FROM [Stock_F] WHERE [UUID] = @p0", uuid)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = @p0", uuid)
+        Assert.True(numRec.Rows(0)("NumInv").ToString() <> "9418", "not renumbered; " & Report())
+        Assert.Equal("0", numRec.Rows(0)("NumRec").ToString())
+        Assert.Empty(Errors)
+    End Sub
+
     ' FrmKey, the POS card's on-screen keyboard, opens with its caption (Keyboard row 95) in both layouts.
     <Theory>
     <InlineData(0)>

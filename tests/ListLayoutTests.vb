@@ -274,6 +274,41 @@ Public Class ListLayoutTests
         Assert.Empty(Errors)
     End Sub
 
+    ' FrmSLA61/FrmSLE61, the summary invoices' pick list, with two documents of kind 24: its filter (FrmFilterA/E) on
+    ' one number → only that row is listed.
+    <Theory>
+    <InlineData("FrmSLA61")>
+    <InlineData("FrmSLE61")>
+    Public Sub PickListFilterNarrowsTheRows(screen As String)
+        SignedIn()
+        Dim language = If(screen.StartsWith("FrmSLE"), 1, 0)
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim uuids = {NewDocument(24, "94241"), NewDocument(24, "94242")}
+        ' of the file's own summary sales type
+        Dim sc = CStr(Rows(CompanyPath, "SELECT [NumDoc] FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101 AND [Amount] = 24").Rows(0)(0))
+        Rows(CompanyPath, "UPDATE [Stock_F] SET [NoInv] = @p0, [SolPay] = 0 WHERE [UUID] IN (@p1, @p2)", sc, uuids(0), uuids(1))
+        ACCOUNT.MdlConnection.tNoInv = sc : ACCOUNT.MdlConnection.tCodeInv = 24 : ACCOUNT.MdlConnection.gStr = ""
+        ACCOUNT.MdlConnection.tCode = "" : ACCOUNT.MdlConnection.tName = "" : ACCOUNT.MdlConnection.tGroup = "" : ACCOUNT.MdlConnection.tCodeR = ""
+        Dim shown As New List(Of String)
+        OpenScreen(screen, Sub(f)
+                               DialogActions("FrmFilter" & Lang()) = Sub(x)
+                                                                         Dim fields = CType(Ctl(x, "Field_List"), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)).ToList()
+                                                                         CType(Ctl(x, "List1"), CheckedListBox).SetItemChecked(fields.IndexOf("NumInv"), True)
+                                                                         Ctl(x, "List1").SelectedIndex = fields.IndexOf("NumInv")
+                                                                         Ctl(x, "ComboBox1").SelectedIndex = 0
+                                                                         Ctl(x, "Text1").Text = "94242"
+                                                                         Ctl(x, "OK_Button").PerformClick()
+                                                                     End Sub
+                               Ctl(f, "P02").PerformClick()
+                               shown.AddRange(CType(Ctl(f, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                           End Sub)
+        For Each u In uuids
+            Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = @p0", u)
+        Next
+        Assert.Equal(uuids(1), String.Join("|", shown))
+        Assert.Empty(Errors)
+    End Sub
+
     ' FrmKey, the POS card's on-screen keyboard, opens with its caption (Keyboard row 95) in both layouts.
     <Theory>
     <InlineData(0)>

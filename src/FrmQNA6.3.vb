@@ -45,7 +45,7 @@ Partial Public Class FrmQNA6
                     ' ArNoInv holds the NoInv keys and ACombo1 the display text at the same
                     ' positions. Both lists must stay in the same order for the index copy to pick
                     ' the matching text.
-                    ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_K").Rows(0)("NoInv").ToString)
+                    ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_K").Rows(0)("NoInv").ToString)
                     ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                     DGV(0, Row).Value = ACombo1.Text
                     DGV(0, Row).Tag = DS.Tables("ACC_K").Rows(0)("NoInv").ToString

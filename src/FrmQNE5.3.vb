@@ -101,7 +101,7 @@ Partial Public Class FrmQNE5
                 ' ArNoInv and ACombo1 are filled together by Read_SNoInv and share indexes. The
                 ' index found by SNumInv in ArNoInv picks the matching caption in ACombo1 for
                 ' column 0.
-                ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_E").Rows(nRow)("SNumInv").ToString)
+                ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_E").Rows(nRow)("SNumInv").ToString)
                 ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                 .Item(0, nRow).Value = ACombo1.Text
                 .Item(2, nRow).Value = 0

@@ -52,7 +52,7 @@ Partial Public Class FrmQNE6
                     ' ArNoInv holds the type codes in the same order as the names in ACombo1. The
                     ' index found by code selects the name to show, and the code is kept in the
                     ' cell's Tag.
-                    ArNoInv.SelectedIndex = ArNoInv.FindString(DS.Tables("ACC_K").Rows(0).Item("NoInv").ToString)
+                    ArNoInv.SelectedIndex = ArNoInv.FindStringExact(DS.Tables("ACC_K").Rows(0).Item("NoInv").ToString)
                     ACombo1.SelectedIndex = ArNoInv.SelectedIndex
                     T1(0, J).Value = ACombo1.Text
                     T1(0, J).Tag = DS.Tables("ACC_K").Rows(0).Item("NoInv").ToString

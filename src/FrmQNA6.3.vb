@@ -28,12 +28,16 @@ Partial Public Class FrmQNA6
 
             For MG As Integer = 0 To DS.Tables("ACC_T").Rows.Count - 1
                 ' The Note column of ACC_T holds a database name. The connection is switched only
-                ' when the name changes from one row to the next. DS_Check records that a switch
-                ' happened, so the connection can be restored after the loop.
+                ' when the name changes from one row to the next, and back to DataName for a row
+                ' with no name. DS_Check records that a switch happened, so the connection can be
+                ' restored after the loop.
                 If DS_DataName <> DS.Tables("ACC_T").Rows(MG)("Note").ToString And DS.Tables("ACC_T").Rows(MG)("Note").ToString <> "" Then
                     DS_DataName = DS.Tables("ACC_T").Rows(MG)("Note").ToString
                     DS_Check = True
                     Check_DatabaseName(DS_DataName, True)
+                ElseIf DS.Tables("ACC_T").Rows(MG)("Note").ToString = "" And DS_DataName <> DataName Then
+                    DS_DataName = DataName
+                    GeneralConnection(DataName, False)
                 End If
 
                 ' Each ACC_T row is matched to its ACC_K document through NumDoc = UUID. Column 12

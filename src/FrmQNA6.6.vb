@@ -37,14 +37,17 @@ Partial Public Class FrmQNA6
         Read_To_DataSet("SELECT * FROM [ACC_T] Where [T_UUID] = '" & UUID & "' Order By [Num]", "ACC_T", DS)
         For i As Integer = 0 To DS.Tables("ACC_T").Rows.Count - 1
             ' Switches database only when a line names one in Note that differs from the one in
-            ' use; lines with an empty Note stay on the current database.
+            ' use; a line with an empty Note switches back to DataName.
             If Not SData = DS.Tables("ACC_T").Rows(i).Item("Note").ToString And DS.Tables("ACC_T").Rows(i).Item("Note").ToString <> "" Then
                 SData = DS.Tables("ACC_T").Rows(i).Item("Note").ToString
                 tCh = True
                 Check_DatabaseName(SData, True)
+            ElseIf DS.Tables("ACC_T").Rows(i).Item("Note").ToString = "" And Not SData = DataName Then
+                SData = DataName
+                GeneralConnection(DataName, False)
             End If
-            ' The linked document is read from whichever database the last non-empty Note
-            ' selected, so this read must come after the switch above.
+            ' The linked document is read from the database the line's Note selected, so this
+            ' read must come after the switch above.
             Read_To_DataSet("SELECT * FROM [ACC_K] Where [UUID] = '" & DS.Tables("ACC_T").Rows(i).Item("NumDoc").ToString & "'", "ACC_K", DS)
             If DS.Tables("ACC_K").Rows.Count > 0 Then
                 Open_Rec(dbTemp, dbRec, "Select * From [ACC_K]")

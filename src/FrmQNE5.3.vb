@@ -117,13 +117,16 @@ Partial Public Class FrmQNE5
                 .Item(9, nRow).Value = DS.Tables("ACC_E").Rows(nRow)("NumCode").ToString
                 ' The database is switched only when NumCode differs from the one in use, so
                 ' consecutive rows from the same company reuse the open connection. A row with an
-                ' empty NumCode is read from whichever database the previous row left open.
+                ' empty NumCode switches back to DataName.
                 If DName <> .Item(9, nRow).Value And .Item(9, nRow).Value <> "" Then
                     DName = .Item(9, nRow).Value
                     ' L records that at least one switch happened, so the original connection can
                     ' be restored after the loop.
                     L = True
                     Check_DatabaseName(DName, True)
+                ElseIf .Item(9, nRow).Value = "" And DName <> DataName Then
+                    DName = DataName
+                    GeneralConnection(DataName, False)
                 End If
                 ' Only types 0 and 2 read document details. Rows of any other type keep only the
                 ' values copied from ACC_E.

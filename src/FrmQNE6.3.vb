@@ -32,14 +32,16 @@ Partial Public Class FrmQNE6
             End If
 
             ' Each voucher line's Note names the database its document is in. The connection
-            ' switches only when that name changes and is not empty, so a line with an empty Note
-            ' is read from the database the previous line switched to. F5 records that a switch
-            ' happened.
+            ' switches only when that name changes and is not empty, and a line with an empty Note
+            ' switches back to DataName. F5 records that a switch happened.
             For K = 0 To DS.Tables("ACC_T").Rows.Count - 1
                 If S3 <> DS.Tables("ACC_T").Rows(K).Item("Note").ToString And DS.Tables("ACC_T").Rows(K).Item("Note").ToString <> "" Then
                     S3 = DS.Tables("ACC_T").Rows(K).Item("Note").ToString
                     F5 = True
                     Call Check_DatabaseName(S3, True)
+                ElseIf DS.Tables("ACC_T").Rows(K).Item("Note").ToString = "" And S3 <> DataName Then
+                    S3 = DataName
+                    Call GeneralConnection(DataName, False)
                 End If
                 ' The voucher line's NumDoc is the document's UUID in ACC_K. Only the first match
                 ' is used, and the table is cleared after each line.

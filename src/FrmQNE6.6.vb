@@ -33,11 +33,14 @@ Partial Public Class FrmQNE6
         Read_To_DataSet("SELECT * FROM [ACC_T] Where [T_UUID] = '" & Replace(UUID, "'", "''") & "' Order By [Num]", "ACC_T", DS)
         For I As Integer = 0 To DS.Tables("ACC_T").Rows.Count - 1
             ' The database is switched only when Note is non-empty and differs from the current
-            ' name. An empty Note keeps whichever database the previous row used.
+            ' name. An empty Note switches back to DataName.
             If NameProj <> DS.Tables("ACC_T").Rows(I).Item("Note").ToString And DS.Tables("ACC_T").Rows(I).Item("Note").ToString <> "" Then
                 NameProj = DS.Tables("ACC_T").Rows(I).Item("Note").ToString()
                 OtherDB = True
                 Check_DatabaseName(NameProj, True)
+            ElseIf DS.Tables("ACC_T").Rows(I).Item("Note").ToString = "" And NameProj <> DataName Then
+                NameProj = DataName
+                GeneralConnection(DataName, False)
             End If
             Read_To_DataSet("SELECT * FROM [ACC_K] Where [UUID] = '" & Replace(DS.Tables("ACC_T").Rows(I).Item("NumDoc").ToString, "'", "''") & "'", "ACC_K", DS)
             If DS.Tables("ACC_K").Rows.Count > 0 Then

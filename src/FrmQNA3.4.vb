@@ -122,6 +122,10 @@ Partial Public Class FrmQNA3
                 .Item(9, Row).Value = ""
                 .Item(10, Row).Value = ""
             ElseIf Col = 0 And ACombo1.FindString(TextValue) > -1 Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' When the series changes, the old document number and UUID no longer belong to
                 ' it, so they are cleared.
                 If .Item(0, Row).Value <> TextValue Then
@@ -129,7 +133,7 @@ Partial Public Class FrmQNA3
                     .Item(6, Row).Value = ""
                 End If
                 .Item(0, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 .Item(7, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)
                 .Item(5, Row).Value = LCodeInv.Items(ACombo1.SelectedIndex)
                 ' Series code 51 or 52 sets type 2, 44 or 45 sets type 1, and any other code sets

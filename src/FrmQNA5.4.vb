@@ -23,13 +23,16 @@ Partial Public Class FrmQNA5
                 .Item(9, Row).Value = ""
                 .Item(10, Row).Value = ""
             ElseIf Col = 0 And ACombo1.FindString(TextValue) > -1 Then
-                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(ACombo1.FindString(TextValue)))
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' Changing the type drops the number and column 6, which belonged to the old type.
                 If .Item(0, Row).Value <> TextValue Then
                     .Item(1, Row).Value = "" : .Item(6, Row).Value = ""
                 End If
                 .Item(0, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 ' ACombo1, ArNoInv and LCodeInv are filled together by Read_SNoInv and must share
                 ' one order, because a single index reads all three.
                 .Item(7, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)

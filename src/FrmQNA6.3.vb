@@ -162,6 +162,10 @@ Partial Public Class FrmQNA6
                 DGV(15, Row).Value = ""
 
             ElseIf Col = 0 And ACombo1.FindString(TextValue) > -1 Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' This check must run before column 0 is overwritten. Choosing a different entry
                 ' clears the fields that were filled for the old one.
                 If DGV(0, Row).Value <> TextValue Then
@@ -182,7 +186,7 @@ Partial Public Class FrmQNA6
                     DGV(15, Row).Value = ""
                 End If
                 DGV(0, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 DGV(0, Row).Tag = ArNoInv.Items(ACombo1.SelectedIndex)
             Else
                 If (Col = 1 Or Col = 2 Or Col = 3 Or Col = 4) And TextValue <> "" Then

@@ -169,6 +169,10 @@ Public Class FrmQNA8
             ElseIf (Col = 3) And (ACombo1.FindString(TextValue) = -1) Then
                 Exit Sub
             ElseIf (Col = 3) And (ACombo1.FindString(TextValue) > -1) Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' Choosing a different invoice type clears every invoice-specific cell and resets
                 ' the payment method to the first method. The comparison runs before column 3 is
                 ' overwritten below, so re-picking the same type keeps the row.
@@ -188,7 +192,7 @@ Public Class FrmQNA8
                     .Item(25, Row).Value = ""
                     .Item(26, Row).Value = ""
                 End If
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 ' ArNoInv and LCodeInv are filled by Read_SNoInv in the same order as ACombo1's
                 ' items, so one index serves all three lists.
                 .Item(14, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)                       ' NoInv
@@ -216,6 +220,10 @@ Public Class FrmQNA8
             ElseIf (Col = 9) And (ACombo1.FindString(TextValue) = -1) Then
                 Exit Sub
             ElseIf (Col = 9) And (ACombo1.FindString(TextValue) > -1) Then
+                ' A typed prefix takes the first method it starts; a whole name takes that method.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 .Item(9, Row).Value = TextValue
             Else
                 .Item(Col, Row).Value = TextValue.Trim()

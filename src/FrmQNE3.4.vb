@@ -116,11 +116,15 @@ Partial Public Class FrmQNE3
                 .Item(9, Row).Value = ""
                 .Item(10, Row).Value = ""
             ElseIf Col = 0 And ACombo1.FindString(TextValue) > -1 Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' Changing the type makes the document number and UUID invalid, so both are
                 ' cleared.
                 If .Item(0, Row).Value <> TextValue Then .Item(1, Row).Value = "" : .Item(6, Row).Value = ""
                 .Item(0, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 .Item(7, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)
                 .Item(5, Row).Value = LCodeInv.Items(ACombo1.SelectedIndex)
                 ' Type codes 51 and 52 map to Stock_L (2), 44 and 45 to ACC_K (1), and every other

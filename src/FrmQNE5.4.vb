@@ -13,12 +13,15 @@ Partial Public Class FrmQNE5
                 .Item(7, Row).Value = "" : .Item(8, Row).Value = "" : .Item(9, Row).Value = ""
                 .Item(10, Row).Value = ""
             ElseIf Col = 0 And ACombo1.FindString(TextValue) > -1 Then
-                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(ACombo1.FindString(TextValue)))
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' The invoice number and column 6 are cleared only when the type really changes.
                 ' Picking the same type again keeps the invoice already loaded.
                 If .Item(0, Row).Value <> TextValue Then .Item(1, Row).Value = "" : .Item(6, Row).Value = ""
                 .Item(0, Row).Value = TextValue
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 ' ArNoInv and LCodeInv are read at ACombo1's selected index, so all three lists
                 ' must be filled in the same order, as Read_SNoInv does before the combo opens.
                 .Item(7, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)

@@ -174,6 +174,10 @@ Partial Public Class FrmQNE6
                     .Item(14, Row).Value = ""
                     .Item(15, Row).Value = ""
                 ElseIf Col = 0 And ACombo1.FindString(TextValue) > -1 Then
+                    ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                    Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                    If k = -1 Then k = ACombo1.FindString(TextValue)
+                    If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                     ' A changed type clears the document already on the row. Choosing the same
                     ' type again keeps it.
                     If .Item(0, Row).Value <> TextValue Then
@@ -194,7 +198,7 @@ Partial Public Class FrmQNE6
                         .Item(15, Row).Value = ""
                     End If
                     .Item(0, Row).Value = TextValue
-                    ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                    ACombo1.SelectedIndex = k
                     .Item(0, Row).Tag = ArNoInv.Items(ACombo1.SelectedIndex)
                 ElseIf (Col = 1 Or Col = 2 Or Col = 3 Or Col = 4) And TextValue <> "" Then
                     ' Lookups run against the database named in column 14 when it differs from

@@ -192,6 +192,10 @@ Public Class FrmQNE8
             ElseIf Col = 3 And ACombo1.FindString(TextValue) = -1 Then
 
             ElseIf Col = 3 And ACombo1.FindString(TextValue) > -1 Then
+                ' A typed prefix takes the first type it starts; a whole type name takes that type.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 ' Choosing a different type clears the invoice fields and resets the method of pay
                 ' to MethodOfPay2(0).
                 If .Item(3, Row).Value <> TextValue Then
@@ -210,10 +214,9 @@ Public Class FrmQNE8
                     .Item(25, Row).Value = ""
                     .Item(26, Row).Value = ""
                 End If
-                ACombo1.SelectedIndex = ACombo1.FindString(TextValue)
+                ACombo1.SelectedIndex = k
                 ' Read_SNoInv fills ArNoInv and LCodeInv alongside ACombo1, so the same index
-                ' gives the type's NoInv and code for columns 14 and 15. FindString matches the
-                ' first item beginning with the text, while column 3 stores the text as typed.
+                ' gives the type's NoInv and code for columns 14 and 15.
                 .Item(14, Row).Value = ArNoInv.Items(ACombo1.SelectedIndex)
                 .Item(15, Row).Value = LCodeInv.Items(ACombo1.SelectedIndex)
                 .Item(3, Row).Value = TextValue
@@ -238,6 +241,10 @@ Public Class FrmQNE8
                 If (.Item(18, Row).Value <> DataName) And (.Item(18, Row).Value <> "") Then GeneralConnection(DataName, False)
             ElseIf (Col = 9) And ACombo1.FindString(TextValue) = -1 Then
             ElseIf Col = 9 And ACombo1.FindString(TextValue) > -1 Then
+                ' A typed prefix takes the first method it starts; a whole name takes that method.
+                Dim k As Integer = ACombo1.FindStringExact(TextValue)
+                If k = -1 Then k = ACombo1.FindString(TextValue)
+                If TextValue <> "" Then TextValue = ACombo1.GetItemText(ACombo1.Items(k))
                 .Item(9, Row).Value = TextValue
             Else
                 ' Column 4 also lands here when column 3 is empty, and its text is stored without

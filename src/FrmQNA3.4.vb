@@ -109,8 +109,9 @@ Partial Public Class FrmQNA3
     Private Sub Check_Wafa(ByVal TextValue As String, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         With DG
-            ' A series not found in the list clears columns 1 to 10 of the row.
+            ' A series not found in the list clears columns 0 to 10 of the row.
             If Col = 0 And ACombo1.FindString(TextValue) = -1 Then
+                .Item(0, Row).Value = ""
                 .Item(1, Row).Value = ""
                 .Item(2, Row).Value = ""
                 .Item(3, Row).Value = ""

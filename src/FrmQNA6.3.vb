@@ -145,6 +145,7 @@ Partial Public Class FrmQNA6
             Dim DGV As DataGridView = DG1
             ' Text that matches no list entry clears every field of the row.
             If Col = 0 And ACombo1.FindString(TextValue) = -1 Then
+                DGV(0, Row).Value = ""
                 DGV(1, Row).Value = ""
                 DGV(2, Row).Value = ""
                 DGV(3, Row).Value = ""

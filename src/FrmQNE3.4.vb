@@ -105,6 +105,7 @@ Partial Public Class FrmQNE3
         On Error Resume Next
         With DG
             If Col = 0 And ACombo1.FindString(TextValue) = -1 Then
+                .Item(0, Row).Value = ""
                 .Item(1, Row).Value = ""
                 .Item(2, Row).Value = ""
                 .Item(3, Row).Value = ""

@@ -156,8 +156,9 @@ Partial Public Class FrmQNE6
         If Index = 1 Then
             With DG1
                 ' FindString matches the first item that begins with the text, ignoring case. An
-                ' unknown type clears columns 1 to 15 but leaves column 0 as it was.
+                ' unknown type clears columns 0 to 15.
                 If Col = 0 And ACombo1.FindString(TextValue) = -1 Then
+                    .Item(0, Row).Value = ""
                     .Item(1, Row).Value = ""
                     .Item(2, Row).Value = ""
                     .Item(3, Row).Value = ""

@@ -160,6 +160,7 @@ Partial Public Class FrmQNA3
             ElseIf Col = 1 And .Item(0, Row).Value <> "" And TextValue <> "" Then
                 ' The lookup runs against the row's own database when NumCode names another one.
                 ' The check at the end reconnects to the main database under the same condition.
+                Dim RowData As String = Convert.ToString(.Item(9, Row).Value)
                 If .Item(9, Row).Value <> DataName And .Item(9, Row).Value <> "" Then
                     Check_DatabaseName(CStr(.Item(9, Row).Value), True)
                 End If
@@ -199,7 +200,7 @@ Partial Public Class FrmQNA3
                         End If
                         DS.Clear()
                 End Select
-                If .Item(9, Row).Value <> DataName And .Item(9, Row).Value <> "" Then
+                If RowData <> DataName And RowData <> "" Then
                     GeneralConnection(MdlConnection.DataName, False)
                 End If
             Else

@@ -191,6 +191,7 @@ Partial Public Class FrmQNA6
                 DGV(0, Row).Tag = ArNoInv.Items(ACombo1.SelectedIndex)
             Else
                 If (Col = 1 Or Col = 2 Or Col = 3 Or Col = 4) And TextValue <> "" Then
+                    Dim RowData As String = Convert.ToString(DGV(14, Row).Value)
                     If DGV(14, Row).Value <> DataName And DGV(14, Row).Value <> "" Then Check_DatabaseName(DGV(14, Row).Value, True)
                     If Col = 1 Then
                         Read_To_DataSet("SELECT * FROM [ACC_K] Where [NumDoc] like '%" & TextValue.Replace("'", "''") & "%' And [NCustomer] = 0", "ACC_K", DS)
@@ -253,7 +254,7 @@ Partial Public Class FrmQNA6
                         End If
                     End If
                     DS.Clear()
-                    If DGV(14, Row).Value <> DataName And DGV(14, Row).Value <> "" Then GeneralConnection(DataName, False)
+                    If RowData <> DataName And RowData <> "" Then GeneralConnection(DataName, False)
                 Else
                     ' Any other column stores the typed text with spaces trimmed, without a
                     ' lookup.

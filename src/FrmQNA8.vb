@@ -202,6 +202,7 @@ Public Class FrmQNA8
             ElseIf (Col = 4) And (TextValue.Trim() = "") Then
                 Exit Sub
             ElseIf ((Col = 4) And (.Item(3, Row).Value <> "") And (TextValue <> "")) Then
+                Dim RowData As String = Convert.ToString(.Item(18, Row).Value)
                 If (.Item(18, Row).Value <> DataName) And (.Item(18, Row).Value <> "") Then
                     Check_DatabaseName(.Item(18, Row).Value, True)
                 End If
@@ -214,7 +215,7 @@ Public Class FrmQNA8
                     Activation_FrmSL1(TextValue, Row)
                 End If
                 DS.Clear()
-                If (.Item(18, Row).Value <> DataName) And (.Item(18, Row).Value <> "") Then
+                If (RowData <> DataName) And (RowData <> "") Then
                     GeneralConnection(DataName, False)
                 End If
             ElseIf (Col = 9) And (ACombo1.FindString(TextValue) = -1) Then

@@ -149,6 +149,7 @@ Partial Public Class FrmQNE3
                 Dim SafeText As String = Replace(TextValue, "'", "''")
                 Dim SafeCode As String = Replace(SCode.Text, "'", "''")
                 Dim NoInvText As String = Replace(.Item(7, Row).Value & "", "'", "''")
+                Dim RowData As String = Convert.ToString(.Item(9, Row).Value)
                 If .Item(9, Row).Value <> DataName And .Item(9, Row).Value <> "" Then Check_DatabaseName(.Item(9, Row).Value, True)
                 Select Case Val(.Item(8, Row).Value)
                     Case 0
@@ -185,9 +186,9 @@ Partial Public Class FrmQNE3
                         End If
                         DS.Clear()
                 End Select
-                ' Undoes the switch made before the lookup, using the same test, so the form
-                ' returns to DataName.
-                If .Item(9, Row).Value <> DataName And .Item(9, Row).Value <> "" Then GeneralConnection(DataName, False)
+                ' Undoes the switch made before the lookup, using the same test on the database
+                ' read before it (a picker may clear column 9), so the form returns to DataName.
+                If RowData <> DataName And RowData <> "" Then GeneralConnection(DataName, False)
             Else
                 .Item(Col, Row).Value = TextValue.Trim
             End If

@@ -203,8 +203,9 @@ Partial Public Class FrmQNE6
                     .Item(0, Row).Tag = ArNoInv.Items(ACombo1.SelectedIndex)
                 ElseIf (Col = 1 Or Col = 2 Or Col = 3 Or Col = 4) And TextValue <> "" Then
                     ' Lookups run against the database named in column 14 when it differs from
-                    ' DataName. The same test at the end switches back, and column 14 is not
-                    ' changed in between.
+                    ' DataName. The same test at the end switches back, on the name read here, as
+                    ' the picker may clear column 14.
+                    Dim RowData As String = Convert.ToString(.Item(14, Row).Value)
                     If .Item(14, Row).Value <> DataName And .Item(14, Row).Value <> "" Then
                         Call Check_DatabaseName(.Item(14, Row).Value, True)
                     End If
@@ -267,7 +268,7 @@ Partial Public Class FrmQNE6
                         End If
                     End If
                     DS.Clear()
-                    If .Item(14, Row).Value <> DataName And .Item(14, Row).Value <> "" Then
+                    If RowData <> DataName And RowData <> "" Then
                         Call GeneralConnection(DataName, False)
                     End If
                 Else

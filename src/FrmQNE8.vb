@@ -226,6 +226,7 @@ Public Class FrmQNE8
             ElseIf (Col = 4) And (.Item(3, Row).Value <> "") And (TextValue <> "") Then
                 ' Column 18 names the database the invoice came from. The connection switches to
                 ' it for this lookup and goes back to DataName at the end.
+                Dim RowData As String = Convert.ToString(.Item(18, Row).Value)
                 If (.Item(18, Row).Value <> DataName) And (.Item(18, Row).Value <> "") Then Check_DatabaseName(.Item(18, Row).Value, True)
                 ' NumInv is matched with LIKE '%text%' within the type's NoInv, so a partial
                 ' number finds the invoice when it is the only match.
@@ -238,7 +239,7 @@ Public Class FrmQNE8
                     Activation_FrmSL1(TextValue, Row)
                 End If
                 DS.Clear()
-                If (.Item(18, Row).Value <> DataName) And (.Item(18, Row).Value <> "") Then GeneralConnection(DataName, False)
+                If (RowData <> DataName) And (RowData <> "") Then GeneralConnection(DataName, False)
             ElseIf (Col = 9) And ACombo1.FindString(TextValue) = -1 Then
             ElseIf Col = 9 And ACombo1.FindString(TextValue) > -1 Then
                 ' A typed prefix takes the first method it starts; a whole name takes that method.

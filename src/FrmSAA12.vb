@@ -317,6 +317,7 @@ Public Class FrmSAA12
             FrmSNA12.Show(Me)
         Else
             FrmSNA12.ShowDialog(Me)
+            FrmSNA12.Dispose()
         End If
         If Is_Save(8) = True Then Call Flex_Ref()
     End Sub
@@ -332,6 +333,7 @@ Public Class FrmSAA12
             FrmSNA12.Show(Me)
         Else
             FrmSNA12.ShowDialog(Me)
+            FrmSNA12.Dispose()
         End If
         If Is_Save(8) = True Then Call Flex_Ref()
     End Sub
@@ -457,6 +459,7 @@ Public Class FrmSAA12
                 FrmSNA12.Show(Me)
             Else
                 FrmSNA12.ShowDialog(Me)
+                FrmSNA12.Dispose()
             End If
             If Is_Save(8) = True Then Call Flex_Ref()
         End If

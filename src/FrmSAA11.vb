@@ -308,6 +308,7 @@ Public Class FrmSAA11
         If T_NumRec = MsgBoxResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
             Open_Net()
+            Try
             For Each selectedRow As DataGridViewRow In Me.DG.SelectedRows
                 Dim mTSend = CInt(Val(Me.DG.Item(Me.DG.ColumnCount - 1, selectedRow.Index).Value))
                 If Users_Check(32) = True And mTSend <> 0 Then
@@ -343,9 +344,11 @@ Public Class FrmSAA11
                 Close_History()
                 DS.Clear()
             Next selectedRow
+            Finally
             Me.Cursor = Cursors.Default
             S_Enabled()
             Close_Net()
+            End Try
             If Me.DG.RowCount > 0 Then
                 Me.TQty.Text = TInvoices01(16) & " : " & Me.DG.Rows.Count
                 If Users_Check(32) = False Then

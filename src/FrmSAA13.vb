@@ -295,6 +295,7 @@ Public Class FrmSAA13
         If T_NumRec = vbYes Then
             Cursor = Cursors.WaitCursor
             Call Open_Net()
+            On Error GoTo Delete_Error
 
             For Each MS As DataGridViewRow In DG.SelectedRows
                 If Check_For_Quarter(CDate(DG.Item(25, MS.Index).Value)) Then
@@ -334,6 +335,7 @@ Public Class FrmSAA13
                 '.........................
 Next_AA_MS:
             Next
+            On Error Resume Next
             Cursor = Cursors.Default
             Call S_Enabled()
             Call Close_Net()
@@ -361,6 +363,13 @@ Next_AA_MS:
             End If
         End If
 
+        Exit Sub
+Delete_Error:
+        Cursor = Cursors.Default
+        Call Close_Net()
+        DS.Clear()
+        MsgBox(Err.Description, vbCritical, STitle)
+        Call Flex_Ref()
     End Sub
     Private Sub P04_Click(sender As Object, e As EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next

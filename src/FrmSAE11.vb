@@ -341,8 +341,10 @@ Public Class FrmSAE11
                             MsgBox(LMessage(229), vbExclamation, STitle)
                         Else
                             T_UUID = DG(0, Row.Index).Value : Last_UUID_History = DG(0, Row.Index).Value
+                            Err.Clear()
                             Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
                             tTPay = DS.Tables("Stock_F").Rows(0)("NumInv").ToString : tNoInv = DS.Tables("Stock_F").Rows(0)("NoInvE").ToString
+                            If Err.Number <> 0 Then DS.Clear() : GoTo NEXTI
 
                             History_Check(69, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0)("Name").ToString + " - " + DS.Tables("Stock_F").Rows(0)("SolNet").ToString + " " + DS.Tables("Stock_F").Rows(0)("Money").ToString)
 
@@ -364,7 +366,7 @@ Public Class FrmSAE11
                     End If
 
                 End If
-
+NEXTI:
             Next
 
             Cursor = Cursors.Default : S_Enabled() : Close_Net()

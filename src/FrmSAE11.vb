@@ -482,6 +482,7 @@ NEXTI:
             j = 1
             i = 0
             Cursor = Cursors.WaitCursor : Open_Net()
+            On Error GoTo Renumber_Error
 
             If Inv_Rec.NumInv = "" Then
                 Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
@@ -548,6 +549,7 @@ NEXTI:
                 DS.Tables("ACC_D").Clear() : Application.DoEvents()
 
             Next
+            On Error Resume Next
 
             DS.Clear() : Flex_Ref()
 
@@ -555,7 +557,13 @@ NEXTI:
             Cursor = Cursors.Default
 
         End If
-
+        Exit Sub
+Renumber_Error:
+        Cursor = Cursors.Default
+        Close_Net()
+        DS.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Flex_Ref()
     End Sub
 
     Private Sub P12_Click(sender As Object, e As EventArgs) Handles P12.Click

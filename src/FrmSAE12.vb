@@ -530,6 +530,7 @@ NEXTI:
                 Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv.Replace("'", "''") & "' Or [NoInvE] = '" & NoInv.Replace("'", "''") & "') And [TPayE] = '" & Users_PartName.Replace("'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
             For By As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1
+                Err.Clear()
                 T_UUID = DS.Tables("Stock_F").Rows(By)("UUID").ToString : RowNoInv = DS.Tables("Stock_F").Rows(By)("NoInv").ToString : NumInv = DS.Tables("Stock_F").Rows(By)("NumInv").ToString : T_NumRec = DS.Tables("Stock_F").Rows(By)("Number").ToString
                 '
                 If Users_Year <> 0 And Inv_Rec.SInvQty <> "" Then
@@ -562,7 +563,7 @@ NEXTI:
                         tNumInv = Add_Empty_Rec(25, "ACC_D", 13, T_NumInv, RowNoInv, T_UUID)
                     End If
                     '
-                    DataUpDate("ACC_D", "[NumInv] = " & T_NumRec _
+                    If Err.Number = 0 Then DataUpDate("ACC_D", "[NumInv] = " & T_NumRec _
                                         & ", [NumB] = " & NumB _
                                         & ", [Date] = '" & Format(CDate(DS.Tables("Stock_F").Rows(By)("Date").ToString), S_Date) _
                                         & "', [NoInv] = '" & DS.Tables("Stock_F").Rows(By)("NoInv").ToString.Replace("'", "''") _
@@ -575,19 +576,23 @@ NEXTI:
                                        , " Where [UUID] = '" & T_UUID & "'", T_NumInv, RowNoInv, 0, False)
                 Else
                     tNumInv = DS.Tables("ACC_D").Rows(0)("Number").ToString
-                    DataUpDate("ACC_D", "NumRec = '" & T_NumInv.Replace("'", "''") _
+                    If Err.Number = 0 Then DataUpDate("ACC_D", "NumRec = '" & T_NumInv.Replace("'", "''") _
                                         & "', NumInv = " & T_NumRec _
                                         & ", [Note] = '" & DS.Tables("Stock_F").Rows(By)("Note").ToString.Replace("'", "''") _
                                         & "'", " Where [UUID] = '" & T_UUID & "'", NumInv, RowNoInv, 0, False)
                 End If
                 '
-                DataUpDate("ACC_E", "[SNumDoc] = '" & T_NumInv.Replace("'", "''") & "'", " Where [Type] = 0 And [NumDoc] = '" & T_UUID _
+                If Err.Number = 0 Then DataUpDate("ACC_E", "[SNumDoc] = '" & T_NumInv.Replace("'", "''") & "'", " Where [Type] = 0 And [NumDoc] = '" & T_UUID _
                                     & "'", NumInv, RowNoInv, 0, False)
                 '
-                DataUpDate("Stock_F", "[NumB] = " & I _
+                If Err.Number = 0 Then DataUpDate("Stock_F", "[NumB] = " & I _
                                     & ", [NumInv] = '" & T_NumInv.Replace("'", "''") _
                                     & "', [NumRec] = " & tNumInv _
                                     , " Where [UUID] = '" & T_UUID & "'", NumInv, RowNoInv, 0, False)
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                    Exit For
+                End If
                 '
                 DS.Tables("ACC_D").Clear() : I = I + 1
                 '

@@ -309,6 +309,66 @@ Public Class ListLayoutTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The invoice pickers (FrmSLA11/12/13 and their English twins) with two documents of the type: the filter set
+    ' through P02 (FrmFilterA/E, the number equal to the second's) → only the second is listed.
+    <Theory>
+    <InlineData("FrmSLA11")>
+    <InlineData("FrmSLE11")>
+    <InlineData("FrmSLA12")>
+    <InlineData("FrmSLE12")>
+    <InlineData("FrmSLA13")>
+    <InlineData("FrmSLE13")>
+    Public Sub InvoicePickerListsItsFilteredDocuments(screen As String)
+        SignedIn()
+        Dim language = If(screen.StartsWith("FrmSLE"), 1, 0)
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewInvoiceType(1, "H52 sale", "H52S")
+        Dim type = Rows(CompanyPath, "SELECT [NumDoc], [Amount] FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101 AND [Note] = 'H52 sale'").Rows(0)
+        Dim other = NewDocument(CInt(type("Amount")), "951"), wanted = NewDocument(CInt(type("Amount")), "952")
+        Rows(CompanyPath, "UPDATE [Stock_F] SET [NoInv] = @p2 WHERE [UUID] IN (@p0, @p1)", other, wanted, type("NumDoc"))
+        ACCOUNT.MdlConnection.tNoInv = CStr(type("NumDoc")) : ACCOUNT.MdlConnection.tCodeInv = CInt(type("Amount"))
+        ACCOUNT.MdlConnection.tCode = "" : ACCOUNT.MdlConnection.tName = "" : ACCOUNT.MdlConnection.tGroup = "" : ACCOUNT.MdlConnection.tCodeR = ""
+        Dim shown As New List(Of String)
+        OpenScreen(screen, Sub(f)
+                               DialogActions("FrmFilter" & Lang()) = Sub(x)
+                                                                         Dim fields = CType(Ctl(x, "Field_List"), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)).ToList()
+                                                                         Dim l As CheckedListBox = Ctl(x, "List1")
+                                                                         l.SetItemChecked(fields.IndexOf("NumInv"), True)
+                                                                         l.SelectedIndex = fields.IndexOf("NumInv")
+                                                                         Ctl(x, "ComboBox1").SelectedIndex = 0
+                                                                         Ctl(x, "Text1").Text = "952"
+                                                                         Ctl(x, "OK_Button").PerformClick()
+                                                                     End Sub
+                               Ctl(f, "P02").PerformClick()
+                               shown.AddRange(CType(Ctl(f, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                           End Sub)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] IN (@p0, @p1)", other, wanted)
+        Assert.True(String.Join(",", shown) = wanted, String.Join(",", shown) & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
+    ' MenuI11's list (FrmSAA11) renumbered (P11, Yes) with a sale of no date: the renumbering stops at it, and the
+    ' network lock it took (Users.Net, that every later save waits on) is released.
+    <Fact>
+    Public Sub RenumberingStoppedByAnUndatedSaleReleasesTheLock()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Dim uuid = NewDocument(1, "953")
+        Rows(CompanyPath, "UPDATE [Stock_F] SET [Date] = NULL WHERE [UUID] = @p0", uuid)
+        ACCOUNT.MdlConnection.tNoInv = "" : ACCOUNT.MdlConnection.tCodeInv = 1 : ACCOUNT.MdlConnection.tColor = "200, 220, 255"
+        OpenScreen("FrmSAA11", Sub(f)
+                                   Try
+                                       Ctl(f, "P11").PerformClick()
+                                   Catch ex As InvalidCastException
+                                   End Try
+                               End Sub)
+        Dim locked = CBool(Rows(CompanyPath, "SELECT [Net] FROM [Users]").Rows(0)(0))
+        Rows(CompanyPath, "UPDATE [Users] SET [Net] = 0")
+        Rows(CompanyPath, "DELETE FROM [ACC_D] WHERE [UUID] = @p0", uuid)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = @p0", uuid)
+        Assert.False(locked, Report())
+    End Sub
+
     ' FrmKey, the POS card's on-screen keyboard, opens with its caption (Keyboard row 95) in both layouts.
     <Theory>
     <InlineData(0)>

@@ -254,27 +254,23 @@ Public Class FrmSAA12
                 ElseIf Check_For_PartName(DG.Item(24, Row_Aus.Index).Value, True) = False Then
                     MsgBox(LMessage(229), MsgBoxStyle.Exclamation, STitle)
                 Else
-                    Err.Clear()
                     T_UUID = DG.Item(0, Row_Aus.Index).Value
                     Last_UUID_History = DG.Item(0, Row_Aus.Index).Value
                     Read_To_DataSet("SELECT * FROM [Stock_F] Where UUID = '" & T_UUID & "'", "Stock_F", DS)
+                    If DS.Tables("Stock_F").Rows.Count = 0 Then Continue For
                     tTPay = DS.Tables("Stock_F").Rows(0).Item("NumInv").ToString
                     tNoInv = DS.Tables("Stock_F").Rows(0).Item("NoInv").ToString
-                    If Err.Number = 0 Then Call History_Check(73, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0).Item("Name").ToString & " - " & DS.Tables("Stock_F").Rows(0).Item("SolNet").ToString & " " & DS.Tables("Stock_F").Rows(0).Item("Money").ToString)
-                    If Err.Number = 0 Then Call RemoveItemsAndAccountsBalance(T_UUID, 0, 0, True)
-                    If Err.Number = 0 Then Call RemoveContractLink(T_UUID, "")
-                    If Err.Number = 0 Then DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    If Err.Number = 0 Then DataDelete("Stock_F", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    If Err.Number = 0 Then DataDelete("Stock_H", " Where H_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    If Err.Number = 0 Then DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    If Err.Number = 0 Then DataDelete("Stock_I", " Where I_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
-                    If Err.Number = 0 Then DataDelete("Stock_J", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    Call History_Check(73, tTPay, tNoInv, DS.Tables("Stock_F").Rows(0).Item("Name").ToString & " - " & DS.Tables("Stock_F").Rows(0).Item("SolNet").ToString & " " & DS.Tables("Stock_F").Rows(0).Item("Money").ToString)
+                    Call RemoveItemsAndAccountsBalance(T_UUID, 0, 0, True)
+                    Call RemoveContractLink(T_UUID, "")
+                    DataDelete("ACC_D", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    DataDelete("Stock_F", " Where [UUID] = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    DataDelete("Stock_H", " Where H_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    DataDelete("Stock_D", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    DataDelete("Stock_I", " Where I_UUID = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
+                    DataDelete("Stock_J", " Where NumInv = '" & T_UUID & "'", tTPay, tNoInv, 0, False)
                     Application.DoEvents()
-                    If Err.Number = 0 Then
-                        DG.Rows.RemoveAt(Row_Aus.Index)
-                    Else
-                        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
-                    End If
+                    DG.Rows.RemoveAt(Row_Aus.Index)
                     Call Close_History()
                     DS.Clear()
                 End If

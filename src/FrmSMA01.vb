@@ -11,14 +11,16 @@ Public Class FrmSMA01
         Dim ShapeLeft As Integer, ShapeWidth As Integer, ShapeTop As Integer, MaxBtn As Integer, NumRow As Integer
         If Dano = False Then Exit Sub
         For D00 As Integer = 0 To ItemsList.Count - 1
+            Dim BtnFont As Font = ItemsList(D00).Font
             ItemsList(D00).Dispose()
+            BtnFont.Dispose()
         Next
         ItemsList.Clear()
         DT.Clear()
         Dim NoteText As String = Replace(Note.Text, "'", "''")
         Dim NoInvText As String = Replace(NoInv, "'", "''")
-        ' Val turns non-numeric text into 0, so SolNet and PayTime are then matched against 0.
-        SS = " And ([NumInv] Like '%" & NoteText & "%' Or [Name] Like '%" & NoteText & "%' Or [Customer] Like '%" & NoteText & "%' Or [Note] Like '%" & NoteText & "%' Or [SalesMan] Like '%" & NoteText & "%' Or [SolNet] Like '%" & Val(Note.Text) & "%' Or [PayTime] Like '%" & Val(Note.Text) & "%')"
+        ' SolNet and PayTime are matched only when the text is numeric.
+        SS = " And ([NumInv] Like '%" & NoteText & "%' Or [Name] Like '%" & NoteText & "%' Or [Customer] Like '%" & NoteText & "%' Or [Note] Like '%" & NoteText & "%' Or [SalesMan] Like '%" & NoteText & "%'" & If(IsNumeric(Note.Text), " Or [SolNet] Like '%" & Val(Note.Text) & "%' Or [PayTime] Like '%" & Val(Note.Text) & "%'", "") & ")"
         ' Without right 110 and with no Filter_Parts(7), only rows whose TPayE is this user's or
         ' blank are listed; with right 110 no restriction is added.
         If Filter_Parts(7) = "" And Users_CheckL(110) = False Then
@@ -44,11 +46,11 @@ Public Class FrmSMA01
         End If
         ' When all button rows fit the panel height no scrollbar is needed, so only 14 pixels are
         ' kept: 486 \ 115 = 4 columns of 122.
+        ShapeTop = 2 : ShapeLeft = 0
         If MaxBtn * 115 + ShapeTop < Panel1.Height Then
             NumRow = (Panel1.Width - 14) \ 115
             ShapeWidth = CInt((Panel1.Width - 14) / NumRow)
         End If
-        ShapeTop = 2 : ShapeLeft = 0
         For I As Integer = 0 To DT.Rows.Count - 1
             Dim btnBut As New Button
             btnBut.Width = ShapeWidth

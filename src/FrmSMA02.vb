@@ -5,6 +5,7 @@ Public Class FrmSMA02
     Public NoInv As String
     Public SS As String = ""
     Private ItemsList As New List(Of Button)
+    Private ItemsFont As New Font("Tahoma", 10, FontStyle.Bold)
     Private Sub Ref()
         If Dano = True Then
             For i As Integer = 0 To ItemsList.Count - 1
@@ -47,7 +48,7 @@ Public Class FrmSMA02
                 ItemsList(i).BackColor = Color.White
                 ItemsList(i).Cursor = Cursors.Hand
                 ItemsList(i).TextAlign = ContentAlignment.MiddleCenter
-                ItemsList(i).Font = New Font("Tahoma", 10, FontStyle.Bold)
+                ItemsList(i).Font = ItemsFont
                 If (i + 1) Mod MaxColums = 0 Then
                     X_L = 0
                     Y_t = Y_t + 115

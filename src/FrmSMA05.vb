@@ -176,7 +176,7 @@ Public Class FrmSMA05
             SendKeys.Send(Key)
         Else
             CPrint.Focus()
-            SendKeys.Send(Key)
+            If Key = "{BACKSPACE}" Or Not Key.StartsWith("{") Then SendKeys.Send(Key)
         End If
     End Sub
 

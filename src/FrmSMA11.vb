@@ -69,7 +69,7 @@ Public Class FrmSMA11
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & SCode.Text.Replace("'", "''") & "' And [NoName] = 'False'", "ACC_A", DS)
             End If
             If DS.Tables("ACC_A").Rows.Count > 0 Then
-                BtnOK.Enabled = True
+                BtnOK.Enabled = Not Check_For_Quarter(RMoney.Value)
                 SName.Text = DS.Tables("ACC_A").Rows(0).Item("Name").ToString
             Else
                 SName.Text = ""
@@ -106,6 +106,7 @@ Public Class FrmSMA11
                     ' lookup.
                     SCode.Text = FForm1.DG(1, FForm1.DG.CurrentRow.Index).Value
                 End If
+                FForm1.Dispose()
             End If
         End If
     End Sub

@@ -4,6 +4,7 @@ Public Class FrmSME01
     Public NoInv As String
     Public SS As String = ""
     Private ItemsList As New List(Of Button)
+    Private ItemsFont As New Font("Tahoma", 10, FontStyle.Bold)
 
     Private Sub Ref()
         Dim Co, Wi, MyWi, LaWi As Integer
@@ -63,7 +64,7 @@ Public Class FrmSME01
                 ItemsList(I).BackColor = Color.White
                 ItemsList(I).Cursor = Cursors.Hand
                 ItemsList(I).TextAlign = ContentAlignment.MiddleCenter
-                ItemsList(I).Font = New Font("Tahoma", 10, FontStyle.Bold)
+                ItemsList(I).Font = ItemsFont
                 If (I + 1) Mod Co = 0 Then
                     LaWi = 0
                     MyWi += 115

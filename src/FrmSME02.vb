@@ -10,7 +10,9 @@ Public Class FrmSME02
             For I As Integer = 0 To ItemsList.Count - 1
                 ' Old buttons are disposed before the rebuild so their window handles are
                 ' released.
+                Dim OldFont As Font = Me.ItemsList(I).Font
                 Me.ItemsList(I).Dispose()
+                OldFont.Dispose()
             Next
             ItemsList.Clear()
             DT.Clear()

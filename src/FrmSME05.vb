@@ -138,6 +138,7 @@ Public Class FrmSME05
                 Credit.Text = Val(Credit.Text) + Users_Curr(0)
                 Exit Sub
             End If
+            Exit Sub
         ElseIf Key = "{" & Users_Curr(1) & "}" Then
             If FF = 0 Then
                 Cash.Focus()
@@ -148,6 +149,7 @@ Public Class FrmSME05
                 Credit.Text = Val(Credit.Text) + Users_Curr(1)
                 Exit Sub
             End If
+            Exit Sub
         ElseIf Key = "{" & Users_Curr(2) & "}" Then
             If FF = 0 Then
                 Cash.Focus()
@@ -158,6 +160,7 @@ Public Class FrmSME05
                 Credit.Text = Val(Credit.Text) + Users_Curr(2)
                 Exit Sub
             End If
+            Exit Sub
         ElseIf Key = "{" & Users_Curr(3) & "}" Then
             If FF = 0 Then
                 Cash.Focus()
@@ -168,6 +171,7 @@ Public Class FrmSME05
                 Credit.Text = Val(Credit.Text) + Users_Curr(3)
                 Exit Sub
             End If
+            Exit Sub
         Else
             ' For digits and the point, Text equals Tag.
             Key = Sender.Text
@@ -234,6 +238,7 @@ Public Class FrmSME05
                 ' Yellow marks that an account has been picked.
                 CmdAccount.BackColor = Color.Yellow
         End Select
+        ClientDialog.Dispose()
 
     End Sub
     Private Sub CmdPrint_Click(sender As Object, e As EventArgs) Handles CmdPrint.Click

@@ -110,6 +110,7 @@ Public Class FrmSME11
                 SCode.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
 
             End If
+            F.Dispose()
 
         End If
 

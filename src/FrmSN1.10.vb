@@ -233,6 +233,7 @@ Partial Public Class FrmSN1
                 If i = 1 Or i = 6 Then
                     SCode.Text = FrmAL.DG.Item(1, FrmAL.DG.CurrentRow.Index).Value
                 End If
+                FrmAL.Dispose()
             End If
         End If
     End Sub
@@ -253,6 +254,7 @@ Partial Public Class FrmSN1
                 If i = 1 Or i = 6 Then
                     SCode.Text = FrmAL.DG.Item(1, FrmAL.DG.CurrentRow.Index).Value
                 End If
+                FrmAL.Dispose()
             End If
         End If
     End Sub
@@ -270,6 +272,7 @@ Partial Public Class FrmSN1
                 If i = 1 Or i = 6 Then
                     CCode.Text = FrmAL.DG.Item(1, FrmAL.DG.CurrentRow.Index).Value
                 End If
+                FrmAL.Dispose()
             End If
         End If
     End Sub
@@ -287,6 +290,7 @@ Partial Public Class FrmSN1
                 If i = 1 Or i = 6 Then
                     CCode.Text = FrmAL.DG.Item(1, FrmAL.DG.CurrentRow.Index).Value
                 End If
+                FrmAL.Dispose()
             End If
         End If
     End Sub

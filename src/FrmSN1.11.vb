@@ -204,10 +204,10 @@ Partial Public Class FrmSN1
                         Exit Do
                     End If
                 Loop
-                ' When the search ran to the last column, the cursor goes to column 0 of the next
-                ' row. Example: from column 15 with 16 and 17 hidden, i ends at 17, so the cursor
-                ' jumps to the next row.
-                If i = DG1.ColumnCount - 1 Then
+                ' When the search ran to the last column without finding a visible one, the cursor
+                ' goes to column 0 of the next row. Example: from column 15 with 16 and 17 hidden,
+                ' i ends at 17, so the cursor jumps to the next row.
+                If i = DG1.ColumnCount - 1 And DG1.CurrentCell.ColumnIndex <> i Then
                     ' Store (column 0) and group (column 1) are read before the cursor moves,
                     ' because CurrentRow changes once CurrentCell is set.
                     gStr = DG1.Item(0, DG1.CurrentRow.Index).Value

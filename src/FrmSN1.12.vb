@@ -167,10 +167,9 @@ Partial Public Class FrmSN1
         ' DG2_KeyPress does not pass the Enter to pEditGrid. The moves below take their place.
         If e.KeyCode = 13 Then
             e.SuppressKeyPress = True
-            ' Enter moves to the next visible column. If the loop reaches the last column, the
-            ' cursor goes to column 0 of the next row, even when the last column is visible. For
-            ' example, with 8 columns, the cursor on column 5 and column 6 hidden, i ends at 7 and
-            ' the cursor lands on the next row.
+            ' Enter moves to the next visible column. If no later column is visible, the cursor
+            ' goes to column 0 of the next row. For example, with 8 columns, the cursor on column
+            ' 5 and column 6 hidden, i ends at 7 and the cursor lands on column 7.
             If DG2.CurrentCell.ColumnIndex < DG2.ColumnCount - 1 Then
                 i = DG2.CurrentCell.ColumnIndex
                 Do While i < DG2.ColumnCount - 1
@@ -182,7 +181,7 @@ Partial Public Class FrmSN1
                 Loop
                 ' On the last row there is no Rows(Index + 1). The error is passed over by On
                 ' Error Resume Next and the cursor stays where the loop left it.
-                If i = DG2.ColumnCount - 1 Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                If i = DG2.ColumnCount - 1 And Not DG2.Columns(i).Visible Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
             Else
                 If DG2.CurrentRow.Index + 1 <> DG2.RowCount Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
             End If
@@ -193,6 +192,7 @@ Partial Public Class FrmSN1
     ''' Double-click does the same as F4 on columns 2, 3, 4 and 6.
     ''' </summary>
     Private Sub DG2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Call Activation_FrmAL1(DG2(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -215,6 +215,7 @@ Partial Public Class FrmSN1
         If bDoNotEdit = True Then PSetCellValue(2, LastCol, LastRow)
     End Sub
     Private Sub DG2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG2.KeyPress
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(2, e.KeyChar, DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
     End Sub
     Private Sub DG2_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG2.CellFormatting
@@ -414,6 +415,11 @@ Partial Public Class FrmSN1
             AAdapt.Fill(DS, "Stock_F")
             AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM ACC_D_E Where [Type] = 0 And [NumDoc] = " & NumRec & " And (E_Maden + E_Daen) <> 0 Order By E_Date, [Number]", AccessConnection)
             AAdapt.Fill(DS, "ACC_D_E")
+        End If
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description)
+            DS.Clear()
+            Exit Sub
         End If
         ClassReport.Print_Crystal(DS, 55, True)
         ' Fill adds rows to any tables already in DS, so DS is cleared after printing. Without

@@ -32,20 +32,24 @@ Partial Public Class FrmSN1
                                         AAdapt.SelectCommand.Parameters.AddWithValue("@Code", .Item(2, Row).Value & "")
                                         AAdapt.Fill(DS, "Stock_A")
                                     End If
+                                    Dim bBelow1 As Boolean = False
+                                    Dim bBelow2 As Boolean = False
                                     If DS.Tables("Stock_A").Rows.Count > 0 Then
                                         ' The minimum depends on the unit in column 9: Type1 is
                                         ' checked against Sale01, otherwise Type2 against Sale11,
                                         ' and a unit matching neither is not checked. A price in
                                         ' column 12 below the minimum is reset to that minimum and
                                         ' the line is recomputed.
-                                        If DS.Tables("Stock_A").Rows(0).Item("Type1").ToString = .Item(9, Row).Value And _
-                                            Val(DS.Tables("Stock_A").Rows(0).Item("Sale01").ToString) > Val(.Item(12, Row).Value) Then
+                                        bBelow1 = DS.Tables("Stock_A").Rows(0).Item("Type1").ToString = .Item(9, Row).Value And _
+                                            Val(DS.Tables("Stock_A").Rows(0).Item("Sale01").ToString) > Val(.Item(12, Row).Value)
+                                        If bBelow1 Then
                                             MsgBox("السعر الإفرادي المدخل أقل من السعر المسموح به", MsgBoxStyle.Exclamation, STitle)
                                             .Item(12, Row).Value = DS.Tables("Stock_A").Rows(0).Item("Sale01").ToString
                                             Sum_Qty(Col, Row)
                                         Else
-                                            If DS.Tables("Stock_A").Rows(0).Item("Type2").ToString = .Item(9, Row).Value And _
-                                                Val(DS.Tables("Stock_A").Rows(0).Item("Sale11").ToString) > Val(.Item(12, Row).Value) Then
+                                            bBelow2 = DS.Tables("Stock_A").Rows(0).Item("Type2").ToString = .Item(9, Row).Value And _
+                                                Val(DS.Tables("Stock_A").Rows(0).Item("Sale11").ToString) > Val(.Item(12, Row).Value)
+                                            If bBelow2 Then
                                                 MsgBox("السعر الإفرادي المدخل أقل من السعر المسموح به", MsgBoxStyle.Exclamation, STitle)
                                                 .Item(12, Row).Value = DS.Tables("Stock_A").Rows(0).Item("Sale11").ToString
                                                 Sum_Qty(Col, Row)
@@ -314,6 +318,7 @@ Partial Public Class FrmSN1
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            frm1.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -457,6 +462,7 @@ Partial Public Class FrmSN1
                     Next
                 End If
             End If
+            frm1.Dispose()
         End If
     End Sub
 End Class

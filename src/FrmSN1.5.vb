@@ -129,11 +129,11 @@ Partial Public Class FrmSN1
                         .Item(3, 2).Value = Users_Name4
                     End If
                 Case "إدخال أمانات"
-                    .Item(1, 2).Value = "" 'دائن 
+                    .Item(0, 2).Value = "" 'تدين 
                     .Item(2, 2).Value = SCode.Text
                     .Item(3, 2).Value = SName.Text
                 Case "إخراج أمانات"
-                    .Item(1, 2).Value = "" 'دائن 
+                    .Item(0, 2).Value = "" 'تدين 
                     If .Item(2, 2).Value = "" Or CH Then
                         .Item(2, 2).Value = Users_Code4
                         .Item(3, 2).Value = Users_Name4

@@ -83,6 +83,7 @@ Partial Public Class FrmSN1
 
     Private Sub Is_Older()
         On Error Resume Next
+        Err.Clear()
         If DatabaseType Then
             GSQLCmd.CommandText = "Select [Number] from [Stock_F] Where [NoInv] = @NoInv And [NumInv] = @NumInv"
             ' The command object is shared, so leftover parameters from another query are removed
@@ -122,6 +123,7 @@ Partial Public Class FrmSN1
             AccessDR.Close()
             AccessCmd.Parameters.Clear()
         End If
+        If Err.Number <> 0 Then Ok = False
 
     End Sub
 End Class

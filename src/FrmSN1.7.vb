@@ -15,6 +15,27 @@ Partial Public Class FrmSN1
         Me.Cursor = Cursors.WaitCursor
         Open_Net()
 
+        With DG2
+            For mRow = 0 To .RowCount - 1
+                If .Item(2, mRow).Value <> "" Then
+                    If .Item(6, mRow).Value = "" Or .Item(6, mRow).Value = SMoney.Text Then
+                        CMoney = SMoney.Text
+                        tMoney = RMoney.Text
+                    Else
+                        CMoney = .Item(6, mRow).Value
+                        tMoney = .Item(8, mRow).Value
+                    End If
+                    If tMoney = "" AndAlso Not Money_Exists(CMoney) Then
+                        MsgBox("العملة " & CMoney & " غير معرفة في جدول العملات", MsgBoxStyle.Exclamation, STitle)
+                        Ok = False
+                        Close_Net()
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
+                End If
+            Next
+        End With
+
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         If NumRec > 0 Then
             If DatabaseType Then
@@ -377,5 +398,19 @@ Partial Public Class FrmSN1
 
     Private Function SqlText(ByVal Value As Object) As String
         Return Convert.ToString(Value).Replace("'", "''")
+    End Function
+
+    Private Function Money_Exists(ByVal sMoney As String) As Boolean
+        If DatabaseType Then
+            Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_Y] Where [Money] = @Money", GSQLConnection)
+            Adapt.SelectCommand.Parameters.AddWithValue("@Money", Convert.ToString(sMoney))
+            Adapt.Fill(DS, "ACC_Y")
+        Else
+            AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_Y] Where [Money] = ?", AccessConnection)
+            AAdapt.SelectCommand.Parameters.AddWithValue("?", Convert.ToString(sMoney))
+            AAdapt.Fill(DS, "ACC_Y")
+        End If
+        Money_Exists = DS.Tables("ACC_Y").Rows.Count > 0
+        DS.Tables("ACC_Y").Clear()
     End Function
 End Class

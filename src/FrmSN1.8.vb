@@ -60,6 +60,7 @@ Partial Public Class FrmSN1
                 '----------------------------------------------------
                 If Ok Then
                     Call SS_Save()
+                    If Ok = False Then Exit Sub
                     Call Majed()
                     MSolM = Val(SolM.Text)
                     Is_Save(9) = True

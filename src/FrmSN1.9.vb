@@ -121,7 +121,7 @@ Its1:
         ' Imported rows go after the current row, or at the top of an empty grid, and keep the
         ' order they have in the sheet.
         If DG1.RowCount = 0 Then I = 0 Else I = DG1.CurrentRow.Index
-        For K As Integer = 0 To FrmExcel.DG.RowCount
+        For K As Integer = 0 To FrmExcel.DG.RowCount - 1
             If DG1.RowCount = 0 Then
                 DG1.Rows.Insert(0)
             Else
@@ -318,6 +318,7 @@ Its1:
         ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
             ' F11 repeats the last search text without asking and uses the same forward order as
             ' CmdFind.
+            If DG1.CurrentCell Is Nothing Then Exit Sub
             Dim SelC As Integer = DG1.CurrentCell.ColumnIndex + 1
             For J As Integer = DG1.CurrentRow.Index To DG1.RowCount - 1
                 For I As Integer = SelC To DG1.ColumnCount - 1

@@ -154,7 +154,7 @@ Partial Public Class FrmSN1
                 .Columns.Item(13).Width = Me.Width_List.Items.Item(13)
                 ' Column 14 follows the same rule as column 11, and is also hidden when its saved
                 ' width is 0.
-                If Users_Check(17) And (NoInv.Text = "مبيعات" Or NoInv.Text = "مبيعات نقدية" Or NoInv.Text = "مر.مبيعات" Or NoInv.Text = "إخراج أمانات") And Me.Width_List.Items.Item(14) <> 0 Then
+                If Users_Check(17) And (NoInv.Text = "مبيعات" Or NoInv.Text = "مبيعات نقدية" Or NoInv.Text = "مر.مبيعات" Or NoInv.Text = "إخراج أمانات") AndAlso Me.Width_List.Items.Count > 14 AndAlso Me.Width_List.Items.Item(14) <> 0 Then
                     .Columns.Item(14).Width = Me.Width_List.Items.Item(14)
                 Else
                     .Columns.Item(14).Visible = False
@@ -234,16 +234,19 @@ Partial Public Class FrmSN1
                     .Rows.RemoveAt(0)
                 Next K
 
+                Err.Clear()
                 If DatabaseType = True Then
                     ' Only lines whose TypeE is blank are loaded, in Num order.
                     Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [Stock_G] Where [Number] = " & NumRec & " And [TypeE] = '' Order By [Num]", GSQLConnection)
                     Adapt.Fill(Ds, "Stock_G")
+                    If Err.Number <> 0 Then MsgBox(Err.Description) : Exit Sub
                     ' DG_Size runs after Fill in both database branches, so the grid gets widths
                     ' and permission visibility before rows are added.
                     DG_Size(1)
                 Else
                     AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [Stock_G] Where [Number] = " & NumRec & " And [TypeE] = '' Order By [Num]", AccessConnection)
                     AAdapt.Fill(Ds, "Stock_G")
+                    If Err.Number <> 0 Then MsgBox(Err.Description) : Exit Sub
                     DG_Size(1)
                 End If
 

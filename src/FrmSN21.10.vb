@@ -167,9 +167,8 @@ Partial Public Class FrmSN21
                         Exit Do
                     End If
                 Loop
-                ' i also equals the last index when the last column was visible and was just
-                ' selected, so Return then goes straight on to the next row.
-                If i = DG1.ColumnCount - 1 Then
+                ' When no visible column was found to the right, Return goes on to the next row.
+                If DG1.CurrentCell.ColumnIndex <> i Then
                     ' Store and group are carried down into the next row only where its cells are
                     ' blank.
                     gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
@@ -196,9 +195,10 @@ Partial Public Class FrmSN21
         End If
     End Sub
     ''' <summary>
-    ''' Mirrors the F4 branches, but without the empty-grid check.
+    ''' Mirrors the F4 branches; exits when no cell is current.
     ''' </summary>
     Private Sub DG1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1)
@@ -259,8 +259,10 @@ Partial Public Class FrmSN21
     End Sub
     Private Sub DG1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG1.MouseDown
         If (DG1.RowCount = 0) Then Exit Sub
+        Dim hRow As Integer = DG1.CurrentRow.Index
+        If DG1.HitTest(e.X, e.Y).RowIndex >= 0 Then hRow = DG1.HitTest(e.X, e.Y).RowIndex
         ' The item menu is offered only for rows that have an item code.
-        If DG1.Item(2, DG1.CurrentRow.Index).Value = ("") Then Exit Sub
+        If DG1.Item(2, hRow).Value = ("") Then Exit Sub
         If (e.Button = System.Windows.Forms.MouseButtons.Right) Then
             ' The shared menu shows only the item entries here; the account and customer entries
             ' are hidden.
@@ -285,7 +287,7 @@ Partial Public Class FrmSN21
                 GSQLCmd.Parameters.Clear()
                 ' The code is passed as a parameter, so a quote inside it cannot change the
                 ' statement.
-                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG1.Item(2, DG1.CurrentRow.Index).Value))
+                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG1.Item(2, hRow).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 ' When no record matches, T_NumRec keeps whatever value it held before.
@@ -298,7 +300,7 @@ Partial Public Class FrmSN21
             Else
                 AccessCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
                 AccessCmd.Parameters.Clear()
-                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG1.Item(2, DG1.CurrentRow.Index).Value))
+                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG1.Item(2, hRow).Value))
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 If AccessDR.HasRows Then
@@ -307,8 +309,8 @@ Partial Public Class FrmSN21
                 AccessDR.Close()
                 AccessCmd.Parameters.Clear()
             End If
-            tCode = DG1.Item(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            tCode = DG1.Item(2, hRow).Value
+            tGroup = DG1.Item(1, hRow).Value
         End If
     End Sub
     Private Sub SName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _

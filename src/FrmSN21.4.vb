@@ -16,7 +16,7 @@ Partial Public Class FrmSN21
                 Else
                     AAdapt = New OleDbDataAdapter("SELECT * FROM [Stock_V] Where [Name] = ?", AccessConnection) : AAdapt.SelectCommand.Parameters.AddWithValue("?", TextValue) : AAdapt.Fill(DS, "Stock_V")
                 End If
-                If DS.Tables("Stock_V").Rows.Count > 0 Then
+                If DS.Tables.Contains("Stock_V") AndAlso DS.Tables("Stock_V").Rows.Count > 0 Then
                     .Item(0, Row).Value = TextValue
                 End If
                 ' Fill appends rows rather than replacing them. Without this Clear, Rows(0) on a

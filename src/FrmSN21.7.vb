@@ -291,7 +291,7 @@ Partial Public Class FrmSN21
                         If Not .Columns(i).Visible Then GoTo Sayed
                         Ok = InStr(.Rows(j).Cells(i).FormattedValue, SFind) <> 0
                         If Ok Then
-                            .Rows(j).Cells(i).Selected = True : .Focus() : Exit Sub
+                            .CurrentCell = .Rows(j).Cells(i) : .Rows(j).Cells(i).Selected = True : .Focus() : Exit Sub
                         End If
 Sayed:
                     Next i : i = 0 : Application.DoEvents()

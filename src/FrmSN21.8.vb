@@ -151,7 +151,7 @@ Partial Public Class FrmSN21
 
     End Sub
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
-        On Error Resume Next
+        On Error GoTo PrintError
         S_Save(True)
         If Ok And Users_Check(32) Then
             Dim k As New FrmSE2
@@ -172,9 +172,12 @@ Partial Public Class FrmSN21
                     RemoveHandler Print_Document.PrintPage, AddressOf PrintPageHandler
                 End If
             End If
+            k.Dispose()
             '-------------------------------'-------------------------------'-------------------------------'-------------------------------
         End If
-
+        Exit Sub
+PrintError:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
 
     End Sub
     Private Sub CmdMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdMaster.Click
@@ -241,7 +244,7 @@ Partial Public Class FrmSN21
                     ' False.
                     Ok = IIf(InStr(CStr(DG1.Rows(Rw).Cells(Cl).FormattedValue), SFind) <> 0, True, False)
                     If Ok = True Then
-                        DG1.Rows(Rw).Cells(Cl).Selected = True
+                        DG1.CurrentCell = DG1.Rows(Rw).Cells(Cl)
                         DG1.Focus()
                         Exit Sub
                     End If

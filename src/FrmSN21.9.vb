@@ -8,7 +8,7 @@ Partial Public Class FrmSN21
         Dim DG As DataGridView
         Dim ii As Integer
         DG = Me.DG1
-        If DS.Tables(STable).Rows.Count > 0 Then
+        If DS.Tables.Contains(STable) AndAlso DS.Tables(STable).Rows.Count > 0 Then
             DG.Focus()
             ' i starts as the current row. By the time the labels below are filled, it is the row
             ' that was added or incremented.
@@ -300,6 +300,7 @@ Partial Public Class FrmSN21
             ' Both OK and Yes accept the choice. The code is taken from column 1 of the dialog's
             ' current row.
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Yes Then SCode.Text = FrmAL1.DG(1, FrmAL1.DG.CurrentRow.Index).Value
+            FrmAL1.Dispose()
         End If
     End Sub
 
@@ -315,6 +316,7 @@ Partial Public Class FrmSN21
             tName = SName.Text
             i = FrmAL1.ShowDialog(Me)
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Yes Then SCode.Text = FrmAL1.DG(1, FrmAL1.DG.CurrentRow.Index).Value
+            FrmAL1.Dispose()
         End If
     End Sub
 
@@ -328,6 +330,7 @@ Partial Public Class FrmSN21
             tName = Customer.Text
             i = FrmAL5.ShowDialog(Me)
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Yes Then CCode.Text = FrmAL5.DG(1, FrmAL5.DG.CurrentRow.Index).Value
+            FrmAL5.Dispose()
         End If
     End Sub
 
@@ -341,6 +344,7 @@ Partial Public Class FrmSN21
             tName = Customer.Text
             i = FrmAL5.ShowDialog(Me)
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Yes Then CCode.Text = FrmAL5.DG(1, FrmAL5.DG.CurrentRow.Index).Value
+            FrmAL5.Dispose()
         End If
     End Sub
 

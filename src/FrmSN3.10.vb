@@ -21,9 +21,9 @@ Partial Public Class FrmSN3
                         End If
                     Loop
                     ' i equals the last index both when no later column is visible and when the
-                    ' last column was the one found, so either way the caret moves on to column 0
-                    ' of the next row.
-                    If i = DG1.ColumnCount - 1 Then
+                    ' last column was the one found; only when that column is hidden does the caret
+                    ' move on to column 0 of the next row.
+                    If i = DG1.ColumnCount - 1 And Not DG1.Columns(i).Visible Then
                         ' Store and group are carried forward into the next row only where its
                         ' cells are empty. For example, leaving a row with "A" and "G" fills a
                         ' blank next row with "A" and "G".
@@ -70,7 +70,7 @@ Partial Public Class FrmSN3
                             Exit Do
                         End If
                     Loop
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 And Not DG1.Columns(i).Visible Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
                         gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
@@ -248,7 +248,7 @@ Partial Public Class FrmSN3
                             Exit Do
                         End If
                     Loop
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 And Not DG1.Columns(i).Visible Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
                         gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
@@ -273,6 +273,7 @@ Partial Public Class FrmSN3
     ''' and no empty-grid check.
     ''' </summary>
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Call Activation_Item(1, 1)
@@ -313,7 +314,9 @@ Partial Public Class FrmSN3
         End If
     End Sub
     Private Sub DG1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG1.KeyPress
-        ' Every typed character is passed to pEditGrid with the current cell's position.
+        ' Every typed character is passed to pEditGrid with the current cell's position, when
+        ' there is a current cell.
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         Call pEditGrid(1, e.KeyChar, DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
     End Sub
     Private Sub DG1_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG1.CellFormatting

@@ -67,10 +67,10 @@ Partial Public Class FrmSN3
                             Exit Do
                         End If
                     Loop
-                    ' If i reaches the last column, the cursor goes to column 0 of the next row.
+                    ' If no visible column is found to the right, the cursor goes to column 0 of the next row.
                     ' That row takes the first two values from the row just left wherever its own
                     ' cells are empty.
-                    If i = DG2.ColumnCount - 1 Then
+                    If i = DG2.ColumnCount - 1 AndAlso Not DG2.Columns.Item(i).Visible Then
                         gStr = DG2.Item(0, DG2.CurrentRow.Index).Value
                         gStr1 = DG2.Item(1, DG2.CurrentRow.Index).Value
                         DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
@@ -135,7 +135,7 @@ Partial Public Class FrmSN3
                             Exit Do
                         End If
                     Loop
-                    If i = DG2.ColumnCount - 1 Then
+                    If i = DG2.ColumnCount - 1 AndAlso Not DG2.Columns.Item(i).Visible Then
                         gStr = DG2.Item(0, DG2.CurrentRow.Index).Value
                         gStr1 = DG2.Item(1, DG2.CurrentRow.Index).Value
                         DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
@@ -184,7 +184,7 @@ Partial Public Class FrmSN3
                             Exit Do
                         End If
                     Loop
-                    If i = DG2.ColumnCount - 1 Then
+                    If i = DG2.ColumnCount - 1 AndAlso Not DG2.Columns.Item(i).Visible Then
                         gStr = DG2.Item(0, DG2.CurrentRow.Index).Value
                         gStr1 = DG2.Item(1, DG2.CurrentRow.Index).Value
                         DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)

@@ -157,14 +157,13 @@ Partial Public Class FrmSN3
                 e.SuppressKeyPress = True
                 If DG2.CurrentCell.ColumnIndex < DG2.ColumnCount - 1 Then
                     i = DG2.CurrentCell.ColumnIndex
-                    ' The scan moves right to the next visible column. When the visible column
-                    ' found is the last one, i also equals the last index, so the move below still
-                    ' runs.
+                    ' The scan moves right to the next visible column. The move below runs only
+                    ' when no visible column was found to the right.
                     Do While i < DG2.ColumnCount - 1
                         i = i + 1
                         If DG2.Columns(i).Visible Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index).Cells(i) : Exit Do
                     Loop
-                    If i = DG2.ColumnCount - 1 Then
+                    If i = DG2.ColumnCount - 1 And Not DG2.Columns(i).Visible Then
                         ' Stock and group are carried into the next row when its cells are empty,
                         ' so following items default to the same stock and group.
                         gStr = DG2.Item(0, DG2.CurrentRow.Index).Value

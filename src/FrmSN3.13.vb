@@ -26,9 +26,9 @@ Partial Public Class FrmSN3
                         End If
                     Loop
                     ' i reaches the last index in two cases: no visible column follows, or the
-                    ' last column itself was just selected. Either way the cursor then jumps to
-                    ' column 0 of the next row.
-                    If i = DG3.ColumnCount - 1 Then
+                    ' last column itself was just selected. Only in the first case does the
+                    ' cursor jump to column 0 of the next row.
+                    If i = DG3.ColumnCount - 1 AndAlso Not DG3.Columns(i).Visible Then
                         ' Keep the stock (column 0) and group (column 1) of the row being left, so
                         ' a blank next line starts with the same two values.
                         gStr = DG3.Item(0, DG3.CurrentRow.Index).Value
@@ -75,7 +75,7 @@ Partial Public Class FrmSN3
                             Exit Do
                         End If
                     Loop
-                    If i = DG3.ColumnCount - 1 Then
+                    If i = DG3.ColumnCount - 1 AndAlso Not DG3.Columns(i).Visible Then
                         gStr = DG3.Item(0, DG3.CurrentRow.Index).Value
                         gStr1 = DG3.Item(1, DG3.CurrentRow.Index).Value
                         DG3.CurrentCell = DG3.Rows(DG3.CurrentRow.Index + 1).Cells(0)
@@ -241,7 +241,7 @@ Partial Public Class FrmSN3
                             Exit Do
                         End If
                     Loop
-                    If i = DG3.ColumnCount - 1 Then
+                    If i = DG3.ColumnCount - 1 AndAlso Not DG3.Columns(i).Visible Then
                         gStr = DG3.Item(0, DG3.CurrentRow.Index).Value
                         gStr1 = DG3.Item(1, DG3.CurrentRow.Index).Value
                         DG3.CurrentCell = DG3.Rows(DG3.CurrentRow.Index + 1).Cells(0)
@@ -293,6 +293,7 @@ Partial Public Class FrmSN3
         If bDoNotEdit Then PSetCellValue(3, LastCol, LastRow)
     End Sub
     Private Sub DG3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG3.KeyPress
+        If DG3.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(3, e.KeyChar, DG3.CurrentCell.ColumnIndex, DG3.CurrentCell.RowIndex)
     End Sub
     Private Sub DG3_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG3.CellFormatting

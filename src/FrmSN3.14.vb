@@ -13,6 +13,7 @@ Partial Public Class FrmSN3
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Show returns at once, so the lookup below finishes before any menu command can run.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
+            T_NumRec = Nothing
             If DatabaseType = True Then
                 GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
                 ' The shared command is reused, so leftover parameters are cleared first.
@@ -20,8 +21,8 @@ Partial Public Class FrmSN3
                 GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG3.Item(2, DG3.CurrentRow.Index).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
-                ' T_NumRec is only assigned when a row matches, so an unknown code leaves the
-                ' previous item's number in place.
+                ' T_NumRec is only assigned when a row matches; it is cleared above, so an unknown
+                ' code leaves no number from a previous item.
                 If GDR.HasRows Then T_NumRec = GDR("Number")
                 GDR.Close()
                 GSQLCmd.Parameters.Clear()

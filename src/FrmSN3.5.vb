@@ -508,6 +508,7 @@ Partial Public Class FrmSN3
                     DS.Clear()
                 Next
             End If
+            frm.Dispose()
         End If
     End Sub
 End Class

@@ -311,6 +311,7 @@ Partial Public Class FrmSN3
 
                     Ok = InStr(CStr(DG1.Rows(i).Cells(j).FormattedValue), SFind, CompareMethod.Binary)
                     If Ok <> 0 Then
+                        DG1.CurrentCell = DG1.Rows(i).Cells(j)
                         DG1.Rows(i).Cells(j).Selected = True
                         DG1.Focus()
                         Exit Sub
@@ -349,6 +350,7 @@ NextField:
 
                     Ok = InStr(CStr(DG2.Rows(i).Cells(j).FormattedValue), SFind, CompareMethod.Binary)
                     If Ok <> 0 Then
+                        DG2.CurrentCell = DG2.Rows(i).Cells(j)
                         DG2.Rows(i).Cells(j).Selected = True
                         DG2.Focus()
                         Exit Sub
@@ -385,6 +387,7 @@ NextField:
 
                     Ok = InStr(CStr(DG3.Rows(i).Cells(j).FormattedValue), SFind, CompareMethod.Binary)
                     If Ok <> 0 Then
+                        DG3.CurrentCell = DG3.Rows(i).Cells(j)
                         DG3.Rows(i).Cells(j).Selected = True
                         DG3.Focus()
                         Exit Sub

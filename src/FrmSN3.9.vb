@@ -43,7 +43,7 @@ Partial Public Class FrmSN3
             ' sheet's row order is kept.
             If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
             With FrmExcel.DG
-                For r = 0 To .RowCount
+                For r = 0 To .RowCount - 1
                     If DG1.RowCount = 0 Then
                         DG1.Rows.Insert(0)
                     Else
@@ -77,7 +77,7 @@ Partial Public Class FrmSN3
             Me.Cursor = Cursors.WaitCursor
             If DG2.RowCount = 0 Then i = 0 Else i = DG2.CurrentRow.Index
             With FrmExcel.DG
-                For r = 0 To .RowCount
+                For r = 0 To .RowCount - 1
                     If DG2.RowCount = 0 Then
                         DG2.Rows.Insert(0)
                     Else
@@ -108,7 +108,7 @@ Partial Public Class FrmSN3
             Me.Cursor = Cursors.WaitCursor
             If DG3.RowCount = 0 Then i = 0 Else i = DG3.CurrentRow.Index
             With FrmExcel.DG
-                For r = 0 To .RowCount
+                For r = 0 To .RowCount - 1
                     If DG3.RowCount = 0 Then
                         DG3.Rows.Insert(0)
                     Else
@@ -429,7 +429,7 @@ Partial Public Class FrmSN3
                         End If
                     Loop
 
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 AndAlso Not DG1.Columns(i).Visible Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value : gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value : DG1.CurrentCell = DG1.Item(0, DG1.CurrentRow.Index + 1)
                         If DG1.Item(0, DG1.CurrentRow.Index).Value = "" Then DG1.Item(0, DG1.CurrentRow.Index).Value = gStr
                         If DG1.Item(1, DG1.CurrentRow.Index).Value = "" Then DG1.Item(1, DG1.CurrentRow.Index).Value = gStr1

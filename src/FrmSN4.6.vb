@@ -207,7 +207,7 @@ FindNext:
             Else
                 i = DG.CurrentRow.Index
             End If
-            For r As Integer = 0 To ObjNewFrmInvoice.DG.RowCount
+            For r As Integer = 0 To ObjNewFrmInvoice.DG.RowCount - 1
                 If DG.RowCount = 0 Then
                     DG.Rows.Insert(0)
                 Else

@@ -21,7 +21,7 @@ Partial Public Class FrmSN4
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 AndAlso Not DG.Columns(i).Visible Then
                         gStr = DG.Item(0, DG.CurrentRow.Index).Value
                         gStr1 = DG.Item(1, DG.CurrentRow.Index).Value
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
@@ -75,7 +75,7 @@ Partial Public Class FrmSN4
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 AndAlso Not DG.Columns(i).Visible Then
                         gStr = DG.Item(0, DG.CurrentRow.Index).Value
                         gStr1 = DG.Item(1, DG.CurrentRow.Index).Value
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
@@ -118,7 +118,7 @@ Partial Public Class FrmSN4
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 AndAlso Not DG.Columns(i).Visible Then
                         gStr = DG.Item(0, DG.CurrentRow.Index).Value
                         gStr1 = DG.Item(1, DG.CurrentRow.Index).Value
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
@@ -285,9 +285,9 @@ Partial Public Class FrmSN4
                         End If
                     Loop
                     ' i ends at the last index both when the last column is the visible one found
-                    ' and when no visible column is left, so Enter never stops on the last column
-                    ' and always wraps to column 0 of the next row.
-                    If i = DG.ColumnCount - 1 Then
+                    ' and when no visible column is left; only the second case wraps to column 0
+                    ' of the next row.
+                    If i = DG.ColumnCount - 1 AndAlso Not DG.Columns(i).Visible Then
                         gStr = DG.Item(0, DG.CurrentRow.Index).Value
                         gStr1 = DG.Item(1, DG.CurrentRow.Index).Value
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)

@@ -48,6 +48,7 @@ Partial Public Class FrmSN4
     End Sub
 
     Private Sub DG_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG.KeyPress
+        If DG.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(e.KeyChar, DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
     End Sub
 

@@ -38,10 +38,11 @@ Partial Public Class FrmSN5
                 GDR = GSQLCmd.ExecuteReader
                 GSQLCmd.Parameters.Clear()
                 GDR.Read()
-                ' Only a matching row sets T_NumRec. With no match it keeps whatever it held
-                ' before.
+                ' A matching row sets T_NumRec. With no match it is set to 0.
                 If GDR.HasRows = True Then
                     T_NumRec = GDR("Number")
+                Else
+                    T_NumRec = 0
                 End If
                 ' The reader must be closed before the shared command or its connection runs
                 ' another query.
@@ -57,6 +58,8 @@ Partial Public Class FrmSN5
                 AccessDR.Read()
                 If AccessDR.HasRows = True Then
                     T_NumRec = AccessDR("Number")
+                Else
+                    T_NumRec = 0
                 End If
                 AccessDR.Close()
             End If
@@ -165,6 +168,7 @@ Partial Public Class FrmSN5
             O.Show(Me)
         Else
             O.ShowDialog(Me)
+            O.Dispose()
         End If
     End Sub
     Private Sub EditCustomer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditCustomer.Click

@@ -9,7 +9,7 @@ Partial Public Class FrmSN5
     ''' </summary>
     Private Sub Ref()
         ' Any failing statement here, such as an unreadable date, is skipped and the method
-        ' carries on with that cell left as it was.
+        ' carries on with that cell left as it was. A failed query is reported and ends the load.
         On Error Resume Next
         Dim IRow As Integer = -1, TRow As Integer, IRec As Integer
         With DG
@@ -24,14 +24,17 @@ Partial Public Class FrmSN5
 
             ' DatabaseType True uses the SQL Server connection and False the OleDb one. The two
             ' branches must stay in step.
+            Err.Clear()
             If DatabaseType Then
                 ' Only lines with an empty TypeE are loaded, in Num order.
                 Adapt = New SqlDataAdapter("SELECT * FROM [Stock_G] Where [Number] = " & NumRec & " And [TypeE] = '' Order By [Num]", GSQLConnection)
                 Adapt.Fill(DS, "Stock_G")
+                If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation) : DS.Tables("Stock_G").Clear() : .RowCount += 50 : Exit Sub
                 DG_Size()
             Else
                 AAdapt = New OleDbDataAdapter("SELECT * FROM [Stock_G] Where [Number] = " & NumRec & " And [TypeE] = '' Order By [Num]", AccessConnection)
                 AAdapt.Fill(DS, "Stock_G")
+                If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation) : DS.Tables("Stock_G").Clear() : .RowCount += 50 : Exit Sub
                 DG_Size()
             End If
             ' IRow starts at -1 and is raised before use, so grid row n holds table row n.

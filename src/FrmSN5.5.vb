@@ -11,6 +11,15 @@ Partial Public Class FrmSN5
 
         Dim Num As String = ""
 
+        For I0 As Integer = 0 To DG.RowCount - 1
+            If DG.Item(2, I0).Value <> "" Then
+                If (DG.Item(16, I0).Value <> "" AndAlso Not IsDate(DG.Item(16, I0).Value)) OrElse (DG.Item(17, I0).Value <> "" AndAlso Not IsDate(DG.Item(17, I0).Value)) Then
+                    MsgBox("التاريخ المدخل غير صحيح", MsgBoxStyle.Exclamation, STitle)
+                    Ok = False
+                    Exit Sub
+                End If
+            End If
+        Next
         NumP = 1
         Me.Cursor = Cursors.WaitCursor
         Open_Net()

@@ -159,6 +159,7 @@ Partial Public Class FrmSN5
                     ' Matches against the displayed text, and hidden columns are skipped.
                     Ok = InStr(DG.Rows.Item(Row).Cells(i).FormattedValue, SFind) <> 0
                     If Ok Then
+                        DG.CurrentCell = DG.Rows(Row).Cells(i)
                         DG.Rows(Row).Cells(i).Selected = "True"
                         DG.Focus()
                         Exit Sub
@@ -175,6 +176,8 @@ Partial Public Class FrmSN5
 
     Private Sub CmdCMoney_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+
+        If Val(Me.SolM.Text) = 0 Then Exit Sub
 
         If MsgBox("هل أنت متأكد من التغيير ؟", MsgBoxStyle.YesNo + MsgBoxStyle.Question, STitle) = MsgBoxResult.Yes Then
             With Me.DG
@@ -240,7 +243,7 @@ Partial Public Class FrmSN5
                     .Item(12, i).Value = Math.Round(Val(.Item(12, i).Value) - ((Val(.Item(12, i).Value) * Val(Me.Discount.Text)) / 100), Users_Digits)
                     .Item(13, i).Value = Val(.Item(8, i).Value) * Val(.Item(12, i).Value)
                     .Item(13, i).Value = Math.Round(Val(.Item(13, i).Value) - ((Val(.Item(13, i).Value) * Val(.Item(10, i).Value)) / 100), Users_Digits)
-                    .Item(14, i).Value = Math.Round((Val(.Item(13, i).Value) * Val(.Item(11, i).Value / 100)), Users_Digits)
+                    .Item(14, i).Value = Math.Round((Val(.Item(13, i).Value) * Val(.Item(11, i).Value) / 100), Users_Digits)
                 Next i
                 ' Reset to zero once the prices carry the discount, so clicking again with no new
                 ' value changes nothing.
@@ -266,7 +269,7 @@ Partial Public Class FrmSN5
                 i = DG.CurrentRow.Index
             End If
 
-            For Row As Integer = 0 To FrmEx.DG.RowCount
+            For Row As Integer = 0 To FrmEx.DG.RowCount - 1
                 If DG.RowCount = 0 Then
                     DG.Rows.Insert(0)
                 Else
@@ -288,6 +291,7 @@ Partial Public Class FrmSN5
             SumNumbers()
             Cursor = Cursors.Default
         End If
+        FrmEx.Dispose()
 
     End Sub
 

@@ -10,12 +10,14 @@ Partial Public Class FrmSN5
     ''' handlers do not loop.
     ''' </summary>
     Private Sub CCode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CCode.TextChanged
-        ' Any failed query or conversion skips only that statement, so the fields can keep their
-        ' old values.
+        ' Any failed query or conversion skips only that statement, so the fields are cleared
+        ' before the lookup.
         On Error Resume Next
 
         'Detail Code Account
         If CCode.Text <> "" Then
+            Customer.Text = ""
+            NCustomer = 0
             Dim DSN As New DataSet
             Dim DA1 As New SqlDataAdapter
             Dim AA1 As New OleDbDataAdapter
@@ -34,7 +36,7 @@ Partial Public Class FrmSN5
 
             If DSN.Tables("ACC_B").Rows.Count > 0 Then
                 ' Only the first matching row is used. If Number is not numeric, the conversion to
-                ' Integer fails and this line is skipped, so NCustomer keeps its previous value.
+                ' Integer fails and this line is skipped, so NCustomer stays 0.
                 NCustomer = DSN.Tables("ACC_B").Rows(0).Item("Number").ToString
                 Customer.Text = DSN.Tables("ACC_B").Rows(0).Item("Name").ToString
             Else

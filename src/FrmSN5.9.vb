@@ -232,6 +232,8 @@ Partial Public Class FrmSN5
     ''' lookup.
     ''' </summary>
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
+        If e.RowIndex < 0 Or e.ColumnIndex < 0 Then Exit Sub
+        DG.CurrentCell = DG(e.ColumnIndex, e.RowIndex)
         If DG.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1)

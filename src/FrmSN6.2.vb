@@ -107,7 +107,7 @@ Partial Public Class FrmSN6
                 .Columns(0).Width = Width_List.Items(0)
                 ' A stored width of 1 for the second column means it fills the leftover width
                 ' instead of being a fixed size.
-                If Width_List.Items(1) = 1 Then
+                If Width_List.Items.Count > 1 AndAlso Width_List.Items(1) = 1 Then
                     .Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
                 Else
                     .Columns(1).Width = Width_List.Items(1)

@@ -200,6 +200,7 @@ Partial Public Class FrmSN6
                 SName.Text = ""
             End If
         End If
+        Err.Clear()
         If DatabaseType Then
             Adapt = New SqlDataAdapter("SELECT * FROM [Stock_L] Where [Number] = " & NumRec, GSQLConnection)
             Adapt.Fill(DS, "Stock_L")
@@ -209,6 +210,8 @@ Partial Public Class FrmSN6
             AAdapt.Fill(DS, "Stock_L")
             AAdapt.Dispose()
         End If
+        ' A failed read is reported and ends the load, so a stored record is not shown as new.
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : Exit Sub
         ' Fields are assigned from strings, so Integer, Boolean and Date targets rely on implicit
         ' conversion. A null column gives an empty string that cannot convert. Under On Error
         ' Resume Next that field then keeps the reset value above, such as today's date, 0 or
@@ -286,7 +289,9 @@ Partial Public Class FrmSN6
             GSQLCmd.Parameters.AddWithValue("@NumInv", NumInv.Text)
             GDR = GSQLCmd.ExecuteReader
             GDR.Read()
-            If Not GDR.HasRows Then
+            If Err.Number <> 0 Then
+                Ok = False
+            ElseIf Not GDR.HasRows Then
                 Ok = True
             Else
                 If GDR.Item("Number") = NumRec Then
@@ -306,7 +311,9 @@ Partial Public Class FrmSN6
             AccessCmd.Parameters.AddWithValue("@NumInv", NumInv.Text)
             AccessDR = AccessCmd.ExecuteReader
             AccessDR.Read()
-            If Not AccessDR.HasRows Then
+            If Err.Number <> 0 Then
+                Ok = False
+            ElseIf Not AccessDR.HasRows Then
                 Ok = True
             Else
                 If AccessDR.Item("Number") = NumRec Then

@@ -248,6 +248,7 @@ Partial Public Class FrmSN6
     End Sub
     Private Sub CmdCMoney_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox("هل أنت متأكد من التغيير ؟", MsgBoxStyle.YesNo + MsgBoxStyle.Question, STitle) = MsgBoxResult.Yes Then
             Dim R As Integer
             With DG1
@@ -345,6 +346,7 @@ Partial Public Class FrmSN6
             SumNumbers(2, False)
             Me.Cursor = Cursors.Default
         End If
+        Frm.Dispose()
     End Sub
     Private Sub CmdXls1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdXls1.Click
         My.Forms.FrmMain.SaveFileDialog1.Filter = "Excel 2007 Workbook (*.xlsx) | *.xlsx|Excel 97-2003 Workbook (*.xls) | *.xls"

@@ -245,8 +245,8 @@ Partial Public Class FrmSN6
     End Sub
     Private Sub SolH_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolH.TextChanged
         If dano = False Then Exit Sub
-        ' SolNet is Total plus SolH; 250 + 25 gives 275. It is the amount the print spells out.
-        SolNet = Math.Round((Val(Total.Text) + Val(SolH.Text)), CInt(Users_Digits)) : SumNumbers(1, False) : SumNumbers(2, False)
+        ' SolNet is Total minus SolH; 250 - 25 gives 225. It is the amount the print spells out.
+        SolNet = Math.Round((Val(Total.Text) - Val(SolH.Text)), CInt(Users_Digits)) : SumNumbers(1, False) : SumNumbers(2, False)
     End Sub
     Private Sub SolD_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolD.TextChanged
         If dano = False Then Exit Sub

@@ -74,10 +74,10 @@ Partial Public Class FrmSN6
                             Exit Do
                         End If
                     Loop
-                    ' Once the scan reaches the last column index, focus goes to column 0 of the
+                    ' If the scan finds no visible column to the right, focus goes to column 0 of the
                     ' next row. On the last row this raises an error, which On Error Resume Next
                     ' drops.
-                    If i = DG1.ColumnCount - 1 Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
+                    If i = DG1.ColumnCount - 1 And DG1.Columns.Item(i).Visible = False Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
                 Else
                     ' From the last column, Enter moves to the next row only if one exists.
                     If DG1.CurrentRow.Index + 1 <> DG1.RowCount Then DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
@@ -106,6 +106,7 @@ Partial Public Class FrmSN6
     End Sub
 
     Private Sub DG1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG1.KeyPress
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         Call pEditGrid(1, e.KeyChar, DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
     End Sub
 
@@ -136,7 +137,7 @@ Partial Public Class FrmSN6
                             Exit Do
                         End If
                     Loop
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 And DG2.Columns.Item(i).Visible = False Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 Else
                     If DG2.CurrentRow.Index + 1 <> DG2.RowCount Then
                         DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
@@ -174,7 +175,7 @@ Partial Public Class FrmSN6
                             Exit Do
                         End If
                     Loop
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 And DG2.Columns.Item(i).Visible = False Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 Else
                     If DG2.CurrentRow.Index + 1 <> DG2.RowCount Then
                         DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
@@ -228,7 +229,7 @@ Partial Public Class FrmSN6
                             Exit Do
                         End If
                     Loop
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 And DG2.Columns.Item(i).Visible = False Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 Else
                     If DG2.CurrentRow.Index + 1 <> DG2.RowCount Then
                         DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
@@ -289,13 +290,13 @@ Partial Public Class FrmSN6
                 ' literal.
                 GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, DG2.CurrentRow.Index).Value), "'", "''") & "'"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
-                ' When no account matches, T_NumRec keeps whatever value it had before.
-                If GDR.HasRows = True Then T_NumRec = GDR("Number")
+                ' When no account matches, the account items are hidden from the menu.
+                If GDR.HasRows = True Then T_NumRec = GDR("Number") Else EditAC.Visible = False : MoveAC.Visible = False
                 GDR.Close()
             Else
                 AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, DG2.CurrentRow.Index).Value), "'", "''") & "'"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
-                If AccessDR.HasRows = True Then T_NumRec = AccessDR("Number")
+                If AccessDR.HasRows = True Then T_NumRec = AccessDR("Number") Else EditAC.Visible = False : MoveAC.Visible = False
                 AccessDR.Close()
             End If
             tCode = DG2(2, DG2.CurrentRow.Index).Value

@@ -189,6 +189,7 @@ Partial Public Class FrmSNA11
     ''' no On Error Resume Next, so errors here are not skipped.
     ''' </summary>
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then          'Select Item Name
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -290,6 +291,8 @@ Partial Public Class FrmSNA11
             If DS.Tables("StockAB").Rows.Count > 0 Then
                 ' Only the first matching row is used.
                 T_UUID = DS.Tables("StockAB").Rows(0)("UUID").ToString
+            Else
+                T_UUID = ""
             End If
             ' DS is cleared so the next Read_To_DataSet starts from an empty table.
             DS.Clear()

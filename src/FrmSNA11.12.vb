@@ -57,6 +57,7 @@ Partial Public Class FrmSNA11
     End Sub
 
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
 
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
@@ -114,7 +115,8 @@ Partial Public Class FrmSNA11
 
             ' Single quotes in the code are doubled so they stay inside the SQL literal.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
-            ' When no account matches, T_UUID keeps whatever value it held before.
+            ' When no account matches, T_UUID is cleared so no earlier account id is used.
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows().Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
 

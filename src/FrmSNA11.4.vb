@@ -51,10 +51,14 @@ Partial Public Class FrmSNA11
                     Else
                         ' A serial is stored as "serial*suffix"; for "AB12*XY" IndexOf gives 4, so
                         ' column 7 gets Mid(,1,4) = "AB12" and column 24 gets up to 30 characters
-                        ' from position 6, "XY". With no "*" the length is -1, Mid raises an error
-                        ' and, under On Error Resume Next, both cells keep their old values.
-                        .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
-                        .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                        ' from position 6, "XY". With no "*" column 7 gets the whole serial and
+                        ' column 24 is left blank.
+                        If DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") = -1 Then
+                            .Item(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
+                        Else
+                            .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
+                            .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                        End If
                     End If
                     .Item(8, I).Value = DS.Tables("Stock_G").Rows(I)("Qty").ToString
                     .Item(9, I).Value = DS.Tables("Stock_G").Rows(I)("Type").ToString

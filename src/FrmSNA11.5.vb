@@ -296,7 +296,7 @@ Partial Public Class FrmSNA11
                 For Count As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
                     Call Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, Count, UUID)
                     Call Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If Count < DS.Tables("StockAB").Rows.Count Then
+                    If Count < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row += 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

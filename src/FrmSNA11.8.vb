@@ -202,7 +202,7 @@ Partial Public Class FrmSNA11
                 If Not DG1.Columns(Col).Visible Then Continue For
                 Ok = InStr(DG1.Rows(Row).Cells(Col).FormattedValue, SFind) <> 0
                 If Ok Then
-                    DG1.Rows(Row).Cells(Col).Selected = True
+                    DG1.CurrentCell = DG1.Rows(Row).Cells(Col)
                     DG1.Focus()
                     Exit Sub
                 End If
@@ -293,6 +293,7 @@ Partial Public Class FrmSNA11
                 ' discount. The discount is now inside each line price, so it must not be applied
                 ' again.
                 dano = False
+                If Val(Discount.Text) < 0 Then SolOther.Text = 0
                 Discount.Text = 0
                 SolH.Text = 0
                 dano = True

@@ -224,8 +224,12 @@ Partial Public Class FrmSNA11
         Read_To_DataSet("SELECT * FROM StockAB", "StockAB", DS)
 
         Create_BarCode(Users_Title1, Users_VAT_No, "", "", "", Format(SDate.Value, "yyyy/MM/dd"), DateTime.Now.ToString("HH:mm:ss"), NumInv.Text, SolNet.Text, Total.Text, Inv_Rec.VAT, MVAT.Text, True, True, QRCode.Text)
-        EmailTo = DS.Tables("ACC_A").Rows(0)!EMail.ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0)!Phone3.ToString}
+        EmailTo = ""
+        NumbersTo = {""}
+        If DS.Tables("ACC_A").Rows.Count > 0 Then
+            EmailTo = DS.Tables("ACC_A").Rows(0)!EMail.ToString
+            NumbersTo = {DS.Tables("ACC_A").Rows(0)!Phone3.ToString}
+        End If
         Call ClassReportA.Print_Crystal(DS, 68, True)
         ' Clears every table loaded for the report, not just one.
         DS.Clear()

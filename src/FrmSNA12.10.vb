@@ -61,6 +61,7 @@ Partial Public Class FrmSNA12
                 Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                 SomethingChanged()
             End If
+            FCC.Dispose()
         ElseIf DG1.CurrentCell.ColumnIndex = 17 Then
             Activation_Item(1, 3)
             ' An empty date cell starts the picker at the invoice date.
@@ -356,7 +357,7 @@ Partial Public Class FrmSNA12
         On Error Resume Next
         If OpenHistory Then Exit Sub
         Dim Search12 As New FrmSLA00 With {.Tag = Inv_Rec.Shortcut1}
-        If Search12.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+        If Search12.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Search12.Dispose() : Exit Sub
         ' UUID is switched to the invoice picked in the search so that Ref(1) loads that invoice's
         ' lines. T_UUID holds the current id meanwhile and gets overwritten.
         T_UUID = UUID : UUID = Search12.DG.Item(0, Search12.DG.CurrentRow.Index).Value
@@ -370,6 +371,7 @@ Partial Public Class FrmSNA12
         ' A search that switched to another database leaves the connection there, so it is
         ' reopened on DataName.
         If Search12.LastDataBase.Text <> "" Then GeneralConnection(DataName, False)
+        Search12.Dispose()
     End Sub
 
 End Class

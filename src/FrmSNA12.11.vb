@@ -46,6 +46,7 @@ Partial Public Class FrmSNA12
             tTPay = LNumInv
             Forms.Tag = "Stock_F"
             Forms.ShowDialog(Me)
+            Forms.Dispose()
         End If
     End Sub
     '------------

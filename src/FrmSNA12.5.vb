@@ -267,6 +267,7 @@ Partial Public Class FrmSNA12
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            FrmLFind.Dispose()
         End If
     End Sub
     Private Sub Activation_FrmAL04(ttCode As String, ttName As String, Row As Integer)
@@ -313,7 +314,7 @@ Partial Public Class FrmSNA12
                     Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, R, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
 
-                    If R < DS.Tables("StockAB").Rows.Count Then
+                    If R < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)
@@ -351,6 +352,7 @@ Partial Public Class FrmSNA12
                 Next
                 SomethingChanged()
             End If
+            FrmLFind.Dispose()
         End If
     End Sub
     ''' <summary>

@@ -161,7 +161,7 @@ Partial Public Class FrmSNA12
                 For k = j To DG1.ColumnCount - 1
                     If DG1.Columns(k).Visible Then
                         ' InStr returns the 1-based position, so any match makes Ok True.
-                        Ok = InStr(DG1.Rows(i).Cells(k).FormattedValue, SFind) : If Ok Then DG1.Rows(i).Cells(k).Selected = True : DG1.Focus() : Exit Sub
+                        Ok = InStr(DG1.Rows(i).Cells(k).FormattedValue, SFind) : If Ok Then DG1.CurrentCell = DG1.Rows(i).Cells(k) : DG1.Focus() : Exit Sub
                     End If
                 Next k
                 j = 0

@@ -7,7 +7,7 @@ Partial Public Class FrmSNA13
     ''' matching voucher screen.
     ''' </summary>
     Private Sub CmdChange_Click(sender As Object, e As EventArgs) Handles CmdChange.Click
-        On Error Resume Next
+        On Error GoTo ConvertError
         If Check_Sync(True) Then Exit Sub
 
         ' The stored header, not the form state, decides whether this document can still be
@@ -17,6 +17,8 @@ Partial Public Class FrmSNA13
         ' Only types 4 and above are pending. A lower stored type goes to the Else branch, which
         ' locks the screen.
         If DS.Tables("Stock_F").Rows(0)("CodeInv").ToString >= 4 Then
+            ' Past the header check a failing step is skipped and the rest still runs.
+            On Error Resume Next
             ' DS was needed only for this type check.
             DS.Clear()
 
@@ -300,7 +302,10 @@ Partial Public Class FrmSNA13
             CmdSave.Enabled = False
             NewEdit = False
         End If
+        Exit Sub
 
+ConvertError:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     ''' <summary>
@@ -372,6 +377,8 @@ Partial Public Class FrmSNA13
                                     ' Ok is reused here as the found flag.
                                     Ok = InStr(DG1.Rows(I).Cells(A).FormattedValue, SFind) <> 0
                                     If Ok = True Then
+                                        DG1.ClearSelection()
+                                        DG1.CurrentCell = DG1.Rows(I).Cells(A)
                                         DG1.Rows(I).Cells(A).Selected = True
                                         DG1.Focus()
                                         Exit Sub

@@ -139,6 +139,7 @@ Partial Public Class FrmSNA13
     ''' so exceptions are not swallowed.
     ''' </summary>
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then  'Κατασκευή λίστας περιγραφής
             Read_Stock(ACombo1)
             Activation_Item(1, 1)

@@ -54,6 +54,7 @@ Partial Public Class FrmSNA13
         End If
     End Sub
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then

@@ -44,6 +44,7 @@ Partial Public Class FrmSNA13
                 ' added nothing.
                 Call SumNumbers(2, False)
             End If
+            FrmAL01.Dispose()
         End If
     End Sub
 
@@ -108,7 +109,7 @@ Partial Public Class FrmSNA13
                     ' The row is taken from the grid's current row when the dialog closes, and the
                     ' Row argument is overwritten. Each record is written at Row, then a new row
                     ' is inserted below it for the next record.
-                    If j < DS.Tables("StockAB").Rows.Count Then
+                    If j < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

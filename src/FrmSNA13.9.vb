@@ -132,6 +132,8 @@ Partial Public Class FrmSNA13
 
             SomethingChanged()
         End If
+
+        MyF.Dispose()
     End Sub
 
     Private Sub CmdXls1_Click(sender As Object, e As EventArgs) Handles CmdXls1.Click
@@ -404,8 +406,8 @@ Partial Public Class FrmSNA13
         Read_To_DataSet("SELECT * FROM StockAB", "StockAB", DS)
 
         ' Email and SMS targets come from the customer's EMail and Phone3.
-        EmailTo = DS.Tables("ACC_A").Rows(0).Item("EMail").ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString}
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("EMail").ToString, "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString, "")}
 
         ' CodeInv 4 uses report 72. Every other invoice type uses report 74.
         If CodeInv = 4 Then

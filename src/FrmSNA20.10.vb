@@ -91,6 +91,7 @@ Partial Public Class FrmSNA20
             ToolTip1.SetToolTip(Label8, Label8.Tag)
             Label8.Text = TInvoices04(5) & " : " & FU.Identity.Text
         End If
+        FU.Dispose()
     End Sub
 
     Private Sub CmdNew_Click(sender As Object, e As EventArgs) Handles CmdNew.Click

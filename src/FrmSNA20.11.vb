@@ -9,9 +9,8 @@ Partial Public Class FrmSNA20
 
     Private Sub Bill_Print(ByVal Cashier As Boolean, ByVal Order As Boolean, ByVal CPrint As Byte)
 
-        ' With On Error Resume Next, a failing statement is skipped and the routine carries on
-        ' with whatever POS_Printer fields were already set.
-        On Error Resume Next
+        ' A failing statement stops the bill and the error is shown to the user.
+        On Error GoTo ErrBill
 
         Dim Dtype As String = ""
         Dim i, X, Rw As Integer
@@ -284,8 +283,10 @@ X1:     With TDG1
             FRM.Tag = 1
             If FRM.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 Doc.PrinterSettings.PrinterName = FRM.List1.Text
+                FRM.Dispose()
             Else
                 ' Cancelling the printer choice leaves without printing anything.
+                FRM.Dispose()
                 Exit Sub
             End If
         End If
@@ -304,6 +305,10 @@ X1:     With TDG1
             Doc.Print()
             RemoveHandler Doc.PrintPage, AddressOf Invoice_PrintPage_Handler
         Next i
+        Exit Sub
+
+ErrBill:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
 
     End Sub
 
@@ -370,6 +375,7 @@ X1:     With TDG1
                 DS.Tables("ACC_A").Clear()
                 ToolTip1.SetToolTip(Label5, Label5.Tag)
             End If
+            FRM.Dispose()
         End If
     End Sub
 

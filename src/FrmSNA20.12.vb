@@ -256,6 +256,7 @@ Partial Public Class FrmSNA20
                     dano = True
 
                     S_Save(False)
+                    If Not Ok Then Exit Sub
                 Else
                     ' No leaves the form open and unchanged.
                     Exit Sub
@@ -318,7 +319,7 @@ Partial Public Class FrmSNA20
                         End If
                     ElseIf POS_Rec.Check(23) And CodeInv = 8 Then
                         If Check_Qty(LastCol, DG1.CurrentRow.Index) Then
-                            DG1.Item(LastCol, DG1.CurrentRow.Index).Value = Microsoft.VisualBasic.Val(Text1.Text)
+                            DG1.Item(LastCol, DG1.CurrentRow.Index).Value = SolA
                             Sum_Qty(LastCol, DG1.CurrentRow.Index)
                         End If
                     End If

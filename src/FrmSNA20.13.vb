@@ -29,6 +29,7 @@ Partial Public Class FrmSNA20
                         Label5.Tag = DS.Tables("ACC_A").Rows(0)("Rased").ToString & " " & DS.Tables("ACC_A").Rows(0)("SRased").ToString
                         Label5.Text = TInvoices04(4) & " : " & DS.Tables("ACC_A").Rows(0)("Identity").ToString
                     End If
+                    ToolTip1.SetToolTip(Label5, Label5.Tag)
                 End If
                 Customer.Text = DS.Tables("Stock_F").Rows(0)("Customer").ToString
                 CCode = DS.Tables("Stock_F").Rows(0)("CCode").ToString
@@ -54,8 +55,10 @@ Partial Public Class FrmSNA20
                         CustomerBalance.Text = DS.Tables("ACC_B").Rows(0)("Maden").ToString
                         ' The balance tooltip needs permission 76, but the identity label is
                         ' always set.
+                        Label8.Tag = ""
                         If Users_EmpChk(76) Then Label8.Tag = DS.Tables("ACC_B").Rows(0)("Rased").ToString & " " & DS.Tables("ACC_B").Rows(0)("SRased").ToString
                         Label8.Text = TInvoices04(5) & " : " & DS.Tables("ACC_B").Rows(0)("Identity").ToString
+                        ToolTip1.SetToolTip(Label8, Label8.Tag)
                     End If
                 End If
                 SMoney = DS.Tables("Stock_F").Rows(0)("Money").ToString
@@ -274,6 +277,7 @@ Partial Public Class FrmSNA20
                 DS.Tables("ACC_A").Clear()
                 ToolTip1.SetToolTip(Label5, Label5.Tag)
             End If
+            ALA.Dispose()
         ElseIf e.KeyCode = Keys.F5 And Users_EmpChk(51) And SName.ReadOnly = False And OpenHistory = False Then
             ' The edit form opens only if SCode resolves to an account. Its UUID and identity are
             ' handed over through shared variables set before ShowDialog.
@@ -291,6 +295,7 @@ Partial Public Class FrmSNA20
                 ' After the dialog closes, however it was closed, the label shows whatever the
                 ' form's VAT_No holds.
                 Label5.Text = TInvoices04(4) & " : " & ALE.VAT_No.Text
+                ALE.Dispose()
             End If
             DS.Tables("ACC_A").Clear()
         End If
@@ -377,6 +382,7 @@ Partial Public Class FrmSNA20
                 DS.Clear()
                 ToolTip1.SetToolTip(Label8, Label8.Tag)
             End If
+            ALA.Dispose()
         ElseIf e.KeyCode = Keys.F5 And Users_EmpChk(71) And Customer.ReadOnly = False And OpenHistory = False Then
             ' F5 edits by CCode, so it only works after a customer has been resolved by Enter, F4
             ' or a loaded invoice.
@@ -392,6 +398,7 @@ Partial Public Class FrmSNA20
                 ALA.Tag = DS.Tables("ACC_B").Rows(0)("Identity").ToString
                 ALA.ShowDialog(Me)
                 Label8.Text = TInvoices04(5) & " : " & ALA.VAT_No.Text
+                ALA.Dispose()
             End If
             ' Only the ACC_B table is cleared here. Other tables in DS are left as they are.
             DS.Tables("ACC_B").Clear()

@@ -265,7 +265,7 @@ Partial Public Class FrmSNA20
             Read_Type(ACombo1, DG1(2, DG1.CurrentRow.Index).Value)
             Activation_Item(1)
             ACombo1.Text = DG1(9, DG1.CurrentRow.Index).Value
-        ElseIf DG1(2, DG1.CurrentRow.Index).Value <> "" And DG1.CurrentCell.ColumnIndex = 11 Then
+        ElseIf DG1(2, DG1.CurrentRow.Index).Value <> "" And DG1.CurrentCell.ColumnIndex = 11 And POS_Rec.Check(11) Then
             Dim PriceForm As New FrmPriceA
             gStr = DG1(2, DG1.CurrentRow.Index).Value
             gStr1 = DG1(9, DG1.CurrentRow.Index).Value

@@ -105,7 +105,7 @@ Partial Public Class FrmSNA20
             CRow += 1
             ' TPay is expected to begin with a number. The Val part is skipped and the rest of the
             ' text becomes this row's label. No value cell is set for this row.
-            DG0(0, CRow).Value = Mid(TPay, Len(Val(TPay)) + 1, Len(TPay))
+            DG0(0, CRow).Value = Mid(TPay, Len(Val(TPay).ToString(System.Globalization.CultureInfo.InvariantCulture)) + 1, Len(TPay))
         End If
 
         DG0.RowCount += 1

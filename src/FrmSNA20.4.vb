@@ -25,6 +25,7 @@ Partial Public Class FrmSNA20
         ' ItemsList must be empty before the loop below, because it reads ItemsList(i) as the
         ' button just added for row i.
         For i = 0 To ItemsList.Count - 1
+            If ItemsList(i).BackgroundImage IsNot Nothing Then ItemsList(i).BackgroundImage.Dispose()
             ItemsList(i).Dispose()
         Next
         ' DefType is compared as a Boolean when DatabaseType is 1 and as text otherwise. Rows with
@@ -116,7 +117,7 @@ Partial Public Class FrmSNA20
             ItemsList(i).Tag = ItemsList(i).BackColor
             ToolTip1.SetToolTip(ItemsList(i), DS.Tables("StockA_B").Rows(i)("NameA").ToString & Chr(13) & DS.Tables("StockA_B").Rows(i)("NameE").ToString)
             ' Lets the panel repaint as each button is added.
-            Application.DoEvents()
+            Panel1.Refresh()
         Next i
 
         ' Emptied so no rows of this group remain in the shared table.

@@ -287,7 +287,7 @@ Partial Public Class FrmSNA20
                         Read_From_Stock_A(DG1, CodeInv, Row, DS, POS_Rec.Stock, SCode, SolM, SMoney, TSale.Text, POS_Rec.Vat, "", -1, SDate.Value, 0, i, UUID)
                         Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                         Label0_1_Update(DG1.CurrentRow.Index)
-                        If i < DS.Tables("StockAB").Rows.Count Then
+                        If i < DS.Tables("StockAB").Rows.Count - 1 Then
                             Row += 1
                             DG1.Rows.Insert(Row)
                             DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

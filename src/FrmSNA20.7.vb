@@ -311,6 +311,7 @@ Partial Public Class FrmSNA20
                     Last_UUID_History = ""
 
                     FrmAMAO1.ShowDialog(Me)
+                    FrmAMAO1.Dispose()
                     If T_UUID = Last_UUID_History Then
                         Ok = True
                     End If
@@ -335,6 +336,7 @@ Partial Public Class FrmSNA20
                         Last_UUID_History = ""
 
                         FrmAMAO2.ShowDialog(Me)
+                        FrmAMAO2.Dispose()
                         If T_UUID = Last_UUID_History Then
                             Ok = True
                         End If

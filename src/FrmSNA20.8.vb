@@ -475,7 +475,7 @@ Partial Public Class FrmSNA20
                         End If
                     Next
                     Pole.Write(Convert.ToString(TBuff))
-                    Pole.Write(Format(Val(Tt), "0.00"))
+                    Pole.Write(Format(Math.Round(Val(.Item(11, Row).Value), Users_Digits), "0.00"))
                 End If
             End If
             ' The second screen depends on DPole and more than one monitor, not on the COM port.

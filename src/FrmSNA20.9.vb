@@ -308,6 +308,7 @@ Partial Public Class FrmSNA20
                     If DG1.Columns(J).Visible Then
                         Ok = InStr(DG1.Rows(I).Cells(J).FormattedValue, SFind) <> 0
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(I).Cells(J)
                             DG1.Rows(I).Cells(J).Selected = True
                             DG1.Focus()
                             Exit Sub

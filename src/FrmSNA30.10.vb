@@ -76,6 +76,7 @@ Partial Public Class FrmSNA30
                     SomethingChanged()
                 End If
             End If
+            frm.Dispose()
         End If
     End Sub
 End Class

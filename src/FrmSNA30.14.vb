@@ -192,11 +192,13 @@ Partial Public Class FrmSNA30
                 For S = 0 To DG0.RowCount - 1
                     If DG0(2, S).Value <> "" Then
                         ' Rows with no currency in column 7, or in the voucher currency, use the
-                        ' voucher rate SolM. Other rows use their own rate in column 8.
+                        ' voucher rate SolM. Other rows use their own rate in column 8, or SolM
+                        ' when that rate is empty or zero and the rate divides.
                         If DG0(7, S).Value = "" Or DG0(2, S).Value = "" Or DG0(7, S).Value = SMoney.Text Then
                             T = Val(SolM.Text)
                         Else
                             T = Val(DG0(8, S).Value)
+                            If T = 0 And Not Users_Check(33) Then T = Val(SolM.Text)
                         End If
                         ' Example with debit 100, row rate 2 and SolM 4: the multiply mode gives
                         ' 100*2/4 = 50, and the divide mode gives 100/2*4 = 200.

@@ -15,6 +15,7 @@ Partial Public Class FrmSNA30
 
   Private Sub CmdCut_Click(sender As Object, e As EventArgs) Handles CmdCut1.Click, CmdCut2.Click, CmdCut3.Click
     Dim MyGrid As Object = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
+    If MyGrid.CurrentRow Is Nothing Then Exit Sub
     Call Add_Remove_Gather(sender.Tag, MyGrid, 8, MyGrid.CurrentRow.Index, True)
     If Cmd_Cut_S3(MyGrid, SDate) Then
       SumNumbers(Val(sender.Tag))
@@ -25,7 +26,7 @@ Partial Public Class FrmSNA30
 
   Private Sub CmdPast_Click(sender As Object, e As EventArgs) Handles CmdPast1.Click, CmdPast2.Click, CmdPast3.Click
     Dim MyGrid As Object = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
-    Call Add_Remove_Gather(sender.Tag, MyGrid, 8, MyGrid.CurrentRow.Index, True)
+    If MyGrid.CurrentRow IsNot Nothing Then Call Add_Remove_Gather(sender.Tag, MyGrid, 8, MyGrid.CurrentRow.Index, True)
     If Cmd_Past_S3(MyGrid, True) Then
       Call Add_Remove_Gather(sender.Tag, MyGrid, 8, MyGrid.CurrentRow.Index, False)
       SumNumbers(Val(sender.Tag))
@@ -64,6 +65,7 @@ Partial Public Class FrmSNA30
           If Ok Then
             With MyGrid.Rows(i).Cells(NIndex)
               .Selected = True
+              MyGrid.CurrentCell = MyGrid.Rows(i).Cells(NIndex)
             End With
             MyGrid.Focus()
             Exit Sub

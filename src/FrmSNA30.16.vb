@@ -18,7 +18,7 @@ Partial Public Class FrmSNA30
             Else
                 i = DG.CurrentRow.Index
             End If
-            For T = 0 To FrmExcel.DG.RowCount 'Import Records to DataGridView 
+            For T = 0 To FrmExcel.DG.RowCount - 1 'Import Records to DataGridView 
                 If DG.RowCount = 0 Then
                     DG.Rows.Insert(0)
                 Else
@@ -50,6 +50,7 @@ Partial Public Class FrmSNA30
             Cursor = Cursors.Default
             SomethingChanged()
         End If
+        FrmExcel.Dispose()
     End Sub
     Private Sub CmdXls_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdXls1_1.Click, _
         CmdXls2_1.Click, CmdXls3_1.Click

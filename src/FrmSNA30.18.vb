@@ -103,8 +103,11 @@ Partial Public Class FrmSNA30
         End If
     End Sub
 
+    Private CorrectionRunning As Boolean
+
     Private Sub CmdCorrection_Click(sender As Object, e As EventArgs) Handles CmdCorrection.Click
         On Error Resume Next
+        If CorrectionRunning Then Exit Sub
         Dim Rmin1, Rout1, Rmin2, Rout2, Rmin3, QtyNow1, QtyNow2, QtyNow3 As Double
         Dim NUnite1, NUnite2 As String
         Dim Unit, CUnit As Double
@@ -112,6 +115,7 @@ Partial Public Class FrmSNA30
         Dim SNameA As String
 
         If MsgBox(LMessage(163), vbQuestion + vbYesNo, STitle) = vbYes Then
+            CorrectionRunning = True
             Me.Cursor = Cursors.WaitCursor
 
             ' RemoveAt(0) repeated RowCount times empties the grid, since indexes shift after each
@@ -150,6 +154,7 @@ Partial Public Class FrmSNA30
                 QtyNow2 = Val(DS.Tables("Stock").Rows(I2).Item("QtyNow2").ToString)
                 QtyNow3 = Val(DS.Tables("Stock").Rows(I2).Item("QtyNow3").ToString)
                 Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DS.Tables("Stock").Rows(I2).Item("Code").ToString, "'", "''") & "'", "StockAB", DS)
+                If DS.Tables("StockAB").Rows.Count = 0 Then Continue For
                 ' Only the first StockAB row for the code is used. Unit and CUnit from it drive
                 ' all the arithmetic below.
                 Unit = Val(DS.Tables("StockAB").Rows(0).Item("NumType").ToString)
@@ -334,6 +339,7 @@ Partial Public Class FrmSNA30
             DG3.RowCount = DG3.RowCount + 50
             SumNumbers(3)
             Me.Cursor = Cursors.Default
+            CorrectionRunning = False
         End If
 
     End Sub
@@ -353,10 +359,10 @@ Partial Public Class FrmSNA30
             If Answer = vbYes Then S_Save(False)
             Me.Cursor = Cursors.Default
             SExit = Ok
-            If Ok Then Me.Close()
+            If Ok And Not ClosingNow Then Me.Close()
         Else
             SExit = True
-            Me.Close()
+            If Not ClosingNow Then Me.Close()
         End If
     End Sub
 
@@ -428,10 +434,14 @@ Partial Public Class FrmSNA30
 
     End Sub
 
+    Private ClosingNow As Boolean
+
     Private Sub Me_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' A close from the title bar or elsewhere asks about unsaved changes here. A close started
         ' by Sub_Exit already has SExit True and skips this, so the question is asked once.
+        ClosingNow = True
         If Not SExit Then Sub_Exit()
+        ClosingNow = False
         e.Cancel = Not SExit
         ' Check_For_Edit runs only when the form really closes. NumInv_KeyDown makes the same call
         ' before switching vouchers.
@@ -629,6 +639,7 @@ Partial Public Class FrmSNA30
                 ' DialogResult 1 is OK and 6 is Yes. Either one copies column 1 of the chosen row
                 ' into SCode, which runs its lookup.
                 If I = 1 Or I = 6 Then SCode.Text = MyForm.DG.Item(1, MyForm.DG.CurrentRow.Index).Value
+                MyForm.Dispose()
             End If
         End If
 
@@ -648,6 +659,7 @@ Partial Public Class FrmSNA30
                 tName = SName.Text
                 I = MyForm.ShowDialog(Me)
                 If I = 1 Or I = 6 Then SCode.Text = MyForm.DG.Item(1, MyForm.DG.CurrentRow.Index).Value
+                MyForm.Dispose()
             End If
         End If
 

@@ -19,7 +19,9 @@ Partial Public Class FrmSNA30
 
                 If i = -1 Then
                     ' On -1 the cursor goes to the next row instead of staying in this row.
+                    Err.Clear()
                     gridObj.CurrentCell = gridObj.Rows(gridObj.CurrentRow.Index + 1).Cells(CCell(gridObj, -1))
+                    If Err.Number <> 0 Then Exit Sub
                     ' Column 0 is copied from the row above only while empty, so typed values are
                     ' kept.
                     If gridObj.Item(0, gridObj.CurrentRow.Index).Value = "" Then gridObj.Item(0, gridObj.CurrentRow.Index).Value = gridObj.Item(0, gridObj.CurrentRow.Index - 1).Value

@@ -24,7 +24,9 @@ Partial Public Class FrmSNA30
                     ' -1 moves to the next row; any other value is a column in the same row.
                     If i = -1 Then
 
+                        Err.Clear()
                         .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(CCell(DG, -1))
+                        If Err.Number <> 0 Then Exit Sub
                         ' Column 0 is copied from the row above only when empty.
                         If .Item(0, .CurrentRow.Index).Value = "" Then
                             .Item(0, .CurrentRow.Index).Value = .Item(0, .CurrentRow.Index - 1).Value

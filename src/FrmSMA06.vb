@@ -433,6 +433,7 @@ Public Class FrmSMA06
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     SomethingChanged()
                     .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index).Value = .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index - 1).Value
+                    SumNumbers()
 
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 0 Then
                     Read_Text_Where(Me.ACombo1, "Stock_I", "SDesc", " Where [Num] > 0")
@@ -448,6 +449,7 @@ Public Class FrmSMA06
                     .Rows.RemoveAt(.CurrentRow.Index)
                     ' Removing a row counts as a change so the deletion can be saved.
                     SomethingChanged()
+                    SumNumbers()
 
                 ElseIf e.KeyCode = Keys.Enter Then
                     ' Suppressing the key press keeps Enter from reaching DG_KeyPress and

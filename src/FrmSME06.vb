@@ -375,6 +375,7 @@ Public Class FrmSME06
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 SomethingChanged()
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
+                SumNumbers()
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 0 Then
                 Read_Text_Where(ACombo1, "Stock_I", "SDesc", " Where [Num] > 0")
                 Activation_Item(1)
@@ -386,6 +387,7 @@ Public Class FrmSME06
             ElseIf e.KeyCode = Keys.F8 Then
                 DG.Rows.RemoveAt(DG.CurrentRow.Index)
                 SomethingChanged()
+                SumNumbers()
             ElseIf e.KeyCode = Keys.Enter Then
                 ' Suppressing the key stops the grid from moving on its own. The form moves the
                 ' selection instead, to the next row when CCell returns -1.

@@ -216,7 +216,7 @@ Public Class FrmSMA07
                             If Users_Check(33) Then
                                 Text1.Text = Round(Val(Betwen.Text) * SolM / Val(.Item(8, Row).Value), CInt(Users_Digits))
                             Else
-                                Text1.Text = Round(Val(Betwen.Text) * SolM * Val(.Item(8, Row).Value), CInt(Users_Digits))
+                                Text1.Text = Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / SolM, CInt(Users_Digits))
                             End If
                         End If
                     End If
@@ -493,6 +493,7 @@ Public Class FrmSMA07
         ' Only balanced entries are saved, that is, when the rounded difference is zero.
         If Val(Betwen.Text) <> 0 Then
             MsgBox(LMessage(128), MsgBoxStyle.Exclamation, STitle)
+            Close_Net()
             Ok = False : DG.Focus() : Exit Sub
         End If
         ' ------------------------------------------------ 

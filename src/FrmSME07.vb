@@ -156,7 +156,7 @@ Public Class FrmSME07
                             If Users_Check(33) Then
                                 Text1.Text = Math.Round(Val(Betwen.Text) * SolM / Val(.Item(8, Row).Value), Users_Digits)
                             Else
-                                Text1.Text = Math.Round(Val(Betwen.Text) * SolM * Val(.Item(8, Row).Value), Users_Digits)
+                                Text1.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / SolM, Users_Digits)
                             End If
                         End If
                     End If
@@ -495,6 +495,7 @@ Public Class FrmSME07
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the value from the same column of the row above.
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
+                SumNumbers() : SomethingChanged()
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 2 Then
                 Activation_FrmAL01(DG.Item(2, DG.CurrentRow.Index).Value, "", 0)
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 3 Then

@@ -91,6 +91,37 @@ Public Class SlipsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' An invoice card's expenses voucher (FrmSMA07, as CmdExp1 opens it): a debit line with no credit, its save
+    ' refused as unbalanced, and the company file not left locked.
+    <Fact>
+    Public Sub ExpensesVoucherRefusedLeavesNoLock()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Messages.Clear()
+        Dim locked As Boolean, ask = ACCOUNT.MdlConnection.Users_Check(3)
+        ACCOUNT.MdlConnection.T_UUID = "H5-expenses" : ACCOUNT.MdlConnection.tMoney = "" : ACCOUNT.MdlConnection.tSolM = 1
+        DialogActions("FrmSMA07") = Sub(f)
+                                        Dim g As DataGridView = Ctl(f, "DG")
+                                        g(2, 0).Value = "H5X"
+                                        TypeCell(f, 0, 0, "10")
+                                        Ctl(f, "CmdSave").PerformClick()
+                                        locked = NetFlag()
+                                        f.Close()
+                                    End Sub
+        Dim frm As New ACCOUNT.FrmSMA07 With {.TNew_Edit = True, .Tag = False}
+        Try
+            ACCOUNT.MdlConnection.Users_Check(3) = False
+            frm.ShowDialog(Main)
+        Finally
+            ACCOUNT.MdlConnection.Users_Check(3) = ask
+            Rows(CompanyPath, "UPDATE [Users] SET [Net] = 0")
+            frm.Dispose()
+        End Try
+        Assert.True(Messages.Contains("T2.128"), "the unbalanced save was not refused; " & Report())
+        Assert.False(locked, "the refused save left Users.Net set; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuZ30 → the POS print setup (FrmReceiptA/FrmReceiptE): a header and footer typed, Exit saves them; the form
     ' made anew (as in a new run) shows them again.
     <Theory>

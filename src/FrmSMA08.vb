@@ -392,6 +392,7 @@ Public Class FrmSMA08
                     End If
                     DS.Clear()
                 End If
+                F.Dispose()
             End If
         ElseIf Users_CheckL(1) And Hor_Rec.TableType = 0 Then
             Dim F As New FrmALA01
@@ -411,6 +412,7 @@ Public Class FrmSMA08
                 ' Passing 11 skips the VAT rescale and zeroing in SumNumbers.
                 SumNumbers(1, 11)
             End If
+            F.Dispose()
         ElseIf Users_EmpChk(51) And Hor_Rec.TableType = 1 Then
             Dim F As New FrmALA02
             tCode = ttCode : tName = ttName
@@ -428,6 +430,7 @@ Public Class FrmSMA08
                 DS.Clear()
                 SumNumbers(1, 11)
             End If
+            F.Dispose()
         ElseIf Users_EmpChk(61) And Hor_Rec.TableType = 2 Then
             Dim F As New FrmALA03
             tCode = ttCode : tName = ttName
@@ -445,6 +448,7 @@ Public Class FrmSMA08
                 DS.Clear()
                 SumNumbers(1, 11)
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -469,6 +473,7 @@ Public Class FrmSMA08
                 End If
                 DS.Clear()
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -615,9 +620,6 @@ Public Class FrmSMA08
                             DataUpDate("ACC_E", "[SNumDoc] = '" & Replace(.Item(0, R).Value & "", "'", "''") & "'", " Where [Type] = 0 And NumDoc = '" & UUIDRstock & "'", .Item(21, R).Value, NoInv, 0, False)
                         End If
                     End If
-                    ' The first payment in column 13 is added only after the old record's amount
-                    ' has been settled above.
-                    SolPay = SolPay + Val(.Item(13, R).Value)
 
                     If NumRstcok = 0 Then
                         Read_NumB_StockF(CodeInv, NoInv, Hor_Rec.NumInv, Hor_Rec.SInvQty, NumB, "")
@@ -666,6 +668,9 @@ Public Class FrmSMA08
                     ' This runs after the payment-method step, so an invoice whose account is the
                     ' payment account or Hor_Rec.Code4 ends with a zero first payment.
                     If .Item(2, R).Value = CTPay Or .Item(2, R).Value = Hor_Rec.Code4 Then .Item(13, R).Value = 0
+                    ' The first payment in column 13 is added only after the old record's amount
+                    ' has been settled and the payment method applied above.
+                    SolPay = SolPay + Val(.Item(13, R).Value)
                     If .Item(1, R).Value = "" Then .Item(1, R).Value = Format(TDate.Value, "yyyy/MM/dd")
                     ' From here on, TDate only holds the row date. The voucher lines, ACC_D and
                     ' Stock_F all take their date from it.
@@ -822,7 +827,8 @@ Public Class FrmSMA08
                         ' For the first payment method, the first payment in column 13 follows the
                         ' net.
                         If .Item(14, I1).Value = ACombo1.Items(0) Then .Item(13, I1).Value = .Item(12, I1).Value
-                        Qty.Text = Val(Qty.Text) + 1 : MVAT.Text = Val(MVAT.Text) + Val(.Item(11, I1).Value)
+                        If .Item(2, I1).Value <> "" Then Qty.Text = Val(Qty.Text) + 1
+                        MVAT.Text = Val(MVAT.Text) + Val(.Item(11, I1).Value)
                         Total.Text = Val(Total.Text) + Val(.Item(12, I1).Value)
                         .Rows(I1).HeaderCell.Value = (I1 + 1).ToString
                     Next
@@ -1091,6 +1097,8 @@ Public Class FrmSMA08
         On Error Resume Next
         ' No menu opens when the account cell of the clicked pair is empty.
         If DG.RowCount = 0 Then Exit Sub
+        Dim Hit As DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = MouseButtons.Right And Hit.RowIndex > -1 And Hit.ColumnIndex > -1 Then DG.CurrentCell = DG.Item(Hit.ColumnIndex, Hit.RowIndex)
         If DG.CurrentCell.ColumnIndex = 2 Or DG.CurrentCell.ColumnIndex = 3 Then
             If DG.Item(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
         ElseIf DG.CurrentCell.ColumnIndex = 17 Or DG.CurrentCell.ColumnIndex = 18 Then

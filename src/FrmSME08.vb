@@ -612,7 +612,6 @@ Public Class FrmSME08
                                        Stocks & "'", .Item(21, Row).Value, NoInv, 0, False)
                         End If
                     End If
-                    SolPay = SolPay + Val(.Item(13, Row).Value)
                     If Version = 0 Then
                         Read_NumB_StockF(CodeInv, NoInv, Hor_Rec.NumInv, Hor_Rec.SInvQty, NumB, "")
                         History_Check(108, .Item(0, Row).Value, Hor_Rec.Shortcut2, .Item(3, Row).Value & " - " & Val(.Item(12, Row).Value) & " " & SMoney.Text)
@@ -660,6 +659,7 @@ Public Class FrmSME08
                     ' No first payment is kept when the invoice account is the paying account
                     ' itself or Hor_Rec.Code4.
                     If .Item(2, Row).Value = Acc1 Or .Item(2, Row).Value = Hor_Rec.Code4 Then .Item(13, Row).Value = 0
+                    SolPay = SolPay + Val(.Item(13, Row).Value)
                     If .Item(1, Row).Value = "" Then .Item(1, Row).Value = Format(TDate.Value, "dd/MM/yyyy")
                     TDate.Value = .Item(1, Row).Value
                     ' Journal lines are built in DG2 only when Hor_Rec.Check(6). An empty column
@@ -691,7 +691,7 @@ Public Class FrmSME08
                                 "[NumB] = " & AccNumB & ", [Code] = 13, [NoInv] = '" & NoInv & "', [SSendE] = '', [NoInvE] = '" &
                                 Hor_Rec.Shortcut2 & "', [NumInv] = " & Version & ", [Maden] = " & Maden & ", " &
                                 "[Daen] = " & Daen & ", [Betwen] = " & Betwen & ", [Money] = '" & SMoney.Text & "', [SolM] = " &
-                                Val(SolM.Text) & ", [NameD] = '" & TPayE.Text.Trim & "', [Note] = '" & SqlText(.Item(15, Row).Value) &
+                                Val(SolM.Text) & ", [NameD] = '" & SqlText(TPayE.Text.Trim) & "', [Note] = '" & SqlText(.Item(15, Row).Value) &
                                 "', [SP] = " & Change_To_String(SP.Checked) & ", [Send] = " & Change_To_String(RMoney10.Checked) &
                                 ", [UserName] = '" & Users_UserName & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'",
                                " Where [UUID] = '" & Stocks & "'", .Item(0, Row).Value, NoInv, 0, False)
@@ -706,7 +706,7 @@ Public Class FrmSME08
                       "', [SolM] = " & Val(SolM.Text) & ", [Code] = '" & SqlText(.Item(2, Row).Value) & "', [Name] = '" &
                       SqlText(.Item(3, Row).Value) & "', [CCode] = '" & SqlText(.Item(4, Row).Value) & "', [Customer] = '" &
                       SqlText(.Item(5, Row).Value) & "', [TPay] = '" & Convert_TPay(.Item(14, Row).Value, "A") & "', [TPayE] = '" &
-                      TPayE.Text.Trim & "', [PayTime] = " & Acc & ", [Note] = '" & SqlText(.Item(15, Row).Value) & "', " &
+                      SqlText(TPayE.Text.Trim) & "', [PayTime] = " & Acc & ", [Note] = '" & SqlText(.Item(15, Row).Value) & "', " &
                       "[SalesMan] = '" & SqlText(.Item(16, Row).Value) & "', [Audit] = " & Change_To_String(Audit.Checked) & ", " &
                       "[SP] = " & Change_To_String(SP.Checked) & ", [Send] = " & Change_To_String(RMoney10.Checked) & ", " &
                       "[UserName] = '" & Users_UserName & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'",
@@ -777,11 +777,12 @@ Public Class FrmSME08
                         ' Rescales VAT to the discounted base, plus expenses when
                         ' Hor_Rec.Check(8). For example, base 100, VAT 15 and discount 10 give 15
                         ' * 90 / 100 = 13.5. The guard on column 22 avoids dividing by zero.
-                        ' Passing Col 11 skips this step and the zeroing below.
-                        If Col <> 11 And Val(.Item(22, Row).Value) <> 0 And Not Hor_Rec.Check(13) And Hor_Rec.Check(8) Then
+                        ' Passing Col 11 skips this step and the zeroing below. A zero rate keeps
+                        ' the VAT as entered.
+                        If Col <> 11 And Val(.Item(10, Row).Value) <> 0 And Val(.Item(22, Row).Value) <> 0 And Not Hor_Rec.Check(13) And Hor_Rec.Check(8) Then
                             .Item(11, Row).Value = Math.Round((Val(.Item(22, Row).Value) - Val(.Item(8, Row).Value) + Val(.Item(9, Row).Value)) *
                                 Val(.Item(11, Row).Value) / Val(.Item(22, Row).Value), Users_Digits)
-                        ElseIf Col <> 11 And Val(.Item(22, Row).Value) <> 0 And Not Hor_Rec.Check(13) And Not Hor_Rec.Check(8) Then
+                        ElseIf Col <> 11 And Val(.Item(10, Row).Value) <> 0 And Val(.Item(22, Row).Value) <> 0 And Not Hor_Rec.Check(13) And Not Hor_Rec.Check(8) Then
                             .Item(11, Row).Value = Math.Round((Val(.Item(22, Row).Value) - Val(.Item(8, Row).Value)) *
                                 Val(.Item(11, Row).Value) / Val(.Item(22, Row).Value), Users_Digits)
                         End If
@@ -794,7 +795,7 @@ Public Class FrmSME08
                         ' For the payment method in ACombo1.Items(0), the first payment always
                         ' equals the net.
                         If .Item(14, Row).Value = ACombo1.Items(0) Then .Item(13, Row).Value = .Item(12, Row).Value
-                        Qty.Text = Val(Qty.Text) + 1
+                        If .Item(2, Row).Value <> "" Then Qty.Text = Val(Qty.Text) + 1
                         MVAT.Text = Val(MVAT.Text) + Val(.Item(11, Row).Value)
                         Total.Text = Val(Total.Text) + Val(.Item(12, Row).Value)
                         .Rows(Row).HeaderCell.Value = (Row + 1).ToString

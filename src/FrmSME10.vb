@@ -242,6 +242,7 @@ Public Class FrmSME10
                     DG.Item(6, Row).Value = .Item(2, .CurrentRow.Index).Value
                 End With
             End If
+            FrmP.Dispose()
         End If
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
@@ -738,6 +739,7 @@ Public Class FrmSME10
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 Code2.Text = FrmP.DG.Item(1, FrmP.DG.CurrentRow.Index).Value
             End If
+            FrmP.Dispose()
         End If
     End Sub
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Text1.KeyDown
@@ -819,7 +821,7 @@ Public Class FrmSME10
                     Read_Text(ACombo1, "ACC_K", "Type")
                     Activation_Item(1)
                     ACombo1.Text = .Item(4, .CurrentRow.Index).Value
-                ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 14 Then
+                ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 1 Then
                     Activation_Item(3)
                     If .Item(1, .CurrentRow.Index).Value = "" Then
                         TDate1.Value = InvDate

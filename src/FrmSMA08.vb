@@ -804,10 +804,11 @@ Public Class FrmSMA08
 
                         ' Scales the VAT to the discounted base, adding expenses (column 9) when
                         ' Check(8) is set: (1000 - 100 + 50) * 150 / 1000 = 142.5. This is skipped
-                        ' when column 22 is zero, so it never divides by zero.
-                        If Col <> 11 And Val(.Item(22, I1).Value) <> 0 And Not Hor_Rec.Check(13) And Hor_Rec.Check(8) Then
+                        ' when column 22 is zero, so it never divides by zero, and for a zero rate,
+                        ' whose VAT is kept as entered.
+                        If Col <> 11 And Val(.Item(10, I1).Value) <> 0 And Val(.Item(22, I1).Value) <> 0 And Not Hor_Rec.Check(13) And Hor_Rec.Check(8) Then
                             .Item(11, I1).Value = Math.Round(((Val(.Item(22, I1).Value) - Val(.Item(8, I1).Value) + Val(.Item(9, I1).Value)) * Val(.Item(11, I1).Value)) / Val(.Item(22, I1).Value), Users_Digits)
-                        ElseIf Col <> 11 And Val(.Item(22, I1).Value) <> 0 And Not Hor_Rec.Check(13) And Not Hor_Rec.Check(8) Then
+                        ElseIf Col <> 11 And Val(.Item(10, I1).Value) <> 0 And Val(.Item(22, I1).Value) <> 0 And Not Hor_Rec.Check(13) And Not Hor_Rec.Check(8) Then
                             .Item(11, I1).Value = Math.Round(((Val(.Item(22, I1).Value) - Val(.Item(8, I1).Value)) * Val(.Item(11, I1).Value)) / Val(.Item(22, I1).Value), Users_Digits)
                         End If
                         ' When Hor_Rec.Check(11) is off, the VAT amount is forced to zero unless

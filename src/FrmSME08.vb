@@ -372,6 +372,7 @@ Public Class FrmSME08
                     End If
                     DS.Clear()
                 End If
+                FrmScr03.Dispose()
             End If
         Else
             If Users_CheckL(1) And Hor_Rec.TableType = 0 Then
@@ -393,6 +394,7 @@ Public Class FrmSME08
                     End If
                     DS.Clear() : SumNumbers(1, 11)
                 End If
+                FrmScr03.Dispose()
             Else
                 If Users_EmpChk(51) And Hor_Rec.TableType = 1 Then
                     Dim FrmScr03 As New FrmALE02
@@ -413,6 +415,7 @@ Public Class FrmSME08
                         End If
                         DS.Clear() : SumNumbers(1, 11)
                     End If
+                    FrmScr03.Dispose()
                 ElseIf Users_EmpChk(61) And Hor_Rec.TableType = 2 Then
                     Dim FrmScr03 As New FrmALE03
                     tCode = ttCode
@@ -432,6 +435,7 @@ Public Class FrmSME08
                         End If
                         DS.Clear() : SumNumbers(1, 11)
                     End If
+                    FrmScr03.Dispose()
                 End If
             End If
         End If
@@ -456,6 +460,7 @@ Public Class FrmSME08
                 End If
                 DS.Clear()
             End If
+            FrmScr06.Dispose()
         End If
     End Sub
     ''' <summary>

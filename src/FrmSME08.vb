@@ -1038,6 +1038,8 @@ Public Class FrmSME08
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim Hit As DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And Hit.RowIndex > -1 And Hit.ColumnIndex > -1 Then DG.CurrentCell = DG.Item(Hit.ColumnIndex, Hit.RowIndex)
         ' The menu needs an account in the row: columns 2/3 check column 2, and columns 17/18
         ' check column 17.
         If DG.CurrentCell.ColumnIndex = 2 Or DG.CurrentCell.ColumnIndex = 3 Then

@@ -229,6 +229,7 @@ Public Class FrmSMA10
                 DG.Item(5, Row).Value = FrmALA01.DG.Item(1, FrmALA01.DG.CurrentRow.Index).Value
                 DG.Item(6, Row).Value = FrmALA01.DG.Item(2, FrmALA01.DG.CurrentRow.Index).Value
             End If
+            FrmALA01.Dispose()
         End If
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
@@ -713,6 +714,7 @@ Public Class FrmSMA10
                 If i = 1 Or i = 6 Then
                     Code2.Text = FrmALA01.DG.Item(1, FrmALA01.DG.CurrentRow.Index).Value
                 End If
+                FrmALA01.Dispose()
             End If
         End If
     End Sub

@@ -856,6 +856,8 @@ Public Class FrmSMA10
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim Hit As DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = MouseButtons.Right And Hit.RowIndex > -1 And Hit.ColumnIndex > -1 Then DG.CurrentCell = DG.Item(Hit.ColumnIndex, Hit.RowIndex)
         If DG.Item(5, DG.CurrentRow.Index).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             Me.PopMnu.Show(MousePosition.X, MousePosition.Y)

@@ -881,6 +881,8 @@ Public Class FrmSME10
         On Error Resume Next
         With DG
             If .RowCount = 0 Then Exit Sub
+            Dim Hit As DataGridView.HitTestInfo = .HitTest(e.X, e.Y)
+            If e.Button = Windows.Forms.MouseButtons.Right And Hit.RowIndex > -1 And Hit.ColumnIndex > -1 Then .CurrentCell = .Item(Hit.ColumnIndex, Hit.RowIndex)
             If .Item(5, .CurrentRow.Index).Value = "" Then Exit Sub
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 PopMnu.Show(MousePosition.X, MousePosition.Y)

@@ -338,6 +338,35 @@ Public Class SlipsTests
         Assert.Equal(2, listed)
         Assert.Empty(Errors)
     End Sub
+
+    ' The same screen on a type whose fourth (paying) account is the box: an invoice of the box itself keeps no first
+    ' payment, so it is saved with nothing paid (SolPay as SolD).
+    <Fact>
+    Public Sub HorizontalInvoiceOfThePayingAccountIsSavedUnpaid()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewAccount("955", "H5 Boxes")
+        NewAccount("9551", "H5 Box", "955")
+        Dim item = NewType(Main.MenuZ507, "507", 35 - 33, "H5HB", "H5 Box invoice", Main.MenuI71, Sub(f) Ctl(f, "Note108").Text = "9551")
+        DialogActions("FrmSAA70") = Sub(f)
+                                        Ctl(f, "P12").PerformClick()
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSMA08") = Sub(f)
+                                        TypeCell(f, 2, 0, "9551") : TypeCell(f, 6, 0, "80") : TypeCell(f, 13, 0, "30")
+                                        Ctl(f, "CmdSave").PerformClick()
+                                        Ctl(f, "CmdExit").PerformClick()
+                                        If f.Visible Then f.Close()
+                                    End Sub
+        Click(item)
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [SolD], [SolPay] FROM [Stock_F] WHERE [NoInv] = 'H5HB'")
+        Assert.True(saved.Rows.Count = 1, saved.Rows.Count & " Stock_F rows; " & Report())
+        Assert.Equal(0.0, Val(saved.Rows(0)("SolD").ToString()))
+        Assert.Equal(0.0, Val(saved.Rows(0)("SolPay").ToString()))
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuB1 → the item list (FrmBAA1) → New → the item card (FrmBNA1): code, name, group, currency, unit and the
     ' first sale price typed in its price grid, saved.
     Private Sub NewItem(code As String, name As String, price As Double)

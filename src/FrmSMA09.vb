@@ -363,9 +363,9 @@ Public Class FrmSMA09
 
             If i = vbYes Or i = vbOK Then
                 With F.DG
-                    ' The Row argument is replaced by the current grid row, so the value callers
-                    ' pass has no effect.
-                    Row = DG.CurrentRow.Index
+                    ' Unless an editor's text is being committed to Row, the chosen account goes
+                    ' to the current grid row.
+                    If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                     SomethingChanged()
                     DG.Item(5, Row).Value = .Item(1, .CurrentRow.Index).Value
                     DG.Item(6, Row).Value = .Item(2, .CurrentRow.Index).Value
@@ -1233,7 +1233,7 @@ Public Class FrmSMA09
                     Call Read_Text(ACombo1, "ACC_K", "Type")
                     Call Activation_Item(1)
                     ACombo1.Text = .Item(4, .CurrentRow.Index).Value
-                ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 14 Then
+                ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 1 Then
                     Call Activation_Item(3)
                     If .Item(1, .CurrentRow.Index).Value = "" Then
                         TDate1.Value = FPay.Value

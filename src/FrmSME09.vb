@@ -1005,7 +1005,7 @@ Public Class FrmSME09
                 Read_Text(ACombo1, "ACC_K", "Type")
                 Activation_Item(1)
                 ACombo1.Text = DG.Item(4, DG.CurrentRow.Index).Value
-            ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 14 Then
+            ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 1 Then
                 Activation_Item(3)
                 If DG.Item(1, DG.CurrentRow.Index).Value = "" Then
                     TDate1.Value = FPay.Value

@@ -273,9 +273,9 @@ Public Class FrmSME09
             i = F.ShowDialog(Me)
             ' 1 and 6 are the OK and Yes dialog results.
             If (i = 6 Or i = 1) Then
-                ' Row is replaced by the current row, so callers that pass 0 still fill the
-                ' selected row.
-                Row = DG.CurrentRow.Index
+                ' Unless an editor's text is being committed to Row, the chosen account goes
+                ' to the current row.
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 SomethingChanged()
                 DG.Item(5, Row).Value = F.DG.Item(1, F.DG.CurrentRow.Index).Value
                 DG.Item(6, Row).Value = F.DG.Item(2, F.DG.CurrentRow.Index).Value

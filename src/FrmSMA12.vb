@@ -218,8 +218,8 @@ Public Class FrmSMA12
             tName = ttName
             i = A.ShowDialog(Me)
             If i = vbYes Or i = vbOK Then
-                ' The Row argument is replaced by the grid's current row, so callers can pass 0.
-                Row = .CurrentRow.Index
+                ' Unless the editor's text is being committed to Row, the grid's current row is used.
+                If Not bDoNotEdit Then Row = .CurrentRow.Index
                 ' The dialog's chosen row is looked up again by exact code. Appending "" turns an
                 ' empty cell into an empty string.
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(A.DG.Item(1, A.DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
@@ -233,6 +233,7 @@ Public Class FrmSMA12
                 End If
                 DS.Clear()
             End If
+            A.Dispose()
         End With
     End Sub
 

@@ -165,9 +165,9 @@ Public Class FrmSME12
             ' leaves the row untouched.
             If I = 6 Or I = 1 Then
                 With DG
-                    ' The Row argument is replaced by the grid's current row, so callers that pass
-                    ' 0 still update the right row.
-                    Row = .CurrentRow.Index
+                    ' Unless the editor's text is being committed to Row, the grid's current row
+                    ' is used.
+                    If Not bDoNotEdit Then Row = .CurrentRow.Index
                     Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(CStr(F.DG.Item(1, F.DG.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
                     If DS.Tables("ACC_A").Rows.Count > 0 Then
                         If DS.Tables("ACC_A").Rows(0)("NoName").ToString Then
@@ -180,6 +180,7 @@ Public Class FrmSME12
                     DS.Clear()
                 End With
             End If
+            F.Dispose()
         End If
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
@@ -198,7 +199,7 @@ Public Class FrmSME12
             Case Else
                 Call Activation_Item(2)
                 Text1.Text = ""
-                SendKeys.Send(CStr(KeyCode))
+                SendKeys.Send(Key_Text(KeyCode))
                 SendKeys.Send("{End}")
         End Select
     End Sub

@@ -371,6 +371,7 @@ Public Class FrmSMA09
                     DG.Item(6, Row).Value = .Item(2, .CurrentRow.Index).Value
                 End With
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -1125,6 +1126,7 @@ Public Class FrmSMA09
             If i = vbYes Or i = vbOK Then
                 Code2.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 

@@ -280,6 +280,7 @@ Public Class FrmSME09
                 DG.Item(5, Row).Value = F.DG.Item(1, F.DG.CurrentRow.Index).Value
                 DG.Item(6, Row).Value = F.DG.Item(2, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -918,6 +919,7 @@ Public Class FrmSME09
                 tName = Name2.Text
                 i = F.ShowDialog(Me)
                 If (i = 1 Or i = 6) Then Code2.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
+                F.Dispose()
             End If
         End If
     End Sub

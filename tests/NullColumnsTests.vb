@@ -258,8 +258,26 @@ Public Class NullColumnsTests
                                                          TypeIn(f, "DG1", "Text1", 8, i, qty(i).ToString())
                                                          TypeIn(f, "DG1", "Text1", 11, i, price(i).ToString())
                                                      Next
-                                                     ' F1: the invoice's settings (as the type gives them), then its journal lines are written
-                                                     DialogActions("FrmSMA12") = Sub(d) d.Close()
+                                                     ' F1: the invoice's settings (as the type gives them), then its journal lines are written; a
+                                                     ' code typed into the first row that matches several accounts, then another row clicked: the
+                                                     ' account picked in the list (the same 932) goes to the first row, the clicked one keeps its own
+                                                     DialogActions("FrmSMA12") = Sub(d)
+                                                                                     Try
+                                                                                         Dim g As DataGridView = Ctl(d, "DG"), was = g(1, 0).Value & "|" & g(1, 1).Value
+                                                                                         DialogActions("FrmALA01") = Sub(l)
+                                                                                                                         Ctl(l, "SCode").Text = "932"
+                                                                                                                         Ctl(l, "P03").PerformClick()
+                                                                                                                     End Sub
+                                                                                         g.CurrentCell = g(1, 0)
+                                                                                         Key(g, Keys.F2)
+                                                                                         Ctl(d, "Text1").Text = "93"
+                                                                                         g.CurrentCell = g(1, 1)
+                                                                                         g.GetType().GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(1, 1)})
+                                                                                         Assert.Equal(was, g(1, 0).Value & "|" & g(1, 1).Value)
+                                                                                     Finally
+                                                                                         d.Close()
+                                                                                     End Try
+                                                                                 End Sub
                                                      Key(f, Keys.F1)
                                                      Pump(300)
                                                      Ctl(f, "CmdSave").PerformClick()

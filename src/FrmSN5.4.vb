@@ -291,6 +291,7 @@ Partial Public Class FrmSN5
                     DS.Clear()
                 Next
             End If
+            FRM.Dispose()
         End If
     End Sub
 
@@ -495,7 +496,7 @@ Partial Public Class FrmSN5
 
     ''' <summary>
     ''' Ok is True when no other Stock_F row has the same NoInv and NumInv, or when the match is
-    ''' this card (NumRec).
+    ''' this card (NumRec). A failed query leaves Ok False.
     ''' </summary>
     Private Sub Is_Older()
         On Error Resume Next
@@ -507,11 +508,14 @@ Partial Public Class FrmSN5
             GSQLCmd.Parameters.AddWithValue("@NoInv", NoInv.Text)
             GSQLCmd.Parameters.AddWithValue("@NumInv", NumInv.Text)
 
+            Err.Clear()
             GDR = GSQLCmd.ExecuteReader
             ' Only the first matching row is compared with NumRec.
             GDR.Read()
 
-            If GDR.HasRows = False Then
+            If Err.Number <> 0 Then
+                Ok = False
+            ElseIf GDR.HasRows = False Then
                 Ok = True
             ElseIf GDR.Item("Number") = NumRec Then
                 Ok = True
@@ -527,10 +531,13 @@ Partial Public Class FrmSN5
             AccessCmd.Parameters.AddWithValue("NoInv", NoInv.Text)
             AccessCmd.Parameters.AddWithValue("NumInv", NumInv.Text)
 
+            Err.Clear()
             AccessDR = AccessCmd.ExecuteReader
             AccessDR.Read()
 
-            If AccessDR.HasRows = False Then
+            If Err.Number <> 0 Then
+                Ok = False
+            ElseIf AccessDR.HasRows = False Then
                 Ok = True
             ElseIf AccessDR.Item("Number") = NumRec Then
                 Ok = True

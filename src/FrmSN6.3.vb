@@ -27,7 +27,7 @@ Partial Public Class FrmSN6
     ''' </summary>
     Private Sub Ref(ByVal Index As Integer)
         ' With On Error Resume Next, a failing step is passed over and the rest of the method
-        ' still runs.
+        ' still runs, except a failed fill, which is reported and ends the reload.
         On Error Resume Next
         Dim P2 As DataGridView
         Dim X, J, I2 As Integer
@@ -42,13 +42,16 @@ Partial Public Class FrmSN6
                 For J = P2.RowCount - 1 To 0 Step -1
                     .Rows.RemoveAt(0)
                 Next
+                Err.Clear()
                 If DatabaseType Then
                     Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [Stock_M] Where [Number] = " & NumRec & " Order By [Num]", GSQLConnection)
                     Adapt.Fill(DS, "Stock_M")
+                    If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : Exit Sub
                     DG_Size(1)
                 Else
                     AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [Stock_M] Where [Number] = " & NumRec & " Order By [Num]", AccessConnection)
                     AAdapt.Fill(DS, "Stock_M")
+                    If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : Exit Sub
                     DG_Size(1)
                 End If
                 ' R starts at -1 and the grid was emptied, so grid row R and table row R stay
@@ -75,13 +78,16 @@ Partial Public Class FrmSN6
                 For J = P2.RowCount - 1 To 0 Step -1
                     .Rows.RemoveAt(0)
                 Next
+                Err.Clear()
                 If DatabaseType Then
                     Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_E] Where [Number] = " & NumQ & " Order By [Num]", GSQLConnection)
                     Adapt.Fill(DS, "ACC_E")
+                    If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : Exit Sub
                     DG_Size(2)
                 Else
                     AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_E] Where [Number] = " & NumQ & " Order By [Num]", AccessConnection)
                     AAdapt.Fill(DS, "ACC_E")
+                    If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle) : Exit Sub
                     DG_Size(2)
                 End If
                 For I2 = 1 To DS.Tables("ACC_E").Rows.Count
@@ -436,6 +442,7 @@ Partial Public Class FrmSN6
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            FrmAL1.Dispose()
         End If
     End Sub
 #End Region

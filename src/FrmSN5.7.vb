@@ -282,6 +282,7 @@ Partial Public Class FrmSN5
                     ' overwrites the Ok flag that the save handlers also use.
                     Ok = InStr(DG.Rows(i).Cells(j).FormattedValue, SFind)
                     If Ok = True Then
+                        DG.CurrentCell = DG.Rows(i).Cells(j)
                         DG.Rows(i).Cells(j).Selected = True
                         DG.Focus()
                         Exit Sub

@@ -234,6 +234,7 @@ Partial Public Class FrmSN6
                         ' Ok here is the same field S_Save uses.
                         Ok = InStr(DG1.Rows(R).Cells(C).FormattedValue, SFind) <> 0
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(R).Cells(C)
                             DG1.Rows(R).Cells(C).Selected = True
                             DG1.Focus()
                             Exit Sub

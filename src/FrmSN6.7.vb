@@ -113,7 +113,7 @@ Partial Public Class FrmSN6
                     ' The result lands in Ok, the same flag the New and Exit flows set before they
                     ' read it.
                     Ok = InStr(DG1.Rows(b).Cells(a).FormattedValue, SFind) <> 0
-                    If Ok Then DG1.Rows(b).Cells(a).Selected = True : DG1.Focus() : Exit Sub
+                    If Ok Then DG1.CurrentCell = DG1.Rows(b).Cells(a) : DG1.Rows(b).Cells(a).Selected = True : DG1.Focus() : Exit Sub
                 Next
                 a = 0
             Next

@@ -88,6 +88,7 @@ Partial Public Class FrmSN6
     End Sub
 
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 1 Then         'Mặt hàng
             Call Read_Text(ACombo1, "Stock_M", "Name")
             Call Activation_Item(1, 1)
@@ -240,6 +241,7 @@ Partial Public Class FrmSN6
         End If
     End Sub
     Private Sub DG2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then             'Mã Tàn khoản
             Call Activation_FrmAL1(DG2(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then         'Mã khách hàng

@@ -2,13 +2,15 @@ Partial Public Class FrmVELLANO13
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdChange_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdChange.Click
-        On Error Resume Next
+        On Error GoTo ConvertError
 
         If Check_Sync(True) Then
             Exit Sub
         End If
         Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & UUID & "'", "Stock_F", DS)
         If DS.Tables("Stock_F").Rows(0).Item("CodeInv").ToString >= 4 Then '  CodeInv >= 4 ฟอร์มนี้ใช้ สำหรับ booking และ return
+            ' Past the header check a failing step is skipped and the rest still runs.
+            On Error Resume Next
             DS.Clear()
             SumNumbers(1, False)
             SumNumbers(2, True)
@@ -266,6 +268,10 @@ Partial Public Class FrmVELLANO13
             CmdSave.Enabled = False
             NewEdit = False
         End If
+        Exit Sub
+
+ConvertError:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
     Private Sub Sub_Exit()
         Dim i As Integer

@@ -320,6 +320,8 @@ ConvertError:
                     End If
                     Ok = InStr(DG1.Rows(j).Cells(i).FormattedValue, SFind)
                     If Ok Then
+                        DG1.ClearSelection()
+                        DG1.CurrentCell = DG1.Rows(j).Cells(i)
                         DG1.Rows(j).Cells(i).Selected = True
                         DG1.Focus()
                         Exit Sub

@@ -77,7 +77,7 @@ Partial Public Class FrmVELLANO13
             I = DG1.CurrentRow.Index
         End If
 
-        For K = 0 To X.DG.RowCount
+        For K = 0 To X.DG.RowCount - 1
             If DG1.RowCount = 0 Then DG1.Rows.Insert(0) Else I += 1 : DG1.Rows.Insert(I)
             J = 0
             For C As Integer = 0 To DG1.ColumnCount - 1

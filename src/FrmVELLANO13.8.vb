@@ -67,7 +67,7 @@ Partial Public Class FrmVELLANO13
         Dim RetVal As Integer, K As Integer
 
         RetVal = X.ShowDialog(Me)
-        If RetVal <> vbYes Then Exit Sub
+        If RetVal <> vbYes Then X.Dispose() : Exit Sub
 
         Cursor = Cursors.WaitCursor
 
@@ -103,6 +103,7 @@ Partial Public Class FrmVELLANO13
         Call SumNumbers(2, False)
         Cursor = Cursors.Default
         Call SomethingChanged()
+        X.Dispose()
     End Sub
 
     Private Sub CmdXls1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdXls1.Click

@@ -349,10 +349,9 @@ Partial Public Class FrmVELLANO13
         Call Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
         Call Read_To_DataSet("SELECT * FROM StockAB", "StockAB", DS)
 
-        ' With no ACC_A row, this assignment errors and is skipped, so EmailTo keeps its earlier
-        ' value.
-        EmailTo = DS.Tables("ACC_A").Rows(0).Item("EMail").ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString}
+        ' With no ACC_A row there is no one to send to, so EmailTo and NumbersTo are emptied.
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("EMail").ToString, "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString, "")}
 
         ' CodeInv 4 uses report 272, and every other type uses 274. DS is emptied after each
         ' report.

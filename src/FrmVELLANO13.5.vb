@@ -36,6 +36,7 @@ Partial Public Class FrmVELLANO13
                 ' Recomputes the totals of the second grid after a line changed.
                 SumNumbers(2, False)
             End If
+            Fm01.Dispose()
         End If
     End Sub
 

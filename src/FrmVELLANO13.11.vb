@@ -197,6 +197,7 @@ Partial Public Class FrmVELLANO13
     ''' mirrored in the other.
     ''' </summary>
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         'Stock
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)

@@ -67,6 +67,7 @@ Partial Public Class FrmVELLANO13
         End If
     End Sub
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         ' A double-click opens the same lookups as F4 on columns 2 to 7 and 9.
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)

@@ -312,9 +312,9 @@ Partial Public Class FrmSN6
                             DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index).Cells(i) : Exit Do
                         End If
                     Loop
-                    ' When the scan ends on the last column index, whether that column is visible
-                    ' or not, the cursor goes to column 0 of the next row.
-                    If i = DG1.ColumnCount - 1 Then
+                    ' When the scan finds no visible column to the right, the cursor goes to column 0
+                    ' of the next row.
+                    If i = DG1.ColumnCount - 1 And DG1.Columns.Item(i).Visible = False Then
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
                     End If
                 Else
@@ -346,7 +346,7 @@ Partial Public Class FrmSN6
                             DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index).Cells(i) : Exit Do
                         End If
                     Loop
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 And DG1.Columns.Item(i).Visible = False Then
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
                     End If
                 Else

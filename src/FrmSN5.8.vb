@@ -284,10 +284,10 @@ Partial Public Class FrmSN5
                             Exit Do
                         End If
                     Loop
-                    ' When the scan reaches the last column, entry moves to column 0 of the next
-                    ' row. That row takes columns 0 and 1 from the row being left if its own cells
+                    ' When the scan finds no visible column to the right, entry moves to column 0 of
+                    ' the next row. That row takes columns 0 and 1 from the row being left if its own cells
                     ' are empty.
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then
                         gStr = DG(0, DG.CurrentRow.Index).Value
                         gStr1 = DG(1, DG.CurrentRow.Index).Value
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
@@ -346,7 +346,7 @@ Partial Public Class FrmSN5
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then
                         gStr = DG(0, DG.CurrentRow.Index).Value
                         gStr1 = DG(1, DG.CurrentRow.Index).Value
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
@@ -393,7 +393,7 @@ Partial Public Class FrmSN5
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then
                         gStr = DG(0, DG.CurrentRow.Index).Value
                         gStr1 = DG(1, DG.CurrentRow.Index).Value
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)

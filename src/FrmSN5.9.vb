@@ -187,10 +187,9 @@ Partial Public Class FrmSN5
                             Exit Do
                         End If
                     Loop
-                    ' Reaching the last column index, whether it is visible or not, moves on to
-                    ' column 0 of the next row. So Enter never stops on the last column when
-                    ' coming from an earlier one.
-                    If i = DG.ColumnCount - 1 Then
+                    ' When no visible column is found to the right, Enter moves on to column 0 of
+                    ' the next row.
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then
                         gStr = DG(0, DG.CurrentRow.Index).Value  '-------------------store------------------
                         gStr1 = DG(1, DG.CurrentRow.Index).Value  '------------------Group-----------------
                         ' Store and group are kept from the row being left and copied into the new

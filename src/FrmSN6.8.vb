@@ -260,6 +260,7 @@ Partial Public Class FrmSN6
         If bDoNotEdit = True Then Call PSetCellValue(2, LastCol, LastRow)
     End Sub
     Private Sub DG2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG2.KeyPress
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         Call pEditGrid(2, e.KeyChar, DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
     End Sub
 

@@ -254,7 +254,7 @@ CancelS:
             For Ca = Ca To DG1.ColumnCount - 1
                 If DG1.Columns(Ca).Visible Then
                     Ok = InStr(DG1.Rows(i).Cells(Ca).FormattedValue, SFind) <> 0
-                    If Ok Then DG1.Rows(i).Cells(Ca).Selected = True : DG1.Focus() : Exit Sub
+                    If Ok Then DG1.CurrentCell = DG1.Rows(i).Cells(Ca) : DG1.Rows(i).Cells(Ca).Selected = True : DG1.Focus() : Exit Sub
                 End If
             Next
             ' DoEvents keeps the form responsive during long searches.

@@ -307,6 +307,7 @@ Partial Public Class FrmVELLANO13
                         ' InStr returns a position. Any nonzero value counts as found.
                         Ok = InStr(DG1.Rows(j).Cells(I).FormattedValue, SFind)
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(j).Cells(I)
                             DG1.Rows(j).Cells(I).Selected = True
                             DG1.Focus()
                             Exit Sub

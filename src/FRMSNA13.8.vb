@@ -263,6 +263,7 @@ CancelS:
     End Sub
     Private Sub CmdCMoney_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), vbQuestion + vbYesNo, STitle) <> vbYes Then Exit Sub
         For i As Integer = 0 To DG1.RowCount - 1
             If Users_Check(33) Then

@@ -421,6 +421,7 @@ Partial Public Class FrmSNA20
                     If DG1.Columns(I).Visible Then
                         Ok = InStr(DG1.Rows(Z).Cells(I).FormattedValue, SFind) <> 0
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(Z).Cells(I)
                             DG1.Rows(Z).Cells(I).Selected = True
                             DG1.Focus()
                             Exit Sub

@@ -12,13 +12,15 @@ Partial Public Class FrmSNA20
         On Error Resume Next
         ' The menu opens only for lines with an item code, and never while viewing history.
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG1(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim hRow As Integer = DG1.CurrentRow.Index
+        If DG1.HitTest(e.X, e.Y).RowIndex >= 0 Then hRow = DG1.HitTest(e.X, e.Y).RowIndex
+        If DG1(2, hRow).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             EditAC.Enabled = Users_CheckL(12)
             MoveAC.Enabled = Users_CheckL(161)
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' The item's UUID and its code and group are kept for the edit and move actions.
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(DG1(2, DG1.CurrentRow.Index).Value), "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(DG1(2, hRow).Value), "'", "''") & "'", "StockAB", DS)
             If DS.Tables("StockAB").Rows.Count > 0 Then
                 T_UUID = DS.Tables("StockAB").Rows(0)("UUID").ToString
             End If
@@ -26,8 +28,8 @@ Partial Public Class FrmSNA20
             ' The shared DataSet is cleared after every lookup so rows do not carry into the next
             ' query.
             DS.Clear()
-            tCode = DG1(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1(1, DG1.CurrentRow.Index).Value
+            tCode = DG1(2, hRow).Value
+            tGroup = DG1(1, hRow).Value
         End If
     End Sub
 

@@ -69,6 +69,7 @@ Partial Public Class FrmSNA20
                 CodeD = Val(dg.CashAC.Text)
                 NameD = Mid(dg.CashAC.Text, Len(CodeD) + 1, Len(dg.CashAC.Text))
             End If
+            dg.Dispose()
 
         Else
             If PayE = "Credit" Then
@@ -108,6 +109,7 @@ Partial Public Class FrmSNA20
                     CodeD = Val(dh.BankAC.Text)
                     NameD = Mid(dh.BankAC.Text, Len(CodeD) + 1, Len(dh.BankAC.Text))
                 End If
+                dh.Dispose()
             Else
                 If PayE = "Debit" Then
 
@@ -197,6 +199,7 @@ Partial Public Class FrmSNA20
                             End If
                         End If
                     End If
+                    dg.Dispose()
                 End If
             End If
         End If

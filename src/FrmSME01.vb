@@ -17,9 +17,8 @@ Public Class FrmSME01
             DT.Clear()
             Dim Txt As String = Replace(Note.Text, "'", "''")
             Dim Inv As String = Replace(NoInv, "'", "''")
-            ' SolNet and PayTime match Val of the text, so non-numeric input such as "abc" gives 0
-            ' and matches any value containing 0.
-            SS = " And ([NumInv] Like '%" & Txt & "%' Or [Name] Like '%" & Txt & "%' Or [Customer] Like '%" & Txt & "%' Or [Note] Like '%" & Txt & "%' Or [SalesMan] Like '%" & Txt & "%' Or [SolNet] Like '%" & Val(Note.Text) & "%' Or [PayTime] Like '%" & Val(Note.Text) & "%')"
+            ' SolNet and PayTime are matched only when the text is numeric.
+            SS = " And ([NumInv] Like '%" & Txt & "%' Or [Name] Like '%" & Txt & "%' Or [Customer] Like '%" & Txt & "%' Or [Note] Like '%" & Txt & "%' Or [SalesMan] Like '%" & Txt & "%'" & If(IsNumeric(Note.Text), " Or [SolNet] Like '%" & Val(Note.Text) & "%' Or [PayTime] Like '%" & Val(Note.Text) & "%'", "") & ")"
             ' Without right 110, rows are limited to the user's part or blank TPayE, unless part
             ' filter 7 is set, which is appended instead.
             If Filter_Parts(7) = "" And Not Users_CheckL(110) Then SS += " And (TPayE = '" & Users_PartName & "' Or TPayE = '')" Else If Not Users_CheckL(110) Then SS += Filter_Parts(7)
@@ -40,12 +39,13 @@ Public Class FrmSME01
             End If
             ' When every row fits without scrolling, the scrollbar allowance is dropped and only
             ' 14 is kept.
+            MyWi = 2
             If LaWi * 115 + MyWi < Panel1.Height Then
                 Co = (Panel1.Width - 14) \ 115
                 Wi = (Panel1.Width - 14) / Co
             End If
             ' MyWi is the tile's top and LaWi its column from here on.
-            MyWi = 2 : LaWi = 0
+            LaWi = 0
             For I = 0 To DT.Rows.Count - 1
                 Dim BT As New System.Windows.Forms.Button()
                 BT.Width = Wi

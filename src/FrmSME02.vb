@@ -19,7 +19,7 @@ Public Class FrmSME02
             '
             Dim Txt As String = Replace(Note.Text, "'", "''")
             Dim InvKind As String = Replace(NoInv, "'", "''")
-            SS = " And ([NumInv] Like '%" & Txt & "%' Or [Name] Like '%" & Txt & "%' Or [Customer] Like '%" & Txt & "%' Or [Note] Like '%" & Txt & "%' Or [SalesMan] Like '%" & Txt & "%' Or [SolNet] Like '%" & Val(Note.Text) & "%' Or [PayTime] Like '%" & Val(Note.Text) & "%')"
+            SS = " And ([NumInv] Like '%" & Txt & "%' Or [Name] Like '%" & Txt & "%' Or [Customer] Like '%" & Txt & "%' Or [Note] Like '%" & Txt & "%' Or [SalesMan] Like '%" & Txt & "%'" & If(IsNumeric(Note.Text), " Or [SolNet] Like '%" & Val(Note.Text) & "%' Or [PayTime] Like '%" & Val(Note.Text) & "%'", "") & ")"
             ' Without right 110, users see only their own branch or unassigned invoices, or the
             ' Filter_Parts(7) clause when it is set.
             If Filter_Parts(7) = "" And Users_CheckL(110) = False Then
@@ -45,11 +45,11 @@ Public Class FrmSME02
             End If
             ' When every row fits the panel height, no room is kept for a vertical scrollbar, so
             ' the margin drops from 27 to 14.
+            TopL = 2
             If (RowsL * 115) + TopL < Panel1.Height Then
                 S = ((Panel1.Width - 14) \ 115)
                 G = (Panel1.Width - 14) / S
             End If
-            TopL = 2
             LeftL = 0
             For I As Integer = 0 To DT.Rows.Count - 1
                 Dim Btn_Item As New Button

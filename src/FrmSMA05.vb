@@ -225,6 +225,7 @@ Public Class FrmSMA05
                 ' Yellow marks that an account was assigned.
                 CmdAccount.BackColor = Color.Yellow
         End Select
+        frm.Dispose()
     End Sub
 
     Private Sub CmdPrint_Click(sender As Object, e As EventArgs) Handles CmdPrint.Click

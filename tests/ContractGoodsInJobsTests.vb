@@ -8,7 +8,8 @@ Public Class ContractGoodsInJobsTests
     ' (FrmSNA80/FrmVELLANO80): the customers account, two lines of the plain grid (name, quantity, price: the
     ' total is theirs multiplied), saved → one open Stock_L contract of 3×40 + 2×15 = 150 with its Stock_M lines;
     ' then the card's Close button → the closing dialog (FrmSMA11/FrmSME11) confirmed → the same contract is closed
-    ' (SSend 1) on the dialog's date, its total kept, and the card no longer saves or closes it.
+    ' (SSend 1) on the dialog's date, its total kept, and the card no longer saves or closes it. A day of a closed
+    ' period (a closing date of today) keeps the dialog's OK off, also once the account is typed.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -18,14 +19,23 @@ Public Class ContractGoodsInJobsTests
         Dim note = "T11 contract " & language
         Dim entry = Main.MenuI80.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = If(language = 0, "عقد", "Contract"))
         Assert.True(entry IsNot Nothing, "MenuI80 lists no contract type")
-        Dim saved As DataTable = Nothing, after As String = Nothing
+        Dim saved As DataTable = Nothing, after As String = Nothing, closedOk As Boolean
         Messages.Clear()
         DialogActions("FrmSA" & Lang() & "80") = Sub(f)
                                                      Ctl(f, "P05").PerformClick()
                                                      f.Close()
                                                  End Sub
-        ' the closing dialog: no penalty, today's date, OK (and Yes to its question)
-        DialogActions("FrmSM" & Lang() & "11") = Sub(f) Ctl(f, "BtnOK").PerformClick()
+        ' the closing dialog: yesterday under a closing date of today, the account typed; then no penalty, today's
+        ' date, OK (and Yes to its question)
+        DialogActions("FrmSM" & Lang() & "11") = Sub(f)
+                                                     ACCOUNT.MdlConnection.Quarter1 = Now.Day : ACCOUNT.MdlConnection.Quarter2 = Now.Month : ACCOUNT.MdlConnection.Quarter3 = Now.Year
+                                                     Ctl(f, "RMoney").Value = Now.Date.AddDays(-1)
+                                                     Ctl(f, "SCode").Text = "" : Ctl(f, "SCode").Text = "11"
+                                                     closedOk = Ctl(f, "BtnOK").Enabled
+                                                     ACCOUNT.MdlConnection.Quarter1 = 0 : ACCOUNT.MdlConnection.Quarter2 = 0 : ACCOUNT.MdlConnection.Quarter3 = 0
+                                                     Ctl(f, "RMoney").Value = Now.Date
+                                                     Ctl(f, "BtnOK").PerformClick()
+                                                 End Sub
         DialogActions(If(language = 0, "FrmSNA80", "FrmVELLANO80")) =
             Sub(f)
                 ' as tall as on a full screen, so that the grid shows its rows (the card takes FrmMain's height)
@@ -51,6 +61,7 @@ Public Class ContractGoodsInJobsTests
         Dim closed = Rows(CompanyPath, "SELECT [SSend], [RMoney], [Total] FROM [Stock_L] WHERE [UUID] = @p0", c("UUID").ToString()).Rows(0)
         Assert.Equal("1|" & Now.ToString("dd/MM/yyyy") & "|150", String.Join("|", Val(closed("SSend").ToString()), closed("RMoney"), Val(closed("Total").ToString())))
         Assert.Equal("False|False", after)
+        Assert.False(closedOk, "OK on a closed day")
         Assert.Empty(Errors)
     End Sub
 

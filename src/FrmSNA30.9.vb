@@ -175,6 +175,7 @@ Partial Public Class FrmSNA30
             ' Totals are recalculated after every accepted dialog, even when no record was found.
             SumNumbers(0)
         End If
+        FF.Dispose()
     End Sub
     ''' <summary>
     ''' Same flow as Activation_FrmAL01, but gated by Users_EmpChk(71) and reading ACC_B without the

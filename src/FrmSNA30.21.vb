@@ -149,7 +149,9 @@ Partial Public Class FrmSNA30
                 ' -1 means no input cell follows in this row, so focus goes to the first input
                 ' cell of the next row.
                 If i = -1 Then
+                    Err.Clear()
                     DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(CCell(DG, -1))
+                    If Err.Number <> 0 Then Exit Sub
                     ' An empty column 0 inherits the value from the row above.
                     If DG.Item(0, DG.CurrentRow.Index).Value = "" Then
                         DG.Item(0, DG.CurrentRow.Index).Value = DG.Item(0, DG.CurrentRow.Index - 1).Value

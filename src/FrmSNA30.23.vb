@@ -102,7 +102,9 @@ Partial Public Class FrmSNA30
                 DG.Focus()
                 i = CCell(DG, DG.CurrentCell.ColumnIndex)
                 If i = -1 Then
+                    Err.Clear()
                     DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(CCell(DG, -1))
+                    If Err.Number <> 0 Then Exit Sub
                     If DG.Item(0, DG.CurrentRow.Index).Value = "" Then DG.Item(0, DG.CurrentRow.Index).Value = DG.Item(0, DG.CurrentRow.Index - 1).Value
                     If Val(sender.Tag) = 2 Then
                         If DG.Item(1, DG.CurrentRow.Index).Value = "" And Coll_Rec.Group1 <> "" Then DG.Item(1, DG.CurrentRow.Index).Value = DG.Item(1, DG.CurrentRow.Index - 1).Value

@@ -164,6 +164,7 @@ Partial Public Class FrmSN4
                 ' match into True. The displayed FormattedValue is searched, not the raw value.
                 Ok = InStr(DG.Rows(r).Cells(i).FormattedValue, SFind)
                 If Ok Then
+                    DG.CurrentCell = DG.Rows(r).Cells(i)
                     DG.Rows(r).Cells(i).Selected = True
                     DG.Focus()
                     Exit Sub

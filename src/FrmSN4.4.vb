@@ -182,6 +182,7 @@ Partial Public Class FrmSN4
                     DS.Clear()
                 Next
             End If
+            F_Show.Dispose()
         End If
     End Sub
 

@@ -10,6 +10,7 @@ Partial Public Class FrmSN3
             ' ContextMenuStrip.Show returns at once, so the lookup below runs while the menu is
             ' open, and T_NumRec, tCode and tGroup are set before any menu item can be chosen.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
+            T_NumRec = Nothing
             If DatabaseType = True Then
                 GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
                 GSQLCmd.Parameters.Clear()
@@ -21,7 +22,7 @@ Partial Public Class FrmSN3
                 ' open.
                 GSQLCmd.Parameters.Clear()
                 ' Read is called before HasRows is checked. When no stock item matches, T_NumRec
-                ' keeps its earlier value.
+                ' stays cleared.
                 GDR.Read()
                 If GDR.HasRows Then
                     T_NumRec = GDR.Item("Number")

@@ -250,6 +250,7 @@ Partial Public Class FrmSN3
         If e.Button = MouseButtons.Right Then
             ' Show returns at once, so the record lookup below runs while the menu is open.
             Call PopMnu.Show(MousePosition.X, MousePosition.Y)
+            T_NumRec = Nothing
             ' DatabaseType picks the SQL Server connection. Otherwise the OleDb one is used.
             If DatabaseType Then
                 GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
@@ -259,8 +260,8 @@ Partial Public Class FrmSN3
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 If GDR.HasRows Then
-                    ' T_NumRec is set only when a Stock_A row matches. Otherwise it keeps its
-                    ' earlier value.
+                    ' T_NumRec is set only when a Stock_A row matches. Otherwise it stays
+                    ' cleared.
                     T_NumRec = GDR("Number")
                 End If
                 GDR.Close()

@@ -63,6 +63,7 @@ Partial Public Class FrmSN4
         If DG(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
+            T_NumRec = Nothing
             If DatabaseType Then
                 GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
                 ' The shared command is cleared before and after, so no parameters carry over to
@@ -71,7 +72,7 @@ Partial Public Class FrmSN4
                 GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG(2, DG.CurrentRow.Index).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
-                ' If no Stock_A row has this code, T_NumRec keeps whatever value it held before.
+                ' If no Stock_A row has this code, T_NumRec stays cleared.
                 If GDR.HasRows = True Then
                     T_NumRec = GDR("Number")
                 End If

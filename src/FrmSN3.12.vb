@@ -192,6 +192,7 @@ Partial Public Class FrmSN3
     ''' Double-click opens the same lookups as F4, column for column.
     ''' </summary>
     Private Sub DG2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If e.RowIndex < 0 Or DG2.CurrentCell Is Nothing Then Exit Sub
         Select Case DG2.CurrentCell.ColumnIndex
             Case 0
                 Read_Stock(ACombo2)
@@ -234,7 +235,9 @@ Partial Public Class FrmSN3
         End If
     End Sub
     Private Sub DG2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG2.KeyPress
-        ' Every typed character goes to pEditGrid instead of the grid's own editing.
+        ' Every typed character goes to pEditGrid instead of the grid's own editing, when there is
+        ' a current cell.
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(2, e.KeyChar, DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
     End Sub
     Private Sub DG2_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG2.CellFormatting

@@ -265,6 +265,7 @@ Partial Public Class FrmSN3
     ''' Same column-to-picker mapping as F4 in DG3_KeyDown. Keep the two in step.
     ''' </summary>
     Private Sub DG3_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG3.CellDoubleClick
+        If e.RowIndex < 0 Or DG3.CurrentCell Is Nothing Then Exit Sub
         If DG3.CurrentCell.ColumnIndex = 0 Then
             Call Read_Stock(ACombo3) : Call Activation_Item(3, 1)
             ACombo3.Text = DG3.Item(0, DG3.CurrentRow.Index).Value

@@ -4,6 +4,7 @@ Partial Public Class FrmSN4
     Private Sub DG_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
         ' Columns 2–4 open details with column 1's value. The other listed columns fill ACombo1
         ' with choices. Column 8 and columns above 10 do nothing.
+        If e.RowIndex < 0 Or DG.CurrentCell Is Nothing Then Exit Sub
         If DG.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1)

@@ -14,6 +14,7 @@ Partial Public Class FrmSNA30
         Dim DG As Object = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
         Dim p As Object = Controls.Find("TDate" & sender.Tag, True).FirstOrDefault
         Dim m As Object = Controls.Find("ACombo" & sender.Tag, True).FirstOrDefault
+        If e.RowIndex < 0 Or DG.CurrentCell Is Nothing Then Exit Sub
         ' Branches are tested in order and the first match wins. Columns 7, 14 and 15 each have
         ' more than one branch, so reordering changes which picker opens.
         If DG.CurrentCell.ColumnIndex = 0 Then 'Item Name

@@ -212,6 +212,7 @@ Partial Public Class FrmSNA30
         End If
     End Sub
     Private Sub DG0_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG0.CellDoubleClick
+        If e.RowIndex < 0 Or DG0.CurrentCell Is Nothing Then Exit Sub
         If DG0.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG0.Item(2, DG0.CurrentRow.Index).Value, "", 0)
         ElseIf DG0.CurrentCell.ColumnIndex = 3 Then

@@ -263,6 +263,7 @@ Partial Public Class FrmSNA40
                 Next
                 Call SomethingChanged()
             End If
+            F.Dispose()
         End If
     End Sub
     ' --------------------------------------------------------------------------------------

@@ -18,7 +18,7 @@ Partial Public Class FrmSNA40
                     ' InStr returns the 1-based match position, or 0 for no match; any nonzero
                     ' position converts to True.
                     Ok = InStr(DG1.Rows(r).Cells(j).FormattedValue, SFind)
-                    If Ok Then DG1.Rows(r).Cells(j).Selected = True : DG1.Focus() : Exit Sub
+                    If Ok Then DG1.CurrentCell = DG1.Rows(r).Cells(j) : DG1.Rows(r).Cells(j).Selected = True : DG1.Focus() : Exit Sub
                 Next
                 Col = 0
             Next

@@ -193,6 +193,7 @@ Partial Public Class FrmSNA50
                 ' A positive InStr position converts to True.
                 Ok = InStr(DG1.Rows(u).Cells(C).FormattedValue, SFind)
                 If Ok Then
+                    DG1.CurrentCell = DG1.Rows(u).Cells(C)
                     DG1.Rows(u).Cells(C).Selected = True
                     DG1.Focus()
                     Exit Sub

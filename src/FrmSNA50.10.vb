@@ -75,6 +75,7 @@ Partial Public Class FrmSNA50
                         ' Only visible columns are searched, against the text as displayed.
                         Ok = InStr(DG1.Rows(R).Cells(C).FormattedValue, SFind) <> 0
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(R).Cells(C)
                             DG1.Rows(R).Cells(C).Selected = True
                             DG1.Focus()
                             Exit Sub

@@ -341,6 +341,7 @@ Partial Public Class FrmSNA61
                     If DG1.Columns.Item(j).Visible Then
                         Ok = InStr(DG1.Item(j, i).FormattedValue, SFind) <> 0
                         If Ok Then
+                            DG1.CurrentCell = DG1.Item(j, i)
                             DG1.Item(j, i).Selected = True : DG1.Focus()
                             Exit Sub
                         End If

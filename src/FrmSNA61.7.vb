@@ -259,7 +259,7 @@ Partial Public Class FrmSNA61
                     If DG1.Columns(C).Visible = False Then Continue For
                     ' Matches are found by InStr on the displayed text, not on the raw value.
                     Ok = InStr(DG1.Rows(R).Cells(C).FormattedValue, SFind) <> 0
-                    If Ok = True Then DG1.Rows(R).Cells(C).Selected = True : DG1.Focus() : Return
+                    If Ok = True Then DG1.CurrentCell = DG1.Rows(R).Cells(C) : DG1.Rows(R).Cells(C).Selected = True : DG1.Focus() : Return
                 Next
                 StartCol = 0
             Next

@@ -19,6 +19,7 @@ Partial Public Class FrmSNA63
                         ' appear anywhere in the cell.
                         Ok = InStr(DG1.Rows(R).Cells(C).FormattedValue, SFind)
                         If Ok = True Then
+                            DG1.CurrentCell = DG1.Rows(R).Cells(C)
                             DG1.Rows(R).Cells(C).Selected = True
                             DG1.Focus()
                             Return

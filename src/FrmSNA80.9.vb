@@ -286,6 +286,7 @@ Partial Public Class FrmSNA80
                         ' to True.
                         Ok = InStr(DG1.Rows(I).Cells(C).FormattedValue, SFind)
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(I).Cells(C)
                             DG1.Rows(I).Cells(C).Selected = True
                             DG1.Focus()
                             Exit Sub

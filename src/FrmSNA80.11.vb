@@ -197,6 +197,7 @@ Partial Public Class FrmSNA80
                     If DG1.Columns(Fc).Visible Then
                         Ok = InStr(CStr(DG1.Rows(Fr).Cells(Fc).FormattedValue), SFind) <> 0
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(Fr).Cells(Fc)
                             DG1.Rows(Fr).Cells(Fc).Selected = True
                             DG1.Focus()
                             Exit Sub

@@ -375,4 +375,41 @@ Public Class InvoiceJobsTests
         Assert.Equal("5|0|5", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
         Assert.Empty(Errors)
     End Sub
+
+    ' A type of kind 16 (MenuZ504) → MenuI30 → New → the card (FrmSNA30), its rates dividing (Check33 off): a voucher
+    ' line (DG0) of 100 in another currency with no rate of its own, against 100 credit: the card's rate stands in, so
+    ' both sides show 100.
+    <Fact>
+    Public Sub CountCardVoucherLineWithoutRateBalances()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Dim entry = NewType(Main.MenuZ504, "504", 0, "H9KV", "H9 Count voucher", Main.MenuI30)
+        Dim totals As String = Nothing, multiply = ACCOUNT.MdlConnection.Users_Check(33)
+        DialogActions("FrmSAA30") = Sub(f)
+                                        Ctl(f, "P05").PerformClick()
+                                        f.Close()
+                                    End Sub
+        AnyForm = Sub(f)
+                      If f.Name = "FrmSNA30" Then
+                          Ctl(f, "TabControl1").SelectedTab = Ctl(f, "TabPage3")
+                          Dim g As DataGridView = Ctl(f, "DG0")
+                          g(2, 0).Value = "H9A" : g(7, 0).Value = "H9X"
+                          g(2, 1).Value = "H9B" : g(1, 1).Value = 100
+                          Cell(f, 0, 0, "100", "DG0")
+                          totals = Ctl(f, "Maden").Text & "|" & Ctl(f, "Daen").Text & "|" & Ctl(f, "Betwen").Text
+                          Ctl(f, "CmdSave").Enabled = False
+                          f.Close()
+                      End If
+                  End Sub
+        Try
+            ACCOUNT.MdlConnection.Users_Check(33) = False
+            Click(entry)
+        Finally
+            ACCOUNT.MdlConnection.Users_Check(33) = multiply
+            AnyForm = Nothing
+        End Try
+        CloseScreens()
+        Assert.Equal("100|100|0", totals)
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -53,12 +53,15 @@ Partial Public Class FrmSNA12
                     O(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
                 Else
                     ' Serial is split at the first "*": "ABC*12" gives "ABC" here and "12" in
-                    ' column 24. If there is no "*", IndexOf is -1, Mid raises an error and both
-                    ' cells are skipped.
-                    O(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
-                    ' Mid is 1-based and IndexOf is 0-based, so +2 starts just after the "*"; at
-                    ' most 30 characters are taken.
-                    O(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                    ' column 24. With no "*" the whole serial goes here and column 24 is left blank.
+                    If DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") = -1 Then
+                        O(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
+                    Else
+                        O(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
+                        ' Mid is 1-based and IndexOf is 0-based, so +2 starts just after the "*"; at
+                        ' most 30 characters are taken.
+                        O(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                    End If
                 End If
                 O(8, I).Value = DS.Tables("Stock_G").Rows(I)("Qty").ToString
                 O(9, I).Value = DS.Tables("Stock_G").Rows(I)("Type").ToString

@@ -212,7 +212,9 @@ Partial Public Class FrmSNA12
                 Next
                 ' dano is cleared so that resetting Discount and SolH does not start a
                 ' recalculation midway. The full recalculation follows after it is set again.
-                dano = False : Discount.Text = 0 : SolH.Text = 0 : dano = True
+                dano = False
+                If Val(Discount.Text) < 0 Then SolOther.Text = 0
+                Discount.Text = 0 : SolH.Text = 0 : dano = True
                 SumNumbers(1, False) : SumNumbers(2, False) : SomethingChanged()
             End With
         End If

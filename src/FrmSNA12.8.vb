@@ -63,10 +63,9 @@ Partial Public Class FrmSNA12
         Read_To_DataSet("SELECT * FROM Stock_F_G Where [UUID] = '" & UUID & "'", "Stock_F_G", DS)
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
         Read_To_DataSet("SELECT * FROM StockAB", "StockAB", DS)
-        ' If ACC_A returned no row, the error is skipped and EmailTo and NumbersTo keep their
-        ' earlier values.
-        EmailTo = DS.Tables("ACC_A").Rows(0)("EMail").ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0)("Phone3").ToString}
+        ' If ACC_A returned no row, EmailTo and NumbersTo are left empty.
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("EMail").ToString, "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("Phone3").ToString, "")}
         ClassReportA.Print_Crystal(DS, 70, True)
         ' DS is cleared so the next print does not collect rows on top of these.
         DS.Clear()
@@ -200,6 +199,7 @@ Partial Public Class FrmSNA12
         ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
             ' The search starts one column to the right of the current cell. Later rows start from
             ' column 0, and hidden columns are skipped.
+            If DG1.CurrentCell Is Nothing Then Exit Sub
             Dim TColumns As Integer = DG1.CurrentCell.ColumnIndex + 1
             For I = DG1.CurrentRow.Index To DG1.RowCount - 1
                 For J = TColumns To DG1.ColumnCount - 1
@@ -207,7 +207,7 @@ Partial Public Class FrmSNA12
                     ' Only the first match is selected; Ok is reused here as the match flag.
                     Ok = InStr(DG1.Rows(I).Cells(J).FormattedValue, SFind) <> 0
                     If Ok Then
-                        DG1.Rows(I).Cells(J).Selected = True
+                        DG1.CurrentCell = DG1.Rows(I).Cells(J)
                         DG1.Focus()
                         Exit Sub
                     End If

@@ -475,6 +475,7 @@ Partial Public Class FrmSNA11
         ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
             ' The search starts at the cell after the current one; later rows start at column 0
             ' and it does not wrap back to the top.
+            If DG1.CurrentCell Is Nothing Then Exit Sub
             Dim C As Integer = DG1.CurrentCell.ColumnIndex + 1
 
             For Y As Integer = DG1.CurrentRow.Index To DG1.RowCount - 1
@@ -485,7 +486,7 @@ Partial Public Class FrmSNA11
                     ' flag.
                     Ok = InStr(CStr(DG1.Rows(Y).Cells(X).FormattedValue), SFind) <> 0
                     If Ok = True Then
-                        DG1.Rows(Y).Cells(X).Selected = True
+                        DG1.CurrentCell = DG1.Rows(Y).Cells(X)
                         DG1.Focus()
                         Exit Sub
                     End If

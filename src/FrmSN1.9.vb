@@ -25,7 +25,7 @@ Partial Public Class FrmSN1
                     If DG1.Columns(I).Visible = False Then GoTo Its1
                     Ok = InStr((DG1.Rows(J).Cells(I).FormattedValue), SFind) <> 0
                     If Ok Then
-                        DG1.Rows(J).Cells(I).Selected = True
+                        DG1.CurrentCell = DG1.Rows(J).Cells(I)
                         DG1.Focus()
                         Exit Sub
                     End If
@@ -325,7 +325,7 @@ Its1:
                     If DG1.Columns(I).Visible = False Then GoTo Its1
                     Ok = InStr((DG1.Rows(J).Cells(I).FormattedValue), SFind) <> 0
                     If Ok Then
-                        DG1.Rows(J).Cells(I).Selected = True
+                        DG1.CurrentCell = DG1.Rows(J).Cells(I)
                         DG1.Focus()
                         Exit Sub
                     End If

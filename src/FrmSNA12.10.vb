@@ -6,6 +6,7 @@ Partial Public Class FrmSNA12
 
 #Region "DataGridView1 Event"
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -108,6 +109,7 @@ Partial Public Class FrmSNA12
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
             ' Quotes in the code are doubled so the value stays inside the SQL string literal. DS
             ' is cleared afterwards so the next lookup starts from an empty table.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             DS.Clear()
 
@@ -205,6 +207,7 @@ Partial Public Class FrmSNA12
     End Sub
 
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -250,6 +253,7 @@ Partial Public Class FrmSNA12
             MenuType = 0 : PopMnu.Show(Control.MousePosition.X, Control.MousePosition.Y)
 
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
 

@@ -254,6 +254,7 @@ Partial Public Class FrmSNA11
                 DS.Clear()
                 Call SumNumbers(2, False)
             End If
+            Frm1.Dispose()
         End If
     End Sub
 
@@ -329,6 +330,7 @@ Partial Public Class FrmSNA11
                 Next
                 SomethingChanged()
             End If
+            Frm1.Dispose()
         End If
     End Sub
 

@@ -241,6 +241,7 @@ Partial Public Class FrmSNA11
                 Call Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                 SomethingChanged()
             End If
+            F.Dispose()
         ElseIf DG1.CurrentCell.ColumnIndex = 17 And Users_Check(35) = True Then         'Select Date1
             Read_Special(ACombo1, DG1(2, DG1.CurrentRow.Index).Value, "Date1")
             Activation_Item(1, 1)

@@ -278,6 +278,7 @@ Partial Public Class FrmSNA11
                 GeneralConnection(DataName, False)
             End If
         End If
+        TFrmH.Dispose()
     End Sub
 
     Private Sub Label1_Click(sender As Object, e As EventArgs) Handles Label1.Click
@@ -310,6 +311,7 @@ Partial Public Class FrmSNA11
         T_UUID = UUID : tTPay = LNumInv
         TFrmI.Tag = "Stock_F"
         TFrmI.ShowDialog(Me)
+        TFrmI.Dispose()
     End Sub
 
     Private Sub SolNet_Click(sender As Object, e As EventArgs) Handles SolNet.Click

@@ -347,6 +347,7 @@ Partial Public Class FrmSNA11
                 ' A dialog result of 1 or 6 (OK or Yes) takes column 1 of the current row. Setting
                 ' SCode then runs the account lookup.
                 If i = 1 Or i = 6 Then SCode.Text = Tree1.DG.Item(1, Tree1.DG.CurrentRow.Index).Value
+                Tree1.Dispose()
             End If
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(51) And Inv_Rec.TableType = 1 Then
             If Not OpenHistory Then
@@ -355,6 +356,7 @@ Partial Public Class FrmSNA11
                 tName = SName.Text
                 i = Tree1.ShowDialog(Me)
                 If i = 1 Or i = 6 Then SCode.Text = Tree1.DG.Item(1, Tree1.DG.CurrentRow.Index).Value
+                Tree1.Dispose()
             End If
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(61) And Inv_Rec.TableType = 2 Then
             If Not OpenHistory Then
@@ -363,6 +365,7 @@ Partial Public Class FrmSNA11
                 tName = SName.Text
                 i = Tree1.ShowDialog(Me)
                 If i = 1 Or i = 6 Then SCode.Text = Tree1.DG.Item(1, Tree1.DG.CurrentRow.Index).Value
+                Tree1.Dispose()
             End If
         ElseIf e.KeyCode = Keys.F5 Then
             If Not OpenHistory Then
@@ -396,6 +399,7 @@ Partial Public Class FrmSNA11
                 tName = SName.Text
                 i = Tree1.ShowDialog(Me)
                 If i = 1 Or i = 6 Then SCode.Text = Tree1.DG.Item(1, Tree1.DG.CurrentRow.Index).Value
+                Tree1.Dispose()
             End If
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(51) And Inv_Rec.TableType = 1 Then
             If Not OpenHistory Then
@@ -404,6 +408,7 @@ Partial Public Class FrmSNA11
                 tName = SName.Text
                 i = Tree1.ShowDialog(Me)
                 If i = 1 Or i = 6 Then SCode.Text = Tree1.DG.Item(1, Tree1.DG.CurrentRow.Index).Value
+                Tree1.Dispose()
             End If
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(61) And Inv_Rec.TableType = 2 Then
             If Not OpenHistory Then
@@ -412,6 +417,7 @@ Partial Public Class FrmSNA11
                 tName = SName.Text
                 i = Tree1.ShowDialog(Me)
                 If i = 1 Or i = 6 Then SCode.Text = Tree1.DG.Item(1, Tree1.DG.CurrentRow.Index).Value
+                Tree1.Dispose()
             End If
         End If
     End Sub
@@ -430,6 +436,7 @@ Partial Public Class FrmSNA11
                 tName = Customer.Text
                 i = Tree1.ShowDialog(Me)
                 If i = 1 Or i = 6 Then CCode.Text = Tree1.DG.Item(1, Tree1.DG.CurrentRow.Index).Value
+                Tree1.Dispose()
             End If
         ElseIf e.KeyCode = Keys.F5 Then
             If Not OpenHistory Then

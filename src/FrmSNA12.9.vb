@@ -21,18 +21,21 @@ Partial Public Class FrmSNA12
                 ' ShowDialog returns a DialogResult, and i holds it as an Integer. 1 is OK and 6
                 ' is Yes. Any other result leaves SCode unchanged.
                 If i = 1 Or i = 6 Then SCode.Text = ff.DG.Item(1, ff.DG.CurrentRow.Index).Value
+                ff.Dispose()
             Else
                 If e.KeyCode = Keys.F4 And Users_EmpChk(51) And Inv_Rec.TableType = 1 And Not OpenHistory Then
                     Dim FF As FrmALA02 = New FrmALA02
                     tCode = SCode.Text : tName = SName.Text
                     i = FF.ShowDialog(CType(Me, IWin32Window))
                     If i = 1 Or i = 6 Then SCode.Text = FF.DG.Item(1, FF.DG.CurrentRow.Index).Value
+                    FF.Dispose()
                 Else
                     If e.KeyCode = Keys.F4 And Users_EmpChk(61) And Inv_Rec.TableType = 2 And Not OpenHistory Then
                         Dim FF As FrmALA03 = New FrmALA03
                         tCode = SCode.Text : tName = SName.Text
                         i = FF.ShowDialog(CType(Me, IWin32Window))
                         If i = 1 Or i = 6 Then SCode.Text = FF.DG.Item(1, FF.DG.CurrentRow.Index).Value
+                        FF.Dispose()
                     End If
                 End If
             End If
@@ -50,6 +53,7 @@ Partial Public Class FrmSNA12
                 tCode = SCode.Text : tName = SName.Text
                 i = ff.ShowDialog(CType(Me, IWin32Window))
                 If i = 1 Or i = 6 Then SCode.Text = ff.DG.Item(1, ff.DG.CurrentRow.Index).Value
+                ff.Dispose()
             Else
                 If (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(51) And Inv_Rec.TableType = 1 And Not OpenHistory Then
                     Dim FF As FrmALA02 = New FrmALA02
@@ -59,12 +63,14 @@ Partial Public Class FrmSNA12
                     SCode.Text = "" : tCode = SCode.Text : SName.Text = "" : tName = SName.Text
                     i = FF.ShowDialog(CType(Me, IWin32Window))
                     If i = 1 Or i = 6 Then SCode.Text = FF.DG.Item(1, FF.DG.CurrentRow.Index).Value
+                    FF.Dispose()
                 Else
                     If (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(61) And Inv_Rec.TableType = 2 And Not OpenHistory Then
                         Dim FF As FrmALA03 = New FrmALA03
                         SCode.Text = "" : tCode = SCode.Text : SName.Text = "" : tName = SName.Text
                         i = FF.ShowDialog(CType(Me, IWin32Window))
                         If i = 1 Or i = 6 Then SCode.Text = FF.DG.Item(1, FF.DG.CurrentRow.Index).Value
+                        FF.Dispose()
                     End If
                 End If
             End If
@@ -84,6 +90,7 @@ Partial Public Class FrmSNA12
                 tCode = CCode.Text : tName = Customer.Text
                 i = FF.ShowDialog(CType(Me, IWin32Window))
                 If i = 1 Or i = 6 Then CCode.Text = FF.DG.Item(1, FF.DG.CurrentRow.Index).Value
+                FF.Dispose()
             End If
         End If
     End Sub

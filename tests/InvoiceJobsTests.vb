@@ -332,6 +332,48 @@ Public Class InvoiceJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The sales card's discount command (CmdCDiscount) on a discount of -10 (a charge of 10% in SolOther): 4 of an
+    ' item at 8 become 4 at 8.8, and the charge is not kept in SolOther besides → the invoice's net is 35.2.
+    <Theory>
+    <InlineData(0)>
+    Public Sub DiscountCommandTakesAChargeIntoThePrices(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & (language + 2), cust = grp & "8", sales = grp & "9", item = grp & "1", sc = "H9D" & language
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(cust, "H9 Customer " & cust, grp)
+        NewAccount(sales, "H9 Sales " & sales, grp)
+        NewGroup(grp, "H9 Group " & grp)
+        NewItem(item, "H9 Item " & item, "H9 Group " & grp, 8)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Dim entry = NewType(Main.MenuZ501, "501", 1, sc, "H9 Sale D " & language, Main.MenuI11, sales)
+        DialogActions("FrmSA" & Lang() & "11") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        AnyForm = Sub(f)
+                      If f.Name = "FrmSNA11" OrElse f.Name = "FrmVELLANO11" Then
+                          Ctl(f, "SMoney").SelectedIndex = 0
+                          Ctl(f, "SCode").Text = cust
+                          Cell(f, 2, 0, item)
+                          Cell(f, 8, 0, "4")
+                          Cell(f, 11, 0, "8")
+                          Ctl(f, "Discount").Text = "-10"
+                          Ctl(f, "CmdCDiscount").PerformClick()
+                          Ctl(f, "CmdSave").PerformClick()
+                          Ctl(f, "CmdExit").PerformClick()
+                          If f.Visible Then f.Close()
+                      End If
+                  End Sub
+        Click(entry)
+        AnyForm = Nothing
+        CloseScreens()
+        Dim head = Rows(CompanyPath, "SELECT [Total], [SolOther], [SolNet] FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Assert.True(head.Rows.Count = 1, head.Rows.Count & " invoices; " & Report())
+        Assert.Equal("35.2|0|35.2", String.Join("|", head.Rows(0).ItemArray.Select(Function(v) Val(v.ToString()).ToString(Globalization.CultureInfo.InvariantCulture))))
+        Assert.Empty(Errors)
+    End Sub
+
     ' A stock-count type (MenuZ504, kind 18) → MenuI30 → its list (FrmSAA30/FrmSAE30) → New → the count card
     ' (FrmSNA30/FrmVELLANO30), its one page (DG3): 5 of an item at 8, posted → one Stock_F row of 40 with its line,
     ' and the item's stock in by 5.

@@ -31,6 +31,7 @@ Partial Public Class FrmVELLANO20
         ' Disposing each old button also takes it off Panel1, so the previous group's buttons
         ' disappear.
         For X = 0 To ItemsList.Count - 1
+            If ItemsList(X).BackgroundImage IsNot Nothing Then ItemsList(X).BackgroundImage.Dispose()
             ItemsList(X).Dispose()
         Next
 
@@ -135,7 +136,7 @@ Partial Public Class FrmVELLANO20
             ToolTip1.SetToolTip(ItemsList(XQ), DS.Tables("StockA_B").Rows(XQ).Item("NameA").ToString & vbCr & DS.Tables("StockA_B").Rows(XQ).Item("NameE").ToString)
 
             ' Lets the panel repaint while up to 200 buttons are created.
-            Application.DoEvents()
+            Panel1.Refresh()
         Next
 
         ' Empties the shared table so the next read does not mix in this group's rows.

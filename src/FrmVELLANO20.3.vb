@@ -175,7 +175,7 @@ Partial Public Class FrmVELLANO20
             End If
             Pole.DataBits = Users_ComDataBits
             If Users_ComStopBits = 0 Then
-                Pole.StopBits = IO.Ports.StopBits.None
+                Pole.StopBits = IO.Ports.StopBits.One
             ElseIf Users_ComStopBits = 1 Then
                 Pole.StopBits = IO.Ports.StopBits.One
             ElseIf Users_ComStopBits = 2 Then

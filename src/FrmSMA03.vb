@@ -24,7 +24,7 @@ Public Class FrmSMA03
             End If
             Pole.DataBits = Users_ComDataBits
             If Users_ComStopBits = 0 Then
-                Pole.StopBits = StopBits.None
+                Pole.StopBits = StopBits.One
             ElseIf Users_ComStopBits = 1 Then
                 Pole.StopBits = StopBits.One
             ElseIf Users_ComStopBits = 2 Then

@@ -29,7 +29,7 @@ Public Class FrmSMA04
             End If
             Pole.DataBits = Users_ComDataBits
             If Users_ComStopBits = 0 Then
-                Pole.StopBits = System.IO.Ports.StopBits.None
+                Pole.StopBits = System.IO.Ports.StopBits.One
             ElseIf Users_ComStopBits = 1 Then
                 Pole.StopBits = System.IO.Ports.StopBits.One
             ElseIf Users_ComStopBits = 2 Then

@@ -42,7 +42,7 @@ Public Class FrmSMA05
             Pole.DataBits = Users_ComDataBits
             ' Stop-bit codes 0–3 map to the enum. Any other code leaves the current setting.
             If Users_ComStopBits = 0 Then
-                Pole.StopBits = StopBits.None
+                Pole.StopBits = StopBits.One
             ElseIf Users_ComStopBits = 1 Then
                 Pole.StopBits = StopBits.One
             ElseIf Users_ComStopBits = 2 Then

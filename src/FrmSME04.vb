@@ -32,7 +32,7 @@ Public Class FrmSME04
             Pole.DataBits = Users_ComDataBits
 
             If Users_ComStopBits = 0 Then
-                Pole.StopBits = StopBits.None
+                Pole.StopBits = StopBits.One
             ElseIf Users_ComStopBits = 1 Then
                 Pole.StopBits = StopBits.One
             ElseIf Users_ComStopBits = 2 Then

@@ -46,7 +46,7 @@ Public Class FrmSME05
             End If
             Pole.DataBits = Users_ComDataBits
             If Users_ComStopBits = 0 Then
-                Pole.StopBits = IO.Ports.StopBits.None
+                Pole.StopBits = IO.Ports.StopBits.One
             ElseIf Users_ComStopBits = 1 Then
                 Pole.StopBits = IO.Ports.StopBits.One
             ElseIf Users_ComStopBits = 2 Then

@@ -265,9 +265,8 @@ Partial Public Class FrmVELLANO20
                         Read_From_Stock_A(DG1, CodeInv, Row, DS, POS_Rec.Stock, SCode, SolM, SMoney, TSale.Text, POS_Rec.VAT, "", -1, SDate.Value, 0, I1, UUID)
                         Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                         Label0_1_Update(DG1.CurrentRow.Index)
-                        ' I1 is always below the count here, so a row is inserted after every
-                        ' item, the last one included.
-                        If I1 < DS.Tables("StockAB").Rows.Count Then
+                        ' A row is inserted after every item but the last.
+                        If I1 < DS.Tables("StockAB").Rows.Count - 1 Then
                             Row += 1
                             DG1.Rows.Insert(Row)
                             DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

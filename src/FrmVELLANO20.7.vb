@@ -276,6 +276,7 @@ Partial Public Class FrmVELLANO20
 
                     Last_UUID_History = ""
                     MNewAccounts.ShowDialog(Me)
+                    MNewAccounts.Dispose()
                     If T_UUID = Last_UUID_History Then Ok = True
                 End If
                 DS.Tables("Stock_I").Clear()
@@ -301,6 +302,7 @@ Partial Public Class FrmVELLANO20
                         MNewCustomER.Tag = TUUID
                         Last_UUID_History = ""
                         MNewCustomER.ShowDialog(Me)
+                        MNewCustomER.Dispose()
                         If T_UUID = Last_UUID_History Then Ok = True
                     End If
                     DS.Tables("Stock_I").Clear()

@@ -476,7 +476,7 @@ Fin:
                     End If
                 Next
                 Pole.Write(System.Convert.ToString(chr))
-                Pole.Write(Format(Val(SumT), "0.00"))
+                Pole.Write(Format(Math.Round(Val(DG1.Item(11, Row).Value), Users_Digits), "0.00"))
             End If
 
         End If

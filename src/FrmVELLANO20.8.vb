@@ -61,7 +61,7 @@ Partial Public Class FrmVELLANO20
             tMensure = FrmSME03.Balance.Text
             TypePrint = Val(FrmSME03.CPrint.Text)
 
-            If i = 2 Then GoTo FinishSave
+            If i = 2 Then FrmSME03.Dispose() : GoTo FinishSave
 
             ' An amount below the net total saves the sale as a partial payment for a named
             ' customer. It also turns off Send and RMoney10.
@@ -77,6 +77,7 @@ Partial Public Class FrmVELLANO20
             ' NameD "Main Box".
             CodeD = Val(FrmSME03.CashAC.Text)
             NameD = Mid(FrmSME03.CashAC.Text, Len(CodeD) + 1, Len(FrmSME03.CashAC.Text))
+            FrmSME03.Dispose()
 
         ElseIf PayE = "Credit" Then
             Dim FrmSME04 As New FrmSME04
@@ -101,7 +102,7 @@ Partial Public Class FrmVELLANO20
 
             TypePrint = Val(FrmSME04.CPrint.Text)
 
-            If i = 2 Then GoTo FinishSave
+            If i = 2 Then FrmSME04.Dispose() : GoTo FinishSave
 
             If Val(FrmSME04.Payment.Text) < Val(FrmSME04.SolNet.Text) Then
                 NCustomer = 1
@@ -112,6 +113,7 @@ Partial Public Class FrmVELLANO20
             End If
             CodeD = Val(FrmSME04.BankAC.Text)
             NameD = Mid(FrmSME04.BankAC.Text, Len(CodeD) + 1, Len(FrmSME04.BankAC.Text))
+            FrmSME04.Dispose()
 
         ElseIf PayE = "Debit" Then
             Dim FrmSME05 As New FrmSME05
@@ -153,7 +155,7 @@ Partial Public Class FrmVELLANO20
             i = FrmSME05.ShowDialog(Me)
             TypePrint = Val(FrmSME05.CPrint.Text)
 
-            If i = 2 Then GoTo FinishSave
+            If i = 2 Then FrmSME05.Dispose() : GoTo FinishSave
 
             If Val(FrmSME05.Cash.Text) <> 0 And Val(FrmSME05.Credit.Text) = 0 Then
                 CodeD = Val(FrmSME05.CashAC.Text)
@@ -189,6 +191,7 @@ Partial Public Class FrmVELLANO20
                     SolD = Val(FrmSME05.Cash.Text)
                 End If
             End If
+            FrmSME05.Dispose()
         End If
 
         If i <> 2 Then

@@ -270,6 +270,7 @@ Partial Public Class FrmVELLANO20
                 ' A nonzero InStr position converts to True.
                 Ok = InStr(DG1.Rows(forin).Cells(Col).FormattedValue, SFind)
                 If Ok = True Then
+                    DG1.CurrentCell = DG1.Rows(forin).Cells(Col)
                     DG1.Rows(forin).Cells(Col).Selected = True
                     DG1.Focus() : Exit Sub
                 End If

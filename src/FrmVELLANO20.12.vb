@@ -473,6 +473,7 @@ Partial Public Class FrmVELLANO20
                     If DG1.Columns(Sa).Visible = False Then Continue For
                     Ok = InStr(DG1.Rows(Tunis).Cells(Sa).FormattedValue, SFind) <> 0
                     If Ok Then
+                        DG1.CurrentCell = DG1.Rows(Tunis).Cells(Sa)
                         DG1.Rows(Tunis).Cells(Sa).Selected = True
                         DG1.Focus()
                         Exit Sub

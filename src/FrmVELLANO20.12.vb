@@ -350,7 +350,7 @@ Partial Public Class FrmVELLANO20
                     Else
                         If POS_Rec.Check(23) And CodeInv = 8 Then
                             If Check_Qty(LastCol, DG1.CurrentRow.Index) Then
-                                DG1.Item(LastCol, DG1.CurrentRow.Index).Value = Val(Text1.Text)
+                                DG1.Item(LastCol, DG1.CurrentRow.Index).Value = Q1
                                 Sum_Qty(LastCol, DG1.CurrentRow.Index)
                             End If
                         End If

@@ -277,6 +277,7 @@ Partial Public Class FrmVELLANO20
                 NCustomer = 0
                 dano = True
                 S_Save(False)
+                If Not Ok Then Exit Sub
 
             Else
                 ' Answering No keeps the form open with the original invoice unchanged.

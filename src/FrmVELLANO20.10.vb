@@ -116,6 +116,7 @@ Partial Public Class FrmVELLANO20
             ToolTip1.SetToolTip(Label8, Label8.Tag)
             Label8.Text = TInvoices04(5) & " : " & xForm.Identity.Text
         End If
+        xForm.Dispose()
     End Sub
     Private Sub CmdNew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdNew.Click
         On Error Resume Next

@@ -8,9 +8,8 @@ Partial Public Class FrmVELLANO20
 
 
     Private Sub Bill_Print(ByVal Cashier As Boolean, ByVal Order As Boolean, ByVal CPrint As Byte)
-        ' Any failing statement is skipped and the next one runs, so a failed lookup leaves the
-        ' earlier defaults in POS_Printer.
-        On Error Resume Next
+        ' A failing statement stops the bill and the error is shown to the user.
+        On Error GoTo ErrBill
 
         Dim Tb As String = ""
         Dim a As Integer, r As Integer
@@ -238,7 +237,8 @@ PrintO:
             If PrintDoc.PrinterSettings.PrinterName = "" Then
                 Dim Frm As New FrmPriceE
                 Frm.Tag = 1
-                If Frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then PrintDoc.PrinterSettings.PrinterName = Frm.List1.Text Else Exit Sub
+                If Frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then PrintDoc.PrinterSettings.PrinterName = Frm.List1.Text Else Frm.Dispose() : Exit Sub
+                Frm.Dispose()
             End If
 
             If Cashier And Not Order And POS_Rec.Check(21) Then
@@ -256,6 +256,10 @@ PrintO:
                 RemoveHandler PrintDoc.PrintPage, AddressOf Invoice_PrintPage_Handler
             Next
         End With
+        Exit Sub
+
+ErrBill:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Sub CmdPrint1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdPrint1.Click
@@ -314,6 +318,7 @@ PrintO:
                 DS.Tables("ACC_A").Clear()
                 ToolTip1.SetToolTip(Label5, Label5.Tag)
             End If
+            Frm.Dispose()
         End If
     End Sub
 

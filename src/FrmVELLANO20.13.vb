@@ -26,6 +26,7 @@ Partial Public Class FrmVELLANO20
                         Label5.Tag = DS.Tables("ACC_A").Rows(0)("Rased").ToString & " " & DS.Tables("ACC_A").Rows(0)("SRasedE").ToString
                         Label5.Text = TInvoices04(4) & " : " & DS.Tables("ACC_A").Rows(0)("Identity").ToString
                     End If
+                    ToolTip1.SetToolTip(Label5, Label5.Tag)
                 End If
                 Customer.Text = DS.Tables("Stock_F").Rows(0)("Customer").ToString
                 CCode = DS.Tables("Stock_F").Rows(0)("CCode").ToString
@@ -44,10 +45,12 @@ Partial Public Class FrmVELLANO20
                             CustomerMobile.Text = DS.Tables("ACC_B").Rows(0)("Phone2").ToString
                         End If
                         CustomerBalance.Text = DS.Tables("ACC_B").Rows(0)("Maden").ToString
+                        Label8.Tag = ""
                         If Users_EmpChk(76) Then
                             Label8.Tag = DS.Tables("ACC_B").Rows(0)("Rased").ToString & " " & DS.Tables("ACC_B").Rows(0)("SRasedE").ToString
                         End If
                         Label8.Text = TInvoices04(5) & " : " & DS.Tables("ACC_B").Rows(0)("Identity").ToString
+                        ToolTip1.SetToolTip(Label8, Label8.Tag)
                     End If
                 End If
                 SMoney = DS.Tables("Stock_F").Rows(0)("Money").ToString

@@ -271,6 +271,7 @@ Partial Public Class FrmVELLANO20
                 DS.Tables("ACC_A").Clear()
                 ToolTip1.SetToolTip(Label5, Label5.Tag)
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = 116 And Users_EmpChk(51) And Not SName.ReadOnly And Not OpenHistory Then
             Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(SCode, "'", "''") & "'", "ACC_A", DS)
             If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -286,6 +287,7 @@ Partial Public Class FrmVELLANO20
 
                 ' The label takes the dialog's VAT_No however the dialog was closed.
                 Label5.Text = TInvoices04(4) & " : " & frm.VAT_No.Text
+                frm.Dispose()
 
             End If
             DS.Tables("ACC_A").Clear()
@@ -353,6 +355,7 @@ Partial Public Class FrmVELLANO20
                 DS.Clear()
                 ToolTip1.SetToolTip(Label8, Label8.Tag)
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = 116 And Users_EmpChk(71) And Not Customer.ReadOnly And Not OpenHistory Then
             ' F5 uses the current CCode. If CCode is empty or the account no longer exists, no
             ' dialog opens.
@@ -369,6 +372,7 @@ Partial Public Class FrmVELLANO20
                 frm.ShowDialog(Me)
 
                 Label8.Text = TInvoices04(5) & " : " & frm.VAT_No.Text
+                frm.Dispose()
 
             End If
             DS.Tables("ACC_B").Clear()

@@ -659,6 +659,7 @@ Partial Public Class FrmVELLANO20
     End Sub
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
         If CodeInv = 8 And POS_Rec.Check(23) Then Exit Sub
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 And POS_Rec.Check(11) Then
             Read_Stock(ACombo1)
             Activation_Item(1)
@@ -695,7 +696,7 @@ Partial Public Class FrmVELLANO20
             Read_Type(ACombo1, DG1(2, DG1.CurrentRow.Index).Value)
             Activation_Item(1)
             ACombo1.Text = DG1(9, DG1.CurrentRow.Index).Value
-        ElseIf DG1(2, DG1.CurrentRow.Index).Value <> "" And DG1.CurrentCell.ColumnIndex = 11 Then
+        ElseIf DG1(2, DG1.CurrentRow.Index).Value <> "" And DG1.CurrentCell.ColumnIndex = 11 And POS_Rec.Check(11) Then
             Dim PriceForm As New FrmPriceE
             gStr = DG1(2, DG1.CurrentRow.Index).Value
             gStr1 = DG1(9, DG1.CurrentRow.Index).Value

@@ -124,7 +124,7 @@ Partial Public Class FrmVELLANO20
                 ' Shows the text after TPay's leading number, e.g. "12Cash": Val gives 12,
                 ' Len("12") is 2, so Mid starts at 3 and yields "Cash". Only column 0 is filled on
                 ' this row.
-                DG0(0, xi).Value = Mid(TPay, Len(Val(TPay)) + 1, Len(TPay))
+                DG0(0, xi).Value = Mid(TPay, Len(Val(TPay).ToString(System.Globalization.CultureInfo.InvariantCulture)) + 1, Len(TPay))
             End If
 
             .RowCount += 1

@@ -36,7 +36,9 @@ Partial Public Class FrmVELLANO20
         On Error Resume Next
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
         ' Column 2 holds the item code, and rows without one are placeholders.
-        If DG1(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim hRow As Integer = DG1.CurrentRow.Index
+        If DG1.HitTest(e.X, e.Y).RowIndex >= 0 Then hRow = DG1.HitTest(e.X, e.Y).RowIndex
+        If DG1(2, hRow).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Enabled = Users_CheckL(12)
             MoveAC.Enabled = Users_CheckL(161)
@@ -44,13 +46,13 @@ Partial Public Class FrmVELLANO20
 
             ' Quotes are doubled to keep the code inside the SQL literal. T_UUID keeps its
             ' previous value when the code is not found.
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, hRow).Value & "", "'", "''") & "'", "StockAB", DS)
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString()
             ' Clearing the whole DataSet lets the next read start with empty tables.
             DS.Clear()
 
-            tCode = DG1(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1(1, DG1.CurrentRow.Index).Value
+            tCode = DG1(2, hRow).Value
+            tGroup = DG1(1, hRow).Value
         End If
     End Sub
     '===================================================

@@ -267,7 +267,7 @@ Module Module10
         If POS_Printer.Check(9) Then e.Graphics.DrawString(TAdditional13(63) & " : " & POS_Printer.STime, MyFont(6), Brushes.Black, New RectangleF(TempW - 120, TempY, 115, H), StrFormat)
         If POS_Printer.Check(5) Or POS_Printer.Check(9) Then TempY = TempY + H
         If POS_Printer.Check(5) And Val(POS_Printer.Credit) <> 0 Then
-            e.Graphics.DrawString(Mid(POS_Printer.TPay, Len(Val(POS_Printer.TPay)) + 1, Len(POS_Printer.TPay)), MyFont(6), Brushes.Black, New RectangleF(5, TempY, POS_Printer.PaperSize - 10, H), StrFormat)
+            e.Graphics.DrawString(Mid(POS_Printer.TPay, Len(Val(POS_Printer.TPay).ToString(System.Globalization.CultureInfo.InvariantCulture)) + 1, Len(POS_Printer.TPay)), MyFont(6), Brushes.Black, New RectangleF(5, TempY, POS_Printer.PaperSize - 10, H), StrFormat)
             TempY = TempY + H
         End If
         TempY = TempY + 5

@@ -191,15 +191,13 @@ Public Class PosSaleTests
             Key(Ctl(f, "BBarCode"), Keys.Enter)
         Next
         ' grid work is off in these types (row 154): a double-click on a price cell opens no price list
-        If f.Name = "FrmSNA20" Then
-            Dim g As DataGridView = Ctl(f, "DG1")
-            DialogActions("FrmPriceA") = Sub(d)
-                                             Messages.Add("price list")
-                                             d.Close()
-                                         End Sub
-            g.CurrentCell = g(11, 0)
-            g.GetType().GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(11, 0)})
-        End If
+        Dim g As DataGridView = Ctl(f, "DG1")
+        DialogActions("FrmPrice" & Lang()) = Sub(d)
+                                                 Messages.Add("price list")
+                                                 d.Close()
+                                             End Sub
+        g.CurrentCell = g(11, 0)
+        g.GetType().GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(11, 0)})
         ' FrmSME03 is FrmSMA03 with English texts
         DialogActions("FrmSMA03") = Sub(d) Ctl(d, "CmdPrint").PerformClick()
         ' the bill's printer is asked for after the save (this machine has none): no printer

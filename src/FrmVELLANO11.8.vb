@@ -152,7 +152,7 @@ Partial Public Class FrmVELLANO11
             For J = J To DG1.ColumnCount - 1
                 If DG1.Columns(J).Visible Then
                     Ok = InStr(DG1.Rows(I).Cells(J).FormattedValue, SFind) <> 0
-                    If Ok Then DG1.Rows(I).Cells(J).Selected = True : DG1.Focus() : Exit Sub
+                    If Ok Then DG1.CurrentCell = DG1.Rows(I).Cells(J) : DG1.Focus() : Exit Sub
                 End If
             Next
             J = 0
@@ -225,7 +225,9 @@ Partial Public Class FrmVELLANO11
             Next
             ' Discount and SolH are cleared with dano off so the change handlers do not
             ' recalculate with a half-reset header.
-            dano = False : Discount.Text = 0 : SolH.Text = 0 : dano = True
+            dano = False
+            If Val(Discount.Text) < 0 Then SolOther.Text = 0
+            Discount.Text = 0 : SolH.Text = 0 : dano = True
             SumNumbers(1, False) : SumNumbers(2, False)
             SomethingChanged()
         End With

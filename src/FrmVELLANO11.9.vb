@@ -248,9 +248,9 @@ Partial Public Class FrmVELLANO11
 
         Create_BarCode(Users_Title1, Users_VAT_No, "", "", "", Format(SDate.Value, "dd/MM/yyyy"), Date.Now.ToString("HH:mm:ss"), NumInv.Text, SolNet.Text, Total.Text, Inv_Rec.VAT, MVAT.Text, True, True, QRCode.Text)
 
-        ' EmailTo and NumbersTo come from the customer row, so they need a row in ACC_A.
-        EmailTo = DS.Tables("ACC_A").Rows(0)("EMail").ToString()
-        NumbersTo = {DS.Tables("ACC_A").Rows(0)("Phone3").ToString()}
+        ' EmailTo and NumbersTo come from the customer row; with no row in ACC_A they are left empty.
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("EMail").ToString(), "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("Phone3").ToString(), "")}
 
         ClassReportE.Print_Crystal(DS, 268, True)
 
@@ -566,6 +566,7 @@ Partial Public Class FrmVELLANO11
             ' The search starts in the cell to the right of the current one, then continues row by
             ' row from column 0. Hidden columns are skipped, and the search stops at the last row
             ' without wrapping.
+            If DG1.CurrentCell Is Nothing Then Exit Sub
             Dim I As Integer, J As Integer = DG1.CurrentCell.ColumnIndex + 1, L As Integer = DG1.CurrentRow.Index
 
             While L <= DG1.RowCount - 1
@@ -573,7 +574,7 @@ Partial Public Class FrmVELLANO11
                     If DG1.Columns(I).Visible Then
                         Ok = InStr(DG1.Rows(L).Cells(I).FormattedValue, SFind) <> 0
                         If Ok Then
-                            DG1.Rows(L).Cells(I).Selected = True
+                            DG1.CurrentCell = DG1.Rows(L).Cells(I)
                             DG1.Focus()
                             Exit Sub
                         End If

@@ -44,10 +44,13 @@ Partial Public Class FrmVELLANO11
                         ' Users_Check(11) being False means Serial holds "part*rest". Mid is
                         ' 1-based and IndexOf is 0-based, so "AB12*X9" gives IndexOf 4, column 7
                         ' gets Mid(s,1,4) = "AB12" and column 24 gets Mid(s,6,30) = "X9". A serial
-                        ' with no "*" makes this Mid fail, so column 7 stays empty and column 24
-                        ' gets the first 30 characters.
-                        .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
-                        .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                        ' with no "*" goes whole into column 7 and column 24 is left blank.
+                        If DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") = -1 Then
+                            .Item(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
+                        Else
+                            .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
+                            .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                        End If
                     End If
                     .Item(8, I).Value = DS.Tables("Stock_G").Rows(I)("Qty").ToString
                     .Item(9, I).Value = DS.Tables("Stock_G").Rows(I)("Type").ToString

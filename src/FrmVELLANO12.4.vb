@@ -52,8 +52,12 @@ Partial Public Class FrmVELLANO12
                     If Users_Check(11) = True Then
                         .Item(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
                     Else
-                        .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
-                        .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                        If DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") = -1 Then
+                            .Item(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
+                        Else
+                            .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
+                            .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                        End If
                     End If
                     .Item(8, I).Value = DS.Tables("Stock_G").Rows(I)("Qty").ToString
                     .Item(9, I).Value = DS.Tables("Stock_G").Rows(I)("Type").ToString

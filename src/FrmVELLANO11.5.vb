@@ -272,6 +272,7 @@ Partial Public Class FrmVELLANO11
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            FrmALE01X.Dispose()
         End If
     End Sub
     Private Sub Activation_FrmAL04(ByVal ttCode As String, ByVal ttName As String, ByVal Row As Integer)
@@ -314,7 +315,7 @@ Partial Public Class FrmVELLANO11
                 For X As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
                     Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, X, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If X < DS.Tables("StockAB").Rows.Count Then
+                    If X < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row += 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)
@@ -349,6 +350,7 @@ Partial Public Class FrmVELLANO11
                 Next
                 SomethingChanged()
             End If
+            FrmBLE1b.Dispose()
         End If
     End Sub
 

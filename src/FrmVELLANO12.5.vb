@@ -236,6 +236,7 @@ Partial Public Class FrmVELLANO12
                 ' table.
                 DS.Clear() : SumNumbers(2, False)
             End If
+            T.Dispose()
         End If
     End Sub
 
@@ -272,9 +273,8 @@ Partial Public Class FrmVELLANO12
                 For K As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
                     Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, K, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    ' K is always below the row count inside this loop, so a new grid row is
-                    ' inserted after every picked item, including the last.
-                    If K < DS.Tables("StockAB").Rows.Count Then
+                    ' A new grid row is inserted after every picked item but the last.
+                    If K < DS.Tables("StockAB").Rows.Count - 1 Then
                         ' DoEvents lets the grid repaint while many rows are added.
                         Row = Row + 1 : DG1.Rows.Insert(Row) : DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)
                     End If : Application.DoEvents()
@@ -298,6 +298,7 @@ Partial Public Class FrmVELLANO12
                     End If : DS.Clear()
                 Next : SomethingChanged()
             End If
+            T.Dispose()
         End If
     End Sub
 

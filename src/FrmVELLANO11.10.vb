@@ -258,10 +258,13 @@ Partial Public Class FrmVELLANO11
         ' lookup. Both vbOK and 6 count as acceptance.
         If e.KeyCode = Keys.F4 And Users_CheckL(1) And Inv_Rec.TableType = 0 And Not OpenHistory Then
             Dim F_ALE01 As New FrmALE01 : tCode = SCode.Text : tName = SName.Text : i = F_ALE01.ShowDialog(Me) : If i = vbOK Or i = 6 Then SCode.Text = F_ALE01.DG.Item(1, F_ALE01.DG.CurrentRow.Index).Value
+            F_ALE01.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(51) And Inv_Rec.TableType = 1 And Not OpenHistory Then
             Dim F_ALE02 As New FrmALE02 : tCode = SCode.Text : tName = SName.Text : i = F_ALE02.ShowDialog(Me) : If i = vbOK Or i = 6 Then SCode.Text = F_ALE02.DG.Item(1, F_ALE02.DG.CurrentRow.Index).Value
+            F_ALE02.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(61) And Inv_Rec.TableType = 2 And Not OpenHistory Then
             Dim F_ALE03 As New FrmALE03 : tCode = SCode.Text : tName = SName.Text : i = F_ALE03.ShowDialog(Me) : If i = vbOK Or i = 6 Then SCode.Text = F_ALE03.DG.Item(1, F_ALE03.DG.CurrentRow.Index).Value
+            F_ALE03.Dispose()
         ElseIf e.KeyCode = Keys.F5 And Not OpenHistory Then
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(SCode.Text, "'", "''") & "'", "ACC_A", DS) : If DS.Tables("ACC_A").Rows.Count > 0 Then
                 ' The history form receives its inputs through globals, so these must be set
@@ -279,10 +282,13 @@ Partial Public Class FrmVELLANO11
         ' And binds tighter than Or, so this reads F4, or Enter with no resolved account.
         If (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode = "") And Users_CheckL(1) And Inv_Rec.TableType = 0 And Not OpenHistory Then
             Dim F_ALE01 As New FrmALE01 : tCode = SCode.Text : tName = SName.Text : i = F_ALE01.ShowDialog(Me) : If i = vbOK Or i = 6 Then SCode.Text = F_ALE01.DG.Item(1, F_ALE01.DG.CurrentRow.Index).Value
+            F_ALE01.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode = "") And Users_EmpChk(51) And Inv_Rec.TableType = 1 And Not OpenHistory Then
             Dim F_ALE02 As New FrmALE02 : tCode = SCode.Text : tName = SName.Text : i = F_ALE02.ShowDialog(Me) : If i = vbOK Or i = 6 Then SCode.Text = F_ALE02.DG.Item(1, F_ALE02.DG.CurrentRow.Index).Value
+            F_ALE02.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode = "") And Users_EmpChk(61) And Inv_Rec.TableType = 2 And Not OpenHistory Then
             Dim F_ALE03 As New FrmALE03 : tCode = SCode.Text : tName = SName.Text : i = F_ALE03.ShowDialog(Me) : If i = vbOK Or i = 6 Then SCode.Text = F_ALE03.DG.Item(1, F_ALE03.DG.CurrentRow.Index).Value
+            F_ALE03.Dispose()
         End If
     End Sub
     Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown, Customer.KeyDown
@@ -290,6 +296,7 @@ Partial Public Class FrmVELLANO11
         If e.KeyCode = Keys.Enter Then SendKeys.Send("{TAB}") : Exit Sub
         If e.KeyCode = Keys.F4 And Users_EmpChk(71) And Not OpenHistory Then
             Dim F_ALE04 As New FrmALE04 : tCode = CCode.Text : tName = Customer.Text : i = F_ALE04.ShowDialog(Me) : If i = vbOK Or i = 6 Then CCode.Text = F_ALE04.DG.Item(1, F_ALE04.DG.CurrentRow.Index).Value
+            F_ALE04.Dispose()
         ElseIf e.KeyCode = Keys.F5 And Not OpenHistory Then
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(CCode.Text, "'", "''") & "'", "ACC_B", DS) : If DS.Tables("ACC_B").Rows.Count > 0 Then
                 Dim MAME01 As New FrmAME01 : History_Check(187, CCode.Text, "", Customer.Text) : tNoInv = "" : tTPay = CCode.Text : Last_UUID_History = "" : T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString

@@ -27,6 +27,7 @@ Partial Public Class FrmVELLANO12
                 ' Column 1 of the lookup grid is taken as the code.
                 SCode.Text = p.DG(1, p.DG.CurrentRow.Index).Value
             End If
+            p.Dispose()
         ElseIf e.KeyCode = Keys.F4 And MdlConnection.Users_EmpChk(51) And Inv_Rec.TableType = 1 And Not MdlConnection.OpenHistory Then
             Dim s As New FrmALE02
             MdlConnection.tCode = SCode.Text
@@ -35,6 +36,7 @@ Partial Public Class FrmVELLANO12
             If i = 1 Or i = 6 Then
                 SCode.Text = s.DG(1, s.DG.CurrentRow.Index).Value
             End If
+            s.Dispose()
         ElseIf e.KeyCode = Keys.F4 And MdlConnection.Users_EmpChk(61) And Inv_Rec.TableType = 2 And Not MdlConnection.OpenHistory Then
             Dim v As New FrmALE03
             MdlConnection.tCode = SCode.Text
@@ -43,6 +45,7 @@ Partial Public Class FrmVELLANO12
             If i = 1 Or i = 6 Then
                 SCode.Text = v.DG(1, v.DG.CurrentRow.Index).Value
             End If
+            v.Dispose()
         End If
     End Sub
 
@@ -60,6 +63,7 @@ Partial Public Class FrmVELLANO12
             If i = 1 Or i = 6 Then
                 SCode.Text = p.DG(1, p.DG.CurrentRow.Index).Value
             End If
+            p.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Return And NumCode = "") And MdlConnection.Users_EmpChk(51) And Inv_Rec.TableType = 1 And Not MdlConnection.OpenHistory Then
             Dim s As New FrmALE02
             MdlConnection.tCode = SCode.Text
@@ -68,6 +72,7 @@ Partial Public Class FrmVELLANO12
             If i = 1 Or i = 6 Then
                 SCode.Text = s.DG(1, s.DG.CurrentRow.Index).Value
             End If
+            s.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Return And NumCode = "") And MdlConnection.Users_EmpChk(61) And Inv_Rec.TableType = 2 And Not MdlConnection.OpenHistory Then
             Dim v As New FrmALE03
             MdlConnection.tCode = SCode.Text
@@ -76,6 +81,7 @@ Partial Public Class FrmVELLANO12
             If i = 1 Or i = 6 Then
                 SCode.Text = v.DG(1, v.DG.CurrentRow.Index).Value
             End If
+            v.Dispose()
         End If
     End Sub
 
@@ -91,6 +97,7 @@ Partial Public Class FrmVELLANO12
             If i = 1 Or i = 6 Then
                 CCode.Text = p.DG(1, p.DG.CurrentRow.Index).Value
             End If
+            p.Dispose()
         End If
     End Sub
 

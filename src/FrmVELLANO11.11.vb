@@ -160,6 +160,7 @@ Partial Public Class FrmVELLANO11
     Private Sub DG1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
         ' Double-click opens the same pickers as F4 on the same columns, under the same rights
         ' checks.
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -209,6 +210,7 @@ Partial Public Class FrmVELLANO11
                 Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                 SomethingChanged()
             End If
+            R.Dispose()
         ElseIf DG1.CurrentCell.ColumnIndex = 17 And Users_Check(35) Then
             Read_Special(ACombo1, DG1.Item(2, DG1.CurrentRow.Index).Value, "Date1")
             Activation_Item(1, 1)
@@ -256,8 +258,9 @@ Partial Public Class FrmVELLANO11
             PopMnu.Show(MousePosition.X, MousePosition.Y)
 
             ' Single quotes in the code are doubled so the value stays inside the SQL string
-            ' literal. If no StockAB row matches, T_UUID keeps whatever it held before.
+            ' literal. If no StockAB row matches, T_UUID is left empty.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' The StockAB table is cleared so the next read into DS does not see these rows.
             DS.Clear()

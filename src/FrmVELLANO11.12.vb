@@ -61,6 +61,7 @@ Partial Public Class FrmVELLANO11
     End Sub
 
     Private Sub DG2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -122,7 +123,8 @@ Partial Public Class FrmVELLANO11
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes are doubled so the code can sit inside the SQL literal.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2.Item(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
-            ' If no account matches, T_UUID keeps whatever value it held before.
+            ' If no account matches, T_UUID is cleared so no earlier account id is used.
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
 
                 T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
@@ -290,6 +292,7 @@ Partial Public Class FrmVELLANO11
             ' main connection is reopened.
             If T.LastDataBase.Text <> "" Then GeneralConnection(DataName, False)
         End If
+        T.Dispose()
     End Sub
 
     Private Sub Label1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.Click
@@ -326,6 +329,7 @@ Partial Public Class FrmVELLANO11
             tTPay = LNumInv
             T.Tag = "Stock_F"
             T.ShowDialog(Me)
+            T.Dispose()
         End If
     End Sub
 

@@ -190,7 +190,7 @@ Partial Public Class FrmVELLANO12
                     ' InStr returns a position, and any non-zero position converts to True. The
                     ' search starts after the current cell and continues to column 0 of later
                     ' rows. It does not return to the top.
-                    Ok = InStr(DG1(x1, y1).FormattedValue, SFind) : If Ok = True Then DG1.Rows(y1).Cells(x1).Selected = True : DG1.Focus() : Exit Sub
+                    Ok = InStr(DG1(x1, y1).FormattedValue, SFind) : If Ok = True Then DG1.CurrentCell = DG1.Rows(y1).Cells(x1) : DG1.Focus() : Exit Sub
                 End If
             Next
             x1 = 0
@@ -250,7 +250,9 @@ Partial Public Class FrmVELLANO12
                 Next I
                 ' Discount and SolH are cleared with the guard off, so totals are not recalculated
                 ' midway. The discount is then not applied a second time.
-                dano = False : Discount.Text = 0 : SolH.Text = 0 : dano = True
+                dano = False
+                If Val(Discount.Text) < 0 Then SolOther.Text = 0
+                Discount.Text = 0 : SolH.Text = 0 : dano = True
                 Call SumNumbers(1, False) : SumNumbers(2, False) : Call SomethingChanged()
             End With
         End If

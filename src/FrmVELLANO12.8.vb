@@ -45,7 +45,7 @@ Partial Public Class FrmVELLANO12
     End Sub
 
     Private Sub CmdPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdPrint.Click
-        ' If ACC_A has no row for SCode, the Rows(0) lines fail and are skipped, and printing
+        ' If ACC_A has no row for SCode, EmailTo and NumbersTo are left empty and printing
         ' still runs.
         On Error Resume Next
         Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & Replace(SCode.Text, "'", "''") & "'", "ACC_A", DS)
@@ -53,8 +53,8 @@ Partial Public Class FrmVELLANO12
         Read_To_DataSet("SELECT * FROM Stock_F_G Where [UUID] = '" & UUID & "'", "Stock_F_G", DS)
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
         Read_To_DataSet("SELECT * FROM StockAB", "StockAB", DS)
-        EmailTo = DS.Tables("ACC_A").Rows(0)("EMail").ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0)("Phone3").ToString}
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("EMail").ToString, "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("Phone3").ToString, "")}
         ClassReportE.Print_Crystal(DS, 270, True)
         ' The shared DataSet is emptied so these tables do not carry into later reads.
         DS.Clear()
@@ -188,13 +188,14 @@ Partial Public Class FrmVELLANO12
         ElseIf e.KeyCode = Keys.F9 And Me.CmdNew.Enabled = True Then
             Me.CmdNew.PerformClick()
         ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+            If DG1.CurrentCell Is Nothing Then Exit Sub
             Dim idC As Integer = DG1.CurrentCell.ColumnIndex + 1
             For idR = DG1.CurrentRow.Index To DG1.RowCount - 1
                 For idC = idC To DG1.ColumnCount - 1
                     If DG1.Columns(idC).Visible Then
                         Ok = InStr(DG1.Rows(idR).Cells(idC).FormattedValue, SFind) <> 0
                         If Ok Then
-                            DG1.Rows(idR).Cells(idC).Selected = True
+                            DG1.CurrentCell = DG1.Rows(idR).Cells(idC)
                             DG1.Focus()
                             Exit Sub
                         End If

@@ -2,6 +2,7 @@ Partial Public Class FrmVELLANO12
     Inherits System.Windows.Forms.Form
 
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -58,6 +59,7 @@ Partial Public Class FrmVELLANO12
                 Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                 SomethingChanged()
             End If
+            AFM.Dispose()
         ElseIf DG1.CurrentCell.ColumnIndex = 17 Then
             Activation_Item(1, 3)
             ' An empty date cell opens the picker at the invoice date.
@@ -110,7 +112,8 @@ Partial Public Class FrmVELLANO12
             ' Single quotes are doubled so a code containing an apostrophe stays inside the SQL
             ' literal.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(DG1.Item(2, DG1.CurrentRow.Index).Value), "'", "''") & "'", "StockAB", DS)
-            ' If no StockAB row has this code, T_UUID keeps whatever value it held before.
+            ' If no StockAB row has this code, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString()
             ' Clear empties the rows but keeps the table, so the next lookup into DS starts with
             ' no rows.
@@ -244,6 +247,7 @@ Partial Public Class FrmVELLANO12
         End If
     End Sub
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -292,6 +296,7 @@ Partial Public Class FrmVELLANO12
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' This is the same lookup as for items, against ACC_A with the column 2 account code.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2.Item(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString()
             DS.Clear()
             tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
@@ -452,5 +457,6 @@ Partial Public Class FrmVELLANO12
             ' A non-empty LastDataBase from the picker resets the connection to DataName.
             If FrmSL0.LastDataBase.Text <> "" Then GeneralConnection(DataName, False)
         End If
+        FrmSL0.Dispose()
     End Sub
 End Class

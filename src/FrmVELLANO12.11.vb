@@ -37,6 +37,7 @@ Partial Public Class FrmVELLANO12
             tTPay = LNumInv
             P1.Tag = "Stock_F"
             P1.ShowDialog(Me)
+            P1.Dispose()
         End If
     End Sub
 

@@ -336,6 +336,7 @@ Public Class InvoiceJobsTests
     ' item at 8 become 4 at 8.8, and the charge is not kept in SolOther besides → the invoice's net is 35.2.
     <Theory>
     <InlineData(0)>
+    <InlineData(1)>
     Public Sub DiscountCommandTakesAChargeIntoThePrices(language As Integer)
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)

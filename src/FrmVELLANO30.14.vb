@@ -155,11 +155,13 @@ Partial Public Class FrmVELLANO30
             For E = 0 To DG0.RowCount - 1
                 If Not DG0.Item(2, E).Value = "" Then
                     ' Rows with no currency, or in the header currency, use the header rate SolM;
-                    ' other rows use their own rate from column 8.
+                    ' other rows use their own rate from column 8, or SolM when that rate is empty
+                    ' or zero and the rate divides.
                     If DG0.Item(7, E).Value = "" Or DG0.Item(2, E).Value = "" Or DG0.Item(7, E).Value = SMoney.Text Then
                         MMSolM = Val(SolM.Text)
                     Else
                         MMSolM = Val(DG0.Item(8, E).Value)
+                        If MMSolM = 0 And Not Users_Check(33) Then MMSolM = Val(SolM.Text)
                     End If
                     ' Users_Check(33) picks the rate convention. When set, debit 100 at row rate
                     ' 3.75 adds 375, then is divided by SolM; otherwise 100 / 3.75 is added and

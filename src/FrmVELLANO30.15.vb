@@ -4,6 +4,7 @@ Partial Public Class FrmVELLANO30
     Private Sub CmdCut_Click(sender As Object, e As EventArgs) Handles CmdCut3.Click, CmdCut2.Click, CmdCut1.Click
         Dim T As Object
         T = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
+        If T.CurrentRow Is Nothing Then Exit Sub
         Add_Remove_Gather(sender.Tag, T, 8, T.CurrentRow.Index, True)
         If Cmd_Cut_S3(T, SDate) Then
             SumNumbers(Val(sender.Tag))
@@ -15,7 +16,7 @@ Partial Public Class FrmVELLANO30
     Private Sub CmdPast_Click(sender As Object, e As EventArgs) Handles CmdPast3.Click, CmdPast2.Click, CmdPast1.Click
         Dim T As Object
         T = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
-        Add_Remove_Gather(sender.Tag, T, 8, T.CurrentRow.Index, True)
+        If T.CurrentRow IsNot Nothing Then Add_Remove_Gather(sender.Tag, T, 8, T.CurrentRow.Index, True)
         If Cmd_Past_S3(T, True) Then
             Add_Remove_Gather(sender.Tag, T, 8, T.CurrentRow.Index, False)
             SumNumbers(Val(sender.Tag))
@@ -59,6 +60,7 @@ Partial Public Class FrmVELLANO30
                 Ok = InStr(T.Rows(R).Cells(i).FormattedValue, SFind)
                 If Ok Then
                     T.Rows(R).Cells(i).Selected = True
+                    T.CurrentCell = T.Rows(R).Cells(i)
                     T.Focus()
                     Exit Sub
                 End If

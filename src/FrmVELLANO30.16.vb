@@ -15,7 +15,7 @@ Partial Public Class FrmVELLANO30
             Else
                 i = GridA.CurrentRow.Index
             End If
-            For k As Integer = 0 To F.DG.RowCount
+            For k As Integer = 0 To F.DG.RowCount - 1
                 If GridA.RowCount = 0 Then
                     GridA.Rows.Insert(0)
                 Else
@@ -43,6 +43,7 @@ Partial Public Class FrmVELLANO30
             Cursor = Cursors.Default
             SomethingChanged()
         End If
+        F.Dispose()
     End Sub
 
     Private Sub CmdXls_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdXls1_1.Click, CmdXls2_1.Click, CmdXls3_1.Click

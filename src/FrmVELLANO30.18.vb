@@ -81,9 +81,13 @@ Partial Public Class FrmVELLANO30
     ''' of the three units. One unit 1 holds FactorN of unit 2, and one unit 2 holds NoPecE of unit
     ''' 3.
     ''' </summary>
+    Private CorrectionRunning As Boolean
+
     Private Sub CmdCorrection_Click(sender As Object, e As EventArgs) Handles CmdCorrection.Click
         On Error Resume Next
+        If CorrectionRunning Then Exit Sub
         If MsgBox(LMessage(163), MsgBoxStyle.YesNo + MsgBoxStyle.Question, STitle) = MsgBoxResult.Yes Then
+            CorrectionRunning = True
             Cursor = Cursors.WaitCursor
             Dim Qty5, Qty6, Qty7 As Double
             Dim QtySUM1, QtySUM2 As Double
@@ -133,6 +137,7 @@ Partial Public Class FrmVELLANO30
                 QtyNow3 = Val(DS.Tables("Stock").Rows(k)("QtyNow3").ToString)
                 ' Reads the item's unit setup. The branches below use only its first row.
                 Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DS.Tables("Stock").Rows(k)("Code").ToString, "'", "''") & "'", "StockAB", DS)
+                If DS.Tables("StockAB").Rows.Count = 0 Then Continue For
                 FactorN = Val(DS.Tables("StockAB").Rows(0)("NumType").ToString)
                 NoPecE = Val(DS.Tables("StockAB").Rows(0)("NoPecE").ToString)
                 ' Unit 3 is short, so QtySUM2 becomes the whole unit-2 count that covers it,
@@ -308,6 +313,7 @@ Partial Public Class FrmVELLANO30
             End With
             SumNumbers(3)
             Cursor = Cursors.Default
+            CorrectionRunning = False
         End If
     End Sub
     ''' <summary>
@@ -332,12 +338,12 @@ Partial Public Class FrmVELLANO30
             Cursor = Cursors.Default
             ' SExit is set before Me.Close, so FormClosing does not prompt a second time.
             SExit = Ok
-            If Ok Then
+            If Ok And Not ClosingNow Then
                 Me.Close()
             End If
         Else
             SExit = True
-            Me.Close()
+            If Not ClosingNow Then Me.Close()
         End If
     End Sub
     Private Sub CmdExit_Click(sender As Object, e As EventArgs) Handles CmdExit.Click
@@ -403,10 +409,14 @@ Partial Public Class FrmVELLANO30
             End If
         Next
     End Sub
+    Private ClosingNow As Boolean
+
     Private Sub Me_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ClosingNow = True
         If Not SExit Then
             Sub_Exit()
         End If
+        ClosingNow = False
         ' Cancels the close when the prompt was cancelled or the save left Ok as False.
         e.Cancel = Not SExit
         If SExit Then
@@ -582,6 +592,7 @@ Partial Public Class FrmVELLANO30
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 SCode.Text = My_Form.DG.Item(1, My_Form.DG.CurrentRow.Index).Value
             End If
+            My_Form.Dispose()
         End If
     End Sub
     Private Sub SName_KeyDown(sender As Object, e As KeyEventArgs) Handles SName.KeyDown
@@ -596,6 +607,7 @@ Partial Public Class FrmVELLANO30
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 SCode.Text = My_Form.DG.Item(1, My_Form.DG.CurrentRow.Index).Value
             End If
+            My_Form.Dispose()
         End If
     End Sub
     Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown, Customer.KeyDown

@@ -57,6 +57,7 @@ Partial Public Class FrmVELLANO30
                 Next
                 SomethingChanged()
             End If
+            FrmBLE1.Dispose()
         End If
     End Sub
 

@@ -10,8 +10,8 @@ Partial Public Class FrmVELLANO30
     Inherits System.Windows.Forms.Form
 
     Private Sub ACombo_KeyDown(sender As Object, e As KeyEventArgs) Handles ACombo1.KeyDown, ACombo2.KeyDown, ACombo3.KeyDown
-        ' Errors are swallowed, so a failed step, such as moving past the last row, is skipped
-        ' silently and the handler carries on.
+        ' Errors are swallowed, so a failed step is skipped silently and the handler carries on;
+        ' a failed move past the last row ends it.
         On Error Resume Next
         ' The combo's Tag picks its paired grid, so ACombo2 drives DG2.
         Dim DG As Object = Me.Controls.Find("DG" & sender.Tag, True).FirstOrDefault
@@ -26,7 +26,9 @@ Partial Public Class FrmVELLANO30
                     i = CCell(DG, .CurrentCell.ColumnIndex)
                     ' A result of -1 sends input to the next row's first editable column.
                     If i = -1 Then
+                        Err.Clear()
                         .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(CCell(DG, -1))
+                        If Err.Number <> 0 Then Exit Sub
                         If .Item(0, .CurrentRow.Index).Value = "" Then
                             .Item(0, .CurrentRow.Index).Value = .Item(0, .CurrentRow.Index - 1).Value
                         End If

@@ -6,8 +6,8 @@ Partial Public Class FrmVELLANO30
 
 
     Private Sub TDate_KeyDown(sender As Object, e As KeyEventArgs) Handles TDate1.KeyDown, TDate2.KeyDown
-        ' Under On Error Resume Next a failing step, such as moving past the last row, is skipped
-        ' and the handler carries on.
+        ' Under On Error Resume Next a failing step is skipped and the handler carries on; a failed
+        ' move past the last row ends it.
         On Error Resume Next
         ' The sender's Tag picks the pair, so TDate1 works with DG1 and TDate2 with DG2.
         Dim DG As Object = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
@@ -20,7 +20,9 @@ Partial Public Class FrmVELLANO30
                 ' When CCell gives -1, the cursor moves to the next row at the cell CCell gives
                 ' for -1.
                 If i = -1 Then
+                    Err.Clear()
                     DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(CCell(DG, -1))
+                    If Err.Number <> 0 Then Exit Sub
                     ' An empty first column takes the value from the row above.
                     If DG.Item(0, DG.CurrentRow.Index).Value = "" Then
                         DG.Item(0, DG.CurrentRow.Index).Value = DG.Item(0, DG.CurrentRow.Index - 1).Value

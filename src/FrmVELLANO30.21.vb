@@ -146,7 +146,9 @@ Partial Public Class FrmVELLANO30
                 Me.i = CCell(CDGV, CDGV.CurrentCell.ColumnIndex)
                 ' -1 from CCell sends focus to the next row, at the column CCell(CDGV, -1) gives.
                 If Me.i = -1 Then
+                    Err.Clear()
                     CDGV.CurrentCell = CDGV.Rows(CDGV.CurrentRow.Index + 1).Cells(CCell(CDGV, -1))
+                    If Err.Number <> 0 Then Exit Sub
                     ' An empty code on the new row is copied from the row above.
                     If CDGV.Item(0, CDGV.CurrentRow.Index).Value = "" Then
                         CDGV.Item(0, CDGV.CurrentRow.Index).Value = CDGV.Item(0, CDGV.CurrentRow.Index - 1).Value

@@ -32,6 +32,7 @@ Partial Public Class FrmVELLANO30
         Dim Co As Object = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
         Dim T As Object = Controls.Find("TDate" & sender.Tag, True).FirstOrDefault
         Dim A As Object = Controls.Find("ACombo" & sender.Tag, True).FirstOrDefault
+        If e.RowIndex < 0 Or Co.CurrentCell Is Nothing Then Exit Sub
         ' Branches are tested in order, and the first match wins. Columns with no branch, such as
         ' 8, 11 and 12, do nothing.
         If Co.CurrentCell.ColumnIndex = 0 Then

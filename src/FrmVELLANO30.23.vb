@@ -145,7 +145,9 @@ Partial Public Class FrmVELLANO30
                 DG.Focus()
                 i = CCell(DG, DG.CurrentCell.ColumnIndex)
                 If i = -1 Then
+                    Err.Clear()
                     DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(CCell(DG, -1))
+                    If Err.Number <> 0 Then Exit Sub
                     If DG.Item(0, DG.CurrentRow.Index).Value = "" Then DG.Item(0, DG.CurrentRow.Index).Value = DG.Item(0, DG.CurrentRow.Index - 1).Value
                     If Val(sender.Tag) = 2 Then
                         If DG.Item(1, DG.CurrentRow.Index).Value = "" And Coll_Rec.Group1 <> "" Then DG.Item(1, DG.CurrentRow.Index).Value = DG.Item(1, DG.CurrentRow.Index - 1).Value
@@ -351,6 +353,7 @@ Partial Public Class FrmVELLANO30
     End Sub
 
     Private Sub DG0_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG0.CellDoubleClick
+        If e.RowIndex < 0 Or DG0.CurrentCell Is Nothing Then Exit Sub
 
         If DG0.CurrentCell.ColumnIndex = 2 Then
             Call Activation_FrmAL01(DG0(2, DG0.CurrentRow.Index).Value, "", 0)

@@ -288,9 +288,14 @@ Partial Public Class FrmSNA13
                         ' Mid is 1-based and IndexOf is 0-based, so the length passed equals the
                         ' count of characters before "*". Example: "AB12*XY" gives IndexOf 4, so
                         ' cell 7 is "AB12" and cell 24 is "XY", with at most 30 characters after
-                        ' the star.
-                        .Rows(A).Cells(07).Value = Mid(DS.Tables("Stock_G").Rows(A).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(A).Item("Serial").ToString.IndexOf("*"))
-                        .Rows(A).Cells(24).Value = Mid(DS.Tables("Stock_G").Rows(A).Item("Serial").ToString, DS.Tables("Stock_G").Rows(A).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                        ' the star. With no "*" cell 7 gets the whole serial and cell 24 is left
+                        ' blank.
+                        If DS.Tables("Stock_G").Rows(A).Item("Serial").ToString.IndexOf("*") = -1 Then
+                            .Rows(A).Cells(07).Value = DS.Tables("Stock_G").Rows(A).Item("Serial").ToString
+                        Else
+                            .Rows(A).Cells(07).Value = Mid(DS.Tables("Stock_G").Rows(A).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(A).Item("Serial").ToString.IndexOf("*"))
+                            .Rows(A).Cells(24).Value = Mid(DS.Tables("Stock_G").Rows(A).Item("Serial").ToString, DS.Tables("Stock_G").Rows(A).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                        End If
                     End If
                     .Rows(A).Cells(08).Value = DS.Tables("Stock_G").Rows(A).Item("Qty").ToString
                     .Rows(A).Cells(09).Value = DS.Tables("Stock_G").Rows(A).Item("Type").ToString

@@ -74,6 +74,7 @@ Partial Public Class FrmSNA13
                 ' The discount is now inside the line prices, so the header discount fields are
                 ' zeroed. dano is off while they are reset.
                 dano = False
+                If Val(Discount.Text) < 0 Then SolOther.Text = 0
                 Discount.Text = 0
                 SolH.Text = 0
                 dano = True

@@ -243,7 +243,8 @@ Partial Public Class FrmSNA13
             ' Apostrophes are doubled so a code containing one stays inside the SQL string, and
             ' appending "" turns Nothing into an empty string.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
-            ' T_UUID is only set when the code is found; otherwise it keeps its previous value.
+            ' T_UUID is set when the code is found; otherwise it is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' DS.Clear empties every table in the DataSet, not only StockAB.
             DS.Clear() : tCode = DG1.Item(2, DG1.CurrentRow.Index).Value : tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value

@@ -295,6 +295,7 @@ Partial Public Class FrmSNA13
             If i = 1 Or i = 6 Then
                 SCode.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(51) And Inv_Rec.TableType = 1 And OpenHistory = False Then
             Dim frm As FrmALA02 = New FrmALA02
             tCode = SCode.Text
@@ -303,6 +304,7 @@ Partial Public Class FrmSNA13
             If i = 1 Or i = 6 Then
                 SCode.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(61) And Inv_Rec.TableType = 2 And OpenHistory = False Then
             Dim frm As FrmALA03 = New FrmALA03
             tCode = SCode.Text
@@ -311,6 +313,7 @@ Partial Public Class FrmSNA13
             If i = 1 Or i = 6 Then
                 SCode.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         End If
     End Sub
 
@@ -326,6 +329,7 @@ Partial Public Class FrmSNA13
             If i = 1 Or i = 6 Then
                 SCode.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(51) And Inv_Rec.TableType = 1 And OpenHistory = False Then
             Dim frm As FrmALA02 = New FrmALA02
             tCode = SCode.Text
@@ -334,6 +338,7 @@ Partial Public Class FrmSNA13
             If i = 1 Or i = 6 Then
                 SCode.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(61) And Inv_Rec.TableType = 2 And OpenHistory = False Then
             Dim frm As FrmALA03 = New FrmALA03
             tCode = SCode.Text
@@ -342,6 +347,7 @@ Partial Public Class FrmSNA13
             If i = 1 Or i = 6 Then
                 SCode.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         End If
     End Sub
     Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown, Customer.KeyDown
@@ -356,6 +362,7 @@ Partial Public Class FrmSNA13
             If i = 1 Or i = 6 Then
                 CCode.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         End If
     End Sub
     Private Sub ContractNo_KeyDown(sender As Object, e As KeyEventArgs) Handles ContractNo.KeyDown

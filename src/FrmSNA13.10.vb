@@ -369,6 +369,7 @@ ConvertError:
                         ' The search starts one column to the right of the current cell. Later
                         ' rows start at column 0. It does not wrap to the top, and hidden columns
                         ' are skipped.
+                        If DG1.CurrentCell Is Nothing Then Exit Sub
                         A1 = DG1.CurrentCell.ColumnIndex + 1
                         A2 = DG1.CurrentRow.Index
                         For I As Integer = A2 To DG1.RowCount - 1

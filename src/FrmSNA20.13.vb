@@ -113,10 +113,14 @@ Partial Public Class FrmSNA20
                             ' Column 7 gets the serial text before the first "*", column 24 up to
                             ' 30 characters after it. Mid is 1-based and IndexOf 0-based, so for
                             ' "AB12*XY" IndexOf is 4, Mid(s, 1, 4) gives "AB12" and Mid(s, 6, 30)
-                            ' gives "XY". Without a "*" the length is -1, Mid raises, and On Error
-                            ' Resume Next leaves column 7 unset.
-                            .Item(7, i).Value = Mid(DS.Tables("Stock_G").Rows(i)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(i)("Serial").ToString.IndexOf("*"))
-                            .Item(24, i).Value = Mid(DS.Tables("Stock_G").Rows(i)("Serial").ToString, DS.Tables("Stock_G").Rows(i)("Serial").ToString.IndexOf("*") + 2, 30)
+                            ' gives "XY". Without a "*" column 7 gets the whole serial and column
+                            ' 24 is left blank.
+                            If DS.Tables("Stock_G").Rows(i)("Serial").ToString.IndexOf("*") = -1 Then
+                                .Item(7, i).Value = DS.Tables("Stock_G").Rows(i)("Serial").ToString
+                            Else
+                                .Item(7, i).Value = Mid(DS.Tables("Stock_G").Rows(i)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(i)("Serial").ToString.IndexOf("*"))
+                                .Item(24, i).Value = Mid(DS.Tables("Stock_G").Rows(i)("Serial").ToString, DS.Tables("Stock_G").Rows(i)("Serial").ToString.IndexOf("*") + 2, 30)
+                            End If
                         End If
                         .Item(8, i).Value = DS.Tables("Stock_G").Rows(i)("Qty").ToString
                         .Item(9, i).Value = DS.Tables("Stock_G").Rows(i)("Type").ToString

@@ -309,11 +309,16 @@ Partial Public Class FrmVELLANO13
                     Else
                         ' Without Users_Check(11), Serial holds two values joined by "*". Mid is
                         ' 1-based and IndexOf is 0-based, so for "ABC*XYZ" IndexOf is 3 and column
-                        ' 7 gets "ABC".
-                        .Item(7, S).Value = Mid(DS.Tables("Stock_G").Rows(S)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(S)("Serial").ToString.IndexOf("*"))
-                        ' The part after "*" starts at IndexOf + 2 in Mid terms and is cut to 30
-                        ' characters. For "ABC*XYZ" that is position 5, so column 24 gets "XYZ".
-                        .Item(24, S).Value = Mid(DS.Tables("Stock_G").Rows(S)("Serial").ToString, DS.Tables("Stock_G").Rows(S)("Serial").ToString.IndexOf("*") + 2, 30)
+                        ' 7 gets "ABC". With no "*" column 7 gets the whole serial and column 24 is
+                        ' left blank.
+                        If DS.Tables("Stock_G").Rows(S)("Serial").ToString.IndexOf("*") = -1 Then
+                            .Item(7, S).Value = DS.Tables("Stock_G").Rows(S)("Serial").ToString
+                        Else
+                            .Item(7, S).Value = Mid(DS.Tables("Stock_G").Rows(S)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(S)("Serial").ToString.IndexOf("*"))
+                            ' The part after "*" starts at IndexOf + 2 in Mid terms and is cut to 30
+                            ' characters. For "ABC*XYZ" that is position 5, so column 24 gets "XYZ".
+                            .Item(24, S).Value = Mid(DS.Tables("Stock_G").Rows(S)("Serial").ToString, DS.Tables("Stock_G").Rows(S)("Serial").ToString.IndexOf("*") + 2, 30)
+                        End If
                     End If
                     .Item(8, S).Value = DS.Tables("Stock_G").Rows(S)("Qty").ToString
                     .Item(9, S).Value = DS.Tables("Stock_G").Rows(S)("Type").ToString

@@ -52,6 +52,7 @@ Partial Public Class FrmVELLANO13
         dano = False
         ' Discount is zeroed after it is folded into the prices. Pressing again without a new
         ' value leaves prices as they are, since x − x × 0 / 100 = x.
+        If Val(Discount.Text) < 0 Then SolOther.Text = 0
         Discount.Text = 0
         SolH.Text = 0
         dano = True

@@ -316,7 +316,8 @@ Partial Public Class FrmVELLANO13
             ' Quotes in the item code are doubled for the SQL literal, and the appended "" turns a
             ' null cell into an empty string.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
-            ' If no StockAB row matches, T_UUID keeps whatever value it held before.
+            ' If no StockAB row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' The table is emptied so the next Read_To_DataSet into DS starts without these rows.
             DS.Clear()

@@ -240,14 +240,17 @@ Partial Public Class FrmVELLANO13
             Dim Frm As New FrmALE01
             tCode = SCode.Text : tName = SName.Text : i = Frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
+            Frm.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(51) And Inv_Rec.TableType = 1 And OpenHistory = False Then
             Dim Frm As New FrmALE02
             tCode = SCode.Text : tName = SName.Text : i = Frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
+            Frm.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(61) And Inv_Rec.TableType = 2 And OpenHistory = False Then
             Dim Frm As New FrmALE03
             tCode = SCode.Text : tName = SName.Text : i = Frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
+            Frm.Dispose()
         End If
     End Sub
     Private Sub SName_KeyDown(sender As Object, e As KeyEventArgs) Handles SName.KeyDown
@@ -259,14 +262,17 @@ Partial Public Class FrmVELLANO13
             Dim Frm As New FrmALE01
             tCode = SCode.Text : tName = SName.Text : i = Frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
+            Frm.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode = "") And Users_EmpChk(51) And Inv_Rec.TableType = 1 And OpenHistory = False Then
             Dim Frm As New FrmALE02
             tCode = SCode.Text : tName = SName.Text : i = Frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
+            Frm.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode = "") And Users_EmpChk(61) And Inv_Rec.TableType = 2 And OpenHistory = False Then
             Dim Frm As New FrmALE03
             tCode = SCode.Text : tName = SName.Text : i = Frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
+            Frm.Dispose()
         End If
     End Sub
     Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown, Customer.KeyDown
@@ -276,6 +282,7 @@ Partial Public Class FrmVELLANO13
             Dim Frm As New FrmALE04
             tCode = CCode.Text : tName = Customer.Text : i = Frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then CCode.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
+            Frm.Dispose()
         End If
     End Sub
     Private Sub ContractNo_KeyDown(sender As Object, e As KeyEventArgs) Handles ContractNo.KeyDown

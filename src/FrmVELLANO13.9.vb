@@ -312,6 +312,7 @@ ConvertError:
             CmdNew.PerformClick()
         ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
             Dim i As Integer, j As Integer
+            If DG1.CurrentCell Is Nothing Then Exit Sub
             i = DG1.CurrentCell.ColumnIndex + 1
             For j = DG1.CurrentRow.Index To DG1.RowCount - 1
                 For i = i To DG1.ColumnCount - 1

@@ -210,9 +210,9 @@ Partial Public Class FrmSNA50
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
         Read_To_DataSet("SELECT * FROM StockAB", "StockAB", DS)
 
-        ' If ACC_A has no rows, Resume Next skips this line and EmailTo keeps its earlier value.
-        EmailTo = DS.Tables("ACC_A").Rows(0)("EMail").ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0)("Phone3").ToString}
+        ' If ACC_A has no rows, EmailTo and NumbersTo are left empty.
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("EMail").ToString, "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("Phone3").ToString, "")}
 
         ' Any other CodeInv prints nothing and leaves DS filled.
         If CodeInv = 11 Then

@@ -98,8 +98,8 @@ Partial Public Class FrmSNA61
 
         Read_To_DataSet("SELECT * FROM Stock_F_G Where [UUID] = '" & UUID & "'", "Stock_F_G", DS)
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
-        EmailTo = DS.Tables("ACC_A").Rows(0).Item("EMail").ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString}
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("EMail").ToString, "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString, "")}
         ' Codes 24 and 26 build the QR into QRCode.Text and print report 91, and codes 23 and 25
         ' print report 93. Any other code prints nothing. The QR uses the current time, not a
         ' stored one.

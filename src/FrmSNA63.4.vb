@@ -82,8 +82,8 @@ Partial Public Class FrmSNA63
         Read_To_DataSet("SELECT * FROM ACC_B Where [Code] = '" & CCode.Text & "'", "ACC_B", DS)
         Read_To_DataSet("SELECT * FROM Stock_F_G Where [UUID] = '" & UUID & "'", "Stock_F_G", DS)
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
-        EmailTo = DS.Tables("ACC_A").Rows(0)("EMail").ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0)("Phone3").ToString}
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("EMail").ToString, "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("Phone3").ToString, "")}
         If CodeInv = 27 Then
             ClassReportA.Print_Crystal(DS, 95, True)
             DS.Clear()

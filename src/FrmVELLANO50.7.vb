@@ -208,8 +208,8 @@ Partial Public Class FrmVELLANO50
         Read_To_DataSet("SELECT * FROM Stock_F_G Where [UUID] = '" & Replace(UUID, "'", "''") & "'", "Stock_F_G", DS)
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
         Read_To_DataSet("SELECT * FROM StockAB", "StockAB", DS)
-        EmailTo = DS.Tables("ACC_A").Rows(0)("EMail").ToString()
-        NumbersTo = {DS.Tables("ACC_A").Rows(0)("Phone3").ToString()}
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("EMail").ToString(), "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("Phone3").ToString(), "")}
         ' The report number depends on the invoice type: 11→285, 12 or 13→286, 14→288, 15→289. Any
         ' other type prints nothing and leaves DS filled.
         If CodeInv = 11 Then

@@ -117,8 +117,8 @@ Partial Public Class FrmVELLANO61
         Read_To_DataSet("SELECT * FROM Stock_F_G Where [UUID] = '" & UUID & "'", "Stock_F_G", DS)
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
         ' The account's EMail and Phone3 become the send targets for the printed invoice.
-        EmailTo = DS.Tables("ACC_A").Rows(0).Item("EMail").ToString
-        NumbersTo = {DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString}
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("EMail").ToString, "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString, "")}
 
         ' Codes 24 and 26 build the QR code first and print report 291. Codes 23 and 25 print
         ' report 293 without it. Any other code prints nothing.

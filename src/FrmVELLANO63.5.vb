@@ -69,8 +69,8 @@ Partial Public Class FrmVELLANO63
         Read_To_DataSet("SELECT * FROM ACC_B Where [Code] = '" & SqlText(CCode.Text) & "'", "ACC_B", DS)
         Read_To_DataSet("SELECT * FROM Stock_F_G Where [UUID] = '" & UUID & "'", "Stock_F_G", DS)
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
-        EmailTo = DS.Tables("ACC_A").Rows(0).Item("EMail").ToString()
-        NumbersTo = {DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString()}
+        EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("EMail").ToString(), "")
+        NumbersTo = {If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0).Item("Phone3").ToString(), "")}
         ' Each code has its own report layout, and 28 and 29 share one. DS is cleared so the next
         ' print does not add to old rows.
         If CodeInv = 27 Then

@@ -381,7 +381,7 @@ ErrBill:
 
     Private Sub CmdPrint3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdPrint3.Click
 
-        ' Missing rows raise errors that are skipped, so contact values may stay as they were.
+        ' Missing rows raise errors that are skipped, so a contact value with no row stays empty.
         On Error Resume Next
 
         Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & Replace(SCode, "'", "''") & "'", "ACC_A", DS)
@@ -395,6 +395,7 @@ ErrBill:
 
         ' Contact details come from ACC_B when CCode is set, with ACC_A as the fallback for empty
         ' values.
+        EmailTo = "" : NumbersTo = {""}
         If CCode <> "" Then
             EmailTo = DS.Tables("ACC_B").Rows(0).Item("Addr5").ToString
             NumbersTo = {DS.Tables("ACC_B").Rows(0).Item("Phone3").ToString}

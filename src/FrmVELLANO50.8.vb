@@ -3,9 +3,7 @@ Partial Public Class FrmVELLANO50
 
     Private Sub CmdChange_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdChange.Click
 
-        ' A failing statement does not stop the method. The next statement runs, so later writes
-        ' still happen after an earlier one fails.
-        On Error Resume Next
+        On Error GoTo ConvertError
 
         Dim R, S, AccRec As Integer
         Dim P As Boolean
@@ -24,6 +22,9 @@ Partial Public Class FrmVELLANO50
             CmdChange.Enabled = False : CmdSave.Enabled = False : NewEdit = False
             Exit Sub
         End If
+        ' Past the header check a failing statement does not stop the method. The next statement
+        ' runs, so later writes still happen after an earlier one fails.
+        On Error Resume Next
         SumNumbers(1, False)
         If NumCode = "" Then
             MsgBox(LMessage(150), MsgBoxStyle.Exclamation, STitle)
@@ -421,6 +422,10 @@ Partial Public Class FrmVELLANO50
                 Users_Check(10) = Ok : SExit = True : Me.Close()
             End If
         End If
+        Exit Sub
+
+ConvertError:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     ''' <summary>

@@ -7,7 +7,7 @@ Partial Public Class FrmSNA50
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdChange_Click(sender As Object, e As EventArgs) Handles CmdChange.Click
-        On Error Resume Next
+        On Error GoTo ConvertError
         If Check_Sync(True) Then
             Return
         End If
@@ -16,6 +16,8 @@ Partial Public Class FrmSNA50
         ' Only header codes 11 and above can be converted. For any lower code the form keeps its
         ' data, and Change and Save are disabled with nothing written.
         If DS.Tables("Stock_F").Rows(0).Item("CodeInv").ToString >= 11 Then
+            ' Past the header check a failing step is skipped and the rest still runs.
+            On Error Resume Next
             ' The loaded header is only used for the code check, and the dataset is cleared before
             ' totals are recalculated.
             DS.Clear()
@@ -460,6 +462,10 @@ Partial Public Class FrmSNA50
             NewEdit = False
             Return
         End If
+        Exit Sub
+
+ConvertError:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Shared Function SqlText(value As String) As String

@@ -122,10 +122,12 @@ Partial Public Class FrmSNA63
     End Sub
 
     Private Sub CmdChange_Click(sender As Object, e As EventArgs) Handles CmdChange.Click
-        On Error Resume Next
+        On Error GoTo ConvertError
         If Check_Sync(True) Then Exit Sub
         Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & UUID & "'", "Stock_F", DS)
         If CDbl(DS.Tables("Stock_F").Rows(0)("CodeInv").ToString) >= 27 Then
+            ' Past the header check a failing step is skipped and the rest still runs.
+            On Error Resume Next
             Dim NumA As Integer
             Dim OnlyChange As Boolean
             DS.Clear()
@@ -333,6 +335,10 @@ Partial Public Class FrmSNA63
             CmdSave.Enabled = False
             NewEdit = False
         End If
+        Exit Sub
+
+ConvertError:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Sub CmdExp_Click(sender As Object, e As EventArgs) Handles CmdExp.Click

@@ -102,12 +102,14 @@ Partial Public Class FrmVELLANO63
         S_Save(True)
     End Sub
     Private Sub CmdChange_Click(sender As Object, e As EventArgs) Handles CmdChange.Click
-        On Error Resume Next
+        On Error GoTo ConvertError
         If Check_Sync(True) Then Exit Sub
         Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & UUID & "'", "Stock_F", DS)
         ' Only a record stored with CodeInv 27 or above can be converted. Any other record falls
         ' to the Else branch, which disables change and save.
         If DS.Tables("Stock_F").Rows(0).Item("CodeInv").ToString() >= 27 Then
+            ' Past the header check a failing step is skipped and the rest still runs.
+            On Error Resume Next
             DS.Clear()
             SumNumbers(1, False)
             If NumCode = "" Then
@@ -233,6 +235,10 @@ Partial Public Class FrmVELLANO63
         Else
             DS.Clear() : CmdChange.Enabled = False : CmdSave.Enabled = False : NewEdit = False
         End If
+        Exit Sub
+
+ConvertError:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
     Private Sub CmdExp_Click(sender As Object, e As EventArgs) Handles CmdExp.Click
         If NumRec = 0 Then Exit Sub

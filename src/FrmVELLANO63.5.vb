@@ -14,7 +14,7 @@ Partial Public Class FrmVELLANO63
             Cursor = Cursors.WaitCursor
             ' Imported rows are inserted after the current row, or from the top of an empty grid.
             If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
-            For y As Integer = 0 To FrmEx.DG.RowCount
+            For y As Integer = 0 To FrmEx.DG.RowCount - 1
                 If DG1.RowCount = 0 Then DG1.Rows.Insert(0) Else i += 1 : DG1.Rows.Insert(i)
                 j = 0
                 ' The j-th Excel column fills the j-th visible column in display order. With
@@ -32,6 +32,7 @@ Partial Public Class FrmVELLANO63
             Cursor = Cursors.Default
             SomethingChanged()
         End If
+        FrmEx.Dispose()
     End Sub
     Private Sub CmdXls1_Click(sender As Object, e As EventArgs) Handles CmdXls1.Click
         ExpExcelE.DG = DG1 : ExpExcelE.ViewHide = False : ExpExcelE.ShowDialog(Me)

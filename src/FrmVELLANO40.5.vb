@@ -156,9 +156,7 @@ Partial Public Class FrmVELLANO40
             Else
                 i = DG1.CurrentRow.Index
             End If
-            ' The loop bound is RowCount, not RowCount - 1, so it runs one step past the last
-            ' Excel row. On Error Resume Next skips the failing read.
-            For k = 0 To F_Excel.DG.RowCount
+            For k = 0 To F_Excel.DG.RowCount - 1
                 If DG1.RowCount = 0 Then
                     DG1.Rows.Insert(0)
                 Else

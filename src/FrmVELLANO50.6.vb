@@ -309,7 +309,7 @@ SKIP:
             Else
                 i = DG1.CurrentRow.Index
             End If
-            For k As Int32 = 0 To Frm_Excel.DG.RowCount
+            For k As Int32 = 0 To Frm_Excel.DG.RowCount - 1
                 If DG1.RowCount = 0 Then
                     DG1.Rows.Insert(0)
                 Else

@@ -23,7 +23,7 @@ Partial Public Class FrmVELLANO61
             ' the current row.
             If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
 
-            For R = 0 To frm.DG.RowCount
+            For R = 0 To frm.DG.RowCount - 1
 
                 ' Each row is inserted after the previous one, so imported rows keep their source
                 ' order.

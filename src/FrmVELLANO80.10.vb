@@ -63,7 +63,7 @@ Partial Public Class FrmVELLANO80
 
         ' The For loops declare NumQ, NumB and ACC_D_NumB as locals, which hide the form fields of
         ' the same names; the fields that CmdClose relies on are left unchanged.
-        For NumQ As Integer = 0 To FrmOpenE1.DG.RowCount
+        For NumQ As Integer = 0 To FrmOpenE1.DG.RowCount - 1
 
             If DG1.RowCount = 0 Then
                 DG1.Rows.Insert(0)

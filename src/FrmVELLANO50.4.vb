@@ -46,9 +46,8 @@ Partial Public Class FrmVELLANO50
                     ' row.
                     Read_From_Stock_A(DG1, CodeInv, Row, DS, Order_Rec.Stock, SCode.Text, CDbl(Val(SolM.Text)), SMoney.Text, TSale.Text, Order_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    ' The row after the last added item is inserted here as well, because j never
-                    ' reaches Rows.Count inside the loop.
-                    If j < DS.Tables("StockAB").Rows.Count Then
+                    ' A row is inserted only between items, so none is left blank after the last.
+                    If j < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

@@ -27,7 +27,7 @@ Partial Public Class FrmVELLANO30
                         Read_From_Stock_A(p, CodeInv, Row, DS, Coll_Rec.Stock2, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(p.Item(21, Row).Value), v, UUID)
                     End If
                     Sum_Qty(Index, p.CurrentCell.ColumnIndex, Row)
-                    If v < DS.Tables("StockAB").Rows.Count Then Row += 1 : p.Rows.Insert(Row) : p.CurrentCell = p.Rows(Row).Cells(p.CurrentCell.ColumnIndex)
+                    If v < DS.Tables("StockAB").Rows.Count - 1 Then Row += 1 : p.Rows.Insert(Row) : p.CurrentCell = p.Rows(Row).Cells(p.CurrentCell.ColumnIndex)
                     Application.DoEvents()
                 Next
                 DS.Clear()

@@ -227,7 +227,7 @@ Partial Public Class FrmSNA40
 
                     Read_From_Stock_A(DG1, CodeInv, Row, DS, Transfer_Rec.FStock, Transfer_Rec.TStock, Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, Val(DG1.Item(20, Row).Value), s, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If s < DS.Tables("StockAB").Rows.Count Then
+                    If s < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row, New Object() {})
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

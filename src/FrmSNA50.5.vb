@@ -23,7 +23,7 @@ Partial Public Class FrmSNA50
                 For J As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
                     Read_From_Stock_A(DG1, CodeInv, Row, DS, Order_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Order_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, J, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If J < DS.Tables("StockAB").Rows.Count Then
+                    If J < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1 'Row & ColSell
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

@@ -239,7 +239,7 @@ Partial Public Class FrmVELLANO40
                 For J As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
                     Read_From_Stock_A(DG1, CodeInv, Row, DS, Transfer_Rec.FStock, Transfer_Rec.TStock, Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, Val(DG1.Item(20, Row).Value), J, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If J < DS.Tables("StockAB").Rows.Count Then
+                    If J < DS.Tables("StockAB").Rows.Count - 1 Then
                         Row += 1 : DG1.Rows.Insert(Row) : DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)
                     End If
                     Application.DoEvents()

@@ -233,9 +233,8 @@ Partial Public Class FrmVELLANO80
                 ' iCount picks the record within the StockAB result ordered by Code.
                 Read_From_Stock_A(DG1, InvCodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, iCount, UUID)
                 Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                ' iCount never reaches Rows.Count, so this test is true on every pass and a new
-                ' line is inserted after the last record as well.
-                If iCount < DS.Tables("StockAB").Rows.Count Then
+                ' A new line is inserted only between records, so none is left blank after the last.
+                If iCount < DS.Tables("StockAB").Rows.Count - 1 Then
                     Row += 1
                     DG1.Rows.Insert(Row)
                     ' Moving CurrentCell keeps the current row and CurrentCell.ColumnIndex in step

@@ -214,6 +214,7 @@ Partial Public Class FrmSNA11
 
     Private Sub CmdCMoney_Click(sender As Object, e As EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
             With DG1
                 For I As Integer = 0 To .RowCount - 1

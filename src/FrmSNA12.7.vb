@@ -171,6 +171,7 @@ Partial Public Class FrmSNA12
     End Sub
     Private Sub CmdCMoney_Click(sender As Object, e As EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = vbYes Then
             With DG1
                 For j As Integer = 0 To .RowCount - 1

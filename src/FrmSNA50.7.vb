@@ -206,6 +206,7 @@ Partial Public Class FrmSNA50
     Private Sub CmdCMoney_Click(sender As Object, e As EventArgs) Handles CmdCMoney.Click
         Dim DGA As System.Windows.Forms.DataGridView
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), MsgBoxStyle.Question Or MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
             DGA = DG1
             For I As Integer = 0 To DGA.RowCount - 1

@@ -217,6 +217,7 @@ SKIP:
 
     Private Sub CmdCMoney_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), vbYesNo + vbQuestion, STitle) = vbYes Then
             With DG1
                 For i As Int32 = 0 To .RowCount - 1

@@ -355,6 +355,7 @@ Partial Public Class FrmSNA61
         Dim I As Integer
         '---------------------------------------------------
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         '-------------------------------------------
         If MsgBox(LMessage(22), MsgBoxStyle.Question +
             MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then

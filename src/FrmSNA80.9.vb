@@ -305,6 +305,7 @@ Partial Public Class FrmSNA80
 
     Private Sub CmdCMoney_Click(sender As Object, e As EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         ' Prices are rescaled by the ratio between the old rate MSolM and the new rate SolM. For
         ' example, with MSolM 4 and SolM 5 and check 33 off, a price of 100 becomes 100 * 5 / 4 =
         ' 125; with check 33 on it becomes 100 * 4 / 5 = 80.

@@ -433,6 +433,7 @@ Partial Public Class FrmSNA63
 
     Private Sub CmdCMoney_Click(sender As Object, e As EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
 
         If MsgBox(LMessage(22), MsgBoxStyle.YesNo + MsgBoxStyle.Question, STitle) = MsgBoxResult.Yes Then
             With DG1

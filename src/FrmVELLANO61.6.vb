@@ -419,6 +419,7 @@ Partial Public Class FrmVELLANO61
     Private Sub CmdCMoney_Click(sender As Object, e As EventArgs) _
         Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), vbQuestion + vbYesNo, STitle) = vbYes Then
             With DG1
                 For x As Integer = 0 To .RowCount - 1

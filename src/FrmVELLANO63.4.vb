@@ -309,6 +309,7 @@ Partial Public Class FrmVELLANO63
 
     Private Sub CmdCMoney_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), MsgBoxStyle.YesNo + MsgBoxStyle.Question, STitle) = MsgBoxResult.Yes Then
             With DG1
                 For i = 0 To .RowCount - 1

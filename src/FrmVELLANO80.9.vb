@@ -272,6 +272,7 @@ Partial Public Class FrmVELLANO80
     End Sub
     Private Sub CmdCMoney_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = 6 Then
             With DG1
                 For I As Integer = 0 To .RowCount - 1

@@ -331,6 +331,7 @@ Partial Public Class FrmBNA3
 
     Private Sub CmdCMoney_Click(sender As Object, e As EventArgs) Handles CmdCMoney.Click
         On Error Resume Next
+        If Val(SolM.Text) = 0 Then Exit Sub
         If MsgBox(LMessage(22), vbYesNo + vbQuestion, STitle) = vbYes Then
             With DG1
                 For I As Integer = 0 To .RowCount - 1

@@ -284,10 +284,14 @@ Partial Public Class FrmSNA20
                 Else
                     ' The serial is split at the first '*': the text before it goes to column 7
                     ' and up to 30 characters after it to column 24, so "AB12*7" gives "AB12" and
-                    ' "7". Without a '*', Mid gets length -1 and throws, the error skip leaves
-                    ' column 7 empty, and column 24 gets the whole serial.
-                    DG.Item(7, X).Value = Mid(DS.Tables("Stock_G").Rows(X).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*"))
-                    DG.Item(24, X).Value = Mid(DS.Tables("Stock_G").Rows(X).Item("Serial").ToString, DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                    ' "7". Without a '*', column 7 gets the whole serial and column 24 is left
+                    ' blank.
+                    If DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*") = -1 Then
+                        DG.Item(7, X).Value = DS.Tables("Stock_G").Rows(X).Item("Serial").ToString
+                    Else
+                        DG.Item(7, X).Value = Mid(DS.Tables("Stock_G").Rows(X).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*"))
+                        DG.Item(24, X).Value = Mid(DS.Tables("Stock_G").Rows(X).Item("Serial").ToString, DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                    End If
 
                 End If
                 DG.Item(8, X).Value = DS.Tables("Stock_G").Rows(X).Item("Qty").ToString

@@ -166,8 +166,12 @@ Partial Public Class FrmSNA30
                             ' goes to column 7 and up to 30 characters after it go to column 22.
                             ' IndexOf is 0-based and Mid is 1-based, so "A12*B7" gives IndexOf 3,
                             ' Mid(s, 1, 3) = "A12" and Mid(s, 5, 30) = "B7".
-                            .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*"))
-                            .Item(22, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                            If DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") = -1 Then
+                                .Item(7, I).Value = DS.Tables("Stock_G").Rows(I).Item("Serial").ToString
+                            Else
+                                .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*"))
+                                .Item(22, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                            End If
                         End If
                         .Item(8, I).Value = DS.Tables("Stock_G").Rows(I).Item("Qty").ToString
                         .Item(9, I).Value = DS.Tables("Stock_G").Rows(I).Item("Type").ToString

@@ -180,8 +180,12 @@ Partial Public Class FrmSNA40
                     ' The stored serial holds two parts joined by "*". Mid is 1-based and
                     ' IndexOf is 0-based, so for "AB12*X9" IndexOf is 4: Mid(s, 1, 4) gives
                     ' "AB12" and Mid(s, 6, 30) gives "X9" for column 21.
-                    .Item(7, NRows).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
-                    .Item(21, NRows).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                    If DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") = -1 Then
+                        .Item(7, NRows).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
+                    Else
+                        .Item(7, NRows).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
+                        .Item(21, NRows).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                    End If
                 End If
 
                 .Item(8, NRows).Value = DS.Tables("Stock_G").Rows(I)("Qty").ToString

@@ -83,8 +83,12 @@ Partial Public Class FrmSNA50
                 If Users_Check(11) Then
                     .Item(7, I).Value = DS.Tables("Stock_G").Rows(I).Item("Serial").ToString
                 Else
-                    .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*"))
-                    .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                    If DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") = -1 Then
+                        .Item(7, I).Value = DS.Tables("Stock_G").Rows(I).Item("Serial").ToString
+                    Else
+                        .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*"))
+                        .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                    End If
                 End If
                 .Item(8, I).Value = DS.Tables("Stock_G").Rows(I).Item("Qty").ToString
                 .Item(9, I).Value = DS.Tables("Stock_G").Rows(I).Item("Type").ToString

@@ -78,11 +78,14 @@ Partial Public Class FrmSNA80
                             Else
                                 ' Without Users_Check(11), Serial holds two parts split at the
                                 ' first "*": "A12*B34" puts "A12" in column 7 and "B34" (at most
-                                ' 30 characters) in column 24. With no "*", IndexOf gives -1, so
-                                ' the Mid length is negative and raises an error that is skipped:
-                                ' column 7 stays unset and column 24 gets the whole serial.
-                                .Item(7, RCSQL).Value = Mid(DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString.IndexOf("*"))
-                                .Item(24, RCSQL).Value = Mid(DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString, DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString.IndexOf("*") + 2, 30)
+                                ' 30 characters) in column 24. With no "*", column 7 gets the whole
+                                ' serial and column 24 is left blank.
+                                If DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString.IndexOf("*") = -1 Then
+                                    .Item(7, RCSQL).Value = DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString
+                                Else
+                                    .Item(7, RCSQL).Value = Mid(DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString.IndexOf("*"))
+                                    .Item(24, RCSQL).Value = Mid(DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString, DS.Tables("Stock_G").Rows(RCSQL)("Serial").ToString.IndexOf("*") + 2, 30)
+                                End If
                             End If
                             .Item(8, RCSQL).Value = DS.Tables("Stock_G").Rows(RCSQL)("Qty").ToString
                             .Item(9, RCSQL).Value = DS.Tables("Stock_G").Rows(RCSQL)("Type").ToString

@@ -203,11 +203,14 @@ Partial Public Class FrmVELLANO30
                         Else
                             ' The serial is split at the first '*'. For example, "AB12*XY" gives
                             ' "AB12" in column 7 and "XY" in column 22, with at most 30 characters
-                            ' after the '*'. With no '*', the first Mid gets length -1 and raises
-                            ' an error, which is skipped, so column 7 stays unset and column 22
-                            ' gets the first 30 characters.
-                            .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
-                            .Item(22, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, (DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2), 30)
+                            ' after the '*'. With no '*', column 7 gets the whole serial and
+                            ' column 22 is left blank.
+                            If DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") = -1 Then
+                                .Item(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
+                            Else
+                                .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
+                                .Item(22, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, (DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2), 30)
+                            End If
                         End If
                         .Item(8, I).Value = DS.Tables("Stock_G").Rows(I)("Qty").ToString
                         .Item(9, I).Value = DS.Tables("Stock_G").Rows(I)("Type").ToString

@@ -181,8 +181,12 @@ Partial Public Class FrmVELLANO40
                     ' "AB*77", IndexOf gives 2, so Mid(s, 1, 2) = "AB" goes to column 7. Mid is
                     ' 1-based and IndexOf 0-based, so +2 starts after the star, and "77" goes to
                     ' column 21 (up to 30 characters).
-                    .Item(7, L).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*"))
-                    .Item(21, L).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                    If DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") = -1 Then
+                        .Item(7, L).Value = DS.Tables("Stock_G").Rows(I).Item("Serial").ToString
+                    Else
+                        .Item(7, L).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*"))
+                        .Item(21, L).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                    End If
                 End If
 
                 .Item(8, L).Value = DS.Tables("Stock_G").Rows(I).Item("Qty").ToString

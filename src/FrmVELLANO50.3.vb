@@ -95,8 +95,12 @@ Partial Public Class FrmVELLANO50
                     ' The stored serial holds two values joined by "*": the part before goes to
                     ' column 7 and up to 30 characters after it go to column 24. For "AB*12",
                     ' IndexOf gives 2, so Mid(s,1,2) is "AB" and Mid(s,4,30) is "12".
-                    .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*"))
-                    .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                    If DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") = -1 Then
+                        .Item(7, I).Value = DS.Tables("Stock_G").Rows(I).Item("Serial").ToString
+                    Else
+                        .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*"))
+                        .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I).Item("Serial").ToString, DS.Tables("Stock_G").Rows(I).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                    End If
                 End If
 
                 .Item(8, I).Value = DS.Tables("Stock_G").Rows(I).Item("Qty").ToString

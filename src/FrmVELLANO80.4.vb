@@ -84,8 +84,12 @@ Partial Public Class FrmVELLANO80
                                 ' characters after it go to column 24. Mid is 1-based and IndexOf
                                 ' 0-based, hence the +2. For "AB*XYZ", IndexOf gives 2, so column
                                 ' 7 gets "AB" and column 24 gets Mid(s, 4, 30) = "XYZ".
-                                .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
-                                .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                                If DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") = -1 Then
+                                    .Item(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
+                                Else
+                                    .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
+                                    .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                                End If
                             End If
                             .Item(8, I).Value = DS.Tables("Stock_G").Rows(I)("Qty").ToString
                             .Item(9, I).Value = DS.Tables("Stock_G").Rows(I)("Type").ToString

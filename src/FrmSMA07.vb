@@ -801,6 +801,8 @@ Public Class FrmSMA07
         On Error Resume Next
         ' The menu is not shown while viewing history or on rows without an account code.
         If DG.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim Hit As DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And Hit.RowIndex > -1 And Hit.ColumnIndex > -1 Then DG.CurrentCell = DG.Item(Hit.ColumnIndex, Hit.RowIndex)
         ' --------------------------------------------------------------------------------------
         If DG.Item(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
         ' --------------------------------------------------------------------------------------

@@ -558,6 +558,8 @@ Public Class FrmSME07
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim Hit As DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = MouseButtons.Right And Hit.RowIndex > -1 And Hit.ColumnIndex > -1 Then DG.CurrentCell = DG.Item(Hit.ColumnIndex, Hit.RowIndex)
         ' The menu works only on rows with an account code. That account's UUID and code are
         ' stored in T_UUID and tCode before the card or statement form opens.
         If DG.Item(2, DG.CurrentRow.Index).Value = "" Then Exit Sub

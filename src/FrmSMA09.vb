@@ -1306,6 +1306,8 @@ Public Class FrmSMA09
         On Error Resume Next
         With DG
             If .RowCount = 0 Then Exit Sub
+            Dim Hit As DataGridView.HitTestInfo = .HitTest(e.X, e.Y)
+            If e.Button = MouseButtons.Right And Hit.RowIndex > -1 And Hit.ColumnIndex > -1 Then .CurrentCell = .Item(Hit.ColumnIndex, Hit.RowIndex)
             ' The context menu is offered only on rows that have an account code.
             If .Item(5, .CurrentRow.Index).Value = "" Then Exit Sub
 

@@ -1064,6 +1064,8 @@ Public Class FrmSME09
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim Hit As DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And Hit.RowIndex > -1 And Hit.ColumnIndex > -1 Then DG.CurrentCell = DG.Item(Hit.ColumnIndex, Hit.RowIndex)
         ' The context menu is offered only for rows that have an account code. It leaves the
         ' account's UUID in T_UUID and its code in tCode.
         If DG.Item(5, DG.CurrentRow.Index).Value = "" Then Exit Sub

@@ -376,6 +376,7 @@ Public Class FrmSMA07
                 Next
                 SomethingChanged()
             End If
+            FrmAL01.Dispose()
         End If
     End Sub
     ' =================================================================================
@@ -423,6 +424,7 @@ Public Class FrmSMA07
                 Next
                 SomethingChanged()
             End If
+            FrmAL04.Dispose()
         End If
     End Sub
     ' =================================================================================

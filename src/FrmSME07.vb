@@ -242,6 +242,7 @@ Public Class FrmSME07
                     End If : DS.Clear() : SumNumbers()
                 Next : SomethingChanged()
             End If
+            frm.Dispose()
         End If
     End Sub
     Private Sub Activation_FrmAL04(ByVal ttCode As String, ByVal ttName As String, ByVal Row As Integer)
@@ -273,6 +274,7 @@ Public Class FrmSME07
                     End If : DS.Clear()
                 Next : SomethingChanged()
             End If
+            frm.Dispose()
         End If
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)

@@ -334,9 +334,9 @@ Public Class FrmSMA07
             ' A result of 6 (Yes) takes every account marked SSelect = 'X'. A result of 1 (OK)
             ' takes the rows selected in the picker grid.
             If i = 6 Then
-                ' The passed Row is replaced by the current row, so callers that pass 0 still fill
-                ' the current line.
-                [Row] = DG.CurrentRow.Index
+                ' Unless an editor's text is being committed to Row, the chosen accounts go to the
+                ' current line.
+                If Not bDoNotEdit Then [Row] = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
                 Dim k As Integer = DS.Tables("ACC_A").Rows.Count - 1
                 For j As Integer = 0 To k
@@ -358,7 +358,7 @@ Public Class FrmSMA07
                 ' i is reused here as a counter of processed selections. It is compared with the
                 ' selection count so that no extra row is inserted after the last one.
                 i = 0
-                [Row] = DG.CurrentRow.Index
+                If Not bDoNotEdit Then [Row] = DG.CurrentRow.Index
                 For Each SelRow As DataGridViewRow In FrmAL01.DG.SelectedRows()
                     Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & Replace(FrmAL01.DG.Item(0, SelRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
                     i += 1 : If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -389,7 +389,7 @@ Public Class FrmSMA07
             tCode = ttCode : tName = ttName
             i = FrmAL04.ShowDialog(Me)
             If i = 6 Then
-                [Row] = DG.CurrentRow.Index
+                If Not bDoNotEdit Then [Row] = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", DS)
                 Dim k As Integer = DS.Tables("ACC_B").Rows.Count - 1
                 For j As Integer = 0 To k
@@ -406,7 +406,7 @@ Public Class FrmSMA07
                 DS.Clear() : SomethingChanged()
             ElseIf i = 1 Then
                 i = 0
-                [Row] = DG.CurrentRow.Index
+                If Not bDoNotEdit Then [Row] = DG.CurrentRow.Index
                 For Each SelRow As DataGridViewRow In FrmAL04.DG.SelectedRows()
                     Read_To_DataSet("SELECT * FROM [ACC_B] Where [UUID] = '" & Replace(FrmAL04.DG.Item(0, SelRow.Index).Value & "", "'", "''") & "'", "ACC_B", DS)
                     i += 1 : If DS.Tables("ACC_B").Rows.Count > 0 Then

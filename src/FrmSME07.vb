@@ -217,9 +217,9 @@ Public Class FrmSME07
             ' extra account gets a new row inserted below the current one, so later rows shift
             ' down rather than being overwritten.
             Dim frm As New FrmALE01() : tCode = ttCode : tName = ttName : i = frm.ShowDialog(Me) : If i = 6 Then
-                ' The Row argument is not used from here on, and filling starts at the grid's
+                ' Unless an editor's text is being committed to Row, filling starts at the grid's
                 ' current row.
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
                 For i As Integer = 0 To DS.Tables("ACC_A").Rows.Count - 1
                     If Not CBool(DS.Tables("ACC_A").Rows(i).Item("NoName").ToString) Then
@@ -230,7 +230,7 @@ Public Class FrmSME07
                 Next : DS.Clear() : SumNumbers() : SomethingChanged()
             ElseIf i = 1 Then
                 i = 0
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 For Each r As DataGridViewRow In frm.DG.SelectedRows
                     Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & Replace(Convert.ToString(frm.DG.Item(0, r.Index).Value), "'", "''") & "'", "ACC_A", DS)
                     i += 1
@@ -251,7 +251,7 @@ Public Class FrmSME07
         ' recalculated.
         If Users_EmpChk(71) And Not OpenHistory Then
             Dim frm As New FrmALE04() : tCode = ttCode : tName = ttName : i = frm.ShowDialog(Me) : If i = 6 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", DS)
                 For i As Integer = 0 To DS.Tables("ACC_B").Rows.Count - 1
                     If Not CBool(DS.Tables("ACC_B").Rows(i).Item("NoName").ToString) Then
@@ -262,7 +262,7 @@ Public Class FrmSME07
                 Next : DS.Clear() : SomethingChanged()
             ElseIf i = 1 Then
                 i = 0
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 For Each r As DataGridViewRow In frm.DG.SelectedRows
                     Read_To_DataSet("SELECT * FROM [ACC_B] Where [UUID] = '" & Replace(Convert.ToString(frm.DG.Item(0, r.Index).Value), "'", "''") & "'", "ACC_B", DS)
                     i += 1

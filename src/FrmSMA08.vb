@@ -367,7 +367,8 @@ Public Class FrmSMA08
     ''' <summary>
     ''' Opens an account picker and fills the row from the chosen record. Index 3 fills columns 17
     ''' and 18 and needs only Users_CheckL(1). Otherwise the picker depends on Hor_Rec.TableType and
-    ''' its own permission. Row is overwritten with the current row, so callers pass 0.
+    ''' its own permission. Unless an editor's text is being committed to Row, the current row is
+    ''' filled, so callers pass 0.
     ''' </summary>
     Private Sub Activation_FrmAL01(ByVal Index As Integer, ByVal ttCode As String, ByVal ttName As String, ByVal Row As Integer)
         On Error Resume Next
@@ -379,7 +380,7 @@ Public Class FrmSMA08
                 i = F.ShowDialog(Me)
                 ' 6 and 1 are DialogResult.Yes and DialogResult.OK.
                 If i = 6 Or i = 1 Then
-                    Row = DG.CurrentRow.Index
+                    If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                     SomethingChanged()
                     ' The choice is re-read by UUID from the first column of the picker's current
                     ' row. Records marked NoName are ignored.
@@ -399,7 +400,7 @@ Public Class FrmSMA08
             tCode = ttCode : tName = ttName
             i = F.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 SomethingChanged()
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & F.DG.Item(0, F.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                 If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -418,7 +419,7 @@ Public Class FrmSMA08
             tCode = ttCode : tName = ttName
             i = F.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 SomethingChanged()
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & F.DG.Item(0, F.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                 If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -436,7 +437,7 @@ Public Class FrmSMA08
             tCode = ttCode : tName = ttName
             i = F.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 SomethingChanged()
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & F.DG.Item(0, F.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                 If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -463,7 +464,7 @@ Public Class FrmSMA08
             tCode = ttCode : tName = ttName
             i = F.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 SomethingChanged()
                 Read_To_DataSet("SELECT * FROM [ACC_B] Where [UUID] = '" & F.DG.Item(0, F.DG.CurrentRow.Index).Value & "'", "ACC_B", DS)
                 If DS.Tables("ACC_B").Rows.Count > 0 Then

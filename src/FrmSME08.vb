@@ -361,9 +361,9 @@ Public Class FrmSME08
                 i = FrmScr03.ShowDialog(Me)
                 ' Dialog results 6 (Yes) and 1 (OK) both mean a record was chosen.
                 If i = 6 Or i = 1 Then
-                    ' The Row argument is replaced by the current row, so callers passing 0 still
-                    ' fill the row in focus.
-                    Row = DG.CurrentRow.Index
+                    ' Unless an editor's text is being committed to Row, the current row is filled,
+                    ' so callers passing 0 fill the row in focus.
+                    If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                     SomethingChanged()
                     ' Column 0 of the picker's current row holds the record UUID.
                     Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & FrmScr03.DG(0, FrmScr03.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
@@ -381,7 +381,7 @@ Public Class FrmSME08
                 tName = ttName
                 i = FrmScr03.ShowDialog(Me)
                 If i = 6 Or i = 1 Then
-                    Row = DG.CurrentRow.Index
+                    If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                     SomethingChanged()
                     Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & FrmScr03.DG(0, FrmScr03.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                     If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -402,7 +402,7 @@ Public Class FrmSME08
                     tName = ttName
                     i = FrmScr03.ShowDialog(Me)
                     If i = 6 Or i = 1 Then
-                        Row = DG.CurrentRow.Index
+                        If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                         SomethingChanged()
                         Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & FrmScr03.DG(0, FrmScr03.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                         If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -422,7 +422,7 @@ Public Class FrmSME08
                     tName = ttName
                     i = FrmScr03.ShowDialog(Me)
                     If i = 6 Or i = 1 Then
-                        Row = DG.CurrentRow.Index
+                        If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                         SomethingChanged()
                         Read_To_DataSet("SELECT * FROM [ACC_A] Where [UUID] = '" & FrmScr03.DG(0, FrmScr03.DG.CurrentRow.Index).Value & "'", "ACC_A", DS)
                         If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -451,7 +451,7 @@ Public Class FrmSME08
             tName = ttName
             i = FrmScr06.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 SomethingChanged()
                 Read_To_DataSet("SELECT * FROM [ACC_B] Where [UUID] = '" & FrmScr06.DG(0, FrmScr06.DG.CurrentRow.Index).Value &
                                 "'", "ACC_B", DS)

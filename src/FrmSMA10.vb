@@ -224,7 +224,7 @@ Public Class FrmSMA10
             tName = ttName
             i = FrmALA01.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 SomethingChanged()
                 DG.Item(5, Row).Value = FrmALA01.DG.Item(1, FrmALA01.DG.CurrentRow.Index).Value
                 DG.Item(6, Row).Value = FrmALA01.DG.Item(2, FrmALA01.DG.CurrentRow.Index).Value

@@ -235,7 +235,7 @@ Public Class FrmSME10
             tName = ttName
             i = FrmP.ShowDialog(Me)
             If i = DialogResult.Yes Or i = DialogResult.OK Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 SomethingChanged()
                 With FrmP.DG
                     DG.Item(5, Row).Value = .Item(1, .CurrentRow.Index).Value

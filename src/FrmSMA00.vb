@@ -435,8 +435,8 @@ Public Class FrmSMA00
 
     ''' <summary>
     ''' Activation_FrmBL1 opens the item picker only when Users_CheckL(11) is set, passing the
-    ''' search text through the shared tCode, tName and tGroup. The Row argument is replaced by the
-    ''' current row.
+    ''' search text through the shared tCode, tName and tGroup. Unless an editor's text is being
+    ''' committed to Row, the Row argument is replaced by the current row.
     ''' </summary>
     Private Sub Activation_FrmBL1(ByVal ttCode As String, ByVal ttName As String, ByVal ttGroup As String, ByVal Row As Integer, ByVal Tag As Integer)
         On Error Resume Next
@@ -452,7 +452,7 @@ Public Class FrmSMA00
             ' Only the results 6 (Yes) and 1 (OK) fill the line. Column 0 of the picker's current
             ' row holds the chosen item's UUID.
             If i = 6 Or i = 1 Then
-                Row = DG1.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG1.CurrentRow.Index
                 Call Read_To_DataSet("SELECT * FROM [StockAB] Where [UUID] = '" & Replace(FBL1.DG.Item(0, FBL1.DG.CurrentRow.Index).Value, "'", "''") & "'", "StockAB", DS)
                 If DS.Tables("StockAB").Rows.Count > 0 Then
                     DG1.Item(1, Row).Value = DS.Tables("StockAB").Rows(0).Item("SGroup").ToString

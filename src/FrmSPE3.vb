@@ -248,7 +248,7 @@ Public Class FrmSPE3
             tName = ttName
             i = A.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 For Each ZRow As DataGridViewRow In A.DG.SelectedRows
                     DG.Item(5, Row).Value = A.DG.Item(1, ZRow.Index).Value
                     DG.Item(6, Row).Value = A.DG.Item(2, ZRow.Index).Value

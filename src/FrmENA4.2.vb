@@ -296,7 +296,7 @@ Partial Public Class FrmENA4
             i = FrmELL1.ShowDialog(Me)
             ' ShowDialog returns a DialogResult: 6 is Yes and 1 is OK.
             If i = 6 Then
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 ' Yes fills rows from every ACC_B record marked SSelect = 'X', within the SMos
                 ' filter, one record per grid row.
                 Read_To_DataSet(
@@ -320,7 +320,7 @@ Partial Public Class FrmENA4
 
             ElseIf i = 1 Then
                 i = 0
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 ' OK looks up each selected row of the picker by the UUID in its column 0.
                 For Each R As DataGridViewRow In FrmELL1.DG.SelectedRows
                     Read_To_DataSet("SELECT * FROM [ACC_B] Where [UUID] = '" & Replace(Convert.ToString(FrmELL1.DG.Item(0, R.Index).Value), "'", "''") & "'",

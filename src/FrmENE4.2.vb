@@ -302,9 +302,9 @@ Partial Public Class FrmENE4
             ' A result of 6 adds every account marked with SSelect = 'X'. A result of 1 adds only
             ' the rows selected in the picker.
             If i = 6 Then
-                ' Rows are placed starting at the current grid row, not at the Row that was passed
-                ' in.
-                Row = DG.CurrentRow.Index
+                ' Unless an editor's text is being committed to Row, rows are placed starting at
+                ' the current grid row.
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
 
                 Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' And [Allow] = 1" & SMos & " Order By [Code]", "ACC_B", DS)
                 For O As Integer = 0 To DS.Tables("ACC_B").Rows.Count - 1
@@ -323,7 +323,7 @@ Partial Public Class FrmENE4
                 SomethingChanged()
             ElseIf i = 1 Then
                 i = 0
-                Row = DG.CurrentRow.Index
+                If Not bDoNotEdit Then Row = DG.CurrentRow.Index
 
                 For Each Row1 As DataGridViewRow In Frm.DG.SelectedRows
                     Read_To_DataSet("SELECT * FROM [ACC_B] Where [UUID] = '" & Replace(CStr(Frm.DG.Item(0, Row1.Index).Value), "'", "''") & "'", "ACC_B", DS)

@@ -280,16 +280,16 @@ Public Class FrmSP2
                     Call Read_Text(ACombo1, "Stock_J", "Note")
                     Call Activation_Item(1) 'Combox1
                     ACombo1.Text = ""
-                    SendKeys.Send(CStr(KeyCode))
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Col = 4 Then
                     Call Read_Text(ACombo1, "ACC_K", "Type")
                     Call Activation_Item(1) 'Combox1
                     ACombo1.Text = ""
-                    SendKeys.Send(CStr(KeyCode))
+                    SendKeys.Send(Key_Text(KeyCode))
                 ElseIf Not (Col = 7) And (DG.Item(7, Row).Value = "" Or DG.Item(7, Row).Value = "غير مسدد") Then
                     Call Activation_Item(2) ' TBox1
                     Text1.Text = ""
-                    SendKeys.Send(CStr(KeyCode))
+                    SendKeys.Send(Key_Text(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

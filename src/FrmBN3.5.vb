@@ -401,12 +401,12 @@ Partial Public Class FrmBN3
                 Else
                     If Col = 4 Then
                         Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1)
-                        ACombo2.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        ACombo2.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     ElseIf Col = 6 Then
                         Read_SMoney(ACombo2) : Activation_Item(2, 1)
-                        ACombo2.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        ACombo2.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                     Else
-                        Activation_Item(2, 2) : Text2.Text = "" : System.Windows.Forms.SendKeys.Send(KeyCode)
+                        Activation_Item(2, 2) : Text2.Text = "" : System.Windows.Forms.SendKeys.Send(Key_Text(KeyCode))
                         System.Windows.Forms.SendKeys.Send("{End}")
                     End If
                 End If

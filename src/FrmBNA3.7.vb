@@ -231,7 +231,7 @@ Handles CmdNew.Click
                         Ok = InStr(DG1.Rows(i).Cells(j).FormattedValue, SFind) <> 0
 
                         If Ok Then
-                            DG1.Rows(i).Cells(j).Selected = True : DG1.Focus() : Exit Sub
+                            DG1.CurrentCell = DG1.Rows(i).Cells(j) : DG1.Rows(i).Cells(j).Selected = True : DG1.Focus() : Exit Sub
                         End If
                     End If
                 Next

@@ -203,6 +203,7 @@ Partial Public Class FrmBNE3
                         ' This matches any substring of the displayed text in visible columns.
                         Ok = InStr(DG1.Rows(r).Cells(k).FormattedValue, SFind) <> 0
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(r).Cells(k)
                             DG1.Rows(r).Cells(k).Selected = True
                             DG1.Focus()
                             Exit Sub

@@ -212,6 +212,7 @@ Partial Public Class FrmENA4
                     If DG.Columns(s4).Visible Then
                         Ok = (InStr(DG.Rows(s3).Cells(s4).FormattedValue, SFind) <> 0)
                         If Ok Then
+                            DG.CurrentCell = DG.Rows(s3).Cells(s4)
                             DG.Rows(s3).Cells(s4).Selected = True
                             DG.Focus()
                             Exit Sub

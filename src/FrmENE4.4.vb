@@ -196,7 +196,7 @@ Partial Public Class FrmENE4
                 For C = C To DG.ColumnCount - 1 Step +1
                     If DG.Columns(C).Visible = False Then Continue For
                     Ok = InStr(DG.Rows(r).Cells(C).FormattedValue, SFind) <> 0
-                    If Ok Then DG.Rows(r).Cells(C).Selected = True : DG.Focus() : Exit Sub
+                    If Ok Then DG.CurrentCell = DG.Rows(r).Cells(C) : DG.Rows(r).Cells(C).Selected = True : DG.Focus() : Exit Sub
                 Next
                 ' Rows after the first are searched from column 0.
                 C = 0

@@ -214,7 +214,7 @@ Partial Public Class FrmENA4
                 If DG.Columns(j).Visible = False Then GoTo NextFind
                 ' This overwrites the form-level Ok flag that S_Save also sets.
                 Ok = InStr(DG.Rows(i).Cells(j).FormattedValue, SFind) <> 0
-                If Ok Then DG.Rows(i).Cells(j).Selected = True : DG.Focus() : Exit Sub
+                If Ok Then DG.CurrentCell = DG.Rows(i).Cells(j) : DG.Rows(i).Cells(j).Selected = True : DG.Focus() : Exit Sub
 NextFind:
             Next
             j = 0 : Application.DoEvents()

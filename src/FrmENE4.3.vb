@@ -271,7 +271,7 @@ Partial Public Class FrmENE4
                         ' Hidden columns are skipped so a hit is always a cell the user can see.
                         If Not .Columns(Col).Visible Then Continue For
                         Ok = InStr(.Rows(RowNo).Cells(Col).FormattedValue, SFind)
-                        If Ok Then .Rows(RowNo).Cells(Col).Selected = True : .Focus() : Exit Sub
+                        If Ok Then .CurrentCell = .Rows(RowNo).Cells(Col) : .Rows(RowNo).Cells(Col).Selected = True : .Focus() : Exit Sub
                     Next Col
                     ' Only the starting row begins mid-row; every later row is scanned from its
                     ' first column.

@@ -30,7 +30,7 @@ Partial Public Class FrmQNA2
                             If Users_Check(33) Then 'ѕ—ѕš‘ ›Ū ÷—Ķ «·«Ū’«· Ē‘Ū«°  »”ŕ— Ŕ«»  
                                 Text1.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(.Item(8, Row).Value), Users_Digits)
                             Else
-                                Text1.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                Text1.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(SolM.Text), Users_Digits)
                             End If
                         End If
                     End If

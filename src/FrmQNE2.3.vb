@@ -33,7 +33,7 @@ Partial Public Class FrmQNE2
                             If Users_Check(33) = True Then
                                 Text1.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(.Item(8, Row).Value), Users_Digits)
                             Else
-                                Text1.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                Text1.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(SolM.Text), Users_Digits)
                             End If
                         End If
                     End If

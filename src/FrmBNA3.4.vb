@@ -308,7 +308,7 @@ Partial Public Class FrmBNA3
                                 ' 100, SolM 1, rate 4 gives 25 when option 33 is on (divide) and
                                 ' 400 when it is off (multiply).
                                 If Users_Check(33) = True Then : Text2.Text = Math.Round((Val(Betwen.Text) * Val(SolM.Text)) / Val(.Item(8, Row).Value), Users_Digits)
-                                Else : Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                Else : Text2.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(SolM.Text), Users_Digits)
                                 End If
 
                             End If

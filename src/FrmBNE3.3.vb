@@ -446,12 +446,12 @@ Partial Public Class FrmBNE3
                             Else
                                 ' For a row in another currency, Betwen is converted through the
                                 ' voucher rate SolM and the row rate. With Betwen 100, SolM 1 and
-                                ' row rate 4, setting 33 gives 100 * 1 / 4 = 25, otherwise 100 * 1
-                                ' * 4 = 400. Both are rounded to Users_Digits.
+                                ' row rate 4, setting 33 gives 100 * 1 / 4 = 25, otherwise 100 * 4
+                                ' / 1 = 400. Both are rounded to Users_Digits.
                                 If Users_Check(33) Then
                                     Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(.Item(8, Row).Value), Users_Digits)
                                 Else
-                                    Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                    Text2.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(SolM.Text), Users_Digits)
                                 End If
                             End If
 

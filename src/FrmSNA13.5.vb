@@ -257,7 +257,7 @@ Partial Public Class FrmSNA13
                                 ' gives 25 and the multiplying branch below gives 400.
                                 Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(.Item(8, Row).Value), Users_Digits)
                             Else
-                                Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                Text2.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(SolM.Text), Users_Digits)
                             End If
                         End If
                         .Item(Col, Row).Value = Val(Text2.Text)

@@ -34,7 +34,7 @@ Partial Public Class FrmVELLANO30
                                 If Users_Check(33) = True Then
                                     Text0.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(.Item(8, Row).Value), Users_Digits)
                                 Else
-                                    Text0.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                    Text0.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(SolM.Text), Users_Digits)
                                 End If
                             End If
                         End If

@@ -25,7 +25,7 @@ Partial Public Class FrmSNA30
                                 If Users_Check(33) = True Then '----стелÉ ߢМáÉ æÚßÓ ÇáÓÚÑ
                                     Text0.Text = Math.Round(Val(Betwen.Text) * Val(Me.SolM.Text) / Val(.Item(8, Row).Value), Users_Digits)
                                 Else
-                                    Text0.Text = Math.Round(Val(Betwen.Text) * Val(Me.SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                    Text0.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(Me.SolM.Text), Users_Digits)
                                 End If
                             End If
                         End If

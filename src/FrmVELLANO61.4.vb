@@ -233,7 +233,7 @@ Partial Public Class FrmVELLANO61
                                     ' gives 400, both rounded to Users_Digits places.
                                     Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(.Item(8, Row).Value), Users_Digits)
                                 Else
-                                    Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(.Item(8, Row).Value), Users_Digits)
+                                    Text2.Text = Math.Round(Val(Betwen.Text) * Val(.Item(8, Row).Value) / Val(SolM.Text), Users_Digits)
                                 End If
                             End If
                         End If

@@ -217,7 +217,7 @@ Partial Public Class FrmSNA61
                         ElseIf Users_Check(33) Then
                             Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(DG(8, Row).Value), Users_Digits)
                         Else
-                            Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(DG(8, Row).Value), Users_Digits)
+                            Text2.Text = Math.Round(Val(Betwen.Text) * Val(DG(8, Row).Value) / Val(SolM.Text), Users_Digits)
                         End If
                     End If
                     DG(Col, Row).Value = Val(Text2.Text)

@@ -347,7 +347,7 @@ Partial Public Class FrmSNA80
                             If Users_Check(33) Then
                                 Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) / Val(TDG2(8, Row).Value), Users_Digits)
                             Else
-                                Text2.Text = Math.Round(Val(Betwen.Text) * Val(SolM.Text) * Val(TDG2(8, Row).Value), Users_Digits)
+                                Text2.Text = Math.Round(Val(Betwen.Text) * Val(TDG2(8, Row).Value) / Val(SolM.Text), Users_Digits)
                             End If
                         End If
                     End If

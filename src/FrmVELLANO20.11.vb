@@ -333,7 +333,8 @@ ErrBill:
         Create_BarCode(Users_Title1, Users_VAT_No, "", "", "", Format(SDate.Value, "dd/MM/yyyy"), NumOrder.Text, NumInv.Text, SolNet.Text, Total, POS_Rec.VAT, MVAT.Text, True, True, QRCode)
 
         ' Contact details come from ACC_B when CCode is set, and each blank one falls back to
-        ' ACC_A. With no CCode, EmailTo and NumbersTo keep whatever they held before.
+        ' ACC_A.
+        EmailTo = "" : NumbersTo = {""}
         If CCode <> "" Then
             EmailTo = DS.Tables("ACC_B").Rows(0)("Addr5").ToString
             NumbersTo = {DS.Tables("ACC_B").Rows(0)("Phone3").ToString}

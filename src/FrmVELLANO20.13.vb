@@ -106,10 +106,13 @@ Partial Public Class FrmVELLANO20
                             ' Serial is stored as "serial*suffix". Mid is 1-based and IndexOf is
                             ' 0-based. For "AB12*X9", IndexOf is 4, so column 7 gets
                             ' Mid(s,1,4)="AB12" and column 24 gets Mid(s,6,30)="X9". With no "*",
-                            ' the length is -1 and that assignment errors and is skipped, while
-                            ' column 24 gets up to the first 30 characters.
-                            .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
-                            .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                            ' column 7 gets the whole serial and column 24 is left blank.
+                            If DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") = -1 Then
+                                .Item(7, I).Value = DS.Tables("Stock_G").Rows(I)("Serial").ToString
+                            Else
+                                .Item(7, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, 1, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*"))
+                                .Item(24, I).Value = Mid(DS.Tables("Stock_G").Rows(I)("Serial").ToString, DS.Tables("Stock_G").Rows(I)("Serial").ToString.IndexOf("*") + 2, 30)
+                            End If
                         End If
                         .Item(8, I).Value = DS.Tables("Stock_G").Rows(I)("Qty").ToString
                         .Item(9, I).Value = DS.Tables("Stock_G").Rows(I)("Type").ToString

@@ -322,9 +322,14 @@ Partial Public Class FrmVELLANO20
                         .Item(7, X).Value = DS.Tables("Stock_G").Rows(X).Item("Serial").ToString
                     Else
                         ' Splits the serial at "*". For "A12*B7", column 7 gets "A12" and column
-                        ' 24 gets "B7", up to 30 characters.
-                        .Item(7, X).Value = Mid(DS.Tables("Stock_G").Rows(X).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*"))
-                        .Item(24, X).Value = Mid(DS.Tables("Stock_G").Rows(X).Item("Serial").ToString, DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                        ' 24 gets "B7", up to 30 characters. Without a "*", column 7 gets the whole
+                        ' serial and column 24 is left blank.
+                        If DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*") = -1 Then
+                            .Item(7, X).Value = DS.Tables("Stock_G").Rows(X).Item("Serial").ToString
+                        Else
+                            .Item(7, X).Value = Mid(DS.Tables("Stock_G").Rows(X).Item("Serial").ToString, 1, DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*"))
+                            .Item(24, X).Value = Mid(DS.Tables("Stock_G").Rows(X).Item("Serial").ToString, DS.Tables("Stock_G").Rows(X).Item("Serial").ToString.IndexOf("*") + 2, 30)
+                        End If
                     End If
 
                     .Item(8, X).Value = DS.Tables("Stock_G").Rows(X).Item("Qty").ToString

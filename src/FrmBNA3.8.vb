@@ -288,8 +288,9 @@ Partial Public Class FrmBNA3
             ' Quotes are doubled so a code containing ' stays inside the SQL literal. Appending ""
             ' turns Nothing into an empty string.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then
-                ' When no row is found, T_UUID keeps its previous value.
+                ' When no row is found, T_UUID is left empty.
                 T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             End If
             ' The table is emptied so the next lookup into DS starts with no rows.

@@ -25,7 +25,8 @@ Partial Public Class FrmBNA3
 
             ' Quotes are doubled so a code holding an apostrophe stays inside the SQL literal.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(CStr(DG2.Item(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
-            ' If no account matches, T_UUID keeps its previous value.
+            ' If no account matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             End If

@@ -159,7 +159,8 @@ Partial Class FrmBNE3
             ' Single quotes are doubled for the SQL literal, e.g. AB'C becomes AB''C.
             ' Convert.ToString turns Nothing into an empty string.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(DG1.Item(2, DG1.CurrentRow.Index).Value), "'", "''") & "'", "StockAB", DS)
-            ' When no StockAB row matches, T_UUID keeps the value it had before.
+            ' When no StockAB row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' Empties the tables but keeps them in DS, ready for the next Read_To_DataSet.
             DS.Clear()

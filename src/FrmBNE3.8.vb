@@ -18,6 +18,7 @@ Partial Public Class FrmBNE3
             ' ContextMenuStrip.Show does not block, so this lookup runs while the menu is open.
             ' T_UUID and tCode are therefore set before the user can pick EditAC or MoveAC.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             End If

@@ -199,6 +199,7 @@ Partial Public Class FrmENA4
             ' ContextMenuStrip.Show does not wait for a choice, so T_UUID and tCode are filled
             ' before any menu command reads them.
             Call Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(DG.Item(0, hitRow).Value & "", "'", "''") & "'", "ACC_B", DS)
+            T_UUID = ""
             If DS.Tables("ACC_B").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
             End If

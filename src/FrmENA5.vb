@@ -1233,6 +1233,7 @@ Public Class FrmENA5
 
             Call Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(DG.Item(0, DG.CurrentRow.Index).Value, "'", "''") & "'", "ACC_B", DS)
 
+            T_UUID = ""
             If DS.Tables("ACC_B").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
             End If

@@ -181,9 +181,9 @@ Partial Public Class FrmENE4
         If e.Button = MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(Convert.ToString(DG.Item(0, tRow).Value), "'", "''") & "'", "ACC_B", DS)
+            T_UUID = ""
             If DS.Tables("ACC_B").Rows.Count > 0 Then
-                ' If no ACC_B row matches, T_UUID keeps its previous value while tCode is still
-                ' updated.
+                ' If no ACC_B row matches, T_UUID is left empty while tCode is still updated.
                 T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
             End If
             ' This clears every table in DS, not only ACC_B.

@@ -788,6 +788,7 @@ Public Class FrmENE5
             ' The row's ACC_B UUID and code are left in T_UUID and tCode for the forms opened from
             ' the menu.
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & SqlText(DG.Item(0, DG.CurrentRow.Index).Value) & "'", "ACC_B", DS)
+            T_UUID = ""
             If DS.Tables("ACC_B").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
             DS.Clear()
             tCode = DG.Item(0, DG.CurrentRow.Index).Value

@@ -366,8 +366,8 @@ Partial Public Class FrmQNA1
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes in the code are doubled to keep the SQL string literal intact.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG(2, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
-            ' With no matching account, T_UUID keeps its previous value while tCode is still
-            ' updated.
+            ' With no matching account, T_UUID is left empty while tCode is still updated.
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear() : tCode = DG(2, DG.CurrentRow.Index).Value
         End If

@@ -21,8 +21,9 @@ Partial Public Class FrmQNA2
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes in the code are doubled so the value stays inside the SQL literal.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG.Item(2, DG.CurrentRow.Index).Value.ToString(), "'", "''") & "'", "ACC_A", DS)
-            ' A non-zero row count counts as True. With no matching account, T_UUID keeps its
-            ' previous value.
+            ' A non-zero row count counts as True. With no matching account, T_UUID is left
+            ' empty.
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             ' DS is shared by every query on this form, so it is cleared after each read.
             DS.Clear()

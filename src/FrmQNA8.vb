@@ -1336,6 +1336,7 @@ Public Class FrmQNA8
             ' The context menu opens without blocking, so this lookup finishes before the user can
             ' pick an item. EditAC and MoveAC rely on T_UUID and tCode being set here.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(DG.Item(1, DG.CurrentRow.Index).Value) & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString()
             DS.Clear()
             tCode = DG.Item(1, DG.CurrentRow.Index).Value

@@ -422,6 +422,7 @@ Partial Public Class FrmQNE1
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes in the code are doubled so the value stays one SQL string literal.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG.Item(2, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 ' T_UUID is shared with other forms. This form also reads it at load and
                 ' overwrites it in Label5_Click.

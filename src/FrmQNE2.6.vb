@@ -28,6 +28,7 @@ Partial Public Class FrmQNE2
             ' Doubling apostrophes keeps a code containing one inside the SQL literal.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & DG.Item(2, DG.CurrentRow.Index).Value.ToString().Replace("'", "''") & "'", "ACC_A", DS)
 
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString()
 
             ' The DataSet is shared, so the rows are cleared before the next read.

@@ -1407,6 +1407,7 @@ Public Class FrmQNE8
             ' Click runs. The menu acts on the current row, which a right-click does not move.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Quote_Value(DG.Item(1, DG.CurrentRow.Index).Value) & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
             tCode = DG.Item(1, DG.CurrentRow.Index).Value

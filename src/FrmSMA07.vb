@@ -813,6 +813,7 @@ Public Class FrmSMA07
             ' can be clicked. The account card and movement forms read them.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG.Item(2, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
             tCode = DG.Item(2, DG.CurrentRow.Index).Value

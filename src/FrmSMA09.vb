@@ -1316,6 +1316,7 @@ Public Class FrmSMA09
                 Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(.Item(5, .CurrentRow.Index).Value) & "'", "ACC_A", DS)
                 ' Sets the shared T_UUID and tCode from the row's account for the forms opened
                 ' from the menu.
+                T_UUID = ""
                 If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
                 DS.Clear()
                 tCode = .Item(5, .CurrentRow.Index).Value

@@ -862,6 +862,7 @@ Public Class FrmSMA10
         If e.Button = MouseButtons.Right Then
             Me.PopMnu.Show(MousePosition.X, MousePosition.Y)
             Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG.Item(5, DG.CurrentRow.Index).Value, "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             Call DS.Clear()
             tCode = DG.Item(5, DG.CurrentRow.Index).Value

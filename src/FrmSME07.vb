@@ -568,6 +568,7 @@ Public Class FrmSME07
         If e.Button = MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG.Item(2, DG.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear() : tCode = DG.Item(2, DG.CurrentRow.Index).Value
         End If

@@ -1082,6 +1082,7 @@ Public Class FrmSME08
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(DG.Item(17, DG.CurrentRow.Index).Value) & "'",
                     "ACC_A", DS) : tCode = DG.Item(17, DG.CurrentRow.Index).Value
             End If
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
         End If

@@ -887,6 +887,7 @@ Public Class FrmSME10
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 PopMnu.Show(MousePosition.X, MousePosition.Y)
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(.Item(5, .CurrentRow.Index).Value) & "'", "ACC_A", DS)
+                T_UUID = ""
                 If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
                 DS.Clear()
                 tCode = .Item(5, .CurrentRow.Index).Value

@@ -104,9 +104,10 @@ Partial Public Class FrmSNA13
             MoveAC.Enabled = Users_CheckL(153)
             MenuType = 0
             PopMnu.Show(MousePosition.X, MousePosition.Y)
-            ' The code is quoted with single quotes doubled; T_UUID keeps its previous value if no
-            ' account matches.
+            ' The code is quoted with single quotes doubled; T_UUID is left empty if no account
+            ' matches.
             Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             End If

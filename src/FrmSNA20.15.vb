@@ -21,6 +21,7 @@ Partial Public Class FrmSNA20
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' The item's UUID and its code and group are kept for the edit and move actions.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(DG1(2, hRow).Value), "'", "''") & "'", "StockAB", DS)
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then
                 T_UUID = DS.Tables("StockAB").Rows(0)("UUID").ToString
             End If

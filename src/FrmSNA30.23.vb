@@ -54,7 +54,8 @@ Partial Public Class FrmSNA30
             ' Quotes in the code are doubled so the value stays one SQL literal, and & "" turns
             ' Nothing into an empty string.
             Read_To_DataSet("SELECT * FROM [Stock_A] Where [Code] = '" & Replace(Grid.Item(2, Grid.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_A", DS)
-            ' When no row matches, T_UUID is left unchanged here.
+            ' When no row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("Stock_A").Rows.Count > 0 Then T_UUID = DS.Tables("Stock_A").Rows(0)("UUID").ToString()
             ' This empties the tables so the next lookup into DS starts with no rows.
             DS.Clear()
@@ -260,6 +261,7 @@ Partial Public Class FrmSNA30
             MenuType = 0
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG0.Item(2, DG0.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString()
             DS.Clear()
             tCode = DG0.Item(2, DG0.CurrentRow.Index).Value

@@ -112,7 +112,8 @@ Partial Public Class FrmSNA40
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" &
                             Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'",
                             "StockAB", DS)
-            ' When no StockAB row matches, T_UUID keeps its earlier value.
+            ' When no StockAB row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then
                 T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             End If

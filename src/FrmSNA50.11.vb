@@ -352,7 +352,8 @@ Partial Public Class FrmSNA50
             ' Doubling quotes keeps the code a single SQL literal, so A'1 becomes A''1. Appending
             ' "" turns a Nothing cell value into an empty string.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
-            ' When no StockAB row matches, T_UUID keeps whatever it held before.
+            ' When no StockAB row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             DS.Clear()
 

@@ -124,8 +124,9 @@ Partial Public Class FrmSNA61
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Quotes in the code are doubled so the value stays inside the SQL string.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
-                ' If no account matches, T_UUID keeps whatever value it already had.
+                ' If no account matches, T_UUID is left empty.
                 T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             End If
             ' Cleared so the next Read_To_DataSet into DS starts from an empty table.

@@ -107,7 +107,8 @@ Partial Public Class FrmSNA80
             ' Doubling single quotes keeps the code inside the SQL literal. Concatenating "" turns
             ' an empty cell into an empty string before Replace.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
-            ' When no StockAB row matches, T_UUID keeps whatever value it held before.
+            ' When no StockAB row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' Clearing DS empties every table in it, so the next lookup starts from no rows.
             DS.Clear() : tCode = DG1.Item(2, DG1.CurrentRow.Index).Value : tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
@@ -242,7 +243,8 @@ Partial Public Class FrmSNA80
             ' looked up in ACC_A.
             MenuType = 0 : PopMnu.Show(MousePosition.X, MousePosition.Y)
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
-            ' When no ACC_A row matches, T_UUID keeps its earlier value.
+            ' When no ACC_A row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear() : tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
         End If

@@ -135,9 +135,10 @@ Partial Public Class FrmVELLANO13
             MenuType = 0
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' PopMnu.Show returns at once, so this lookup and the tCode assignment finish before a
-            ' menu item can be picked. If no account matches, T_UUID keeps whatever it held
-            ' before.
+            ' menu item can be picked. If no account matches, T_UUID is left
+            ' empty.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             End If

@@ -44,9 +44,10 @@ Partial Public Class FrmVELLANO20
             MoveAC.Enabled = Users_CheckL(161)
             PopMnu.Show(MousePosition.X, MousePosition.Y)
 
-            ' Quotes are doubled to keep the code inside the SQL literal. T_UUID keeps its
-            ' previous value when the code is not found.
+            ' Quotes are doubled to keep the code inside the SQL literal. T_UUID is left
+            ' empty when the code is not found.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, hRow).Value & "", "'", "''") & "'", "StockAB", DS)
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString()
             ' Clearing the whole DataSet lets the next read start with empty tables.
             DS.Clear()

@@ -62,7 +62,8 @@ Partial Public Class FrmVELLANO30
             ' Single quotes are doubled to keep the code inside the SQL literal, and & "" turns a
             ' Nothing cell into empty text.
             Call Read_To_DataSet("SELECT * FROM [Stock_A] Where [Code] = '" & Replace(DG.Item(2, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_A", DS)
-            ' When no stock row matches, T_UUID keeps whatever value it held before.
+            ' When no stock row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("Stock_A").Rows.Count > 0 Then T_UUID = DS.Tables("Stock_A").Rows(0)("UUID").ToString
 
             ' Clearing keeps DS from carrying rows into the next lookup, which reuses the same
@@ -432,6 +433,7 @@ Partial Public Class FrmVELLANO30
             PopMnu.Show(MousePosition.X, MousePosition.Y)
 
             Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG0(2, DG0.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
 
             DS.Clear()

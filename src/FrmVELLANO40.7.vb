@@ -110,9 +110,9 @@ Partial Public Class FrmVELLANO40
             EditAC.Enabled = Users_CheckL(12)
             MoveAC.Enabled = Users_CheckL(161)
             PopMnu.Show(MousePosition.X, MousePosition.Y)
-            ' T_UUID changes only when the item exists in StockAB; otherwise the previous value
-            ' stays.
+            ' T_UUID is set only when the item exists in StockAB; otherwise it is left empty.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then
                 T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             End If

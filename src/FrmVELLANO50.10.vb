@@ -299,7 +299,8 @@ Partial Public Class FrmVELLANO50
             ' Single quotes in the code are doubled so the value stays inside the SQL string
             ' literal.
             Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(CStr(DG1(2, DG1.CurrentRow.Index).Value), "'", "''") & "'", "StockAB", DS)
-            ' When no StockAB row matches, T_UUID keeps whatever value it held before.
+            ' When no StockAB row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' The table is emptied so the next Read_To_DataSet call starts without this row.
             DS.Clear()

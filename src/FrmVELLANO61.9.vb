@@ -121,7 +121,8 @@ Partial Public Class FrmVELLANO61
             ' Single quotes are doubled so that the account code fits inside the SQL string
             ' literal.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(CStr(DG2.Item(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
-            ' If no account row matches, T_UUID keeps whatever value it held before.
+            ' If no account row matches, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
             tCode = DG2.Item(2, DG2.CurrentRow.Index).Value

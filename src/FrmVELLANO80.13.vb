@@ -187,8 +187,8 @@ Partial Public Class FrmVELLANO80
             ' Single quotes are doubled to keep the value inside the SQL literal. Appending ""
             ' turns a Nothing value into an empty string.
             Call Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
-            ' Only the first match is used. If there is no match, T_UUID keeps whatever value it
-            ' held before.
+            ' Only the first match is used. If there is no match, T_UUID is left empty.
+            T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' Clearing the rows keeps the next lookup into the same table from seeing stale
             ' results.
@@ -437,6 +437,7 @@ Partial Public Class FrmVELLANO80
 
             ' The lookup is keyed on column 2 against [Code] in ACC_A.
             Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
 

@@ -62,6 +62,7 @@ Partial Public Class FrmSNA30
             tTPay = LNumInv
             Section.Tag = "Stock_F"
             Section.ShowDialog(Me)
+            Section.Dispose()
         End If
     End Sub
 

@@ -191,7 +191,7 @@ Partial Public Class FrmSNA30
                 ElseIf Col = 13 Then
                     Dim Combo As Object = Me.Controls.Find("ACombo" & Index, True).FirstOrDefault
                     If Combo.FindString(TextValue) > -1 Then
-                        .Item(13, Row).Value = TextValue
+                        .Item(13, Row).Value = Combo.Items(Combo.FindString(TextValue))
                     Else
                         .Item(13, Row).Value = Combo.Items(0)
                     End If

@@ -151,6 +151,10 @@ Partial Public Class FrmSNA40
 
     Private Sub Label1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.Click
         On Error Resume Next
+        If Not IsNumeric(SolM.Text) Then
+            SolM.Focus()
+            Exit Sub
+        End If
         If MsgBox(LMessage(223), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, STitle) = MsgBoxResult.Yes Then
             With DG1
                 Me.Cursor = Cursors.WaitCursor

@@ -148,6 +148,7 @@ Partial Public Class FrmSNA50
 
                 SomethingChanged()
             End If
+            FPriceA.Dispose()
 
         ElseIf e.KeyCode = Keys.F4 And DG1.CurrentCell.ColumnIndex = 17 And CodeInv > 13 Then
             Activation_Item(3)
@@ -229,6 +230,7 @@ Partial Public Class FrmSNA50
     Private Sub DG1_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
         ' Double-click opens the same pickers as F4 in DG1_KeyDown, so keep both sets of column
         ' branches in step. Errors here are not suppressed.
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then ' Stocks
             Read_Stock(ACombo1) : Activation_Item(1)
             ACombo1.Text = DG1(0, DG1.CurrentRow.Index).Value
@@ -279,6 +281,7 @@ Partial Public Class FrmSNA50
 
                 SomethingChanged()
             End If
+            FPriceA.Dispose()
 
 
         ElseIf DG1.CurrentCell.ColumnIndex = 17 And CodeInv > 13 Then
@@ -335,6 +338,11 @@ Partial Public Class FrmSNA50
         On Error Resume Next
 
         If DG1.RowCount = 0 Or OpenHistory = True Then Exit Sub
+
+        If e.Button = Windows.Forms.MouseButtons.Right Then
+            Dim Hit As System.Windows.Forms.DataGridView.HitTestInfo = DG1.HitTest(e.X, e.Y)
+            If Hit.RowIndex >= 0 And Hit.ColumnIndex >= 0 Then DG1.CurrentCell = DG1(Hit.ColumnIndex, Hit.RowIndex)
+        End If
 
         ' Rows without an item code get no menu.
         If DG1(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub

@@ -168,7 +168,7 @@ Partial Public Class FrmSNA50
             If CodeInv = 21 Then
                 Read_Transfer_Rec(0, NoInv, CodeInv, Transfer_Rec)
                 Read_NumB_StockF(CodeInv, NoInv, Transfer_Rec.NumInv, Transfer_Rec.SInvQty, NumB, NumInv.Text)
-                LSSendE = Order_Rec.Shortcut2
+                LSSendE = Transfer_Rec.Shortcut2
                 dano = True
                 SumNumbers(1, False)
                 SENTE = ""

@@ -27,7 +27,7 @@ Partial Public Class FrmSNA61
         ' at index 0, and each later line goes at i + 1.
         If DG1.RowCount = 0 Then i = 0 Else i = DG1.CurrentRow.Index
         Dim L As Integer = Frm.DG.RowCount
-        For k As Integer = 0 To L 'Copy all
+        For k As Integer = 0 To L - 1 'Copy all
             If DG1.RowCount = 0 Then
                 DG1.Rows.Insert(0)
             Else

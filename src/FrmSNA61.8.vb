@@ -139,6 +139,7 @@ Partial Public Class FrmSNA61
             If i = 1 Or i = 6 Then
                 SCode.Text = MyFormOpen.DG.Item(1, MyFormOpen.DG.CurrentRow.Index).Value
             End If
+            MyFormOpen.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(51) = True And Sum_Rec.TableType = 1 And OpenHistory = False Then
             Dim MyFormOpen As New FrmALA02
             tCode = SCode.Text
@@ -147,6 +148,7 @@ Partial Public Class FrmSNA61
             If i = 1 Or i = 6 Then
                 SCode.Text = MyFormOpen.DG.Item(1, MyFormOpen.DG.CurrentRow.Index).Value
             End If
+            MyFormOpen.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(61) = True And Sum_Rec.TableType = 2 And OpenHistory = False Then
             Dim MyFormOpen As New FrmALA03
             tCode = SCode.Text
@@ -155,6 +157,7 @@ Partial Public Class FrmSNA61
             If i = 1 Or i = 6 Then
                 SCode.Text = MyFormOpen.DG.Item(1, MyFormOpen.DG.CurrentRow.Index).Value
             End If
+            MyFormOpen.Dispose()
         ElseIf e.KeyCode = Keys.F5 And OpenHistory = False Then
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(SCode.Text, "'", "''") & "'", "ACC_A", DS)
             If DS.Tables("ACC_A").Rows.Count Then
@@ -188,6 +191,7 @@ Partial Public Class FrmSNA61
             If i = 1 Or i = 6 Then
                 SCode.Text = MyFormOpen.DG.Item(1, MyFormOpen.DG.CurrentRow.Index).Value
             End If
+            MyFormOpen.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(51) = True And Sum_Rec.TableType = 1 And OpenHistory = False Then
             Dim MyFormOpen As New FrmALA02
             tCode = SCode.Text
@@ -196,6 +200,7 @@ Partial Public Class FrmSNA61
             If i = 1 Or i = 6 Then
                 SCode.Text = MyFormOpen.DG.Item(1, MyFormOpen.DG.CurrentRow.Index).Value
             End If
+            MyFormOpen.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(61) = True And Sum_Rec.TableType = 2 And OpenHistory = False Then
             Dim MyFormOpen As New FrmALA03
             tCode = SCode.Text
@@ -204,6 +209,7 @@ Partial Public Class FrmSNA61
             If i = 1 Or i = 6 Then
                 SCode.Text = MyFormOpen.DG.Item(1, MyFormOpen.DG.CurrentRow.Index).Value
             End If
+            MyFormOpen.Dispose()
         End If
     End Sub
 
@@ -223,6 +229,7 @@ Partial Public Class FrmSNA61
             If i = 1 Or i = 6 Then
                 CCode.Text = MyFormOpen.DG.Item(1, MyFormOpen.DG.CurrentRow.Index).Value
             End If
+            MyFormOpen.Dispose()
         ElseIf e.KeyCode = Keys.F5 And OpenHistory = False Then
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(CCode.Text, "'", "''") & "'", "ACC_B", DS)
             If DS.Tables("ACC_B").Rows.Count Then
@@ -271,6 +278,7 @@ Partial Public Class FrmSNA61
                     CoD = MyFormOpen.LastDataBase.Text
                 End If
             End If
+            MyFormOpen.Dispose()
         End If
     End Sub
 

@@ -62,6 +62,7 @@ Partial Public Class FrmSNA61
     End Sub
 
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -110,7 +111,10 @@ Partial Public Class FrmSNA61
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory = True Then
             Exit Sub
-        ElseIf DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then
+        End If
+        Dim hitRow As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If hitRow < 0 Then hitRow = DG2.CurrentRow.Index
+        If DG2.Item(2, hitRow).Value = "" Then
             Exit Sub
         End If
         If e.Button = Windows.Forms.MouseButtons.Right Then
@@ -123,7 +127,7 @@ Partial Public Class FrmSNA61
             ' before any item can be clicked.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Quotes in the code are doubled so the value stays inside the SQL string.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, hitRow).Value & "", "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 ' If no account matches, T_UUID is left empty.
@@ -131,7 +135,7 @@ Partial Public Class FrmSNA61
             End If
             ' Cleared so the next Read_To_DataSet into DS starts from an empty table.
             DS.Clear()
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, hitRow).Value
         End If
     End Sub
 

@@ -13,7 +13,7 @@ Partial Public Class FrmSNA63
                 i = DG1.CurrentRow.Index
             End If
             RCount = Tr.DG.RowCount
-            For N = 0 To RCount
+            For N = 0 To RCount - 1
                 If DG1.RowCount = 0 Then
                     DG1.Rows.Insert(0)
                 Else
@@ -52,7 +52,7 @@ Partial Public Class FrmSNA63
         If PassGo Then
             Sum_Rec = Temp_Sum_Rec
             For I As Integer = 0 To Sum_Rec.ItemsSerial.Count - 2
-                UpDateData("ACC_T", "[NumDoc] = '" & Sum_Rec.ItemsWidth(I) & "*" & Sum_Rec.ItemsSerial(I) & "', [Note] = '" & Sum_Rec.ItemsText(I) & "|" & Sum_Rec.OItemsText(I) & "'", " Where [T_UUID] = '0' And [Num] = " & I + 114 & " And [NumK] = " & Sum_Rec.Rec_Number & " And [Amount] = " & CodeInv)
+                UpDateData("ACC_T", "[NumDoc] = '" & Sum_Rec.ItemsWidth(I) & "*" & Sum_Rec.ItemsSerial(I) & "', [Note] = '" & Replace(Sum_Rec.ItemsText(I), "'", "''") & "|" & Replace(Sum_Rec.OItemsText(I), "'", "''") & "'", " Where [T_UUID] = '0' And [Num] = " & I + 114 & " And [NumK] = " & Sum_Rec.Rec_Number & " And [Amount] = " & CodeInv)
             Next
             Get_Fields()
             DG_Size()
@@ -78,8 +78,8 @@ Partial Public Class FrmSNA63
 
     Private Sub CmdPrint_Click(sender As Object, e As EventArgs) Handles CmdPrint.Click
         On Error Resume Next
-        Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & SCode.Text & "'", "ACC_A", DS)
-        Read_To_DataSet("SELECT * FROM ACC_B Where [Code] = '" & CCode.Text & "'", "ACC_B", DS)
+        Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & SCode.Text.Replace("'", "''") & "'", "ACC_A", DS)
+        Read_To_DataSet("SELECT * FROM ACC_B Where [Code] = '" & CCode.Text.Replace("'", "''") & "'", "ACC_B", DS)
         Read_To_DataSet("SELECT * FROM Stock_F_G Where [UUID] = '" & UUID & "'", "Stock_F_G", DS)
         Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
         EmailTo = If(DS.Tables("ACC_A").Rows.Count > 0, DS.Tables("ACC_A").Rows(0)("EMail").ToString, "")
@@ -283,8 +283,8 @@ Partial Public Class FrmSNA63
                                ", [Maden] = " & Maden &
                                ", [Daen] = " & Daen & ", [Betwen] = " & Betwen &
                                ", [Money] = '" & SMoney.Text & "'" &
-                               ", [SolM] = " & Val(SolM.Text) & ", [NameD] = '" & TPayE.Text.Trim &
-                               "', [Note] = '" & Note.Text.Trim &
+                               ", [SolM] = " & Val(SolM.Text) & ", [NameD] = '" & TPayE.Text.Trim.Replace("'", "''") &
+                               "', [Note] = '" & Note.Text.Trim.Replace("'", "''") &
                                "', [SP] = " & Change_To_String(SP.Checked) &
                                ", [Send] = " & Change_To_String(RMoney10) &
                                ", [UserName] = '" & Users_UserName & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'",
@@ -300,11 +300,11 @@ Partial Public Class FrmSNA63
                            ", [MVAT] = " & Val(MVAT.Text) & ", [Discount] = " & Val(Discount.Text) &
                            ", [Money] = '" & SMoney.Text & "', [RMoney] = '" & RMoney & "', [TSaleE] = '" & TSaleE & "'" &
                             ", [SolM] = " & Val(SolM.Text) &
-                            ", [Code] = '" & SCode.Text.Trim & "', [Name] = '" & SName.Text.Trim &
-                           "', [CCode] = '" & CCode.Text.Trim & "', [Customer] = '" & Customer.Text.Trim &
-                           "', [TPay] = '" & TPay.Text.Trim & "', [TPayE] = '" & TPayE.Text.Trim &
+                            ", [Code] = '" & SCode.Text.Trim.Replace("'", "''") & "', [Name] = '" & SName.Text.Trim.Replace("'", "''") &
+                           "', [CCode] = '" & CCode.Text.Trim.Replace("'", "''") & "', [Customer] = '" & Customer.Text.Trim.Replace("'", "''") &
+                           "', [TPay] = '" & TPay.Text.Trim.Replace("'", "''") & "', [TPayE] = '" & TPayE.Text.Trim.Replace("'", "''") &
                            "', [PayTime] = " & Val(PayTime.Text) &
-                           ", [Note] = '" & Note.Text.Trim & "', [SalesMan] = '" & SalesMan.Text.Trim &
+                           ", [Note] = '" & Note.Text.Trim.Replace("'", "''") & "', [SalesMan] = '" & SalesMan.Text.Trim.Replace("'", "''") &
                            "', [Audit] = " & Change_To_String(Audit.Checked) &
                            ", [SP] = " & Change_To_String(SP.Checked) &
                            ", [Send] = " & Change_To_String(RMoney10) &

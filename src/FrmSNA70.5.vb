@@ -102,6 +102,8 @@ Partial Public Class FrmSNA70
                         Maden = Maden + Val(DG2.Item(0, I).Value) * MVal
                         Daen = Daen + Val(DG2.Item(1, I).Value) * MVal
                     Else
+                        ' A row rate of 0 or an empty row rate falls back to the invoice rate.
+                        If MVal = 0 Then MVal = Val(SolM.Text)
                         Maden = Maden + Val(DG2.Item(0, I).Value) / MVal
                         Daen = Daen + Val(DG2.Item(1, I).Value) / MVal
                     End If

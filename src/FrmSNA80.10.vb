@@ -137,8 +137,8 @@ Partial Public Class FrmSNA80
     Private Sub CmdPrint_Click(sender As Object, e As EventArgs) Handles CmdPrint.Click
         On Error Resume Next
 
-        Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & SCode.Text & "'", "ACC_A", DS)
-        Read_To_DataSet("SELECT * FROM ACC_B Where [Code] = '" & CCode.Text & "'", "ACC_B", DS)
+        Read_To_DataSet("SELECT * FROM ACC_A Where [Code] = '" & SCode.Text.Replace("'", "''") & "'", "ACC_A", DS)
+        Read_To_DataSet("SELECT * FROM ACC_B Where [Code] = '" & CCode.Text.Replace("'", "''") & "'", "ACC_B", DS)
 
         If DG1_Type = 0 Then
             Read_To_DataSet("SELECT * FROM Stock_L_M Where [UUID] = '" & UUID & "'", "Stock_L_M", DS)
@@ -256,7 +256,7 @@ Partial Public Class FrmSNA80
             DataUpDate("ACC_D", "[NumRec] = '" & NumInv.Text.Trim & "', [Date] = '" & Format(SDate.Value, S_Date) & "', [NumB] = " & ACC_D_NumB & ", [Code] = 8, " &
                    "[NoInv] = '" & NoInv & "', [SSendE] = '', [NoInvE] = '" & Con_Rec.Shortcut2 & "', [NumInv] = " & NumRec & ", [Maden] = " & Val(Maden.Text) & ", " &
                    "[Daen] = " & Val(Daen.Text) & ", [Betwen] = " & Val(Betwen.Text) & ", [Money] = '" & SMoney.Text & "', [SolM] = " & Val(SolM.Text) & ", " &
-                   "[NameD] = '" & SalesMan.Text.Trim & "', [Note] = '" & Note.Text.Trim & "', [SP] = " & Change_To_String(SP.Checked) & ", " &
+                   "[NameD] = '" & SalesMan.Text.Trim.Replace("'", "''") & "', [Note] = '" & Note.Text.Trim.Replace("'", "''") & "', [SP] = " & Change_To_String(SP.Checked) & ", " &
                    "[Send] = " & Change_To_String(Send.Checked) & ", " &
                    "[UserName] = '" & Users_UserName & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'",
                    " Where [UUID] = '" & UUID & "'", NumInv.Text, NoInv, 0, False)
@@ -267,8 +267,8 @@ Partial Public Class FrmSNA80
                "[NCustomer] = " & CodeInv & ", [Total] = " & Val(Total.Text) & ", " &
                "[SolNet] = " & Val(SolNet.Text) & ", [SolH] = " & Val(SolH.Text) & ", [Discount] = " & Val(Discount.Text) & ", [Money] = '" & SMoney.Text & "', [SolM] = " & Val(SolM.Text) & ", " &
                "[NumCode] = " & Val(NumCode.Text) & ", " &
-               "[Code] = '" & SCode.Text.Trim & "', [Name] = '" & SName.Text.Trim & "', [CCode] = '" & CCode.Text.Trim & "', [Customer] = '" & Customer.Text.Trim & "', " &
-               "[Note] = '" & Note.Text.Trim & "', [SalesMan] = '" & SalesMan.Text.Trim & "', [Audit] = " & Change_To_String(Audit.Checked) & ", " &
+               "[Code] = '" & SCode.Text.Trim.Replace("'", "''") & "', [Name] = '" & SName.Text.Trim.Replace("'", "''") & "', [CCode] = '" & CCode.Text.Trim.Replace("'", "''") & "', [Customer] = '" & Customer.Text.Trim.Replace("'", "''") & "', " &
+               "[Note] = '" & Note.Text.Trim.Replace("'", "''") & "', [SalesMan] = '" & SalesMan.Text.Trim.Replace("'", "''") & "', [Audit] = " & Change_To_String(Audit.Checked) & ", " &
                "[SP] = " & Change_To_String(SP.Checked) & ", [Send] = " & Change_To_String(Send.Checked) & ", " &
                "[UserName] = '" & Users_UserName & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'",
                " Where [UUID] = '" & UUID & "'", NumInv.Text, NoInv, 0, False)

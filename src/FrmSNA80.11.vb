@@ -184,7 +184,7 @@ Partial Public Class FrmSNA80
             CmdSave.PerformClick()
         ElseIf e.KeyCode = Keys.F9 And CmdNew.Enabled Then
             CmdNew.PerformClick()
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG1.CurrentCell IsNot Nothing Then
             Dim Fr, Fc As Integer
             ' The search starts one cell right of the current cell and goes to the end of the
             ' grid. It does not wrap to the top, and a miss leaves the selection unchanged.
@@ -463,7 +463,7 @@ Partial Public Class FrmSNA80
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And OpenHistory = False Then
             SFind = InputBox(LMessage(175), STitle, SFind)
-            If SFind = 0 Then Exit Sub
+            If SFind = "" Then Exit Sub
             ' The search is limited to the current NoInv, and only the first match is used.
             Read_To_DataSet("Select [UUID] From [Stock_L] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_L", DS)
             If DS.Tables("Stock_L").Rows.Count > 0 Then

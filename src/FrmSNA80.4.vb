@@ -192,7 +192,7 @@ Partial Public Class FrmSNA80
             'IN CON
         ElseIf Index = 3 Or Index = 4 Then
             ' Starts as the current database, so linked rows stored in it cause no switch.
-            Dim DB_NameF As String = MyDataName
+            Dim DB_NameF As String = DataName
             Dim NAddDB_NameF As Boolean = False
             If Index = 3 Then
                 With DG3

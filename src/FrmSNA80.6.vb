@@ -226,6 +226,7 @@ Partial Public Class FrmSNA80
 
                 SumNumbers(2, False)
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -255,6 +256,7 @@ Partial Public Class FrmSNA80
 
                 SumNumbers(2, False)
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -323,6 +325,7 @@ Partial Public Class FrmSNA80
                 Next
                 SomethingChanged()
             End If
+            F.Dispose()
         End If
     End Sub
 

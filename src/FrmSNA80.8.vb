@@ -88,7 +88,7 @@ Partial Public Class FrmSNA80
             F_UUID = UUID
             DataInsert("Stock_I", "[I_UUID], [Num], [SDesc], [Amount], [Note]", "'" & UUID & "', -9, '" & F_UUID & "', " & InvNumRec & ", '" & Replace(DataName & "", "'", "''") & "'", NumInv.Text, NoInv, 0, False)
         ElseIf MyDataName <> DataName And DG1_Type <> 0 Then
-            DataUpDate("Stock_I", "[Note] = '" & Replace(DataName & "", "'", "''") & "'", " Where Num = -9 And [T_UUID] = '" & UUID & "'", LNumInv, NoInv, 0, False)
+            DataUpDate("Stock_I", "[Note] = '" & Replace(DataName & "", "'", "''") & "'", " Where Num = -9 And [I_UUID] = '" & UUID & "'", LNumInv, NoInv, 0, False)
         End If
 
         Dim TSolH As Double = 0

@@ -10,6 +10,7 @@ Public Class FrmSP1
     Private LastCol, LastRow As Integer
     Public IsSave As Boolean = False
     Private bDoNotEdit As Boolean = False
+    Private bF2Key As Boolean = False
     Private AAdapt As New OleDbDataAdapter
     Private i, j As Integer
     Private NumCode11, NumRec, NumQ As Integer
@@ -226,20 +227,20 @@ Public Class FrmSP1
             tName = ttName
             i = FTree.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
                 Dim Z As DataGridViewRow
                 For Each Z In FTree.DG.SelectedRows
                     DG.Item(5, Row).Value = FTree.DG.Item(1, Z.Index).Value
                     DG.Item(6, Row).Value = FTree.DG.Item(2, Z.Index).Value
                 Next
             End If
+            FTree.Dispose()
         End If
     End Sub
 
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            If Asc(KeyCode) = 113 Then
+            If bF2Key = True Then
                 If Col = 1 Then
                     Call Activation_Item(3)
                     If DG.Item(Col, Row).Value = "" Then
@@ -816,6 +817,7 @@ Public Class FrmSP1
             If i = 1 Or i = 6 Then
                 Code11.Text = FTree.DG.Item(1, FTree.DG.CurrentRow.Index).Value
             End If
+            FTree.Dispose()
         End If
     End Sub
 
@@ -916,13 +918,15 @@ Public Class FrmSP1
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
+                    bF2Key = True
                     Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    bF2Key = False
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index).Value = .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index - 1).Value
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 5 Then
-                    Call Activation_FrmAL1(.Item(5, .CurrentRow.Index).Value, "", 0)
+                    Call Activation_FrmAL1(.Item(5, .CurrentRow.Index).Value, "", .CurrentRow.Index)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 6 Then
-                    Call Activation_FrmAL1("", .Item(6, .CurrentRow.Index).Value, 0)
+                    Call Activation_FrmAL1("", .Item(6, .CurrentRow.Index).Value, .CurrentRow.Index)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 2 Then
                     Call Read_Text(ACombo1, "Stock_J", "Note")
                     Call Activation_Item(1)
@@ -931,7 +935,7 @@ Public Class FrmSP1
                     Call Read_Text(ACombo1, "ACC_K", "Type")
                     Call Activation_Item(1)
                     ACombo1.Text = .Item(4, .CurrentRow.Index).Value
-                ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 14 Then
+                ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 1 Then
                     Call Activation_Item(3)
                     If .Item(1, .CurrentRow.Index).Value = "" Then
                         TDate.Value = FPay.Value
@@ -965,9 +969,9 @@ Public Class FrmSP1
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
         With DG
             If .CurrentCell.ColumnIndex = 5 Then
-                Call Activation_FrmAL1(.Item(5, .CurrentRow.Index).Value, "", 0)
+                Call Activation_FrmAL1(.Item(5, .CurrentRow.Index).Value, "", .CurrentRow.Index)
             ElseIf .CurrentCell.ColumnIndex = 6 Then
-                Call Activation_FrmAL1("", .Item(6, .CurrentRow.Index).Value, 0)
+                Call Activation_FrmAL1("", .Item(6, .CurrentRow.Index).Value, .CurrentRow.Index)
             ElseIf .CurrentCell.ColumnIndex = 2 Then
                 Call Read_Text(ACombo1, "Stock_J", "Note")
                 Call Activation_Item(1)

@@ -14,6 +14,7 @@ Public Class FrmSP2
     Private LastRow As Integer
     Public IsSave As Boolean = False
     Private bDoNotEdit As Boolean = False 'True if we do not want to enter edit mode in DG
+    Private bF2Edit As Boolean = False 'True while the F2 key starts editing in DG
     Private AAdapt As OleDbDataAdapter = New OleDbDataAdapter
     Private i As Integer
     Private j As Integer
@@ -232,7 +233,7 @@ Public Class FrmSP2
             tName = ttName
             i = FrmAL1.ShowDialog(Me)
             If i = 6 Or i = 1 Then
-                Row = DG.CurrentRow.Index
+                If Row < 0 Then Row = DG.CurrentRow.Index
                 With DG
                     Dim r As DataGridViewRow
                     For Each r In FrmAL1.DG.SelectedRows
@@ -241,13 +242,14 @@ Public Class FrmSP2
                     Next
                 End With
             End If
+            FrmAL1.Dispose()
         End If
     End Sub
 
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         If (Asc(KeyCode) <> System.Windows.Forms.Keys.Return And Asc(KeyCode) <> Keys.Escape) Then
-            If (Asc(KeyCode) = Keys.F2) Then
+            If bF2Edit Then
                 If (Col = 1) Then
                     Call Activation_Item(3) ' TBoX Date
                     If DG.Item(Col, Row).Value = "" Then
@@ -803,6 +805,7 @@ Public Class FrmSP2
             tName = Name11.Text
             i = FrmAL1.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code11.Text = FrmAL1.DG.Item(1, FrmAL1.DG.CurrentRow.Index).Value
+            FrmAL1.Dispose()
         End If
     End Sub
 
@@ -900,13 +903,15 @@ Public Class FrmSP2
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
+                    bF2Edit = True
                     Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    bF2Edit = False
                 ElseIf e.KeyCode = Keys.F3 And .CurrentCell.RowIndex > 0 Then
                     .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index).Value = .Item(.CurrentCell.ColumnIndex, .CurrentRow.Index - 1).Value
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 5 Then
-                    Call Activation_FrmAL1(.Item(5, .CurrentRow.Index).Value, "", 0)
+                    Call Activation_FrmAL1(.Item(5, .CurrentRow.Index).Value, "", -1)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 6 Then
-                    Call Activation_FrmAL1("", .Item(6, .CurrentRow.Index).Value, 0)
+                    Call Activation_FrmAL1("", .Item(6, .CurrentRow.Index).Value, -1)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 2 Then
                     Call Read_Text(ACombo1, "Stock_J", "Note")
                     Call Activation_Item(1) 'Combox1
@@ -915,7 +920,7 @@ Public Class FrmSP2
                     Call Read_Text(ACombo1, "ACC_K", "Type")
                     Call Activation_Item(1) 'Combox1
                     ACombo1.Text = .Item(4, .CurrentRow.Index).Value
-                ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 14 Then
+                ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 1 Then
                     Call Activation_Item(3) ' TBoX Date
                     If .Item(1, .CurrentRow.Index).Value = "" Then
                         TDate.Value = SDate
@@ -949,9 +954,9 @@ Public Class FrmSP2
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
         With DG
             If .CurrentCell.ColumnIndex = 5 Then
-                Call Activation_FrmAL1(.Item(5, .CurrentRow.Index).Value, "", 0)
+                Call Activation_FrmAL1(.Item(5, .CurrentRow.Index).Value, "", -1)
             ElseIf .CurrentCell.ColumnIndex = 6 Then
-                Call Activation_FrmAL1("", .Item(6, .CurrentRow.Index).Value, 0)
+                Call Activation_FrmAL1("", .Item(6, .CurrentRow.Index).Value, -1)
             ElseIf .CurrentCell.ColumnIndex = 2 Then
                 Call Read_Text(ACombo1, "Stock_J", "Note")
                 Call Activation_Item(1) 'Combox1

@@ -128,13 +128,13 @@ Partial Public Class FrmSPE2
                     Else
                         tColor = .Item(5, It).Value : tMensure = .Item(6, It).Value
                         If DatabaseType = 0 Then
-                            Adapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = '" & tColor & "'", GSQLConnection)
+                            Adapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = '" & Convert.ToString(tColor).Replace("'", "''") & "'", GSQLConnection)
                             Adapt.Fill(DS, "ACC_A")
                         ElseIf DatabaseType = 1 Then
-                            AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_A] Where [Code] = '" & tColor & "'", AccessConnection)
+                            AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_A] Where [Code] = '" & Convert.ToString(tColor).Replace("'", "''") & "'", AccessConnection)
                             AAdapt.Fill(DS, "ACC_A")
                         ElseIf DatabaseType = 2 Then
-                            MAdapt = New MySqlDataAdapter("SELECT * FROM ACC_A Where Code = '" & tColor & "'", MySQLConnection)
+                            MAdapt = New MySqlDataAdapter("SELECT * FROM ACC_A Where Code = '" & Convert.ToString(tColor).Replace("'", "''") & "'", MySQLConnection)
                             MAdapt.Fill(DS, "ACC_A")
                         End If
                         If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -159,8 +159,8 @@ Partial Public Class FrmSPE2
                         Read_NumB_ACC_K(Cus, i, "")
                         T_NumRec = Add_Rec_Empty(3, "ACC_K")
                         Data_UpDate("ACC_K", "[NumB] = " & i & ", " & _
-                        "[NumDoc] = '" & .Item(3, It).Value & "', " & _
-                        "[Type] = '" & .Item(4, It).Value & "', " & _
+                        "[NumDoc] = '" & Convert.ToString(.Item(3, It).Value).Replace("'", "''") & "', " & _
+                        "[Type] = '" & Convert.ToString(.Item(4, It).Value).Replace("'", "''") & "', " & _
                         "[NoInvE] = '" & Cus & "', [NoInv] = '" & To_Arabic(Cus) & "', " & _
                         "[FDate] = '" & Format(CDate(DS.Tables("Stock_F").Rows(0).Item("Date").ToString()), S_Date) & "', [TDate] = '" & t1 & "', [NumRec1] = " & tNumInv & ", " & _
                         "[Amount] = " & Val(.Item(0, It).Value) & ", " & _
@@ -171,11 +171,11 @@ Partial Public Class FrmSPE2
                         "[NumCode1] = " & DS.Tables("Stock_F").Rows(0).Item("NumCode").ToString() & ", " & _
                         "[Code1] = '" & DS.Tables("Stock_F").Rows(0).Item("Code").ToString() & "', " & _
                         "[Name1] = '" & DS.Tables("Stock_F").Rows(0).Item("Name").ToString() & "', " & _
-                        "[NumCode2] = " & FoFo & ", [Code2] = '" & tColor & "', [Name2] = '" & tMensure & "', " & _
+                        "[NumCode2] = " & FoFo & ", [Code2] = '" & Convert.ToString(tColor).Replace("'", "''") & "', [Name2] = '" & Convert.ToString(tMensure).Replace("'", "''") & "', " & _
                         "[NCustomer] = " & DS.Tables("Stock_F").Rows(0).Item("NCustomer").ToString() & ", " & _
                         "[CCode] = '" & DS.Tables("Stock_F").Rows(0).Item("CCode").ToString() & "', " & _
                         "[Customer] = '" & DS.Tables("Stock_F").Rows(0).Item("Customer").ToString() & "', " & _
-                        "[Note] = '" & .Item(2, It).Value & "', " & _
+                        "[Note] = '" & Convert.ToString(.Item(2, It).Value).Replace("'", "''") & "', " & _
                         "[NumInv] = " & NumRec & ", [SNumInv] = '" & SNumInv & "', " & _
                         "[SP] = " & Change_To_String(DS.Tables("Stock_F").Rows(0).Item("SP").ToString()) & ", " & _
                         "[Send] = " & Change_To_String(DS.Tables("Stock_F").Rows(0).Item("Send").ToString()) & ", " & _
@@ -255,7 +255,7 @@ Partial Public Class FrmSPE2
                     End If
                     Data_Insert("Stock_J", "[NumInv], [NumDoc], [NumCode], [Code], [CCode], [Date], [Payment], [Note]", _
                     NumRec & ", " & Val(.Item(8, It).Value) & ", " & DS.Tables("Stock_F").Rows(0).Item("NumCode").ToString() & _
-                    ", '" & DS.Tables("Stock_F").Rows(0).Item("Code").ToString() & "', '" & DS.Tables("Stock_F").Rows(0).Item("CCode").ToString() & "', '" & t1 & "', " & Val(.Item(0, It).Value) & ", '" & .Item(2, It).Value & "'")
+                    ", '" & DS.Tables("Stock_F").Rows(0).Item("Code").ToString() & "', '" & DS.Tables("Stock_F").Rows(0).Item("CCode").ToString() & "', '" & t1 & "', " & Val(.Item(0, It).Value) & ", '" & Convert.ToString(.Item(2, It).Value).Replace("'", "''") & "'")
                 End If
             Next
         End With

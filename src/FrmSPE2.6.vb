@@ -12,7 +12,7 @@ Partial Public Class FrmSPE2
             Read_Text(Tmp, "Stock_J", "Note")
             ACombo1 = Tmp
             Activation_Item(1)
-            ACombo1.Text = DG(4, DG.CurrentRow.Index).Value
+            ACombo1.Text = DG(2, DG.CurrentRow.Index).Value
         ElseIf DG.CurrentCell.ColumnIndex = 4 Then
             Tmp = ACombo1
             Read_Text(Tmp, "ACC_K", "Type")
@@ -49,13 +49,15 @@ Partial Public Class FrmSPE2
         ' With no rows, CurrentRow is Nothing and the lines below would fail.
         If DG.RowCount = 0 Then Exit Sub
         ' Rows with no account code open no menu and do no lookup, for any mouse button.
-        If DG(5, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim HitRow As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If HitRow < 0 Then HitRow = DG.CurrentRow.Index
+        If DG(5, HitRow).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' ContextMenuStrip.Show returns at once, so T_NumRec and tCode below are set while the
             ' menu is still open, before an item is picked.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes are doubled so the code stays inside the SQL string literal.
-            Dim SafeCode As String = Replace(DG(5, DG.CurrentRow.Index).Value & "", "'", "''")
+            Dim SafeCode As String = Replace(DG(5, HitRow).Value & "", "'", "''")
             If DatabaseType = 0 Then
                 GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & SafeCode & "'"
                 GDR = GSQLCmd.ExecuteReader()
@@ -76,7 +78,7 @@ Partial Public Class FrmSPE2
             ElseIf DatabaseType = 2 Then
                 ' MySQL also reads backslash as an escape by default, so backslashes are doubled
                 ' as well as quotes; a\b' becomes a\\b''.
-                MySQLCmd.CommandText = "SELECT * FROM ACC_A Where Code = '" & Replace(Replace(DG(5, DG.CurrentRow.Index).Value & "", "\", "\\"), "'", "''") & "'"
+                MySQLCmd.CommandText = "SELECT * FROM ACC_A Where Code = '" & Replace(Replace(DG(5, HitRow).Value & "", "\", "\\"), "'", "''") & "'"
                 MyDR = MySQLCmd.ExecuteReader()
                 MyDR.Read()
                 If MyDR.HasRows Then
@@ -84,7 +86,7 @@ Partial Public Class FrmSPE2
                 End If
                 MyDR.Close()
             End If
-            tCode = DG(5, DG.CurrentRow.Index).Value
+            tCode = DG(5, HitRow).Value
         End If
     End Sub
 

@@ -261,7 +261,7 @@ Public Class FrmSPE3
         On Error Resume Next
         With DG
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then
@@ -998,7 +998,7 @@ Public Class FrmSPE3
         On Error Resume Next
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 5 Then
@@ -1013,7 +1013,7 @@ Public Class FrmSPE3
                 Read_Text(ACombo1, "ACC_K", "Type")
                 Activation_Item(1)
                 ACombo1.Text = DG.Item(4, DG.CurrentRow.Index).Value
-            ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 14 Then
+            ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 1 Then
                 Activation_Item(3)
                 If DG.Item(1, DG.CurrentRow.Index).Value = "" Then
                     TDate.Value = SDate

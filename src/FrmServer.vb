@@ -79,12 +79,12 @@ Public Class FrmServer
     End Sub
     Private Sub RdoServerName_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RdoServerName.CheckedChanged
         If RdoServerName.Checked = True Then
-            TxtServerName.Enabled = True : TxtServerIPAddess.Enabled = False : TxtServerIPAddess.Text = ""
+            TxtServerName.Enabled = RdoServerComputer.Checked : TxtServerIPAddess.Enabled = False : TxtServerIPAddess.Text = ""
         End If
     End Sub
     Private Sub RdoServerIPAddress_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RdoServerIPAddress.CheckedChanged
         If RdoServerIPAddress.Checked = True Then
-            TxtServerIPAddess.Enabled = True : TxtServerName.Enabled = False : TxtServerName.Text = ""
+            TxtServerIPAddess.Enabled = RdoServerComputer.Checked : TxtServerName.Enabled = False : TxtServerName.Text = ""
         End If
     End Sub
     Private Sub TxtServerIPAddess_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtServerIPAddess.KeyPress, TxtServerName.KeyPress

@@ -405,6 +405,10 @@ Public Class FrmStr
 
         Next
 
+        If Number <> 0 Then
+            Call Data_UpDate("Stock_F", "SolRet = " & Math.Round(SumRate, Users_Digits), " Where [Number] = " & Number)
+        End If
+
         DT2.Clear()
 
         Me.Cursor = Cursors.Default

@@ -125,17 +125,23 @@ Public Class FrmSycAA
                 ' instead. The Reference rows with the same Id are removed along with the PartList
                 ' row.
                 If DG.Item(0, row.Index).Value > 1 Then
+                    Err.Clear()
                     Cmd.CommandText = "Delete From PartList Where Id = " & DG.Item(0, row.Index).Value
                     Cmd.Connection = OCn
                     Cmd.ExecuteNonQuery()
                     Cmd.CommandText = "Delete From Reference Where Id = " & DG.Item(0, row.Index).Value
                     Cmd.Connection = OCn
                     Cmd.ExecuteNonQuery()
-                    DG.Rows.RemoveAt(row.Index)
+                    If Err.Number = 0 Then
+                        DG.Rows.RemoveAt(row.Index)
+                    Else
+                        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                    End If
                 Else
                     MsgBox(LMessage(209), MsgBoxStyle.Exclamation, STitle)
                 End If
             Next
+            OCn.Close()
             S_Enabled()
         End If
     End Sub
@@ -272,6 +278,7 @@ Public Class FrmSycAA
         Auto_Save()
     End Sub
     Private Sub DG_MouseDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DG.MouseDoubleClick
+        If DG.CurrentRow Is Nothing Then Exit Sub
         Dim FrmChild As New FrmSycAN()
         ' T_NumRec passes the Id of the current row to FrmSycAN for editing.
         T_NumRec = Val(DG.Item(0, DG.CurrentRow.Index).Value)
@@ -284,6 +291,7 @@ Public Class FrmSycAA
     Private Sub DG_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DG.KeyDown
         If e.KeyCode = 13 Then
             e.SuppressKeyPress = True
+            If DG.CurrentRow Is Nothing Then Exit Sub
             Dim FrmChild As New FrmSycAN()
             T_NumRec = Val(DG.Item(0, DG.CurrentRow.Index).Value)
             Is_Save(0) = False

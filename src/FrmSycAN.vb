@@ -152,6 +152,7 @@ Public Class FrmSycAN
         Else
             Is_Older()
             If Ok Then
+                Err.Clear()
 
                 PassGo = Open_DatabaseAccess(OCn, Application.StartupPath & "\DataBase.Mdb")
 
@@ -196,6 +197,13 @@ Public Class FrmSycAN
                     Cmd.Parameters.Clear()
                 Next
 
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+                    OCn.Close()
+                    PartCode.Focus()
+                    Ok = False
+                    Exit Sub
+                End If
                 OCn.Close()
                 Is_Save(0) = True
                 PartCode.Focus()
@@ -325,6 +333,8 @@ Public Class FrmSycAN
     ''' marks the card as changed.
     ''' </summary>
     Private Sub DG1_Click(sender As Object, e As EventArgs) Handles DG1.Click
+        Dim P As Point = DG1.PointToClient(MousePosition)
+        If DG1.HitTest(P.X, P.Y).Type <> DataGridViewHitTestType.Cell OrElse DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 1 Then
             DG1(1, DG1.CurrentRow.Index).Value = Not (DG1(1, DG1.CurrentRow.Index).Value)
         ElseIf DG1.CurrentCell.ColumnIndex = 2 Then
@@ -336,6 +346,8 @@ Public Class FrmSycAN
         End If
     End Sub
     Private Sub DG1_DoubleClick(sender As Object, e As EventArgs) Handles DG1.DoubleClick
+        Dim P As Point = DG1.PointToClient(MousePosition)
+        If DG1.HitTest(P.X, P.Y).Type <> DataGridViewHitTestType.Cell OrElse DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 1 Then
             DG1(1, DG1.CurrentRow.Index).Value = Not (DG1(1, DG1.CurrentRow.Index).Value)
         ElseIf DG1.CurrentCell.ColumnIndex = 2 Then

@@ -146,6 +146,7 @@ Public Class FrmSycEA
                 ' Only rows with Id greater than 1 can be deleted. The row with Id 1 or lower only
                 ' produces a message.
                 If DG.Item(0, SelRow.Index).Value > 1 Then
+                    Err.Clear()
                     Cmd.CommandText = "Delete From PartList Where Id = ?"
                     Cmd.Parameters.Clear()
                     Cmd.Parameters.AddWithValue("@Id", DG.Item(0, SelRow.Index).Value)
@@ -161,11 +162,16 @@ Public Class FrmSycEA
                     Cmd.Connection = OCn
                     Cmd.ExecuteNonQuery()
                     Cmd.Parameters.Clear()
-                    DG.Rows.RemoveAt(SelRow.Index)
+                    If Err.Number = 0 Then
+                        DG.Rows.RemoveAt(SelRow.Index)
+                    Else
+                        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                    End If
                 Else
                     MsgBox(LMessage(209), MsgBoxStyle.Exclamation, STitle)
                 End If
             Next
+            OCn.Close()
 
             S_Enabled()
         End If

@@ -120,20 +120,18 @@ Public Class FrmSycEN
         Cmd.Parameters.AddWithValue("@PartCode", PartCode.Text)
         Cmd.Parameters.AddWithValue("@PartName", PartName.Text)
         Cmd.Connection = OCn
-        ' Only the first matching row is read. Ok is True when nothing matches, or when that row
+        ' Every matching row is read. Ok is True when nothing matches, or when each matching row
         ' is this record.
         DR = Cmd.ExecuteReader
         If Not DR.HasRows Then
             Ok = True
         Else
-            DR.Read()
-            If DR.Item("Id") = NumRec Then
-                Ok = True
-            Else
+            Ok = True
+            While DR.Read()
                 If DR.Item("Id") <> NumRec Then
                     Ok = False
                 End If
-            End If
+            End While
         End If
         DR.Close()
         Cmd.Parameters.Clear()
@@ -165,6 +163,7 @@ Public Class FrmSycEN
         Call Is_Older()
 
         If Ok Then
+            Err.Clear()
             PassGo = Open_DatabaseAccess(OCn, Application.StartupPath & "\DataBase.Mdb")
 
             If NumRec = 0 Then
@@ -209,6 +208,13 @@ Public Class FrmSycEN
                 Cmd.Parameters.Clear()
             Next
 
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, vbExclamation, STitle)
+                OCn.Close()
+                PartCode.Focus()
+                Ok = False
+                Exit Sub
+            End If
             OCn.Close()
             Is_Save(0) = True
             PartCode.Focus()

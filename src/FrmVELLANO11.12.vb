@@ -109,9 +109,11 @@ Partial Public Class FrmVELLANO11
     Private Sub DG2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG2.MouseDown
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
         ' Without an account code in column 2 there is nothing to edit or move, so no menu is
         ' shown.
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG2.Item(2, R).Value = "" Then Exit Sub
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices01(46)
             MoveAC.Text = TInvoices01(47)
@@ -122,7 +124,7 @@ Partial Public Class FrmVELLANO11
             ' before the user picks an item.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes are doubled so the code can sit inside the SQL literal.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2.Item(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2.Item(2, R).Value), "'", "''") & "'", "ACC_A", DS)
             ' If no account matches, T_UUID is cleared so no earlier account id is used.
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -131,7 +133,7 @@ Partial Public Class FrmVELLANO11
             End If
             ' DS is shared by the whole form, so the table is emptied after each lookup.
             DS.Clear()
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
         End If
     End Sub
 

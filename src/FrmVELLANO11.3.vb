@@ -5,6 +5,9 @@ Imports Analog
 Partial Public Class FrmVELLANO11
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
     Private Sub C_Labels()
         Label22.Text = TInvoices01(35)
         ' A TableType other than 0, 1 or 2 leaves Label11 unchanged.
@@ -95,9 +98,9 @@ Partial Public Class FrmVELLANO11
             ' error handler.
             If XX Mod 2 = 0 Then DG1.Rows(XX).DefaultCellStyle.BackColor = Color.FromArgb(CInt(Inv_Rec.Color1.Substring(0, 3)), CInt(Inv_Rec.Color1.Substring(5, 3)), CInt(Inv_Rec.Color1.Substring(10, 3))) Else DG1.Rows(XX).DefaultCellStyle.BackColor = Color.FromArgb(CInt(Inv_Rec.Color2.Substring(0, 3)), CInt(Inv_Rec.Color2.Substring(5, 3)), CInt(Inv_Rec.Color2.Substring(10, 3)))
         End If
-        ' Rows marked "G" in cell 23 are drawn bold and all others regular. A new Font is created
-        ' on every call.
-        If DG1.Item(23, XX).Value = "G" Then DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold) Else DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+        ' Rows marked "G" in cell 23 are drawn bold and all others regular. The two fonts are
+        ' created once and shared by every call.
+        If DG1.Item(23, XX).Value = "G" Then DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold Else DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
     End Sub
 
     Private Sub DG_Size(Index As Integer)

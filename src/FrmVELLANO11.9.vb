@@ -518,7 +518,7 @@ Partial Public Class FrmVELLANO11
             Exit Sub
         End If
 
-        If SDate.Value <> Now.Date Then
+        If SDate.Value.Date <> Now.Date Then
             If MsgBox("Notice ! You Are Trying To Export Invoice With Different Date Than Export Date, Are you Sure ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, STitle) <> MsgBoxResult.Yes Then Exit Sub
 
         End If

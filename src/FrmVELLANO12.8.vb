@@ -516,7 +516,7 @@ Partial Public Class FrmVELLANO12
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And Not OpenHistory Then
             SFind = InputBox(LMessage(151), STitle, SFind)
-            If SFind <> 0 Then
+            If SFind <> "" Then
                 ' The search is limited to documents of the current NoInv.
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then

@@ -242,6 +242,7 @@ Partial Public Class FrmVELLANO13
                         Maden.Text = Val(Maden.Text) + Val(DG2(0, j).Value) * B100
                         Daen.Text = Val(Daen.Text) + Val(DG2(1, j).Value) * B100
                     Else
+                        If B100 = 0 Then B100 = Val(SolM.Text)
                         Maden.Text = Val(Maden.Text) + Val(DG2(0, j).Value) / B100         '444 حسب القيمة
                         Daen.Text = Val(Daen.Text) + Val(DG2(1, j).Value) / B100
                     End If

@@ -189,6 +189,7 @@ Partial Public Class FrmVELLANO20
       Dim VatV = (Val(MVAT.Text) * 100) / Val(SolNet.Text)
       Dim VatM = (Val(SolNet.Text) - Val(IBt)) * (VatV / 100)
       SolH.Text = Val(SolNet.Text) - Val(IBt) - VatM
+      Add_To_DG0()
    End Sub
    Private Sub FillDataSetAndView()
       On Error Resume Next

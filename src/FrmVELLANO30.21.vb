@@ -91,15 +91,15 @@ Partial Public Class FrmVELLANO30
                 CACombo.Text = CDGV.Item(13, CDGV.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And CDGV.CurrentCell.ColumnIndex = 14 And (Val(sender.Tag) = 1 And CodeInv = 16 Or Val(sender.Tag) = 2 And CodeInv = 17) Then
                 Activation_Item(Val(sender.Tag), 3)
-                ' An empty cell starts the picker at the voucher date.
-                If CDGV.Item(14, CDGV.CurrentRow.Index).Value = "" Then
+                ' An empty cell, or one that holds no valid date, starts the picker at the voucher date.
+                If CDGV.Item(14, CDGV.CurrentRow.Index).Value = "" Or Not IsDate(CDGV.Item(14, CDGV.CurrentRow.Index).Value) Then
                     CSDate.Value = SDate.Value
                 Else
                     CSDate.Value = CDate(CDGV.Item(14, CDGV.CurrentRow.Index).Value)
                 End If
             ElseIf e.KeyCode = Keys.F4 And CDGV.CurrentCell.ColumnIndex = 15 And (Val(sender.Tag) = 1 And CodeInv = 16 Or Val(sender.Tag) = 2 And CodeInv = 17) Then
                 Activation_Item(Val(sender.Tag), 3)
-                If CDGV.Item(15, CDGV.CurrentRow.Index).Value = "" Then
+                If CDGV.Item(15, CDGV.CurrentRow.Index).Value = "" Or Not IsDate(CDGV.Item(15, CDGV.CurrentRow.Index).Value) Then
                     CSDate.Value = SDate.Value
                 Else
                     CSDate.Value = CDate(CDGV.Item(15, CDGV.CurrentRow.Index).Value)

@@ -94,6 +94,7 @@ Partial Public Class FrmVELLANO30
 
                 SomethingChanged()
             End If
+            FrmPrice.Dispose()
         ElseIf Co.CurrentCell.ColumnIndex = 13 Then
             Read_ProductStatus(A, False)
             Activation_Item(Val(sender.Tag), 1)

@@ -382,7 +382,7 @@ Partial Public Class FrmVELLANO30
 
         ElseIf DG0.CurrentCell.ColumnIndex = 9 Then
 
-            Call Activation_Item(2, 3)
+            Call Activation_Item(0, 3)
 
             If DG0(9, DG0.CurrentRow.Index).Value = "" Then
 

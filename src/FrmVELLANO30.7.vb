@@ -177,7 +177,7 @@ Partial Public Class FrmVELLANO30
                 ElseIf Col = 13 Then 'Unit
                     Dim Combo As Object = Controls.Find("ACombo" & Index, True).FirstOrDefault
                     If Combo.FindString(TextValue) > -1 Then
-                        .Item(13, Row).Value = TextValue
+                        .Item(13, Row).Value = Combo.Items(Combo.FindString(TextValue))
                     Else
                         .Item(13, Row).Value = Combo.Items(0)
                     End If

@@ -148,7 +148,7 @@ Partial Public Class FrmVELLANO40
     End Sub
     Private Sub Customer_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Customer.SelectedIndexChanged
         On Error Resume Next
-        If dano = True And Transfer_Rec.Check(5) = True And Stock.Text <> "" Then
+        If dano = True And Transfer_Rec.Check(5) = True And Customer.Text <> "" Then
             dano = False
             Read_To_DataSet("SELECT * FROM [ACC_Z] Where [UserName] = '" & Replace(Customer.Text, "'", "''") & "'", "ACC_Z", DS)
             If DS.Tables("ACC_Z").Rows.Count > 0 Then SName.Text = DS.Tables("ACC_Z").Rows(0).Item("Ras").ToString()
@@ -369,6 +369,7 @@ Partial Public Class FrmVELLANO40
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                     SomethingChanged()
                 End If
+                f.Dispose()
             ElseIf e.KeyCode = Keys.F4 And DG1.CurrentCell.ColumnIndex = 13 Then
                 Read_ProductStatus(ACombo1, False)
                 Activation_Item(1)

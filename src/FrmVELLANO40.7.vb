@@ -248,11 +248,13 @@ Partial Public Class FrmVELLANO40
     Private Sub MoveFirst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
         ' Ok stays False when Previous or Next is already at an end, so no reload happens. First
-        ' and Last always reload.
+        ' reloads when the list has entries, and Last always reloads.
         Ok = False
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             ' Index 0 or -1 (nothing selected) leaves the position unchanged.
             If Not Id_Number.SelectedIndex <= 0 Then

@@ -184,10 +184,11 @@ Partial Public Class FrmVELLANO50
         End If
     End Sub
     ''' <summary>
-    ''' Mirrors the F4 branches of DG1_KeyDown cell by cell; keep both in step. This handler has no
-    ''' row-count check and no error skipping.
+    ''' Mirrors the F4 branches of DG1_KeyDown cell by cell; keep both in step. This handler returns
+    ''' when there is no current cell and has no error skipping.
     ''' </summary>
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1)

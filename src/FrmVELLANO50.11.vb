@@ -179,6 +179,7 @@ Partial Public Class FrmVELLANO50
         On Error Resume Next
 
         If MsgBox(LMessage(223), vbYesNo + vbQuestion + vbDefaultButton1, STitle) = MsgBoxResult.Yes Then
+            If Not IsNumeric(SolM.Text) Then Return
             With DG1
                 Cursor = Cursors.WaitCursor
                 For I As Integer = 0 To .RowCount - 1
@@ -265,7 +266,7 @@ Partial Public Class FrmVELLANO50
 
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst1.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
         Ok = False
-        If sender.Name = "MoveFirst" Then
+        If sender.Name = "MoveFirst1" Then
             Id_Number.SelectedIndex = 0
             Ok = True
 

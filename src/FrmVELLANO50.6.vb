@@ -359,7 +359,7 @@ SKIP:
                 UpDateData("ACC_T", "[NumDoc] = '" & Order_Rec.ItemsWidth(i) & "*" & Order_Rec.ItemsSerial(i) & "', [Note] = '" & Replace(Order_Rec.OItemsText(i), "'", "''") & "|" & Replace(Order_Rec.ItemsText(i), "'", "''") & "'", " Where [T_UUID] = '0' And [Num] = " & (i + 113) & " And [NumK] = " & Order_Rec.Rec_Number & " And [Amount] = " & CodeInv)
             Next i
             Get_Fields() : DG_Size()
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 End Class

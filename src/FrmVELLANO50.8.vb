@@ -161,7 +161,7 @@ Partial Public Class FrmVELLANO50
                     Read_Transfer_Rec(0, NoInv, CodeInv, Transfer_Rec)
                     NoInv = Transfer_Rec.Shortcut1
                     Read_NumB_StockF(CodeInv, NoInv, Transfer_Rec.NumInv, Transfer_Rec.SInvQty, NumB, NumInv.Text)
-                    LNoInv2 = Order_Rec.Shortcut2
+                    LNoInv2 = Transfer_Rec.Shortcut2
                     dano = True : SumNumbers(1, False)
                     ' A transfer stores an all-zero flag string and no TSaleE. ContractNo is
                     ' cleared, so the contract link saved below carries no contract number.

@@ -103,7 +103,7 @@ Partial Public Class FrmVELLANO50
                     If Not DG1.Columns(Y).Visible Then Continue For
                     Ok = InStr(DG1.Rows(X).Cells(Y).FormattedValue, SFind)
                     If Ok Then
-                        DG1.Rows(X).Cells(Y).Selected = True
+                        DG1.CurrentCell = DG1.Rows(X).Cells(Y)
                         DG1.Focus()
                         Exit Sub
                     End If

@@ -238,13 +238,21 @@ Partial Public Class FrmVELLANO61
         If SolH.ReadOnly = True Or Val(SolNet.Text) = 0 Then Exit Sub
         ' The discount, SolH and SolOther are set to zero before SolNet is read and before the
         ' prompt is shown.
+        Dim OldDiscount As String = Discount.Text
+        Dim OldSolH As String = SolH.Text
+        Dim OldSolOther As String = SolOther.Text
         Discount.Text = 0
         SolH.Text = 0
         SolOther.Text = 0
         Dim HSol As Double = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-        ' Cancel returns an empty string, which Val turns into 0, so the routine exits and the
-        ' three fields keep the zeros set above.
-        If HSol = 0 Then Exit Sub
+        ' Cancel returns an empty string, which Val turns into 0, so the routine puts the
+        ' three fields back to their earlier values and exits.
+        If HSol = 0 Then
+            Discount.Text = OldDiscount
+            SolH.Text = OldSolH
+            SolOther.Text = OldSolOther
+            Exit Sub
+        End If
         ' يجب أن تكون نسبة الضريبة ثابتة, مهما تغيرت قيمة الفاتورة, ونحن نهملها
         ' والقيمة التي تريد إعداد فاتورة لها, تكون ناتجة عن ضريبة مضمنة 
         ' لذلك خصمنا الضريبة من الطرفين أولاً

@@ -11,7 +11,7 @@ Partial Public Class FrmVELLANO63
             CmdSave.PerformClick()
         ElseIf e.KeyCode = Keys.F9 And CmdNew.Enabled = True Then
             CmdNew.PerformClick()
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG1.CurrentCell IsNot Nothing Then
             ' The search starts one column right of the current cell and runs to the end of the
             ' grid. It checks only visible columns, matches on the displayed text and stops at the
             ' first hit. It never wraps back to the top.
@@ -280,7 +280,7 @@ Partial Public Class FrmVELLANO63
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And OpenHistory = False Then
             SFind = InputBox(LMessage(164), STitle, SFind)
-            If SFind <> 0 Then
+            If Val(SFind) <> 0 Then
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then
                     ' Check_For_Edit runs on the current record before UUID switches to the found
@@ -305,16 +305,19 @@ Partial Public Class FrmVELLANO63
             tCode = SCode.Text : tName = SName.Text
             i = DGr.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = DGr.DG(1, DGr.DG.CurrentRow.Index).Value
+            DGr.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(51) = True And Sum_Rec.TableType = 1 And OpenHistory = False Then
             Dim DGr As New FrmALE02
             tCode = SCode.Text : tName = SName.Text
             i = DGr.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = DGr.DG(1, DGr.DG.CurrentRow.Index).Value
+            DGr.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(61) = True And Sum_Rec.TableType = 2 And OpenHistory = False Then
             Dim DGr As New FrmALE03
             tCode = SCode.Text : tName = SName.Text
             i = DGr.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = DGr.DG(1, DGr.DG.CurrentRow.Index).Value
+            DGr.Dispose()
         End If
     End Sub
 
@@ -327,16 +330,19 @@ Partial Public Class FrmVELLANO63
             tCode = SCode.Text : tName = SName.Text
             i = DGr.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = DGr.DG(1, DGr.DG.CurrentRow.Index).Value
+            DGr.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(51) = True And Sum_Rec.TableType = 1 And OpenHistory = False Then
             Dim DGr As New FrmALE02
             tCode = SCode.Text : tName = SName.Text
             i = DGr.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = DGr.DG(1, DGr.DG.CurrentRow.Index).Value
+            DGr.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Enter And NumCode = "")) And Users_EmpChk(61) = True And Sum_Rec.TableType = 2 And OpenHistory = False Then
             Dim DGr As New FrmALE03
             tCode = SCode.Text : tName = SName.Text
             i = DGr.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = DGr.DG(1, DGr.DG.CurrentRow.Index).Value
+            DGr.Dispose()
         End If
     End Sub
 
@@ -349,6 +355,7 @@ Partial Public Class FrmVELLANO63
             tCode = CCode.Text : tName = Customer.Text
             i = DGr.ShowDialog(Me)
             If i = 1 Or i = 6 Then CCode.Text = DGr.DG(1, DGr.DG.CurrentRow.Index).Value
+            DGr.Dispose()
         End If
     End Sub
 
@@ -376,6 +383,7 @@ Partial Public Class FrmVELLANO63
                     CoD = DGr.LastDataBase.Text
                 End If
             End If
+            DGr.Dispose()
         End If
     End Sub
 

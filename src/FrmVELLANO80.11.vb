@@ -183,7 +183,7 @@ Partial Public Class FrmVELLANO80
                     ' nonzero value counts as found.
                     Ok = InStr(DG1.Rows(i).Cells(c).FormattedValue, SFind)
                     If Ok Then
-                        DG1.Rows(i).Cells(c).Selected = True
+                        DG1.CurrentCell = DG1.Rows(i).Cells(c)
                         DG1.Focus()
                         Exit Sub
                     End If

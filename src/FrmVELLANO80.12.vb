@@ -124,7 +124,8 @@ Partial Public Class FrmVELLANO80
                 pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
             ElseIf e.KeyCode = System.Windows.Forms.Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
                 ' Copies the same column from the row above. Row 0 has nothing to copy.
-                DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value : SomethingChanged()
+                DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value
+                Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index) : SomethingChanged()
             ElseIf e.KeyCode = System.Windows.Forms.Keys.F4 And DG1.CurrentCell.ColumnIndex = 0 And DG1_Type = 1 Then
                 Read_Stock(ACombo1) : Activation_Item(1, 1) : ACombo1.Text = DG1.Item(0, DG1.CurrentRow.Index).Value
             ElseIf e.KeyCode = System.Windows.Forms.Keys.F4 And DG1.CurrentCell.ColumnIndex = 1 And DG1_Type = 1 Then

@@ -290,7 +290,7 @@ Partial Public Class FrmVELLANO80
                     .Columns(21).Visible = False
                     .Columns(22).Visible = False
                     .Columns(23).Visible = False
-                    .Columns(24).Visible = False
+                    If Users_Check(11) Then .Columns(24).Visible = False
                     ' These checks can only hide a column. A column already hidden by the field
                     ' setup stays hidden even when Check(27) is true.
                     If .Columns(12).Visible Then .Columns(12).Visible = Inv_Rec.Check(27)

@@ -100,7 +100,7 @@ Partial Public Class FrmVELLANO80
 
          DataInsert("Stock_I", "[I_UUID], [Num], [SDesc], [Amount], [Note]", "'" & UUID & "', -9, '" & F_UUID & "', " & InvNumRec & ", '" & SqlText(DataName) & "'", NumInv.Text, NoInv, 0, False)
       ElseIf Not MyDataName = DataName And Not DG1_Type = 0 Then
-         DataUpDate("Stock_I", "[Note] = '" & SqlText(DataName) & "'", " Where Num = -9 And [T_UUID] = '" & UUID & "'", LNumInv, NoInv, 0, False)
+         DataUpDate("Stock_I", "[Note] = '" & SqlText(DataName) & "'", " Where Num = -9 And [I_UUID] = '" & UUID & "'", LNumInv, NoInv, 0, False)
       End If
 
       Dim F_SolDif As Double = 0

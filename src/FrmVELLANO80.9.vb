@@ -260,7 +260,7 @@ Partial Public Class FrmVELLANO80
                 If DG1.Columns(J).Visible = False Then Continue For
                 Ok = InStr(DG1.Rows(I).Cells(J).FormattedValue, SFind) <> 0
                 If Ok = True Then
-                    DG1.Rows(I).Cells(J).Selected = True
+                    DG1.CurrentCell = DG1.Rows(I).Cells(J)
                     DG1.Focus()
                     Exit Sub
                 End If

@@ -151,6 +151,7 @@ Public Class FrmZAA90
                 ' loads the name and types.
                 F_Code.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
 
     End Sub
@@ -166,6 +167,7 @@ Public Class FrmZAA90
             If i = vbOK Or i = vbYes Then
                 T_Code.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 End Class

@@ -246,6 +246,7 @@ Public Class FrmZAE40
             NF.Show(Me)
         Else
             NF.ShowDialog(Me)
+            NF.Dispose()
         End If
 
 
@@ -264,6 +265,7 @@ Public Class FrmZAE40
             NF.Show(Me)
         Else
             NF.ShowDialog(Me)
+            NF.Dispose()
         End If
 
         If Is_Save(22) = True Then Flex_Ref()
@@ -312,6 +314,7 @@ Public Class FrmZAE40
                 NF.Show(Me)
             Else
                 NF.ShowDialog(Me)
+                NF.Dispose()
             End If
 
             If Is_Save(22) = True Then Flex_Ref()

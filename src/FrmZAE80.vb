@@ -193,6 +193,7 @@ Public Class FrmZAE80
                 ' Setting the text raises F_Code_TextChanged, which fills the name and updates OK.
                 F_Code.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(71) = True And Option2.Checked = True Then
             Dim frm As New FrmALE04
             tCode = F_Code.Text
@@ -201,6 +202,7 @@ Public Class FrmZAE80
             If i = 1 Or i = 6 Then
                 F_Code.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         End If
 
     End Sub
@@ -215,6 +217,7 @@ Public Class FrmZAE80
             If i = 1 Or i = 6 Then
                 T_Code.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(71) = True And Option2.Checked = True Then
             Dim frm As New FrmALE04
             tCode = T_Code.Text
@@ -223,6 +226,7 @@ Public Class FrmZAE80
             If i = 1 Or i = 6 Then
                 T_Code.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         End If
 
     End Sub

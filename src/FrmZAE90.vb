@@ -144,6 +144,7 @@ Public Class FrmZAE90
             ' Results 1 (OK) and 6 (Yes) accept the row. Setting the text runs the code lookup
             ' again.
             If i = 1 Or i = 6 Then F_Code.Text = F.DG(1, F.DG.CurrentRow.Index).Value
+            F.Dispose()
         End If
     End Sub
 
@@ -154,6 +155,7 @@ Public Class FrmZAE90
             Dim F As New FrmBLE1
             tCode = T_Code.Text : tName = T_Name.Text : i = F.ShowDialog(Me)
             If i = 1 Or i = 6 Then T_Code.Text = F.DG(1, F.DG.CurrentRow.Index).Value
+            F.Dispose()
         End If
     End Sub
 End Class

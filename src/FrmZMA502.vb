@@ -172,6 +172,7 @@ Public Class FrmZMA502
                 ' Code13_TextChanged, which fills Name13.
                 Code13.Text = FrmALA01.DG.Item(1, FrmALA01.DG.CurrentRow.Index).Value
             End If
+            FrmALA01.Dispose()
 
         End If
     End Sub
@@ -187,6 +188,7 @@ Public Class FrmZMA502
             If i = 1 Or i = 6 Then
                 Code14.Text = FrmALA01.DG.Item(1, FrmALA01.DG.CurrentRow.Index).Value
             End If
+            FrmALA01.Dispose()
 
         End If
     End Sub
@@ -203,6 +205,7 @@ Public Class FrmZMA502
             If i = 1 Or i = 6 Then
                 Code15.Text = FrmALA01.DG.Item(1, FrmALA01.DG.CurrentRow.Index).Value
             End If
+            FrmALA01.Dispose()
 
         End If
     End Sub

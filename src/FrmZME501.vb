@@ -106,6 +106,7 @@ Public Class FrmZME501
             If i = 1 Or i = 6 Then
                 Code11.Text = FORM.DG.Item(1, FORM.DG.CurrentRow.Index).Value
             End If
+            FORM.Dispose()
         End If
     End Sub
     Private Sub Code12_KeyDown(sender As Object, e As KeyEventArgs) Handles Code12.KeyDown
@@ -119,6 +120,7 @@ Public Class FrmZME501
             If i = 1 Or i = 6 Then
                 Code12.Text = FORM.DG.Item(1, FORM.DG.CurrentRow.Index).Value
             End If
+            FORM.Dispose()
         End If
     End Sub
 

@@ -149,6 +149,8 @@ Public Class FrmZNA40
         ' Rows that match on both first and last name count as the same contact. Quotes are
         ' doubled to keep the literal intact.
         Read_To_DataSet("Select [Number] From [Phones] Where [FirstName] = '" & FirstName.Text.Replace("'", "''") & "' And [LastName] = '" & LastName.Text.Replace("'", "''") & "'", "Phones", DS)
+        Ok = False
+        If Not DS.Tables.Contains("Phones") Then Exit Sub
         If DS.Tables("Phones").Rows.Count = 0 Then
             Ok = True
         Else
@@ -386,8 +388,10 @@ Public Class FrmZNA40
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
         Ok = False
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             ' Previous and Next stop at the ends. First and Last always reload the card.
             If Id_Number.SelectedIndex > 0 Then

@@ -176,6 +176,10 @@ Partial Public Class FrmZNA501
             Else
                 If Inv_Rec.ItemsWidth(ISort) = 0 Then Inv_Rec.ItemsWidth(ISort) = DS.Tables("List").Rows(ISort)("Field_Width").ToString
             End If
+            If (ISort = 10) And ((NoInv.SelectedIndex = 0) Or (NoInv.SelectedIndex = 2) Or (NoInv.SelectedIndex = 4)) Then
+                Inv_Rec.Items(10) = False
+                Inv_Rec.ItemsWidth(10) = 0
+            End If
             ' The grid column at index ISort is written to row Num ISort + 120. NumDoc is
             ' "width*serial" and Note is "current text|OItemsText".
             UpDateData("ACC_T", "[NumDoc] = '" & Inv_Rec.ItemsWidth(ISort) & "*" & Inv_Rec.ItemsSerial(ISort) & "', [Amount] = " & NoInv.SelectedIndex & ", [Note] = '" & Replace(Inv_Rec.ItemsText(ISort).ToString, "'", "''") & "|" & Replace(Inv_Rec.OItemsText(ISort).ToString, "'", "''") & "'", " Where T_UUID = '0' And [Num] = " & ISort + 120 & " And [NumK] = " & NumRec)

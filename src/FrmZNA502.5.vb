@@ -99,9 +99,14 @@ Partial Public Class FrmZNA502
             Me.Cursor = Cursors.WaitCursor
             ' Restore is the mirror of backup: the live layout rows are deleted, then the [Number]
             ' = 0 rows are copied back with T_UUID = '0'.
-            Call DeleteData("ACC_T", " Where T_UUID = '0' And [Amount] >= 7 And [Amount] <= 8 And [Num] > 100")
             DataPOSAdapter = New OleDbDataAdapter("SELECT * FROM [ACC_T] Where [Number] = 0 And [Amount] >= 7 And [Amount] <= 8 And [Num] > 100 Order By [Amount], [NumK], [Num]", POSCon)
             DataPOSAdapter.Fill(DS, "ACC_T")
+            If Err.Number <> 0 Then
+                Me.Cursor = Cursors.Default
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                Exit Sub
+            End If
+            Call DeleteData("ACC_T", " Where T_UUID = '0' And [Amount] >= 7 And [Amount] <= 8 And [Num] > 100")
             For i As Integer = 0 To DS.Tables("ACC_T").Rows.Count - 1
                 Call InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]" _
                      , "'0', " & DS.Tables("ACC_T").Rows(i)("Num").ToString & ", " & DS.Tables("ACC_T").Rows(i)("NumK").ToString & ", '" &
@@ -263,9 +268,9 @@ Partial Public Class FrmZNA502
     Private Sub Note43_70_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles Note43_70.ItemCheck
         Select Case NoInv.SelectedIndex
             Case 1
-                ' While NoInv index 1 is selected, list rows 14 and 15 cannot be toggled. The test
-                ' uses the selected row, not e.Index.
-                If Note43_70.SelectedIndex = 14 Or Note43_70.SelectedIndex = 15 Then
+                ' While NoInv index 1 is selected, list rows 14 and 15 cannot be toggled by the user,
+                ' who toggles the selected row. Other rows, as a card loads, change freely.
+                If e.Index = Note43_70.SelectedIndex And (e.Index = 14 Or e.Index = 15) Then
                     e.NewValue = e.CurrentValue
                 End If
             Case Else
@@ -298,6 +303,7 @@ Partial Public Class FrmZNA502
             ' Only a Yes or OK result copies column 1 of the search grid's current row into the
             ' field.
             If R = CType(MsgBoxResult.Yes, DialogResult) Or R = CType(MsgBoxResult.Ok, DialogResult) Then sender.Text = PerformSearch.DG.Item(1, PerformSearch.DG.CurrentRow.Index).Value
+            PerformSearch.Dispose()
         End If
     End Sub
 

@@ -377,6 +377,7 @@ Public Class FrmZNA60
             ' The picked code from column 1 of the grid triggers the name lookup below.
             Dim Sh As New FrmALA01 : tCode = Text04.Text : tName = SText04.Text : I = Sh.ShowDialog(Me)
             If I = DialogResult.Yes Or I = DialogResult.OK Then Text04.Text = Sh.DG.Item(1, Sh.DG.CurrentRow.Index).Value
+            Sh.Dispose()
         End If
     End Sub
     Private Sub Text05_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Text05.KeyDown
@@ -388,6 +389,7 @@ Public Class FrmZNA60
         ElseIf e.KeyCode = Keys.F4 And Users_CheckL(1) And Not OpenHistory Then
             Dim Sh As New FrmALA01 : tCode = Text05.Text : tName = SText05.Text : I = Sh.ShowDialog(Me)
             If I = DialogResult.Yes Or I = DialogResult.OK Then Text05.Text = Sh.DG.Item(1, Sh.DG.CurrentRow.Index).Value
+            Sh.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -416,6 +418,17 @@ Public Class FrmZNA60
         SFindText.Text = CStr(Id_Number.SelectedIndex + 1) + "  Of  " + CStr(Id_Number.Items.Count)
     End Sub
     Private Sub MoveFirst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
+        Ok = True
+        If CmdSave.Enabled And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question, STitle)
+            If T_NumRec = vbCancel Then Exit Sub
+            If T_NumRec = vbYes Then
+                Me.Cursor = Cursors.WaitCursor
+                S_Save()
+                Me.Cursor = Cursors.Default
+            End If
+            If Not Ok Then Exit Sub
+        End If
         ' Stays False at either end of the list, so Previous or Next at a boundary reloads
         ' nothing.
         Ok = False

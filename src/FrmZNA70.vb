@@ -267,6 +267,7 @@ Public Class FrmZNA70
             ' Column 1 of the chosen row is taken as the account code. Setting Text04 then looks
             ' up its name.
             If i = DialogResult.OK Or i = DialogResult.Yes Then Text04.Text = Norm.DG.Item(1, Norm.DG.CurrentRow.Index).Value
+            Norm.Dispose()
         End If
     End Sub
 
@@ -280,6 +281,7 @@ Public Class FrmZNA70
             i = Norm.ShowDialog(Me)
 
             If i = DialogResult.OK Or i = DialogResult.Yes Then Text05.Text = Norm.DG.Item(1, Norm.DG.CurrentRow.Index).Value
+            Norm.Dispose()
         End If
     End Sub
 
@@ -302,6 +304,12 @@ Public Class FrmZNA70
     End Sub
 
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveNext.Click, MoveLast.Click, MovePrevious.Click, MoveFirst.Click
+        If CmdSave.Enabled And Users_Check(0) Then
+            Dim result As Integer = MsgBox(LMessage(18), MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, STitle)
+            If result = 2 Then Exit Sub
+            Ok = True : If result = 6 Then Cursor = Cursors.WaitCursor : S_Save() : Cursor = Cursors.Default
+            If Not Ok Then Exit Sub
+        End If
         Ok = False
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0 : Ok = True

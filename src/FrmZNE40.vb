@@ -452,6 +452,18 @@ E1:
 
     Private Sub MoveFirst_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MoveNext.Click, _
       MovePrevious.Click, MoveFirst.Click, MoveLast.Click
+        Ok = True
+        If CmdSave.Enabled And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, STitle)
+            If T_NumRec = vbCancel Then Exit Sub
+            If T_NumRec = vbYes Then
+                Me.Cursor = Cursors.WaitCursor
+                S_Save()
+                Me.Cursor = Cursors.Default
+                If Not Ok Then Exit Sub
+            End If
+        End If
+
         ' Ok stays False at either end of the list, so the card is not reloaded.
         Ok = False
         If sender.Name = "MoveFirst" Then

@@ -75,6 +75,7 @@ Partial Public Class FrmSNA30
                     Sum_Qty(Val(sender.Tag), DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index)
                     SomethingChanged()
                 End If
+                .Dispose()
             End With
         ElseIf DG.CurrentCell.ColumnIndex = 13 Then 'Select Product Status
             Read_ProductStatus(m, False)

@@ -231,7 +231,7 @@ Partial Public Class FrmSNA30
             Activation_Item(0, 1)
             ACombo0.Text = DG0.Item(7, DG0.CurrentRow.Index).Value
         ElseIf DG0.CurrentCell.ColumnIndex = 9 Then
-            Activation_Item(2, 3)
+            Activation_Item(0, 3)
             If DG0.Item(9, DG0.CurrentRow.Index).Value = "" Then TDate0.Value = SDate.Value Else TDate0.Value = DG0.Item(9, DG0.CurrentRow.Index).Value
         End If
     End Sub

@@ -202,6 +202,7 @@ Partial Public Class FrmSNA30
             DS.Clear()
             SumNumbers(0)
         End If
+        FF.Dispose()
     End Sub
 
 End Class

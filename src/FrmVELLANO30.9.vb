@@ -195,6 +195,7 @@ Partial Public Class FrmVELLANO30
                 DS.Clear()
                 SumNumbers(0)
             End If
+            ChildForm.Dispose()
         End If
     End Sub
 

@@ -678,6 +678,7 @@ Partial Public Class FrmSNA30
                 I = MyForm.ShowDialog(Me)
                 ' The chosen cost centre's code goes to CCode, whose lookup fills Customer.
                 If I = 1 Or I = 6 Then CCode.Text = MyForm.DG.Item(1, MyForm.DG.CurrentRow.Index).Value
+                MyForm.Dispose()
             End If
         End If
 

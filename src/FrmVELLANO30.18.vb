@@ -623,6 +623,7 @@ Partial Public Class FrmVELLANO30
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 CCode.Text = My_Form.DG.Item(1, My_Form.DG.CurrentRow.Index).Value
             End If
+            My_Form.Dispose()
         End If
     End Sub
     Private Sub TSale_KeyDown(sender As Object, e As KeyEventArgs) Handles TSale.KeyDown

@@ -85,6 +85,7 @@ Partial Public Class FrmVELLANO30
                     Call Sum_Qty(Val(sender.Tag), CDGV.CurrentCell.ColumnIndex, CDGV.CurrentRow.Index)
                     SomethingChanged()
                 End If
+                Str.Dispose()
             ElseIf e.KeyCode = Keys.F4 And CDGV.CurrentCell.ColumnIndex = 13 Then
                 Call Read_ProductStatus(CACombo, False)
                 Activation_Item(Val(sender.Tag), 1)

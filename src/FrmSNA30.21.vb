@@ -87,6 +87,7 @@ Partial Public Class FrmSNA30
                     Call Sum_Qty(Val(sender.Tag), DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index)
                     Call SomethingChanged()
                 End If
+                FF.Dispose()
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 13 Then
                 Call Read_ProductStatus(ACombo, False)
                 Call Activation_Item(Val(sender.Tag), 1)

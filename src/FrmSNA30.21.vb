@@ -94,15 +94,15 @@ Partial Public Class FrmSNA30
                 ACombo.Text = DG.Item(13, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 14 And (Val(sender.Tag) = 1 And CodeInv = 16 Or Val(sender.Tag) = 2 And CodeInv = 17) Then
                 Call Activation_Item(Val(sender.Tag), 3)
-                ' An empty date cell starts the picker at the voucher date.
-                If DG.Item(14, DG.CurrentRow.Index).Value = "" Then
+                ' An empty cell, or one that holds no valid date, starts the picker at the voucher date.
+                If DG.Item(14, DG.CurrentRow.Index).Value = "" Or Not IsDate(DG.Item(14, DG.CurrentRow.Index).Value) Then
                     TDate.Value = SDate.Value
                 Else
                     TDate.Value = CDate(DG.Item(14, DG.CurrentRow.Index).Value)
                 End If
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 15 And (Val(sender.Tag) = 1 And CodeInv = 16 Or Val(sender.Tag) = 2 And CodeInv = 17) Then
                 Call Activation_Item(Val(sender.Tag), 3)
-                If DG.Item(15, DG.CurrentRow.Index).Value = "" Then
+                If DG.Item(15, DG.CurrentRow.Index).Value = "" Or Not IsDate(DG.Item(15, DG.CurrentRow.Index).Value) Then
                     TDate.Value = SDate.Value
                 Else
                     TDate.Value = CDate(DG.Item(15, DG.CurrentRow.Index).Value)

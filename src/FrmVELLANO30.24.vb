@@ -60,6 +60,7 @@ Partial Public Class FrmVELLANO30
             tTPay = LNumInv
             MoneyETran.Tag = "Stock_F"
             MoneyETran.ShowDialog(Me)
+            MoneyETran.Dispose()
         End If
     End Sub
     Private Sub FillDataSetAndView()

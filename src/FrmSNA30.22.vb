@@ -83,16 +83,16 @@ Partial Public Class FrmSNA30
             m.Text = DG.Item(13, DG.CurrentRow.Index).Value
         ElseIf DG.CurrentCell.ColumnIndex = 14 And (Val(sender.Tag) = 1 And CodeInv = 16 Or Val(sender.Tag) = 2 And CodeInv = 17) Then
             Activation_Item(Val(sender.Tag), 3)
-            ' An empty date cell starts the picker at the invoice date. Any other text must
-            ' convert with CDate.
-            If DG.Item(14, DG.CurrentRow.Index).Value = "" Then
+            ' An empty date cell, or one that holds no valid date, starts the picker at the
+            ' invoice date.
+            If DG.Item(14, DG.CurrentRow.Index).Value = "" Or Not IsDate(DG.Item(14, DG.CurrentRow.Index).Value) Then
                 p.Value = SDate.Value
             Else
                 p.Value = CDate(DG.Item(14, DG.CurrentRow.Index).Value)
             End If
         ElseIf DG.CurrentCell.ColumnIndex = 15 And (Val(sender.Tag) = 1 And CodeInv = 16 Or Val(sender.Tag) = 2 And CodeInv = 17) Then
             Activation_Item(Val(sender.Tag), 3)
-            If DG.Item(15, DG.CurrentRow.Index).Value = "" Then
+            If DG.Item(15, DG.CurrentRow.Index).Value = "" Or Not IsDate(DG.Item(15, DG.CurrentRow.Index).Value) Then
                 p.Value = SDate.Value
             Else
                 p.Value = CDate(DG.Item(15, DG.CurrentRow.Index).Value)

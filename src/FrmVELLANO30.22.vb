@@ -101,11 +101,11 @@ Partial Public Class FrmVELLANO30
             A.Text = Co.Item(13, Co.CurrentRow.Index).Value
         ElseIf Co.CurrentCell.ColumnIndex = 14 And ((Val(sender.Tag) = 1 And CodeInv = 16) Or (Val(sender.Tag) = 2 And CodeInv = 17)) Then
             Activation_Item(Val(sender.Tag), 3)
-            ' An empty date cell starts the picker at the invoice date.
-            If Co.Item(14, Co.CurrentRow.Index).Value = "" Then T.Value = SDate.Value Else T.Value = CDate(Co.Item(14, Co.CurrentRow.Index).Value)
+            ' An empty date cell, or one that holds no valid date, starts the picker at the invoice date.
+            If Co.Item(14, Co.CurrentRow.Index).Value = "" Or Not IsDate(Co.Item(14, Co.CurrentRow.Index).Value) Then T.Value = SDate.Value Else T.Value = CDate(Co.Item(14, Co.CurrentRow.Index).Value)
         ElseIf Co.CurrentCell.ColumnIndex = 15 And ((Val(sender.Tag) = 1 And CodeInv = 16) Or (Val(sender.Tag) = 2 And CodeInv = 17)) Then
             Activation_Item(Val(sender.Tag), 3)
-            If Co.Item(15, Co.CurrentRow.Index).Value = "" Then T.Value = SDate.Value Else T.Value = CDate(Co.Item(15, Co.CurrentRow.Index).Value)
+            If Co.Item(15, Co.CurrentRow.Index).Value = "" Or Not IsDate(Co.Item(15, Co.CurrentRow.Index).Value) Then T.Value = SDate.Value Else T.Value = CDate(Co.Item(15, Co.CurrentRow.Index).Value)
         ElseIf Co.CurrentCell.ColumnIndex = 14 And Users_Check(35) Then
             Read_Special(A, Co.Item(2, Co.CurrentRow.Index).Value, "Date1")
             Activation_Item(Val(sender.Tag), 1)

@@ -421,13 +421,13 @@ Public Class InvoiceJobsTests
 
     ' A type of kind 16 (MenuZ504) → MenuI30 → New → the card (FrmSNA30), its rates dividing (Check33 off): a voucher
     ' line (DG0) of 100 in another currency with no rate of its own, against 100 credit: the card's rate stands in, so
-    ' both sides show 100.
+    ' both sides show 100; a double-click on the line's date (column 9) opens the picker over that grid (TDate0).
     <Fact>
     Public Sub CountCardVoucherLineWithoutRateBalances()
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
         Dim entry = NewType(Main.MenuZ504, "504", 0, "H9KV", "H9 Count voucher", Main.MenuI30)
-        Dim totals As String = Nothing, multiply = ACCOUNT.MdlConnection.Users_Check(33)
+        Dim totals As String = Nothing, multiply = ACCOUNT.MdlConnection.Users_Check(33), dated = ACCOUNT.MdlConnection.Users_Check(31), picker = False
         DialogActions("FrmSAA30") = Sub(f)
                                         Ctl(f, "P05").PerformClick()
                                         f.Close()
@@ -440,19 +440,25 @@ Public Class InvoiceJobsTests
                           g(2, 1).Value = "H9B" : g(1, 1).Value = 100
                           Cell(f, 0, 0, "100", "DG0")
                           totals = Ctl(f, "Maden").Text & "|" & Ctl(f, "Daen").Text & "|" & Ctl(f, "Betwen").Text
+                          g.CurrentCell = g(9, 0)
+                          g.GetType().GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(9, 0)})
+                          picker = Ctl(f, "TDate0").Visible
                           Ctl(f, "CmdSave").Enabled = False
                           f.Close()
                       End If
                   End Sub
         Try
             ACCOUNT.MdlConnection.Users_Check(33) = False
+            ACCOUNT.MdlConnection.Users_Check(31) = True
             Click(entry)
         Finally
             ACCOUNT.MdlConnection.Users_Check(33) = multiply
+            ACCOUNT.MdlConnection.Users_Check(31) = dated
             AnyForm = Nothing
         End Try
         CloseScreens()
         Assert.Equal("100|100|0", totals)
+        Assert.True(picker, "the line's date picker (TDate0) was not opened; " & Report())
         Assert.Empty(Errors)
     End Sub
 End Class

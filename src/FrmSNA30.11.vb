@@ -112,7 +112,7 @@ Partial Public Class FrmSNA30
                         ACombo.Text = DG.Item(Col, Row).Value
                     ElseIf (Col = 14 Or Col = 15) And ((Index = 1 And CodeInv = 16) Or (Index = 2 And CodeInv = 17)) Then
                         Activation_Item(Index, 3)
-                        If DG.Item(Col, Row).Value = "" Then
+                        If DG.Item(Col, Row).Value = "" Or Not IsDate(DG.Item(Col, Row).Value) Then
                             TDate.Value = SDate.Value
                         Else
                             ' CDate converts the cell text to a date using the current culture's
@@ -188,7 +188,7 @@ Partial Public Class FrmSNA30
                         SendKeys.Send(Key_Text(KeyCode))
                     ElseIf (Col = 14 Or Col = 15) And ((Index = 1 And CodeInv = 16) Or (Index = 2 And CodeInv = 17)) Then
                         Activation_Item(Index, 3)
-                        If DG.Item(Col, Row).Value = "" Then
+                        If DG.Item(Col, Row).Value = "" Or Not IsDate(DG.Item(Col, Row).Value) Then
                             TDate.Value = SDate.Value
                         Else
                             TDate.Value = CDate(DG.Item(Col, Row).Value)

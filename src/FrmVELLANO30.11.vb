@@ -5,8 +5,8 @@ Partial Public Class FrmVELLANO30
     Inherits System.Windows.Forms.Form
 
     Private Sub pEditGrid(ByVal Index As Integer, ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
-        ' Any failing step is skipped and the next one runs. For example, a missing control or
-        ' text that CDate cannot read leaves the editor open without its list or value.
+        ' Any failing step is skipped and the next one runs. For example, a missing control
+        ' leaves the editor open without its list or value.
         On Error Resume Next
         ' Grid 0 uses fixed controls (DG0, ACombo0, Text0, TDate0); every other Index finds its
         ' controls by name.
@@ -111,7 +111,7 @@ Partial Public Class FrmVELLANO30
                         TCombo.Text = DG.Item(Col, Row).Value
                     ElseIf (Col = 14 Or Col = 15) And ((Index = 1 And CodeInv = 16) Or (Index = 2 And CodeInv = 17)) Then
                         Activation_Item(Index, 3)
-                        If DG.Item(Col, Row).Value = "" Then
+                        If DG.Item(Col, Row).Value = "" Or Not IsDate(DG.Item(Col, Row).Value) Then
                             TTDate.Value = SDate.Value
                         Else
                             TTDate.Value = CDate(DG.Item(Col, Row).Value)
@@ -184,7 +184,7 @@ Partial Public Class FrmVELLANO30
                         SendKeys.Send(Key_Text(KeyCode))
                     ElseIf (Col = 14 Or Col = 15) And ((Index = 1 And CodeInv = 16) Or (Index = 2 And CodeInv = 17)) Then
                         Activation_Item(Index, 3)
-                        If DG.Item(Col, Row).Value = "" Then
+                        If DG.Item(Col, Row).Value = "" Or Not IsDate(DG.Item(Col, Row).Value) Then
                             TTDate.Value = SDate.Value
                         Else
                             TTDate.Value = CDate(DG.Item(Col, Row).Value)

@@ -117,7 +117,7 @@ Partial Public Class FrmSNA40
     End Sub
     Private Sub Customer_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Customer.SelectedIndexChanged
         On Error Resume Next
-        If dano = True AndAlso Transfer_Rec.Check(5) = True AndAlso Stock.Text <> "" Then
+        If dano = True AndAlso Transfer_Rec.Check(5) = True AndAlso Customer.Text <> "" Then
             dano = False
             Read_To_DataSet("SELECT * FROM [ACC_Z] Where [UserName] = '" & Replace(Customer.Text, "'", "''") & "'", "ACC_Z", DS)
             If DS.Tables("ACC_Z").Rows.Count > 0 Then SName.Text = DS.Tables("ACC_Z").Rows(0).Item("Ras").ToString
@@ -279,6 +279,7 @@ Partial Public Class FrmSNA40
             ' The chosen price is put through CutS and then Val, and Sum_Qty recalculates from the
             ' edited cell.
             If FrmPriceA.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then DG1.Item(10, DG1.CurrentRow.Index).Value = Val(CutS(FrmPriceA.List1.Text)) : Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index) : SomethingChanged()
+            FrmPriceA.Dispose()
         ElseIf e.KeyCode = Keys.F4 And DG1.CurrentCell.ColumnIndex = 13 Then
             Read_ProductStatus(ACombo1, False) : Activation_Item(1) : ACombo1.Text = DG1.Item(13, DG1.CurrentRow.Index).Value
         ElseIf e.KeyCode = Keys.F4 And DG1.CurrentCell.ColumnIndex = 14 And Users_Check(35) Then

@@ -237,7 +237,8 @@ Partial Public Class FrmSNA50
             j = CInt(Val(InputBox(LMessage(23), STitle, "1")))
             If j = 0 Then Exit Sub
             DGA = DG1
-            For I As Integer = 0 To DGA.RowCount - 1
+            Dim I As Integer = 0
+            Do While I < DGA.RowCount
                 ' Gift lines are not scaled; their quantities come from Add_Free_Item.
                 If DGA(23, I).Value <> "G" Then
                     If Users_Check(11) = True Then
@@ -256,7 +257,8 @@ Partial Public Class FrmSNA50
                         If DGA(23, I + 1).Value = "G" Then Call Collect_Numbers(DG1, Audit.Checked, 0, I + 1, Not TSaleE2.Checked, Order_Rec.Check(11), 1) : Call Colors_DG(I + 1)
                     End If
                 End If
-            Next
+                I += 1
+            Loop
             SumNumbers(1, False)
             SomethingChanged()
         End If
@@ -272,9 +274,10 @@ Partial Public Class FrmSNA50
                 Call Colors_DG(I)
                 Call Collect_Numbers(DG1, Audit.Checked, 0, I, Not TSaleE2.Checked, Order_Rec.Check(11), 1)
             Next
-            ' Discount and SolH are cleared while dano is off, so these writes trigger no partial
-            ' totals before the single recount below.
+            ' Discount, SolH and a surcharge in SolOther are cleared while dano is off, so these
+            ' writes trigger no partial totals before the single recount below.
             dano = False
+            If Val(Discount.Text) < 0 Then SolOther.Text = 0
             Discount.Text = 0 : SolH.Text = 0
             dano = True
             SumNumbers(1, False)
@@ -334,7 +337,7 @@ Partial Public Class FrmSNA50
                 UpDateData("ACC_T", "[NumDoc] = '" & Order_Rec.ItemsWidth(I) & "*" & Order_Rec.ItemsSerial(I) & "', [Note] = '" & Replace(Order_Rec.ItemsText(I), "'", "''") & "|" & Replace(Order_Rec.OItemsText(I), "'", "''") & "'", " Where [T_UUID] = '0' And [Num] = " & (I + 113) & " And [NumK] = " & Order_Rec.Rec_Number & " And [Amount] = " & CodeInv)
             Next
             Call Get_Fields() : Call DG_Size()
-            DG1.CurrentCell = DG1.Rows.Item(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows.Item(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 

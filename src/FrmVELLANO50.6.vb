@@ -249,7 +249,8 @@ SKIP:
             j = CInt(Val(InputBox(LMessage(23), STitle, "1")))
             If j = 0 Then Exit Sub
             With DG1
-                For i As Int32 = 0 To .RowCount - 1
+                Dim i As Int32 = 0
+                Do While i < .RowCount
                     ' Gift rows are left unscaled.
                     If .Item(23, i).Value <> "G" Then
                         If Users_Check(11) = True Then
@@ -271,7 +272,8 @@ SKIP:
                             End If
                         End If
                     End If
-                Next i
+                    i += 1
+                Loop
             End With
             SumNumbers(1, False)
             SomethingChanged()
@@ -290,9 +292,10 @@ SKIP:
                     Collect_Numbers(DG1, Audit.Checked, 0, i, TSaleE2.Checked = False, Order_Rec.Check(11), 1)
                 Next i
             End With
-            ' Discount and SolH are cleared under the guard so their change handlers do not total
-            ' the grid halfway through.
+            ' Discount, SolH and a surcharge in SolOther are cleared under the guard so their change
+            ' handlers do not total the grid halfway through.
             dano = False
+            If Val(Discount.Text) < 0 Then SolOther.Text = 0
             Discount.Text = 0 : SolH.Text = 0
             dano = True
             SumNumbers(1, False)

@@ -205,7 +205,7 @@ Partial Public Class FrmVELLANO50
                     ' InStr returns a position, and any nonzero position converts to True.
                     Ok = InStr(DG1.Rows(i).Cells(j).FormattedValue, SFind)
                     If Ok Then
-                        DG1.Rows(i).Cells(j).Selected = True : DG1.Focus() : Exit Sub
+                        DG1.CurrentCell = DG1.Rows(i).Cells(j) : DG1.Rows(i).Cells(j).Selected = True : DG1.Focus() : Exit Sub
                     End If
 SKIP:
                 Next j

@@ -103,6 +103,7 @@ Partial Public Class FrmVELLANO40
                 If DG1.Columns(Col).Visible = False Then Continue For
                 Ok = InStr(DG1.Rows(i).Cells(Col).FormattedValue, SFind) <> 0
                 If Ok = True Then
+                    DG1.CurrentCell = DG1.Rows(i).Cells(Col)
                     DG1.Rows(i).Cells(Col).Selected = True
                     DG1.Focus()
                     Exit Sub

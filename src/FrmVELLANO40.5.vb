@@ -213,7 +213,7 @@ Partial Public Class FrmVELLANO40
             Call UpDateData("ACC_T", "[NumDoc] = '" & Transfer_Rec.ItemsWidth(i) & "*" & Transfer_Rec.ItemsSerial(i) & "', [Note] = '" & Replace(Transfer_Rec.OItemsText(i), "'", "''") & "|" & Replace(Transfer_Rec.ItemsText(i), "'", "''") & "'", " Where [T_UUID] = '0' And [Num] = " & i + 112 & " And [NumK] = " & Transfer_Rec.Rec_Number & " And [Amount] = " & CodeInv)
         Next
         Call Get_Fields() : Call DG_Size()
-        DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+        If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
     End Sub
 #End Region
 

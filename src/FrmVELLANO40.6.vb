@@ -17,6 +17,7 @@ Partial Public Class FrmVELLANO40
                     If DG1.Columns(c).Visible() = True Then
                         Ok = InStr(CStr(DG1.Rows(r).Cells(c).FormattedValue), SFind) <> 0
                         If Ok Then
+                            DG1.CurrentCell = DG1.Rows(r).Cells(c)
                             DG1.Rows(r).Cells(c).Selected = True
                             DG1.Focus()
                             Exit Sub

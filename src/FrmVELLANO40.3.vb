@@ -266,6 +266,7 @@ Partial Public Class FrmVELLANO40
                 Next
                 SomethingChanged()
             End If
+            FrmFrmBLE1.Dispose()
         End If
     End Sub
 End Class

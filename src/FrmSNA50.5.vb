@@ -48,6 +48,7 @@ Partial Public Class FrmSNA50
                     SomethingChanged()
                 End If
             End If
+            Frm.Dispose()
         End If
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)

@@ -82,6 +82,7 @@ Partial Public Class FrmVELLANO50
                 Next
                 SomethingChanged()
             End If
+            FrmBL.Dispose()
         End If
     End Sub
 #End Region

@@ -59,6 +59,7 @@ Partial Public Class FrmSNA40
                 Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                 SomethingChanged()
             End If
+            FrmP.Dispose()
         ElseIf DG1.CurrentCell.ColumnIndex = 13 Then
             Read_ProductStatus(ACombo1, False)
             Activation_Item(1)

@@ -58,6 +58,7 @@ Partial Public Class FrmVELLANO40
                 Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                 SomethingChanged()
             End If
+            oPrice.Dispose()
         ElseIf DG1.CurrentCell.ColumnIndex = 13 Then
             Read_ProductStatus(ACombo1, False)
             Activation_Item(1)

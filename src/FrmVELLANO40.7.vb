@@ -4,6 +4,7 @@ Partial Public Class FrmVELLANO40
     ' ////////////////////////////////////////////////////////////////////////////////////////////
 
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1)

@@ -150,6 +150,10 @@ Partial Public Class FrmVELLANO40
     End Sub
     Private Sub Label1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.Click
         On Error Resume Next
+        If Not IsNumeric(SolM.Text) Then
+            SolM.Focus()
+            Exit Sub
+        End If
         ' Repricing replaces the price on every line that has an item code, then recalculates each
         ' line.
         If MsgBox(LMessage(223), vbQuestion + vbYesNo, STitle) = vbYes Then

@@ -204,8 +204,10 @@ Partial Public Class FrmSNA50
         ' Previous and Next at either end leave Ok false, so the record is not reloaded.
         Ok = False
         If (sender.Name = "MoveFirst") Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf (sender.Name = "MovePrevious") Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1

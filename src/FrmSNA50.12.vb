@@ -123,6 +123,7 @@ Partial Public Class FrmSNA50
     Private Sub Label1_Click(sender As Object, e As EventArgs) Handles Label1.Click
         On Error Resume Next
         If MsgBox(LMessage(223), MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
+            If Not IsNumeric(SolM.Text) Then Return
             With DG1
                 Cursor = Cursors.WaitCursor
                 For i = 0 To .RowCount - 1

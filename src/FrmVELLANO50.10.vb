@@ -124,6 +124,7 @@ Partial Public Class FrmVELLANO50
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                     SomethingChanged()
                 End If
+                _PEdit.Dispose()
             ElseIf e.KeyCode = Keys.F4 And DG1.CurrentCell.ColumnIndex = 17 And CodeInv > 13 Then
                 Activation_Item(3)
                 If DG1(17, DG1.CurrentRow.Index).Value = "" Then
@@ -239,6 +240,7 @@ Partial Public Class FrmVELLANO50
                 Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index)
                 SomethingChanged()
             End If
+            _PEdit.Dispose()
         ElseIf DG1.CurrentCell.ColumnIndex = 17 And CodeInv > 13 Then
             Activation_Item(3)
             If DG1(17, DG1.CurrentRow.Index).Value = "" Then

@@ -287,6 +287,10 @@ Partial Public Class FrmVELLANO50
         On Error Resume Next
         ' The menu is offered only when the grid has rows and OpenHistory is off.
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
+        If e.Button = Windows.Forms.MouseButtons.Right Then
+            Dim Hit As System.Windows.Forms.DataGridView.HitTestInfo = DG1.HitTest(e.X, e.Y)
+            If Hit.RowIndex >= 0 And Hit.ColumnIndex >= 0 Then DG1.CurrentCell = DG1(Hit.ColumnIndex, Hit.RowIndex)
+        End If
         ' Rows without an item code in column 2 get no menu.
         If DG1(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then

@@ -107,6 +107,10 @@ Partial Public Class FrmVELLANO40
         On Error Resume Next
         ' No menu for an empty grid, in history mode, or on a row without an item code.
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
+        If e.Button = Windows.Forms.MouseButtons.Right Then
+            Dim Hit As System.Windows.Forms.DataGridView.HitTestInfo = DG1.HitTest(e.X, e.Y)
+            If Hit.RowIndex >= 0 And Hit.ColumnIndex >= 0 Then DG1.CurrentCell = DG1(Hit.ColumnIndex, Hit.RowIndex)
+        End If
         If DG1(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Enabled = Users_CheckL(12)

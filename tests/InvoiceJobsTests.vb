@@ -375,6 +375,46 @@ Public Class InvoiceJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The same on the sales order card (MenuZ503 type → MenuI51 → FrmSNA50/FrmVELLANO50): a discount of -10 folded in
+    ' by CmdCDiscount, 4 of an item at 8 become 4 at 8.8 and the charge is not kept in SolOther besides → net 35.2.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub OrderDiscountCommandTakesAChargeIntoThePrices(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & (language + 2), cust = grp & "8", item = grp & "2", sc = "H9OD" & language
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(cust, "H9 Customer " & cust, grp)
+        NewGroup(grp, "H9 Group " & grp)
+        NewItem(item, "H9 Item " & item, "H9 Group " & grp, 8)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Dim entry = NewType(Main.MenuZ503, "503", 1, sc, "H9 Order D " & language, Main.MenuI51)
+        DialogActions("FrmSA" & Lang() & "50") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(If(language = 0, "FrmSNA50", "FrmVELLANO50")) =
+            Sub(f)
+                Ctl(f, "SMoney").SelectedIndex = 0
+                Ctl(f, "SCode").Text = cust
+                Cell(f, 2, 0, item)
+                Cell(f, 8, 0, "4")
+                Cell(f, 11, 0, "8")
+                Ctl(f, "Discount").Text = "-10"
+                Ctl(f, "CmdCDiscount").PerformClick()
+                Ctl(f, "CmdSave").PerformClick()
+                Ctl(f, "CmdExit").PerformClick()
+                If f.Visible Then f.Close()
+            End Sub
+        Click(entry)
+        CloseScreens()
+        Dim head = Rows(CompanyPath, "SELECT [Total], [SolOther], [SolNet] FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Assert.True(head.Rows.Count = 1, head.Rows.Count & " orders; " & Report())
+        Assert.Equal("35.2|0|35.2", String.Join("|", head.Rows(0).ItemArray.Select(Function(v) Val(v.ToString()).ToString(Globalization.CultureInfo.InvariantCulture))))
+        Assert.Empty(Errors)
+    End Sub
+
     ' A stock-count type (MenuZ504, kind 18) → MenuI30 → its list (FrmSAA30/FrmSAE30) → New → the count card
     ' (FrmSNA30/FrmVELLANO30), its one page (DG3): 5 of an item at 8, posted → one Stock_F row of 40 with its line,
     ' and the item's stock in by 5.

@@ -376,6 +376,7 @@ Partial Public Class FrmSNA61
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            FrmF.Dispose()
         End If
     End Sub
     '-----Activation_FrmAL04------------------------------------------------------------------------
@@ -400,6 +401,7 @@ Partial Public Class FrmSNA61
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            FrmF.Dispose()
         End If
     End Sub
 

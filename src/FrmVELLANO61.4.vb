@@ -401,6 +401,7 @@ Partial Public Class FrmVELLANO61
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            F.Dispose()
         End If
 
     End Sub
@@ -425,6 +426,7 @@ Partial Public Class FrmVELLANO61
                 DS.Clear()
                 SumNumbers(2, False)
             End If
+            F.Dispose()
         End If
 
     End Sub

@@ -7,7 +7,7 @@ Partial Public Class FrmSNA63
             CmdSave.PerformClick()
         ElseIf e.KeyCode = Keys.F9 And CmdNew.Enabled = True Then
             CmdNew.PerformClick()
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG1.CurrentCell IsNot Nothing Then
             Dim B As Integer
             ' The search starts one column past the current cell, so pressing F11 again moves on
             ' to the next match instead of finding the same cell.
@@ -285,7 +285,7 @@ Partial Public Class FrmSNA63
             ' SFind is also the F11 search text, so after this prompt F11 searches for the entered
             ' invoice number.
             SFind = InputBox(LMessage(164), STitle, SFind)
-            If SFind <> 0 Then
+            If Val(SFind) <> 0 Then
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then
                     ' The current record goes through the same Check_For_Edit as on closing before
@@ -313,18 +313,21 @@ Partial Public Class FrmSNA63
             ' A dialog result of 1 or 6 is OK or Yes. Column 1 of the picked row is the code, and
             ' setting SCode fires the account lookup.
             If i = 1 Or i = 6 Then SCode.Text = f02.DG.Item(1, f02.DG.CurrentRow.Index).Value
+            f02.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(51) = True And Sum_Rec.TableType = 1 And OpenHistory = False Then
             Dim f02 As New FrmALA02
             tCode = SCode.Text
             tName = SName.Text
             i = f02.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = f02.DG.Item(1, f02.DG.CurrentRow.Index).Value
+            f02.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(61) = True And Sum_Rec.TableType = 2 And OpenHistory = False Then
             Dim f02 As New FrmALA03
             tCode = SCode.Text
             tName = SName.Text
             i = f02.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = f02.DG.Item(1, f02.DG.CurrentRow.Index).Value
+            f02.Dispose()
         End If
     End Sub
 
@@ -338,18 +341,21 @@ Partial Public Class FrmSNA63
             tName = SName.Text
             i = f02.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = f02.DG.Item(1, f02.DG.CurrentRow.Index).Value
+            f02.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Return And NumCode = "")) And Users_EmpChk(51) = True And Sum_Rec.TableType = 1 And OpenHistory = False Then
             Dim f02 As New FrmALA02
             tCode = SCode.Text
             tName = SName.Text
             i = f02.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = f02.DG.Item(1, f02.DG.CurrentRow.Index).Value
+            f02.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or (e.KeyCode = Keys.Return And NumCode = "")) And Users_EmpChk(61) = True And Sum_Rec.TableType = 2 And OpenHistory = False Then
             Dim f02 As New FrmALA03
             tCode = SCode.Text
             tName = SName.Text
             i = f02.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = f02.DG.Item(1, f02.DG.CurrentRow.Index).Value
+            f02.Dispose()
         End If
     End Sub
     Private Sub CCode_KeyDown(sender As Object, e As KeyEventArgs) Handles CCode.KeyDown, Customer.KeyDown
@@ -362,6 +368,7 @@ Partial Public Class FrmSNA63
             tName = Customer.Text
             i = f02.ShowDialog(Me)
             If i = 1 Or i = 6 Then CCode.Text = f02.DG.Item(1, f02.DG.CurrentRow.Index).Value
+            f02.Dispose()
         End If
     End Sub
 
@@ -391,6 +398,7 @@ Partial Public Class FrmSNA63
                     CoD = f02.LastDataBase.Text
                 End If
             End If
+            f02.Dispose()
         End If
     End Sub
 

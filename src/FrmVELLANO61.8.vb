@@ -106,7 +106,7 @@ Partial Public Class FrmVELLANO61
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And Not OpenHistory Then
             SFind = InputBox(LMessage(151), STitle, SFind)
-            If SFind <> 0 Then
+            If Val(SFind) <> 0 Then
                 ' The search is limited to invoices of the same NoInv type as this form.
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then
@@ -132,18 +132,21 @@ Partial Public Class FrmVELLANO61
             tName = SName.Text
             i = frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = frm.DG.Item(1, frm.DG.CurrentRow.Index).Value
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(51) And Sum_Rec.TableType = 1 And Not OpenHistory Then
             Dim frm As New FrmALE02
             tCode = SCode.Text
             tName = SName.Text
             i = frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = frm.DG.Item(1, frm.DG.CurrentRow.Index).Value
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(61) And Sum_Rec.TableType = 2 And Not OpenHistory Then
             Dim frm As New FrmALE03
             tCode = SCode.Text
             tName = SName.Text
             i = frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = frm.DG.Item(1, frm.DG.CurrentRow.Index).Value
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.F5 And Not OpenHistory Then
             ' F5 opens the account history only when the code exists in ACC_A.
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & SCode.Text.Replace("'", "''") & "'", "ACC_A", DS)
@@ -173,18 +176,21 @@ Partial Public Class FrmVELLANO61
             tName = SName.Text
             i = frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = frm.DG.Item(1, frm.DG.CurrentRow.Index).Value
+            frm.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode = "") And Users_EmpChk(51) And Sum_Rec.TableType = 1 And Not OpenHistory Then
             Dim frm As New FrmALE02
             tCode = SCode.Text
             tName = SName.Text
             i = frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = frm.DG.Item(1, frm.DG.CurrentRow.Index).Value
+            frm.Dispose()
         ElseIf (e.KeyCode = Keys.F4 Or e.KeyCode = Keys.Enter And NumCode = "") And Users_EmpChk(61) And Sum_Rec.TableType = 2 And Not OpenHistory Then
             Dim frm As New FrmALE03
             tCode = SCode.Text
             tName = SName.Text
             i = frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then SCode.Text = frm.DG.Item(1, frm.DG.CurrentRow.Index).Value
+            frm.Dispose()
         End If
     End Sub
 
@@ -201,6 +207,7 @@ Partial Public Class FrmVELLANO61
             tName = Customer.Text
             i = frm.ShowDialog(Me)
             If i = 1 Or i = 6 Then CCode.Text = frm.DG.Item(1, frm.DG.CurrentRow.Index).Value
+            frm.Dispose()
         ElseIf e.KeyCode = Keys.F5 And Not OpenHistory Then
             ' F5 opens the customer history only when the code exists in ACC_B.
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & CCode.Text.Replace("'", "''") & "'", "ACC_B", DS)
@@ -247,6 +254,7 @@ Partial Public Class FrmVELLANO61
                     CoD = frm.LastDataBase.Text
                 End If
             End If
+            frm.Dispose()
         End If
     End Sub
 

@@ -250,7 +250,7 @@ Partial Public Class FrmSNA61
             CmdSave.PerformClick()
         ElseIf e.KeyCode = Keys.F9 And CmdNew.Enabled = True Then
             CmdNew.PerformClick()
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG1.CurrentCell IsNot Nothing Then
             ' The search starts one column to the right of the current cell and runs to the end of
             ' the grid without wrapping. From the second row on it starts at column 0.
             Dim StartCol As Integer = DG1.CurrentCell.ColumnIndex + 1, StartRow As Integer = DG1.CurrentRow.Index

@@ -350,7 +350,7 @@ Partial Public Class FrmVELLANO61
             CmdSave.PerformClick()
         ElseIf e.KeyCode = Keys.F9 And CmdNew.Enabled Then
             CmdNew.PerformClick()
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG1.CurrentCell IsNot Nothing Then
             ' The search starts in the cell right of the current one. C is reset to 0 after the
             ' first row, so later rows are searched from the first column.
             Dim C As Integer = DG1.CurrentCell.ColumnIndex + 1

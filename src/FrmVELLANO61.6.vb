@@ -403,6 +403,7 @@ Partial Public Class FrmVELLANO61
                     If DG1.Columns(x).Visible Then
                         Ok = (InStr(DG1.Rows(y).Cells(x).FormattedValue, SFind) <> 0)
                         If Ok = True Then
+                            DG1.CurrentCell = DG1.Rows(y).Cells(x)
                             DG1.Rows(y).Cells(x).Selected = True
                             DG1.Focus()
                             Exit Sub

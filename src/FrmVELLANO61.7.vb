@@ -359,6 +359,7 @@ Partial Public Class FrmVELLANO61
                     If Not DG1.Columns(C).Visible Then Continue For
                     Ok = InStr(DG1.Rows(R).Cells(C).FormattedValue, SFind) <> 0
                     If Ok Then
+                        DG1.CurrentCell = DG1.Rows(R).Cells(C)
                         DG1.Rows(R).Cells(C).Selected = True
                         DG1.Focus()
                         Exit Sub

@@ -296,6 +296,7 @@ Partial Public Class FrmVELLANO63
                 If DG1.Columns(ColIndex).Visible = True Then
                     Ok = InStr(DG1.Rows(i).Cells(ColIndex).FormattedValue, SFind) <> 0
                     If Ok Then
+                        DG1.CurrentCell = DG1.Rows(i).Cells(ColIndex)
                         DG1.Rows(i).Cells(ColIndex).Selected = True
                         DG1.Focus() : Exit Sub
                     End If

@@ -22,6 +22,7 @@ Partial Public Class FrmVELLANO63
                     If DG1.Columns(i).Visible = True Then
                         Ok = InStr(DG1.Rows(i2).Cells(i).FormattedValue, SFind) <> 0
                         If Ok = True Then
+                            DG1.CurrentCell = DG1.Rows(i2).Cells(i)
                             DG1.Rows(i2).Cells(i).Selected = True
                             DG1.Focus()
                             Exit Sub

@@ -417,6 +417,7 @@ Partial Public Class FrmSNA63
                         Ok = InStr(.Rows(I).Cells(K).FormattedValue, SFind) <> 0
 
                         If Ok = True Then
+                            .CurrentCell = .Rows(I).Cells(K)
                             .Rows(I).Cells(K).Selected = True
                             .Focus()
                             Exit Sub

@@ -61,6 +61,7 @@ Partial Public Class FrmVELLANO61
     End Sub
 
     Private Sub DG2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -106,8 +107,10 @@ Partial Public Class FrmVELLANO61
     Private Sub DG2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG2.MouseDown
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim hitRow As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If hitRow < 0 Then hitRow = DG2.CurrentRow.Index
         ' Rows without an account code in column 2 get no menu.
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG2.Item(2, hitRow).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             EditAC.Text = TInvoices08(41)
             MoveAC.Text = TInvoices08(42)
@@ -120,12 +123,12 @@ Partial Public Class FrmVELLANO61
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes are doubled so that the account code fits inside the SQL string
             ' literal.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(CStr(DG2.Item(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(CStr(DG2.Item(2, hitRow).Value), "'", "''") & "'", "ACC_A", DS)
             ' If no account row matches, T_UUID is left empty.
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, hitRow).Value
         End If
     End Sub
 

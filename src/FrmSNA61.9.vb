@@ -267,14 +267,21 @@ Partial Public Class FrmSNA61
     Private Sub SolNet_Click(sender As Object, e As EventArgs) Handles SolNet.Click
         ' The non-zero check on SolNet also keeps the VAT rate line from dividing by zero.
         If SolH.ReadOnly = False And Val(SolNet.Text) <> 0 Then
-            ' These three fields are cleared first, so SolH ends up as the only adjustment; a zero
-            ' or non-numeric entry gives 0 from Val and leaves all three at 0.
+            ' These three fields are cleared first, so SolH ends up as the only adjustment; a
+            ' cancel, zero or non-numeric entry gives 0 from Val and puts all three back.
+            Dim OldDiscount As String = Discount.Text
+            Dim OldSolH As String = SolH.Text
+            Dim OldSolOther As String = SolOther.Text
             Discount.Text = 0
             SolH.Text = 0
             SolOther.Text = 0
             Dim Nam As Double
             Nam = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-            If Nam <> 0 Then
+            If Nam = 0 Then
+                Discount.Text = OldDiscount
+                SolH.Text = OldSolH
+                SolOther.Text = OldSolOther
+            Else
                 Dim VAT As Double, NVAT As Double
                 ' VAT rate as a percent of net, e.g. net 100 and MVAT 24 give 24.
                 VAT = Val(MVAT.Text) * 100 / Val(SolNet.Text)

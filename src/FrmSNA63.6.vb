@@ -142,13 +142,21 @@ Partial Public Class FrmSNA63
     Private Sub SolNet_Click(sender As Object, e As EventArgs) Handles SolNet.Click
         ' A zero net also keeps the division on the VAT share line from dividing by zero.
         If SolH.ReadOnly = True Or Val(SolNet.Text) = 0 Then Exit Sub
-        ' The discount fields are zeroed before the prompt, so cancelling or entering 0 leaves
-        ' them at zero.
+        ' The discount fields are zeroed before the prompt; cancelling or entering 0 puts them
+        ' back.
+        Dim OldDiscount As String = Discount.Text
+        Dim OldSolH As String = SolH.Text
+        Dim OldSolOther As String = SolOther.Text
         Discount.Text = 0
         SolH.Text = 0
         SolOther.Text = 0
         Dim Mount As Double = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-        If Mount = 0 Then Exit Sub
+        If Mount = 0 Then
+            Discount.Text = OldDiscount
+            SolH.Text = OldSolH
+            SolOther.Text = OldSolOther
+            Exit Sub
+        End If
         ' VAT is taken as a share of the current net, so the gap down to the entered net is split
         ' into discount and VAT. For example, with net 115 and VAT 15, TVat is about 13.04;
         ' entering 100 gives VatV about 1.96 and SolH about 13.04.

@@ -147,13 +147,21 @@ Partial Public Class FrmVELLANO63
         If SolH.ReadOnly Then Exit Sub
         ' A zero net would divide by zero further down.
         If Val(SolNet.Text) = 0 Then Exit Sub
-        ' All discounts are cleared before the prompt, so a cancelled or zero answer leaves them
-        ' at 0.
+        ' All discounts are cleared before the prompt; a cancelled or zero answer puts them
+        ' back.
+        Dim OldDiscount As String = Discount.Text
+        Dim OldSolH As String = SolH.Text
+        Dim OldSolOther As String = SolOther.Text
         Discount.Text = 0
         SolH.Text = 0
         SolOther.Text = 0
         dSol = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-        If dSol = 0 Then Exit Sub
+        If dSol = 0 Then
+            Discount.Text = OldDiscount
+            SolH.Text = OldSolH
+            SolOther.Text = OldSolOther
+            Exit Sub
+        End If
         ' The VAT share is derived from the current totals. For example, a net of 1150 with VAT
         ' 150 gives 150*100/1150 = 13.04 percent.
         dVatP = Val(MVAT.Text) * 100 / Val(SolNet.Text)

@@ -17,8 +17,9 @@ Public Class InstalmentJobsTests
     ' Once a language: the accounts (the customer through the customer card, MenuA02, paying by instalments), a
     ' summary sales type (MenuZ506, kind 24, its sales account, the entries made by themselves: option 10) and an
     ' invoice of it under MenuI61 → its list (FrmSAA61/FrmSAE61) → New → the card (FrmSNA61/FrmVELLANO61): 3 at 100
-    ' for the customer, paid by instalments, posted and saved; then its instalments button → FrmSMA09/FrmSME09: the 300 in 3
-    ' monthly instalments from today, laid out (CmdRef) and saved. Returns the invoice's Stock_F row.
+    ' for the customer (a 10% discount kept when the net's prompt is cancelled, then taken off), paid by instalments,
+    ' posted and saved; then its instalments button → FrmSMA09/FrmSME09: the 300 in 3 monthly instalments from today,
+    ' laid out (CmdRef) and saved. Returns the invoice's Stock_F row.
     Private Function Invoice(language As Integer) As DataRow
         Dim grp = "T10" & language, cust = grp & "1", sales = grp & "2", sc = "T10S" & language
         Dim found = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] = @p0", sc)
@@ -78,12 +79,20 @@ Public Class InstalmentJobsTests
                                                                       Ctl(f, "CmdExit").PerformClick()
                                                                       If f.Visible Then f.Close()
                                                                   End Sub
+        Dim lost = ""
         DialogActions(If(language = 0, "FrmSNA61", "FrmVELLANO61")) = Sub(f)
                                                                           Ctl(f, "SMoney").SelectedIndex = 0
                                                                           Ctl(f, "SCode").Text = cust
                                                                           Cell(f, 0, 0, "T10 goods")
                                                                           Cell(f, 3, 0, "3")
                                                                           Cell(f, 5, 0, "100")
+                                                                          ' a 10% discount, then the net's prompt (a click on SolNet) cancelled: the discount stays
+                                                                          Ctl(f, "Discount").Text = "10"
+                                                                          Dim typed = Ctl(f, "Discount").Text & "|" & Ctl(f, "SolH").Text
+                                                                          DialogActions("") = Sub(b) b.Controls.OfType(Of Button).First(Function(x) x.Text = "Cancel").PerformClick()
+                                                                          GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(f, "SolNet"), {EventArgs.Empty})
+                                                                          If Ctl(f, "Discount").Text & "|" & Ctl(f, "SolH").Text <> typed Then lost = typed & " became " & Ctl(f, "Discount").Text & "|" & Ctl(f, "SolH").Text
+                                                                          Ctl(f, "Discount").Text = "0" : Ctl(f, "SolH").Text = "0"
                                                                           Ctl(f, "TPay").SelectedIndex = 2
                                                                           ' posted, so that it moves the balances
                                                                           Ctl(f, "RMoney10").Checked = True
@@ -94,6 +103,7 @@ Public Class InstalmentJobsTests
                                                                       End Sub
         Click(entry)
         CloseScreens()
+        Assert.True(lost = "", "discount|SolH after the net's prompt was cancelled: " & lost)
         found = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] = @p0", sc)
         Assert.True(found.Rows.Count = 1, found.Rows.Count & " invoices; " & Report())
         Return found.Rows(0)

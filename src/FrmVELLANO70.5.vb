@@ -107,6 +107,8 @@ Partial Public Class FrmVELLANO70
                         Maden += Val(DG2.Item(0, I).Value) * s
                         Daen += Val(DG2.Item(1, I).Value) * s
                     Else
+                        ' A row rate of 0 or an empty row rate falls back to the invoice rate.
+                        If s = 0 Then s = Val(SolM.Text)
                         Maden += Val(DG2.Item(0, I).Value) / s
                         Daen += Val(DG2.Item(1, I).Value) / s
                     End If

@@ -126,6 +126,7 @@ Partial Public Class FrmSNA80
 
                 ' Users_Check(33) decides whether SolM is a divisor or a multiplier. The same rule
                 ' is used for the ledger and for re-pricing, so the three must stay consistent.
+                If Val(SolM.Text) = 0 Then SolM.Text = 1
                 If Users_Check(33) And Con_Rec.Check(7) Then
                     Profit.Text = Math.Round(((SProfit + SSTotal - SPTotal) / Val(SolM.Text) - Val(SolH.Text)), Users_Digits)
                 ElseIf Not Users_Check(33) And Con_Rec.Check(7) Then

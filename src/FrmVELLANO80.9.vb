@@ -107,6 +107,7 @@ Partial Public Class FrmVELLANO80
                     SolNet.Text = Math.Round(Val(Total.Text) + Val(MVAT.Text) - Val(SolH.Text), Users_Digits)
                 End If
 
+                If Val(SolM.Text) = 0 Then SolM.Text = 1
                 If Users_Check(33) = True And Con_Rec.Check(7) = True Then
                     ' Users_Check(33) decides whether the rate divides or multiplies. With a
                     ' margin of 200, SolM 4 and SolH 10, dividing gives 40 and multiplying gives

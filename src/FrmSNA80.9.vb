@@ -167,6 +167,8 @@ Partial Public Class FrmSNA80
                             Maden.Text = Val(Maden.Text) + Val(DG2.Item(0, J).Value) * Beder
                             Daen.Text = Val(Daen.Text) + Val(DG2.Item(1, J).Value) * Beder
                         Else
+                            ' A row rate of 0 or an empty row rate falls back to the invoice rate.
+                            If Beder = 0 Then Beder = Val(SolM.Text)
                             Maden.Text = Val(Maden.Text) + Val(DG2.Item(0, J).Value) / Beder
                             Daen.Text = Val(Daen.Text) + Val(DG2.Item(1, J).Value) / Beder
                         End If

@@ -148,6 +148,8 @@ Partial Public Class FrmVELLANO80
                             Maden.Text = Val(Maden.Text) + Val(DG2.Item(0, I).Value) * As0
                             Daen.Text = Val(Daen.Text) + Val(DG2.Item(1, I).Value) * As0
                         Else
+                            ' A row rate of 0 or an empty row rate falls back to the invoice rate.
+                            If As0 = 0 Then As0 = Val(SolM.Text)
                             Maden.Text = Val(Maden.Text) + Val(DG2.Item(0, I).Value) / As0
                             Daen.Text = Val(Daen.Text) + Val(DG2.Item(1, I).Value) / As0
                         End If

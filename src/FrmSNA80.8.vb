@@ -109,7 +109,7 @@ Partial Public Class FrmSNA80
                         .Item(5, I).Value, .Item(6, I).Value, .Item(7, I).Value, Val(.Item(8, I).Value), .Item(9, I).Value, Val(.Item(10, I).Value),
                         Val(.Item(11, I).Value), Val(.Item(12, I).Value), Val(.Item(13, I).Value), Val(.Item(14, I).Value), Val(.Item(15, I).Value),
                         .Item(16, I).Value, .Item(17, I).Value, .Item(18, I).Value, Val(.Item(22, I).Value), .Item(23, I).Value, Val(.Item(24, I).Value),
-                        F_UUID, SDate.Value, InvCodeInv + 38, NoInv, NumInv.Text, SalesMan.Text, SMoney.Text, SolM.Text, Text, InvSend.Checked, SSend.SelectedIndex, Val(Total.Text),
+                        F_UUID, SDate.Value, InvCodeInv + 38, NoInv, NumInv.Text, SalesMan.Text, SMoney.Text, Val(SolM.Text), Text, InvSend.Checked, SSend.SelectedIndex, Val(Total.Text),
                         Val(Discount.Text), Val(SolH.Text), Val(MVAT.Text), SCode.Text, SName.Text, Inv_Rec.Check(21))
                     ' SolRet is accumulated only for InvCodeInv = 1 and is rounded after each
                     ' line. Otherwise it stays 0.
@@ -119,7 +119,7 @@ Partial Public Class FrmSNA80
                 ElseIf DG1_Type = 2 Then
                     Salamat = Save_Items_To_Invoices("", "", "", .Item(0, I).Value, "", .Item(1, I).Value, .Item(2, I).Value, "", Val(.Item(3, I).Value), .Item(4, I).Value, 0,
                         Val(.Item(5, I).Value), Val(.Item(6, I).Value), Val(.Item(7, I).Value), Val(.Item(8, I).Value), Val(.Item(9, I).Value),
-                        .Item(10, I).Value, "", "", 0, "", 0, F_UUID, SDate.Value, InvCodeInv + 17, NoInv, NumInv.Text, SalesMan.Text, SMoney.Text, SolM.Text, Text, False, 0,
+                        .Item(10, I).Value, "", "", 0, "", 0, F_UUID, SDate.Value, InvCodeInv + 17, NoInv, NumInv.Text, SalesMan.Text, SMoney.Text, Val(SolM.Text), Text, False, 0,
                         Val(Total.Text), Val(Discount.Text), Val(SolH.Text), Val(MVAT.Text), SCode.Text, SName.Text, False)
                 End If
 
@@ -144,7 +144,7 @@ Partial Public Class FrmSNA80
                 End If
                 Save_Accounts_To_Vouchers(Val(.Item(0, I).Value), Val(.Item(1, I).Value), .Item(2, I).Value, .Item(3, I).Value, .Item(4, I).Value, .Item(5, I).Value, .Item(6, I).Value,
                                           .Item(7, I).Value, Val(.Item(8, I).Value), .Item(13, I).Value,
-                                          NoInv, CodeInv, .Item(10, I).Value, .Item(11, I).Value, 0, .Item(9, I).Value, UUID, NumInv.Text, NoInv, SMoney.Text, SolM.Text, Send.Checked, "", 0, "", 14)
+                                          NoInv, CodeInv, .Item(10, I).Value, .Item(11, I).Value, 0, .Item(9, I).Value, UUID, NumInv.Text, NoInv, SMoney.Text, Val(SolM.Text), Send.Checked, "", 0, "", 14)
             Next
         End With
 

@@ -119,14 +119,14 @@ Partial Public Class FrmVELLANO80
                F_Total = Save_Items_To_Invoices(.Item(0, X).Value, .Item(1, X).Value, .Item(2, X).Value, .Item(3, X).Value, .Item(4, X).Value, .Item(5, X).Value, .Item(6, X).Value,
                                 .Item(7, X).Value, Val(.Item(8, X).Value), .Item(9, X).Value, Val(.Item(10, X).Value), Val(.Item(11, X).Value), Val(.Item(12, X).Value), Val(.Item(13, X).Value),
                                 Val(.Item(14, X).Value), Val(.Item(15, X).Value), .Item(16, X).Value, .Item(17, X).Value, .Item(18, X).Value, Val(.Item(22, X).Value), .Item(23, X).Value, Val(.Item(24, X).Value),
-                                F_UUID, SDate.Value, InvCodeInv + 38, NoInv, NumInv.Text, SalesMan.Text, SMoney.Text, SolM.Text, ChkP, InvSend.Checked, SSend.SelectedIndex, Val(Total.Text),
+                                F_UUID, SDate.Value, InvCodeInv + 38, NoInv, NumInv.Text, SalesMan.Text, SMoney.Text, Val(SolM.Text), ChkP, InvSend.Checked, SSend.SelectedIndex, Val(Total.Text),
                                 Val(Discount.Text), Val(SolH.Text), Val(MVAT.Text), SCode.Text, SName.Text, Inv_Rec.Check(21))
                ' Only collected when InvCodeInv = 1 and rounded at each step. Example: with 2
                ' digits, 1.231 then 2.346 gives 1.23, then 3.58. The result is stored as SolRet.
                If InvCodeInv = 1 Then F_SolDif = Math.Round(F_SolDif + F_Total, Users_Digits)
             ElseIf DG1_Type = 2 Then
                F_Total = Save_Items_To_Invoices("", "", "", .Item(0, X).Value, "", .Item(1, X).Value, .Item(2, X).Value, "", Val(.Item(3, X).Value), .Item(4, X).Value, 0.0, Val(.Item(5, X).Value), Val(.Item(6, X).Value), Val(.Item(7, X).Value),
-                                Val(.Item(8, X).Value), Val(.Item(9, X).Value), .Item(10, X).Value, "", "", 0.0, "", 0.0, F_UUID, SDate.Value, InvCodeInv + 17, NoInv, NumInv.Text, SalesMan.Text, SMoney.Text, SolM.Text, ChkP, False, 0, Val(Total.Text),
+                                Val(.Item(8, X).Value), Val(.Item(9, X).Value), .Item(10, X).Value, "", "", 0.0, "", 0.0, F_UUID, SDate.Value, InvCodeInv + 17, NoInv, NumInv.Text, SalesMan.Text, SMoney.Text, Val(SolM.Text), ChkP, False, 0, Val(Total.Text),
                                 Val(Discount.Text), Val(SolH.Text), Val(MVAT.Text), SCode.Text, SName.Text, False)
             End If
          Next
@@ -144,7 +144,7 @@ Partial Public Class FrmVELLANO80
             ' cleared.
             If Trim(.Item(10, X).Value) = "" Then .Item(11, X).Value = ""
             If Not Trim(.Item(10, X).Value) = "" Then .Item(11, X).Value = UUID
-            Save_Accounts_To_Vouchers(Val(.Item(0, X).Value), Val(.Item(1, X).Value), .Item(2, X).Value, .Item(3, X).Value, .Item(4, X).Value, .Item(5, X).Value, .Item(6, X).Value, .Item(7, X).Value, Val(.Item(8, X).Value), .Item(13, X).Value, NoInv, CodeInv, .Item(10, X).Value, .Item(11, X).Value, 0, .Item(9, X).Value, UUID, NumInv.Text, NoInv, SMoney.Text, SolM.Text, Send.Checked, "", 0, "", 14)
+            Save_Accounts_To_Vouchers(Val(.Item(0, X).Value), Val(.Item(1, X).Value), .Item(2, X).Value, .Item(3, X).Value, .Item(4, X).Value, .Item(5, X).Value, .Item(6, X).Value, .Item(7, X).Value, Val(.Item(8, X).Value), .Item(13, X).Value, NoInv, CodeInv, .Item(10, X).Value, .Item(11, X).Value, 0, .Item(9, X).Value, UUID, NumInv.Text, NoInv, SMoney.Text, Val(SolM.Text), Send.Checked, "", 0, "", 14)
          Next
       End With
 

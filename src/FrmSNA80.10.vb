@@ -250,7 +250,7 @@ Partial Public Class FrmSNA80
                     If .Item(9, S).Value = "" And .Item(2, S).Value <> "" Then .Item(9, S).Value = Format(SDate.Value, "yyyy/MM/dd")
                     If Trim(.Item(10, S).Value) = "" Then .Item(11, S).Value = ""
                     If Trim(.Item(10, S).Value) <> "" Then .Item(11, S).Value = UUID
-                    Save_Accounts_To_Vouchers(Val(.Item(0, S).Value), Val(.Item(1, S).Value), .Item(2, S).Value, .Item(3, S).Value, .Item(4, S).Value, .Item(5, S).Value, .Item(6, S).Value, .Item(7, S).Value, Val(.Item(8, S).Value), .Item(13, S).Value, NoInv, CodeInv, .Item(10, S).Value, .Item(11, S).Value, 0, .Item(9, S).Value, UUID, NumInv.Text, NoInv, SMoney.Text, SolM.Text, Send.Checked, "", 0, "", 14)
+                    Save_Accounts_To_Vouchers(Val(.Item(0, S).Value), Val(.Item(1, S).Value), .Item(2, S).Value, .Item(3, S).Value, .Item(4, S).Value, .Item(5, S).Value, .Item(6, S).Value, .Item(7, S).Value, Val(.Item(8, S).Value), .Item(13, S).Value, NoInv, CodeInv, .Item(10, S).Value, .Item(11, S).Value, 0, .Item(9, S).Value, UUID, NumInv.Text, NoInv, SMoney.Text, Val(SolM.Text), Send.Checked, "", 0, "", 14)
                 Next
             End With
             DataUpDate("ACC_D", "[NumRec] = '" & NumInv.Text.Trim & "', [Date] = '" & Format(SDate.Value, S_Date) & "', [NumB] = " & ACC_D_NumB & ", [Code] = 8, " &

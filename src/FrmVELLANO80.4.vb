@@ -189,7 +189,7 @@ Partial Public Class FrmVELLANO80
             ElseIf Index = 3 Or Index = 4 Then
                 ' DBName starts as the current database, so the first Stock_I group only triggers
                 ' a switch when its Note names another one.
-                Dim DBName As String = MyDataName
+                Dim DBName As String = DataName
                 Dim NextData As Boolean = False
                 If Index = 3 Then
                     For I = 0 To DG3.RowCount - 1

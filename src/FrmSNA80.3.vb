@@ -263,7 +263,7 @@ Partial Public Class FrmSNA80
                         .Columns(24).Width = 55 : .Columns(24).Visible = True : .Columns(24).DisplayIndex = .Columns(7).DisplayIndex + 1 : .Columns(7).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     End If
                     .Columns(20).Visible = Inv_Rec.Check(10) : .Columns(13).DefaultCellStyle.Format = Users_Format : .Columns(14).DefaultCellStyle.Format = Users_Format : .Columns(15).DefaultCellStyle.Format = Users_Format
-                    .Columns(21).Visible = False : .Columns(22).Visible = False : .Columns(23).Visible = False : .Columns(24).Visible = False
+                    .Columns(21).Visible = False : .Columns(22).Visible = False : .Columns(23).Visible = False : If Users_Check(11) Then .Columns(24).Visible = False
                     ' The visibility guard means Inv_Rec.Check(27) can hide these columns but
                     ' never re-shows one already hidden by the width setup.
                     If .Columns(12).Visible = True Then .Columns(12).Visible = Inv_Rec.Check(27)

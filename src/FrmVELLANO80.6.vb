@@ -187,6 +187,7 @@ Partial Public Class FrmVELLANO80
             DS.Clear()
             SumNumbers(2, False)
         End If
+        FORM.Dispose()
     End Sub
 
     ''' <summary>
@@ -211,6 +212,7 @@ Partial Public Class FrmVELLANO80
             DS.Clear()
             SumNumbers(2, False)
         End If
+        FORM.Dispose()
     End Sub
 
     ''' <summary>
@@ -272,6 +274,7 @@ Partial Public Class FrmVELLANO80
             Next
             SomethingChanged()
         End If
+        FORM.Dispose()
     End Sub
 
 End Class

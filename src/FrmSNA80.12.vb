@@ -153,7 +153,7 @@ Partial Public Class FrmSNA80
             ' F3 repeats the value of the same column from the row above. The first row has
             ' nothing above it, so it is excluded.
             DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value
-            SomethingChanged()
+            Sum_Qty(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index) : SomethingChanged()
         ElseIf e.KeyCode = Keys.F4 And DG1.CurrentCell.ColumnIndex = 0 And DG1_Type = 1 Then
             Read_Stock(ACombo1)
             Activation_Item(1, 1)

@@ -167,7 +167,7 @@ Partial Public Class FrmSNA80
         If e.KeyCode = Keys.F2 Then
             pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
-            DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value : SomethingChanged()
+            DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value : SumNumbers(2, False) : SomethingChanged()
         ElseIf e.KeyCode = Keys.F4 And DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf e.KeyCode = Keys.F4 And DG2.CurrentCell.ColumnIndex = 3 Then

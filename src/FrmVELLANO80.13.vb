@@ -305,6 +305,7 @@ Partial Public Class FrmVELLANO80
                 ' F3 copies the cell above. The RowIndex > 0 check keeps row 0 from reading a row
                 ' that does not exist.
                 DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value
+                SumNumbers(2, False)
                 SomethingChanged()
 
             ElseIf e.KeyCode = Keys.F4 And DG2.CurrentCell.ColumnIndex = 2 Then 'الاسم

@@ -172,7 +172,7 @@ Partial Public Class FrmVELLANO80
             CmdSave.PerformClick()
         ElseIf e.KeyCode = Keys.F9 And CmdNew.Enabled Then
             CmdNew.PerformClick()
-        ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
+        ElseIf e.KeyCode = Keys.F11 And SFind <> "" AndAlso DG1.CurrentCell IsNot Nothing Then
             ' Searches forward from the cell right of the current one, and later rows start at
             ' column 0. There is no wrap back to the top, and hidden columns are skipped.
             Dim SColNo = DG1.CurrentCell.ColumnIndex + 1
@@ -448,7 +448,7 @@ Partial Public Class FrmVELLANO80
             ' SFind is shared with the F11 search in Me_KeyDown, so the number typed here also
             ' becomes the next F11 search text.
             SFind = InputBox(LMessage(175), STitle, SFind)
-            If CDbl(SFind) <> 0 Then
+            If SFind <> "" Then
                 ' Looks up only documents with the same NoInv, and the first match is taken.
                 Read_To_DataSet("Select [UUID] From [Stock_L] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & Replace(NoInv, "'", "''") & "'", "Stock_L", DS)
                 If DS.Tables("Stock_L").Rows.Count > 0 Then

@@ -128,7 +128,7 @@ Partial Public Class FrmSNA70
 
         If e.KeyCode = Keys.F4 And Not OpenHistory Then
             SFind = InputBox(LMessage(151), STitle, SFind)
-            If SFind = 0 Then Return
+            If SFind = "" Then Return
 
             ' The NoInv filter keeps the search to this invoice kind. Single quotes are doubled
             ' inside the literal.

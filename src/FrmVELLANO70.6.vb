@@ -110,7 +110,7 @@ Partial Public Class FrmVELLANO70
             SFind = InputBox(LMessage(151), STitle, SFind)
             ' InputBox returns the last search text as its default, so pressing F4 again offers
             ' the previous number.
-            If SFind <> 0 Then
+            If SFind <> "" Then
                 ' Single quotes are doubled so that an invoice number containing an apostrophe
                 ' stays inside the SQL literal.
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" &

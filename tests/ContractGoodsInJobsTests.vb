@@ -65,6 +65,46 @@ Public Class ContractGoodsInJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The contract card (FrmSNA80/FrmVELLANO80): the second line's quantity copied from the line above with F3, its
+    ' last edit → that line is totalled, so the contract is saved as 3×40 + 3×15 = 165. (F3 copied the cell and
+    ' totalled nothing: the line was saved at 0.)
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ContractLineCopiedWithF3IsTotalled(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim note = "T11 F3 " & language
+        Dim entry = Main.MenuI80.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = If(language = 0, "عقد", "Contract"))
+        Assert.True(entry IsNot Nothing, "MenuI80 lists no contract type")
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "80") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(If(language = 0, "FrmSNA80", "FrmVELLANO80")) =
+            Sub(f)
+                f.Height = 900
+                Ctl(f, "SCode").Text = "13"
+                Ctl(f, "Note").Text = note
+                Cell(f, 0, 0, "T11 rent") : Cell(f, 1, 0, "3") : Cell(f, 2, 0, "40")
+                Cell(f, 0, 1, "T11 service") : Cell(f, 2, 1, "15")
+                Dim g As DataGridView = Ctl(f, "DG1")
+                g.CurrentCell = g(1, 1)
+                Key(g, Keys.F3)
+                Ctl(f, "CmdSave").PerformClick()
+                Ctl(f, "CmdExit").PerformClick()
+                If f.Visible Then f.Close()
+            End Sub
+        Click(entry)
+        CloseScreens()
+        Dim saved = Rows(CompanyPath, "SELECT [UUID], [Total] FROM [Stock_L] WHERE [Note] = @p0", note)
+        Assert.True(saved.Rows.Count = 1, saved.Rows.Count & " contracts; " & Report())
+        Dim lines = Rows(CompanyPath, "SELECT [Qty], [Total] FROM [Stock_M] WHERE [M_UUID] = @p0 ORDER BY [Num]", saved.Rows(0)("UUID").ToString())
+        Assert.Equal("3|120 3|45 165", String.Join(" ", lines.Rows.Cast(Of DataRow).Select(Function(r) Val(r(0).ToString()) & "|" & Val(r(1).ToString()))) & " " & Val(saved.Rows(0)("Total").ToString()))
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuZ510 (FrmZNA510/FrmZNE510): a contract type of the second kind (Amount 52) with its first account 31 and
     ' options 5 (entries made from the contract) and 6 (the main pair posted) → MenuI80 → a contract of 1×100 for the
     ' customers account 13 → saved with its entries (13 debited 100, 31 credited); then closed with a penalty of 20

@@ -160,7 +160,7 @@ Partial Public Class FrmVELLANO11
     Private Sub DG1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
         ' Double-click opens the same pickers as F4 on the same columns, under the same rights
         ' checks.
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -241,9 +241,11 @@ Partial Public Class FrmVELLANO11
     Private Sub DG1_MouseDown(sender As Object, e As MouseEventArgs) Handles DG1.MouseDown
         On Error Resume Next
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
         ' The menu opens only for a row whose column 2 holds a code, and never while OpenHistory
         ' is set.
-        If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG1.Item(2, R).Value = "" Then Exit Sub
 
         If e.Button = MouseButtons.Right Then
             EditAC.Text = TInvoices01(48)
@@ -259,13 +261,13 @@ Partial Public Class FrmVELLANO11
 
             ' Single quotes in the code are doubled so the value stays inside the SQL string
             ' literal. If no StockAB row matches, T_UUID is left empty.
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, R).Value & "", "'", "''") & "'", "StockAB", DS)
             T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' The StockAB table is cleared so the next read into DS does not see these rows.
             DS.Clear()
-            tCode = DG1.Item(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            tCode = DG1.Item(2, R).Value
+            tGroup = DG1.Item(1, R).Value
         End If
     End Sub
     Private Sub Text2_KeyDown(sender As Object, e As KeyEventArgs) Handles Text2.KeyDown

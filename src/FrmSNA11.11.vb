@@ -189,7 +189,7 @@ Partial Public Class FrmSNA11
     ''' no On Error Resume Next, so errors here are not skipped.
     ''' </summary>
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then          'Select Item Name
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -277,7 +277,9 @@ Partial Public Class FrmSNA11
         On Error Resume Next
         ' There is no menu on an empty grid, in history mode, or on a row without an item code.
         If DG1.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG1(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        If DG1(2, R).Value = "" Then Exit Sub
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices01(48)
             MoveAC.Text = TInvoices01(49)
@@ -288,7 +290,7 @@ Partial Public Class FrmSNA11
             ' handled, since both run on the UI thread.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             'GET The UUID By item Code
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, R).Value & "", "'", "''") & "'", "StockAB", DS)
             If DS.Tables("StockAB").Rows.Count > 0 Then
                 ' Only the first matching row is used.
                 T_UUID = DS.Tables("StockAB").Rows(0)("UUID").ToString
@@ -299,8 +301,8 @@ Partial Public Class FrmSNA11
             DS.Clear()
 
             ' tCode and tGroup are set only on a right-click that passes the checks above.
-            tCode = DG1(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1(1, DG1.CurrentRow.Index).Value
+            tCode = DG1(2, R).Value
+            tGroup = DG1(1, R).Value
             '--------------------------------------------------------------------------
         End If
     End Sub

@@ -57,7 +57,7 @@ Partial Public Class FrmSNA11
     End Sub
 
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
-        If DG2.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG2.CurrentCell Is Nothing Then Exit Sub
 
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
@@ -104,7 +104,9 @@ Partial Public Class FrmSNA11
     Private Sub DG2_MouseDown(sender As Object, e As MouseEventArgs) Handles DG2.MouseDown
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2.Item(2, R).Value = "" Then Exit Sub
 
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices01(46) : MoveAC.Text = TInvoices01(47)
@@ -114,13 +116,13 @@ Partial Public Class FrmSNA11
             PopMnu.Show(MousePosition.X, MousePosition.Y)
 
             ' Single quotes in the code are doubled so they stay inside the SQL literal.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             ' When no account matches, T_UUID is cleared so no earlier account id is used.
             T_UUID = ""
             If DS.Tables("ACC_A").Rows().Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
 
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
 
         End If
     End Sub

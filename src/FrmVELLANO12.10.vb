@@ -2,7 +2,7 @@ Partial Public Class FrmVELLANO12
     Inherits System.Windows.Forms.Form
 
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -97,7 +97,9 @@ Partial Public Class FrmVELLANO12
         On Error Resume Next
         ' No record menus while OpenHistory is set or the row has no code.
         If DG1.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        If DG1.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices02(48)
             MoveAC.Text = TInvoices02(49)
@@ -111,15 +113,15 @@ Partial Public Class FrmVELLANO12
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes are doubled so a code containing an apostrophe stays inside the SQL
             ' literal.
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(DG1.Item(2, DG1.CurrentRow.Index).Value), "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(Convert.ToString(DG1.Item(2, R).Value), "'", "''") & "'", "StockAB", DS)
             ' If no StockAB row has this code, T_UUID is left empty.
             T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString()
             ' Clear empties the rows but keeps the table, so the next lookup into DS starts with
             ' no rows.
             DS.Clear()
-            tCode = DG1.Item(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            tCode = DG1.Item(2, R).Value
+            tGroup = DG1.Item(1, R).Value
         End If
     End Sub
     Private Sub Text2_KeyDown(sender As Object, e As KeyEventArgs) Handles Text2.KeyDown
@@ -247,7 +249,7 @@ Partial Public Class FrmVELLANO12
         End If
     End Sub
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
-        If DG2.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -286,7 +288,9 @@ Partial Public Class FrmVELLANO12
     Private Sub DG2_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles DG2.MouseDown
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices02(46)
             MoveAC.Text = TInvoices02(47)
@@ -295,11 +299,11 @@ Partial Public Class FrmVELLANO12
             MenuType = 0
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' This is the same lookup as for items, against ACC_A with the column 2 account code.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2.Item(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2.Item(2, R).Value), "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString()
             DS.Clear()
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
         End If
     End Sub
     Private Sub Label11_MouseDown(sender As Object, e As MouseEventArgs) Handles Label11.MouseDown

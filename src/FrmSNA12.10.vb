@@ -6,7 +6,7 @@ Partial Public Class FrmSNA12
 
 #Region "DataGridView1 Event"
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then
             Read_Stock(ACombo1)
             Activation_Item(1, 1)
@@ -96,7 +96,9 @@ Partial Public Class FrmSNA12
         ' Context menus are not offered while OpenHistory is set, or on lines without a code in
         ' column 2.
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG1(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        If DG1(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices02(48) : MoveAC.Text = TInvoices02(49)
             EditAC.Enabled = Users_CheckL(12) : MoveAC.Enabled = Users_CheckL(161)
@@ -106,15 +108,15 @@ Partial Public Class FrmSNA12
 
             ' ContextMenuStrip.Show returns at once. This lookup therefore fills T_UUID and tCode
             ' before any menu item handler can run.
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1(2, R).Value & "", "'", "''") & "'", "StockAB", DS)
             ' Quotes in the code are doubled so the value stays inside the SQL string literal. DS
             ' is cleared afterwards so the next lookup starts from an empty table.
             T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             DS.Clear()
 
-            tCode = DG1(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1(1, DG1.CurrentRow.Index).Value
+            tCode = DG1(2, R).Value
+            tGroup = DG1(1, R).Value
         End If
     End Sub
 #End Region
@@ -207,7 +209,7 @@ Partial Public Class FrmSNA12
     End Sub
 
     Private Sub DG2_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
-        If DG2.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG2.CurrentCell Is Nothing Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -245,19 +247,21 @@ Partial Public Class FrmSNA12
     Private Sub DG2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG2.MouseDown
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG2(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices02(46) : MoveAC.Text = TInvoices02(47)
             EditAC.Enabled = Users_CheckL(2) : MoveAC.Enabled = Users_CheckL(153)
             ' MenuType 0 opens the account card and account ledger for the code in column 2.
             MenuType = 0 : PopMnu.Show(Control.MousePosition.X, Control.MousePosition.Y)
 
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
 
-            tCode = DG2(2, DG2.CurrentRow.Index).Value
+            tCode = DG2(2, R).Value
         End If
     End Sub
 #End Region

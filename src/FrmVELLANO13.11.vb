@@ -302,7 +302,9 @@ Partial Public Class FrmVELLANO13
         ' No menu is shown for an empty grid, while OpenHistory is set, or on a row with no item
         ' code.
         If DG1.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        If DG1.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices03(48)
             MoveAC.Text = TInvoices03(49)
@@ -315,14 +317,14 @@ Partial Public Class FrmVELLANO13
 
             ' Quotes in the item code are doubled for the SQL literal, and the appended "" turns a
             ' null cell into an empty string.
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, R).Value & "", "'", "''") & "'", "StockAB", DS)
             ' If no StockAB row matches, T_UUID is left empty.
             T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' The table is emptied so the next Read_To_DataSet into DS starts without these rows.
             DS.Clear()
-            tCode = DG1.Item(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            tCode = DG1.Item(2, R).Value
+            tGroup = DG1.Item(1, R).Value
             Exit Sub
         End If
     End Sub

@@ -124,7 +124,9 @@ Partial Public Class FrmVELLANO13
         If DG2.RowCount = 0 Or OpenHistory Then
             Return
         End If
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2.Item(2, R).Value = "" Then
             Return
         End If
         If e.Button = Windows.Forms.MouseButtons.Right Then
@@ -137,13 +139,13 @@ Partial Public Class FrmVELLANO13
             ' PopMnu.Show returns at once, so this lookup and the tCode assignment finish before a
             ' menu item can be picked. If no account matches, T_UUID is left
             ' empty.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             End If
             DS.Clear()
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
         End If
     End Sub
     Private Sub Label11_MouseDown(sender As Object, e As MouseEventArgs) Handles Label11.MouseDown

@@ -234,7 +234,9 @@ Partial Public Class FrmSNA13
         On Error Resume Next
         ' The menu is offered only for rows that have a code, and not while OpenHistory is set.
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        If DG1.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices03(48) : MoveAC.Text = TInvoices03(49)
             EditAC.Enabled = Users_CheckL(12) : MoveAC.Enabled = Users_CheckL(161)
@@ -242,12 +244,12 @@ Partial Public Class FrmSNA13
             MenuType = 4 : PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Apostrophes are doubled so a code containing one stays inside the SQL string, and
             ' appending "" turns Nothing into an empty string.
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, R).Value & "", "'", "''") & "'", "StockAB", DS)
             ' T_UUID is set when the code is found; otherwise it is left empty.
             T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' DS.Clear empties every table in the DataSet, not only StockAB.
-            DS.Clear() : tCode = DG1.Item(2, DG1.CurrentRow.Index).Value : tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            DS.Clear() : tCode = DG1.Item(2, R).Value : tGroup = DG1.Item(1, R).Value
         End If
     End Sub
     ''' <summary>

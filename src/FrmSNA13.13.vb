@@ -96,7 +96,9 @@ Partial Public Class FrmSNA13
     Private Sub DG2_MouseDown(sender As Object, e As MouseEventArgs) Handles DG2.MouseDown
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG2(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2(2, R).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             EditAC.Text = TInvoices03(46)
             MoveAC.Text = TInvoices03(47)
@@ -106,14 +108,14 @@ Partial Public Class FrmSNA13
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' The code is quoted with single quotes doubled; T_UUID is left empty if no account
             ' matches.
-            Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, DG2.CurrentRow.Index).Value), "'", "''") & "'", "ACC_A", DS)
+            Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, R).Value), "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             End If
             ' Cleared so the next read into the shared DataSet starts empty.
             DS.Clear()
-            tCode = DG2(2, DG2.CurrentRow.Index).Value
+            tCode = DG2(2, R).Value
         End If
     End Sub
     Private Sub Label11_MouseDown(sender As Object, e As MouseEventArgs) Handles Label11.MouseDown

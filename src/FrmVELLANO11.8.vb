@@ -82,7 +82,7 @@ Partial Public Class FrmVELLANO11
                         If Sam = True And DG2.Item(2, I).Value <> "" Or Sam = False Then
                             ' Rows that are blank or in the invoice currency use the invoice rate
                             ' SolM; other rows use their own rate from column 8.
-                            If DG2.Item(7, I).Value = "" Or DG2.Item(2, I).Value = "" Or DG2.Item(7, I).Value = SMoney.Text Then Num9 = Val(SolM.Text) Else Num9 = Val(DG2.Item(8, I).Value)
+                            If DG2.Item(7, I).Value = "" Or DG2.Item(2, I).Value = "" Or DG2.Item(7, I).Value = SMoney.Text Or (Val(DG2.Item(8, I).Value) = 0 And Not Users_Check(33)) Then Num9 = Val(SolM.Text) Else Num9 = Val(DG2.Item(8, I).Value)
                             If Users_Check(33) Then
                                 ' Users_Check(33) sets the rate direction. Amounts are converted
                                 ' by their row rate here and converted back by SolM below: 100 at

@@ -112,7 +112,7 @@ Partial Public Class FrmSNA11
                         If (Sam And DG2(2, r).Value <> "") Or Not Sam Then
                             ' Rows with no currency, no account, or the invoice currency use the
                             ' invoice rate. Other rows use their own rate from column 8.
-                            If DG2.Item(7, r).Value = "" Or DG2.Item(2, r).Value = "" Or DG2.Item(7, r).Value = SMoney.Text Then
+                            If DG2.Item(7, r).Value = "" Or DG2.Item(2, r).Value = "" Or DG2.Item(7, r).Value = SMoney.Text Or (Val(DG2.Item(8, r).Value) = 0 And Not Users_Check(33)) Then
                                 MMun1 = Val(SolM.Text)
                             Else
                                 MMun1 = Val(DG2.Item(8, r).Value)

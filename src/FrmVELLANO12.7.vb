@@ -129,7 +129,7 @@ Partial Public Class FrmVELLANO12
                     If Sam = True And DG2.Item(2, I).Value <> "" Or Sam = False Then
                         ' Rows with no currency, no account, or the invoice's own currency use the
                         ' invoice rate SolM. Other rows use their own rate from column 8.
-                        If DG2.Item(7, I).Value = "" Or DG2.Item(2, I).Value = "" Or DG2.Item(7, I).Value = SMoney.Text Then A = Val(SolM.Text) Else A = Val(DG2.Item(8, I).Value)
+                        If DG2.Item(7, I).Value = "" Or DG2.Item(2, I).Value = "" Or DG2.Item(7, I).Value = SMoney.Text Or (Val(DG2.Item(8, I).Value) = 0 And Not Users_Check(33)) Then A = Val(SolM.Text) Else A = Val(DG2.Item(8, I).Value)
                         ' Users_Check(33) decides whether a rate multiplies or divides. The loop
                         ' and the final step below must use opposite operations.
                         If Users_Check(33) = True Then

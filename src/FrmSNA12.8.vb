@@ -529,7 +529,7 @@ Partial Public Class FrmSNA12
             SFind = InputBox(LMessage(151), STitle, SFind, -1, -1)
             ' SFind is shared with the F11 grid search, so the number entered here becomes the
             ' grid search text too.
-            If SFind <> 0 Then
+            If SFind <> "" Then
                 ' The invoice number is matched only within the current NoInv.
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then

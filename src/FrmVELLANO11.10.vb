@@ -241,7 +241,7 @@ Partial Public Class FrmVELLANO11
         On Error Resume Next
         If e.KeyCode = Keys.Enter Then SendKeys.Send("{TAB}") : Exit Sub
         If e.KeyCode = Keys.F4 And Not OpenHistory Then
-            SFind = InputBox(LMessage(151), STitle, SFind) : If SFind <> 0 Then
+            SFind = InputBox(LMessage(151), STitle, SFind) : If SFind <> "" Then
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS) : If DS.Tables("Stock_F").Rows.Count > 0 Then
                     ' Check_For_Edit runs for the record still shown, before UUID is switched
                     ' and Fill_Card loads the found invoice.

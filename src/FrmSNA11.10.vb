@@ -316,7 +316,7 @@ Partial Public Class FrmSNA11
         ElseIf e.KeyCode = Keys.F4 Then
             If Not OpenHistory Then
                 SFind = InputBox(LMessage(151), STitle, SFind)
-                If CDbl(SFind) <> 0 Then
+                If SFind <> "" Then
                     ' The search stays within this invoice type (NoInv).
                     Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                     If DS.Tables("Stock_F").Rows.Count > 0 Then

@@ -218,7 +218,7 @@ Partial Public Class FrmVELLANO13
         If e.KeyCode = Keys.Enter Then SendKeys.Send("{TAB}") : Exit Sub
         If e.KeyCode = Keys.F4 And OpenHistory = False Then
             SFind = InputBox(LMessage(154), STitle, SFind)
-            If SFind = 0 Then Exit Sub
+            If SFind = "" Then Exit Sub
             ' The search is limited to invoices with the current NoInv, and only the first match
             ' is loaded.
             Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)

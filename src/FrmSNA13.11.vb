@@ -267,7 +267,7 @@ Partial Public Class FrmSNA13
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And OpenHistory = False Then
             SFind = InputBox(LMessage(154), STitle, SFind)
-            If SFind = 0 Then Exit Sub
+            If SFind = "" Then Exit Sub
             ' The search is limited to this screen's invoice type through NoInv.
             Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
             If DS.Tables("Stock_F").Rows.Count > 0 Then

@@ -439,7 +439,7 @@ Partial Public Class FrmSNA11
         End If
 
         ' Uploading an invoice dated other than today needs an explicit Yes.
-        If SDate.Value <> Now.Date Then
+        If SDate.Value.Date <> Now.Date Then
             If MsgBox("إنتبه ! أنت تحاول تصدير فاتورة بتاريخ مختلف عن تاريخ التصدير ، فهل أنت متأكد ؟", vbQuestion + vbYesNo, STitle) <> vbYes Then
                 Exit Sub
             End If

@@ -1,6 +1,9 @@
 Partial Public Class FrmSNA11
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
     Private Sub C_Labels()
         Label22.Text = TInvoices01(35)
         Label3.Text = TInvoices01(8) & " : "
@@ -150,9 +153,9 @@ Partial Public Class FrmSNA11
         ' The font is set on every call, so a row that stops being a group row goes back to
         ' regular weight.
         If DG1(23, XX).Value = "G" Then
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold
         Else
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
         End If
     End Sub
     Private Sub DG_Size(ByVal Index As Int32)

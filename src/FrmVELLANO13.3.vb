@@ -10,6 +10,9 @@ Imports System.Text.Json
 Partial Public Class FrmVELLANO13
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
 #Region "Defintion"
 #End Region
 
@@ -175,9 +178,9 @@ Partial Public Class FrmVELLANO13
             End If
         End If
         If DG1.Item(23, XX).Value = "G" Then
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold
         Else
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
         End If
     End Sub
 

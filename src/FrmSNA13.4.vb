@@ -1,6 +1,9 @@
 Partial Public Class FrmSNA13
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
     Private Sub C_Labels()
         Label22.Text = TInvoices03(35)
         Label3.Text = TInvoices03(8) & " : "
@@ -153,9 +156,9 @@ Partial Public Class FrmSNA13
         ' Only rows whose TypeE is "G" are bold. Gathered rows have cell 23 replaced with "X"
         ' during loading, so they are never bold.
         If DG1.Rows(XX).Cells(23).Value = "G" Then
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold
         Else
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
         End If
     End Sub
 

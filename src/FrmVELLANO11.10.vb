@@ -271,6 +271,7 @@ Partial Public Class FrmVELLANO11
                 ' before ShowDialog.
                 Dim MAME01 As New FrmAME01 : History_Check(185, SCode.Text, "", SName.Text) : tNoInv = "" : tTPay = SCode.Text : Last_UUID_History = "" : T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
                 MAME01.RegistrationName.Text = SName.Text : MAME01.Tag = DS.Tables("ACC_A").Rows(0).Item("Identity").ToString : MAME01.ShowDialog(Me)
+                MAME01.Dispose()
             End If : DS.Tables("ACC_A").Clear()
         End If
     End Sub
@@ -301,6 +302,7 @@ Partial Public Class FrmVELLANO11
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & Replace(CCode.Text, "'", "''") & "'", "ACC_B", DS) : If DS.Tables("ACC_B").Rows.Count > 0 Then
                 Dim MAME01 As New FrmAME01 : History_Check(187, CCode.Text, "", Customer.Text) : tNoInv = "" : tTPay = CCode.Text : Last_UUID_History = "" : T_UUID = DS.Tables("ACC_B").Rows(0).Item("UUID").ToString
                 MAME01.RegistrationName.Text = Customer.Text : MAME01.Tag = DS.Tables("ACC_B").Rows(0).Item("Identity").ToString : MAME01.ShowDialog(Me)
+                MAME01.Dispose()
             End If : DS.Tables("ACC_B").Clear()
         End If
     End Sub
@@ -316,6 +318,7 @@ Partial Public Class FrmVELLANO11
                 ' reopened only when the contract came from another database.
                 If F_SLE80.LastDataBase.Text = "" Then CoD = "" Else GeneralConnection(DataName, False) : CoD = F_SLE80.LastDataBase.Text
             End If
+            F_SLE80.Dispose()
         End If
     End Sub
     Private Sub PayTime_KeyDown(sender As Object, e As KeyEventArgs) Handles PayTime.KeyDown

@@ -381,6 +381,7 @@ Partial Public Class FrmSNA11
                     Frm.RegistrationName.Text = SName.Text
                     Frm.Tag = DS.Tables("ACC_A").Rows(0)("Identity").ToString
                     Call Frm.ShowDialog(Me)
+                    Frm.Dispose()
                 End If
                 DS.Tables("ACC_A").Clear()
             End If
@@ -451,6 +452,7 @@ Partial Public Class FrmSNA11
                     Frm.RegistrationName.Text = Customer.Text
                     Frm.Tag = DS.Tables("ACC_B").Rows(0)("Identity").ToString
                     Frm.ShowDialog(Me)
+                    Frm.Dispose()
                 End If
                 DS.Tables("ACC_B").Clear()
             End If
@@ -485,6 +487,7 @@ Partial Public Class FrmSNA11
                         CoD = Frm.LastDataBase.Text
                     End If
                 End If
+                Frm.Dispose()
             End If
         End If
     End Sub

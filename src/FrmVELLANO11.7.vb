@@ -321,6 +321,7 @@ Partial Public Class FrmVELLANO11
                     ' if the dialog leaves this account's UUID here.
                     Last_UUID_History = ""
                     Tfrm.ShowDialog(Me)
+                    Tfrm.Dispose()
                     If T_UUID = Last_UUID_History Then
                         Ok = True
 
@@ -350,6 +351,7 @@ Partial Public Class FrmVELLANO11
                         Tfrm.Tag = CCId
                         Last_UUID_History = ""
                         Tfrm.ShowDialog(Me)
+                        Tfrm.Dispose()
                         If T_UUID = Last_UUID_History Then
                             Ok = True
 

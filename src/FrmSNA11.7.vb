@@ -269,6 +269,7 @@ Partial Public Class FrmSNA11
                     FA.Tag = MNNN
                     Last_UUID_History = ""
                     FA.ShowDialog(Me)
+                    FA.Dispose()
                     ' Ok becomes True only if the dialog set Last_UUID_History to the account's
                     ' UUID. Closing it any other way leaves the save blocked.
                     If T_UUID = Last_UUID_History Then
@@ -302,6 +303,7 @@ Partial Public Class FrmSNA11
                         FB.Tag = CXC
                         Last_UUID_History = ""
                         FB.ShowDialog(Me)
+                        FB.Dispose()
                         If T_UUID = Last_UUID_History Then
                             Ok = True
                         End If

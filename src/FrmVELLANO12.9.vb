@@ -130,6 +130,7 @@ Partial Public Class FrmVELLANO12
                     CoD = p.LastDataBase.Text
                 End If
             End If
+            p.Dispose()
         End If
     End Sub
 

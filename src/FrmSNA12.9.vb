@@ -119,6 +119,7 @@ Partial Public Class FrmSNA12
                     ' run only when LastDataBase is not empty. An empty value only clears CoD.
                     If FF.LastDataBase.Text = "" Then CoD = "" Else GeneralConnection(DataName, False) : CoD = FF.LastDataBase.Text()
                 End If
+                FF.Dispose()
             End If
         End If
     End Sub

@@ -301,6 +301,7 @@ Partial Public Class FrmVELLANO13
                 ' next time.
                 If Frm.LastDataBase.Text = "" Then CoD = "" Else GeneralConnection(DataName, False) : CoD = Frm.LastDataBase.Text
             End If
+            Frm.Dispose()
         End If
     End Sub
     Private Sub PayTime_KeyDown(sender As Object, e As KeyEventArgs) Handles PayTime.KeyDown

@@ -391,6 +391,7 @@ Partial Public Class FrmSNA13
                     CoD = frm.LastDataBase.Text
                 End If
             End If
+            frm.Dispose()
         End If
     End Sub
     Private Sub PayTime_KeyDown(sender As Object, e As KeyEventArgs) Handles PayTime.KeyDown

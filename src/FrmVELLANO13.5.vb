@@ -80,15 +80,16 @@ Partial Public Class FrmVELLANO13
             ' the rows selected in the picker's grid, with one query per row.
             If i = vbYes Then
                 Row = DG1.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For n As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, n, UUID)
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For n As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, n, UUID)
 
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
 
                     ' A new row is inserted only between items, so no blank row follows the last
                     ' one. Each insert goes below the current row and pushes later lines down.
-                    If n < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If n < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row += 1
                         DG1.Rows.Insert(Row)
                         ' Moving the current cell keeps the same column. The next

@@ -97,19 +97,20 @@ Partial Public Class FrmSNA13
                 ' vbYes imports every StockAB item marked with SSelect = 'X', in Code order. vbOK
                 ' imports only the rows highlighted in the dialog's grid, looked up one by one by
                 ' the UUID in column 0.
-                Call Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For j As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+                Dim StockDS As New DataSet
+                Call Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For j As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                     ' j is passed as the record index because this query returns every marked
                     ' item. The vbOK branch passes 0 because each of its queries returns a single
                     ' record.
-                    Call Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
+                    Call Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
 
                     Call Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
 
                     ' The row is taken from the grid's current row when the dialog closes, and the
                     ' Row argument is overwritten. Each record is written at Row, then a new row
                     ' is inserted below it for the next record.
-                    If j < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If j < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

@@ -311,11 +311,12 @@ Partial Public Class FrmVELLANO11
             i = FrmBLE1b.ShowDialog(Me)
             If i = 6 Then
                 Row = DG1.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For X As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, X, UUID)
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For X As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, X, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If X < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If X < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row += 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

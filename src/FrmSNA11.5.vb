@@ -293,11 +293,12 @@ Partial Public Class FrmSNA11
             ' rows selected in the picker grid.
             If i = 6 Then
                 Row = DG1.CurrentRow.Index
-                Call Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For Count As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                    Call Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, Count, UUID)
+                Dim StockDS As New DataSet
+                Call Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For Count As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                    Call Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, Count, UUID)
                     Call Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If Count < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If Count < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row += 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

@@ -269,12 +269,13 @@ Partial Public Class FrmVELLANO12
             i = T.ShowDialog(Me)
             If i = vbYes Then
                 Row = DG1.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For K As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, K, UUID)
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For K As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, K, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                     ' A new grid row is inserted after every picked item but the last.
-                    If K < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If K < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         ' DoEvents lets the grid repaint while many rows are added.
                         Row = Row + 1 : DG1.Rows.Insert(Row) : DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)
                     End If : Application.DoEvents()

@@ -309,12 +309,13 @@ Partial Public Class FrmSNA12
                 Row = DG1.CurrentRow.Index
                 ' vbYes loads every stock record marked SSelect = 'X' in Code order. Each record
                 ' fills the current row, then a row is inserted below it and becomes current.
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For R As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, R, UUID)
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For R As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, R, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
 
-                    If R < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If R < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

@@ -501,4 +501,39 @@ Public Class InvoiceJobsTests
         Assert.True(picker, "the line's date picker (TDate0) was not opened; " & Report())
         Assert.Empty(Errors)
     End Sub
+
+    ' The template's goods-received type → MenuI13 → FrmSAE13 → New → the English card (FrmVELLANO13), its rates
+    ' dividing (Check33 off): an entry line (DG2) of 100 in another currency with no rate of its own, against 100
+    ' credit: the card's rate stands in, so both sides show 100.
+    <Fact>
+    Public Sub GoodsInEntryLineWithoutRateBalances()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 1 Then Click(Main.xLangMenu)
+        Dim entry = Main.MenuI13.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = "Goods Received")
+        Assert.True(entry IsNot Nothing, "MenuI13 lists no goods-received type")
+        Dim totals As String = Nothing, multiply = ACCOUNT.MdlConnection.Users_Check(33)
+        DialogActions("FrmSAE13") = Sub(f)
+                                        Ctl(f, "P05").PerformClick()
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmVELLANO13") = Sub(f)
+                                            Ctl(f, "TabControl1").SelectedTab = Ctl(f, "TabPage2")
+                                            Dim g As DataGridView = Ctl(f, "DG2")
+                                            g(2, 0).Value = "H9A" : g(7, 0).Value = "H9X"
+                                            g(2, 1).Value = "H9B" : g(1, 1).Value = 100
+                                            Cell(f, 0, 0, "100", "DG2")
+                                            totals = Ctl(f, "Maden").Text & "|" & Ctl(f, "Daen").Text & "|" & Ctl(f, "Betwen").Text
+                                            Ctl(f, "CmdSave").Enabled = False
+                                            f.Close()
+                                        End Sub
+        Try
+            ACCOUNT.MdlConnection.Users_Check(33) = False
+            Click(entry)
+        Finally
+            ACCOUNT.MdlConnection.Users_Check(33) = multiply
+        End Try
+        CloseScreens()
+        Assert.Equal("100|100|0", totals)
+        Assert.Empty(Errors)
+    End Sub
 End Class

@@ -296,6 +296,7 @@ Partial Public Class FrmVELLANO20
                         DS.Clear()
                     Next : Add_To_DG0()
                 End If
+                FrmBLE1.Dispose()
             Else
                 Dim FrmBLE2 As New FrmBLE2
                 FrmBLE2.Tag = TSale.Text
@@ -306,6 +307,7 @@ Partial Public Class FrmVELLANO20
                         Is_Scale = False : Add_To_DG1("StockAB", -1)
                     Next
                 End If
+                FrmBLE2.Dispose()
             End If
         End If
     End Sub

@@ -441,10 +441,10 @@ Partial Public Class FrmVELLANO20
         If DS.Tables("Stock_F").Rows.Count = 0 Then
             Ok = True
         Else
-            If DS.Tables("Stock_F").Rows(0).Item("Number").ToString() = NumRec Then
+            If DS.Tables("Stock_F").Rows.Count = 1 And DS.Tables("Stock_F").Rows(0).Item("Number").ToString() = NumRec Then
                 Ok = True
             Else
-                If DS.Tables("Stock_F").Rows(0).Item("Number").ToString() <> NumRec Then Ok = False
+                Ok = False
             End If
         End If
         ' Empties the shared table so the next read does not see these rows.

@@ -319,6 +319,7 @@ Partial Public Class FrmSNA20
                     Next
                     Add_To_DG0()
                 End If
+                FrmBLA1.Dispose()
             Else
                 Dim FrmBLA2 As New FrmBLA2
                 ' The search dialog receives the sale type through its Tag.
@@ -332,6 +333,7 @@ Partial Public Class FrmSNA20
                         Add_To_DG1("StockAB", -1)
                     Next
                 End If
+                FrmBLA2.Dispose()
             End If
         End If
     End Sub

@@ -400,8 +400,8 @@ Partial Public Class FrmSNA20
         ToolTip1.SetToolTip(Label8, Label8.Tag)
     End Sub
     ''' <summary>
-    ''' Sets Ok to True when NumInv is unused or is used by this record (NumRec). Otherwise it sets
-    ''' Ok to False. Only the first matching row is compared.
+    ''' Sets Ok to True when NumInv is unused or is used by this record (NumRec) alone. Otherwise
+    ''' it sets Ok to False.
     ''' </summary>
     Private Sub Is_Older()
         On Error Resume Next
@@ -414,9 +414,9 @@ Partial Public Class FrmSNA20
         End If
         If DS.Tables("Stock_F").Rows.Count = 0 Then
             Ok = True
-        ElseIf DS.Tables("Stock_F").Rows(0).Item("Number").ToString = NumRec Then
+        ElseIf DS.Tables("Stock_F").Rows.Count = 1 And DS.Tables("Stock_F").Rows(0).Item("Number").ToString = NumRec Then
             Ok = True
-        ElseIf Not DS.Tables("Stock_F").Rows(0).Item("Number").ToString = NumRec Then
+        Else
             Ok = False
         End If
         DS.Tables("Stock_F").Clear()

@@ -275,6 +275,7 @@ Partial Public Class FrmSNA20
         ' The reduction minus its VAT share becomes the discount, e.g. 115 to 100 gives 15 - 1.96
         ' = 13.04.
         SolH.Text = Val(SolNet.Text) - NewTotal - Amount
+        Add_To_DG0()
     End Sub
 
     Private Sub FillDataSetAndView()

@@ -317,6 +317,10 @@ Partial Public Class FrmSPE2
         Call SumNumbers()
     End Sub
 
+    Private Function SqlText(ByVal Value As Object) As String
+        Return Convert.ToString(Value).Replace("'", "''")
+    End Function
+
     Private Sub Add_Rec(ByVal Amount As Double, ByVal SCode As String, ByVal SName As String, ByVal NumCode As Integer, ByVal TF As Boolean)
         On Error Resume Next
         Dim NC As Integer
@@ -335,13 +339,13 @@ Partial Public Class FrmSPE2
             SC = 1
         End If
         If TF = True Then
-            Data_Insert("ACC_E", "[Number], [Num], [Money], [RMoney], [SolM], [NumCode], [Code], [Name], [Maden], [Daen], [Note], [Abeer], [SNumInv], [NumInv], [SNumDoc], [NumDoc], [Type], [NCustomer], [CCode], [Customer], [Date]", tNumInv & ", " & NumP & ", '" & Me.DS.Tables("Stock_F").Rows(0).Item("Money").ToString & "', '" & Me.DS.Tables("Stock_F").Rows(0).Item("RMoney").ToString & "', " & Me.DS.Tables("Stock_F").Rows(0).Item("SolM").ToString & ", " & NumCode & ", '" & SCode & "', '" & SName & "', " & Amount & ", 0, '" & gStr & "', " & Change_To_String(False) & ", '', " & SC & ", '" & R & "', " & NC & ", 0, 0, '', '', '" & Format(CDate(Me.DS.Tables("Stock_F").Rows(0).Item("Date").ToString), S_Date) & "'")
+            Data_Insert("ACC_E", "[Number], [Num], [Money], [RMoney], [SolM], [NumCode], [Code], [Name], [Maden], [Daen], [Note], [Abeer], [SNumInv], [NumInv], [SNumDoc], [NumDoc], [Type], [NCustomer], [CCode], [Customer], [Date]", tNumInv & ", " & NumP & ", '" & Me.DS.Tables("Stock_F").Rows(0).Item("Money").ToString & "', '" & Me.DS.Tables("Stock_F").Rows(0).Item("RMoney").ToString & "', " & Me.DS.Tables("Stock_F").Rows(0).Item("SolM").ToString & ", " & NumCode & ", '" & SqlText(SCode) & "', '" & SqlText(SName) & "', " & Amount & ", 0, '" & SqlText(gStr) & "', " & Change_To_String(False) & ", '', " & SC & ", '" & R & "', " & NC & ", 0, 0, '', '', '" & Format(CDate(Me.DS.Tables("Stock_F").Rows(0).Item("Date").ToString), S_Date) & "'")
             If Me.DS.Tables("Stock_F").Rows(0).Item("Send").ToString Then
                 Call Make_HR(Amount, Val(Me.DS.Tables("Stock_F").Rows(0).Item("SolM").ToString), Me.DS.Tables("Stock_F").Rows(0).Item("Money").ToString, True, SCode, tNumInv, CDate(Me.DS.Tables("Stock_F").Rows(0).Item("Date").ToString))
                 If Inv = True And NC <> 0 Then Call Ins_To_Pay(Amount, 0, NC, False, Val(Me.DS.Tables("Stock_F").Rows(0).Item("SolM").ToString), tNumInv, "", SCode, SName, NumCode)
             End If
         Else
-            Data_Insert("ACC_E", "[Number], [Num], [Money], [RMoney], [SolM], [NumCode], [Code], [Name], [Daen], [Maden], [Note], [Abeer], [SNumInv], [NumInv], [SNumDoc], [NumDoc], [Type], [NCustomer], [CCode], [Customer], [Date]", tNumInv & ", " & NumP & ", '" & Me.DS.Tables("Stock_F").Rows(0).Item("Money").ToString & "', '" & Me.DS.Tables("Stock_F").Rows(0).Item("RMoney").ToString & "', " & Me.DS.Tables("Stock_F").Rows(0).Item("SolM").ToString & ", " & NumCode & ", '" & SCode & "', '" & SName & "', " & Amount & ", 0, '" & gStr & "', " & Change_To_String(False) & ", '', " & SC & ", '" & R & "', " & NC & ", 0, 0, '', '', '" & Format(CDate(Me.DS.Tables("Stock_F").Rows(0).Item("Date").ToString), S_Date) & "'")
+            Data_Insert("ACC_E", "[Number], [Num], [Money], [RMoney], [SolM], [NumCode], [Code], [Name], [Daen], [Maden], [Note], [Abeer], [SNumInv], [NumInv], [SNumDoc], [NumDoc], [Type], [NCustomer], [CCode], [Customer], [Date]", tNumInv & ", " & NumP & ", '" & Me.DS.Tables("Stock_F").Rows(0).Item("Money").ToString & "', '" & Me.DS.Tables("Stock_F").Rows(0).Item("RMoney").ToString & "', " & Me.DS.Tables("Stock_F").Rows(0).Item("SolM").ToString & ", " & NumCode & ", '" & SqlText(SCode) & "', '" & SqlText(SName) & "', " & Amount & ", 0, '" & SqlText(gStr) & "', " & Change_To_String(False) & ", '', " & SC & ", '" & R & "', " & NC & ", 0, 0, '', '', '" & Format(CDate(Me.DS.Tables("Stock_F").Rows(0).Item("Date").ToString), S_Date) & "'")
             If Me.DS.Tables("Stock_F").Rows(0).Item("Send").ToString Then
                 Call Make_HR(Amount, Val(Me.DS.Tables("Stock_F").Rows(0).Item("SolM").ToString), Me.DS.Tables("Stock_F").Rows(0).Item("Money").ToString, False, SCode, tNumInv, CDate(Me.DS.Tables("Stock_F").Rows(0).Item("Date").ToString))
                 If Inv = True And NC <> 0 Then Call Ins_To_Pay(Amount, 0, NC, True, Val(Me.DS.Tables("Stock_F").Rows(0).Item("SolM").ToString), tNumInv, "", SCode, SName, NumCode)

@@ -210,13 +210,14 @@ Partial Public Class FrmSPE2
                 tName = ttName
                 i = FrmAL11.ShowDialog(Me)
                 If i = vbYes Or i = vbOK Then
-                    Row = .CurrentRow.Index
+                    If Row < 0 Then Row = .CurrentRow.Index
                     Dim Sel As DataGridViewRow
                     For Each Sel In FrmAL11.DG.SelectedRows
                         .Item(5, Row).Value = FrmAL11.DG.Item(1, Sel.Index).Value
                         .Item(6, Row).Value = FrmAL11.DG.Item(2, Sel.Index).Value
                     Next
                 End If
+                FrmAL11.Dispose()
             End With
         End If
     End Sub
@@ -225,7 +226,7 @@ Partial Public Class FrmSPE2
         On Error Resume Next
         With Me.DG
             If Asc(KeyCode) <> Keys.Return And Asc(KeyCode) <> Keys.Escape Then
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         Call Activation_Item(3)
                         If .Item(Col, Row).Value = "" Then

@@ -270,6 +270,7 @@ Partial Public Class FrmSPE2
             ' Results 1 and 6 are DialogResult OK and Yes. Column 1 of the chosen row becomes the
             ' code, which triggers the lookup.
             If i = 1 Or i = 6 Then Code11.Text = FrmAL1.DG.Item(1, FrmAL1.DG.CurrentRow.Index).Value
+            FrmAL1.Dispose()
         End If
     End Sub
 
@@ -377,14 +378,14 @@ Partial Public Class FrmSPE2
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
                 ' F2 opens the overlay editor for the current cell.
-                Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                Call pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 ' F3 copies the value from the row above, so it does nothing on the first row.
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 5 Then
-                Call Activation_FrmAL1(DG.Item(5, DG.CurrentRow.Index).Value, "", 0)
+                Call Activation_FrmAL1(DG.Item(5, DG.CurrentRow.Index).Value, "", -1)
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 6 Then
-                Call Activation_FrmAL1("", DG.Item(6, DG.CurrentRow.Index).Value, 0)
+                Call Activation_FrmAL1("", DG.Item(6, DG.CurrentRow.Index).Value, -1)
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 2 Then
                 Call Read_Text(ACombo1, "Stock_J", "Note")
                 Call Activation_Item(1)
@@ -393,7 +394,7 @@ Partial Public Class FrmSPE2
                 Call Read_Text(ACombo1, "ACC_K", "Type")
                 Call Activation_Item(1)
                 ACombo1.Text = DG.Item(4, DG.CurrentRow.Index).Value
-            ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 14 Then
+            ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 1 Then
                 Call Activation_Item(3)
                 ' An empty date in column 1 falls back to the first payment date.
                 If DG.Item(1, DG.CurrentRow.Index).Value = "" Then TDate.Value = FPay.Value Else TDate.Value = CDate(DG.Item(1, DG.CurrentRow.Index).Value)

@@ -4,9 +4,9 @@ Partial Public Class FrmSPE2
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
         Dim Tmp As ComboBox
         If DG.CurrentCell.ColumnIndex = 5 Then
-            Activation_FrmAL1(DG(5, DG.CurrentRow.Index).Value, "", 0)
+            Activation_FrmAL1(DG(5, DG.CurrentRow.Index).Value, "", -1)
         ElseIf DG.CurrentCell.ColumnIndex = 6 Then
-            Activation_FrmAL1("", DG(6, DG.CurrentRow.Index).Value, 0)
+            Activation_FrmAL1("", DG(6, DG.CurrentRow.Index).Value, -1)
         ElseIf DG.CurrentCell.ColumnIndex = 2 Then
             Tmp = ACombo1
             Read_Text(Tmp, "Stock_J", "Note")

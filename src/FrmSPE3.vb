@@ -254,6 +254,7 @@ Public Class FrmSPE3
                     DG.Item(6, Row).Value = A.DG.Item(2, ZRow.Index).Value
                 Next
             End If
+            A.Dispose()
         End If
     End Sub
     '_________________________________Edit Grid Values____________________________________________
@@ -897,6 +898,7 @@ Public Class FrmSPE3
             If i = 1 Or i = 6 Then
                 Code11.Text = A.DG.Item(1, A.DG.CurrentRow.Index).Value
             End If
+            A.Dispose()
         End If
     End Sub
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown

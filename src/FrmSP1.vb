@@ -1010,14 +1010,17 @@ Public Class FrmSP1
         With DG
             If .RowCount = 0 Then
                 Exit Sub
-            ElseIf .Item(5, .CurrentRow.Index).Value = "" Then
+            End If
+            Dim HitRow As Integer = .HitTest(e.X, e.Y).RowIndex
+            If HitRow < 0 Then HitRow = .CurrentRow.Index
+            If .Item(5, HitRow).Value = "" Then
                 Exit Sub
             ElseIf e.Button = MouseButtons.Right Then
                 PopMnu.Show(MousePosition.X, MousePosition.Y)
                 If DatabaseType = True Then
                     GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = @Code"
                     GSQLCmd.Parameters.Clear()
-                    GSQLCmd.Parameters.AddWithValue("@Code", DG.Item(5, DG.CurrentRow.Index).Value)
+                    GSQLCmd.Parameters.AddWithValue("@Code", DG.Item(5, HitRow).Value)
                     GDR = GSQLCmd.ExecuteReader()
                     GDR.Read()
                     If GDR.HasRows = True Then T_NumRec = GDR("Number")
@@ -1026,14 +1029,14 @@ Public Class FrmSP1
                 Else
                     AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = ?"
                     AccessCmd.Parameters.Clear()
-                    AccessCmd.Parameters.AddWithValue("@Code", DG.Item(5, DG.CurrentRow.Index).Value)
+                    AccessCmd.Parameters.AddWithValue("@Code", DG.Item(5, HitRow).Value)
                     AccessDR = AccessCmd.ExecuteReader()
                     AccessDR.Read()
                     If AccessDR.HasRows = True Then T_NumRec = AccessDR("Number")
                     AccessDR.Close()
                     AccessCmd.Parameters.Clear()
                 End If
-                tCode = DG.Item(5, DG.CurrentRow.Index).Value
+                tCode = DG.Item(5, HitRow).Value
             End If
         End With
     End Sub

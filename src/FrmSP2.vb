@@ -992,13 +992,15 @@ Public Class FrmSP2
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         With DG
             If .RowCount = 0 Then Exit Sub
-            If .Item(5, .CurrentRow.Index).Value = "" Then Exit Sub
+            Dim HitRow As Integer = .HitTest(e.X, e.Y).RowIndex
+            If HitRow < 0 Then HitRow = .CurrentRow.Index
+            If .Item(5, HitRow).Value = "" Then Exit Sub
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 PopMnu.Show(MousePosition.X, MousePosition.Y)
                 If DatabaseType Then
                     GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = @Code"
                     GSQLCmd.Parameters.Clear()
-                    GSQLCmd.Parameters.AddWithValue("@Code", CStr(.Item(5, .CurrentRow.Index).Value))
+                    GSQLCmd.Parameters.AddWithValue("@Code", CStr(.Item(5, HitRow).Value))
                     GDR = GSQLCmd.ExecuteReader
                     GDR.Read()
                     If GDR.HasRows Then T_NumRec = CInt(GDR.Item("Number"))
@@ -1007,14 +1009,14 @@ Public Class FrmSP2
                 Else
                     AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = ?"
                     AccessCmd.Parameters.Clear()
-                    AccessCmd.Parameters.AddWithValue("@Code", CStr(.Item(5, .CurrentRow.Index).Value))
+                    AccessCmd.Parameters.AddWithValue("@Code", CStr(.Item(5, HitRow).Value))
                     AccessDR = AccessCmd.ExecuteReader
                     AccessDR.Read()
                     If AccessDR.HasRows Then T_NumRec = CInt(AccessDR.Item("Number"))
                     AccessDR.Close()
                     AccessCmd.Parameters.Clear()
                 End If
-                tCode = .Item(5, .CurrentRow.Index).Value
+                tCode = .Item(5, HitRow).Value
             End If
         End With
     End Sub

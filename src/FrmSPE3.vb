@@ -1087,13 +1087,15 @@ Public Class FrmSPE3
         If DG.RowCount = 0 Then
             Exit Sub
         End If
-        If DG.Item(5, DG.CurrentRow.Index).Value = "" Then
+        Dim HitRow As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If HitRow < 0 Then HitRow = DG.CurrentRow.Index
+        If DG.Item(5, HitRow).Value = "" Then
             Exit Sub
         End If
         If e.Button = Windows.Forms.MouseButtons.Right Then
             PopMnu.Show(System.Windows.Forms.Control.MousePosition.X, System.Windows.Forms.Control.MousePosition.Y)
             If DatabaseType = 0 Then
-                GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & SQL_Text(DG.Item(5, DG.CurrentRow.Index).Value) & "'"
+                GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & SQL_Text(DG.Item(5, HitRow).Value) & "'"
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 If GDR.HasRows Then
@@ -1101,7 +1103,7 @@ Public Class FrmSPE3
                 End If
                 GDR.Close()
             ElseIf DatabaseType = 1 Then
-                AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & SQL_Text(DG.Item(5, DG.CurrentRow.Index).Value) & "'"
+                AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & SQL_Text(DG.Item(5, HitRow).Value) & "'"
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 If AccessDR.HasRows Then
@@ -1109,7 +1111,7 @@ Public Class FrmSPE3
                 End If
                 AccessDR.Close()
             ElseIf DatabaseType = 2 Then
-                MySQLCmd.CommandText = "SELECT * FROM ACC_A Where Code = '" & SQL_Text(DG.Item(5, DG.CurrentRow.Index).Value) & "'"
+                MySQLCmd.CommandText = "SELECT * FROM ACC_A Where Code = '" & SQL_Text(DG.Item(5, HitRow).Value) & "'"
                 MyDR = MySQLCmd.ExecuteReader
                 MyDR.Read()
                 If MyDR.HasRows Then
@@ -1117,7 +1119,7 @@ Public Class FrmSPE3
                 End If
                 MyDR.Close()
             End If
-            tCode = DG.Item(5, DG.CurrentRow.Index).Value
+            tCode = DG.Item(5, HitRow).Value
         End If
     End Sub
     Private Sub Text1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Text1.KeyPress, ACombo1.KeyPress

@@ -103,8 +103,8 @@ Public Class FrmSycAN
         End If
     End Sub
     ''' <summary>
-    ''' Sets Ok to True when no branch has this code or name, or when the first match found is this
-    ''' same record. Only the first matching row is examined.
+    ''' Sets Ok to True when no branch has this code or name, or when every match found is this
+    ''' same record.
     ''' </summary>
     Private Sub Is_Older()
         On Error Resume Next
@@ -121,12 +121,12 @@ Public Class FrmSycAN
         If Not DR.HasRows Then
             Ok = True
         Else
-            DR.Read()
-            If DR("Id") = NumRec Then
-                Ok = True
-            ElseIf DR("Id") <> NumRec Then
-                Ok = False
-            End If
+            Ok = True
+            While DR.Read()
+                If DR("Id") <> NumRec Then
+                    Ok = False
+                End If
+            End While
         End If
         DR.Close()
         OCn.Close()

@@ -353,6 +353,8 @@ Public Class FrmSycEN
     Private Sub DG1_Click(sender As Object, e As EventArgs) Handles DG1.Click
         ' The grid can only be edited from code, so the checkbox columns are toggled here on
         ' click.
+        Dim P As Point = DG1.PointToClient(MousePosition)
+        If DG1.HitTest(P.X, P.Y).Type <> DataGridViewHitTestType.Cell OrElse DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 1 Then
             DG1.Item(1, DG1.CurrentRow.Index).Value = Not DG1.Item(1, DG1.CurrentRow.Index).Value
         ElseIf DG1.CurrentCell.ColumnIndex = 2 Then
@@ -367,6 +369,8 @@ Public Class FrmSycEN
     End Sub
 
     Private Sub DG1_DoubleClick(sender As Object, e As EventArgs) Handles DG1.DoubleClick
+        Dim P As Point = DG1.PointToClient(MousePosition)
+        If DG1.HitTest(P.X, P.Y).Type <> DataGridViewHitTestType.Cell OrElse DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 1 Then
             DG1.Item(1, DG1.CurrentRow.Index).Value = Not DG1.Item(1, DG1.CurrentRow.Index).Value
         ElseIf DG1.CurrentCell.ColumnIndex = 2 Then

@@ -179,7 +179,7 @@ Public Class FrmZAA40
         ' refresh follows only a save.
         Dim F_Shoo As New FrmZNA40 : DG.Focus() : New_Edit(22) = P04.Enabled : Is_Save(22) = False
         T_UUID = DG(0, DG.CurrentRow.Index).Value
-        If Users_Check(10) = True Then F_Shoo.Show(Me) Else F_Shoo.ShowDialog(Me)
+        If Users_Check(10) = True Then F_Shoo.Show(Me) Else F_Shoo.ShowDialog(Me) : F_Shoo.Dispose()
         If Is_Save(22) = True Then Flex_Ref()
     End Sub
     '*********************************************
@@ -188,7 +188,7 @@ Public Class FrmZAA40
         Dim F_Shoo As New FrmZNA40
         ' An empty T_UUID together with New_Edit True opens the editor for a new entry.
         Is_Save(22) = False : T_UUID = "" : New_Edit(22) = True
-        If Users_Check(10) = True Then F_Shoo.Show(Me) Else F_Shoo.ShowDialog(Me)
+        If Users_Check(10) = True Then F_Shoo.Show(Me) Else F_Shoo.ShowDialog(Me) : F_Shoo.Dispose()
         If Is_Save(22) = True Then Flex_Ref()
     End Sub
     Private Sub P06_Click(sender As Object, e As EventArgs) Handles P06.Click
@@ -224,7 +224,7 @@ Public Class FrmZAA40
             e.SuppressKeyPress = True
             Dim F_Shoo As New FrmZNA40
             T_UUID = DG(0, DG.CurrentRow.Index).Value : New_Edit(22) = P04.Enabled : Is_Save(22) = False
-            If Users_Check(10) = True Then F_Shoo.Show(Me) Else F_Shoo.ShowDialog(Me)
+            If Users_Check(10) = True Then F_Shoo.Show(Me) Else F_Shoo.ShowDialog(Me) : F_Shoo.Dispose()
             If Is_Save(22) = True Then Flex_Ref()
         End If
     End Sub

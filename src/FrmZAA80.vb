@@ -188,11 +188,13 @@ Public Class FrmZAA80
                 ' which fills F_Name.
                 F_Code.Text = FO.DG.Item(1, FO.DG.CurrentRow.Index).Value
             End If
+            FO.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(71) = True And Option2.Checked = True Then
             Dim FO As New FrmALA04 : tCode = F_Code.Text : tName = F_Name.Text : i = FO.ShowDialog(Me)
             If i = 1 Or i = 6 Then
                 F_Code.Text = FO.DG.Item(1, FO.DG.CurrentRow.Index).Value
             End If
+            FO.Dispose()
         End If
     End Sub
 
@@ -203,11 +205,13 @@ Public Class FrmZAA80
             If i = 1 Or i = 6 Then
                 T_Code.Text = FO.DG.Item(1, FO.DG.CurrentRow.Index).Value
             End If
+            FO.Dispose()
         ElseIf e.KeyCode = Keys.F4 And Users_EmpChk(71) = True And Option2.Checked = True Then
             Dim FO As New FrmALA04 : tCode = T_Code.Text : tName = T_Name.Text : i = FO.ShowDialog(Me)
             If i = 1 Or i = 6 Then
                 T_Code.Text = FO.DG.Item(1, FO.DG.CurrentRow.Index).Value
             End If
+            FO.Dispose()
         End If
     End Sub
 

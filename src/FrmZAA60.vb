@@ -229,14 +229,14 @@ Public Class FrmZAA60
         DG.Focus() : New_Edit(29) = P04.Enabled : Is_Save(29) = False : T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
         ' When Show is used the call returns at once, Is_Save(29) is still False and the list is
         ' not refreshed.
-        If Users_Check(10) Then F.Show(Me) Else F.ShowDialog(Me)
+        If Users_Check(10) Then F.Show(Me) Else F.ShowDialog(Me) : F.Dispose()
         If Is_Save(29) Then Flex_Ref()
     End Sub
 
     Private Sub P05_Click(sender As Object, e As EventArgs) Handles P05.Click
         On Error Resume Next
         Dim F As New FrmZNA60 : Is_Save(29) = False : T_UUID = "" : New_Edit(29) = True
-        If Users_Check(10) Then F.Show(Me) Else F.ShowDialog(Me)
+        If Users_Check(10) Then F.Show(Me) Else F.ShowDialog(Me) : F.Dispose()
         If Is_Save(29) Then Flex_Ref()
     End Sub
 
@@ -299,7 +299,7 @@ Public Class FrmZAA60
             e.SuppressKeyPress = True
             Dim F As New FrmZNA60
             T_UUID = DG.Item(0, DG.CurrentRow.Index).Value : New_Edit(29) = P04.Enabled : Is_Save(29) = False
-            If Users_Check(10) Then F.Show(Me) Else F.ShowDialog(Me)
+            If Users_Check(10) Then F.Show(Me) Else F.ShowDialog(Me) : F.Dispose()
             If Is_Save(29) Then Flex_Ref()
         End If
     End Sub

@@ -240,6 +240,7 @@ Public Class FrmZAE60
             F1.Show(Me)
         Else
             F1.ShowDialog(Me)
+            F1.Dispose()
         End If
         If Is_Save(29) Then Call Flex_Ref()
     End Sub
@@ -252,6 +253,7 @@ Public Class FrmZAE60
             F1.Show(Me)
         Else
             F1.ShowDialog(Me)
+            F1.Dispose()
         End If
         If Is_Save(29) Then Call Flex_Ref()
     End Sub
@@ -306,6 +308,7 @@ Public Class FrmZAE60
                 F1.Show(Me)
             Else
                 F1.ShowDialog(Me)
+                F1.Dispose()
             End If
             If Is_Save(29) Then Call Flex_Ref()
         End If

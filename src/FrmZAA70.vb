@@ -195,6 +195,7 @@ Public Class FrmZAA70
             Frm.Show(Me)
         Else
             Frm.ShowDialog(Me)
+            Frm.Dispose()
         End If
         If Is_Save(30) = True Then Call Flex_Ref()
     End Sub
@@ -208,6 +209,7 @@ Public Class FrmZAA70
             Frm.Show(Me)
         Else
             Frm.ShowDialog(Me)
+            Frm.Dispose()
         End If
         If Is_Save(30) = True Then Call Flex_Ref()
     End Sub
@@ -252,6 +254,7 @@ Public Class FrmZAA70
                 Frm.Show(Me)
             Else
                 Frm.ShowDialog(Me)
+                Frm.Dispose()
             End If
             If Is_Save(30) = True Then Call Flex_Ref()
 

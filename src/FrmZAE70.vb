@@ -201,6 +201,7 @@ Public Class FrmZAE70
             FNew.Show(Me)
         Else
             FNew.ShowDialog(Me)
+            FNew.Dispose()
         End If
         ' After a modeless Show this line runs at once, so the list refreshes here only after the
         ' modal dialog.
@@ -215,6 +216,7 @@ Public Class FrmZAE70
             FNew.Show(Me)
         Else
             FNew.ShowDialog(Me)
+            FNew.Dispose()
         End If
         If Is_Save(30) = True Then Flex_Ref()
     End Sub
@@ -253,6 +255,7 @@ Public Class FrmZAE70
                 FNew.Show(Me)
             Else
                 FNew.ShowDialog(Me)
+                FNew.Dispose()
             End If
             If Is_Save(30) = True Then Flex_Ref()
         End If

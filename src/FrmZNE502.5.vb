@@ -88,11 +88,16 @@ Partial Public Class FrmZNE502
         On Error Resume Next
         If MsgBox(MdlConnection.LMessage(39), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, MdlConnection.STitle) = MsgBoxResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
-            Module01.DeleteData("ACC_T", " Where T_UUID = '0' And [Amount] >= 7 And [Amount] <= 8 And [Num] > 100")
             ' Restore runs the other way: rows are read through the point-of-sale connection and
             ' written to the main database with T_UUID '0'. The list and card are then reloaded.
             MdlConnection.DataPOSAdapter = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM [ACC_T] Where [Number] = 0 And [Amount] >= 7 And [Amount] <= 8 And [Num] > 100 Order By [Amount], [NumK], [Num]", MdlConnection.POSCon)
             MdlConnection.DataPOSAdapter.Fill(DS, "ACC_T")
+            If Err.Number <> 0 Then
+                Me.Cursor = Cursors.Default
+                MsgBox(Err.Description, MsgBoxStyle.Critical, MdlConnection.STitle)
+                Exit Sub
+            End If
+            Module01.DeleteData("ACC_T", " Where T_UUID = '0' And [Amount] >= 7 And [Amount] <= 8 And [Num] > 100")
             For rowIndex As Integer = 0 To DS.Tables("ACC_T").Rows.Count - 1
                 Module01.InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]", "'0', " & DS.Tables("ACC_T").Rows(rowIndex)("Num").ToString & ", " & DS.Tables("ACC_T").Rows(rowIndex)("NumK").ToString & ", '" & Replace(DS.Tables("ACC_T").Rows(rowIndex)("NumDoc").ToString, "'", "''") & "', " & DS.Tables("ACC_T").Rows(rowIndex)("Amount").ToString & ", '" & Replace(DS.Tables("ACC_T").Rows(rowIndex)("Note").ToString, "'", "''") & "'")
             Next
@@ -247,9 +252,10 @@ Partial Public Class FrmZNE502
     Private Sub Note43_70_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles Note43_70.ItemCheck
         Dim invIndex As Integer = NoInv.SelectedIndex
         ' Only for the second operation type, entries 14 and 15 of Note43_70 keep their check
-        ' state when the selected item is one of them.
+        ' state when the user toggles them, which is the selected item. Other entries, as a card
+        ' loads, change freely.
         If invIndex <> 1 Then Exit Sub
-        If Note43_70.SelectedIndex = 14 Or Note43_70.SelectedIndex = 15 Then e.NewValue = e.CurrentValue
+        If e.Index = Note43_70.SelectedIndex And (e.Index = 14 Or e.Index = 15) Then e.NewValue = e.CurrentValue
     End Sub
 
     Private Sub SCode_TextChanged(sender As Object, e As EventArgs) Handles Note13.TextChanged, Note12.TextChanged, Note11.TextChanged, Note08.TextChanged, Note07.TextChanged, Note06.TextChanged, Note05.TextChanged, Note14.TextChanged, Note10.TextChanged, Note09.TextChanged
@@ -284,6 +290,7 @@ Partial Public Class FrmZNE502
             If result = 1 Or result = 6 Then
                 sender.Text = frm.DG(1, frm.DG.CurrentRow.Index).Value
             End If
+            frm.Dispose()
         End If
     End Sub
 

@@ -138,6 +138,7 @@ Public Class FrmZME502
             If i = 1 Or i = 6 Then
                 Code13.Text = F01.DG.Rows(F01.DG.CurrentRow.Index).Cells(1).Value
             End If
+            F01.Dispose()
         End If
     End Sub
     Private Sub Code14_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Code14.KeyDown
@@ -150,6 +151,7 @@ Public Class FrmZME502
             If i = 1 Or i = 6 Then
                 Code14.Text = F01.DG.Rows(F01.DG.CurrentRow.Index).Cells(1).Value
             End If
+            F01.Dispose()
         End If
     End Sub
     Private Sub Code15_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Code15.KeyDown
@@ -162,6 +164,7 @@ Public Class FrmZME502
             If i = 1 Or i = 6 Then
                 Code15.Text = F01.DG.Rows(F01.DG.CurrentRow.Index).Cells(1).Value
             End If
+            F01.Dispose()
         End If
     End Sub
     '############################################################################################################

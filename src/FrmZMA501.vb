@@ -100,6 +100,7 @@ Public Class FrmZMA501
             ' 1 and 6 are DialogResult.OK and Yes. Setting Code11.Text fires Code11_TextChanged,
             ' which fills in the account name.
             If i = 1 Or i = 6 Then Code11.Text = fr.DG.Item(1, fr.DG.CurrentRow.Index).Value
+            fr.Dispose()
         End If
     End Sub
 
@@ -111,6 +112,7 @@ Public Class FrmZMA501
             tName = Name12.Text
             i = fr.ShowDialog(Me)
             If i = 1 Or i = 6 Then Code12.Text = fr.DG.Item(1, fr.DG.CurrentRow.Index).Value
+            fr.Dispose()
         End If
     End Sub
 

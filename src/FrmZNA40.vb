@@ -386,6 +386,16 @@ Public Class FrmZNA40
     End Sub
     '=============================================================
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
+        If CmdSave.Enabled And Users_Check(0) = True Then
+            ' The same Yes/No/Cancel prompt as CmdNew: 2 stays on the card, 6 saves first.
+            T_NumRec = MsgBox(LMessage(18), vbOKCancel + vbAbortRetryIgnore + vbQuestion, STitle)
+            If T_NumRec = 2 Then Exit Sub
+            Ok = True
+            Me.Cursor = Cursors.WaitCursor
+            If T_NumRec = 6 Then Call S_Save()
+            Me.Cursor = Cursors.Default
+            If Not Ok Then Exit Sub
+        End If
         Ok = False
         If sender.Name = "MoveFirst" Then
             If Id_Number.Items.Count > 0 Then

@@ -179,6 +179,8 @@ Public Class FrmZNE40
         ' Only the first row with the same first and last name is checked; a match passes only
         ' when it is this card's own Number.
         Read_To_DataSet("Select [Number] From [Phones]" & " Where [FirstName] = '" & SqlText(FirstName.Text) & "' And [LastName] = '" & SqlText(LastName.Text) & "'", "Phones", DS)
+        Ok = False
+        If Not DS.Tables.Contains("Phones") Then Exit Sub
         If DS.Tables("Phones").Rows.Count = 0 Then
             Ok = True
         Else
@@ -467,8 +469,10 @@ E1:
         ' Ok stays False at either end of the list, so the card is not reloaded.
         Ok = False
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1

@@ -428,6 +428,7 @@ Public Class FrmZNE60
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 Text04.Text = FrmU.DG.Item(1, FrmU.DG.CurrentRow.Index).Value
             End If
+            FrmU.Dispose()
         End If
     End Sub
     Private Sub Text05_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text05.KeyDown
@@ -442,6 +443,7 @@ Public Class FrmZNE60
             If i = DialogResult.OK Or i = DialogResult.Yes Then
                 Text05.Text = FrmU.DG.Item(1, FrmU.DG.CurrentRow.Index).Value
             End If
+            FrmU.Dispose()
         End If
     End Sub
 
@@ -474,6 +476,17 @@ Public Class FrmZNE60
     ''' within bounds.
     ''' </summary>
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
+        Ok = True
+        If CmdSave.Enabled = True And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, STitle)
+            If T_NumRec = vbCancel Then Exit Sub
+            If T_NumRec = vbYes Then
+                Me.Cursor = Cursors.WaitCursor
+                Call S_Save()
+                Me.Cursor = Cursors.Default
+            End If
+            If Not Ok Then Exit Sub
+        End If
         Ok = False
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0

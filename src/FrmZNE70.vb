@@ -381,6 +381,7 @@ Public Class FrmZNE70
             If i = 1 Or i = 6 Then
                 Text04.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -396,6 +397,7 @@ Public Class FrmZNE70
             If i = 1 Or i = 6 Then
                 Text05.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -422,6 +424,14 @@ Public Class FrmZNE70
     End Sub
 
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
+        If CmdSave.Enabled And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, STitle)
+            If T_NumRec = MsgBoxResult.Cancel Then Exit Sub
+            Ok = True
+            Me.Cursor = Cursors.WaitCursor : If T_NumRec = MsgBoxResult.Yes Then S_Save()
+            Me.Cursor = Cursors.Default
+            If Ok = False Then Exit Sub
+        End If
         ' Ok is reused here as a "moved" flag. Previous on the first item and Next on the last
         ' item do nothing.
         Ok = False

@@ -202,6 +202,10 @@ Partial Public Class FrmZNE501
                     ' List row at the same position.
                     If Inv_Rec.ItemsWidth(i) = 0 Then Inv_Rec.ItemsWidth(i) = DS.Tables("List").Rows(i).Item("Field_Width").ToString
                 End If
+                If i = 10 And (NoInv.SelectedIndex = 0 Or NoInv.SelectedIndex = 2 Or NoInv.SelectedIndex = 4) Then
+                    Inv_Rec.Items(10) = False
+                    Inv_Rec.ItemsWidth(10) = 0
+                End If
 
                 ' NumDoc is "width*serial", for example width 80 at serial 3 gives "80*3". Note is
                 ' "original caption|current caption".

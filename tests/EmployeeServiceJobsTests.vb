@@ -130,6 +130,53 @@ Public Class EmployeeServiceJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuZ40 → a phone card opened from its list (P04), its phone edited, then left by First with the user's
+    ' option to be asked before leaving an edited card: the answer saves the edit.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub PhoneCardLeftByFirstIsSaved(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim phone = "H9Q" & language
+        Rows(CompanyPath, "DELETE FROM [Phones] WHERE [Code] = @p0", phone)
+        NewCard(Main.MenuZ40, "FrmZA" & Lang() & "40", "FrmZN" & Lang() & "40",
+                Sub(f)
+                    Ctl(f, "SCode").Text = phone
+                    Ctl(f, "FirstName").Text = "H9 Moved " & language
+                    Ctl(f, "LastName").Text = "H9 Last"
+                    Ctl(f, "Phone1").Text = "555 0100"
+                End Sub)
+        Dim id = Rows(CompanyPath, "SELECT [UUID] FROM [Phones] WHERE [Code] = @p0", phone).Rows(0)(0).ToString()
+        Dim ask = ACCOUNT.MdlConnection.Users_Check(0)
+        ACCOUNT.MdlConnection.Users_Check(0) = True
+        DialogActions("FrmZA" & Lang() & "40") =
+            Sub(f)
+                Try
+                    DialogActions("FrmZN" & Lang() & "40") = Sub(x)
+                                                                 Ctl(x, "Phone1").Text = "555 0111"
+                                                                 Ctl(x, "MoveFirst").PerformClick()
+                                                                 Ctl(x, "CmdExit").PerformClick()
+                                                                 If x.Visible Then x.Close()
+                                                             End Sub
+                    Dim g As DataGridView = Ctl(f, "DG")
+                    g.CurrentCell = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value & "") = id).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                    Ctl(f, "P04").PerformClick()
+                Finally
+                    f.Close()
+                End Try
+            End Sub
+        Try
+            Click(Main.MenuZ40)
+            CloseScreens()
+        Finally
+            ACCOUNT.MdlConnection.Users_Check(0) = ask
+        End Try
+        Dim saved = Rows(CompanyPath, "SELECT [Phone1] FROM [Phones] WHERE [Code] = @p0", phone)
+        Assert.True(saved.Rows(0)(0).ToString() = "555 0111", "the edit left by First is lost: '" & saved.Rows(0)(0).ToString() & "'; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     Private Shared Sub TypeIn(card As Form, grid As String, editor As String, col As Integer, row As Integer, value As String)
         Dim g As DataGridView = Ctl(card, grid)
         g.CurrentCell = g(col, row)

@@ -408,6 +408,15 @@ Partial Public Class FrmZNA501
     End Sub
 
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MoveNext.Click, MovePrevious.Click, MoveLast.Click
+        If CmdSave.Enabled And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), 35, STitle)
+            If T_NumRec = 2 Then Exit Sub
+            Ok = True
+            Me.Cursor = Cursors.WaitCursor
+            If T_NumRec = 6 Then S_Save()
+            Me.Cursor = Cursors.Default
+            If Not Ok Then Exit Sub
+        End If
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0
             ShowPosition()

@@ -455,6 +455,15 @@ Partial Public Class FrmZNE501
     End Sub
 
     Private Sub MoveFirst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
+        If CmdSave.Enabled And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, STitle)
+            If T_NumRec = 2 Then Exit Sub
+            Ok = True
+            Me.Cursor = Cursors.WaitCursor
+            If T_NumRec = 6 Then S_Save()
+            Me.Cursor = Cursors.Default
+            If Not Ok Then Exit Sub
+        End If
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0
             Call ShowPosition()

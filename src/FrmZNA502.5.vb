@@ -348,6 +348,15 @@ Partial Public Class FrmZNA502
     End Sub
 
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveLast.Click, MoveNext.Click, MovePrevious.Click, MoveFirst.Click
+        If CmdSave.Enabled And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), CType(MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, MsgBoxStyle), STitle)
+            If T_NumRec = MsgBoxResult.Cancel Then Exit Sub
+            Ok = True
+            Me.Cursor = Cursors.WaitCursor
+            If T_NumRec = MsgBoxResult.Yes Then S_Save()
+            Me.Cursor = Cursors.Default
+            If Not Ok Then Exit Sub
+        End If
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0
             Call ShowPosition()

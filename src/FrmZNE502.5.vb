@@ -340,6 +340,15 @@ Partial Public Class FrmZNE502
     End Sub
 
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
+        If CmdSave.Enabled And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, STitle)
+            If T_NumRec = MsgBoxResult.Cancel Then Exit Sub
+            Ok = True
+            Me.Cursor = Cursors.WaitCursor
+            If T_NumRec = MsgBoxResult.Yes Then S_Save()
+            Me.Cursor = Cursors.Default
+            If Not Ok Then Exit Sub
+        End If
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0
             ShowPosition()

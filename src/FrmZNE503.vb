@@ -697,6 +697,15 @@ Public Class FrmZNE503
     ''' at the ends of the list.
     ''' </summary>
     Private Sub MoveFirst_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
+        If CmdSave.Enabled And Users_Check(0) Then
+            T_NumRec = MsgBox(LMessage(18), vbYesNoCancel + vbQuestion + vbDefaultButton1, STitle)
+            If T_NumRec = vbCancel Then Exit Sub
+            Ok = True
+            Me.Cursor = Cursors.WaitCursor
+            If T_NumRec = vbYes Then S_Save()
+            Me.Cursor = Cursors.Default
+            If Not Ok Then Exit Sub
+        End If
         If sender.Name = "MoveFirst" Then
             Id_Number.SelectedIndex = 0
             ShowPosition()

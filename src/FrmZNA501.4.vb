@@ -332,6 +332,7 @@ Partial Public Class FrmZNA501
             If R = 1 Or R = 6 Then
                 sender.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -346,6 +347,7 @@ Partial Public Class FrmZNA501
             If R = 1 Or R = 6 Then
                 sender.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 

@@ -385,6 +385,7 @@ Partial Public Class FrmZNE501
                     ' choice.
                     sender.Text = FrmZYZ01.DG.Item(1, FrmZYZ01.DG.CurrentRow.Index).Value
             End Select
+            FrmZYZ01.Dispose()
         End If
     End Sub
 
@@ -400,6 +401,7 @@ Partial Public Class FrmZNE501
                 Case Windows.Forms.DialogResult.OK, Windows.Forms.DialogResult.Yes
                     sender.Text = FrmZYZ04.DG.Item(1, FrmZYZ04.DG.CurrentRow.Index).Value
             End Select
+            FrmZYZ04.Dispose()
         End If
     End Sub
 

@@ -648,6 +648,7 @@ Public Class FrmZNE503
             If Result = Windows.Forms.DialogResult.OK Or Result = Windows.Forms.DialogResult.Yes Then
                 sender.Text = FrmCode.DG.Item(1, FrmCode.DG.CurrentRow.Index).Value
             End If
+            FrmCode.Dispose()
         End If
     End Sub
 

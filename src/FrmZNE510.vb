@@ -610,10 +610,12 @@ Public Class FrmZNE510
             Dim F As New FrmALE04
             Dim Result As DialogResult = F.ShowDialog(Me)
             If Result = DialogResult.OK Or Result = DialogResult.Yes Then Box.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
+            F.Dispose()
         Else
             Dim F As New FrmALE01
             Dim Result As DialogResult = F.ShowDialog(Me)
             If Result = DialogResult.OK Or Result = DialogResult.Yes Then Box.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
+            F.Dispose()
         End If
     End Sub
 

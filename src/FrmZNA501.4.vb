@@ -84,11 +84,16 @@ Partial Public Class FrmZNA501
         On Error Resume Next
         If MsgBox(LMessage(39), 36, STitle) = MsgBoxResult.Yes Then   'حذف كافة البيانات   'الرجوع للنسخة الاصلية
             Cursor = Cursors.WaitCursor
-            ' This mirrors the backup in the other direction: local rows in the range are removed,
-            ' then refilled from the point-of-sale copy.
-            DeleteData("ACC_T", " Where T_UUID = '" & 0 & "' And [Amount] >= 0 And [Amount] <= 6 And [Num] > 100")
+            ' This mirrors the backup in the other direction: the point-of-sale copy is read, then
+            ' local rows in the range are removed and refilled from it.
             DataPOSAdapter = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_T] Where [Number] = 0 And [Amount] >= 0 And [Amount] <= 6 And [Num] > 100 Order By [Amount], [NumK], [Num]", POSCon)
             DataPOSAdapter.Fill(DS, "ACC_T")
+            If Err.Number <> 0 Then
+                Cursor = Cursors.Default
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                Exit Sub
+            End If
+            DeleteData("ACC_T", " Where T_UUID = '" & 0 & "' And [Amount] >= 0 And [Amount] <= 6 And [Num] > 100")
             For X As Integer = 0 To DS.Tables("ACC_T").Rows.Count - 1
                 InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]", "'" & 0 & "', " & DS.Tables("ACC_T").Rows(X)("Num").ToString & ", " & DS.Tables("ACC_T").Rows(X)("NumK").ToString & ", '" & Replace(DS.Tables("ACC_T").Rows(X)("NumDoc").ToString, "'", "''") & "', " & DS.Tables("ACC_T").Rows(X)("Amount").ToString & ", '" & Replace(DS.Tables("ACC_T").Rows(X)("Note").ToString, "'", "''") & "'")
             Next

@@ -95,12 +95,17 @@ Partial Public Class FrmZNE501
         If MsgBox(LMessage(39), MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
 
-            ' The reverse of backup: live settings rows are dropped, then rebuilt from the
-            ' [Number] = 0 copies with the same Amount and Num filter.
-            Call DeleteData("ACC_T", " Where T_UUID = '0' And [Amount] >= 0 And [Amount] <= 6 And [Num] > 100")
-
+            ' The reverse of backup: the [Number] = 0 copies are read, then live settings rows are
+            ' dropped and rebuilt from them with the same Amount and Num filter.
             DataPOSAdapter = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_T] Where [Number] = 0 And [Amount] >= 0 And [Amount] <= 6 And [Num] > 100 Order By [Amount], [NumK], [Num]", POSCon)
             DataPOSAdapter.Fill(DS, "ACC_T")
+            If Err.Number <> 0 Then
+                Me.Cursor = Cursors.Default
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                Exit Sub
+            End If
+
+            Call DeleteData("ACC_T", " Where T_UUID = '0' And [Amount] >= 0 And [Amount] <= 6 And [Num] > 100")
 
             For I = 0 To DS.Tables("ACC_T").Rows.Count - 1
                 Call InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]", "'0', " & DS.Tables("ACC_T").Rows(I).Item("Num").ToString & ", " & DS.Tables("ACC_T").Rows(I).Item("NumK").ToString & ", " & "'" & Replace(DS.Tables("ACC_T").Rows(I).Item("NumDoc").ToString, "'", "''") & "'" & ", " & DS.Tables("ACC_T").Rows(I).Item("Amount").ToString & ", " & "'" & Replace(DS.Tables("ACC_T").Rows(I).Item("Note").ToString, "'", "''") & "'")

@@ -486,11 +486,16 @@ Public Class FrmZNE503
         On Error Resume Next
         If MsgBox(LMessage(39), vbYesNo + vbQuestion, STitle) = vbYes Then
             Me.Cursor = Cursors.WaitCursor
-            ' Restore deletes the local template rows before reading the point-of-sale copy. If
-            ' that copy is empty, no templates remain locally.
-            DeleteData("ACC_T", " Where T_UUID = '0' And [Amount] >= 11 And [Amount] <= 15 And [Num] > 100")
+            ' Restore reads the point-of-sale copy, then replaces the local template rows with it.
+            ' If that copy is empty, no templates remain locally.
             DataPOSAdapter = New OleDbDataAdapter("SELECT * FROM [ACC_T] Where [Number] = 0 And [Amount] >= 11 And [Amount] <= 15 And [Num] > 100 Order By [Amount], [NumK], [Num]", POSCon)
             DataPOSAdapter.Fill(DS, "ACC_T")
+            If Err.Number <> 0 Then
+                Me.Cursor = Cursors.Default
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                Exit Sub
+            End If
+            DeleteData("ACC_T", " Where T_UUID = '0' And [Amount] >= 11 And [Amount] <= 15 And [Num] > 100")
             For I As Integer = 0 To DS.Tables("ACC_T").Rows.Count - 1
                 InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]", "'0', " & DS.Tables("ACC_T").Rows(I)("Num").ToString & ", " & DS.Tables("ACC_T").Rows(I)("NumK").ToString & ", '" & SqlText(DS.Tables("ACC_T").Rows(I)("NumDoc").ToString) & "', " & DS.Tables("ACC_T").Rows(I)("Amount").ToString & ", '" & SqlText(DS.Tables("ACC_T").Rows(I)("Note").ToString) & "'")
             Next

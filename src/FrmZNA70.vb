@@ -312,7 +312,7 @@ Public Class FrmZNA70
         End If
         Ok = False
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0 : Ok = True
+            If Id_Number.Items.Count > 0 Then Id_Number.SelectedIndex = 0 : Ok = True
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1 : Ok = True
         ElseIf sender.Name = "MoveNext" Then

@@ -604,9 +604,9 @@ Partial Public Class FrmSNA30
         ElseIf e.KeyCode = Keys.F4 Then
             If OpenHistory = False Then
                 SFind = InputBox(LMessage(164), STitle, SFind)
-                ' A zero number skips the lookup. The search is limited to vouchers with the same
-                ' NoInv.
-                If CDbl(SFind) <> 0 Then
+                ' An empty entry (a cancel) skips the lookup. The search is limited to vouchers
+                ' with the same NoInv.
+                If SFind <> "" Then
                     Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & Replace(NoInv, "'", "''") & "'", "Stock_F", DS)
                     If DS.Tables("Stock_F").Rows.Count > 0 Then
                         ' The voucher being left gets the same Check_For_Edit call as on closing,

@@ -563,7 +563,7 @@ Partial Public Class FrmVELLANO30
             ' F4 asks for a voucher number and loads the voucher with that number under the same
             ' NoInv.
             SFind = InputBox(LMessage(164), STitle, SFind, -1, -1)
-            If SFind <> 0 Then
+            If SFind <> "" Then
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & Replace(NoInv, "'", "''") & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then
                     ' Check_For_Edit is called for the current voucher before UUID switches, which

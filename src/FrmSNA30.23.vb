@@ -38,8 +38,10 @@ Partial Public Class FrmSNA30
         ' The search includes nested containers.
         Dim Grid As Object = Controls.Find("DG" & sender.Tag, True).FirstOrDefault
         If Grid.RowCount = 0 Or OpenHistory = True Then Exit Sub
+        Dim R As Integer = Grid.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = Grid.CurrentRow.Index
         ' Column 2 holds the code; a blank code gets no menu.
-        If Grid.Item(2, Grid.CurrentRow.Index).Value = "" Then Exit Sub
+        If Grid.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices05(31)
             MoveAC.Text = TInvoices05(32)
@@ -53,14 +55,14 @@ Partial Public Class FrmSNA30
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Quotes in the code are doubled so the value stays one SQL literal, and & "" turns
             ' Nothing into an empty string.
-            Read_To_DataSet("SELECT * FROM [Stock_A] Where [Code] = '" & Replace(Grid.Item(2, Grid.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_A", DS)
+            Read_To_DataSet("SELECT * FROM [Stock_A] Where [Code] = '" & Replace(Grid.Item(2, R).Value & "", "'", "''") & "'", "Stock_A", DS)
             ' When no row matches, T_UUID is left empty.
             T_UUID = ""
             If DS.Tables("Stock_A").Rows.Count > 0 Then T_UUID = DS.Tables("Stock_A").Rows(0)("UUID").ToString()
             ' This empties the tables so the next lookup into DS starts with no rows.
             DS.Clear()
-            tCode = Grid.Item(2, Grid.CurrentRow.Index).Value
-            tGroup = Grid.Item(1, Grid.CurrentRow.Index).Value
+            tCode = Grid.Item(2, R).Value
+            tGroup = Grid.Item(1, R).Value
         End If
     End Sub
     Private Sub Text0_KeyDown(sender As Object, e As KeyEventArgs) Handles Text0.KeyDown
@@ -252,7 +254,9 @@ Partial Public Class FrmSNA30
     Private Sub DG0_MouseDown(sender As Object, e As MouseEventArgs) Handles DG0.MouseDown
         On Error Resume Next
         If DG0.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG0.Item(2, DG0.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG0.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG0.CurrentRow.Index
+        If DG0.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices05(29)
             MoveAC.Text = TInvoices05(30)
@@ -260,11 +264,11 @@ Partial Public Class FrmSNA30
             MoveAC.Enabled = Users_CheckL(153)
             MenuType = 0
             PopMnu.Show(MousePosition.X, MousePosition.Y)
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG0.Item(2, DG0.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG0.Item(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString()
             DS.Clear()
-            tCode = DG0.Item(2, DG0.CurrentRow.Index).Value
+            tCode = DG0.Item(2, R).Value
         End If
     End Sub
     Private Sub Label11_MouseDown(sender As Object, e As MouseEventArgs) Handles Label11.MouseDown

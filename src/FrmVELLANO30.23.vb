@@ -44,7 +44,9 @@ Partial Public Class FrmVELLANO30
 
         ' No popup is shown while OpenHistory is set or for a row whose code in column 2 is empty.
         If DG.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG.Item(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
+        If DG.Item(2, R).Value = "" Then Exit Sub
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
@@ -61,7 +63,7 @@ Partial Public Class FrmVELLANO30
 
             ' Single quotes are doubled to keep the code inside the SQL literal, and & "" turns a
             ' Nothing cell into empty text.
-            Call Read_To_DataSet("SELECT * FROM [Stock_A] Where [Code] = '" & Replace(DG.Item(2, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "Stock_A", DS)
+            Call Read_To_DataSet("SELECT * FROM [Stock_A] Where [Code] = '" & Replace(DG.Item(2, R).Value & "", "'", "''") & "'", "Stock_A", DS)
             ' When no stock row matches, T_UUID is left empty.
             T_UUID = ""
             If DS.Tables("Stock_A").Rows.Count > 0 Then T_UUID = DS.Tables("Stock_A").Rows(0)("UUID").ToString
@@ -70,8 +72,8 @@ Partial Public Class FrmVELLANO30
             ' table names.
             DS.Clear()
 
-            tCode = DG.Item(2, DG.CurrentRow.Index).Value
-            tGroup = DG.Item(1, DG.CurrentRow.Index).Value
+            tCode = DG.Item(2, R).Value
+            tGroup = DG.Item(1, R).Value
 
         End If
 
@@ -419,7 +421,9 @@ Partial Public Class FrmVELLANO30
         On Error Resume Next
 
         If DG0.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG0(2, DG0.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG0.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG0.CurrentRow.Index
+        If DG0(2, R).Value = "" Then Exit Sub
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
@@ -432,13 +436,13 @@ Partial Public Class FrmVELLANO30
 
             PopMnu.Show(MousePosition.X, MousePosition.Y)
 
-            Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG0(2, DG0.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG0(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
 
             DS.Clear()
 
-            tCode = DG0(2, DG0.CurrentRow.Index).Value
+            tCode = DG0(2, R).Value
 
         End If
 

@@ -662,7 +662,7 @@ Partial Public Class FrmVELLANO20
     End Sub
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
         If CodeInv = 8 And POS_Rec.Check(23) Then Exit Sub
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 And POS_Rec.Check(11) Then
             Read_Stock(ACombo1)
             Activation_Item(1)

@@ -1,6 +1,9 @@
 Partial Public Class FrmSNA20
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
 #Region "Read Items Button"
     Private Sub Read_Items(ByVal SGroup As String, ByVal OO As Boolean)
         Dim Ch As String = ""
@@ -142,9 +145,9 @@ Partial Public Class FrmSNA20
         End If
 
         If DG1.Item(23, XX).Value = "G" Then
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold
         Else
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
         End If
 
     End Sub

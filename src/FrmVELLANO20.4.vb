@@ -2,6 +2,9 @@ Imports System.IO
 Partial Public Class FrmVELLANO20
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
     Private Sub Read_Items(ByVal SGroup As String, ByVal OO As Boolean)
 
         Dim Add_Str As String = ""
@@ -160,9 +163,9 @@ Partial Public Class FrmVELLANO20
         End If
 
         If DG1.Item(23, XX).Value = "G" Then
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold
         Else
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
         End If
 
     End Sub

@@ -282,12 +282,13 @@ Partial Public Class FrmSNA20
                 If i = 6 Then ' Add 
                     ' The Row argument is replaced by the current grid row in both branches.
                     Row = DG1.CurrentRow.Index
-                    Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                    For i As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                        Read_From_Stock_A(DG1, CodeInv, Row, DS, POS_Rec.Stock, SCode, SolM, SMoney, TSale.Text, POS_Rec.Vat, "", -1, SDate.Value, 0, i, UUID)
+                    Dim StockDS As New DataSet
+                    Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                    For i As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                        Read_From_Stock_A(DG1, CodeInv, Row, StockDS, POS_Rec.Stock, SCode, SolM, SMoney, TSale.Text, POS_Rec.Vat, "", -1, SDate.Value, 0, i, UUID)
                         Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                         Label0_1_Update(DG1.CurrentRow.Index)
-                        If i < DS.Tables("StockAB").Rows.Count - 1 Then
+                        If i < StockDS.Tables("StockAB").Rows.Count - 1 Then
                             Row += 1
                             DG1.Rows.Insert(Row)
                             DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

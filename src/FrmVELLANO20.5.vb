@@ -260,13 +260,14 @@ Partial Public Class FrmVELLANO20
                 ' result of 1 is OK, which adds only the rows selected in the dialog.
                 If i = 6 Then
                     Row = DG1.CurrentRow.Index
-                    Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                    For I1 As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                        Read_From_Stock_A(DG1, CodeInv, Row, DS, POS_Rec.Stock, SCode, SolM, SMoney, TSale.Text, POS_Rec.VAT, "", -1, SDate.Value, 0, I1, UUID)
+                    Dim StockDS As New DataSet
+                    Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                    For I1 As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                        Read_From_Stock_A(DG1, CodeInv, Row, StockDS, POS_Rec.Stock, SCode, SolM, SMoney, TSale.Text, POS_Rec.VAT, "", -1, SDate.Value, 0, I1, UUID)
                         Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                         Label0_1_Update(DG1.CurrentRow.Index)
                         ' A row is inserted after every item but the last.
-                        If I1 < DS.Tables("StockAB").Rows.Count - 1 Then
+                        If I1 < StockDS.Tables("StockAB").Rows.Count - 1 Then
                             Row += 1
                             DG1.Rows.Insert(Row)
                             DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

@@ -21,20 +21,21 @@ Partial Public Class FrmSNA30
             i = frm.ShowDialog(Me)
             If i = vbYes Then
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For j As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For j As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                     ' Grid 2 reads into Stock1. Every other grid first runs Add_Remove_Gather on
                     ' column 8 and reads into Stock2.
                     If Index = 2 Then
-                        Read_From_Stock_A(DG, CodeInv, Row, DS, Coll_Rec.Stock1, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(DG.Item(21, Row).Value), j, UUID)
+                        Read_From_Stock_A(DG, CodeInv, Row, StockDS, Coll_Rec.Stock1, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(DG.Item(21, Row).Value), j, UUID)
                     Else
                         Add_Remove_Gather(Index, DG, 8, Row, True)
-                        Read_From_Stock_A(DG, CodeInv, Row, DS, Coll_Rec.Stock2, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(DG.Item(21, Row).Value), j, UUID)
+                        Read_From_Stock_A(DG, CodeInv, Row, StockDS, Coll_Rec.Stock2, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(DG.Item(21, Row).Value), j, UUID)
                     End If
                     Sum_Qty(Index, DG.CurrentCell.ColumnIndex, Row)
                     ' A row is inserted only between items, so none is left blank at the end. For
                     ' example, 3 marked items fill the current row plus 2 inserted rows.
-                    If j < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If j < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG.Rows.Insert(Row)
                         DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)

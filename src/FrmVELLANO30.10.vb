@@ -18,16 +18,17 @@ Partial Public Class FrmVELLANO30
             If i = vbYes Then
                 ' The Row argument is replaced by the grid's current row.
                 Row = p.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For v As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For v As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                     If Index = 2 Then
-                        Read_From_Stock_A(p, CodeInv, Row, DS, Coll_Rec.Stock1, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(p.Item(21, Row).Value), v, UUID)
+                        Read_From_Stock_A(p, CodeInv, Row, StockDS, Coll_Rec.Stock1, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(p.Item(21, Row).Value), v, UUID)
                     Else
                         Add_Remove_Gather(Index, p, 8, Row, True)
-                        Read_From_Stock_A(p, CodeInv, Row, DS, Coll_Rec.Stock2, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(p.Item(21, Row).Value), v, UUID)
+                        Read_From_Stock_A(p, CodeInv, Row, StockDS, Coll_Rec.Stock2, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Index, "", -1, SDate.Value, Val(p.Item(21, Row).Value), v, UUID)
                     End If
                     Sum_Qty(Index, p.CurrentCell.ColumnIndex, Row)
-                    If v < DS.Tables("StockAB").Rows.Count - 1 Then Row += 1 : p.Rows.Insert(Row) : p.CurrentCell = p.Rows(Row).Cells(p.CurrentCell.ColumnIndex)
+                    If v < StockDS.Tables("StockAB").Rows.Count - 1 Then Row += 1 : p.Rows.Insert(Row) : p.CurrentCell = p.Rows(Row).Cells(p.CurrentCell.ColumnIndex)
                     Application.DoEvents()
                 Next
                 DS.Clear()

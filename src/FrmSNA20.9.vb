@@ -337,7 +337,7 @@ Partial Public Class FrmSNA20
             Next
             Get_Fields()
             DG_Size(1)
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
     Private Sub CmdRef_Click(sender As Object, e As System.EventArgs) Handles CmdRef.Click

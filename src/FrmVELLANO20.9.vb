@@ -293,7 +293,7 @@ Partial Public Class FrmVELLANO20
                 Call UpDateData("ACC_T", "[NumDoc] = '" & POS_Rec.ItemsWidth(forin) & "*" & POS_Rec.ItemsSerial(forin) & "', [Note] = '" & Replace(POS_Rec.OItemsText(forin), "'", "''") & "|" & Replace(POS_Rec.ItemsText(forin), "'", "''") & "'", " Where [T_UUID] = '0' And [Num] = " & forin + 123 & " And [NumK] = " & POS_Rec.Rec_Number & " And [Amount] = " & CodeInv)
             Next
             Call Get_Fields() : Call DG_Size(1)
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 

@@ -69,12 +69,12 @@ Partial Public Class FrmVELLANO30
             ' Document code 18 uses only DG3, and the other codes use DG1 and DG2.
             If CodeInv = 18 Then
                 DG_Size(3)
-                DG3.CurrentCell = DG3.Rows(0).Cells(CCell(DG3, -1))
+                If DG3.RowCount > 0 Then DG3.CurrentCell = DG3.Rows(0).Cells(CCell(DG3, -1))
             Else
                 DG_Size(1)
-                DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+                If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
                 DG_Size(2)
-                DG2.CurrentCell = DG2.Rows(0).Cells(CCell(DG2, -1))
+                If DG2.RowCount > 0 Then DG2.CurrentCell = DG2.Rows(0).Cells(CCell(DG2, -1))
             End If
         End If
     End Sub

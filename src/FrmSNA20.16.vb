@@ -310,8 +310,10 @@ Partial Public Class FrmSNA20
         Ok = False
         ' Ok stays False when Previous or Next is already at the end, so nothing is reloaded.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1

@@ -208,7 +208,7 @@ Partial Public Class FrmVELLANO20
    Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MovePrevious.Click, MoveNext.Click, MoveFirst.Click, MoveLast.Click
       Ok = False
       If sender.Name = "MoveFirst" Then
-         Id_Number.SelectedIndex = 0 : Ok = True
+         If Id_Number.Items.Count > 0 Then Id_Number.SelectedIndex = 0 : Ok = True
       ElseIf sender.Name = "MovePrevious" Then
          If Id_Number.SelectedIndex > 0 Then Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1 : Ok = True
       ElseIf sender.Name = "MoveNext" Then

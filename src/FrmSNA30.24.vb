@@ -90,8 +90,10 @@ Partial Public Class FrmSNA30
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MoveLast.Click, MovePrevious.Click, MoveNext.Click
         Ok = False
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             ' Previous and Next do nothing at either end of the list, so the card is not reloaded.
             If Id_Number.SelectedIndex > 0 Then

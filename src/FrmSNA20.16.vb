@@ -258,14 +258,22 @@ Partial Public Class FrmSNA20
         ' A zero net exits here, which also keeps the division below from using zero.
         If SolH.ReadOnly = True Or Val(SolNet.Text) = 0 Then Exit Sub
 
+        Dim OldDiscount As Double = Discount
+        Dim OldSolH As String = SolH.Text
+        Dim OldSolOther As String = SolOther.Text
         Discount = 0
 
         SolH.Text = 0
         SolOther.Text = 0
 
         Dim NewTotal As Double = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-        ' A cancelled or zero entry returns 0 and leaves the form.
-        If NewTotal = 0 Then Exit Sub
+        ' A cancelled or zero entry returns 0, puts the three back and leaves the form.
+        If NewTotal = 0 Then
+            Discount = OldDiscount
+            SolH.Text = OldSolH
+            SolOther.Text = OldSolOther
+            Exit Sub
+        End If
 
         ' VatPresent is VAT's share of the current net as a percent, e.g. VAT 15 of net 115 is
         ' about 13.04.

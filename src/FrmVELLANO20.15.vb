@@ -176,13 +176,21 @@ Partial Public Class FrmVELLANO20
    Private Sub SolNet_Click(sender As Object, e As EventArgs) Handles SolNet.Click
       ' The zero-net check keeps the division below from dividing by zero.
       If SolH.ReadOnly = True Or Val(SolNet.Text) = 0 Then Exit Sub
+      Dim OldDiscount As Double = Discount
+      Dim OldSolH As String = SolH.Text
+      Dim OldSolOther As String = SolOther.Text
       Discount = 0
-      ' SolH and SolOther are cleared before the prompt, so a cancelled or zero entry leaves both
-      ' at zero.
+      ' SolH and SolOther are cleared before the prompt; a cancelled or zero entry puts them and
+      ' Discount back.
       SolH.Text = 0
       SolOther.Text = 0
       Dim IBt As String = InputBox(LMessage(204), STitle, SolNet.Text)
-      If Val(IBt) = 0 Then Exit Sub
+      If Val(IBt) = 0 Then
+         Discount = OldDiscount
+         SolH.Text = OldSolH
+         SolOther.Text = OldSolOther
+         Exit Sub
+      End If
       ' This backs out a discount so the net lands on the amount typed. VatV is VAT as a percent
       ' of the current net, and that share of the cut is taken off the discount. Example: MVAT 15,
       ' SolNet 115, typed 100 gives VatV 13.04, VatM 1.96 and SolH 13.04.

@@ -339,7 +339,7 @@ Partial Public Class FrmSNA50
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And Not OpenHistory Then
             SFind = InputBox(LMessage(164), STitle, SFind)
-            If SFind = 0 Then Exit Sub
+            If SFind = "" Then Exit Sub
             ' The number is looked up only within the current NoInv.
             Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & Replace(NoInv, "'", "''") & "'", "Stock_F", DS)
             If DS.Tables("Stock_F").Rows.Count > 0 Then

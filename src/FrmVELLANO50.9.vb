@@ -404,7 +404,7 @@ Partial Public Class FrmVELLANO50
         ' F4 asks for an invoice number and opens that record within the same NoInv.
         If e.KeyCode = Keys.F4 And Not OpenHistory Then
             SFind = InputBox(LMessage(164), STitle, SFind)
-            If SFind = 0 Then Exit Sub
+            If SFind = "" Then Exit Sub
             Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
             If DS.Tables("Stock_F").Rows.Count > 0 Then
                 ' Check_For_Edit runs for the current record before UUID moves to the found one.

@@ -195,7 +195,7 @@ Partial Public Class FrmVELLANO40
             ' The invoice number typed here is kept in SFind, so it also becomes the text that F11
             ' searches for in the grid.
             SFind = InputBox(LMessage(164), STitle, SFind)
-            If SFind = 0 Then Exit Sub
+            If SFind = "" Then Exit Sub
             Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & Replace(NoInv, "'", "''") & "'", "Stock_F", DS)
             If DS.Tables("Stock_F").Rows.Count > 0 Then
                 ' The record on screen is passed to Check_For_Edit before UUID is replaced and

@@ -162,13 +162,21 @@ Partial Public Class FrmSNA50
         Dim uDis As Double
         Dim uVat As Double
         Dim VatV As Double
-        ' The three fields are zeroed before the prompt, so cancelling it or entering zero leaves
-        ' them at zero.
+        ' The three fields are zeroed before the prompt, so cancelling it or entering zero puts
+        ' them back.
+        Dim OldDiscount As String = Discount.Text
+        Dim OldSolH As String = SolH.Text
+        Dim OldSolOther As String = SolOther.Text
         Discount.Text = 0
         SolH.Text = 0
         SolOther.Text = 0
         uDis = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-        If uDis = 0 Then Exit Sub
+        If uDis = 0 Then
+            Discount.Text = OldDiscount
+            SolH.Text = OldSolH
+            SolOther.Text = OldSolOther
+            Exit Sub
+        End If
         ' This is VAT as a percentage of the current net. With MVAT 15 and net 115 it gives about
         ' 13.04.
         uVat = Val(MVAT.Text) * 100 / Val(SolNet.Text)

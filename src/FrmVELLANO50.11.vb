@@ -219,14 +219,22 @@ Partial Public Class FrmVELLANO50
     ''' </summary>
     Private Sub SolNet_Click(sender As Object, e As EventArgs) Handles SolNet.Click
         If SolH.ReadOnly Or Val(SolNet.Text) = 0 Then Return
-        ' These three fields are cleared before the prompt, so cancelling or entering 0 returns
-        ' with them already at zero.
+        ' These three fields are cleared before the prompt, so cancelling or entering 0 puts
+        ' them back before returning.
+        Dim OldDiscount As String = Discount.Text
+        Dim OldSolH As String = SolH.Text
+        Dim OldSolOther As String = SolOther.Text
         Discount.Text = 0
         SolH.Text = 0
         SolOther.Text = 0
 
         Dim T As Double = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-        If T = 0 Then Return
+        If T = 0 Then
+            Discount.Text = OldDiscount
+            SolH.Text = OldSolH
+            SolOther.Text = OldSolOther
+            Return
+        End If
         ' Rate is VAT as a percentage of the current net. Example: net 1150 with VAT 150 gives
         ' 13.04.
         Dim Rate As Double = Val(MVAT.Text) * 100 / Val(SolNet.Text)

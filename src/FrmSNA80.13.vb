@@ -4,6 +4,7 @@ Partial Public Class FrmSNA80
 #Region "Check DG1"
 
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         ' DG1_Type chooses the column layout. Type 1 is the stock-item layout with columns up to
         ' 18; type 2 uses columns 1, 2 and 4.
         If DG1.CurrentCell.ColumnIndex = 0 And DG1_Type = 1 Then
@@ -96,7 +97,9 @@ Partial Public Class FrmSNA80
         If DG1_Type <> 1 Then Exit Sub
         ' Only the stock-item layout has an item code in column 2 to look up.
         If DG1.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        If DG1.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices11(35)
             MoveAC.Text = TInvoices11(36)
@@ -106,12 +109,12 @@ Partial Public Class FrmSNA80
             MenuType = 4 : PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Doubling single quotes keeps the code inside the SQL literal. Concatenating "" turns
             ' an empty cell into an empty string before Replace.
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, R).Value & "", "'", "''") & "'", "StockAB", DS)
             ' When no StockAB row matches, T_UUID is left empty.
             T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
             ' Clearing DS empties every table in it, so the next lookup starts from no rows.
-            DS.Clear() : tCode = DG1.Item(2, DG1.CurrentRow.Index).Value : tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            DS.Clear() : tCode = DG1.Item(2, R).Value : tGroup = DG1.Item(1, R).Value
         End If
     End Sub
 #End Region
@@ -200,6 +203,7 @@ Partial Public Class FrmSNA80
     End Sub
 
     Private Sub DG2_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then
@@ -236,17 +240,19 @@ Partial Public Class FrmSNA80
     Private Sub DG2_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DG2.MouseDown
         On Error Resume Next
         If DG2.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             EditAC.Text = TInvoices11(33) : MoveAC.Text = TInvoices11(34) : EditAC.Enabled = Users_CheckL(2) : MoveAC.Enabled = Users_CheckL(153)
             ' MenuType 0 marks the menu as opened from the account grid. The account record is
             ' looked up in ACC_A.
             MenuType = 0 : PopMnu.Show(MousePosition.X, MousePosition.Y)
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             ' When no ACC_A row matches, T_UUID is left empty.
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
-            DS.Clear() : tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            DS.Clear() : tCode = DG2.Item(2, R).Value
         End If
     End Sub
 #End Region
@@ -258,7 +264,7 @@ Partial Public Class FrmSNA80
         If e.KeyCode = Keys.Enter And DG3.RowCount > 0 Then e.SuppressKeyPress = True : Open_Invoices_From_DG3(DG3.CurrentRow.Index)
     End Sub
     Private Sub DG3_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DG3.CellDoubleClick
-        If DG3.RowCount > 0 Then Open_Invoices_From_DG3(DG3.CurrentRow.Index)
+        If e.RowIndex >= 0 And DG3.RowCount > 0 Then Open_Invoices_From_DG3(DG3.CurrentRow.Index)
     End Sub
 
     Private Sub DG3_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG3.CellFormatting
@@ -317,7 +323,7 @@ Partial Public Class FrmSNA80
         If e.KeyCode = Keys.Enter And DG4.RowCount > 0 Then e.SuppressKeyPress = True : Open_Invoices_From_DG4(DG4.CurrentRow.Index)
     End Sub
     Private Sub DG4_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DG4.CellDoubleClick
-        If DG4.RowCount > 0 Then Open_Invoices_From_DG4(DG4.CurrentRow.Index)
+        If e.RowIndex >= 0 And DG4.RowCount > 0 Then Open_Invoices_From_DG4(DG4.CurrentRow.Index)
     End Sub
 
     Private Sub DG4_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG4.CellFormatting

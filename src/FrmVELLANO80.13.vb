@@ -3,6 +3,7 @@ Partial Public Class FrmVELLANO80
 
 
     Private Sub DG1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
 
         ' Column meanings depend on DG1_Type. For type 1, column 2 is the item and column 1 its
         ' group. Type 2 uses columns 1, 2 and 4 for unit, colour and kind.
@@ -166,8 +167,10 @@ Partial Public Class FrmVELLANO80
         On Error Resume Next
         If Not DG1_Type = 1 Then Return
         If DG1.RowCount = 0 Or OpenHistory = True Then Return
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
         ' A row with no item name gets no context menu.
-        If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG1.Item(2, R).Value = "" Then Exit Sub
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
@@ -186,7 +189,7 @@ Partial Public Class FrmVELLANO80
 
             ' Single quotes are doubled to keep the value inside the SQL literal. Appending ""
             ' turns a Nothing value into an empty string.
-            Call Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, DG1.CurrentRow.Index).Value & "", "'", "''") & "'", "StockAB", DS)
+            Call Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DG1.Item(2, R).Value & "", "'", "''") & "'", "StockAB", DS)
             ' Only the first match is used. If there is no match, T_UUID is left empty.
             T_UUID = ""
             If DS.Tables("StockAB").Rows.Count > 0 Then T_UUID = DS.Tables("StockAB").Rows(0).Item("UUID").ToString
@@ -194,8 +197,8 @@ Partial Public Class FrmVELLANO80
             ' results.
             DS.Clear()
 
-            tCode = DG1.Item(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            tCode = DG1.Item(2, R).Value
+            tGroup = DG1.Item(1, R).Value
 
         End If
 
@@ -372,6 +375,7 @@ Partial Public Class FrmVELLANO80
     End Sub
 
     Private Sub DG2_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
         If DG2.CurrentCell.ColumnIndex = 2 Then 'الاسم
             Call Activation_FrmAL01(DG2.Item(2, DG2.CurrentRow.Index).Value, "", 0)
         ElseIf DG2.CurrentCell.ColumnIndex = 3 Then 'الكود
@@ -423,7 +427,9 @@ Partial Public Class FrmVELLANO80
         ' The same guards as DG1: an empty grid, history mode or a row without a name shows no
         ' menu.
         If DG2.RowCount = 0 Or OpenHistory = True Then Return
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2.Item(2, R).Value = "" Then Exit Sub
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
@@ -437,12 +443,12 @@ Partial Public Class FrmVELLANO80
             PopMnu.Show(MousePosition.X, MousePosition.Y)
 
             ' The lookup is keyed on column 2 against [Code] in ACC_A.
-            Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Call Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
 
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
 
         End If
     End Sub
@@ -456,7 +462,7 @@ Partial Public Class FrmVELLANO80
         End If
     End Sub
     Private Sub DG3_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG3.CellDoubleClick
-        If DG3.RowCount > 0 Then Call Open_Invoices_From_DG3(DG3.CurrentRow.Index)
+        If e.RowIndex >= 0 And DG3.RowCount > 0 Then Call Open_Invoices_From_DG3(DG3.CurrentRow.Index)
     End Sub
     Private Sub DG3_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG3.CellFormatting
         DG3.DefaultCellStyle.BackColor = Color.LightGreen
@@ -539,7 +545,7 @@ Partial Public Class FrmVELLANO80
         End If
     End Sub
     Private Sub DG4_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG4.CellDoubleClick
-        If DG4.RowCount > 0 Then Call Open_Invoices_From_DG4(DG4.CurrentRow.Index)
+        If e.RowIndex >= 0 And DG4.RowCount > 0 Then Call Open_Invoices_From_DG4(DG4.CurrentRow.Index)
     End Sub
     Private Sub DG4_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG4.CellFormatting
         DG4.DefaultCellStyle.BackColor = Color.PaleTurquoise

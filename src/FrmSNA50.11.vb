@@ -230,7 +230,7 @@ Partial Public Class FrmSNA50
     Private Sub DG1_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
         ' Double-click opens the same pickers as F4 in DG1_KeyDown, so keep both sets of column
         ' branches in step. Errors here are not suppressed.
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 0 Then ' Stocks
             Read_Stock(ACombo1) : Activation_Item(1)
             ACombo1.Text = DG1(0, DG1.CurrentRow.Index).Value

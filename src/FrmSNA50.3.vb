@@ -1,6 +1,9 @@
 Partial Public Class FrmSNA50
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
     Private Sub C_Labels()
 
         Label22.Text = MdlConnection.TInvoices07(28)
@@ -143,9 +146,9 @@ Partial Public Class FrmSNA50
         End If
         ' The bold font depends only on the "G" marker, so a red row can still be bold.
         If DG1.Item(23, XX).Value = "G" Then
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold
         Else
-            DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+            DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
         End If
     End Sub
 End Class

@@ -1,6 +1,9 @@
 Partial Public Class FrmVELLANO50
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
     Private Sub C_Labels()
         Label22.Text = TInvoices07(28)
         GroupBox1.Text = " " & TInvoices07(8) & " "
@@ -157,9 +160,9 @@ Partial Public Class FrmVELLANO50
             End If
             ' Both branches set the font, so a row that stops being "G" goes back to regular.
             If DG1.Item(23, XX).Value = "G" Then
-                DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold)
+                DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold
             Else
-                DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+                DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
             End If
         End If
 

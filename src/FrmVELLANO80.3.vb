@@ -1,6 +1,9 @@
 Partial Public Class FrmVELLANO80
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly RowFontBold As New Font("Tahoma", 9, FontStyle.Bold)
+    Private Shared ReadOnly RowFontRegular As New Font("Tahoma", 9, FontStyle.Regular)
+
     Private Sub C_Labels()
         Label22.Text = TInvoices11(20)  'رقم رخصة 16
 
@@ -251,9 +254,9 @@ Partial Public Class FrmVELLANO80
                 End If
             End If
             If DG1.Item(23, XX).Value = "G" Then
-                DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Bold)
+                DG1.Rows(XX).DefaultCellStyle.Font = RowFontBold
             Else
-                DG1.Rows(XX).DefaultCellStyle.Font = New Font("Tahoma", 9, FontStyle.Regular)
+                DG1.Rows(XX).DefaultCellStyle.Font = RowFontRegular
             End If
         End If
     End Sub

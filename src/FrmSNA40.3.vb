@@ -221,13 +221,14 @@ Partial Public Class FrmSNA40
             If i = 6 Then
                 ' The Row argument is replaced by the grid's current row.
                 Row = DG1.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
 
-                For s As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+                For s As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
 
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Transfer_Rec.FStock, Transfer_Rec.TStock, Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, Val(DG1.Item(20, Row).Value), s, UUID)
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Transfer_Rec.FStock, Transfer_Rec.TStock, Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, Val(DG1.Item(20, Row).Value), s, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If s < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If s < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row, New Object() {})
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

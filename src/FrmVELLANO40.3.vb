@@ -235,11 +235,12 @@ Partial Public Class FrmVELLANO40
             ' which row of DS each grid row is filled from.
             If i = 6 Then
                 Row = DG1.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For J As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Transfer_Rec.FStock, Transfer_Rec.TStock, Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, Val(DG1.Item(20, Row).Value), J, UUID)
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For J As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Transfer_Rec.FStock, Transfer_Rec.TStock, Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, Val(DG1.Item(20, Row).Value), J, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If J < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If J < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row += 1 : DG1.Rows.Insert(Row) : DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)
                     End If
                     Application.DoEvents()

@@ -19,11 +19,12 @@ Partial Public Class FrmSNA50
             If i = 6 Then
                 ' The Row argument is replaced by the grid's current row.
                 Row = DG1.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For J As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Order_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Order_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, J, UUID)
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For J As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Order_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Order_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, J, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
-                    If J < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If J < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1 'Row & ColSell
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

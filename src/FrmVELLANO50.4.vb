@@ -40,14 +40,15 @@ Partial Public Class FrmVELLANO50
             ' 'X' in code order, and 1 is OK, which adds the rows selected in the dialog grid.
             If i = 6 Then
                 Row = DG1.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X'" & " Order By [Code]", "StockAB", DS)
-                For j = 0 To DS.Tables("StockAB").Rows.Count - 1
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X'" & " Order By [Code]", "StockAB", StockDS)
+                For j = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                     ' j picks the j-th flagged row of the dataset to read into the current grid
                     ' row.
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Order_Rec.Stock, SCode.Text, CDbl(Val(SolM.Text)), SMoney.Text, TSale.Text, Order_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Order_Rec.Stock, SCode.Text, CDbl(Val(SolM.Text)), SMoney.Text, TSale.Text, Order_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                     ' A row is inserted only between items, so none is left blank after the last.
-                    If j < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If j < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

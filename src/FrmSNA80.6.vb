@@ -276,15 +276,16 @@ Partial Public Class FrmSNA80
             ' selected in the dialog's grid.
             If i = DialogResult.Yes Then
                 Row = DG1.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For j As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For j As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                     ' Records come in Code order and j picks each one from the same table. The OK
                     ' branch reads one record per query and always passes 0.
-                    Read_From_Stock_A(DG1, CByte(InvCodeInv), Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
+                    Read_From_Stock_A(DG1, CByte(InvCodeInv), Row, StockDS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
 
                     ' As in the OK branch, no row is inserted after the last record.
-                    If j < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If j < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row += 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

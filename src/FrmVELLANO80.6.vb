@@ -230,13 +230,14 @@ Partial Public Class FrmVELLANO80
         i = FORM.ShowDialog(Me)
         If i = vbYes Then
             Row = DG1.CurrentRow.Index
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-            For iCount As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+            Dim StockDS As New DataSet
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+            For iCount As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                 ' iCount picks the record within the StockAB result ordered by Code.
-                Read_From_Stock_A(DG1, InvCodeInv, Row, DS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, iCount, UUID)
+                Read_From_Stock_A(DG1, InvCodeInv, Row, StockDS, Inv_Rec.Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, Inv_Rec.VAT, "", -1, SDate.Value, SSend.SelectedIndex, iCount, UUID)
                 Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                 ' A new line is inserted only between records, so none is left blank after the last.
-                If iCount < DS.Tables("StockAB").Rows.Count - 1 Then
+                If iCount < StockDS.Tables("StockAB").Rows.Count - 1 Then
                     Row += 1
                     DG1.Rows.Insert(Row)
                     ' Moving CurrentCell keeps the current row and CurrentCell.ColumnIndex in step

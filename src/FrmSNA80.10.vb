@@ -85,7 +85,7 @@ Partial Public Class FrmSNA80
                 Next
                 Get_Fields()
                 DG_Size(1)
-                DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+                If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
             End If
 
         ElseIf DG1_Type = 1 Then
@@ -100,7 +100,7 @@ Partial Public Class FrmSNA80
                 Next
                 Get_Fields()
                 DG_Size(1)
-                DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+                If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
             End If
 
         ElseIf DG1_Type = 2 Then
@@ -115,7 +115,7 @@ Partial Public Class FrmSNA80
                 Next
                 Get_Fields()
                 DG_Size(1)
-                DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+                If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
             End If
         End If
 

@@ -122,7 +122,7 @@ Partial Public Class FrmVELLANO80
                 Next
                 Get_Fields()
                 DG_Size(1)
-                DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+                If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
             End If
         ElseIf DG1_Type = 1 Then
             Temp_Inv_Rec = Inv_Rec
@@ -138,7 +138,7 @@ Partial Public Class FrmVELLANO80
                 Next
                 Get_Fields()
                 DG_Size(1)
-                DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+                If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
             End If
         ElseIf DG1_Type = 2 Then
             Temp_Sum_Rec = Sum_Rec
@@ -154,7 +154,7 @@ Partial Public Class FrmVELLANO80
                 Next
                 Get_Fields()
                 DG_Size(1)
-                DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+                If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
             End If
         End If
     End Sub

@@ -287,11 +287,13 @@ Partial Public Class FrmSNA80
 
     Private Sub MoveFirst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveLast.Click, MoveNext.Click, MovePrevious.Click, MoveFirst.Click
         Ok = False
-        ' First and Last always count as a move and reload the card, even when that record is
-        ' already shown. Previous and Next do nothing at either end of the list.
+        ' First (when the list has entries) and Last count as a move and reload the card, even
+        ' when that record is already shown. Previous and Next do nothing at either end of the list.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1

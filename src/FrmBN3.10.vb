@@ -230,12 +230,12 @@ Partial Public Class FrmBN3
         DG1.AlternatingRowsDefaultCellStyle.BackColor = Color.White
     End Sub
     Private Sub DG1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG1.MouseDown
-        ' The lookup uses the current row, not the row under the pointer, because a right-click
-        ' does not move the current cell. A line with no code in column 2 gets no menu, since the
-        ' record is found by that code.
-        If DG1.RowCount = 0 Then
-            Exit Sub
-        ElseIf DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then
+        ' The lookup uses the row under the pointer. A line with no code in column 2 gets no
+        ' menu, since the record is found by that code.
+        If DG1.RowCount = 0 Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        If DG1.Item(2, R).Value = "" Then
             Exit Sub
         End If
         If e.Button = Windows.Forms.MouseButtons.Right Then
@@ -253,7 +253,7 @@ Partial Public Class FrmBN3
             If DatabaseType = True Then
                 ' Single quotes in the code are doubled so the value stays inside the SQL literal.
                 ' For example, AB'1 becomes 'AB''1'.
-                GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = '" & Replace(CStr(DG1.Item(2, DG1.CurrentRow.Index).Value), "'", "''") & "'"
+                GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = '" & Replace(CStr(DG1.Item(2, R).Value), "'", "''") & "'"
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 ' If no record matches, T_NumRec keeps whatever value it had before. When several
@@ -261,15 +261,15 @@ Partial Public Class FrmBN3
                 If GDR.HasRows Then T_NumRec = GDR.Item("Number")
                 GDR.Close()
             Else
-                AccessCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = '" & Replace(CStr(DG1.Item(2, DG1.CurrentRow.Index).Value), "'", "''") & "'"
+                AccessCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = '" & Replace(CStr(DG1.Item(2, R).Value), "'", "''") & "'"
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 If AccessDR.HasRows Then T_NumRec = AccessDR.Item("Number")
                 AccessDR.Close()
             End If
             ' tCode and tGroup hold the line that the menu items act on.
-            tCode = DG1.Item(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            tCode = DG1.Item(2, R).Value
+            tGroup = DG1.Item(1, R).Value
         End If
     End Sub
     ''' <summary>

@@ -70,9 +70,11 @@ Partial Public Class FrmBN3
     End Sub
     Private Sub DG2_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DG2.MouseDown
         If DG2.RowCount = 0 Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
         ' A Nothing cell also compares equal to vbNullString, so rows with no code in column 2 get
         ' no menu.
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = vbNullString Then Exit Sub
+        If DG2.Item(2, R).Value = vbNullString Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Only the account items are shown here; Edit_E and Move_E stay hidden.
             ToolStripMenuItem2.Visible = False : ToolStripMenuItem1.Visible = False : ToolStripSeparator12.Visible = True
@@ -83,18 +85,18 @@ Partial Public Class FrmBN3
             If DatabaseType = True Then
                 ' Single quotes are doubled so the code stays inside the SQL literal. Appending ""
                 ' turns a Nothing value into an empty string.
-                GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'"
+                GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, R).Value & "", "'", "''") & "'"
                 GDR = GSQLCmd.ExecuteReader() : GDR.Read()
                 ' When no account matches, T_NumRec keeps its previous value.
                 If GDR.HasRows Then T_NumRec = GDR("Number")
                 GDR.Close()
             Else
-                AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'"
+                AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, R).Value & "", "'", "''") & "'"
                 AccessDR = AccessCmd.ExecuteReader() : AccessDR.Read()
                 If AccessDR.HasRows Then T_NumRec = AccessDR("Number")
                 AccessDR.Close()
             End If
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
         End If
     End Sub
     Private Sub SName_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Text1.KeyPress, ACombo1.KeyPress, TSale.KeyPress, SName.KeyPress, Note.KeyPress, Text2.KeyPress, RMoney.KeyPress

@@ -323,9 +323,12 @@ Partial Public Class FrmBNA1
     Private Sub DG5_MouseDown(sender As Object, e As MouseEventArgs) Handles DG5.MouseDown
         ' The menu only opens on a right click in column 0 of the first six rows, when
         ' Users_CheckL(0) is set. No error handler is active here.
-        If DG5.CurrentRow.Index < 6 And DG5.CurrentCell.ColumnIndex = 0 And Users_CheckL(0) And e.Button = MouseButtons.Right Then
+        Dim R As Integer = DG5.HitTest(e.X, e.Y).RowIndex
+        Dim C As Integer = DG5.HitTest(e.X, e.Y).ColumnIndex
+        If R < 0 Then R = DG5.CurrentRow.Index : C = DG5.CurrentCell.ColumnIndex
+        If R < 6 And C = 0 And Users_CheckL(0) And e.Button = MouseButtons.Right Then
             ' T_NumRec is the row index plus 73: row 0 gives 73 and row 5 gives 78.
-            T_NumRec = DG5.CurrentRow.Index + 73
+            T_NumRec = R + 73
             CMnu.Show(MousePosition.X, MousePosition.Y)
         End If
     End Sub

@@ -1095,9 +1095,11 @@ Public Class FrmBNA2
         If DG.RowCount = 0 Then
             Exit Sub
         End If
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
 
         ' Rows without an item code get no context menu.
-        If DG.Item(3, DG.CurrentRow.Index).Value = "" Then
+        If DG.Item(3, R).Value = "" Then
             Exit Sub
         End If
 
@@ -1106,9 +1108,9 @@ Public Class FrmBNA2
 
             ' These values are shared with the item card and movement screens. T_UUID is the same
             ' value S_Save passes to Add_Empty_Rec and uses in its Where clauses.
-            tCode = DG.Item(3, DG.CurrentRow.Index).Value
-            tGroup = DG.Item(2, DG.CurrentRow.Index).Value
-            T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
+            tCode = DG.Item(3, R).Value
+            tGroup = DG.Item(2, R).Value
+            T_UUID = DG.Item(0, R).Value
         End If
     End Sub
 

@@ -348,12 +348,15 @@ Partial Public Class FrmBNE1
     End Sub
 
     Private Sub DG5_MouseDown(sender As Object, e As MouseEventArgs) Handles DG5.MouseDown
-        ' The menu opens only for a right click, a current cell in column 0 of the first six rows,
+        ' The menu opens only for a right click on a cell in column 0 of the first six rows,
         ' and Users_CheckL(0) being true.
-        If DG5.CurrentRow.Index < 6 And DG5.CurrentCell.ColumnIndex = 0 And Users_CheckL(0) And e.Button = System.Windows.Forms.MouseButtons.Right Then
+        Dim R As Integer = DG5.HitTest(e.X, e.Y).RowIndex
+        Dim C As Integer = DG5.HitTest(e.X, e.Y).ColumnIndex
+        If R < 0 Then R = DG5.CurrentRow.Index : C = DG5.CurrentCell.ColumnIndex
+        If R < 6 And C = 0 And Users_CheckL(0) And e.Button = System.Windows.Forms.MouseButtons.Right Then
             ' Only rows 0 to 5 reach this line, so T_NumRec is always between 73 and 78, e.g. row
             ' 2 gives 75.
-            T_NumRec = DG5.CurrentRow.Index + 73
+            T_NumRec = R + 73
             CMnu.Show(MousePosition.X, MousePosition.Y)
         End If
     End Sub

@@ -1090,15 +1090,17 @@ Public Class FrmBNE2
     Private Sub DG_MouseDown(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
         ' Rows without a product code get no menu.
-        If DG.Item(3, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG.Item(3, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' T_UUID is the same shared value that S_Save passes to Add_Empty_Rec and uses to find
             ' both header rows.
-            tCode = DG.Item(3, DG.CurrentRow.Index).Value
-            tGroup = DG.Item(2, DG.CurrentRow.Index).Value
-            T_UUID = DG.Item(0, DG.CurrentRow.Index).Value
+            tCode = DG.Item(3, R).Value
+            tGroup = DG.Item(2, R).Value
+            T_UUID = DG.Item(0, R).Value
         End If
     End Sub
     Private Sub Edit_E_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Edit_E.Click

@@ -91,15 +91,17 @@ Partial Public Class FrmQN6
     Private Sub DG2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG2.MouseDown
         ' An empty grid has no CurrentRow, so leave before reading it.
         If DG2.RowCount = 0 Then GoTo vExit
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
         ' No menu for a row whose account code is blank.
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG2.Item(2, R).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             T_NumRec = 0
             If DatabaseType = True Then
                 GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = @Code"
                 GSQLCmd.Parameters.Clear()
-                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG2.Item(2, DG2.CurrentRow.Index).Value))
+                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG2.Item(2, R).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 If GDR.HasRows = True Then
@@ -113,7 +115,7 @@ Partial Public Class FrmQN6
                 ' is not used for matching.
                 AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = ?"
                 AccessCmd.Parameters.Clear()
-                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG2.Item(2, DG2.CurrentRow.Index).Value))
+                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG2.Item(2, R).Value))
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 ' If no account has this code, T_NumRec is not assigned and stays 0.
@@ -124,7 +126,7 @@ Partial Public Class FrmQN6
 
             ' T_NumRec and tCode are what the menu items EditAC and MoveAC act on, so they are set
             ' here, after the menu is shown.
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
         End If
 vExit:
     End Sub

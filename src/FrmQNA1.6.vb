@@ -360,16 +360,18 @@ Partial Public Class FrmQNA1
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Or OpenHistory = True Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
         ' The context menu is offered only for rows that have an account code in column 2.
-        If DG(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG(2, R).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes in the code are doubled to keep the SQL string literal intact.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG(2, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             ' With no matching account, T_UUID is left empty while tCode is still updated.
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
-            DS.Clear() : tCode = DG(2, DG.CurrentRow.Index).Value
+            DS.Clear() : tCode = DG(2, R).Value
         End If
     End Sub
 #End Region

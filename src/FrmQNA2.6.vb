@@ -16,18 +16,20 @@ Partial Public Class FrmQNA2
     Private Sub DG_MouseDown(sender As Object, e As MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG.Item(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
+        If DG.Item(2, R).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes in the code are doubled so the value stays inside the SQL literal.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG.Item(2, DG.CurrentRow.Index).Value.ToString(), "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG.Item(2, R).Value.ToString(), "'", "''") & "'", "ACC_A", DS)
             ' A non-zero row count counts as True. With no matching account, T_UUID is left
             ' empty.
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             ' DS is shared by every query on this form, so it is cleared after each read.
             DS.Clear()
-            tCode = DG.Item(2, DG.CurrentRow.Index).Value
+            tCode = DG.Item(2, R).Value
         End If
     End Sub
 

@@ -195,17 +195,19 @@ Partial Public Class FrmQNA6
         ' The menu is offered only on a non-empty grid, outside history mode, and on a row that
         ' has an account code.
         If DG2.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Apostrophes are doubled so that a code containing one stays inside the SQL string
             ' literal.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2.Item(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             ' If no account matches, T_UUID is left empty.
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString Else T_UUID = ""
             ' The table is cleared so that the next read into DS starts empty.
             DS.Clear()
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
         End If
     End Sub
     Private Sub Label11_MouseDown(sender As Object, e As MouseEventArgs) Handles Label11.MouseDown

@@ -1312,8 +1312,10 @@ Public Class FrmQNA8
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
         ' The menu appears only on rows that have an account code.
-        If (DG.Item(1, DG.CurrentRow.Index).Value = "") Then Exit Sub
+        If (DG.Item(1, R).Value = "") Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If Cash_Rec.TableType = 0 Then
                 MenuType = 0
@@ -1335,11 +1337,11 @@ Public Class FrmQNA8
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' The context menu opens without blocking, so this lookup finishes before the user can
             ' pick an item. EditAC and MoveAC rely on T_UUID and tCode being set here.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(DG.Item(1, DG.CurrentRow.Index).Value) & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(DG.Item(1, R).Value) & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString()
             DS.Clear()
-            tCode = DG.Item(1, DG.CurrentRow.Index).Value
+            tCode = DG.Item(1, R).Value
         End If
     End Sub
 

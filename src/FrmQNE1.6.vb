@@ -416,12 +416,14 @@ Partial Public Class FrmQNE1
         '****************************************
         On Error Resume Next
         If DG.RowCount = 0 Or OpenHistory = True Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
         ' Both the right-click menu and the account lookup need an account code in column 2.
-        If DG.Item(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG.Item(2, R).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             ' Single quotes in the code are doubled so the value stays one SQL string literal.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG.Item(2, DG.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG.Item(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 ' T_UUID is shared with other forms. This form also reads it at load and
@@ -429,7 +431,7 @@ Partial Public Class FrmQNE1
                 T_UUID = DS.Tables("ACC_A").Rows(0)("UUID").ToString
             End If
             DS.Clear()
-            tCode = DG.Item(2, DG.CurrentRow.Index).Value
+            tCode = DG.Item(2, R).Value
         End If
         '****************************************
     End Sub

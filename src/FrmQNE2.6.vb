@@ -19,14 +19,16 @@ Partial Public Class FrmQNE2
         On Error Resume Next
 
         If DG.RowCount = 0 Or OpenHistory Then Exit Sub
-        If DG.Item(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
+        If DG.Item(2, R).Value = "" Then Exit Sub
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
             PopMnu.Show(MousePosition.X, MousePosition.Y)
 
             ' Doubling apostrophes keeps a code containing one inside the SQL literal.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & DG.Item(2, DG.CurrentRow.Index).Value.ToString().Replace("'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & DG.Item(2, R).Value.ToString().Replace("'", "''") & "'", "ACC_A", DS)
 
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString()
@@ -34,7 +36,7 @@ Partial Public Class FrmQNE2
             ' The DataSet is shared, so the rows are cleared before the next read.
             DS.Clear()
 
-            tCode = DG.Item(2, DG.CurrentRow.Index).Value
+            tCode = DG.Item(2, R).Value
 
         End If
 

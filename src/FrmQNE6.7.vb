@@ -243,7 +243,9 @@ Partial Public Class FrmQNE6
 
         ' No menu for history views or rows without an account code in column 2.
         If DG2.RowCount = 0 Or OpenHistory = True Then Exit Sub
-        If DG2(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2(2, R).Value = "" Then Exit Sub
 
         If e.Button = MouseButtons.Right Then
             ' The menu is non-blocking. Its items run on a later click, after T_UUID and tCode
@@ -251,7 +253,7 @@ Partial Public Class FrmQNE6
             PopMnu.Show(MousePosition.X, MousePosition.Y)
 
             ' Single quotes are doubled for the SQL literal, so A'1 becomes A''1.
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2(2, DG2.CurrentRow.Index).Value & "", "'", "''") & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(DG2(2, R).Value & "", "'", "''") & "'", "ACC_A", DS)
             If DS.Tables("ACC_A").Rows.Count > 0 Then
                 T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             Else
@@ -261,7 +263,7 @@ Partial Public Class FrmQNE6
             ' DS is shared by every query in this form, so it is emptied after each read.
             DS.Clear()
 
-            tCode = DG2(2, DG2.CurrentRow.Index).Value
+            tCode = DG2(2, R).Value
         End If
     End Sub
 

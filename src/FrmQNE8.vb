@@ -1383,8 +1383,10 @@ Public Class FrmQNE8
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
         ' A row without an account code gets no menu.
-        If DG.Item(1, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG.Item(1, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If Cash_Rec.TableType = 0 Then
                 MenuType = 0
@@ -1404,13 +1406,13 @@ Public Class FrmQNE8
             End If
             MoveAC.Enabled = Users_CheckL(153)
             ' Show returns at once, so the lookup below sets T_UUID and tCode before a menu item's
-            ' Click runs. The menu acts on the current row, which a right-click does not move.
+            ' Click runs.
             PopMnu.Show(MousePosition.X, MousePosition.Y)
-            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Quote_Value(DG.Item(1, DG.CurrentRow.Index).Value) & "'", "ACC_A", DS)
+            Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Quote_Value(DG.Item(1, R).Value) & "'", "ACC_A", DS)
             T_UUID = ""
             If DS.Tables("ACC_A").Rows.Count > 0 Then T_UUID = DS.Tables("ACC_A").Rows(0).Item("UUID").ToString
             DS.Clear()
-            tCode = DG.Item(1, DG.CurrentRow.Index).Value
+            tCode = DG.Item(1, R).Value
         End If
     End Sub
     ''' <summary>

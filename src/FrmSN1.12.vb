@@ -10,7 +10,9 @@ Partial Public Class FrmSN1
     Private Sub DG1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG1.MouseDown
         ' The menu is only offered for a row whose item code in column 2 is filled.
         If DG1.RowCount = 0 Then Exit Sub
-        If DG1(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        If DG1(2, R).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             ToolStripMenuItem2.Visible = True
             ToolStripMenuItem1.Visible = False
@@ -26,7 +28,7 @@ Partial Public Class FrmSN1
             If DatabaseType = True Then
                 GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
                 GSQLCmd.Parameters.Clear()
-                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG1(2, DG1.CurrentRow.Index).Value))
+                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG1(2, R).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 ' If no row matches the code, T_NumRec keeps whatever value it had before.
@@ -38,7 +40,7 @@ Partial Public Class FrmSN1
             Else
                 AccessCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = ?"
                 AccessCmd.Parameters.Clear()
-                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG1(2, DG1.CurrentRow.Index).Value))
+                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG1(2, R).Value))
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 If AccessDR.HasRows Then T_NumRec = CInt(AccessDR.Item("Number"))
@@ -48,8 +50,8 @@ Partial Public Class FrmSN1
             End If
             ' T_NumRec, tCode and tGroup are set here because the menu click handlers take no
             ' arguments of their own.
-            tCode = DG1(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1(1, DG1.CurrentRow.Index).Value
+            tCode = DG1(2, R).Value
+            tGroup = DG1(1, R).Value
         End If
     End Sub
 #Region "Note"
@@ -226,8 +228,10 @@ Partial Public Class FrmSN1
     End Sub
     Private Sub DG2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG2.MouseDown
         If DG2.RowCount = 0 Then Exit Sub
-        ' The account menu needs an account code in column 2 of the current row.
-        If DG2(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        ' The account menu needs an account code in column 2 of the row clicked.
+        If DG2(2, R).Value = "" Then Exit Sub
 
         If e.Button = MouseButtons.Right Then
             ToolStripMenuItem2.Visible = False : ToolStripMenuItem1.Visible = False
@@ -242,7 +246,7 @@ Partial Public Class FrmSN1
                 ' The record number is looked up in ACC_A here, while DG1 looks it up in Stock_A.
                 GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = @Code"
                 GSQLCmd.Parameters.Clear()
-                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG2(2, DG2.CurrentRow.Index).Value))
+                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG2(2, R).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 If GDR.HasRows Then T_NumRec = CInt(GDR.Item("Number"))
@@ -253,7 +257,7 @@ Partial Public Class FrmSN1
             Else
                 AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = ?"
                 AccessCmd.Parameters.Clear()
-                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG2(2, DG2.CurrentRow.Index).Value))
+                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG2(2, R).Value))
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 If AccessDR.HasRows Then T_NumRec = CInt(AccessDR.Item("Number"))
@@ -261,7 +265,7 @@ Partial Public Class FrmSN1
                 AccessCmd.Parameters.Clear()
 
             End If
-            tCode = DG2(2, DG2.CurrentRow.Index).Value
+            tCode = DG2(2, R).Value
         End If
     End Sub
 

@@ -3,9 +3,11 @@ Partial Public Class FrmSN3
 
     Private Sub DG1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG1.MouseDown
         If DG1.RowCount = 0 Then Exit Sub
-        ' The current row is used, not the row under the pointer. An empty code cell, or one
-        ' holding Nothing, opens no menu.
-        If DG1.Item(2, DG1.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG1.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG1.CurrentRow.Index
+        ' The row under the pointer is used. An empty code cell, or one holding Nothing, opens
+        ' no menu.
+        If DG1.Item(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' ContextMenuStrip.Show returns at once, so the lookup below runs while the menu is
             ' open, and T_NumRec, tCode and tGroup are set before any menu item can be chosen.
@@ -16,7 +18,7 @@ Partial Public Class FrmSN3
                 GSQLCmd.Parameters.Clear()
                 ' Concatenating with "" turns a Nothing cell value into an empty string before it
                 ' is bound.
-                GSQLCmd.Parameters.AddWithValue("@Code", DG1.Item(2, DG1.CurrentRow.Index).Value & "")
+                GSQLCmd.Parameters.AddWithValue("@Code", DG1.Item(2, R).Value & "")
                 GDR = GSQLCmd.ExecuteReader
                 ' The command is shared, so its parameters are cleared again once the reader is
                 ' open.
@@ -31,7 +33,7 @@ Partial Public Class FrmSN3
             Else
                 AccessCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
                 AccessCmd.Parameters.Clear()
-                AccessCmd.Parameters.AddWithValue("@Code", DG1.Item(2, DG1.CurrentRow.Index).Value & "")
+                AccessCmd.Parameters.AddWithValue("@Code", DG1.Item(2, R).Value & "")
                 AccessDR = AccessCmd.ExecuteReader
                 AccessCmd.Parameters.Clear()
                 AccessDR.Read()
@@ -41,8 +43,8 @@ Partial Public Class FrmSN3
                 AccessDR.Close()
             End If
 
-            tCode = DG1.Item(2, DG1.CurrentRow.Index).Value
-            tGroup = DG1.Item(1, DG1.CurrentRow.Index).Value
+            tCode = DG1.Item(2, R).Value
+            tGroup = DG1.Item(1, R).Value
         End If
     End Sub
 

@@ -249,7 +249,9 @@ Partial Public Class FrmSN3
     Private Sub DG2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG2.MouseDown
         ' Only rows with an item code in column 2 get the menu and lookup.
         If DG2.RowCount = 0 Then Exit Sub
-        If DG2.Item(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
+        If DG2.Item(2, R).Value = "" Then Exit Sub
         If e.Button = MouseButtons.Right Then
             ' Show returns at once, so the record lookup below runs while the menu is open.
             Call PopMnu.Show(MousePosition.X, MousePosition.Y)
@@ -259,7 +261,7 @@ Partial Public Class FrmSN3
                 GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
                 GSQLCmd.Parameters.Clear()
                 ' Appending "" turns a Nothing cell into an empty string before it is bound.
-                GSQLCmd.Parameters.AddWithValue("@Code", DG2.Item(2, DG2.CurrentRow.Index).Value & "")
+                GSQLCmd.Parameters.AddWithValue("@Code", DG2.Item(2, R).Value & "")
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 If GDR.HasRows Then
@@ -273,7 +275,7 @@ Partial Public Class FrmSN3
                 ' OleDb binds by position through "?", so the parameter name is ignored there.
                 AccessCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = ?"
                 AccessCmd.Parameters.Clear()
-                AccessCmd.Parameters.AddWithValue("@Code", DG2.Item(2, DG2.CurrentRow.Index).Value & "")
+                AccessCmd.Parameters.AddWithValue("@Code", DG2.Item(2, R).Value & "")
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 If AccessDR.HasRows Then
@@ -283,8 +285,8 @@ Partial Public Class FrmSN3
                 AccessCmd.Parameters.Clear()
             End If
             ' These are set even when no Stock_A row was found.
-            tCode = DG2.Item(2, DG2.CurrentRow.Index).Value
-            tGroup = DG2.Item(1, DG2.CurrentRow.Index).Value
+            tCode = DG2.Item(2, R).Value
+            tGroup = DG2.Item(1, R).Value
         End If
     End Sub
     Private Sub Text3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text3.KeyDown

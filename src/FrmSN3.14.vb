@@ -6,9 +6,11 @@ Partial Public Class FrmSN3
 
     Private Sub DG3_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DG3.MouseDown
         If DG3.RowCount = 0 Then Return
+        Dim R As Integer = DG3.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG3.CurrentRow.Index
 
         ' Column 2 holds the item code; a Nothing cell also compares equal to "" here.
-        If DG3.Item(2, DG3.CurrentRow.Index).Value = "" Then Return
+        If DG3.Item(2, R).Value = "" Then Return
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Show returns at once, so the lookup below finishes before any menu command can run.
@@ -18,7 +20,7 @@ Partial Public Class FrmSN3
                 GSQLCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = @Code"
                 ' The shared command is reused, so leftover parameters are cleared first.
                 GSQLCmd.Parameters.Clear()
-                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG3.Item(2, DG3.CurrentRow.Index).Value))
+                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG3.Item(2, R).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 ' T_NumRec is only assigned when a row matches; it is cleared above, so an unknown
@@ -31,15 +33,15 @@ Partial Public Class FrmSN3
                 AccessCmd.Parameters.Clear()
                 ' OleDb binds parameters by position, not by name, so this single "?" must stay
                 ' the only placeholder.
-                AccessCmd.Parameters.AddWithValue("?", CStr(DG3.Item(2, DG3.CurrentRow.Index).Value))
+                AccessCmd.Parameters.AddWithValue("?", CStr(DG3.Item(2, R).Value))
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 If AccessDR.HasRows Then T_NumRec = AccessDR("Number")
                 AccessDR.Close()
                 AccessCmd.Parameters.Clear()
             End If
-            tCode = DG3.Item(2, DG3.CurrentRow.Index).Value
-            tGroup = DG3.Item(1, DG3.CurrentRow.Index).Value
+            tCode = DG3.Item(2, R).Value
+            tGroup = DG3.Item(1, R).Value
         End If
     End Sub
     Private Sub SName_KeyPress(ByVal sender As Object, _

@@ -60,8 +60,10 @@ Partial Public Class FrmSN4
 
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         If DG.RowCount = 0 Then Exit Sub
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
         ' A row with an empty Code column gets no menu and no lookup.
-        If DG(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             PopMnu.Show(MousePosition.X, MousePosition.Y)
             T_NumRec = Nothing
@@ -70,7 +72,7 @@ Partial Public Class FrmSN4
                 ' The shared command is cleared before and after, so no parameters carry over to
                 ' or from other queries.
                 GSQLCmd.Parameters.Clear()
-                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG(2, DG.CurrentRow.Index).Value))
+                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG(2, R).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
                 ' If no Stock_A row has this code, T_NumRec stays cleared.
@@ -82,7 +84,7 @@ Partial Public Class FrmSN4
             Else
                 AccessCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = ?"
                 AccessCmd.Parameters.Clear()
-                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG(2, DG.CurrentRow.Index).Value))
+                AccessCmd.Parameters.AddWithValue("@Code", CStr(DG(2, R).Value))
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
                 If AccessDR.HasRows = True Then
@@ -91,9 +93,9 @@ Partial Public Class FrmSN4
                 AccessDR.Close()
                 AccessCmd.Parameters.Clear()
             End If
-            ' These values come from the current row, not necessarily the row under the pointer.
-            tCode = DG(2, DG.CurrentRow.Index).Value
-            tGroup = DG(1, DG.CurrentRow.Index).Value
+            ' These values come from the row under the pointer.
+            tCode = DG(2, R).Value
+            tGroup = DG(1, R).Value
         End If
     End Sub
 

@@ -7,9 +7,11 @@ Partial Public Class FrmSN5
         If DG.RowCount = 0 Then
             Exit Sub
         End If
-        ' The menu acts on the selected row (CurrentRow), not the row under the mouse. Rows with
-        ' an empty code in column 2 get no menu.
-        If DG.Item(2, DG.CurrentRow.Index).Value = "" Then
+        Dim R As Integer = DG.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG.CurrentRow.Index
+        ' The menu acts on the row under the mouse. Rows with an empty code in column 2 get no
+        ' menu.
+        If DG.Item(2, R).Value = "" Then
             Exit Sub
         End If
 
@@ -34,7 +36,7 @@ Partial Public Class FrmSN5
                 GSQLCmd.Parameters.Clear()
                 ' Parameters are cleared before and after each query because GSQLCmd is a shared
                 ' command. Leftover parameters would be sent with the next query that uses it.
-                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG.Item(2, DG.CurrentRow.Index).Value))
+                GSQLCmd.Parameters.AddWithValue("@Code", CStr(DG.Item(2, R).Value))
                 GDR = GSQLCmd.ExecuteReader
                 GSQLCmd.Parameters.Clear()
                 GDR.Read()
@@ -52,7 +54,7 @@ Partial Public Class FrmSN5
                 ' added in placeholder order.
                 AccessCmd.CommandText = "SELECT * FROM [Stock_A] Where [Code] = ?"
                 AccessCmd.Parameters.Clear()
-                AccessCmd.Parameters.AddWithValue("?", CStr(DG.Item(2, DG.CurrentRow.Index).Value))
+                AccessCmd.Parameters.AddWithValue("?", CStr(DG.Item(2, R).Value))
                 AccessDR = AccessCmd.ExecuteReader
                 AccessCmd.Parameters.Clear()
                 AccessDR.Read()
@@ -65,8 +67,8 @@ Partial Public Class FrmSN5
             End If
             ' The click handlers pass nothing to the forms they open. These globals and T_NumRec
             ' are the only link between the clicked row and the chosen action.
-            tCode = DG.Item(2, DG.CurrentRow.Index).Value
-            tGroup = DG.Item(1, DG.CurrentRow.Index).Value
+            tCode = DG.Item(2, R).Value
+            tGroup = DG.Item(1, R).Value
         End If
     End Sub
 

@@ -272,9 +272,11 @@ Partial Public Class FrmSN6
 
     Private Sub DG2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG2.MouseDown
         If DG2.RowCount = 0 Then Exit Sub
+        Dim R As Integer = DG2.HitTest(e.X, e.Y).RowIndex
+        If R < 0 Then R = DG2.CurrentRow.Index
         ' A Nothing cell value also compares equal to "" here, so no menu appears for rows without
         ' an account code.
-        If DG2(2, DG2.CurrentRow.Index).Value = "" Then Exit Sub
+        If DG2(2, R).Value = "" Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ToolStripMenuItem1.Visible = False
             ToolStripSeparator12.Visible = True
@@ -291,18 +293,18 @@ Partial Public Class FrmSN6
             If DatabaseType = True Then
                 ' Each single quote in the code is doubled so that it stays inside the string
                 ' literal.
-                GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, DG2.CurrentRow.Index).Value), "'", "''") & "'"
+                GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, R).Value), "'", "''") & "'"
                 GDR = GSQLCmd.ExecuteReader : GDR.Read()
                 ' When no account matches, the account items are hidden from the menu.
                 If GDR.HasRows = True Then T_NumRec = GDR("Number") Else EditAC.Visible = False : MoveAC.Visible = False
                 GDR.Close()
             Else
-                AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, DG2.CurrentRow.Index).Value), "'", "''") & "'"
+                AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Convert.ToString(DG2(2, R).Value), "'", "''") & "'"
                 AccessDR = AccessCmd.ExecuteReader : AccessDR.Read()
                 If AccessDR.HasRows = True Then T_NumRec = AccessDR("Number") Else EditAC.Visible = False : MoveAC.Visible = False
                 AccessDR.Close()
             End If
-            tCode = DG2(2, DG2.CurrentRow.Index).Value
+            tCode = DG2(2, R).Value
         End If
     End Sub
 

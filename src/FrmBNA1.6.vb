@@ -24,24 +24,25 @@ Partial Public Class FrmBNA1
             ' The Row argument is ByVal and is overwritten here, so the caller's value is never
             ' used. Filling always starts at the grid's current row.
             Row = DG2.CurrentRow.Index
-            Call Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-            For i As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+            Dim StockDS As New DataSet
+            Call Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+            For i As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                 ' Items with Gather set are skipped without advancing Row, so the next item fills
                 ' the same grid row.
-                If DS.Tables("StockAB").Rows(i).Item("Gather").ToString = False Then
-                    DG2.Item(0, Row).Value = DS.Tables("StockAB").Rows(i).Item("Code").ToString
-                    DG2.Item(1, Row).Value = DS.Tables("StockAB").Rows(i).Item("NameA").ToString
+                If StockDS.Tables("StockAB").Rows(i).Item("Gather").ToString = False Then
+                    DG2.Item(0, Row).Value = StockDS.Tables("StockAB").Rows(i).Item("Code").ToString
+                    DG2.Item(1, Row).Value = StockDS.Tables("StockAB").Rows(i).Item("NameA").ToString
                     ' RMoney stores an index into the RMoney combo's items, so column 4 gets the
                     ' price-list text and not the number.
-                    DG2.Item(4, Row).Value = RMoney.Items(Val(DS.Tables("StockAB").Rows(i).Item("RMoney").ToString))
+                    DG2.Item(4, Row).Value = RMoney.Items(Val(StockDS.Tables("StockAB").Rows(i).Item("RMoney").ToString))
                     ' NumG picks the unit: 0 uses Type1, 1 uses Type2, 2 uses GCode. Any other
                     ' value leaves column 6 unchanged.
-                    If DS.Tables("StockAB").Rows(i).Item("NumG").ToString = 0 Then
-                        DG2.Item(6, Row).Value = DS.Tables("StockAB").Rows(i).Item("Type1").ToString
-                    ElseIf DS.Tables("StockAB").Rows(i).Item("NumG").ToString = 1 Then
-                        DG2.Item(6, Row).Value = DS.Tables("StockAB").Rows(i).Item("Type2").ToString
-                    ElseIf DS.Tables("StockAB").Rows(i).Item("NumG").ToString = 2 Then
-                        DG2.Item(6, Row).Value = DS.Tables("StockAB").Rows(i).Item("GCode").ToString
+                    If StockDS.Tables("StockAB").Rows(i).Item("NumG").ToString = 0 Then
+                        DG2.Item(6, Row).Value = StockDS.Tables("StockAB").Rows(i).Item("Type1").ToString
+                    ElseIf StockDS.Tables("StockAB").Rows(i).Item("NumG").ToString = 1 Then
+                        DG2.Item(6, Row).Value = StockDS.Tables("StockAB").Rows(i).Item("Type2").ToString
+                    ElseIf StockDS.Tables("StockAB").Rows(i).Item("NumG").ToString = 2 Then
+                        DG2.Item(6, Row).Value = StockDS.Tables("StockAB").Rows(i).Item("GCode").ToString
                     End If
                     DG2.Item(7, Row).Value = Get_UPrice(DG2.Item(0, Row).Value, "", DG2.Item(6, Row).Value, DG2.Item(4, Row).Value, LSolM.Text, SMoney.Text, True, "")
                     ' Column 8 is quantity (column 5) times unit price (column 7), rounded with
@@ -50,7 +51,7 @@ Partial Public Class FrmBNA1
                     DG2.Item(8, Row).Value = Math.Round(Val(DG2.Item(5, Row).Value) * Val(DG2.Item(7, Row).Value), Users_Digits)
                     ' A row is inserted only when more StockAB rows without Gather follow, which
                     ' avoids adding a blank row after the last item.
-                    If Has_Next_Item(i) Then
+                    If Has_Next_Item(i, StockDS) Then
                         Row = Row + 1
                         DG2.Rows.Insert(Row)
                         ' Moving CurrentCell to the new row keeps the same column, so CurrentRow
@@ -226,9 +227,9 @@ Partial Public Class FrmBNA1
         End If
     End Sub
 
-    Private Function Has_Next_Item(i As Integer) As Boolean
-        For j As Integer = i + 1 To DS.Tables("StockAB").Rows.Count - 1
-            If DS.Tables("StockAB").Rows(j).Item("Gather").ToString = False Then Return True
+    Private Function Has_Next_Item(i As Integer, StockDS As DataSet) As Boolean
+        For j As Integer = i + 1 To StockDS.Tables("StockAB").Rows.Count - 1
+            If StockDS.Tables("StockAB").Rows(j).Item("Gather").ToString = False Then Return True
         Next
         Return False
     End Function

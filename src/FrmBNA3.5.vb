@@ -177,16 +177,17 @@ Partial Public Class FrmBNA3
 
             If i = vbYes Then
                 Row = DG1.CurrentRow.Index
+                Dim StockDS As New DataSet
                 Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' " &
-                          "Order By [Code]", "StockAB", DS)
-                For j As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+                          "Order By [Code]", "StockAB", StockDS)
+                For j As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                     ' j tells the fill routine which row of the result to read.
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Users_Stock, SCode.Text,
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Users_Stock, SCode.Text,
                                          Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, SSend.SelectedIndex, j, UUID)
 
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                     ' A new row is inserted after every item except the last.
-                    If j < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If j < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

@@ -17,23 +17,24 @@ Partial Public Class FrmBNE1
             If i = 6 Then
                 ''''''''''''''''''''''''''''''Gather Program Code Stock''''''''''''''''''''''''''''''''''''''
                 Row = DG2.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For k As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For k As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
                     ' Rows whose Gather flag is set are not written, and Row does not advance for
                     ' them.
-                    If DS.Tables("StockAB").Rows(k)("Gather").ToString() = False Then
-                        DG2.Item(0, Row).Value = DS.Tables("StockAB").Rows(k)("Code").ToString()
-                        DG2.Item(1, Row).Value = DS.Tables("StockAB").Rows(k)("NameA").ToString()
-                        DG2.Item(4, Row).Value = RMoney.Items(CInt(Val(DS.Tables("StockAB").Rows(k)("RMoney").ToString())))
+                    If StockDS.Tables("StockAB").Rows(k)("Gather").ToString() = False Then
+                        DG2.Item(0, Row).Value = StockDS.Tables("StockAB").Rows(k)("Code").ToString()
+                        DG2.Item(1, Row).Value = StockDS.Tables("StockAB").Rows(k)("NameA").ToString()
+                        DG2.Item(4, Row).Value = RMoney.Items(CInt(Val(StockDS.Tables("StockAB").Rows(k)("RMoney").ToString())))
                         ' NumG 0, 1 or 2 picks Type1, Type2 or GCode for column 6. Any other value
                         ' leaves column 6 as it was. Fill_Card and Read_TypeG1 use the same
                         ' mapping.
-                        If DS.Tables("StockAB").Rows(k)("NumG").ToString() = 0 Then
-                            DG2.Item(6, Row).Value = DS.Tables("StockAB").Rows(k)("Type1").ToString()
-                        ElseIf DS.Tables("StockAB").Rows(k)("NumG").ToString() = 1 Then
-                            DG2.Item(6, Row).Value = DS.Tables("StockAB").Rows(k)("Type2").ToString()
-                        ElseIf DS.Tables("StockAB").Rows(k)("NumG").ToString() = 2 Then
-                            DG2.Item(6, Row).Value = DS.Tables("StockAB").Rows(k)("GCode").ToString()
+                        If StockDS.Tables("StockAB").Rows(k)("NumG").ToString() = 0 Then
+                            DG2.Item(6, Row).Value = StockDS.Tables("StockAB").Rows(k)("Type1").ToString()
+                        ElseIf StockDS.Tables("StockAB").Rows(k)("NumG").ToString() = 1 Then
+                            DG2.Item(6, Row).Value = StockDS.Tables("StockAB").Rows(k)("Type2").ToString()
+                        ElseIf StockDS.Tables("StockAB").Rows(k)("NumG").ToString() = 2 Then
+                            DG2.Item(6, Row).Value = StockDS.Tables("StockAB").Rows(k)("GCode").ToString()
                         End If
                         ' The unit price depends on the item code, the type in column 6, the price
                         ' list in column 4, LSolM and SMoney.
@@ -44,7 +45,7 @@ Partial Public Class FrmBNE1
                         DG2.Item(8, Row).Value = Math.Round(Val(DG2.Item(5, Row).Value) * Val(DG2.Item(7, Row).Value), Users_Digits)
                         ' A row is inserted only before another item without Gather follows, so
                         ' the last item added does not leave an empty row below it.
-                        If Has_Next_Item(k) Then
+                        If Has_Next_Item(k, StockDS) Then
                             Row = Row + 1
                             DG2.Rows.Insert(Row)
                             DG2.CurrentCell = DG2.Rows(Row).Cells(DG2.CurrentCell.ColumnIndex)
@@ -169,9 +170,9 @@ Partial Public Class FrmBNE1
             End If
         End If
     End Sub
-    Private Function Has_Next_Item(k As Integer) As Boolean
-        For j As Integer = k + 1 To DS.Tables("StockAB").Rows.Count - 1
-            If DS.Tables("StockAB").Rows(j)("Gather").ToString() = False Then Return True
+    Private Function Has_Next_Item(k As Integer, StockDS As DataSet) As Boolean
+        For j As Integer = k + 1 To StockDS.Tables("StockAB").Rows.Count - 1
+            If StockDS.Tables("StockAB").Rows(j)("Gather").ToString() = False Then Return True
         Next
         Return False
     End Function

@@ -165,13 +165,14 @@ Partial Public Class FrmBNE3
                 Row = DG1.CurrentRow.Index
                 ' Result 6 takes every row flagged SSelect = 'X', in Code order. The index s picks
                 ' which DataSet record fills the current row.
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", DS)
-                For s As Integer = 0 To DS.Tables("StockAB").Rows.Count - 1
-                    Read_From_Stock_A(DG1, CodeInv, Row, DS, Users_Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, SSend.SelectedIndex, s, UUID)
+                Dim StockDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [SSelect] = 'X' Order By [Code]", "StockAB", StockDS)
+                For s As Integer = 0 To StockDS.Tables("StockAB").Rows.Count - 1
+                    Read_From_Stock_A(DG1, CodeInv, Row, StockDS, Users_Stock, SCode.Text, Val(SolM.Text), SMoney.Text, TSale.Text, 0, "", -1, SDate.Value, SSend.SelectedIndex, s, UUID)
                     Sum_Qty(DG1.CurrentCell.ColumnIndex, Row)
                     ' The same rule applies to the SSelect rows: a new row goes only between
                     ' records, never after the last one.
-                    If s < DS.Tables("StockAB").Rows.Count - 1 Then
+                    If s < StockDS.Tables("StockAB").Rows.Count - 1 Then
                         Row = Row + 1
                         DG1.Rows.Insert(Row)
                         DG1.CurrentCell = DG1.Rows(Row).Cells(DG1.CurrentCell.ColumnIndex)

@@ -104,7 +104,7 @@ Partial Public Class FrmBNA3
         If PassGo Then
             Call Get_Fields() : Call DG_Size(1)
 
-            DG1.CurrentCell = DG1.Rows.Item(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows.Item(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 

@@ -210,8 +210,10 @@ Handles Label1.Click
         Ok = False
         ' Buttons are told apart by Name, so renaming one stops it working.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex -= 1

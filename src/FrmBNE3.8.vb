@@ -154,8 +154,10 @@ Partial Public Class FrmBNE3
         Ok = False
         ' The buttons are told apart by control name, so renaming a button breaks this dispatch.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1

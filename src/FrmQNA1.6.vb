@@ -421,7 +421,7 @@ Partial Public Class FrmQNA1
         ' Previous on the first item and Next on the last leave Ok False, so nothing is reloaded.
         Ok = False
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0 : Ok = True
+            If Id_Number.Items.Count > 0 Then Id_Number.SelectedIndex = 0 : Ok = True
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then Id_Number.SelectedIndex -= 1 : Ok = True
         ElseIf sender.Name = "MoveNext" Then

@@ -419,9 +419,10 @@ Partial Public Class FrmQNA3
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MoveNext.Click, MovePrevious.Click, MoveLast.Click
         Ok = False
         ' One handler serves all four buttons and tells them apart by control Name. Previous and
-        ' Next set Ok only when the index can move. First and Last always do.
+        ' Next set Ok only when the index can move, First only when the list has entries. Last
+        ' always does.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0 : Ok = True
+            If Id_Number.Items.Count > 0 Then Id_Number.SelectedIndex = 0 : Ok = True
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1 : Ok = True
         ElseIf sender.Name = "MoveNext" Then

@@ -503,7 +503,7 @@ Partial Public Class FrmQNE1
         ' All four buttons share this handler and are told apart by Name. Previous on the first
         ' item and Next on the last item change nothing and skip the reload.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0 : Ok = True
+            If Id_Number.Items.Count > 0 Then Id_Number.SelectedIndex = 0 : Ok = True
         Else
             If sender.Name = "MovePrevious" Then
                 If Id_Number.SelectedIndex > 0 Then

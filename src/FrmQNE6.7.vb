@@ -361,8 +361,10 @@ Partial Public Class FrmQNE6
         ' Previous/Next at either end leave Ok False, so the current record is not reloaded.
         Ok = False
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex -= 1

@@ -310,10 +310,11 @@ Partial Public Class FrmQNA1
                 ' The Row argument is replaced by the grid's current row, so filling always starts
                 ' where the cursor is.
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", AccDS)
                 Dim Wrote As Boolean = False
-                For j As Integer = 0 To DS.Tables("ACC_A").Rows.Count - 1
-                    If DS.Tables("ACC_A").Rows(j)("NoName").ToString = False Then
+                For j As Integer = 0 To AccDS.Tables("ACC_A").Rows.Count - 1
+                    If AccDS.Tables("ACC_A").Rows(j)("NoName").ToString = False Then
                         ' A new row is inserted before each filled record except the first, so no
                         ' empty row is left at the end.
                         If Wrote Then
@@ -323,7 +324,7 @@ Partial Public Class FrmQNA1
                             ' CurrentRow read, on the inserted row.
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)
                         End If
-                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, j, 0)
+                        Read_From_ACC_A(DG, Row, AccDS, SMoney.Text, j, 0)
                         Wrote = True
                     End If
                     ' DoEvents keeps the screen painting during long loads, but it also lets other
@@ -373,11 +374,12 @@ Partial Public Class FrmQNA1
             i = V.ShowDialog(Me)
             If i = 6 Then
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", DS)
-                For j As Integer = 0 To DS.Tables("ACC_B").Rows.Count - 1
-                    If DS.Tables("ACC_B").Rows(j)("NoName").ToString = False Then
-                        Read_From_ACC_B(DG, Row, DS, j, 0)
-                        If j < DS.Tables("ACC_B").Rows.Count - 1 Then
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", AccDS)
+                For j As Integer = 0 To AccDS.Tables("ACC_B").Rows.Count - 1
+                    If AccDS.Tables("ACC_B").Rows(j)("NoName").ToString = False Then
+                        Read_From_ACC_B(DG, Row, AccDS, j, 0)
+                        If j < AccDS.Tables("ACC_B").Rows.Count - 1 Then
                             Row = Row + 1
                             DG.Rows.Insert(Row)
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)

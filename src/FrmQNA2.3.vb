@@ -159,11 +159,12 @@ Partial Public Class FrmQNA2
             i = FrmXXX.ShowDialog(Me)
             If i = 6 Then
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", AccDS)
                 Dim Wrote As Boolean = False
-                For i As Integer = 0 To DS.Tables("ACC_A").Rows.Count - 1
+                For i As Integer = 0 To AccDS.Tables("ACC_A").Rows.Count - 1
                     ' Records flagged NoName are not copied into the grid.
-                    If DS.Tables("ACC_A").Rows(i)("NoName").ToString = False Then
+                    If AccDS.Tables("ACC_A").Rows(i)("NoName").ToString = False Then
                         ' A row is inserted only between written records, so no blank row is
                         ' added after the last one. The current cell follows the newest row.
                         If Wrote Then
@@ -171,7 +172,7 @@ Partial Public Class FrmQNA2
                             DG.Rows.Insert(Row, New Object() {})
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)
                         End If
-                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, i, 0)
+                        Read_From_ACC_A(DG, Row, AccDS, SMoney.Text, i, 0)
                         Wrote = True
                     End If
                     Application.DoEvents()
@@ -222,11 +223,12 @@ Partial Public Class FrmQNA2
             i = FrmXXX.ShowDialog(Me)
             If i = 6 Then
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", DS)
-                For i As Integer = 0 To DS.Tables("ACC_B").Rows.Count - 1
-                    If DS.Tables("ACC_B").Rows(i)("NoName").ToString = False Then
-                        Read_From_ACC_B(DG, Row, DS, i, 0)
-                        If i < DS.Tables("ACC_B").Rows.Count - 1 Then
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", AccDS)
+                For i As Integer = 0 To AccDS.Tables("ACC_B").Rows.Count - 1
+                    If AccDS.Tables("ACC_B").Rows(i)("NoName").ToString = False Then
+                        Read_From_ACC_B(DG, Row, AccDS, i, 0)
+                        If i < AccDS.Tables("ACC_B").Rows.Count - 1 Then
                             Row += 1
                             DG.Rows.Insert(Row, New Object() {})
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)

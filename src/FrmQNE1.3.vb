@@ -345,13 +345,14 @@ Partial Public Class FrmQNE1
             i = FrmALE01.ShowDialog(Me)
             If i = 6 Then
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", AccDS)
                 ' The first record fills the current row. A new row is inserted below it before
                 ' each further record written, so no empty trailing row is added. Records flagged
                 ' NoName are skipped.
                 Dim Wrote As Boolean = False
-                For i As Integer = 0 To DS.Tables("ACC_A").Rows.Count - 1
-                    If Not CBool(DS.Tables("ACC_A").Rows(i).Item("NoName").ToString) Then
+                For i As Integer = 0 To AccDS.Tables("ACC_A").Rows.Count - 1
+                    If Not CBool(AccDS.Tables("ACC_A").Rows(i).Item("NoName").ToString) Then
                         If Wrote Then
                             Row = Row + 1
                             DG.Rows.Insert(Row)
@@ -359,7 +360,7 @@ Partial Public Class FrmQNE1
                             ' the latest filled row.
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)
                         End If
-                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, i, 0)
+                        Read_From_ACC_A(DG, Row, AccDS, SMoney.Text, i, 0)
                         Wrote = True
                     End If
                     Application.DoEvents()
@@ -408,11 +409,12 @@ Partial Public Class FrmQNE1
             i = FrmALE04.ShowDialog(Me)
             If i = 6 Then
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", DS)
-                For i As Integer = 0 To DS.Tables("ACC_B").Rows.Count - 1
-                    If Not CBool(DS.Tables("ACC_B").Rows(i).Item("NoName").ToString) Then
-                        Read_From_ACC_B(DG, Row, DS, i, 0)
-                        If i < (DS.Tables("ACC_B").Rows.Count - 1) Then
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", AccDS)
+                For i As Integer = 0 To AccDS.Tables("ACC_B").Rows.Count - 1
+                    If Not CBool(AccDS.Tables("ACC_B").Rows(i).Item("NoName").ToString) Then
+                        Read_From_ACC_B(DG, Row, AccDS, i, 0)
+                        If i < (AccDS.Tables("ACC_B").Rows.Count - 1) Then
                             Row = Row + 1
                             DG.Rows.Insert(Row)
                             DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)

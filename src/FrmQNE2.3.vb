@@ -163,11 +163,12 @@ Partial Public Class FrmQNE2
             ' (OK) loads only the rows selected in the dialog.
             If i = 6 Then
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", AccDS)
                 Dim Wrote As Boolean = False
-                For s As Int32 = 0 To DS.Tables("ACC_A").Rows.Count - 1
+                For s As Int32 = 0 To AccDS.Tables("ACC_A").Rows.Count - 1
                     ' Rows whose NoName is True are skipped and do not use a grid line.
-                    If DS.Tables("ACC_A").Rows.Item(s).Item("NoName").ToString() = False Then
+                    If AccDS.Tables("ACC_A").Rows.Item(s).Item("NoName").ToString() = False Then
                         ' A new line is inserted before each written row except the first.
                         ' The current line takes the first account and no blank line is left at
                         ' the end.
@@ -176,7 +177,7 @@ Partial Public Class FrmQNE2
                             DG.Rows.Insert(Row)
                             DG.CurrentCell = DG.Rows.Item(Row).Cells(DG.CurrentCell.ColumnIndex)
                         End If
-                        Read_From_ACC_A(DG, Row, DS, SMoney.Text, s, 0)
+                        Read_From_ACC_A(DG, Row, AccDS, SMoney.Text, s, 0)
                         Wrote = True
                     End If
                     ' DoEvents keeps the form painting during long selections, but grid events can
@@ -228,11 +229,12 @@ Partial Public Class FrmQNE2
             i = F.ShowDialog(Me)
             If i = 6 Then
                 Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", DS)
-                For s As Int32 = 0 To DS.Tables("ACC_B").Rows.Count - 1
-                    If DS.Tables("ACC_B").Rows.Item(s).Item("NoName").ToString() = False Then
-                        Read_From_ACC_B(DG, Row, DS, s, 0)
-                        If s < DS.Tables("ACC_B").Rows.Count - 1 Then
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", AccDS)
+                For s As Int32 = 0 To AccDS.Tables("ACC_B").Rows.Count - 1
+                    If AccDS.Tables("ACC_B").Rows.Item(s).Item("NoName").ToString() = False Then
+                        Read_From_ACC_B(DG, Row, AccDS, s, 0)
+                        If s < AccDS.Tables("ACC_B").Rows.Count - 1 Then
                             Row = Row + 1
                             DG.Rows.Insert(Row)
                             DG.CurrentCell = DG.Rows.Item(Row).Cells(DG.CurrentCell.ColumnIndex)

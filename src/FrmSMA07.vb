@@ -337,15 +337,16 @@ Public Class FrmSMA07
                 ' Unless an editor's text is being committed to Row, the chosen accounts go to the
                 ' current line.
                 If Not bDoNotEdit Then [Row] = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
-                Dim k As Integer = DS.Tables("ACC_A").Rows.Count - 1
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", AccDS)
+                Dim k As Integer = AccDS.Tables("ACC_A").Rows.Count - 1
                 For j As Integer = 0 To k
-                    If CBool(DS.Tables("ACC_A").Rows(j).Item("NoName").ToString) = False Then
-                        Read_From_ACC_A(DG, [Row], DS, SMoney, j, 0)
+                    If CBool(AccDS.Tables("ACC_A").Rows(j).Item("NoName").ToString) = False Then
+                        Read_From_ACC_A(DG, [Row], AccDS, SMoney, j, 0)
                         ' A new row is inserted after each filled line except the last, so several
                         ' accounts fill consecutive lines without overwriting the rows below. A
                         ' skipped NoName account takes no line.
-                        If j < DS.Tables("ACC_A").Rows.Count - 1 Then
+                        If j < AccDS.Tables("ACC_A").Rows.Count - 1 Then
                             [Row] += 1
                             DG.Rows.Insert([Row])
                             DG.CurrentCell = DG.Rows([Row]).Cells(DG.CurrentCell.ColumnIndex)
@@ -390,12 +391,13 @@ Public Class FrmSMA07
             i = FrmAL04.ShowDialog(Me)
             If i = 6 Then
                 If Not bDoNotEdit Then [Row] = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", DS)
-                Dim k As Integer = DS.Tables("ACC_B").Rows.Count - 1
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", AccDS)
+                Dim k As Integer = AccDS.Tables("ACC_B").Rows.Count - 1
                 For j As Integer = 0 To k
-                    If CBool(DS.Tables("ACC_B").Rows(j).Item("NoName").ToString) = False Then
-                        Read_From_ACC_B(DG, [Row], DS, j, 0)
-                        If j < DS.Tables("ACC_B").Rows.Count - 1 Then
+                    If CBool(AccDS.Tables("ACC_B").Rows(j).Item("NoName").ToString) = False Then
+                        Read_From_ACC_B(DG, [Row], AccDS, j, 0)
+                        If j < AccDS.Tables("ACC_B").Rows.Count - 1 Then
                             [Row] += 1
                             DG.Rows.Insert([Row])
                             DG.CurrentCell = DG.Rows([Row]).Cells(DG.CurrentCell.ColumnIndex)

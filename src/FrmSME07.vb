@@ -220,11 +220,12 @@ Public Class FrmSME07
                 ' Unless an editor's text is being committed to Row, filling starts at the grid's
                 ' current row.
                 If Not bDoNotEdit Then Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", DS)
-                For i As Integer = 0 To DS.Tables("ACC_A").Rows.Count - 1
-                    If Not CBool(DS.Tables("ACC_A").Rows(i).Item("NoName").ToString) Then
-                        Read_From_ACC_A(DG, Row, DS, SMoney, i, 0)
-                        If i < DS.Tables("ACC_A").Rows.Count - 1 Then Row += 1 : DG.Rows.Insert(Row) : DG.CurrentCell = DG(DG.CurrentCell.ColumnIndex, Row)
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_A] Where [SSelect] = 'X' Order By [Code]", "ACC_A", AccDS)
+                For i As Integer = 0 To AccDS.Tables("ACC_A").Rows.Count - 1
+                    If Not CBool(AccDS.Tables("ACC_A").Rows(i).Item("NoName").ToString) Then
+                        Read_From_ACC_A(DG, Row, AccDS, SMoney, i, 0)
+                        If i < AccDS.Tables("ACC_A").Rows.Count - 1 Then Row += 1 : DG.Rows.Insert(Row) : DG.CurrentCell = DG(DG.CurrentCell.ColumnIndex, Row)
                     End If
                     Application.DoEvents()
                 Next : DS.Clear() : SumNumbers() : SomethingChanged()
@@ -252,11 +253,12 @@ Public Class FrmSME07
         If Users_EmpChk(71) And Not OpenHistory Then
             Dim frm As New FrmALE04() : tCode = ttCode : tName = ttName : i = frm.ShowDialog(Me) : If i = 6 Then
                 If Not bDoNotEdit Then Row = DG.CurrentRow.Index
-                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", DS)
-                For i As Integer = 0 To DS.Tables("ACC_B").Rows.Count - 1
-                    If Not CBool(DS.Tables("ACC_B").Rows(i).Item("NoName").ToString) Then
-                        Read_From_ACC_B(DG, Row, DS, i, 0)
-                        If i < DS.Tables("ACC_B").Rows.Count - 1 Then Row += 1 : DG.Rows.Insert(Row) : DG.CurrentCell = DG(DG.CurrentCell.ColumnIndex, Row)
+                Dim AccDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' Order By [Code]", "ACC_B", AccDS)
+                For i As Integer = 0 To AccDS.Tables("ACC_B").Rows.Count - 1
+                    If Not CBool(AccDS.Tables("ACC_B").Rows(i).Item("NoName").ToString) Then
+                        Read_From_ACC_B(DG, Row, AccDS, i, 0)
+                        If i < AccDS.Tables("ACC_B").Rows.Count - 1 Then Row += 1 : DG.Rows.Insert(Row) : DG.CurrentCell = DG(DG.CurrentCell.ColumnIndex, Row)
                     End If
                     Application.DoEvents()
                 Next : DS.Clear() : SomethingChanged()

@@ -299,14 +299,15 @@ Partial Public Class FrmENA4
                 If Not bDoNotEdit Then Row = DG.CurrentRow.Index
                 ' Yes fills rows from every ACC_B record marked SSelect = 'X', within the SMos
                 ' filter, one record per grid row.
+                Dim EmpDS As New DataSet
                 Read_To_DataSet(
                     "SELECT * FROM [ACC_B] Where [SSelect] = 'X' And [Allow] = 1" & SMos & " Order By [Code]", "ACC_B",
-                    DS)
-                For J As Integer = 0 To DS.Tables("ACC_B").Rows.Count - 1
-                    Read_From_Employee(DG, Row, DS, Val(DaysWork.Text), J, 0)
+                    EmpDS)
+                For J As Integer = 0 To EmpDS.Tables("ACC_B").Rows.Count - 1
+                    Read_From_Employee(DG, Row, EmpDS, Val(DaysWork.Text), J, 0)
                     ' A row is inserted only between records, so no blank row follows the last
                     ' one.
-                    If J < DS.Tables("ACC_B").Rows.Count - 1 Then
+                    If J < EmpDS.Tables("ACC_B").Rows.Count - 1 Then
                         Row += 1
                         DG.Rows.Insert(Row)
                         DG.CurrentCell = DG.Rows.Item(Row).Cells(DG.CurrentCell.ColumnIndex)

@@ -306,12 +306,13 @@ Partial Public Class FrmENE4
                 ' the current grid row.
                 If Not bDoNotEdit Then Row = DG.CurrentRow.Index
 
-                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' And [Allow] = 1" & SMos & " Order By [Code]", "ACC_B", DS)
-                For O As Integer = 0 To DS.Tables("ACC_B").Rows.Count - 1
-                    Read_From_Employee(DG, Row, DS, Val(DaysWork.Text), O, 0)
+                Dim EmpDS As New DataSet
+                Read_To_DataSet("SELECT * FROM [ACC_B] Where [SSelect] = 'X' And [Allow] = 1" & SMos & " Order By [Code]", "ACC_B", EmpDS)
+                For O As Integer = 0 To EmpDS.Tables("ACC_B").Rows.Count - 1
+                    Read_From_Employee(DG, Row, EmpDS, Val(DaysWork.Text), O, 0)
                     ' A row is inserted below each entry except the last, so later picks never
                     ' overwrite existing rows.
-                    If O < DS.Tables("ACC_B").Rows.Count - 1 Then
+                    If O < EmpDS.Tables("ACC_B").Rows.Count - 1 Then
                         Row = Row + 1
                         DG.Rows.Insert(Row)
                         DG.CurrentCell = DG.Rows(Row).Cells(DG.CurrentCell.ColumnIndex)

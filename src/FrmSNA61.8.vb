@@ -109,7 +109,7 @@ Partial Public Class FrmSNA61
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And OpenHistory = False Then
             SFind = InputBox(LMessage(151), STitle, SFind)
-            If SFind = 0 Then Return
+            If SFind = "" Then Return
             ' Single quotes in the entered number are doubled so the text stays inside the SQL
             ' literal.
             Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & Replace(SFind, "'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)

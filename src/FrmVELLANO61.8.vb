@@ -106,7 +106,7 @@ Partial Public Class FrmVELLANO61
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And Not OpenHistory Then
             SFind = InputBox(LMessage(151), STitle, SFind)
-            If Val(SFind) <> 0 Then
+            If SFind <> "" Then
                 ' The search is limited to invoices of the same NoInv type as this form.
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then

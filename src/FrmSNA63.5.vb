@@ -285,7 +285,7 @@ Partial Public Class FrmSNA63
             ' SFind is also the F11 search text, so after this prompt F11 searches for the entered
             ' invoice number.
             SFind = InputBox(LMessage(164), STitle, SFind)
-            If Val(SFind) <> 0 Then
+            If SFind <> "" Then
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then
                     ' The current record goes through the same Check_For_Edit as on closing before

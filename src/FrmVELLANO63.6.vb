@@ -281,7 +281,7 @@ Partial Public Class FrmVELLANO63
             SendKeys.Send("{TAB}")
         ElseIf e.KeyCode = Keys.F4 And OpenHistory = False Then
             SFind = InputBox(LMessage(164), STitle, SFind)
-            If Val(SFind) <> 0 Then
+            If SFind <> "" Then
                 Read_To_DataSet("Select [UUID] From [Stock_F] Where [NumInv] = '" & SFind.Replace("'", "''") & "' And [NoInv] = '" & NoInv & "'", "Stock_F", DS)
                 If DS.Tables("Stock_F").Rows.Count > 0 Then
                     ' Check_For_Edit runs on the current record before UUID switches to the found

@@ -319,12 +319,13 @@ Partial Public Class FrmSNA11
     Private Sub SolNet_Click(sender As Object, e As EventArgs) Handles SolNet.Click
         If SolH.ReadOnly = False And Val(SolNet.Text) <> 0 Then
             ' The discount fields are cleared before the prompt. If the prompt is cancelled or
-            ' returns 0, they stay cleared.
+            ' returns 0, they are put back.
+            Dim OldDiscount As String = Discount.Text, OldSolH As String = SolH.Text, OldSolOther As String = SolOther.Text
             Discount.Text = 0 : SolH.Text = 0 : SolOther.Text = 0
 
             Dim SolNets As Double = Val(InputBox(LMessage(204), STitle, SolNet.Text))
 
-            If SolNets = 0 Then Exit Sub
+            If SolNets = 0 Then Discount.Text = OldDiscount : SolH.Text = OldSolH : SolOther.Text = OldSolOther : Exit Sub
 
             ' The discount is worked out so that the VAT carried by the net amount is cut in step
             ' with it. TG2 is VAT as a percent of the current net. The Val(SolNet.Text) <> 0 check

@@ -340,13 +340,16 @@ Partial Public Class FrmVELLANO11
             Dim TN As Double
             Dim TAX As Double
             Dim TV As Double
-            ' These three fields are zeroed before the prompt, so they stay zero even if the user
-            ' cancels or enters 0.
+            ' These three fields are zeroed before the prompt, and put back if the user cancels
+            ' or enters 0.
+            Dim OldDiscount As String = Discount.Text, OldSolH As String = SolH.Text, OldSolOther As String = SolOther.Text
             Discount.Text = 0 : SolH.Text = 0 : SolOther.Text = 0
             TN = Val(InputBox(LMessage(204), STitle, SolNet.Text))
             ' InputBox returns "" on cancel, and Val gives 0 for that or for non-numeric text, so
             ' no amount is calculated.
-            If TN <> 0 Then
+            If TN = 0 Then
+                Discount.Text = OldDiscount : SolH.Text = OldSolH : SolOther.Text = OldSolOther
+            Else
                 ' Val(SolNet.Text) is checked non-zero above, so this division cannot divide by
                 ' zero. TAX is the VAT share of the current net, as a percentage.
                 TAX = Val(MVAT.Text) * 100 / Val(SolNet.Text)

@@ -55,14 +55,22 @@ Partial Public Class FrmSNA12
         Dim TMp As String
         ' The zero check also stops the division by SolNet below from dividing by zero.
         If SolH.ReadOnly = True Or Val(SolNet.Text) = 0 Then Exit Sub
-        ' These three fields are cleared before asking, so a cancelled or zero entry exits with
-        ' them already at zero.
+        ' These three fields are cleared before asking; a cancelled or zero entry puts them back
+        ' and exits.
+        Dim OldDiscount As String = Discount.Text
+        Dim OldSolH As String = SolH.Text
+        Dim OldSolOther As String = SolOther.Text
         Discount.Text = 0
         SolH.Text = 0
         SolOther.Text = 0
         TMp = InputBox(LMessage(204), STitle, SolNet.Text)
         Solnet1 = Val(TMp)
-        If Solnet1 = 0 Then Exit Sub
+        If Solnet1 = 0 Then
+            Discount.Text = OldDiscount
+            SolH.Text = OldSolH
+            SolOther.Text = OldSolOther
+            Exit Sub
+        End If
         ' Example: net 1150 with VAT 150 gives about 13.04 here; entering 1000 leaves 150, Rate
         ' about 19.57, so SolH becomes about 130.43.
         MVAT1 = Val(MVAT.Text) * 100 / Val(SolNet.Text)

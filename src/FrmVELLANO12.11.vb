@@ -46,13 +46,20 @@ Partial Public Class FrmVELLANO12
         If SolH.ReadOnly = True Or Val(SolNet.Text) = 0 Then
             Return
         End If
-        ' The three fields are zeroed before the prompt, so cancelling or entering 0 leaves them
-        ' at 0.
+        ' The three fields are zeroed before the prompt; cancelling or entering 0 puts them
+        ' back.
+        Dim OldDiscount As String = Discount.Text
+        Dim OldSolH As String = SolH.Text
+        Dim OldSolOther As String = SolOther.Text
         Discount.Text = 0
         SolH.Text = 0
         SolOther.Text = 0
         Dim PPP0 As Double = Val(InputBox(LMessage(204), STitle, SolNet.Text, -1, -1))
-        If PPP0 <> 0 Then
+        If PPP0 = 0 Then
+            Discount.Text = OldDiscount
+            SolH.Text = OldSolH
+            SolOther.Text = OldSolOther
+        Else
             ' PMV is the VAT as a percent of the net, e.g. MVAT 150 on SolNet 1150 gives about
             ' 13.04.
             Dim PMV As Double = Val(MVAT.Text) * 100 / Val(SolNet.Text)

@@ -305,11 +305,11 @@ Partial Public Class FrmSNA13
     Private Sub SolNet_Click(sender As Object, e As EventArgs) Handles SolNet.Click
         ' Stops before dividing by a zero net and leaves read-only discount fields alone.
         If SolH.ReadOnly = True Or Val(SolNet.Text) = 0 Then Exit Sub
+        Dim OldDiscount As String = Discount.Text, OldSolH As String = SolH.Text, OldSolOther As String = SolOther.Text
         Discount.Text = 0 : SolH.Text = 0 : SolOther.Text = 0
         Dim HNet As Double = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-        ' A blank, cancelled or non-numeric entry gives 0 and changes nothing more, though the
-        ' three fields above are already zeroed.
-        If HNet = 0 Then Exit Sub
+        ' A blank, cancelled or non-numeric entry gives 0 and puts the three fields above back.
+        If HNet = 0 Then Discount.Text = OldDiscount : SolH.Text = OldSolH : SolOther.Text = OldSolOther : Exit Sub
         ' The percentage is VAT as a share of the current net; the VAT tied to the cut is taken
         ' out so the discount itself is net of tax. E.g. net 1150, VAT 150 (13.04%), target 1000:
         ' the cut is 150, its VAT is 19.57 and SolH becomes 130.43.

@@ -351,12 +351,20 @@ Partial Public Class FrmVELLANO13
         If SolH.ReadOnly = False Then
             If Val(SolNet.Text) <> 0 Then
                 ' The three adjustment boxes are cleared before the prompt. Cancelling or entering
-                ' 0 returns with them still at zero.
+                ' 0 puts them back and returns.
+                Dim OldDiscount As String = Discount.Text
+                Dim OldSolH As String = SolH.Text
+                Dim OldSolOther As String = SolOther.Text
                 Discount.Text = 0
                 SolH.Text = 0
                 SolOther.Text = 0
                 SKest = Val(InputBox(LMessage(204), STitle, SolNet.Text))
-                If SKest = 0 Then Return
+                If SKest = 0 Then
+                    Discount.Text = OldDiscount
+                    SolH.Text = OldSolH
+                    SolOther.Text = OldSolOther
+                    Return
+                End If
                 ' The check above keeps this from dividing by zero. Worked example: net 115 and
                 ' MVAT 15 give V ≈ 13.04, the tax as a percent of the net. A target of 100 then
                 ' gives D1 = 15 × 0.1304 ≈ 1.96 and SolH = 115 − 100 − 1.96 ≈ 13.04.

@@ -360,7 +360,7 @@ Partial Public Class FrmSNA11
             Next
             Get_Fields()
             DG_Size(1)
-            DG1.CurrentCell = DG1.Rows.Item(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows.Item(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 

@@ -172,7 +172,7 @@ Partial Public Class FrmSNA13
             DG_Size(1)
 
             ' Puts the cursor back on the first row after the grid is rebuilt.
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 

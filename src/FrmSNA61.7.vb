@@ -73,7 +73,7 @@ Partial Public Class FrmSNA61
         For i As Integer = 0 To Sum_Rec.ItemsSerial.Count - 2
             UpDateData("ACC_T", "[NumDoc] = '" & Sum_Rec.ItemsWidth(i) & "*" & Sum_Rec.ItemsSerial(i) & "', [Note] = '" & SqlText(Sum_Rec.ItemsText(i)) & "|" & SqlText(Sum_Rec.OItemsText(i)) & "'", " Where [T_UUID] = '0' And [Num] = " & i + 114 & " And [NumK] = " & Sum_Rec.Rec_Number & " And [Amount] = " & CodeInv)
         Next
-        Get_Fields() : DG_Size(1) : DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+        Get_Fields() : DG_Size(1) : If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
     End Sub
     Private Sub CmdRef_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdRef.Click
         On Error Resume Next

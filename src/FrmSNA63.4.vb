@@ -56,7 +56,7 @@ Partial Public Class FrmSNA63
             Next
             Get_Fields()
             DG_Size()
-            DG1.CurrentCell = DG1.Rows.Item(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows.Item(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 

@@ -277,7 +277,7 @@ Partial Public Class FrmVELLANO11
                 UpDateData("ACC_T", "[NumDoc] = '" & Inv_Rec.ItemsWidth(I) & "*" & Inv_Rec.ItemsSerial(I) & "', [Note] = '" & Replace(Inv_Rec.OItemsText(I) & "", "'", "''") & "|" & Replace(Inv_Rec.ItemsText(I) & "", "'", "''") & "'", " Where [T_UUID] = '0' And [Num] = " & CStr(I + 120) & " And [NumK] = " & Inv_Rec.Rec_Number & " And [Amount] = " & CodeInv)
             Next
             Get_Fields() : DG_Size(1)
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
     Private Sub CmdRef_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdRef.Click

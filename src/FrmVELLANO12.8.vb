@@ -23,7 +23,7 @@ Partial Public Class FrmVELLANO12
             Get_Fields()
             DG_Size(1)
             ' The cursor goes to row 0, at the column CCell picks.
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
 

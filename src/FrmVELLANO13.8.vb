@@ -134,7 +134,7 @@ Partial Public Class FrmVELLANO13
             Call Get_Fields()
             Call DG_Size(1)
             ' Moves the current cell back to row 0 after the columns are rebuilt.
-            DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
 
         End If
 

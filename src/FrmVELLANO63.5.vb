@@ -48,7 +48,7 @@ Partial Public Class FrmVELLANO63
             For i As Integer = 0 To Sum_Rec.ItemsSerial.Count - 2
                 UpDateData("ACC_T", "[NumDoc] = '" & Sum_Rec.ItemsWidth(i) & "*" & Sum_Rec.ItemsSerial(i) & "', [Note] = '" & SqlText(Sum_Rec.OItemsText(i)) & "|" & SqlText(Sum_Rec.ItemsText(i)) & "'", " Where [T_UUID] = '0' And [Num] = " & i + 114 & " And [NumK] = " & Sum_Rec.Rec_Number & " And [Amount] = " & CodeInv)
             Next
-            Get_Fields() : DG_Size() : DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
+            Get_Fields() : DG_Size() : If DG1.RowCount > 0 Then DG1.CurrentCell = DG1.Rows(0).Cells(CCell(DG1, -1))
         End If
     End Sub
     Private Sub CmdRef_Click(sender As Object, e As EventArgs) Handles CmdRef.Click

@@ -248,7 +248,8 @@ Partial Public Class FrmSNA11
             ' An answer of zero or a non-numeric one cancels the whole operation.
             If j = 0 Then Exit Sub
             With DG1
-                For I As Integer = 0 To .RowCount - 1
+                Dim I As Integer = 0
+                Do While I < .RowCount
                     If .Item(23, I).Value <> "G" Then
                         ' With Users_Check(11), column 8 is scaled directly. Otherwise column 7 is
                         ' scaled and column 8 is derived from it through the factor in column 24.
@@ -272,7 +273,8 @@ Partial Public Class FrmSNA11
                         End If
 
                     End If
-                Next
+                    I += 1
+                Loop
                 SumNumbers(1, False)
                 SumNumbers(2, False)
                 SomethingChanged()

@@ -190,7 +190,8 @@ Partial Public Class FrmVELLANO11
         ' A cancelled or non-numeric input gives 0, which stops here.
         If j = 0 Then Exit Sub
         With DG1
-            For I As Integer = 0 To .RowCount - 1
+            Dim I As Integer = 0
+            Do While I < .RowCount
                 If .Item(23, I).Value <> "G" Then
                     If Users_Check(11) Then
                         .Item(8, I).Value = Val(.Item(8, I).Value) * j
@@ -208,7 +209,8 @@ Partial Public Class FrmVELLANO11
                         If .Item(23, I + 1).Value = "G" Then Collect_Numbers(DG1, Audit.Checked, 0, I + 1, Not TSaleE2.Checked, Inv_Rec.Check(30), 1) : Colors_DG(I + 1)
                     End If
                 End If
-            Next
+                I += 1
+            Loop
             SumNumbers(1, False) : SumNumbers(2, False)
             SomethingChanged()
         End With

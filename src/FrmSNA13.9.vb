@@ -17,7 +17,8 @@ Partial Public Class FrmSNA13
 
             If j <> 0 Then
                 With DG1
-                    For I = 0 To .RowCount - 1
+                    I = 0
+                    Do While I < .RowCount
                         ' When Users_Check(11) is on, only column 8 is scaled. Otherwise column 7
                         ' is scaled and column 8 is rebuilt as column 7 × column 24, e.g. 3 × 2 =
                         ' 6, then 6 × 2.5 = 15.
@@ -43,7 +44,8 @@ Partial Public Class FrmSNA13
                                 End If
                             End If
                         End If
-                    Next
+                        I += 1
+                    Loop
 
                     ' Totals are summed once, after all lines have changed.
                     SumNumbers(1, False)

@@ -10,8 +10,9 @@ Partial Public Class FrmVELLANO13
         J = Val(InputBox(LMessage(23), STitle, "1"))
         If J = 0 Then Exit Sub
         With DG1
-            For I = 0 To .RowCount - 1
-                If .Item(23, I).Value = "G" Then Continue For
+            I = 0
+            Do While I < .RowCount
+                If .Item(23, I).Value = "G" Then I += 1 : Continue Do
                 If Users_Check(11) Then
                     .Item(8, I).Value = Val(.Item(8, I).Value) * J
                 Else
@@ -26,8 +27,8 @@ Partial Public Class FrmVELLANO13
                     Add_Free_Item(UUID, DG1, SCode.Text, Inv_Rec.VAT, SMoney.Text, Val(SolM.Text), UnitPrice1(Inv_Rec.MethodOfPrice2), SSend.SelectedIndex)
                     If .Item(23, I + 1).Value = "G" Then Collect_Numbers(DG1, Audit.Checked, 0, I + 1, Not TSaleE2.Checked, Inv_Rec.Check(30), 1) : Call Colors_DG(I + 1)
                 End If
-
-            Next
+                I += 1
+            Loop
         End With
 
         Call SumNumbers(1, False)

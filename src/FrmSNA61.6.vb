@@ -411,9 +411,11 @@ Partial Public Class FrmSNA61
                     Collect_Numbers(DG1, Audit.Checked, 0, I, Not TSaleE2.Checked, False, 5)
                 Next
                 ' The header discount has now gone into each line price (200 at 10% becomes 180).
-                ' It is cleared while dano is False so that editing the boxes cannot set off a
-                ' recalculation that applies it a second time.
-                dano = False : Discount.Text = 0 : SolH.Text = 0
+                ' It is cleared, with a surcharge it put in SolOther, while dano is False so that
+                ' editing the boxes cannot set off a recalculation that applies it a second time.
+                dano = False
+                If Val(Discount.Text) < 0 Then SolOther.Text = 0
+                Discount.Text = 0 : SolH.Text = 0
                 dano = True : SumNumbers(1, False) : SumNumbers(2, False) : SomethingChanged()
             End With
         End If

@@ -478,9 +478,11 @@ Partial Public Class FrmVELLANO61
                     Collect_Numbers(DG1, Audit.Checked, 0, x, Not TSaleE2.Checked, False, 5)
 
                 Next
-                ' dano is held False while Discount and SolH are zeroed so their change handlers
-                ' cannot total midway. Zeroing stops the discount from applying twice.
+                ' dano is held False while Discount, SolH and a surcharge in SolOther are zeroed
+                ' so their change handlers cannot total midway. Zeroing stops the discount from
+                ' applying twice.
                 dano = False
+                If Val(Discount.Text) < 0 Then SolOther.Text = 0
                 Discount.Text = 0
                 SolH.Text = 0
                 dano = True

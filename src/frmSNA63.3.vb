@@ -497,10 +497,11 @@ Partial Public Class FrmSNA63
                     .Item(5, I).Value = Math.Round(Val(.Item(5, I).Value) - (Val(.Item(5, I).Value) * Val(Discount.Text) / 100), Users_Digits)
                     Call Collect_Numbers(DG1, Audit.Checked, 0, CInt(I), Not TSaleE2.Checked, False, 5)
                 Next I
-                ' Discount and SolH are cleared while dano is False, so any recalculation
-                ' triggered in between does nothing. The discount is then applied only once, in
-                ' the prices.
+                ' Discount, SolH and a surcharge in SolOther are cleared while dano is False, so
+                ' any recalculation triggered in between does nothing. The discount is then
+                ' applied only once, in the prices.
                 dano = False
+                If Val(Discount.Text) < 0 Then SolOther.Text = 0
 
                 Discount.Text = 0
                 SolH.Text = 0

@@ -362,9 +362,11 @@ Partial Public Class FrmVELLANO63
                     .Item(5, i).Value = Math.Round(Val(.Item(5, i).Value) - (Val(.Item(5, i).Value) * Val(Discount.Text) / 100), Users_Digits)
                     Call Collect_Numbers(DG1, Audit.Checked, 0, i, Not TSaleE2.Checked, False, 5)
                 Next i
-                ' Discount and SolH are cleared with dano off, so the change cannot recalculate
-                ' mid-way and the discount is not taken twice.
-                dano = False : Discount.Text = 0 : SolH.Text = 0 : dano = True
+                ' Discount, SolH and a surcharge in SolOther are cleared with dano off, so the
+                ' change cannot recalculate mid-way and the discount is not taken twice.
+                dano = False
+                If Val(Discount.Text) < 0 Then SolOther.Text = 0
+                Discount.Text = 0 : SolH.Text = 0 : dano = True
                 Call SumNumbers(1, False)
                 Call SomethingChanged()
             End With

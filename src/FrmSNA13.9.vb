@@ -226,8 +226,7 @@ Partial Public Class FrmSNA13
         POS_Printer.NumInv = "{" & NumInv.Text & "}"
         PD.PrinterSettings.PrinterName = POS_Printer.PrinterName1
         POS_Printer.SDate = Format(SDate.Value, "yyyy/MM/dd")
-        ' Hour and minute are not zero-padded, so 9:05 prints as "9:5".
-        POS_Printer.STime = Now.Hour & ":" & Now.Minute
+        POS_Printer.STime = Format(Now, "H:mm")
         POS_Printer.PayType = ""
         POS_Printer.LNumInv = ""
         POS_Printer.Notes = Note.Text

@@ -174,7 +174,7 @@ Partial Public Class FrmVELLANO13
         POS_Printer.NumInv = "{" & NumInv.Text & "}"
         PD.PrinterSettings.PrinterName = POS_Printer.PrinterName1
         POS_Printer.SDate = Format(SDate.Value, "yyyy/MM/dd")
-        POS_Printer.STime = Now.Hour & ":" & Now.Minute
+        POS_Printer.STime = Format(Now, "H:mm")
         POS_Printer.PayType = ""
         POS_Printer.LNumInv = ""
         POS_Printer.Notes = Note.Text

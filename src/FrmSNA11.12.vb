@@ -370,7 +370,7 @@ Partial Public Class FrmSNA11
         ' One handler serves all four buttons and tells them apart by control name. Ok is set only
         ' when a move is made, so Previous on the first item and Next on the last do nothing.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0 : Ok = True
+            If Id_Number.Items.Count > 0 Then Id_Number.SelectedIndex = 0 : Ok = True
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex -= 1 : Ok = True

@@ -111,11 +111,13 @@ Partial Public Class FrmSNA12
     Private Sub MoveFirst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         MoveLast.Click, MoveNext.Click, MovePrevious.Click, MoveFirst.Click
         Ok = False
-        ' First and Last always reload the card, even when already on that record; Previous and
-        ' Next reload only when the index moves.
+        ' First reloads the card when the list has entries and Last always does, even when
+        ' already on that record; Previous and Next reload only when the index moves.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1

@@ -321,7 +321,7 @@ Partial Public Class FrmSNA61
         Ok = False
         ' One handler serves all four buttons and tells them apart by the control Name.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0 : Ok = True
+            If Id_Number.Items.Count > 0 Then Id_Number.SelectedIndex = 0 : Ok = True
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then Id_Number.SelectedIndex -= 1 : Ok = True
         ElseIf sender.Name = "MoveNext" Then

@@ -195,11 +195,13 @@ Partial Public Class FrmSNA63
     Private Sub MoveFirst_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
                 Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
         Ok = False
-        ' Buttons are told apart by control name, so renaming them breaks navigation. First and
-        ' Last always reload, even when already at that end.
+        ' Buttons are told apart by control name, so renaming them breaks navigation. First
+        ' (when the list has entries) and Last always reload, even when already at that end.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex -= 1

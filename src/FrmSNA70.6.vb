@@ -470,12 +470,14 @@ Partial Public Class FrmSNA70
     Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
 
         ' Ok stays False when Previous or Next is already at an end, so no reload happens. First
-        ' and Last always reload.
+        ' reloads when the list has entries, and Last always reloads.
         Ok = False
 
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
 
         ElseIf sender.Name = "MovePrevious" Then
 

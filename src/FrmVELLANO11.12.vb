@@ -388,8 +388,10 @@ Partial Public Class FrmVELLANO11
         ' Dispatch is by control Name, so renaming any of the four buttons silently disables its
         ' move.
         If sender.Name = "MoveFirst" Then  ' Move To First record
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then  'Move To Previous record
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = (Id_Number.SelectedIndex - 1)
@@ -404,8 +406,8 @@ Partial Public Class FrmVELLANO11
             Id_Number.SelectedIndex = Id_Number.Items.Count - 1
             Ok = True
         End If
-        ' First and Last always set Ok, even when already on that record. Previous and Next only
-        ' set it when the index can move.
+        ' First (when the list has entries) and Last always set Ok, even when already on that
+        ' record. Previous and Next only set it when the index can move.
         If Ok = True Then
             ' Must run before UUID and Fill_Card change, because it acts on the invoice still
             ' loaded on the screen.

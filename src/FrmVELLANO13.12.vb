@@ -403,10 +403,13 @@ Partial Public Class FrmVELLANO13
     Private Sub MoveFirst_Click(sender As Object, e As EventArgs) Handles MoveFirst.Click, MovePrevious.Click, MoveNext.Click, MoveLast.Click
         Ok = False
         ' One handler serves all four buttons, told apart by control name. Previous and Next do
-        ' nothing at either end of the list, while First and Last always reload.
+        ' nothing at either end of the list, while First (when the list has entries) and Last
+        ' always reload.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1

@@ -298,8 +298,10 @@ Partial Public Class FrmVELLANO61
         ' One handler serves all four buttons and picks the action by control name. Ok stays False
         ' when Previous or Next is already at the edge, so the current record is not reloaded.
         If sender.Name = "MoveFirst" Then
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex = Id_Number.SelectedIndex - 1

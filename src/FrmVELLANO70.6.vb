@@ -409,10 +409,12 @@ Partial Public Class FrmVELLANO70
         ' Dispatch is by control name through late binding, so renaming any of the four buttons
         ' silently stops its move.
         If sender.Name = "MoveFirst" Then
-            ' First and Last always reload, even when already there. Previous and Next reload only
-            ' when a move actually happens.
-            Id_Number.SelectedIndex = 0
-            Ok = True
+            ' First (when the list has entries) and Last always reload, even when already there.
+            ' Previous and Next reload only when a move actually happens.
+            If Id_Number.Items.Count > 0 Then
+                Id_Number.SelectedIndex = 0
+                Ok = True
+            End If
         ElseIf sender.Name = "MovePrevious" Then
             If Id_Number.SelectedIndex > 0 Then
                 Id_Number.SelectedIndex -= 1

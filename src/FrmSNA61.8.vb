@@ -397,7 +397,7 @@ Partial Public Class FrmSNA61
     End Sub
 
     Private Sub DG1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 1 Then
             Read_Text(ACombo1, "Stock_G", "Mensure")
             Activation_Item(1, 1)

@@ -511,7 +511,7 @@ Partial Public Class FrmSNA63
     End Sub
 
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         If DG1.CurrentCell.ColumnIndex = 1 Then
             Read_Text(ACombo1, "Stock_G", "Mensure")
             Activation_Item(1)

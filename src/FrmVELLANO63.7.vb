@@ -3,7 +3,7 @@ Partial Public Class FrmVELLANO63
     Inherits System.Windows.Forms.Form
 
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
-        If DG1.CurrentCell Is Nothing Then Exit Sub
+        If e.RowIndex < 0 Or DG1.CurrentCell Is Nothing Then Exit Sub
         ' Only columns 1, 2 and 4 open the combo, each loaded from its own Stock_G field.
         If DG1.CurrentCell.ColumnIndex = 1 Then
             Read_Text(ACombo1, "Stock_G", "Mensure")

@@ -297,69 +297,69 @@ Partial Module MdlConnection
                 ' complete. With the parts "A|B", filter 0 becomes " And ([Kind] = 'A' Or [Kind] =
                 ' 'B' Or [Kind] = '')".
                 If Filter_Parts(0) = "" Then
-                    Filter_Parts(0) = " And ([Kind] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(0) = " And ([Kind] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(0) = Filter_Parts(0) & " Or [Kind] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(0) = Filter_Parts(0) & " Or [Kind] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(1) = "" Then
-                    Filter_Parts(1) = " And ([Addr6] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(1) = " And ([Addr6] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(1) = Filter_Parts(1) & " Or [Addr6] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(1) = Filter_Parts(1) & " Or [Addr6] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(2) = "" Then
-                    Filter_Parts(2) = " And ([NameD] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(2) = " And ([NameD] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(2) = Filter_Parts(2) & " Or [NameD] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(2) = Filter_Parts(2) & " Or [NameD] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(3) = "" Then
-                    Filter_Parts(3) = " And ([SPay] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(3) = " And ([SPay] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(3) = Filter_Parts(3) & " Or [SPay] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(3) = Filter_Parts(3) & " Or [SPay] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(4) = "" Then
-                    Filter_Parts(4) = " And ([Name1] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(4) = " And ([Name1] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(4) = Filter_Parts(4) & " Or [Name1] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(4) = Filter_Parts(4) & " Or [Name1] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(5) = "" Then
-                    Filter_Parts(5) = " And ([PassportNo] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(5) = " And ([PassportNo] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(5) = Filter_Parts(5) & " Or [PassportNo] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(5) = Filter_Parts(5) & " Or [PassportNo] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(6) = "" Then
-                    Filter_Parts(6) = " And ([NoTK] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(6) = " And ([NoTK] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(6) = Filter_Parts(6) & " Or [NoTK] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(6) = Filter_Parts(6) & " Or [NoTK] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(7) = "" Then
-                    Filter_Parts(7) = " And ([TPayE] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(7) = " And ([TPayE] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(7) = Filter_Parts(7) & " Or [TPayE] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(7) = Filter_Parts(7) & " Or [TPayE] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(8) = "" Then
-                    Filter_Parts(8) = " And ([SalesMan] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(8) = " And ([SalesMan] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(8) = Filter_Parts(8) & " Or [SalesMan] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(8) = Filter_Parts(8) & " Or [SalesMan] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(9) = "" Then
-                    Filter_Parts(9) = " And ([UserName] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(9) = " And ([UserName] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(9) = Filter_Parts(9) & " Or [UserName] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(9) = Filter_Parts(9) & " Or [UserName] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
                 If Filter_Parts(10) = "" Then
-                    Filter_Parts(10) = " And ([NoInv] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(10) = " And ([NoInv] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 Else
-                    Filter_Parts(10) = Filter_Parts(10) & " Or [NoInv] = '" & ListOfParts(I) & "'"
+                    Filter_Parts(10) = Filter_Parts(10) & " Or [NoInv] = '" & Replace(ListOfParts(I), "'", "''") & "'"
                 End If
 
             Next

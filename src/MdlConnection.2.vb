@@ -703,10 +703,11 @@ Partial Module MdlConnection
                 If LJ.Items.Count = 1 And GetData = "" Then
                     Exit Do
                 Else
-                    If GetData <> "" Then
+                    If GetData <> "" And Not LJ.Items.Contains(GetData) Then
                         GeneralConnection(GetData, False)
-                        ' A link that can't be opened, or an empty link further along, ends the
-                        ' walk and reopens GStr. The global connection is then on GStr afterwards.
+                        ' A link that can't be opened, or an empty or already listed link further
+                        ' along, ends the walk and reopens GStr. The global connection is then on
+                        ' GStr afterwards.
                         If PassGo Then
                             LJ.Items.Add(GetData)
                         Else
@@ -731,7 +732,7 @@ Partial Module MdlConnection
                 If LJ.Items.Count = 1 And GetData = "" Then
                     Exit Do
                 Else
-                    If GetData <> "" Then
+                    If GetData <> "" And Not LJ.Items.Contains(GetData) Then
                         GeneralConnection(GetData, False)
                         If PassGo Then
                             LJ.Items.Add(GetData)

@@ -230,7 +230,7 @@ Partial Module MdlConnection
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 26, 'كشوف المبيعات', 'ملاحظات', 'Notes'")
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 27, 'كشوف المبيعات', 'إسم البائع', 'Salesman'")
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 28, 'كشوف المبيعات', 'عدد الزيارات', 'Visits Qty'")
-            Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 29, 'كشوف المبيعات', 'قيمة الزيارات', 'Visits Qty'")
+            Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 29, 'كشوف المبيعات', 'قيمة الزيارات', 'Visits Value'")
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 30, 'كشوف المبيعات', 'التاريخ', 'Date'")
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 31, 'كشوف المبيعات', 'دخول', 'Entry'")
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 32, 'كشوف المبيعات', 'خروج', 'Exit'")

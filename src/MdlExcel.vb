@@ -21,7 +21,7 @@ Module MdlExcel
         On Error Resume Next
         ' gStr is the value the caller just wrote, and cXls and rCnt use the caller's +1 and +2
         ' offsets, so the same cell is targeted.
-        If gStr <> "" And (DG.Columns(cCnt).HeaderText Like "*Date*" Or DG.Columns(cCnt).HeaderText Like "*تاريخ*") Then xlWorkSheet.Cells(rCnt + 2, cXls + 1) = Convert.ToDateTime(Format(CDate(gStr), "dd/MM/yyyy")).GetDateTimeFormats(Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat)
+        If gStr <> "" And (DG.Columns(cCnt).HeaderText Like "*Date*" Or DG.Columns(cCnt).HeaderText Like "*تاريخ*") Then xlWorkSheet.Cells(rCnt + 2, cXls + 1) = CDate(gStr).GetDateTimeFormats(Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat)
     End Sub
     ''' <summary>
     ''' Writes headers to row 2 and data from row 3, both starting at column B. A = 1 saves in the
@@ -39,6 +39,7 @@ Module MdlExcel
         Catch ex As Exception
             xlWorkSheet = xlWorkBook.Sheets("ورقة1")
         Finally
+            Try
             Dim j As Single = 1
             For i1 As Integer = I To DG.ColumnCount - 1
                 If DG.Columns(i1).Visible = False Then Continue For
@@ -71,7 +72,7 @@ Module MdlExcel
                     If DG.Columns(c).Visible = False Then Continue For
                     ' Null cells become empty strings, so Add_As_Date sees gStr = "" and leaves
                     ' them alone.
-                    If DG(c, r - 1).Value = Nothing Then
+                    If DG(c, r - 1).Value Is Nothing Then
                         gStr = ""
                     Else
                         gStr = DG(c, r - 1).Value.ToString
@@ -97,7 +98,17 @@ Module MdlExcel
             ReleaseObject(xlApp)
             ReleaseObject(xlWorkBook)
             ReleaseObject(xlWorkSheet)
+            ReleaseObject(range)
             MsgBox(LMessage(47), , STitle)
+            Catch
+                xlWorkBook.Close(False)
+                xlApp.Quit()
+                ReleaseObject(xlApp)
+                ReleaseObject(xlWorkBook)
+                ReleaseObject(xlWorkSheet)
+                ReleaseObject(range)
+                Throw
+            End Try
         End Try
     End Sub
     ''' <summary>
@@ -126,7 +137,7 @@ Module MdlExcel
                     j = 1
                 For c As Integer = Lp To DG.ColumnCount - 1
                     If DG.Columns(c).Visible = False Then Continue For
-                    If DG(c, r - 1).Value = Nothing Then
+                    If DG(c, r - 1).Value Is Nothing Then
                         gStr = ""
                     Else
                         gStr = DG(c, r - 1).Value.ToString
@@ -161,6 +172,7 @@ Module MdlExcel
         Dim ColCnt As Integer
         Try
             xlApp = New Microsoft.Office.Interop.Excel.Application
+            xlWorkBook = Nothing
             xlWorkBook = xlApp.Workbooks.Open(Filename)
             xlWorkSheet = xlWorkBook.Sheets(Sheet)
             range = xlWorkSheet.UsedRange
@@ -185,9 +197,14 @@ Module MdlExcel
             ReleaseObject(xlWorkBook)
             ReleaseObject(xlWorkSheet)
         Catch ex As Exception
-            ' On failure a message is shown and Excel is quit.
+            ' On failure a message is shown, the workbook is closed and Excel is quit.
             MsgBox(LMessage(118), , STitle)
+            If xlWorkBook IsNot Nothing Then xlWorkBook.Close(False)
             xlApp.Quit()
+            ReleaseObject(xlApp)
+            ReleaseObject(xlWorkBook)
+            ReleaseObject(xlWorkSheet)
+            ReleaseObject(range)
             Exit Sub
         Finally
 

@@ -1,6 +1,7 @@
 Imports System
 Imports System.Runtime.InteropServices
 Imports System.Drawing.Printing
+Imports System.ComponentModel
 Module MdlPrint
     ''' <summary>
     ''' Sends a fixed control sequence as raw bytes to the receipt printer named by
@@ -86,16 +87,31 @@ Module MdlPrint
                 Dim bytesWritten As Integer
 
                 ' Open the printer, printer a document and end the document:
-                OpenPrinter(printerName, hPrinter, 0)
+                If Not OpenPrinter(printerName, hPrinter, 0) Then
+                    MsgBox("Error occurred: " & New Win32Exception(Marshal.GetLastWin32Error()).Message)
+                    Return False
+                End If
                 ' The calls open the document, open the page and write, then close the page, the
                 ' document and the printer in reverse order.
-                StartDocPrinter(hPrinter, 1, documentInfo)
-                StartPagePrinter(hPrinter)
-                WritePrinter(hPrinter, pBytesToWrite, bytesToWrite, bytesWritten)
-                EndPagePrinter(hPrinter)
-                EndDocPrinter(hPrinter)
+                Dim succeeded As Boolean = StartDocPrinter(hPrinter, 1, documentInfo)
+                Dim lastError As Integer = If(succeeded, 0, Marshal.GetLastWin32Error())
+                If succeeded Then
+                    succeeded = StartPagePrinter(hPrinter)
+                    If succeeded Then
+                        succeeded = WritePrinter(hPrinter, pBytesToWrite, bytesToWrite, bytesWritten)
+                        If Not succeeded Then lastError = Marshal.GetLastWin32Error()
+                        If Not EndPagePrinter(hPrinter) AndAlso succeeded Then succeeded = False : lastError = Marshal.GetLastWin32Error()
+                    Else
+                        lastError = Marshal.GetLastWin32Error()
+                    End If
+                    If Not EndDocPrinter(hPrinter) AndAlso succeeded Then succeeded = False : lastError = Marshal.GetLastWin32Error()
+                End If
 
                 ClosePrinter(hPrinter)
+                If Not succeeded Then
+                    MsgBox("Error occurred: " & New Win32Exception(lastError).Message)
+                    Return False
+                End If
                 Return True
             Catch ex As Exception
                 ' Only managed exceptions reach here. The spooler calls report failure through

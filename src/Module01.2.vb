@@ -630,74 +630,74 @@ Partial Module Module01
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.Type1 = Stock_F_G.Type And Stock_F_G.QtyOut > 0 And Stock_F_G.UPrice <> 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS Fqty"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "QtyNow" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "QtyNow" Then
             If DatabaseType = 1 Then
                 STable += "Round(Sum(IIf(Stock_A.Type2 = Stock_F_G.Type And Stock_F_G.QtyOut > 0 And Stock_F_G.UPrice <> 0, Stock_F_G.QtyOut, 0)), 3) AS QtyNow"
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.Type2 = Stock_F_G.Type And Stock_F_G.QtyOut > 0 And Stock_F_G.UPrice <> 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS QtyNow"
             End If
 
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "SSVAT" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "SSVAT" Then
             If DatabaseType = 1 Then
                 STable += "Round(Sum(IIf(Stock_A.GCode = Stock_F_G.Type And Stock_F_G.QtyOut > 0 And Stock_F_G.UPrice <> 0, Stock_F_G.QtyOut, 0)), 3) AS SSVAT"
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.GCode = Stock_F_G.Type And Stock_F_G.QtyOut > 0 And Stock_F_G.UPrice <> 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS SSVAT"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "SQtyIn" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "SQtyIn" Then
             If DatabaseType = 1 Then
                 STable += "Round(Sum(IIf(Stock_A.Type1 = Stock_F_G.Type And Stock_F_G.QtyOut < 0 And Stock_F_G.UPrice <> 0, Stock_F_G.QtyOut, 0)), 3) AS SQtyIn"
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.Type1 = Stock_F_G.Type And Stock_F_G.QtyOut < 0 And Stock_F_G.UPrice <> 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS SQtyIn"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "Ssdiscount" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "Ssdiscount" Then
             If DatabaseType = 1 Then
                 STable += "Round(Sum(IIf(Stock_A.Type2 = Stock_F_G.Type And Stock_F_G.QtyOut < 0 And Stock_F_G.UPrice <> 0, Stock_F_G.QtyOut, 0)), 3) AS Ssdiscount"
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.Type2 = Stock_F_G.Type And Stock_F_G.QtyOut < 0 And Stock_F_G.UPrice <> 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS Ssdiscount"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "Sothers" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "Sothers" Then
             If DatabaseType = 1 Then
                 STable += "Round(Sum(IIf(Stock_A.GCode = Stock_F_G.Type And Stock_F_G.QtyOut < 0 And Stock_F_G.UPrice <> 0, Stock_F_G.QtyOut, 0)), 3) AS Sothers"
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.GCode = Stock_F_G.Type And Stock_F_G.QtyOut < 0 And Stock_F_G.UPrice <> 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS Sothers"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "SQtyOut" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "SQtyOut" Then
             If DatabaseType = 1 Then
                 STable += "Round(Sum(IIf(Stock_A.Type1 = Stock_F_G.Type And Stock_F_G.QtyIn = 0 And Stock_F_G.UPrice = 0, Stock_F_G.QtyOut, 0)), 3) AS SQtyOut"
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.Type1 = Stock_F_G.Type And Stock_F_G.QtyIn = 0 And Stock_F_G.UPrice = 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS SQtyOut"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "VAT" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "VAT" Then
             If DatabaseType = 1 Then
                 STable += "Round(Sum(IIf(Stock_A.Type2 = Stock_F_G.Type And Stock_F_G.QtyIn = 0 And Stock_F_G.UPrice = 0, Stock_F_G.QtyOut, 0)), 3) AS VAT"
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.Type2 = Stock_F_G.Type And Stock_F_G.QtyIn = 0 And Stock_F_G.UPrice = 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS VAT"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "Scost" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "Scost" Then
             If DatabaseType = 1 Then
                 STable += "Round(Sum(IIf(Stock_A.GCode = Stock_F_G.Type And Stock_F_G.QtyIn = 0 And Stock_F_G.UPrice = 0, Stock_F_G.QtyOut, 0)), 3) AS Scost"
             Else
                 STable += "Round(Sum(CASE WHEN Stock_A.GCode = Stock_F_G.Type And Stock_F_G.QtyIn = 0 And Stock_F_G.UPrice = 0 THEN Stock_F_G.QtyOut ELSE 0 END), 3) AS Scost"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "Type" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "Type" Then
             If DatabaseType = 1 Then
                 STable += "IIf(Stock_A.Type1 = Stock_F_G.Type, Stock_A.Type1, '') AS Type"
             Else
                 STable += "CASE WHEN Stock_A.Type1 = Stock_F_G.Type THEN Stock_A.Type1 ELSE '' END AS Type"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "TypeE" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "TypeE" Then
             If DatabaseType = 1 Then
                 STable += "IIf(Stock_A.Type2 = Stock_F_G.Type, Stock_A.Type2, '') AS TypeE"
             Else
                 STable += "CASE WHEN Stock_A.Type2 = Stock_F_G.Type THEN Stock_A.Type2 ELSE '' END AS TypeE"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "NumOrder" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "NumOrder" Then
             If DatabaseType = 1 Then
                 STable += "IIf(Stock_A.GCode = Stock_F_G.Type, Stock_A.GCode, '') AS NumOrder"
             Else
                 STable += "CASE WHEN Stock_A.GCode = Stock_F_G.Type THEN Stock_A.GCode ELSE '' END AS NumOrder"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "Sstotal" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "Sstotal" Then
             If DatabaseType = 1 Then
                 If Users_Check(33) Then
                     STable += "Round(Sum(IIf (([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 5 Or [CodeInv] = 6 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 39) And [TypeE] <> 'X' And [QtyIn] = 0, [NetTotal] * [SolM], 0)), " & Users_Digits & ") AS Sstotal"
@@ -726,7 +726,7 @@ Partial Module Module01
             Else
                 STable += "CASE WHEN Stock_F_G.SolNet = Stock_F_G.SolPay THEN '" + DocumentStatus2(0) + "' ELSE '' END AS NumInv"
             End If
-        ElseIf (Table_Number = 69 Or Table_Number >= 169) And FL = "SNetTotal" Then
+        ElseIf (Table_Number = 69 Or Table_Number = 169) And FL = "SNetTotal" Then
             If DatabaseType = 1 Then
                 If Users_Check(33) Then
                     STable += "Round(Sum(IIf (([CodeInv] = 1 OR [CodeInv] = 3 Or [CodeInv] = 5 Or [CodeInv] = 6 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 39) And [TypeE] <> 'X' And [QtyIn] = 0 And Stock_F_G.SolNet = Stock_F_G.SolPay, [NetTotal] * [SolM], 0)), " & Users_Digits & ") AS SNetTotal"
@@ -956,21 +956,21 @@ Partial Module Module01
             ' Smaden takes Maden when NoName is set or Code is empty, while Maden keeps it only
             ' when NoName is not set. A row with NoName unset and an empty Code therefore appears
             ' in both columns.
-            STable += "Round(IIf([NoName] Or [Code] = '', [Maden], 0), " & Users_Digits & ") AS Smaden"
+            STable += "Round(IIf([NoName] <> 0 Or [Code] = '', [Maden], 0), " & Users_Digits & ") AS Smaden"
         ElseIf (Table_Number = 85 Or Table_Number = 185) And FL = "Maden" Then
-            STable += "Round(IIf([NoName], 0, [Maden]), " & Users_Digits & ") AS Maden"
+            STable += "Round(IIf([NoName] <> 0, 0, [Maden]), " & Users_Digits & ") AS Maden"
         ElseIf (Table_Number = 85 Or Table_Number = 185) And FL = "Sdaen" Then
-            STable += "Round(IIf([NoName] Or [Code] = '', [Daen], 0), " & Users_Digits & ") AS Sdaen"
+            STable += "Round(IIf([NoName] <> 0 Or [Code] = '', [Daen], 0), " & Users_Digits & ") AS Sdaen"
         ElseIf (Table_Number = 85 Or Table_Number = 185) And FL = "Daen" Then
-            STable += "Round(IIf([NoName], 0, [Daen]), " & Users_Digits & ") AS Daen"
+            STable += "Round(IIf([NoName] <> 0, 0, [Daen]), " & Users_Digits & ") AS Daen"
         ElseIf (Table_Number = 86 Or Table_Number = 186) And FL = "Srmaden" Then
-            STable += "Round(IIf([NoName] Or [Code] = '', [Rmaden], 0), " & Users_Digits & ") AS Srmaden"
+            STable += "Round(IIf([NoName] <> 0 Or [Code] = '', [Rmaden], 0), " & Users_Digits & ") AS Srmaden"
         ElseIf (Table_Number = 86 Or Table_Number = 186) And FL = "Rmaden" Then
-            STable += "Round(IIf([NoName], 0, [Rmaden]), " & Users_Digits & ") AS Rmaden"
+            STable += "Round(IIf([NoName] <> 0, 0, [Rmaden]), " & Users_Digits & ") AS Rmaden"
         ElseIf (Table_Number = 86 Or Table_Number = 186) And FL = "Srdaen" Then
-            STable += "Round(IIf([NoName] Or [Code] = '', [Rdaen], 0), " & Users_Digits & ") AS Srdaen"
+            STable += "Round(IIf([NoName] <> 0 Or [Code] = '', [Rdaen], 0), " & Users_Digits & ") AS Srdaen"
         ElseIf (Table_Number = 86 Or Table_Number = 186) And FL = "Rdaen" Then
-            STable += "Round(IIf([NoName], 0, [Rdaen]), " & Users_Digits & ") AS Rdaen"
+            STable += "Round(IIf([NoName] <> 0, 0, [Rdaen]), " & Users_Digits & ") AS Rdaen"
         ElseIf (Table_Number = 87 Or Table_Number = 187) And FL = "Smaden" Then
             ' Reports 87/187 total the raw Maden and Daen without the NoName split used by 85.
             STable += "Round(Sum([Maden]), " & Users_Digits & ") AS Smaden"

@@ -109,12 +109,12 @@ Partial Module Module01
                     His_AccessCmd = New OleDb.OleDbCommand("SELECT @@IDENTITY", His_AccessConnection)
                     ID = CInt(His_AccessCmd.ExecuteScalar)
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     GSQLCmd = New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     ID = CInt(GSQLCmd.ExecuteScalar)
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     His_GSQLCmd = New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     ID = CInt(His_GSQLCmd.ExecuteScalar)
@@ -131,6 +131,19 @@ Partial Module Module01
                 End If
             End Try
         End While
+    End Function
+    Public Function Add_N_Prefix(ByVal SText As String) As String
+        Dim SB As New System.Text.StringBuilder
+        Dim InText As Boolean = False
+        For I As Integer = 0 To Len(SText) - 1
+            Dim C As Char = SText(I)
+            If C = "'"c Then
+                If Not InText AndAlso I > 0 AndAlso SText(I - 1) = " "c Then SB.Append("N"c)
+                InText = Not InText
+            End If
+            SB.Append(C)
+        Next
+        Return SB.ToString()
     End Function
 #End Region
 #Region "DataUpDate"

@@ -17,7 +17,7 @@ Partial Module Module01
                 VSavedId = 0
                 If tDatabaseType = 0 Then
 
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     tGSQLCmd = New SqlClient.SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     VSavedId = tGSQLCmd.ExecuteScalar
@@ -28,7 +28,7 @@ Partial Module Module01
                     tAccessCmd = New OleDb.OleDbCommand("SELECT @@IDENTITY", tAccessConnection)
                     VSavedId = tAccessCmd.ExecuteScalar
                 ElseIf tDatabaseType = 2 Then
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     tGSQLCmd = New SqlClient.SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     VSavedId = tGSQLCmd.ExecuteScalar
@@ -37,6 +37,8 @@ Partial Module Module01
                     tSQLiteCmd = New SQLite.SQLiteCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & ")", tSQLiteConnection)
                     tSQLiteCmd.CommandTimeout = 1000
                     tSQLiteCmd.ExecuteNonQuery()
+                    tSQLiteCmd = New SQLite.SQLiteCommand("SELECT last_insert_rowid()", tSQLiteConnection)
+                    VSavedId = tSQLiteCmd.ExecuteScalar
                 End If
                 tInsertData = VSavedId
                 TryAgain = False
@@ -239,7 +241,7 @@ Partial Module Module01
             Dim DD As Integer
             DD = Days_In_Month(SDate)
             For i As Integer = 1 To DD
-                SDate = i & "/" & SDate.Month & "/" & SDate.Year
+                SDate = New Date(SDate.Year, SDate.Month, i)
                 If DaysName2(Users_WeekEnd) = SDate.DayOfWeek.ToString Then Sum_WeekEnd += 1
             Next
         End If
@@ -257,7 +259,7 @@ ByVal SDate As Date, ByVal TDate As Date) As Integer
         If Users_DaysWork < 7 And SDate = TDate Then
             DD = Days_In_Month(SDate)
             For i = 1 To DD
-                SDate = i & "/" & SDate.Month & "/" & SDate.Year
+                SDate = New Date(SDate.Year, SDate.Month, CInt(i))
                 If Sat = "" And SDate.DayOfWeek = DayOfWeek.Saturday Then Sum_WeekEnd_In_Month += 1
                 If Sun = "" And SDate.DayOfWeek = DayOfWeek.Sunday Then Sum_WeekEnd_In_Month += 1
                 If Mon = "" And SDate.DayOfWeek = DayOfWeek.Monday Then Sum_WeekEnd_In_Month += 1
@@ -296,9 +298,9 @@ ByVal SDate As Date, ByVal TDate As Date) As Integer
             If Fri = "" Then Hours_In_WeekEnd += Hours
         ElseIf SMonth > 0 And Users_DaysWork = 7 Then
             Dim DD As Integer
-            DD = Days_In_Month(SDate)
+            DD = Days_In_Month(New Date(SDate.Year, SMonth, 1))
             For i As Integer = 1 To DD
-                SDate = i & "/" & SMonth & "/" & SDate.Year
+                SDate = New Date(SDate.Year, SMonth, i)
                 If Sat = "" And SDate.DayOfWeek = DayOfWeek.Saturday Then Hours_In_WeekEnd += Hours
                 If Sun = "" And SDate.DayOfWeek = DayOfWeek.Sunday Then Hours_In_WeekEnd += Hours
                 If Mon = "" And SDate.DayOfWeek = DayOfWeek.Monday Then Hours_In_WeekEnd += Hours

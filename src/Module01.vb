@@ -20,7 +20,7 @@ Partial Module Module01
                     AAdapt.SelectCommand.CommandTimeout = 1000
                     AAdapt.Fill(DT)
                 Else
-                    StringCommand = Replace(StringCommand, " '", " N'")
+                    StringCommand = Add_N_Prefix(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, GSQLConnection)
                     Adapt.SelectCommand.CommandTimeout = 1000
                     Adapt.Fill(DT)

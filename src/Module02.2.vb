@@ -206,8 +206,8 @@ Partial Module Module02
         End Select
 
 
-        ' RMoney "0" to "4" maps to Pur columns 2 to 6. Any other value leaves CostPrice as it was
-        ' before this call.
+        ' RMoney "0" to "4" maps to Pur columns 2 to 6. Any other value leaves CostPrice at 0.
+        CostPrice = 0
         If DS.Tables("StockAB").Rows.Item(0).Item("RMoney").ToString = "0" Then
             CostPrice = DS.Tables("StockAB").Rows.Item(0).Item(n & "Pur" & j & "2").ToString
         ElseIf DS.Tables("StockAB").Rows.Item(0).Item("RMoney").ToString = "1" Then

@@ -24,11 +24,13 @@ Partial Module Module02
             ' If there's a letter at the end
             If Not String.IsNullOrEmpty(letterPart) Then
                 ' Only the trailing letter advances; the number stays as is, so "1000906014A"
-                ' gives "1000906014B". A letter past "Z" wraps to "A" with no carry into the
-                ' number.
-                nextLetter = Chr(Asc(letterPart(0)) + 1)
-                If nextLetter > "Z"c Then
-                    nextLetter = "A"c ' Reset to A if it goes beyond Z
+                ' gives "1000906014B". A letter past "Z" (or "z") wraps to "A" (or "a") and
+                ' carries one into the number.
+                If letterPart(0) = "Z"c Or letterPart(0) = "z"c Then
+                    nextLetter = Chr(Asc(letterPart(0)) - 25) ' Reset to A if it goes beyond Z
+                    numericValue += 1
+                Else
+                    nextLetter = Chr(Asc(letterPart(0)) + 1)
                 End If
             Else
                 ' If no letters, increment the numeric value

@@ -51,6 +51,7 @@ Partial Module Module03
             ' been read.
             Dim Lang As Byte
             Lang = xLang
+            Try
             ' The read result is taken from TAdditional05, so it is reset to one empty entry
             ' before each read. This keeps entries from a previous read out of the result.
             ReDim TAdditional05(0)
@@ -93,9 +94,10 @@ Partial Module Module03
             TAdditional03(0) = ""
             ReDim TAdditional04(0)
             TAdditional04(0) = ""
-            ' xLang is put back only on this path. An exception between the language switch and
-            ' this line leaves xLang at 0 or 1.
-            xLang = Lang
+            ' xLang is put back whether or not an exception occurred after the language switch.
+            Finally
+                xLang = Lang
+            End Try
             '************************************************************************************************
 
             Create_Tables_Data(False, True)
@@ -476,12 +478,15 @@ Partial Module Module03
                     LBH.Items.CopyTo(HistoryTableList, 0)
 
                     PassGo = Open_DatabaseAccess(OCn, Application.StartupPath + "\DataBase.Mdb")
+                    Try
                     ' There is no WHERE clause, so ServerNum becomes 0 on every row of
                     ' ConnectionHistory in the local DataBase.Mdb.
                     Cmd.CommandText = "UPDATE ConnectionHistory SET [ServerNum] = 0"
                     Cmd.Connection = OCn
                     Cmd.ExecuteNonQuery()
-                    OCn.Close()
+                    Finally
+                        OCn.Close()
+                    End Try
                     '************************************************************************************************
                 Case 9
                     'CREATE TABLES ACC_C   ON SQL

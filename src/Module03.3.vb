@@ -11,6 +11,12 @@ Partial Module Module03
         ' Assumes the just-added row is last, since the query has no ORDER BY.
         Rs.MoveLast()
         Get_TableName = Rs("Number").Value
+        If Err.Number <> 0 Then
+            Dim ex As Exception = Err.GetException()
+            Rs.Close()
+            On Error GoTo 0
+            Throw ex
+        End If
         Rs.Close()
     End Function
 End Module

@@ -3,8 +3,8 @@ Imports System.Data.OleDb
 Partial Module Module04
 
     Public Sub Remove_Items_Gather11(ByVal CodeInv As Byte, ByVal Money As String, ByVal SolM As Double, ByVal Send As Boolean, ByVal BCode As String, ByVal SType As String, ByVal Qty As Double, ByVal Total As Double, ByVal Gather As Boolean, ByVal UUID As String, ByVal Serial As Double)
-        ' Any error skips only the failing statement, and execution carries on with the next one.
-        On Error Resume Next
+        ' Any error abandons the update, so the stock row is not written back.
+        On Error GoTo Stock_Error
         Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(BCode, "'", "''") & "'", "StockAB", DS)
 
         If DS.Tables("StockAB").Rows.Count > 0 Then
@@ -231,6 +231,10 @@ Partial Module Module04
 
         ' DS is shared with Is_Paid, so its tables are emptied after each use.
         DS.Clear()
+        Exit Sub
+
+Stock_Error:
+        DS.Clear()
 
     End Sub
 
@@ -239,7 +243,7 @@ Partial Module Module04
     ''' table and code fall outside the checked set. Answering No leaves the default False.
     ''' </summary>
     Public Function Is_Paid(ByVal CodeInv As Byte, ByVal SCode As String, ByVal STable As String) As Boolean
-        On Error Resume Next
+        On Error GoTo Paid_Error
 
         ' Only these invoice codes are checked in Stock_F. CodeInv is a Byte, so the lower bound
         ' of 0 always holds.
@@ -295,6 +299,10 @@ Partial Module Module04
         Else
             Is_Paid = True
         End If
+        Exit Function
+
+Paid_Error:
+        DS.Clear()
 
     End Function
 

@@ -8,14 +8,15 @@ Partial Module Module04
             ByVal Send As Boolean, ByVal BCode As String, ByVal SType As String, ByVal Qty As Double, ByVal UPrice As Double,
             ByVal Total As Double, ByRef SolRet As Double, ByVal UUID As String, ByVal SDate As Date, ByVal STotal As Double,
             ByVal SolOther As Double, ByVal SolH As Double, ByVal MVAT As Double)
-        ' Any failing statement is skipped and the next one runs, so later steps use whatever
-        ' values the globals already hold. Division of Doubles by zero raises no error here; it
+        ' A failing statement raises its error to the caller, and nothing is written back.
+        ' Division of Doubles by zero raises no error here; it
         ' yields Infinity or NaN.
-        On Error Resume Next
+        On Error GoTo 0
         Dim MPrice As Double = 0
         Dim MCostOther As Double = 0
         ' Holds the buy-side charge share, and later the total received quantity.
         Dim MCostVAT As Double = 0
+        Dim RateSolM As Double = 0
         ' Single quotes are doubled for the SQL literal. Only Rows(0) is used later, so extra
         ' matches are ignored.
         Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(BCode, "'", "''") & "'", "StockAB", DS)
@@ -29,9 +30,11 @@ Partial Module Module04
                 Add_Money_To_Stock_D(Money, SDate, UUID, DS.Tables("StockAB").Rows(0).Item("Money").ToString, True)
                 Read_To_DataSet("SELECT * FROM [Stock_D] Where [CodeB] = 'AA' And [Money] = '" & Replace(DS.Tables("StockAB").Rows(0).Item("Money").ToString, "'", "''") & "' And [NumInv] = '" & Replace(UUID, "'", "''") & "'", "Stock_D", DS)
                 If DS.Tables("Stock_D").Rows.Count > 0 Then
-                    ' The stored rate is text converted implicitly to Double. If the conversion
-                    ' fails, On Error Resume Next skips it and MSolM keeps SolM.
-                    MSolM = DS.Tables("Stock_D").Rows(0).Item("SolM").ToString
+                    ' The stored rate is text converted to Double. If the conversion
+                    ' fails, MSolM keeps SolM.
+                    If Double.TryParse(DS.Tables("Stock_D").Rows(0).Item("SolM").ToString, RateSolM) Then
+                        MSolM = RateSolM
+                    End If
                 End If
                 ' Clearing keeps the next read of Stock_D on the shared DS from seeing this row at
                 ' index 0.
@@ -130,13 +133,13 @@ Partial Module Module04
             ' at the next ElseIf add the share from positions 7-9 (MCostVAT). Codes 16 and 17
             ' switch sides on MVAT being 0 or 1, in step with the branches at Case 16, 17, 18. Qty
             ' 0 falls to the final Else, so there is never a division by zero here.
-            If Qty <> 0 And (CodeInv = 1 Or CodeInv = 3 Or CodeInv = 5 Or CodeInv = 6 Or CodeInv = 7 Or CodeInv = 39 Or (CodeInv = 16 And MVAT = 0) Or (CodeInv = 17 And MVAT = 1)) Then
+            If Qty <> 0 And (CodeInv = 1 Or CodeInv = 3 Or CodeInv = 5 Or CodeInv = 6 Or CodeInv = 7 Or CodeInv = 8 Or CodeInv = 39 Or (CodeInv = 16 And MVAT = 0) Or (CodeInv = 17 And MVAT = 1)) Then
                 ' Landed unit price in invoice currency: Total 200 plus charge 10 over Qty 4 gives
                 ' 52.5.
                 MPrice = (MCostOther + Total) / Qty
                 ' Purchase lines report no profit.
                 SolRet = 0
-            ElseIf Qty <> 0 And (CodeInv = 0 Or CodeInv = 2 Or CodeInv = 4 Or CodeInv = 8 Or CodeInv = 10 Or CodeInv = 38 Or (CodeInv = 16 And MVAT = 1) Or (CodeInv = 17 And MVAT = 0)) Then
+            ElseIf Qty <> 0 And (CodeInv = 0 Or CodeInv = 2 Or CodeInv = 4 Or CodeInv = 10 Or CodeInv = 38 Or (CodeInv = 16 And MVAT = 1) Or (CodeInv = 17 And MVAT = 0)) Then
                 MPrice = (MCostVAT + Total) / Qty
                 SolRet = 0
                 ' Buy-side lines discard the cost looked up above, so that cost only survives for
@@ -410,7 +413,7 @@ Partial Module Module04
                                 If WSale2 >= UPrice * MSolM Or WSale2 = 0 Then
                                     WSale2 = Math.Round(UPrice * MSolM, Users_Digits)
                                 End If
-                                MCostOther = Stock_A_NumOut2 + (Stock_A_NumOut1 * Stock_A_NumType1) + (Stock_B_NumOut1 * Stock_A_NumType2)
+                                MCostOther = Stock_A_NumOut2 + (Stock_A_NumOut1 * Stock_A_NumType1) + (Stock_B_NumOut1 / Stock_A_NumType2)
                                 If MCostOther <> 0 Then
                                     ASale2 = Math.Round(Stock_A_Rased2 / MCostOther, Users_Digits)
                                 Else

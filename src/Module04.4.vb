@@ -22,9 +22,9 @@ Partial Module Module04
                                     RMoney As String, STotal As Double, SolNet As Double, SolOther As Double,
                                     SolH As Double, MVAT As Double, Send As Boolean, BCode As String, SType As String,
                                     Qty As Double, Total As Double, SolRet As Double, UUID As String)
-        ' A failing statement is skipped and the next one still runs, so later totals can be saved
-        ' after an earlier step failed.
-        On Error Resume Next
+        ' A failing statement skips the rest of the work, so no totals are saved after an earlier
+        ' step failed.
+        On Error GoTo Clear_Shared
         Dim SUnit As Double = 0.0, SOther As Double = 0.0, SDisc As Double = 0.0
 
         Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(BCode, "'", "''") & "'", "StockAB", DS)
@@ -286,6 +286,7 @@ Partial Module Module04
 
         End If
 
+Clear_Shared:
         ' DS is shared by the module, and clearing it leaves every table empty for the next call.
         DS.Clear()
     End Sub

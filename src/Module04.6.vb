@@ -5,7 +5,7 @@ Partial Module Module04
                             ByVal SType As String, ByVal Qty As Double, ByVal Total As Double, ByVal Gather As Boolean, ByVal UUID As String)
         On Error Resume Next
         Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(BCode, "'", "''") & "'", "StockAB", DS)
-        If DS.Tables("StockAB").Rows.Count > 0 Then
+        If DS.Tables.Contains("StockAB") AndAlso DS.Tables("StockAB").Rows.Count > 0 Then
             Read_StockAB(DS)
             ' The line's rate is the default when the currencies match.
             MSolM = SolM

@@ -144,10 +144,10 @@ Partial Module Module04
             ' 0/1 direction flag. Example: Total 200 plus SolOut 14, over Qty 10, gives 21.4. Zero
             ' Qty falls to the last branch, except for code 18, so SolIn, SolRet and CostPrice all
             ' become zero.
-            If Qty <> 0 And (CodeInv = 1 Or CodeInv = 3 Or CodeInv = 5 Or CodeInv = 6 Or CodeInv = 7 Or CodeInv = 39 Or (CodeInv = 16 And MVAT = 0) Or (CodeInv = 17 And MVAT = 1)) Then
+            If Qty <> 0 And (CodeInv = 1 Or CodeInv = 3 Or CodeInv = 5 Or CodeInv = 6 Or CodeInv = 7 Or CodeInv = 8 Or CodeInv = 39 Or (CodeInv = 16 And MVAT = 0) Or (CodeInv = 17 And MVAT = 1)) Then
                 SolIn = (SolOut + Total) / Qty
                 SolRet = 0
-            ElseIf Qty <> 0 And (CodeInv = 0 Or CodeInv = 2 Or CodeInv = 4 Or CodeInv = 8 Or CodeInv = 10 Or CodeInv = 38 Or (CodeInv = 16 And MVAT = 1) Or (CodeInv = 17 And MVAT = 0)) Then
+            ElseIf Qty <> 0 And (CodeInv = 0 Or CodeInv = 2 Or CodeInv = 4 Or CodeInv = 10 Or CodeInv = 38 Or (CodeInv = 16 And MVAT = 1) Or (CodeInv = 17 And MVAT = 0)) Then
                 SolIn = (SolOut2 + Total) / Qty
                 SolRet = 0
                 CostPrice = 0

@@ -14,7 +14,7 @@ Partial Module Module04
         ' early.
         Sel_SQL = "SELECT * FROM [StockAB] Where [Code] = '" & Replace(BCode, "'", "''") & "'"
         Read_To_DataSet(Sel_SQL, "StockAB", DS)
-        If DS.Tables("StockAB").Rows.Count > 0 Then
+        If DS.Tables.Contains("StockAB") AndAlso DS.Tables("StockAB").Rows.Count > 0 Then
             ' Every Stock_A_ and Stock_B_ balance adjusted below starts from the values as they
             ' stand after this call.
             Call Read_StockAB(DS)
@@ -62,7 +62,7 @@ Partial Module Module04
                 SolRes = Math.Round(Total * (SolOther * Val(Mid(RMoney, 9, 1)) + MVAT * Val(Mid(RMoney, 7, 1)) - SolH * Val(Mid(RMoney, 8, 1))) / SolNet, Users_Digits)
             End If
             AvgPrice = 0
-            If Qty <> 0 And (CodeInv = 1 Or CodeInv = 3 Or CodeInv = 5 Or CodeInv = 6 Or CodeInv = 7 Or CodeInv = 39) Then
+            If Qty <> 0 And (CodeInv = 1 Or CodeInv = 3 Or CodeInv = 5 Or CodeInv = 6 Or CodeInv = 7 Or CodeInv = 8 Or CodeInv = 39) Then
                 ' Cost per unit including the spread. Example: SolMid 8, Total 200, Qty 10 gives
                 ' 20.8. Qty 0 or any other code leaves it at 0.
                 AvgPrice = (SolMid + Total) / Qty

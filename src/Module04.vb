@@ -10,7 +10,7 @@ Partial Module Module04
         While NCode <> ""
             Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & NCode & "'", "ACC_A", DS)
             MSolM = SolM
-            If DS.Tables("ACC_A").Rows.Count > 0 Then
+            If DS.Tables.Contains("ACC_A") AndAlso DS.Tables("ACC_A").Rows.Count > 0 Then
                 Dim Rased As Double, Bak As Double
 
                 Dim Sol As Double = DS.Tables("ACC_A").Rows(0).Item("Sol").ToString
@@ -88,7 +88,7 @@ Partial Module Module04
         While NCode <> ""
             Read_To_DataSet("SELECT * FROM [ACC_B] Where [Code] = '" & NCode & "'", "ACC_B", DS)
             MSolM = SolM
-            If DS.Tables("ACC_B").Rows.Count > 0 Then
+            If DS.Tables.Contains("ACC_B") AndAlso DS.Tables("ACC_B").Rows.Count > 0 Then
                 Dim FRased As Double, Rased As Double
 
                 Dim Daen As Double = DS.Tables("ACC_B").Rows(0).Item("Daen").ToString

@@ -2,9 +2,9 @@ Imports System.Data.OleDb
 Imports ADODB
 Partial Module Module05
     Public Sub BackUp_Database_Access()
-        ' With Resume Next, a failing step does not stop the sequence. Each later step still runs,
-        ' and the closing message is shown whatever happened before it.
-        On Error Resume Next
+        ' A failing step stops the sequence. Control passes to BackupError below, and the closing
+        ' message is shown only when every step has run.
+        On Error GoTo BackupError
         Dim dsTmp As DataSet = New DataSet
         Dim RsTmp As Recordset = New Recordset
         Dim blnCheckLen As Boolean
@@ -503,5 +503,13 @@ Partial Module Module05
             ' processed.
             MessageBox.Show(LMessage(12), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End With
+        Exit Sub
+BackupError:
+        If RsTmp.State <> ADODB.ObjectStateEnum.adStateClosed Then RsTmp.Close()
+        If dbTemp.State <> ADODB.ObjectStateEnum.adStateClosed Then dbTemp.Close()
+        FrmMain.Cursor = Cursors.Default
+        FrmMain.Bar1.Visible = False
+        FrmMain.SP7.Text = NameData
+        MessageBox.Show(Err.Description, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 End Module

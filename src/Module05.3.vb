@@ -30,6 +30,7 @@ Partial Module Module05
             strSource = Application.StartupPath & "\Backup.dat"
             strDestination = FrmMain.SaveFileDialog1.FileName
             FrmMain.Cursor = Cursors.WaitCursor
+            Err.Clear()
             MyVar = CreateObject("JRO.JetEngine")
             ' CompactDatabase builds the new file from the Backup.dat template, so its tables
             ' exist for Open_Rec below. Jet will not write over an existing file, which is why the
@@ -37,6 +38,11 @@ Partial Module Module05
             MyVar.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strSource, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strDestination)
             If dbTemp.State = 1 Then dbTemp.Close()
             dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strDestination)
+            If Err.Number <> 0 Then
+                FrmMain.Cursor = Cursors.Default
+                MessageBox.Show(LMessage(13) & vbNewLine & "Exception message :" & vbNewLine & vbTab & Err.Description, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
             FrmMain.Bar1.Visible = True
             FrmMain.SP7.Text = TAdditional05(20)
             Open_Rec(dbTemp, j, "Select * From ACC_A")
@@ -241,10 +247,16 @@ Partial Module Module05
             strSource = Application.StartupPath & "\Backup.dat"
             strDestination = FrmMain.SaveFileDialog1.FileName
             FrmMain.Cursor = Cursors.WaitCursor
+            Err.Clear()
             MyVar = CreateObject("JRO.JetEngine")
             MyVar.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strSource, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strDestination)
             If dbTemp.State = 1 Then dbTemp.Close()
             dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strDestination)
+            If Err.Number <> 0 Then
+                FrmMain.Cursor = Cursors.Default
+                MessageBox.Show(LMessage(13) & vbNewLine & "Exception message :" & vbNewLine & vbTab & Err.Description, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
             FrmMain.Bar1.Visible = True
             FrmMain.SP7.Text = TAdditional05(33)
             Open_Rec(dbTemp, j, "Select * From Constants")
@@ -329,8 +341,10 @@ Partial Module Module05
                     ' The logical file names are taken as DataName and DataName_log. The target
                     ' size of 1 is in megabytes.
                     GSQLCmd = New SqlCommand("DBCC SHRINKFILE(" & Safe_Datafile(DataName) & ", 1)", GSQLConnection)
+                    GSQLCmd.CommandTimeout = 0
                     GSQLCmd.ExecuteNonQuery()
                     GSQLCmd = New SqlCommand("DBCC SHRINKFILE(" & Safe_Datafile(DataName) & "_log, 1)", GSQLConnection)
+                    GSQLCmd.CommandTimeout = 0
                     GSQLCmd.ExecuteNonQuery()
                     GSQLCmd = New SqlCommand("ALTER DATABASE " & Safe_Datafile(DataName) & " SET RECOVERY FULL WITH NO_WAIT", GSQLConnection)
                     GSQLCmd.ExecuteNonQuery()

@@ -12,6 +12,7 @@ Partial Module Module05
 
     Public Function Database_Restore(ByVal SS As String) As Boolean
         Dim LB As Boolean
+        Dim GCC As New SqlClient.SqlConnection
         LB = False
         Try
             ' DatabaseType 1 is the local file database, 0 is the server in SrvrConnectionString,
@@ -21,15 +22,18 @@ Partial Module Module05
                 OBJ = CreateObject("JRO.JetEngine")
                 ' The file must be released before it is deleted and rewritten.
                 AccessConnection.Close()
+                ' CompactDatabase fails if the destination already exists, so the backup is
+                ' compacted to a temporary file first. The current file is replaced only after that
+                ' succeeds, and the compacted backup becomes the new data file.
+                Dim TMP As String = DataName & ".tmp"
+                If IO.File.Exists(TMP) Then IO.File.Delete(TMP)
+                OBJ.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & SS, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TMP)
                 If IO.File.Exists(DataName) Then
-                    ' CompactDatabase fails if the destination already exists, so the current file
-                    ' is removed first. The compacted backup becomes the new data file.
                     IO.File.Delete(DataName)
                 End If
-                OBJ.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & SS, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName)
+                IO.File.Move(TMP, DataName)
             Else
                 Dim COM As SqlClient.SqlCommand
-                Dim GCC As New SqlClient.SqlConnection
                 Dim BS As String
                 BS = Safe_Datafile(DataName)
                 ' Clearing the pools drops idle connections this process still holds to the
@@ -165,6 +169,8 @@ Partial Module Module05
                 GCC.Close()
             End If
         Catch ex As Exception
+            If DatabaseType <> 1 AndAlso GDR IsNot Nothing Then GDR.Close()
+            GCC.Close()
             MessageBox.Show(LMessage(14) & vbNewLine & "Exception message :" & vbNewLine & vbTab & ex.Message, STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             LB = True
         End Try
@@ -199,9 +205,16 @@ ERR1:
             ' removed afterwards.
             IO.Directory.CreateDirectory(Application.StartupPath & "\BackUp" & "\" & BK1)
             Database_BackUp(Application.StartupPath & "\BackUp" & "\" & BK1 & "\" & BK1 & ".BAK")
-            ZipFile.CreateFromDirectory(Application.StartupPath & "\BackUp" & "\" & BK1, Application.StartupPath & "\BackUp" & "\" & BK1 & ".ZIP", CompressionLevel.Optimal, False)
+            If System.IO.File.Exists(Application.StartupPath & "\BackUp" & "\" & BK1 & "\" & BK1 & ".BAK") Then
+                ZipFile.CreateFromDirectory(Application.StartupPath & "\BackUp" & "\" & BK1, Application.StartupPath & "\BackUp" & "\" & BK1 & ".ZIP", CompressionLevel.Optimal, False)
+            End If
             IO.File.Delete(Application.StartupPath & "\BackUp" & "\" & BK1 & "\" & BK1 & ".BAK")
             IO.Directory.Delete(Application.StartupPath & "\BackUp" & "\" & BK1)
+        End If
+        ' Nothing is copied and no older copy is removed unless today's archive exists.
+        If System.IO.File.Exists(Application.StartupPath & "\BackUp" & "\" & BK1 & ".ZIP") = False Then
+            FrmMain.Cursor = Cursors.Default
+            Exit Sub
         End If
         '-------------------------------------------------------------[Users_BackUp]
         If Users_BackUp <> "" Then

@@ -239,6 +239,7 @@ Partial Module Module07
                 tDS.Tables("Stock_I").Clear()
                 If T_UUID <> "" Then
                     Call tRead_To_DataSet("Select * FROM ACC_D Where [UUID] = '" & SqlLiteral(T_UUID) & "'", "ACC_D", tDS)
+                    If tDS.Tables("ACC_D").Rows.Count > 0 Then
                     ' These module fields are taken from the source voucher row before
                     ' Read_To_Memory and Add_To_Data run for it. Send is text that is turned into
                     ' a Boolean.
@@ -250,6 +251,7 @@ Partial Module Module07
                     Call Read_To_Memory(Oky, "ACC_D", 0)
 
                     Call Add_To_Data(T_UUID, "ACC_D")
+                    End If
 
                     Call tRead_To_DataSet("SELECT * FROM [Stock_D] Where [NumInv] = '" & SqlLiteral(T_UUID) & "'", "Stock_D", tDS)
                     For k = 0 To tDS.Tables("Stock_D").Rows.Count - 1

@@ -84,11 +84,13 @@ Partial Module Module07
                 End If
 
                 tRead_To_DataSet("Select * FROM ACC_D Where [UUID] = '" & T_UUID & "'", "ACC_D", tDS)
-                InvCode = tDS.Tables("ACC_D").Rows(0).Item("Code").ToString
-                RMoney10 = tDS.Tables("ACC_D").Rows(0).Item("Send").ToString
+                If tDS.Tables("ACC_D").Rows.Count > 0 Then
+                    InvCode = tDS.Tables("ACC_D").Rows(0).Item("Code").ToString
+                    RMoney10 = tDS.Tables("ACC_D").Rows(0).Item("Send").ToString
 
-                Read_To_Memory(Oky, "ACC_D", 0)
-                Add_To_Data(T_UUID, "ACC_D")
+                    Read_To_Memory(Oky, "ACC_D", 0)
+                    Add_To_Data(T_UUID, "ACC_D")
+                End If
                 tRead_To_DataSet("SELECT * FROM [Stock_D] Where [NumInv] = '" & T_UUID & "'", "Stock_D", tDS)
                 For Y = 0 To tDS.Tables("Stock_D").Rows.Count - 1
                     Read_To_Memory(Oky, "Stock_D", Y)

@@ -15,10 +15,11 @@ Partial Module Module07
             tS_Date = "yyyy-MM-dd"
             tR_Date = "yyyy-MM-dd"
 
-            ' The name is laid out as yyyyMMddHH-mm-ss-Syc_PartCode.db, with the seconds field one
-            ' below the clock. For example, 9:05:30 gives "09-05-29" for the time part. Each field
-            ' reads Now on its own.
-            NewName = Format(Now.Year, "0000") & Format(Now.Month, "00") & Format(Now.Day, "00") & Format(Now.Hour, "00") & "-" & Format(Now.Minute, "00") & "-" & Format(Now.Second - 1, "00") & "-" & Syc_PartCode & ".db"
+            ' The name is laid out as yyyyMMddHH-mm-ss-Syc_PartCode.db, with the time taken one
+            ' second before the clock. For example, 9:05:30 gives "09-05-29" for the time part.
+            ' Every field comes from one reading of Now.
+            Dim NowStamp As Date = Now.AddSeconds(-1)
+            NewName = Format(NowStamp.Year, "0000") & Format(NowStamp.Month, "00") & Format(NowStamp.Day, "00") & Format(NowStamp.Hour, "00") & "-" & Format(NowStamp.Minute, "00") & "-" & Format(NowStamp.Second, "00") & "-" & Syc_PartCode & ".db"
             ' File.Copy without the overwrite flag throws if the target exists, so a file with the
             ' same name is removed first. These steps are outside the Try, so a missing Data.db or
             ' Export folder raises to the caller instead of showing the message box.
@@ -68,7 +69,7 @@ Partial Module Module07
                 MyFiX = True
                 ' The extension is appended when the last four characters of the name are not
                 ' ".MDB".
-                If Mid(FrmMain.SaveFileDialog1.FileName, Len(FrmMain.SaveFileDialog1.FileName) - 3, 4) <> ".MDB" Then FrmMain.SaveFileDialog1.FileName = FrmMain.SaveFileDialog1.FileName + ".MDB"
+                If UCase(Mid(FrmMain.SaveFileDialog1.FileName, Len(FrmMain.SaveFileDialog1.FileName) - 3, 4)) <> ".MDB" Then FrmMain.SaveFileDialog1.FileName = FrmMain.SaveFileDialog1.FileName + ".MDB"
                 ' The target is deleted first so that the compact step writes a fresh file.
                 If System.IO.File.Exists(FrmMain.SaveFileDialog1.FileName) Then System.IO.File.Delete(FrmMain.SaveFileDialog1.FileName)
                 FrmMain.Cursor = Cursors.WaitCursor
@@ -81,6 +82,7 @@ Partial Module Module07
                                        "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & FrmMain.SaveFileDialog1.FileName)
                 ' State 1 is adStateOpen. Opening an ADODB Connection that is already open raises
                 ' an error, so any earlier use of dbTemp is closed first.
+                Try
                 If dbTemp.State = 1 Then dbTemp.Close()
 
                 ' adConnectUnspecified opens the connection synchronously, so the copy loops start
@@ -630,6 +632,13 @@ Partial Module Module07
                 FrmMain.Bar1.Visible = False
                 FrmMain.SP7.Text = NameData
                 MessageBox.Show(LMessage(47), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Catch ex As Exception
+                    If oRS.State = 1 Then oRS.Close()
+                    If dbTemp.State = 1 Then dbTemp.Close()
+                    DS.Clear()
+                    FrmMain.Cursor = Cursors.Default
+                    MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
+                End Try
             End If
         End If
         ' This runs for every mode, hiding the bar and restoring the status text.

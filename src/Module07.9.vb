@@ -45,7 +45,7 @@ Partial Module Module07
             tAccessConnection.Open()
         ElseIf tDatabaseType = 2 Then
             tGSQLConnection.ConnectionString = "Server=.\SQLExpress;AttachDbFilename=" & CNow & ";Database=" & Safe_Datafile(CNow) & ";Trusted_Connection=Yes;"
-            tSQLiteConnection.Open()
+            tGSQLConnection.Open()
         End If
         HistoryNumber = 0
         History_Check(182, "", "", "")

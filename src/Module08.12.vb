@@ -66,7 +66,8 @@ Partial Module Module08
             If bx = True Then
                 If bz <> DataName Then GeneralConnection(DataName, False)
             End If
-            brs.Close() : DS.Clear() : dbTemp.Close()
+            If brs.State = 1 Then brs.Close()
+            DS.Clear() : dbTemp.Close()
 
             ReportCon.Open()
             DataReportAdapter = New OleDbDataAdapter("SELECT * FROM ACC_D", ReportCon)

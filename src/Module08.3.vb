@@ -65,6 +65,7 @@ Partial Module Module08
         CardG_SolM = Val(DG(8, DG.CurrentRow.Index).Value)
         CardG_Note = DG(9, DG.CurrentRow.Index).Value
         CardG_RMoney = DG(10, DG.CurrentRow.Index).Value
+        Return True
 
     End Function
 
@@ -97,6 +98,7 @@ Partial Module Module08
         CardG_Stock1 = DG(15, DG.CurrentRow.Index).Value
         CardG_Cost = Val(DG(16, DG.CurrentRow.Index).Value)
         CardG_Status = DG(17, DG.CurrentRow.Index).Value
+        Return True
 
     End Function
     ''' <summary>
@@ -115,6 +117,7 @@ Partial Module Module08
         CardG_Stock1 = DG(7, DG.CurrentRow.Index).Value
         CardG_Cost = Val(DG(8, DG.CurrentRow.Index).Value)
         CardG_Status = DG(9, DG.CurrentRow.Index).Value
+        Return True
 
     End Function
 
@@ -151,6 +154,7 @@ Partial Module Module08
         CardG_Stock1 = DG(13, DG.CurrentRow.Index).Value
         CardG_TypeE = DG(14, DG.CurrentRow.Index).Value
         CardG_Color = DG(15, DG.CurrentRow.Index).Value
+        Return True
 
     End Function
     ''' <summary>

@@ -17,6 +17,8 @@ Partial Module Module08
         ' of its cells written. No error reaches the caller.
         On Error Resume Next
         Dim I As Integer = -1
+        ' With no VAT account, VAT is left out of every line.
+        If Sum_Rec.Code5 = "" Then MVAT = 0
         With DG
             ' Only the leading run of rows with a non-empty column 13 is removed. The first row
             ' whose tag is empty or Nothing stops the loop, so tagged rows below it stay. Any

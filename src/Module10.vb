@@ -16,6 +16,12 @@ Module Module10
     ''' fresh one first, so alignment and direction do not carry over from an earlier job.
     ''' </summary>
     Dim StrFormat As StringFormat
+    Private ReadOnly Font8 As New Font("Tahoma", 8)
+    Private ReadOnly Font8B As New Font("Tahoma", 8, FontStyle.Bold)
+    Private ReadOnly Font10B As New Font("Tahoma", 10, FontStyle.Bold)
+    Private ReadOnly Font12B As New Font("Tahoma", 12, FontStyle.Bold)
+    Private ReadOnly Font14B As New Font("Tahoma", 14, FontStyle.Bold)
+    Private ReadOnly Font10 As New Font("Tahoma", 10)
     ''' <summary>
     ''' Maps a style code to a Tahoma font. As side effects it sets the shared row height H and
     ''' StrFormat.Alignment. Codes 0–4 push text to the right edge, 5–9 to the left edge, and 10–14
@@ -46,22 +52,22 @@ Module Module10
         Select Case sender
             Case 0, 5, 10
                 H = 25
-                Return (New Font("Tahoma", 8))
+                Return (Font8)
             Case 1, 6, 11
                 H = 25
-                Return (New Font("Tahoma", 8, FontStyle.Bold))
+                Return (Font8B)
             Case 2, 7, 12
                 H = 25
-                Return (New Font("Tahoma", 10, FontStyle.Bold))
+                Return (Font10B)
             Case 3, 8, 13
                 H = 35
-                Return (New Font("Tahoma", 12, FontStyle.Bold))
+                Return (Font12B)
             Case 4, 9, 14
                 H = 35
-                Return (New Font("Tahoma", 14, FontStyle.Bold))
+                Return (Font14B)
             Case Else
                 H = 25
-                Return (New Font("Tahoma", 10))
+                Return (Font10)
         End Select
     End Function
     ''' <summary>
@@ -409,7 +415,9 @@ Module Module10
             TempW = POS_Printer.LogoW
             H = POS_Printer.LogoH
             TempY = 10 + H
-            e.Graphics.DrawImage(Image.FromFile(POS_Printer.FileName), TempX, 5, TempW, H)
+            Dim LogoImage As Image = Image.FromFile(POS_Printer.FileName)
+            e.Graphics.DrawImage(LogoImage, TempX, 5, TempW, H)
+            LogoImage.Dispose()
         Else
             TempY = 10
         End If
@@ -765,7 +773,10 @@ Module Module10
                             TempCode = TempCode & TempPrice.ToString
                             ' QRCode False selects Code 39 of TempCode. The image is stretched to
                             ' the first column's width and 50 pixels high.
-                            e.Graphics.DrawImage(Create_BarCode("", "", "", "", "", "", "", TempCode, "", "", "", "", False, False, "").Image, POS_Printer.DGWidth(2), TempY, POS_Printer.DGWidth(17), 50)
+                            Dim BarPB As PictureBox = Create_BarCode("", "", "", "", "", "", "", TempCode, "", "", "", "", False, False, "")
+                            e.Graphics.DrawImage(BarPB.Image, POS_Printer.DGWidth(2), TempY, POS_Printer.DGWidth(17), 50)
+                            BarPB.Image.Dispose()
+                            BarPB.Dispose()
                             TempH = TempH + 50
                             TempY = TempY + 50
                         ' The column 16 line prints only when no barcode was drawn for this row.

@@ -151,7 +151,7 @@ Module Module12
         NoInvE = POS_Rec.Shortcut2
         Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Users_CCashCustomer & "'", "ACC_A", DS)
         If DS.Tables("ACC_A").Rows.Count > 0 Then
-            SName = DS.Tables("ACC_A").Rows(0)("Name").ToString
+            SName = Replace(DS.Tables("ACC_A").Rows(0)("Name").ToString, "'", "''")
         Else
             SName = ""
         End If
@@ -200,6 +200,7 @@ Module Module12
         Do While Not sFileReader.EndOfStream
 
             Dim Line = sFileReader.ReadLine().Split(",")
+            If Line.Length < 14 Then Continue Do
             If Line(6) = "CANCELLED" Then Continue Do
             If CardG_Stock <> Line(0) Then
                 If CardG_Stock <> "" And Ok Then

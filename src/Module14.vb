@@ -192,9 +192,9 @@ Module Module14
             request.AddBody(New With {.csr = CSR_var})
             Dim response As RestResponse = client.Execute(request)
             GetComplianceCSIDAPI = New ComplianceCsrResponse()
-            ' Completed means an HTTP response arrived, whatever its status code, so error bodies
-            ' from the Authority are parsed here as well.
-            If response.ResponseStatus = ResponseStatus.Completed Then
+            ' Only a completed response with a success status code is parsed here. Error bodies
+            ' from the Authority are returned in error_msg.
+            If response.ResponseStatus = ResponseStatus.Completed AndAlso response.IsSuccessful Then
                 Dim Result_Dic As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(response.Content)
                 GetComplianceCSIDAPI.binarySecurityToken = Result_Dic("binarySecurityToken").ToString
                 GetComplianceCSIDAPI.secret = Result_Dic("secret").ToString
@@ -205,7 +205,7 @@ Module Module14
                 End If
                 SaveDataToTxtFile(Application.StartupPath & "\DATA\E-Invoice\Data\CSID.txt", response.Content)
             Else
-                GetComplianceCSIDAPI.error_msg = response.Content & vbCrLf & "Error :" & response.ErrorMessage & vbCrLf & "ErrorException: " & response.ErrorException.Message.ToString
+                GetComplianceCSIDAPI.error_msg = response.Content & vbCrLf & "Error :" & response.ErrorMessage & vbCrLf & "ErrorException: " & If(response.ErrorException IsNot Nothing, response.ErrorException.Message, "None")
             End If
         End Function
 
@@ -580,7 +580,9 @@ Module Module14
                         End If
                     End If
                     Read_To_DataSet_With_Params("SELECT TOP 1 [InvoiceHash], [Uploaded] FROM [Stock_H] Where InvTypeName = ? Order By [Uploaded] DESC", "Stock_H", DS, Users_PartName)
-                    If DS.Tables("Stock_H").Rows.Count > 0 Then
+                    ' A settings row (blank H_UUID) carries the last hash and ICV into a new file
+                    ' (Module07.9); one with no hash yet counts as no row.
+                    If DS.Tables("Stock_H").Rows.Count > 0 AndAlso DS.Tables("Stock_H").Rows(0).Item("InvoiceHash").ToString <> "" Then
                         PihContent = DS.Tables("Stock_H").Rows(0).Item("InvoiceHash").ToString
                         ICV_UUID = Val(DS.Tables("Stock_H").Rows(0).Item("Uploaded").ToString) + 1
                     Else
@@ -1216,7 +1218,8 @@ Module Module14
     ''' </summary>
     Public Sub Wait(ByVal seconds As Single)
         xv = DateAndTime.Timer
-        Do While DateAndTime.Timer < xv + seconds
+        Dim Wait_Watch As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
+        Do While Wait_Watch.Elapsed.TotalSeconds < seconds
             Application.DoEvents()
         Loop
     End Sub
@@ -1746,6 +1749,7 @@ Module Module14
                 ' One message box is shown per step. For an invalid step only the first error
                 ' message is included.
                 For step_i As Integer = 0 To signResult.Steps.Count - 1 Step 1
+                    StearErrorMsg = ""
                     If Not signResult.Steps.Item(step_i).IsValid Then
                         StearErrorMsg = "Error : " & signResult.Steps.Item(step_i).ErrorMessages(0).ToString & vbCrLf
                     End If

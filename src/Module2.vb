@@ -371,9 +371,8 @@ Module Module2
         ' currencies match or ACC_Y has no row for it. Dividing by the caller's SolM gives the
         ' factor that turns a stored price into the caller's currency. Example: an item currency
         ' SolM of 1500 and a caller SolM of 1 give 1500, so a stored price of 2 returns 3000. The
-        ' factor is rounded to Users_Digits before it is used, so 1 / 3 with 2 digits becomes
-        ' 0.33.
-        MSolM = Math.Round(MSolM / SolM, Users_Digits)
+        ' factor is kept at full precision, and only the final price is rounded to Users_Digits.
+        MSolM = MSolM / SolM
         ' Only an exact match with Type2 selects the second-unit columns, which have 1 after the
         ' prefix. Type1 or any other unit reads the first-unit columns, which have 0. Example: the
         ' wholesale kind reads Sale01 or Sale11.

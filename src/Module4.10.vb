@@ -140,7 +140,7 @@ Partial Module Module4
                 ' later than its Date plus PayTime days. With PayTime 30, that is once more than
                 ' 30 days have passed.
                 Adapt = New SqlClient.SqlDataAdapter("Select * FROM Stock_F WHERE [NoInv] = '" & NoInv & "'" _
-                & " And [Code] = @Code And [SolPay] < [SolNet] And Date() > [Date] + [PayTime]", GSQLConnection)
+                & " And [Code] = @Code And [SolPay] < [SolNet] And CAST(GETDATE() AS date) > DateAdd(D, [PayTime], [Date])", GSQLConnection)
                 Adapt.SelectCommand.Parameters.AddWithValue("@Code", If(SCode, ""))
                 Adapt.Fill(DS, "Stock_F")
             Else
@@ -301,7 +301,7 @@ Partial Module Module4
                         & " [NoInv] = 'مبيعات نقدية') And [Type] = @Type And [UPrice] = 0 And [Number] <> " & NumRec, GSQLConnection)
                         Adapt.SelectCommand.Parameters.AddWithValue("@Code", If(SCode, ""))
                         Adapt.SelectCommand.Parameters.AddWithValue("@GCode", DS.Tables("Stock_A").Rows(0).Item("Code").ToString)
-                        Adapt.SelectCommand.Parameters.AddWithValue("@Type", Exp2)
+                        Adapt.SelectCommand.Parameters.AddWithValue("@Type", Exp1)
                         Adapt.Fill(DS, "CardF_G")
                     Else
                         AAdapt = New OleDb.OleDbDataAdapter("Select Sum([Qty]) AS Exp1 FROM CardF_G Where [Code] = ?" _
@@ -309,7 +309,7 @@ Partial Module Module4
                         & " [NoInv] = 'مبيعات نقدية') And [Type] = ? And [UPrice] = 0 And [Number] <> " & NumRec, AccessConnection)
                         AAdapt.SelectCommand.Parameters.AddWithValue("@Code", If(SCode, ""))
                         AAdapt.SelectCommand.Parameters.AddWithValue("@GCode", DS.Tables("Stock_A").Rows(0).Item("Code").ToString)
-                        AAdapt.SelectCommand.Parameters.AddWithValue("@Type", Exp2)
+                        AAdapt.SelectCommand.Parameters.AddWithValue("@Type", Exp1)
                         AAdapt.Fill(DS, "CardF_G")
                     End If
                     If DS.Tables("CardF_G").Rows.Count > 0 Then

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Data.OleDb
 
 Module Module4
-    Dim DS As DataSet
+    Dim DS As New DataSet
     Dim Adapt As SqlDataAdapter
     Dim AAdapt As OleDbDataAdapter
 
@@ -42,7 +42,7 @@ Module Module4
             AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_K] Where [Number] = " & NumK, AccessConnection)
             AAdapt.Fill(DS, "ACC_K")
         End If
-        If DS.Tables("ACC_K").Rows.Count > 0 Then
+        If DS.Tables.Contains("ACC_K") AndAlso DS.Tables("ACC_K").Rows.Count > 0 Then
             ' Order matters. A zero balance that is endorsed and not brought back counts as
             ' endorsed before unpaid. A matching Code1 marks the cheque returned before any paid
             ' test. Paid needs SolPay exactly equal to Amount; any other nonzero value is partly
@@ -91,7 +91,7 @@ Module Module4
             AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_K] Where [Number] = " & NumK, AccessConnection)
             AAdapt.Fill(DS, "ACC_K")
         End If
-        If DS.Tables("ACC_K").Rows.Count > 0 Then
+        If DS.Tables.Contains("ACC_K") AndAlso DS.Tables("ACC_K").Rows.Count > 0 Then
             If Val(DS.Tables("ACC_K").Rows(0)("SolPay").ToString) = 0 And DS.Tables("ACC_K").Rows(0)("EnDate").ToString <> "" And DS.Tables("ACC_K").Rows(0)("EmDate").ToString = "" Then
                 gStr1 = "[SPay] = 'مظهر', [SPayE] = 'Endorsement'"
             ElseIf Val(DS.Tables("ACC_K").Rows(0)("SolPay").ToString) = 0 Then

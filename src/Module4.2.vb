@@ -19,7 +19,7 @@ Partial Module Module4
         End If
         ' With no matching item nothing is posted, and SolRet keeps whatever value the caller
         ' passed in.
-        If DS.Tables("Stock_A").Rows.Count > 0 Then
+        If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
             Read_Stock_A()
             ' This is the default when the item uses the invoice currency; the ratio below then
             ' comes out as 1.
@@ -41,9 +41,9 @@ Partial Module Module4
             End If
             ' Ratio that turns invoice amounts into the item's currency: the invoice rate over the
             ' item currency's rate. An invoice rate of 1500 and an item rate of 1 give 1500. The
-            ' same currency, or no ACC_Y row, gives 1. The ratio is itself rounded to
-            ' Users_Digits.
-            MSolM = Math.Round(SolM / MSolM, Users_Digits)
+            ' same currency, or no ACC_Y row, gives 1. The ratio itself is kept unrounded; the
+            ' amounts derived from it are rounded to Users_Digits.
+            MSolM = SolM / MSolM
             ' Unit cost with R spread over the quantity, taken before R is converted. R = 50,
             ' Total = 1000 and Qty = 10 give 105. SolRet is reset here, so it stays 0 unless a
             ' cost method below sets it.

@@ -23,7 +23,7 @@ Partial Module Module4
         End If
         ' When the item is not found, nothing is adjusted or saved, but DS is still cleared at the
         ' end.
-        If DS.Tables("Stock_A").Rows.Count > 0 Then
+        If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
             Read_Stock_A()
             ' MSolM starts as the invoice rate. If the item's currency equals the invoice
             ' currency, or ACC_Y has no row for it, the ratio below comes out as 1.

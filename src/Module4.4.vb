@@ -36,7 +36,7 @@ Partial Module Module4
                     AAdapt.Fill(DS, "Stock_A")
                     AAdapt.Dispose()
                 End If
-                If DS.Tables("Stock_A").Rows.Count > 0 Then
+                If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
                     Read_Stock_A()
                     MSolM = SolM
                     Open_Stock_B(DS.Tables("Stock_A").Rows(0)("Number").ToString(), DS.Tables("Stock_A").Rows(0)("Code").ToString(), Stock, DS.Tables("Stock_C").Rows(Jj)("Mensure").ToString(), DS.Tables("Stock_C").Rows(Jj)("Color").ToString())                                                                                             'Stock_B
@@ -170,7 +170,7 @@ Partial Module Module4
             End If
             ' Single item without components: Qty and the caller's TTotal are posted as they are,
             ' and no Stock_G row is written.
-            If DS.Tables("Stock_A").Rows.Count > 0 Then
+            If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
                 Read_Stock_A()
                 MSolM = SolM
                 Open_Stock_B(NumCode, DS.Tables("Stock_A").Rows(0)("Code").ToString(), Stock, Mensure, SColor)                                                                                             'Stock_B
@@ -268,7 +268,7 @@ Partial Module Module4
                 AAdapt.Fill(DS, "Stock_A")
                 AAdapt.Dispose()
             End If
-            If DS.Tables("Stock_A").Rows.Count > 0 Then
+            If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
                 Read_Stock_A()
                 MSolM = SolM
                 Open_Stock_B(DS.Tables("Stock_A").Rows(0)("Number").ToString(), DS.Tables("Stock_A").Rows(0)("Code").ToString(), Stock, Mensure, SColor)                                                                                             'Stock_B

@@ -19,7 +19,7 @@ Partial Module Module4
             AAdapt.Dispose()
         End If
         ' When the item code is not found, no totals change and nothing is saved.
-        If DS.Tables("Stock_A").Rows.Count > 0 Then
+        If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
             Read_Stock_A()
             ' MSolM starts as the invoice rate, so the factor computed below is 1 when the item's
             ' currency matches the invoice's or no rate row is found.

@@ -41,7 +41,7 @@ Partial Module Module4
             AAdapt.Dispose()
         End If
 
-        If DS.Tables("Stock_A").Rows.Count > 0 Then
+        If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
 
             Read_Stock_A()
             MSolM = Users_SolM

@@ -27,7 +27,7 @@ Partial Module Module4
             AAdapt.Dispose()
         End If
         ' An unknown item code changes nothing. The data set is only cleared.
-        If (DS.Tables("Stock_A").Rows.Count > 0) Then
+        If (DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0) Then
             Call Read_Stock_A()
             ' This default gives a factor of 1 when the item's currency is the user's or has no
             ' rate row.

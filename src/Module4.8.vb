@@ -14,8 +14,7 @@ Partial Module Module4
     ''' in the bundle item and updates its purchase-price statistics.
     ''' </summary>
     Public Sub Add_Gather_Items(ByVal NumRec As Integer, ByVal Send As Boolean, ByVal NumCode As Integer, ByVal Stock As String, ByVal Mensure As String, ByVal SColor As String, ByVal SType As String, ByVal Qty As Double, ByVal Gather As Boolean, ByRef TTotal As Double, ByVal Ok As Boolean)
-        ' A runtime error skips only the failing statement, so later bookings and updates still
-        ' run after a failed query.
+        ' A runtime error skips only the failing statement, and the next one still runs.
         On Error Resume Next
         If Gather = False And Ok = True Then
             If DatabaseType = True Then
@@ -44,7 +43,7 @@ Partial Module Module4
                 End If
                 ' A component with no Stock_A row is skipped entirely. It gets no Stock_G line and
                 ' adds nothing to TTotal.
-                If DS.Tables("Stock_A").Rows.Count > 0 Then
+                If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
                     Read_Stock_A()
                     MSolM = Users_SolM
                     Open_Stock_B(CInt(DS.Tables("Stock_A").Rows(0).Item("Number").ToString), DS.Tables("Stock_A").Rows(0).Item("Code").ToString, Stock, DS.Tables("Stock_C").Rows(CRecNum).Item("Mensure").ToString, DS.Tables("Stock_C").Rows(CRecNum).Item("Color").ToString)
@@ -132,7 +131,7 @@ Partial Module Module4
                 AAdapt.Fill(DS, "Stock_A")
                 AAdapt.Dispose()
             End If
-            If DS.Tables("Stock_A").Rows.Count > 0 Then
+            If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
                 Read_Stock_A()
                 MSolM = Users_SolM
                 Open_Stock_B(NumCode, DS.Tables("Stock_A").Rows(0).Item("Code").ToString, Stock, Mensure, SColor)
@@ -196,7 +195,7 @@ Partial Module Module4
                 AAdapt.Fill(DS, "Stock_A")
                 AAdapt.Dispose()
             End If
-            If DS.Tables("Stock_A").Rows.Count > 0 Then
+            If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
                 Read_Stock_A()
                 MSolM = Users_SolM
                 Open_Stock_B(CInt(DS.Tables("Stock_A").Rows(0).Item("Number").ToString), DS.Tables("Stock_A").Rows(0).Item("Code").ToString, Stock, Mensure, SColor)

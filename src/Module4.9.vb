@@ -21,7 +21,7 @@ Partial Module Module4
             AAdapt.Dispose()
         End If
         ' An unknown item code changes nothing; only the DataSet is cleared.
-        If DS.Tables("Stock_A").Rows.Count > 0 Then
+        If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
             Read_Stock_A()
             MSolM = Users_SolM
             Open_Stock_B(CInt(DS.Tables("Stock_A").Rows(0)("Number").ToString()), BCode, Stock, Mensure, SColor)

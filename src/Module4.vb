@@ -101,9 +101,11 @@ Partial Module Module4
                 DS.Clear()
             Else
                 DS.Clear()
-                ' Reached when any code on the chain is missing, so the result becomes 0 even if
-                ' the starting account was already posted.
-                Make_HR = 0.0
+                ' Reached when any code on the chain is missing. The result becomes 0 only when
+                ' the starting account itself is missing.
+                If NCode = SCode Then
+                    Make_HR = 0.0
+                End If
                 Exit While
             End If
         End While

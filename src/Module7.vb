@@ -99,6 +99,7 @@ Module Module7
             End If
             tRead_To_DataSet("Select * From Stock_G Where [Number] = " & tDS.Tables("Stock_F").Rows(C).Item("Number").ToString & " Order By [Num]", "Stock_G", tDS)
             For D = 0 To tDS.Tables("Stock_G").Rows.Count - 1
+                TotG = 0
                 CardG_Name = tDS.Tables("Stock_G").Rows(D).Item("Name").ToString
                 If tDS.Tables("Stock_G").Rows(D).Item("Code").ToString <> "" Then
                     Read_To_DataSet("SELECT * FROM [Stock_A] Where [Code] = '" & SqlText(tDS.Tables("Stock_G").Rows(D).Item("Code").ToString) & "'", "Stock_A", DS)
@@ -126,7 +127,6 @@ Module Module7
                     Else
                         Add_Items_Balance11(tDS.Tables("Stock_F").Rows(C).Item("NoInv").ToString, tDS.Tables("Stock_F").Rows(C).Item("Money").ToString, Val(tDS.Tables("Stock_F").Rows(C).Item("SolM").ToString), ItemBalance, CBool(tDS.Tables("Stock_F").Rows(C).Item("Send").ToString), tDS.Tables("Stock_G").Rows(D).Item("Code").ToString, tDS.Tables("Stock_G").Rows(D).Item("Stock").ToString, tDS.Tables("Stock_G").Rows(D).Item("Mensure").ToString, tDS.Tables("Stock_G").Rows(D).Item("Color").ToString, Val(tDS.Tables("Stock_G").Rows(D).Item("Serial").ToString), Val(tDS.Tables("Stock_G").Rows(D).Item("Type").ToString), Val(tDS.Tables("Stock_G").Rows(D).Item("Qty").ToString), Val(tDS.Tables("Stock_G").Rows(D).Item("UPrice").ToString), Val(tDS.Tables("Stock_G").Rows(D).Item("Total").ToString), TotG, t_NumInv, CDate(tDS.Tables("Stock_F").Rows(C).Item("Date").ToString))
                     End If
-                    SolP = Math.Round(SolP + TotG, Users_Digits)
                 Else
                     If Users_Check(11) = True Then
                         Add_Items_Gather(t_NumInv, tDS.Tables("Stock_F").Rows(C).Item("NoInv").ToString, tDS.Tables("Stock_F").Rows(C).Item("Money").ToString, Val(tDS.Tables("Stock_F").Rows(C).Item("SolM").ToString), CBool(tDS.Tables("Stock_F").Rows(C).Item("Send").ToString), CInt(tDS.Tables("Stock_G").Rows(D).Item("NumCode").ToString), tDS.Tables("Stock_G").Rows(D).Item("Stock").ToString, tDS.Tables("Stock_G").Rows(D).Item("Mensure").ToString, tDS.Tables("Stock_G").Rows(D).Item("Color").ToString, tDS.Tables("Stock_G").Rows(D).Item("Type").ToString, Val(tDS.Tables("Stock_G").Rows(D).Item("Qty").ToString), CBool(tDS.Tables("Stock_G").Rows(D).Item("Gather").ToString), Val(tDS.Tables("Stock_G").Rows(D).Item("UPrice").ToString), False, CDate(tDS.Tables("Stock_F").Rows(C).Item("Date").ToString))
@@ -316,43 +316,61 @@ Module Module7
     'C:\InBox
     '---------------------------------------------------------------------
     Public Sub Import_From_Al_Motawar()
-        On Error Resume Next
         If MsgBox(LMessage(16), MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.No Then Exit Sub
         With FrmMain
             .Bar1.Visible = True
             .Cursor = Cursors.WaitCursor
             Dim S As String, xD As String
-            If System.IO.Directory.Exists("C:\InBox") = False Then System.IO.Directory.CreateDirectory("C:\InBox")
-            If System.IO.Directory.Exists("C:\InBox\Temp") = False Then System.IO.Directory.CreateDirectory("C:\InBox\Temp")
-            For Each S In System.IO.Directory.EnumerateFiles("C:\InBox")
-                xD = Temp_Dest_FileName()
-                If IO.File.Exists(xD) = True Then IO.File.Delete(xD)
-                System.IO.File.Copy(S, xD)
-                If System.IO.Path.GetExtension(S) = ".Bak" Then
-                    FrmMain.OpenFileDialog1.FilterIndex = 3
-                    tSQLiteConnection.ConnectionString = "Data Source=" & xD & ";" & "Version=3;"
-                    tSQLiteConnection.Open()
-                    tDatabaseType = 3
-                    If tSQLiteConnection.State = ConnectionState.Open Then
-                        Import_From_SalesMan()
-                    End If
-                    tSQLiteConnection.Close()
-                    '-----------------------------------------------------
-                ElseIf System.IO.Path.GetExtension(S) = ".MDB" Then
-                    FrmMain.OpenFileDialog1.FilterIndex = 1
-                    tAccessConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=YOUR_DB_PASSWORD;Data Source=" & xD & ";")
-                    tAccessConnection.Open()
-                    tDatabaseType = 1
-                    If tAccessConnection.State = ConnectionState.Open Then
-                        Import_From_SalesMan()
-                    End If
-                    tAccessConnection.Close()
-                    '-----------------------------------------------------
-                End If
-                System.IO.File.Delete(S)
-            Next
+            Dim Failed As Boolean = False
+            Try
+                If System.IO.Directory.Exists("C:\InBox") = False Then System.IO.Directory.CreateDirectory("C:\InBox")
+                If System.IO.Directory.Exists("C:\InBox\Temp") = False Then System.IO.Directory.CreateDirectory("C:\InBox\Temp")
+                For Each S In System.IO.Directory.EnumerateFiles("C:\InBox")
+                    xD = Temp_Dest_FileName()
+                    Try
+                        If IO.File.Exists(xD) = True Then IO.File.Delete(xD)
+                        System.IO.File.Copy(S, xD)
+                        If String.Equals(System.IO.Path.GetExtension(S), ".Bak", StringComparison.OrdinalIgnoreCase) Then
+                            FrmMain.OpenFileDialog1.FilterIndex = 3
+                            tSQLiteConnection.ConnectionString = "Data Source=" & xD & ";" & "Version=3;"
+                            tSQLiteConnection.Open()
+                            tDatabaseType = 3
+                            If tSQLiteConnection.State = ConnectionState.Open Then
+                                Import_From_SalesMan()
+                            End If
+                            tSQLiteConnection.Close()
+                            '-----------------------------------------------------
+                        ElseIf String.Equals(System.IO.Path.GetExtension(S), ".MDB", StringComparison.OrdinalIgnoreCase) Then
+                            FrmMain.OpenFileDialog1.FilterIndex = 1
+                            tAccessConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=YOUR_DB_PASSWORD;Data Source=" & xD & ";")
+                            tAccessConnection.Open()
+                            tDatabaseType = 1
+                            If tAccessConnection.State = ConnectionState.Open Then
+                                Import_From_SalesMan()
+                            End If
+                            tAccessConnection.Close()
+                            '-----------------------------------------------------
+                        End If
+                        System.IO.File.Delete(S)
+                    Catch ex As Exception
+                        Failed = True
+                        If tSQLiteConnection IsNot Nothing Then tSQLiteConnection.Close()
+                        If tAccessConnection IsNot Nothing Then tAccessConnection.Close()
+                    End Try
+                    Try
+                        If IO.File.Exists(xD) = True Then IO.File.Delete(xD)
+                    Catch ex As Exception
+                    End Try
+                Next
+            Catch ex As Exception
+                Failed = True
+            End Try
             .Cursor = Cursors.Default
-            MessageBox.Show("تمت عملية الإستيراد بنجاح", STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If Failed Then
+                MessageBox.Show("حدث خطأ أثناء عملية الإستيراد", STitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Else
+                MessageBox.Show("تمت عملية الإستيراد بنجاح", STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
             .Bar1.Visible = False
 
             .SP7.Text = NameData

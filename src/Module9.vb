@@ -460,7 +460,7 @@ Module Module9
                     .Item(12, Row).Value = Get_UPrice(.Item(2, Row).Value, SCode, "", TSale, SolM, SMoney, True)
                 Else
                     If DG.ColumnCount = 16 Then
-                        .Item(12, Row).Value = Get_UPrice(.Item(2, Row).Value, "", "", TSale, SolM, SMoney, True)
+                        .Item(10, Row).Value = Get_UPrice(.Item(2, Row).Value, "", "", TSale, SolM, SMoney, True)
                     End If
                 End If
                 If DG.ColumnCount = 21 Then
@@ -698,7 +698,7 @@ Module Module9
                         .Item(17, i).Value = Read_Balance(.Item(2, i).Value, .Item(0, i).Value, .Item(6, i).Value, .Item(7, i).Value, .Item(9, i).Value)
                     Else
                         .Item(12, i).Value = Get_UPrice(.Item(2, i).Value, SCode, tDS.Tables("Stock_A").Rows(0).Item("Type1").ToString, TSale, SolM, SMoney, True)
-                        .Item(17, i).Value = Read_Balance(.Item(2, i).Value, .Item(0, i).Value, .Item(6, i).Value, .Item(7, i).Value, "")
+                        .Item(17, i).Value = Read_Balance(.Item(2, i).Value, .Item(0, i).Value, .Item(5, i).Value, .Item(6, i).Value, "")
                     End If
                     ' Columns 16 to 18 are fixed here, so the grid needs at least 19 columns. On a
                     ' narrower grid these writes fail and are skipped.

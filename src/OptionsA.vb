@@ -403,6 +403,7 @@ Public Class OptionsA
             If i = 1 Or i = 6 Then
                 SCode.Text = FrmALA.DG.Item(1, FrmALA.DG.CurrentRow.Index).Value
             End If
+            FrmALA.Dispose()
         End If
     End Sub
 

@@ -465,15 +465,16 @@ Public Class OptionsE
             If i = 1 Or i = 6 Then
                 SCode.Text = Frm.DG(1, Frm.DG.CurrentRow.Index).Value
             End If
+            Frm.Dispose()
         End If
     End Sub
     Private Sub BtnOK_Click(sender As Object, e As EventArgs) Handles BtnOK.Click
         ' Tag decides which warehouse combo and checkbox are read. For tags not listed, SStock and
         ' Check keep their earlier values.
-        If Me.Tag = 1 Or Me.Tag = 2 Then
+        If Me.Tag = 1 Or Me.Tag = 2 Or Me.Tag = 3 Then
             SStock = SStock1.Text
             Check = Check1.Checked
-        ElseIf Me.Tag = 3 Or Me.Tag = 4 Or Me.Tag = 5 Then
+        ElseIf Me.Tag = 4 Or Me.Tag = 5 Then
             SStock = SStock2.Text
             Check = Check2.Checked
         ElseIf Me.Tag = 6 Or Me.Tag = 7 Or Me.Tag = 8 Then

@@ -50,6 +50,7 @@ Public Class Second_Screen
 
     Public Sub Load_Image(ByVal File As String)
         On Error Resume Next
+        Picx1.Image = Nothing
         Picx1.Load(File)
     End Sub
     ''' <summary>
@@ -104,14 +105,14 @@ Public Class Second_Screen
     End Sub
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         On Error Resume Next
-        ' The array stays Nothing if Directory.GetFiles in SSet_Size never succeeded, so back.jpg
-        ' is shown instead.
-        If EachFileInMydirectory Is Nothing Then
+        ' The array stays Nothing if Directory.GetFiles in SSet_Size never succeeded, and is empty
+        ' if the folder holds no files, so back.jpg is shown instead.
+        If EachFileInMydirectory Is Nothing OrElse EachFileInMydirectory.Length = 0 Then
             Picx1.Load(Application.StartupPath & "\back.jpg")
         Else
             ' Img runs one ahead of the index loaded, so with 3 files the ticks show files 0, 1
             ' and 2 in turn.
-            If Img < EachFileInMydirectory.Length Then Img += 1 Else Img = 0
+            If Img < EachFileInMydirectory.Length Then Img += 1 Else Img = 1
             ' The first tick fires after the designer's 1000 ms; every later picture stays 10
             ' seconds.
             Timer1.Interval = 10000

@@ -71,7 +71,7 @@ Module Synchronize
                     End If
                 Catch ex As Exception
                     Application.DoEvents()
-                    Continue Do
+                    Throw
                 End Try
                 Exit Do
             Loop
@@ -79,6 +79,7 @@ Module Synchronize
     End Sub
     Public Function Synchroniztion(WithMassage As Boolean) As Boolean
         frmMain.Cursor = Cursors.WaitCursor
+        ReStr = False
         tDataName = DataName
         Dim FtpResult As String, ServerExport As Boolean, ServerImport As Boolean
         PassGo = Open_DatabaseAccess(OCn, Application.StartupPath & "\DataBase.Mdb")
@@ -459,7 +460,7 @@ Module Synchronize
             Open_Rec(dbTemp, TDataRc, "Select * From History")
             Dim Tools As Boolean
             For X = 0 To DS.Tables("History").Rows.Count - 1
-                If DS.Tables("History").Rows(X)("SerialNo").ToString = 0 And DS.Tables("History").Rows(X)("SCommand").ToString <> "انتهاء الأمر" Then Tools = Reference(Val(DS.Tables("History").Rows(X)("CodeInv").ToString)).Export
+                If DS.Tables("History").Rows(X)("SerialNo").ToString = 0 And DS.Tables("History").Rows(X)("SCommand").ToString <> "انتهاء الأمر" Then Tools = If(Val(DS.Tables("History").Rows(X)("CodeInv").ToString) = 103, Reference(5).Export, If(Val(DS.Tables("History").Rows(X)("CodeInv").ToString) < 100, Reference(Val(DS.Tables("History").Rows(X)("CodeInv").ToString)).Export, False))
                 If Tools Then
                     TDataRc.AddNew()
                     TDataRc.Fields("Number").Value = DS.Tables("History").Rows(X)("Number").ToString
@@ -567,6 +568,7 @@ Module Synchronize
                 End If
             Next
         Catch ex As Exception
+            If DR IsNot Nothing AndAlso Not DR.IsClosed Then DR.Close()
             If ExceptionFile <> "" Then
                 File.Delete(ExceptionFile)
                 ExceptionFile = GetFileName(ExceptionFile)
@@ -629,7 +631,7 @@ Module Synchronize
                     Dim FT As Net.FtpWebRequest = Net.WebRequest.Create(ftpFilePath)
                     FT.Method = Net.WebRequestMethods.Ftp.DeleteFile
                     FT.Credentials = credentials
-                    FT.GetResponse()
+                    FT.GetResponse().Close()
                 End If
             Next
             Return ""
@@ -713,6 +715,7 @@ Module Synchronize
                                     frmMain.Bar1.Value = i
                                     Application.DoEvents()
                                 Loop
+                                If TDataRc.EOF Then Continue Do
                             End If
                         End If
                         RealRefID = Val(TDataRc.Fields("CodeInv").Value)
@@ -1234,7 +1237,7 @@ Module Synchronize
     End Sub
     '###################################################################################################################################
     Private Function Fix_Where(SSCommand As String) As String
-        Return Mid(SSCommand, SSCommand.IndexOf(" Where "), Len(SSCommand))
+        Return Mid(SSCommand, SSCommand.IndexOf(" Where ") + 1, Len(SSCommand))
     End Function
     Private Function Check_Command(CommandType As String, SCommand As String, UUID As String) As Boolean
         On Error Resume Next

@@ -91,7 +91,7 @@ Partial Module MdlConnection
                         His_AccessDR = His_AccessCmd.ExecuteReader
                         If His_AccessDR.HasRows = True Then
                             His_AccessDR.Read()
-                            Number = His_AccessDR("A")
+                            If Not IsDBNull(His_AccessDR("A")) Then Number = His_AccessDR("A")
                         End If
                         If Number > 0 Then
                             His_AccessDR.Close()
@@ -108,7 +108,7 @@ Partial Module MdlConnection
                         His_GDR = His_GSQLCmd.ExecuteReader
                         If His_GDR.HasRows = True Then
                             His_GDR.Read()
-                            Number = His_GDR("A")
+                            If Not IsDBNull(His_GDR("A")) Then Number = His_GDR("A")
                         End If
                         If Number > 0 Then
                             His_GDR.Close()
@@ -154,9 +154,9 @@ Partial Module MdlConnection
                                 MessageBox.Show(TMessage, STitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 ' This replaces the shared His_AccessCmd with a new command,
                                 ' without the CommandTimeout set above. Later callers use this
-                                ' object. Every row from the flagged one upward is marked IsExport
-                                ' = 'E'.
-                                His_AccessCmd = New OleDbCommand("Update " & HistoryTable & " Set IsExport = 'E' Where [Number] >= " & Number, His_AccessConnection)
+                                ' object. Every row of this part from the flagged one upward is
+                                ' marked IsExport = 'E'.
+                                His_AccessCmd = New OleDbCommand("Update " & HistoryTable & " Set IsExport = 'E' Where [PartName] = '" & Replace(Syc_PartName, "'", "''") & "' And [Number] >= " & Number, His_AccessConnection)
                                 UpDateData("Constants", "[Check4] = 'True'", "")
                                 ' The reader is closed before ExecuteNonQuery runs on the same
                                 ' connection, because a connection accepts no other command while
@@ -194,7 +194,7 @@ Partial Module MdlConnection
                                 MessageBox.Show(TMessage, STitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 ' This replaces the shared His_GSQLCmd in the same way. The reader
                                 ' is closed below before the update runs on His_GSQLConnection.
-                                His_GSQLCmd = New SqlCommand("Update " & HistoryTable & " Set IsExport = 'E' Where [Number] >= " & Number, His_GSQLConnection)
+                                His_GSQLCmd = New SqlCommand("Update " & HistoryTable & " Set IsExport = 'E' Where [PartName] = '" & Replace(Syc_PartName, "'", "''") & "' And [Number] >= " & Number, His_GSQLConnection)
                                 UpDateData("Constants", "[Check4] = 'True'", "")
                                 His_GDR.Close()
                                 His_GSQLCmd.ExecuteNonQuery()
@@ -453,6 +453,7 @@ Partial Module MdlConnection
                     Return True
                 End If
             Catch ex As Exception
+                cn.Close()
                 MessageBox.Show(ex.ToString)
                 Return False
             End Try
@@ -510,6 +511,7 @@ Partial Module MdlConnection
                     Return True
                 End If
             Catch ex As Exception
+                cn.Close()
                 MessageBox.Show(ex.ToString)
                 Return False
             End Try

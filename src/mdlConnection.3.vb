@@ -484,6 +484,7 @@ Partial Module MdlConnection
                     Return True
                 End If
             Catch ex As Exception
+                cn1.Close()
                 MessageBox.Show(ex.ToString)
                 Return False
             End Try
@@ -532,6 +533,7 @@ Partial Module MdlConnection
                     Return True
                 End If
             Catch ex As Exception
+                cn1.Close()
                 MessageBox.Show(ex.ToString)
                 Return False
             End Try

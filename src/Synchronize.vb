@@ -507,7 +507,7 @@ Module Synchronize
             Cmd.CommandText = "UPDATE [PartList] SET [Email] = '" & FileName & "'" & " Where PartCode = '" & Syc_PartCode & "'"
             Cmd.ExecuteNonQuery()
             OpenHistory = True
-            InsertData("List", "[Table_Number], [Serial_Number], [Field_Name], [Field_Caption1], [Field_Caption2], [Field_Width], [Def_Field_Caption2], [Def_Field_Width], [Field_Type]", "0, " & SVer + 1 & ", '" & Syc_PartCode & "', '" & Syc_PartName & "', '" & FileName & "', 0, '', 0, ''")
+            InsertData("List", "[Table_Number], [Serial_Number], [Field_Name], [Field_Caption1], [Field_Caption2], [Field_Width], [Def_Field_Caption2], [Def_Field_Width], [Field_Type]", "0, " & SVer + 1 & ", '" & Syc_PartCode & "', '" & Replace(Syc_PartName, "'", "''") & "', '" & FileName & "', 0, '', 0, ''")
             OpenHistory = False
             Export_To_File = ""
         Catch ex As Exception

@@ -406,6 +406,45 @@ Public Class AccountJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The customer list (MenuA02, FrmAAA02) for a user without the all-parts right (Users_EmpChk(60)) whose parts
+    ' (Others.Text19, read by Read_Constants) include a branch named with an apostrophe: a customer saved there is listed.
+    <Fact>
+    Public Sub CustomerListWithABranchNamedWithAnApostrophe()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewAccount("98", "H8 funds")
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = '98630'")
+        Dim num = ACCOUNT.MdlConnection.Users_Number, right = ACCOUNT.MdlConnection.Users_EmpChk(60)
+        Dim parts = CStr(Rows(CompanyPath, "SELECT [Text19] FROM [Others] WHERE [Number] = @p0", num).Rows(0)(0) & "")
+        Dim shown As New List(Of String)
+        Rows(CompanyPath, "UPDATE [Others] SET [Text19] = @p1 WHERE [Number] = @p0", num, ACCOUNT.MdlConnection.Users_PartName & "|St John's")
+        Try
+            ACCOUNT.MdlConnection.Read_Constants()
+            ACCOUNT.MdlConnection.Users_EmpChk(60) = False
+            DialogActions("FrmAAA02") = Sub(f)
+                                            DialogActions("FrmANA02") = Sub(x)
+                                                                            Ctl(x, "CodeR").Text = "98" : Ctl(x, "SCode").Text = "98630" : Ctl(x, "SName").Text = "H8 customer 98630"
+                                                                            Ctl(x, "RMoney").SelectedIndex = 0 : Ctl(x, "SMoney").SelectedIndex = 0
+                                                                            Ctl(x, "CmdSave").PerformClick()
+                                                                            Ctl(x, "CmdExit").PerformClick()
+                                                                            If x.Visible Then x.Close()
+                                                                        End Sub
+                                            Ctl(f, "P05").PerformClick()
+                                            Ctl(f, "P07").PerformClick()
+                                            shown.AddRange(CType(Ctl(f, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Code").Value)))
+                                            f.Close()
+                                        End Sub
+            Click(Main.MenuA02)
+            CloseScreens()
+        Finally
+            ACCOUNT.MdlConnection.Users_EmpChk(60) = right
+            Rows(CompanyPath, "UPDATE [Others] SET [Text19] = @p1 WHERE [Number] = @p0", num, parts)
+            ACCOUNT.MdlConnection.Read_Constants()
+        End Try
+        Assert.True(shown.Contains("98630"), String.Join(",", shown) & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' An account card's documents (CmdImage → FrmDocA/E): a lowercase q typed on a described row starts a new text, as
     ' any other letter does (the editor opens empty), and does not act as F2 (the editor on the row's old text).
     <Theory>

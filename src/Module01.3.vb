@@ -161,14 +161,14 @@ Partial Module Module01
                     His_AccessCmd.CommandTimeout = 1000
                     His_AccessCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    SWhare = Replace(SWhare, " '", " N'")
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     GSQLCmd = New SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     GSQLCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    SWhare = Replace(SWhare, " '", " N'")
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     His_GSQLCmd = New SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     His_GSQLCmd.ExecuteNonQuery()
@@ -201,12 +201,12 @@ Partial Module Module01
                     His_AccessCmd.CommandTimeout = 1000
                     His_AccessCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    SWhare = Replace(SWhare, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
                     GSQLCmd = New SqlCommand("Delete From [" & STable & "]" & SWhare, GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     GSQLCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    SWhare = Replace(SWhare, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
                     His_GSQLCmd = New SqlCommand("Delete From [" & STable & "]" & SWhare, His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     His_GSQLCmd.ExecuteNonQuery()
@@ -244,12 +244,12 @@ Partial Module Module01
                     His_AccessCmd = New OleDb.OleDbCommand("SELECT @@IDENTITY", His_AccessConnection)
                     ID = CInt(His_AccessCmd.ExecuteScalar)
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     GSQLCmd = New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     ID = CInt(GSQLCmd.ExecuteScalar)
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     His_GSQLCmd = New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     ID = CInt(His_GSQLCmd.ExecuteScalar)
@@ -282,14 +282,14 @@ Partial Module Module01
                     His_AccessCmd.CommandTimeout = 1000
                     His_AccessCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    SWhare = Replace(SWhare, " '", " N'")
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     GSQLCmd = New SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     GSQLCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    SWhare = Replace(SWhare, " '", " N'")
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     His_GSQLCmd = New SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     His_GSQLCmd.ExecuteNonQuery()
@@ -321,12 +321,12 @@ Partial Module Module01
                     His_AccessCmd.CommandTimeout = 1000
                     His_AccessCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    SWhare = Replace(SWhare, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
                     GSQLCmd = New SqlCommand("Delete From [" & STable & "]" & SWhare, GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     GSQLCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    SWhare = Replace(SWhare, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
                     His_GSQLCmd = New SqlCommand("Delete From [" & STable & "]" & SWhare, His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     His_GSQLCmd.ExecuteNonQuery()

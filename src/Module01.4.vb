@@ -60,8 +60,8 @@ Partial Module Module01
             Try
 
                 If tDatabaseType = 0 Then
-                    SWhare = Replace(SWhare, " '", " N'")
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     tGSQLCmd = New SqlClient.SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     tGSQLCmd.ExecuteNonQuery()
@@ -70,8 +70,8 @@ Partial Module Module01
                     tAccessCmd.CommandTimeout = 1000
                     tAccessCmd.ExecuteNonQuery()
                 ElseIf tDatabaseType = 2 Then
-                    SWhare = Replace(SWhare, " '", " N'")
-                    Fields_Value = Replace(Fields_Value, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
+                    Fields_Value = Add_N_Prefix(Fields_Value)
                     tGSQLCmd = New SqlClient.SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     tGSQLCmd.ExecuteNonQuery()
@@ -101,7 +101,7 @@ Partial Module Module01
             Try
 
                 If tDatabaseType = 0 Then
-                    SWhare = Replace(SWhare, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
                     tGSQLCmd = New SqlClient.SqlCommand("Delete From [" & STable & "]" & SWhare, tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     tGSQLCmd.ExecuteNonQuery()
@@ -110,7 +110,7 @@ Partial Module Module01
                     tAccessCmd.CommandTimeout = 1000
                     tAccessCmd.ExecuteNonQuery()
                 ElseIf tDatabaseType = 2 Then
-                    SWhare = Replace(SWhare, " '", " N'")
+                    SWhare = Add_N_Prefix(SWhare)
                     tGSQLCmd = New SqlClient.SqlCommand("Delete From [" & STable & "]" & SWhare, tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     tGSQLCmd.ExecuteNonQuery()

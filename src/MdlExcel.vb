@@ -126,6 +126,7 @@ Module MdlExcel
             xlWorkSheet = xlWorkBook.Sheets("ورقة1")
         Finally
 
+            Try
             Dim j As Single = 1
             For c As Integer = Lp To DG.ColumnCount - 1
                 If DG.Columns(c).Visible = False Then Continue For
@@ -161,6 +162,14 @@ Module MdlExcel
             ReleaseObject(xlWorkBook)
             ReleaseObject(xlWorkSheet)
             MsgBox(LMessage(47), , STitle)
+            Catch
+                xlWorkBook.Close(False)
+                xlApp.Quit()
+                ReleaseObject(xlApp)
+                ReleaseObject(xlWorkBook)
+                ReleaseObject(xlWorkSheet)
+                Throw
+            End Try
         End Try
     End Sub
     ''' <summary>

@@ -497,4 +497,18 @@ Public Class EmployeeServiceJobsTests
         Assert.True(Rows(CompanyPath, "SELECT * FROM [Emp_B] WHERE [UUID] = @p0", sheet.Rows(0)(0).ToString()).Rows.Count = 1, "the sheet is gone; " & Report())
         Assert.Empty(Errors)
     End Sub
+
+    ' The working days of a monthly wage sheet (FrmENA4/FrmENE4, an employee paid by the month's working days): for
+    ' January 2026 with no shift on Saturdays and Fridays, on a machine whose dates are month first (en-US), the month
+    ' holds 10 weekend days (5 Fridays, 5 Saturdays).
+    <Fact>
+    Public Sub MonthsWeekendDaysAreCountedOnMonthFirstMachine()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Assert.Equal(10, ACCOUNT.Module01.Sum_WeekEnd_In_Month("", "H3", "H3", "H3", "H3", "H3", "", #1/1/2026#, #1/1/2026#))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
 End Class

@@ -58,20 +58,20 @@ Partial Module Module02
         Dim i As Integer = chars.Length - 1
 
         While i >= 0
-            ' Any character above "Z", lowercase included, is reset to "A" and carries left.
-            If chars(i) < "Z"c Then
+            ' A lowercase letter steps within "a" to "z"; "z" is reset to "a" and carries left.
+            If chars(i) < "Z"c Or (chars(i) >= "a"c And chars(i) < "z"c) Then
                 ' Increment the character
                 chars(i) = Chr(Asc(chars(i)) + 1)
                 Return New String(chars)
             Else
-                ' If it goes beyond Z, reset to A and carry over to the next character
-                chars(i) = "A"c
+                ' If it goes beyond Z (or z), reset to A (or a) and carry over to the next character
+                chars(i) = If(chars(i) = "z"c, "a"c, "A"c)
             End If
             i -= 1
         End While
 
         ' If all characters were Z, add an additional A at the start
-        Return "A" & New String(chars)
+        Return If(text.StartsWith("z"), "a", "A") & New String(chars)
     End Function
     Public Function Read_SCode_Stock(ByVal STable As String) As String
         On Error Resume Next

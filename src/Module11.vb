@@ -436,8 +436,8 @@ Module Module11
             RR = Math.Round(Val(DT3.Rows(X)("CPrice").ToString) * MSolM, Users_Digits)
             ' CostPrice is not local to this method. It is UPrice for CodeInv 18 and 20 to 22, and
             ' 0 for the listed codes. Otherwise it is the slot picked by the item's RMoney (0 to 4
-            ' map to 02 to 06), divided by MSolM. An RMoney outside 0 to 4 leaves CostPrice as it
-            ' was before the call.
+            ' map to 02 to 06), divided by MSolM. An RMoney outside 0 to 4 leaves CostPrice at 0.
+            CostPrice = 0
             If (CodeInv >= 20 And CodeInv <= 22) Or CodeInv = 18 Then
                 CostPrice = DT3.Rows(X)("UPrice").ToString
             ElseIf CodeInv = 0 Or CodeInv = 2 Or CodeInv = 4 Or CodeInv = 8 Or CodeInv = 10 Or CodeInv = 38 Or (CodeInv = 16 And Vat = 1) Or (CodeInv = 17 And Vat = 0) Or (DT3.Rows(X)("TypeE").ToString = "X" And CBool(DT3.Rows(X)("Gather").ToString)) Then

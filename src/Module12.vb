@@ -255,6 +255,7 @@ Module Module12
                         S = "1"
                     End If
 
+                    CostPrice = 0
                     If DS.Tables("Stock_A").Rows(0)("RMoney").ToString = "0" Then
                         CostPrice = DS.Tables("Stock_A").Rows(0)("Pur" & S & "2").ToString
                     Else

@@ -1208,7 +1208,9 @@ Module Module10
             TempW = POS_Printer.LogoW
             H = POS_Printer.LogoH
             TempY = 10 + H
-            e.Graphics.DrawImage(Image.FromFile(POS_Printer.FileName), TempX, 5, TempW, H)
+            Dim LogoImage As Image = Image.FromFile(POS_Printer.FileName)
+            e.Graphics.DrawImage(LogoImage, TempX, 5, TempW, H)
+            LogoImage.Dispose()
         Else
             TempY = 10
         End If
@@ -1420,7 +1422,9 @@ Module Module10
             TempW = POS_Printer.LogoW
             H = POS_Printer.LogoH
             TempY = 10 + H
-            e.Graphics.DrawImage(Image.FromFile(POS_Printer.FileName), TempX, 5, TempW, H)
+            Dim LogoImage As Image = Image.FromFile(POS_Printer.FileName)
+            e.Graphics.DrawImage(LogoImage, TempX, 5, TempW, H)
+            LogoImage.Dispose()
         Else
             TempY = 10
         End If

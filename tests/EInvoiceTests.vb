@@ -54,4 +54,24 @@ Public Class EInvoiceTests
         Assert.NotEqual("", bad)
         Assert.ThrowsAny(Of FormatException)(Sub() Convert.FromBase64String(bad))
     End Sub
+
+    ' The first invoice of a part, beside the e-invoicing settings row (blank H_UUID) in Stock_H, takes the seed
+    ' previous-invoice hash (Base64) and ICV 1, not the settings row's blank hash.
+    <Fact>
+    Public Sub FirstInvoiceTakesTheSeedHashBesideTheSettingsRow()
+        SignedIn()
+        Dim part = ACCOUNT.MdlConnection.Users_PartName
+        Dim code = Rows(CompanyPath, "SELECT [Code] FROM [ACC_A] ORDER BY [Number] LIMIT 1").Rows(0)(0).ToString()
+        Rows(CompanyPath, "DELETE FROM [Stock_H] WHERE [InvTypeName] = @p0", part)
+        Rows(CompanyPath, "INSERT INTO [Stock_H] ([H_UUID], [InvTypeName]) VALUES ('', @p0)", part)
+        Rows(CompanyPath, "INSERT INTO [Stock_F] ([UUID], [Code], [CodeInv], [Date]) VALUES ('H59F', @p0, 1, '2026-12-14')", code)
+        ACCOUNT.Module14.FillInv1("H59F")
+        ' UpLoad_Invoice reads Stock_H whole into Module14's DataSet before FillInv1; called alone, FillInv1 leaves
+        ' that table with its two columns, which Insert_To_Stock_H would fill by index, so it is dropped again.
+        CType(GetType(ACCOUNT.Module14).GetField("DS", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), DataSet).Tables.Remove("Stock_H")
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [UUID] = 'H59F'")
+        Rows(CompanyPath, "DELETE FROM [Stock_H] WHERE [InvTypeName] = @p0", part)
+        Assert.Equal(1, ACCOUNT.Module14.ICV_UUID)
+        Assert.NotEmpty(Convert.FromBase64String(ACCOUNT.Module14.PihContent))
+    End Sub
 End Class

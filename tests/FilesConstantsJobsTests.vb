@@ -113,7 +113,8 @@ Public Class FilesConstantsJobsTests
     End Sub
 
     ' MenuC6 (FrmCAA6/FrmCAE6 → FrmCNA6/FrmCNE6): two warehouses added, the first opened again and given the
-    ' second one's name under its own code → refused: still one warehouse of that name.
+    ' second one's name under its own code → refused: still one warehouse of that name. The first new card's code
+    ' follows the last one, "Z99Z", with one not yet used (not "Z99A" again).
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -123,11 +124,13 @@ Public Class FilesConstantsJobsTests
         Dim first = "H39 first " & language, second = "H39 second " & language
         Dim count = Function() Rows(CompanyPath, "SELECT [Name] FROM [Stock_V] WHERE [Name] = @p0", second).Rows.Count
         Rows(CompanyPath, "DELETE FROM [Stock_V] WHERE [Name] = @p0 OR [Name] = @p1", first, second)
-        Dim afterRename = -1
+        Rows(CompanyPath, "INSERT INTO [Stock_V] ([Code], [Name]) VALUES ('Z99A', 'H59 A'), ('Z99Z', 'H59 Z')")
+        Dim afterRename = -1, proposed = ""
         DialogActions("FrmCA" & Lang() & "6") =
             Sub(list)
                 For Each w In {({"971" & language, first}), ({"972" & language, second})}
                     DialogActions("FrmCN" & Lang() & "6") = Sub(f)
+                                                                If proposed = "" Then proposed = Ctl(f, "SCode").Text
                                                                 Ctl(f, "SCode").Text = w(0) : Ctl(f, "SName").Text = w(1)
                                                                 Ctl(f, "CmdSave").PerformClick()
                                                                 Ctl(f, "CmdExit").PerformClick()
@@ -149,7 +152,8 @@ Public Class FilesConstantsJobsTests
             End Sub
         Click(Main.MenuC6)
         CloseScreens()
-        Rows(CompanyPath, "DELETE FROM [Stock_V] WHERE [Name] = @p0 OR [Name] = @p1", first, second)
+        Rows(CompanyPath, "DELETE FROM [Stock_V] WHERE [Name] = @p0 OR [Name] = @p1 OR [Code] IN ('Z99A', 'Z99Z')", first, second)
+        Assert.Equal("Z100A", proposed)
         Assert.True(afterRename = 1, afterRename & " warehouses of that name after the rename; " & Report())
         Assert.Empty(Errors)
     End Sub

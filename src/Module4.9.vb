@@ -137,7 +137,7 @@ Partial Module Module4
             AAdapt.Fill(DS, "Stock_A")
             AAdapt.Dispose()
         End If
-        If DS.Tables("Stock_A").Rows.Count > 0 Then
+        If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
             Read_Stock_A()
             ' A move only touches Stock_B rows. Stock_A is never changed, because the item's
             ' overall quantity and value stay the same.

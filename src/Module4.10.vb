@@ -20,7 +20,7 @@ Partial Module Module4
             AAdapt.Fill(DS, "Stock_A") : AAdapt.Dispose()
         End If
         ' An unknown code changes nothing, and DS is still cleared at the end.
-        If DS.Tables("Stock_A").Rows.Count > 0 Then
+        If DS.Tables.Contains("Stock_A") AndAlso DS.Tables("Stock_A").Rows.Count > 0 Then
             Read_Stock_A()
             ' Everything up to the first UpDate_Stock_A_B applies to FStock.
             Open_Stock_B(DS.Tables("Stock_A").Rows(0).Item("Number").ToString, BCode, FStock, Mensure, SColor)

@@ -49,7 +49,7 @@ Partial Module Module4
             ' This converts invoice amounts into the item's currency. For example, an invoice rate
             ' of 3.75 and an item currency rate of 1 give 3.75, so a Total of 100 moves the item
             ' value by 375.
-            MSolM = Math.Round(SolM / MSolM, Users_Digits)
+            MSolM = SolM / MSolM
             If TTotal <> 0 Then
                 ' This is the line's share of (SolOther - SolH), split by Total / TTotal and
                 ' converted. For example, Total 200, TTotal 1000, SolOther 50 and SolH 10 give 200

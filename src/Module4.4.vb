@@ -65,7 +65,7 @@ Partial Module Module4
                     ' currency rate. When the currencies match, or when ACC_Y has no row, MSolM
                     ' still equals SolM and the factor is 1. Example: SolM 3.75 and an item rate
                     ' of 1.25 give 3.
-                    MSolM = Math.Round(SolM / MSolM, Users_Digits)
+                    MSolM = SolM / MSolM
                     ' NumP is kept outside this method, so each component row written to Stock_G
                     ' takes the next Num after its current value.
                     NumP = NumP + 1
@@ -191,7 +191,7 @@ Partial Module Module4
                     End If
                     DS.Tables("ACC_Y").Clear()
                 End If
-                MSolM = Math.Round(SolM / MSolM, Users_Digits)
+                MSolM = SolM / MSolM
                 Select Case NoInv
                     Case "مبيعات", "إخراج", "إخراج أمانات", "مبيعات نقدية", "نقاط البيع"
                         If Send = True Then
@@ -289,7 +289,7 @@ Partial Module Module4
                     End If
                     DS.Tables("ACC_Y").Clear()
                 End If
-                MSolM = Math.Round(SolM / MSolM, Users_Digits)
+                MSolM = SolM / MSolM
                 ToPrice = Math.Round(TTotal * MSolM, Users_Digits)
                 ' In this branch TTotal arrives from the caller as a unit price. ToPrice is that
                 ' price times the factor, and ToQty is the line value. Example: TTotal 5, Qty 4

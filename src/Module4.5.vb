@@ -48,7 +48,7 @@ Partial Module Module4
             End If
             ' The factor is the invoice rate divided by the item's currency rate. For example,
             ' 3.75 / 1 gives 3.75, so a line total of 100 changes the value totals by 375.
-            MSolM = Math.Round(SolM / MSolM, CInt(Users_Digits))
+            MSolM = SolM / MSolM
             ' Gather chooses which set of totals is reversed: In counts with Rased1, or Out counts
             ' with Rased2.
             If Gather Then

@@ -72,7 +72,7 @@ Partial Module Module4
             ' This turns into a factor from the user's currency to the item's. When the currencies
             ' match, or ACC_Y has no row, it is Users_SolM / Users_SolM = 1. With Users_SolM 1 and
             ' an item SolM of 0.25, the factor is 4.
-            MSolM = Round(Users_SolM / MSolM, Users_Digits)
+            MSolM = Users_SolM / MSolM
 
             If Qty <> 0 Then
                 ' Unit cost includes the extra cost R: R 10, Total 90 and Qty 4 give U 25. A zero

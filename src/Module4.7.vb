@@ -51,7 +51,7 @@ Partial Module Module4
             End If
             ' Example: user rate 3.75 and item rate 1 give a factor of 3.75, so a Total of 100
             ' becomes 375.
-            MSolM = Math.Round((Users_SolM / MSolM), Users_Digits)
+            MSolM = (Users_SolM / MSolM)
             If (CodeInv = 0) Then
                 ' Send controls the Num*, NumNow* and Rased* totals. The UNum* totals below are
                 ' always adjusted.

@@ -68,7 +68,7 @@ Partial Module Module4
                     ' the item uses Users_Money or when no ACC_Y row matches. For example,
                     ' Users_SolM 3.75 and an item SolM of 1 give 3.75. Every value added to a
                     ' Rased counter is scaled by it.
-                    MSolM = Round(Users_SolM / MSolM, Users_Digits)
+                    MSolM = Users_SolM / MSolM
                     ' NumP is never reset here, so the Num column keeps counting across components
                     ' and across calls.
                     NumP += 1
@@ -152,7 +152,7 @@ Partial Module Module4
                     End If
                     DS.Tables("ACC_Y").Clear()
                 End If
-                MSolM = Round(Users_SolM / MSolM, Users_Digits)
+                MSolM = Users_SolM / MSolM
                 If Send = True Then
                     ' TTotal is used as passed, as the whole value of this consumption. Qty counts
                     ' bundle units.
@@ -216,7 +216,7 @@ Partial Module Module4
                     End If
                     DS.Tables("ACC_Y").Clear()
                 End If
-                MSolM = Round(Users_SolM / MSolM, Users_Digits)
+                MSolM = Users_SolM / MSolM
                 ' In this mode TTotal is taken as the cost of one bundle. For example, TTotal 20,
                 ' Qty 3 and MSolM 1 give TUPrice 20 and UTUPrice 60, and Rased1 grows by 60.
                 Dim TUPrice As Double = Round(TTotal * MSolM, Users_Digits)

@@ -47,7 +47,7 @@ Partial Module Module4
             ' This is the factor that turns Total into the user's currency. For example,
             ' Users_SolM 1500 and ACC_Y SolM 1 give 1500, so a Total of 2 lowers the value by
             ' 3000.
-            MSolM = Round(Users_SolM / MSolM, Users_Digits)
+            MSolM = Users_SolM / MSolM
             ' A gathered item lowers the In counts and Rased1. Any other item lowers the Out
             ' counts and Rased2.
             If Gather Then

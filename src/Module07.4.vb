@@ -275,6 +275,7 @@ Partial Module Module07
                 End If
                 If Emp_B(3) <> "" Then
                     Call tRead_To_DataSet("Select * FROM ACC_D Where [UUID] = '" & SqlLiteral(Emp_B(3)) & "'", "ACC_D", tDS)
+                    If tDS.Tables("ACC_D").Rows.Count > 0 Then
                     NoInv = tDS.Tables("ACC_D").Rows(0)("NoInv").ToString
                     NoInvE = tDS.Tables("ACC_D").Rows(0)("NoInvE").ToString
                     InvCode = tDS.Tables("ACC_D").Rows(0)("Code").ToString
@@ -283,6 +284,7 @@ Partial Module Module07
                     Call Read_To_Memory(Oky, "ACC_D", 0)
 
                     Call Add_To_Data(Emp_B(3), "ACC_D")
+                    End If
 
                     Call tRead_To_DataSet("SELECT * FROM [Stock_D] Where [NumInv] = '" & SqlLiteral(Emp_B(3)) & "'", "Stock_D", tDS)
                     For k = 0 To tDS.Tables("Stock_D").Rows.Count - 1

@@ -226,11 +226,13 @@ Partial Module Module07
                 ' row so the ACC_D write uses its own values, not the ACC_K ones set above. Row 0
                 ' is this UUID's row only because the table is cleared at the end of each pass.
                 tRead_To_DataSet("Select * FROM ACC_D Where [UUID] = '" & SqlText(T_UUID) & "'", "ACC_D", tDS)
-                InvCode = tDS.Tables("ACC_D").Rows(0).Item("Code").ToString
-                RMoney10 = tDS.Tables("ACC_D").Rows(0).Item("Send").ToString
+                If tDS.Tables("ACC_D").Rows.Count > 0 Then
+                    InvCode = tDS.Tables("ACC_D").Rows(0).Item("Code").ToString
+                    RMoney10 = tDS.Tables("ACC_D").Rows(0).Item("Send").ToString
 
-                Call Read_To_Memory(Oky, "ACC_D", 0)
-                Add_To_Data(T_UUID, "ACC_D")
+                    Call Read_To_Memory(Oky, "ACC_D", 0)
+                    Add_To_Data(T_UUID, "ACC_D")
+                End If
 
                 tRead_To_DataSet("SELECT * FROM [ACC_E] Where [E_UUID] = '" & SqlText(T_UUID) & "' Order By [Num]", "ACC_E", tDS)
                 For II = 0 To tDS.Tables("ACC_E").Rows.Count - 1
@@ -321,11 +323,13 @@ Partial Module Module07
                 Next : tDS.Tables("ACC_T").Clear()
 
                 tRead_To_DataSet("Select * FROM ACC_D Where [UUID] = '" & SqlText(T_UUID) & "'", "ACC_D", tDS)
-                InvCode = tDS.Tables("ACC_D").Rows(0).Item("Code").ToString
-                RMoney10 = tDS.Tables("ACC_D").Rows(0).Item("Send").ToString
+                If tDS.Tables("ACC_D").Rows.Count > 0 Then
+                    InvCode = tDS.Tables("ACC_D").Rows(0).Item("Code").ToString
+                    RMoney10 = tDS.Tables("ACC_D").Rows(0).Item("Send").ToString
 
-                Call Read_To_Memory(Oky, "ACC_D", 0)
-                Add_To_Data(T_UUID, "ACC_D")
+                    Call Read_To_Memory(Oky, "ACC_D", 0)
+                    Add_To_Data(T_UUID, "ACC_D")
+                End If
 
                 tRead_To_DataSet("SELECT * FROM [ACC_E] Where [E_UUID] = '" & SqlText(T_UUID) & "' Order By [Num]", "ACC_E", tDS)
                 For II = 0 To tDS.Tables("ACC_E").Rows.Count - 1

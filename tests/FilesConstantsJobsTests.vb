@@ -191,6 +191,18 @@ Public Class FilesConstantsJobsTests
         CloseScreens()
         Assert.True(IO.File.Exists(bak), "no backup; " & Report())
         Rows(CompanyPath, "INSERT INTO [ACC_X] ([UUID], [Note]) VALUES ('H8X', 'H8 after backup')")
+        ' a file that is no backup, picked by mistake: the restore fails and the company file stays as it was
+        Dim wrong = Path.Combine(Path.GetTempPath(), "H8 wrong.BAK")
+        IO.File.WriteAllText(wrong, "H8")
+        AnswerFileDialogs(wrong)
+        DialogActions("FrmImp1") = Sub(f)
+                                       Ctl(f, "CmdRestore").PerformClick()
+                                       f.Close()
+                                   End Sub
+        Click(Main.MenuF5)
+        CloseScreens()
+        IO.File.Delete(wrong)
+        Assert.True(IO.File.Exists(CompanyPath) AndAlso Rows(CompanyPath, "SELECT [Note] FROM [ACC_X] WHERE [Note] = 'H8 after backup'").Rows.Count = 1, "the company file was lost; " & Report())
         Messages.Clear()
         AnswerFileDialogs(bak)
         DialogActions("FrmImp1") = Sub(f) Ctl(f, "CmdRestore").PerformClick()

@@ -18,6 +18,8 @@ ByVal Customer As String, ByVal CodeD As String, ByVal NameD As String, ByVal SM
         ' Starting at -1 makes the first increment land on row 0, and each line below advances N
         ' exactly once.
         Dim N As Integer = -1
+        ' With no VAT account, VAT is left out of every line.
+        If Hor_Rec.Code5 = "" Then MVAT = 0
         With DG
             ' Removes only leading rows whose column 13 is filled, and stops at the first row with
             ' an empty tag, so rows below it are kept. Every line here is tagged in column 13 and

@@ -160,6 +160,8 @@ Partial Module Module08
     ByVal NumInv As String, ByVal NumRec As String)
         On Error Resume Next
         Dim xline As Integer = -1
+        ' With no VAT account, VAT is left out of every line.
+        If Con_Rec.Code5 = "" Then MVAT = 0
         With DG
             For iR As Integer = 0 To .RowCount - 1
                 If .Item(13, 0).Value <> "" And .Item(13, 0).Value <> Nothing Then

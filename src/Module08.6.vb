@@ -41,6 +41,8 @@ Partial Module Module08
         ' filled.
         On Error Resume Next
         Dim I As Integer = -1
+        ' With no VAT account and no account for the other taxes, VAT is left out of every line.
+        If Inv_Rec.Code5 = "" And Inv_Rec.Code13 = "" And Inv_Rec.Code14 = "" And Inv_Rec.Code15 = "" Then MVAT = 0
         With DG
             ' Rows written by an earlier run carry "Invoice" in column 13 and sit at the top of
             ' the grid. For CodeInv 0 to 6 they are removed from the top down to the first row

@@ -24,6 +24,8 @@ Partial Module Module08
         ' Starts at -1 so the first increment writes row 0. i only ever grows, and every row is
         ' preceded by a call to Chk_Line(DG, i).
         Dim i As Integer = -1
+        ' With no VAT account and no account for the other taxes, VAT is left out of every line.
+        If POS_Rec.Code7 = "" And POS_Rec.Code13 = "" And POS_Rec.Code14 = "" And POS_Rec.Code15 = "" Then MVAT = 0
         With DG
             ' Clears rows left by an earlier call. Row 0 is removed while its column 13 is filled,
             ' and the loop stops at the first row whose column 13 is empty. The loop bound is read

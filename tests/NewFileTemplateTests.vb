@@ -162,7 +162,8 @@ Public Class NewFileTemplateTests
     ' MenuI62 → the template's summary purchase → its list (FrmSAA61/FrmSAE61) → New → the summary card (FrmSNA61/
     ' FrmVELLANO61), posted and its entry made from the totals as it opens: 5 at 50 with VAT 15% (its "no VAT" box
     ' cleared, "post the additions" ticked) from the suppliers account 21, saved → a balanced entry: purchases 41 250
-    ' and VAT 22 37.5 debited, the supplier credited 287.5 and its balance moved.
+    ' and VAT 22 37.5 debited, the supplier credited 287.5 and its balance moved; again with the type's VAT account
+    ' blank → the VAT left out, the entry still balanced (purchases 250, the supplier 250).
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -174,21 +175,24 @@ Public Class NewFileTemplateTests
         Dim before = owed()
         Dim entry = Main.MenuI62.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = If(language = 0, "فاتورة مشتريات موجزة", "Quick Purchase Invoice"))
         Assert.True(entry IsNot Nothing, "MenuI62 lists no template type")
-        DialogActions("FrmSA" & Lang() & "61") = Sub(f)
-                                                     Ctl(f, "P05").PerformClick()
-                                                     f.Close()
-                                                 End Sub
-        DialogActions(If(language = 0, "FrmSNA61", "FrmVELLANO61")) = Sub(f)
-                                                                          Ctl(f, "SCode").Text = "21"
-                                                                          Ctl(f, "TSaleE2").Checked = False : Ctl(f, "TSaleE1").Checked = True
-                                                                          Cell(f, 0, 0, "H3 goods") : Cell(f, 3, 0, "5") : Cell(f, 5, 0, "50") : Cell(f, 6, 0, "15")
-                                                                          Ctl(f, "CmdSave").PerformClick()
-                                                                          Ctl(f, "CmdExit").PerformClick()
-                                                                          If f.Visible Then f.Close()
-                                                                      End Sub
-        Click(entry)
-        CloseScreens()
-        Dim head = Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] = 'مش' AND [Code] = '21'")
+        Dim post = Function() As DataTable
+                       DialogActions("FrmSA" & Lang() & "61") = Sub(f)
+                                                                    Ctl(f, "P05").PerformClick()
+                                                                    f.Close()
+                                                                End Sub
+                       DialogActions(If(language = 0, "FrmSNA61", "FrmVELLANO61")) = Sub(f)
+                                                                                         Ctl(f, "SCode").Text = "21"
+                                                                                         Ctl(f, "TSaleE2").Checked = False : Ctl(f, "TSaleE1").Checked = True
+                                                                                         Cell(f, 0, 0, "H3 goods") : Cell(f, 3, 0, "5") : Cell(f, 5, 0, "50") : Cell(f, 6, 0, "15")
+                                                                                         Ctl(f, "CmdSave").PerformClick()
+                                                                                         Ctl(f, "CmdExit").PerformClick()
+                                                                                         If f.Visible Then f.Close()
+                                                                                     End Sub
+                       Click(entry)
+                       CloseScreens()
+                       Return Rows(CompanyPath, "SELECT * FROM [Stock_F] WHERE [NoInv] = 'مش' AND [Code] = '21'")
+                   End Function
+        Dim head = post()
         Assert.True(head.Rows.Count = 1, head.Rows.Count & " invoices; " & Report())
         Try
             Dim lines = Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code]", head.Rows(0)("UUID").ToString())
@@ -196,6 +200,18 @@ Public Class NewFileTemplateTests
             Assert.Equal(before + 287.5, owed(), 2)
         Finally
             Drop(head.Rows(0))
+        End Try
+        Dim vat = " WHERE [T_UUID] = '0' AND [Num] = 109 AND [NumK] IN (SELECT [NumK] FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101 AND [NumDoc] = 'مش')"
+        Dim kept = Rows(CompanyPath, "SELECT [Note] FROM [ACC_T]" & vat).Rows(0)(0)
+        Rows(CompanyPath, "UPDATE [ACC_T] SET [Note] = @p0" & vat, "")
+        head = post()
+        Try
+            Assert.True(head.Rows.Count = 1, head.Rows.Count & " invoices; " & Report())
+            Dim lines = Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code]", head.Rows(0)("UUID").ToString())
+            Assert.Equal("21:0/250 41:250/0", String.Join(" ", lines.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & Val(r(1).ToString()) & "/" & Val(r(2).ToString()))))
+        Finally
+            Rows(CompanyPath, "UPDATE [ACC_T] SET [Note] = @p0" & vat, kept)
+            If head.Rows.Count > 0 Then Drop(head.Rows(0))
         End Try
         Assert.Empty(Errors)
     End Sub

@@ -236,8 +236,7 @@ Partial Module MdlConnection
     ''' becomes "= N'abc'", while "('abc'" stays unchanged.
     ''' </summary>
     Public Function Replace_Sql(ByVal SString As String) As String
-        SString = Replace(SString, " '", " N'")
-        Return SString
+        Return Add_N_Prefix(SString)
     End Function
     ''' <summary>
     ''' Unwraps Format(x, '&lt;Users_Format&gt;') to plain x. The tail is removed only when it

@@ -65,7 +65,7 @@ Partial Module Module04
 
             ' The unit value includes the discount share and is taken before conversion. SDisc 10,
             ' Total 200 and Qty 4 give 52.5. Other codes, or Qty 0, leave it at 0.
-            If Qty <> 0 And (CodeInv = 1 Or CodeInv = 3 Or CodeInv = 5 Or CodeInv = 6 Or CodeInv = 7 Or CodeInv = 39) Then SUnit = (SDisc + Total) / Qty
+            If Qty <> 0 And (CodeInv = 1 Or CodeInv = 3 Or CodeInv = 5 Or CodeInv = 6 Or CodeInv = 7 Or CodeInv = 8 Or CodeInv = 39) Then SUnit = (SDisc + Total) / Qty
             ' These conversions must follow the unit value, which needs SDisc unconverted.
             SDisc = Math.Round(SDisc * MSolM, Users_Digits)
             SOther = Math.Round(SOther * MSolM, Users_Digits)

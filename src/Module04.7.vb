@@ -21,7 +21,7 @@ Partial Module Module04
         Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" + Replace(BCode, "'", "''") + "'", "StockAB", DS)
         ' With no matching row nothing is posted, SolRet keeps the caller's value and PassGo is
         ' left untouched. The DataSet is still cleared at the end.
-        If DS.Tables("StockAB").Rows.Count > 0 Then
+        If DS.Tables.Contains("StockAB") AndAlso DS.Tables("StockAB").Rows.Count > 0 Then
             ' The Stock_A_, Stock_B_, purchase and sale fields used below must hold this item's
             ' row from here on; the method only adds to them and recomputes from them.
             Read_StockAB(DS)

@@ -533,6 +533,24 @@ Public Class StockJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' Module04.Add_Items_Balance, as a sale invoice's save posts its line: 10 packs sold at 20 of an item of three
+    ' units (a box of 12 packs of 10 pieces) that has sold 100 pieces for 200 averages its sales over 20 packs.
+    <Fact>
+    Public Sub SaleInTheSecondUnitAveragesOverThePiecesSold()
+        SignedIn()
+        Dim code = "98V", uuid = "H8-98V"
+        Rows(CompanyPath, "DELETE FROM [Stock_B] WHERE [Code] = @p0", code)
+        Rows(CompanyPath, "DELETE FROM [Stock_A] WHERE [Code] = @p0", code)
+        Rows(CompanyPath, "INSERT INTO [Stock_A] ([Code], [NameA], [NameE], [GCode], [Type1], [Type2], [NumType], [NumOut1], [NumOut2], [Rased2], [Gather], [DefType], [SP], [UUID], [Money], [NoPec], [NoPecE]) " &
+             "VALUES (@p0, 'H8 average', 'H8 average', 'piece', 'box', 'pack', 12, 0, 0, 200, 0, 0, 0, @p1, (SELECT Min([Money]) FROM [ACC_Y]), '0', '10')", code, uuid)
+        Rows(CompanyPath, "INSERT INTO [Stock_B] ([B_UUID], [Code], [Stock], [NumOut1]) VALUES (@p0, @p1, 'Main store', 100)", uuid, code)
+        Dim money = Rows(CompanyPath, "SELECT [Money] FROM [Stock_A] WHERE [Code] = @p0", code).Rows(0)(0).ToString()
+        ACCOUNT.Module04.Add_Items_Balance(1, money, 1, "000000000", True, code, "pack", 10, 20, 200, 0, uuid, Date.Today, 200, 0, 0, 0)
+        Dim a = Rows(CompanyPath, "SELECT [NumOut2], [Rased2], [ASale2] FROM [Stock_A] WHERE [Code] = @p0", code)
+        Assert.Equal("10|400|20", String.Join("|", {"NumOut2", "Rased2", "ASale2"}.Select(Function(c) Val(a.Rows(0)(c).ToString()).ToString())))
+        Assert.Empty(Errors)
+    End Sub
+
     Private Shared Function GetAll(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetAll(x)))
     End Function

@@ -72,8 +72,8 @@ Partial Public Class FrmENA4
                         ElseIf DS.Tables("Emp_A").Rows(by).Item("Mos").ToString = 3 Then
                             ' This reassigns the shared CardG_Date1 and Days for a Mos 3 row. Both
                             ' are reset at the start of each row, so a Mos 2 row that follows
-                            ' still divides by DaysWork. The date is built in day/month/year order.
-                            CardG_Date1 = "01/" & Month_Week.Text & "/" & SYear.Text
+                            ' still divides by DaysWork.
+                            CardG_Date1 = DateSerial(Val(SYear.Text), Val(Month_Week.Text), 1)
                             ' Days becomes the days of the month less the weekend days named in
                             ' Text01 to Text07. A 30-day month holding 8 such days gives 22, so
                             ' Salary 3520 with Phone2 8 gives a rate of 20.

@@ -64,7 +64,7 @@ Partial Public Class FrmENE4
                         End If
                     ElseIf DS.Tables("Emp_A").Rows(r).Item("Mos").ToString = 3.0 Then
                         '------------------------------------------------Is Monthly
-                        CardG_Date1 = "01/" & Month_Week.Text & "/" & SYear.Text
+                        CardG_Date1 = DateSerial(Val(SYear.Text), Val(Month_Week.Text), 1)
                         ' Working days are the month's days minus that month's weekly days off.
                         SHour = Days_In_Month(CardG_Date1) - Sum_WeekEnd_In_Month(DS.Tables("Emp_A").Rows(r).Item("Text01").ToString, DS.Tables("Emp_A").Rows(r).Item("Text02").ToString, DS.Tables("Emp_A").Rows(r).Item("Text03").ToString, DS.Tables("Emp_A").Rows(r).Item("Text04").ToString, DS.Tables("Emp_A").Rows(r).Item("Text05").ToString, DS.Tables("Emp_A").Rows(r).Item("Text06").ToString, DS.Tables("Emp_A").Rows(r).Item("Text07").ToString, CardG_Date1, CardG_Date1)
                         SThour = Hours_In_WeekEnd(Val(DS.Tables("Emp_A").Rows(r).Item("Phone2").ToString), DS.Tables("Emp_A").Rows(r).Item("Text01").ToString, DS.Tables("Emp_A").Rows(r).Item("Text02").ToString, DS.Tables("Emp_A").Rows(r).Item("Text03").ToString, DS.Tables("Emp_A").Rows(r).Item("Text04").ToString, DS.Tables("Emp_A").Rows(r).Item("Text05").ToString, DS.Tables("Emp_A").Rows(r).Item("Text06").ToString, DS.Tables("Emp_A").Rows(r).Item("Text07").ToString, Val(Month_Week.Text), CardG_Date1)

@@ -283,7 +283,7 @@ Public Class FrmZNE70
 
         ' PassportNo is a drop-down list, so the user's department must be among the items before
         ' Fill_Card can select it.
-        If PassportNo.Items.Count = 0 Then PassportNo.Items.Add(Users_PartName)
+        If Not PassportNo.Items.Contains(Users_PartName) Then PassportNo.Items.Add(Users_PartName)
 
         UUID = T_UUID
 

@@ -172,7 +172,7 @@ Public Class FrmZNA70
         Read_TAdditional(17) : C_Labels() : Read_SMoney(IDNumber) : Read_Text_Where(PassportNo, "Employee", "PassportNo", " Where Mos = 1") : Read_Text_Where(Nationality, "Employee", "Nationality", " Where Mos = 2")
         ' Gives the default branch (Users_PartName) an item to select, so Fill_Card can show it on
         ' a new card.
-        If PassportNo.Items.Count = 0 Then PassportNo.Items.Add(Users_PartName)
+        If Not PassportNo.Items.Contains(Users_PartName) Then PassportNo.Items.Add(Users_PartName)
 
         UUID = T_UUID
 

@@ -2,7 +2,7 @@ Partial Public Class FrmFilterA
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' i serves only as the loop counter in the table-filling loops below; the value passed in is
+    ''' i serves only as the loop counter in the fixed-list loops below; the value passed in is
     ''' never read.
     ''' </summary>
     Private Sub Read_List2(ByVal i As Byte)
@@ -82,9 +82,9 @@ Partial Public Class FrmFilterA
             Case "Money", "E_Money", "ACC_D_E.E_Money", "ACC_B.Money"
                 ' This list comes from the ACC_Y table's Money column, not a fixed list.
                 Call Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
-                For i = 0 To DS.Tables("ACC_Y").Rows.Count - 1
-                    List2.Items.Add(DS.Tables("ACC_Y").Rows(i).Item("Money").ToString)
-                Next i
+                For r As Integer = 0 To DS.Tables("ACC_Y").Rows.Count - 1
+                    List2.Items.Add(DS.Tables("ACC_Y").Rows(r).Item("Money").ToString)
+                Next r
                 ' Clears the rows out of the shared DS once the items are copied into List2.
                 DS.Clear()
 
@@ -107,9 +107,9 @@ Partial Public Class FrmFilterA
 
             Case "KindR"
                 Call Read_To_DataSet("SELECT * FROM ACC_Z", "ACC_Z", DS)
-                For i = 0 To DS.Tables("ACC_Z").Rows.Count - 1
-                    List2.Items.Add(DS.Tables("ACC_Z").Rows(i).Item("Ras").ToString)
-                Next i
+                For r As Integer = 0 To DS.Tables("ACC_Z").Rows.Count - 1
+                    List2.Items.Add(DS.Tables("ACC_Z").Rows(r).Item("Ras").ToString)
+                Next r
                 DS.Clear()
 
                 ' Control handling for Date 
@@ -162,9 +162,9 @@ Partial Public Class FrmFilterA
 
             Case "SGroup", "G_Sgroup", "Sgroup"
                 Call Read_To_DataSet("SELECT * FROM Stock_W", "Stock_W", DS)
-                For i = 0 To DS.Tables("Stock_W").Rows.Count - 1
-                    List2.Items.Add(DS.Tables("Stock_W").Rows(i).Item("Name").ToString)
-                Next i
+                For r As Integer = 0 To DS.Tables("Stock_W").Rows.Count - 1
+                    List2.Items.Add(DS.Tables("Stock_W").Rows(r).Item("Name").ToString)
+                Next r
                 DS.Clear()
 
                 ' Control handling for Date

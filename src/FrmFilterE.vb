@@ -13,8 +13,7 @@ Partial Public Class FrmFilterE
     Friend WithEvents Date1 As DateTimePicker
 
     ''' <summary>
-    ''' i is a Byte and serves as the counter of the row loops below, so those loops can only count
-    ''' from 0 to 255.
+    ''' i is a Byte and serves as the counter of the fixed-list loops below.
     ''' </summary>
     Private Sub Read_List2(ByVal i As Byte)
         ' Any failing statement is skipped and the next one runs, so a value that cannot be shown
@@ -79,8 +78,8 @@ Partial Public Class FrmFilterE
                 End Select
             Case "Money", "E_Money", "ACC_D_E.E_Money", "ACC_B.Money"
                 Read_To_DataSet("SELECT * FROM ACC_Y", "ACC_Y", DS)
-                For i = 0 To DS.Tables("ACC_Y").Rows.Count - 1
-                    List2.Items.Add(DS.Tables("ACC_Y").Rows(i).Item("Money").ToString)
+                For r As Integer = 0 To DS.Tables("ACC_Y").Rows.Count - 1
+                    List2.Items.Add(DS.Tables("ACC_Y").Rows(r).Item("Money").ToString)
                 Next
                 ' This removes the rows from every table in the shared DS but keeps the tables.
                 ' The next read into DS then does not add to old rows.
@@ -101,8 +100,8 @@ Partial Public Class FrmFilterE
                 List2.Text = Value_List.Text
             Case "KindR"
                 Read_To_DataSet("SELECT * FROM ACC_Z", "ACC_Z", DS)
-                For i = 0 To DS.Tables("ACC_Z").Rows.Count - 1
-                    List2.Items.Add(DS.Tables("ACC_Z").Rows(i).Item("Ras").ToString)
+                For r As Integer = 0 To DS.Tables("ACC_Z").Rows.Count - 1
+                    List2.Items.Add(DS.Tables("ACC_Z").Rows(r).Item("Ras").ToString)
                 Next
                 DS.Clear()
                 Text1.Visible = False
@@ -146,8 +145,8 @@ Partial Public Class FrmFilterE
                 List2.Text = Value_List.Text
             Case "SGroup", "G_Sgroup", "Sgroup"
                 Read_To_DataSet("SELECT * FROM Stock_W", "Stock_W", DS)
-                For i = 0 To DS.Tables("Stock_W").Rows.Count - 1
-                    List2.Items.Add(DS.Tables("Stock_W").Rows(i).Item("Name").ToString)
+                For r As Integer = 0 To DS.Tables("Stock_W").Rows.Count - 1
+                    List2.Items.Add(DS.Tables("Stock_W").Rows(r).Item("Name").ToString)
                 Next
                 DS.Clear()
                 Text1.Visible = False

@@ -161,8 +161,9 @@ Public Class InvoiceJobsTests
 
     ' A sales order type (MenuZ503, kind 1) → MenuI51 → its list (FrmSAA50/FrmSAE50) → New → the order card: 3 of an
     ' item at 10 for a customer, saved; then Change → the options dialog (OptionsA/OptionsE): into a sales invoice of
-    ' a sales type → the order's Stock_F row is now that invoice (CodeInv 1, its shortcut, the order's number kept in
-    ' NumOrder), with its entries (the customer debited 30) and the stock out by 3.
+    ' a sales type, from another warehouse → the order's Stock_F row is now that invoice (CodeInv 1, its shortcut, the
+    ' order's number kept in NumOrder), its line in that warehouse, with its entries (the customer debited 30) and the
+    ' stock out by 3.
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
@@ -177,6 +178,7 @@ Public Class InvoiceJobsTests
         NewGroup("99" & language, "H9 Group " & language)
         NewItem(item, "H9 Item " & item, "H9 Group " & language, 10)
         Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] IN (@p0, @p1)", scInv, scOrder)
+        Rows(CompanyPath, "INSERT INTO [Stock_V] ([Code], [Name]) SELECT '99', 'H9 Store' WHERE NOT EXISTS (SELECT 1 FROM [Stock_V] WHERE [Name] = 'H9 Store')")
         NewType(Main.MenuZ501, "501", 1, scInv, "H9 Order sale " & language, Main.MenuI11, sales)
         Dim entry = NewType(Main.MenuZ503, "503", 1, scOrder, "H9 Order " & language, Main.MenuI51)
         Messages.Clear()
@@ -187,6 +189,7 @@ Public Class InvoiceJobsTests
                                                  End Sub
         DialogActions("Options" & Lang()) = Sub(f)
                                                 Ctl(f, "Option2").Checked = True
+                                                Ctl(f, "SStock1").Text = "H9 Store"
                                                 ' the English list shows the types' second shortcuts
                                                 Ctl(f, "NoInv2").Text = If(language = 0, scInv, scInv & "E")
                                                 Ctl(f, "BtnOK").PerformClick()
@@ -216,9 +219,9 @@ Public Class InvoiceJobsTests
         Dim uuid = inv.Rows(0)("UUID").ToString()
         Dim entries = String.Join(" ", Rows(CompanyPath, "SELECT [Code], [Maden], [Daen] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code]", uuid).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & r(1).ToString() & "/" & r(2).ToString()))
         Dim stock = Rows(CompanyPath, "SELECT [NumIn1], [NumOut1], [NumNow1] FROM [Stock_A] WHERE [Code] = @p0", item).Rows(0)
-        Dim line = Rows(CompanyPath, "SELECT [Code], [Qty], [UPrice] FROM [Stock_G] WHERE [G_UUID] = @p0", uuid)
+        Dim line = Rows(CompanyPath, "SELECT [Code], [Qty], [UPrice], [Stock] FROM [Stock_G] WHERE [G_UUID] = @p0", uuid)
         Assert.Equal("1|" & number & "|30", String.Join("|", {inv.Rows(0)("CodeInv"), inv.Rows(0)("NumOrder"), inv.Rows(0)("SolNet")}.Select(Function(v) Val(v.ToString()).ToString())))
-        Assert.Equal(item & "|3|10", String.Join("|", line.Rows(0).ItemArray.Select(Function(v) v.ToString())))
+        Assert.Equal(item & "|3|10|H9 Store", String.Join("|", line.Rows(0).ItemArray.Select(Function(v) v.ToString())))
         Assert.Equal(cust & ":30/0 " & sales & ":0/30", entries)
         Assert.Equal("0|3|-3", String.Join("|", stock.ItemArray.Select(Function(v) v.ToString())))
         Assert.Empty(Errors)

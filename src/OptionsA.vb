@@ -79,12 +79,11 @@ Public Class OptionsA
                 FDate.Value = DateAdd("D", 1, CardG_Date1)
                 TDate.Value = DateAdd("D", 6, FDate.Value)
             ElseIf FoFo = 2 Then
-                ' FoFo 2 means t_NumInv is a month. The string is day first, so it reads as day 1
-                ' only under a culture that puts the day first. The range ends on that month's
+                ' FoFo 2 means t_NumInv is a month. The range runs from its first day to its
                 ' last day.
-                FDate.Value = "01/" & t_NumInv & "/" & CardG_Date1.Year
+                FDate.Value = DateSerial(CardG_Date1.Year, t_NumInv, 1)
                 CardG_Date1 = FDate.Value
-                TDate.Value = Days_In_Month(CardG_Date1) & "/" & t_NumInv & "/" & CardG_Date1.Year
+                TDate.Value = DateSerial(CardG_Date1.Year, t_NumInv, Days_In_Month(CardG_Date1))
             End If
             Check4.Visible = True
             'Tag = 1 *******************************

@@ -84,11 +84,10 @@ Public Class OptionsE
                 FDate.Value = DateAdd("D", 1, CardG_Date1)
                 TDate.Value = DateAdd("D", 6, FDate.Value)
             ElseIf FoFo = 2 Then
-                ' Month t_NumInv is built as a day/month/year string, so it parses as intended
-                ' only under a culture that reads dates in that order.
-                FDate.Value = "01/" & t_NumInv & "/" & CardG_Date1.Year
+                ' Month t_NumInv runs from its first day to its last day.
+                FDate.Value = DateSerial(CardG_Date1.Year, t_NumInv, 1)
                 CardG_Date1 = FDate.Value
-                TDate.Value = Days_In_Month(CardG_Date1) & "/" & t_NumInv & "/" & CardG_Date1.Year
+                TDate.Value = DateSerial(CardG_Date1.Year, t_NumInv, Days_In_Month(CardG_Date1))
             End If
             Check4.Visible = True
         ElseIf Me.Tag = 1 Then

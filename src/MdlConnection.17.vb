@@ -236,7 +236,17 @@ Partial Module MdlConnection
     ''' becomes "= N'abc'", while "('abc'" stays unchanged.
     ''' </summary>
     Public Function Replace_Sql(ByVal SString As String) As String
-        Return Add_N_Prefix(SString)
+        Dim SB As New System.Text.StringBuilder
+        Dim InText As Boolean = False
+        For I As Integer = 0 To Len(SString) - 1
+            Dim C As Char = SString(I)
+            If C = "'"c Then
+                If Not InText AndAlso I > 0 AndAlso SString(I - 1) = " "c Then SB.Append("N"c)
+                InText = Not InText
+            End If
+            SB.Append(C)
+        Next
+        Return SB.ToString()
     End Function
     ''' <summary>
     ''' Unwraps Format(x, '&lt;Users_Format&gt;') to plain x. The tail is removed only when it

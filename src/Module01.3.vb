@@ -109,12 +109,12 @@ Partial Module Module01
                     His_AccessCmd = New OleDb.OleDbCommand("SELECT @@IDENTITY", His_AccessConnection)
                     ID = CInt(His_AccessCmd.ExecuteScalar)
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     GSQLCmd = New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     ID = CInt(GSQLCmd.ExecuteScalar)
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     His_GSQLCmd = New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     ID = CInt(His_GSQLCmd.ExecuteScalar)
@@ -132,19 +132,6 @@ Partial Module Module01
             End Try
         End While
     End Function
-    Public Function Add_N_Prefix(ByVal SText As String) As String
-        Dim SB As New System.Text.StringBuilder
-        Dim InText As Boolean = False
-        For I As Integer = 0 To Len(SText) - 1
-            Dim C As Char = SText(I)
-            If C = "'"c Then
-                If Not InText AndAlso I > 0 AndAlso SText(I - 1) = " "c Then SB.Append("N"c)
-                InText = Not InText
-            End If
-            SB.Append(C)
-        Next
-        Return SB.ToString()
-    End Function
 #End Region
 #Region "DataUpDate"
     Public Sub DataUpDate(ByVal STable As String, ByVal Fields_Value As String, ByVal SWhare As String, Optional ByVal MasterKey1 As String = "", Optional ByVal MasterKey2 As String = "", Optional ByVal CodeInv As Integer = 0, Optional ByVal Send As Boolean = False)
@@ -161,14 +148,14 @@ Partial Module Module01
                     His_AccessCmd.CommandTimeout = 1000
                     His_AccessCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    SWhare = Add_N_Prefix(SWhare)
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    SWhare = Replace_Sql(SWhare)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     GSQLCmd = New SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     GSQLCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    SWhare = Add_N_Prefix(SWhare)
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    SWhare = Replace_Sql(SWhare)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     His_GSQLCmd = New SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     His_GSQLCmd.ExecuteNonQuery()
@@ -201,12 +188,12 @@ Partial Module Module01
                     His_AccessCmd.CommandTimeout = 1000
                     His_AccessCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    SWhare = Add_N_Prefix(SWhare)
+                    SWhare = Replace_Sql(SWhare)
                     GSQLCmd = New SqlCommand("Delete From [" & STable & "]" & SWhare, GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     GSQLCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    SWhare = Add_N_Prefix(SWhare)
+                    SWhare = Replace_Sql(SWhare)
                     His_GSQLCmd = New SqlCommand("Delete From [" & STable & "]" & SWhare, His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     His_GSQLCmd.ExecuteNonQuery()
@@ -244,12 +231,12 @@ Partial Module Module01
                     His_AccessCmd = New OleDb.OleDbCommand("SELECT @@IDENTITY", His_AccessConnection)
                     ID = CInt(His_AccessCmd.ExecuteScalar)
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     GSQLCmd = New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     ID = CInt(GSQLCmd.ExecuteScalar)
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     His_GSQLCmd = New SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     ID = CInt(His_GSQLCmd.ExecuteScalar)
@@ -282,14 +269,14 @@ Partial Module Module01
                     His_AccessCmd.CommandTimeout = 1000
                     His_AccessCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    SWhare = Add_N_Prefix(SWhare)
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    SWhare = Replace_Sql(SWhare)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     GSQLCmd = New SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     GSQLCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    SWhare = Add_N_Prefix(SWhare)
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    SWhare = Replace_Sql(SWhare)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     His_GSQLCmd = New SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     His_GSQLCmd.ExecuteNonQuery()
@@ -321,12 +308,12 @@ Partial Module Module01
                     His_AccessCmd.CommandTimeout = 1000
                     His_AccessCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = False Then
-                    SWhare = Add_N_Prefix(SWhare)
+                    SWhare = Replace_Sql(SWhare)
                     GSQLCmd = New SqlCommand("Delete From [" & STable & "]" & SWhare, GSQLConnection)
                     GSQLCmd.CommandTimeout = 1000
                     GSQLCmd.ExecuteNonQuery()
                 ElseIf DatabaseType <> 1 And OpenHistory = True Then
-                    SWhare = Add_N_Prefix(SWhare)
+                    SWhare = Replace_Sql(SWhare)
                     His_GSQLCmd = New SqlCommand("Delete From [" & STable & "]" & SWhare, His_GSQLConnection)
                     His_GSQLCmd.CommandTimeout = 1000
                     His_GSQLCmd.ExecuteNonQuery()

@@ -17,7 +17,7 @@ Partial Module Module01
                 VSavedId = 0
                 If tDatabaseType = 0 Then
 
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     tGSQLCmd = New SqlClient.SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     VSavedId = tGSQLCmd.ExecuteScalar
@@ -28,7 +28,7 @@ Partial Module Module01
                     tAccessCmd = New OleDb.OleDbCommand("SELECT @@IDENTITY", tAccessConnection)
                     VSavedId = tAccessCmd.ExecuteScalar
                 ElseIf tDatabaseType = 2 Then
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     tGSQLCmd = New SqlClient.SqlCommand("Insert Into [" & STable & "] (" & Fields_Name & ") Values (" & Fields_Value & "); SELECT SCOPE_IDENTITY()", tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     VSavedId = tGSQLCmd.ExecuteScalar
@@ -60,8 +60,8 @@ Partial Module Module01
             Try
 
                 If tDatabaseType = 0 Then
-                    SWhare = Add_N_Prefix(SWhare)
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    SWhare = Replace_Sql(SWhare)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     tGSQLCmd = New SqlClient.SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     tGSQLCmd.ExecuteNonQuery()
@@ -70,8 +70,8 @@ Partial Module Module01
                     tAccessCmd.CommandTimeout = 1000
                     tAccessCmd.ExecuteNonQuery()
                 ElseIf tDatabaseType = 2 Then
-                    SWhare = Add_N_Prefix(SWhare)
-                    Fields_Value = Add_N_Prefix(Fields_Value)
+                    SWhare = Replace_Sql(SWhare)
+                    Fields_Value = Replace_Sql(Fields_Value)
                     tGSQLCmd = New SqlClient.SqlCommand("Update [" & STable & "] Set " & Fields_Value & SWhare, tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     tGSQLCmd.ExecuteNonQuery()
@@ -101,7 +101,7 @@ Partial Module Module01
             Try
 
                 If tDatabaseType = 0 Then
-                    SWhare = Add_N_Prefix(SWhare)
+                    SWhare = Replace_Sql(SWhare)
                     tGSQLCmd = New SqlClient.SqlCommand("Delete From [" & STable & "]" & SWhare, tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     tGSQLCmd.ExecuteNonQuery()
@@ -110,7 +110,7 @@ Partial Module Module01
                     tAccessCmd.CommandTimeout = 1000
                     tAccessCmd.ExecuteNonQuery()
                 ElseIf tDatabaseType = 2 Then
-                    SWhare = Add_N_Prefix(SWhare)
+                    SWhare = Replace_Sql(SWhare)
                     tGSQLCmd = New SqlClient.SqlCommand("Delete From [" & STable & "]" & SWhare, tGSQLConnection)
                     tGSQLCmd.CommandTimeout = 1000
                     tGSQLCmd.ExecuteNonQuery()

@@ -20,7 +20,7 @@ Partial Module Module01
                     AAdapt.SelectCommand.CommandTimeout = 1000
                     AAdapt.Fill(DT)
                 Else
-                    StringCommand = Add_N_Prefix(StringCommand)
+                    StringCommand = Replace_Sql(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, GSQLConnection)
                     Adapt.SelectCommand.CommandTimeout = 1000
                     Adapt.Fill(DT)
@@ -51,7 +51,7 @@ Partial Module Module01
                     AAdapt.SelectCommand.CommandTimeout = 1000
                     AAdapt.Fill(DS, STable)
                 Else
-                    StringCommand = Add_N_Prefix(StringCommand)
+                    StringCommand = Replace_Sql(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, GSQLConnection)
                     Adapt.SelectCommand.CommandTimeout = 1000
                     Adapt.Fill(DS, STable)
@@ -128,7 +128,7 @@ Partial Module Module01
                     AAdapt.SelectCommand.CommandTimeout = 1000
                     AAdapt.Fill(DT)
                 Else
-                    StringCommand = Add_N_Prefix(StringCommand)
+                    StringCommand = Replace_Sql(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, OldGSQLConnection)
                     Adapt.SelectCommand.CommandTimeout = 1000
                     Adapt.Fill(DT)
@@ -157,7 +157,7 @@ Partial Module Module01
                     AAdapt = New OleDbDataAdapter(StringCommand, OldAccessConnection)
                     AAdapt.Fill(DS, STable)
                 Else
-                    StringCommand = Add_N_Prefix(StringCommand)
+                    StringCommand = Replace_Sql(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, OldGSQLConnection)
                     Adapt.Fill(DS, STable)
                 End If
@@ -184,7 +184,7 @@ Partial Module Module01
                 End If
 
                 If tDatabaseType = 0 Then
-                    StringCommand = Add_N_Prefix(StringCommand)
+                    StringCommand = Replace_Sql(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, tGSQLConnection)
                     Adapt.SelectCommand.CommandTimeout = 1000
                     Adapt.Fill(tDS, STable)
@@ -193,7 +193,7 @@ Partial Module Module01
                     AAdapt.SelectCommand.CommandTimeout = 1000
                     AAdapt.Fill(tDS, STable)
                 ElseIf tDatabaseType = 2 Then
-                    StringCommand = Add_N_Prefix(StringCommand)
+                    StringCommand = Replace_Sql(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, tGSQLConnection)
                     Adapt.SelectCommand.CommandTimeout = 1000
                     Adapt.Fill(tDS, STable)
@@ -228,7 +228,7 @@ Partial Module Module01
                     AAdapt.SelectCommand.CommandTimeout = 1000
                     AAdapt.Fill(DT)
                 Else
-                    StringCommand = Add_N_Prefix(StringCommand)
+                    StringCommand = Replace_Sql(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, His_GSQLConnection)
                     Adapt.SelectCommand.CommandTimeout = 1000
                     Adapt.Fill(DT)
@@ -258,7 +258,7 @@ Partial Module Module01
                     AAdapt.SelectCommand.CommandTimeout = 1000
                     AAdapt.Fill(DS, STable)
                 Else
-                    StringCommand = Add_N_Prefix(StringCommand)
+                    StringCommand = Replace_Sql(StringCommand)
                     Adapt = New SqlDataAdapter(StringCommand, His_GSQLConnection)
                     Adapt.SelectCommand.CommandTimeout = 1000
                     Adapt.Fill(DS, STable)

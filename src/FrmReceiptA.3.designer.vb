@@ -1,4 +1,0 @@
-Partial Class FrmReceiptA
-    Inherits System.Windows.Forms.Form
-
-End Class

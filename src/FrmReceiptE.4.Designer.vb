@@ -1,4 +1,0 @@
-Partial Class FrmReceiptE
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -60,7 +60,7 @@ Namespace Global.ADODB
             End Get
         End Property
 
-        Public Sub Open(Optional ByVal ConnectionString As String = "", Optional ByVal UserID As String = "", Optional ByVal Password As String = "", Optional ByVal Options As Integer = -1)
+        Public Sub Open(Optional ByVal ConnectionString As String = "", Optional ByVal UserID As String = "", Optional ByVal Password As String = "", Optional ByVal Options As Integer = ConnectOptionEnum.adConnectUnspecified)
             If Cn IsNot Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is open.")
             If ConnectionString <> "" Then Me.ConnectionString = ConnectionString
             Cn = JetSql.OpenFile(Me.ConnectionString)

@@ -58,7 +58,7 @@ Public Class MenuTests
                 failed.Add(New KeyValuePair(Of String, String)(name, "opened nothing " & String.Join(" / ", Messages)))
             End If
             For Each ex In Errors.Skip(e0)
-                failed.Add(New KeyValuePair(Of String, String)(name, String.Join(",", opened.Distinct()) & ": " & ex.GetType().Name & ": " & ex.Message & " at " & ex.StackTrace?.Split(ChrW(10)).FirstOrDefault(Function(l) l.Contains("ACCOUNT."))))
+                failed.Add(New KeyValuePair(Of String, String)(name, String.Join(",", opened.Distinct()) & ": " & ex.GetType().Name & ": " & ex.Message & " at " & ex.StackTrace?.Split(ControlChars.Lf).FirstOrDefault(Function(l) l.Contains("ACCOUNT."))))
             Next
         Next
         For Each f In failed.Where(Function(x) Pending.ContainsKey(x.Key))

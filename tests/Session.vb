@@ -298,7 +298,7 @@ Public Module Session
     End Sub
 
     Public Function Report() As String
-        Return "screens: " & String.Join(",", Seen.Select(Function(f) f.Name)) & "; messages: " & String.Join(" / ", Messages) & "; errors: " & String.Join(" / ", Errors.Select(Function(e) e.Message & " " & e.StackTrace?.Split(ChrW(10)).FirstOrDefault(Function(l) l.Contains("ACCOUNT."))))
+        Return "screens: " & String.Join(",", Seen.Select(Function(f) f.Name)) & "; messages: " & String.Join(" / ", Messages) & "; errors: " & String.Join(" / ", Errors.Select(Function(e) e.Message & " " & e.StackTrace?.Split(ControlChars.Lf).FirstOrDefault(Function(l) l.Contains("ACCOUNT."))))
     End Function
 
     Public Function DataFile(name As String) As String

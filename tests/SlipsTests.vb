@@ -209,7 +209,7 @@ Public Class SlipsTests
             Dim id As Integer
             If Not Integer.TryParse(Path.GetFileName(d), id) Then Continue For
             Try
-                If File.ReadAllText(d & "/cmdline").Split(ChrW(0)).Any(Function(a) a.EndsWith("Calc.exe")) Then found.Add(id)
+                If File.ReadAllText(d & "/cmdline").Split(ControlChars.NullChar).Any(Function(a) a.EndsWith("Calc.exe")) Then found.Add(id)
             Catch ex As IOException
             Catch ex As UnauthorizedAccessException
             End Try

@@ -59,7 +59,7 @@ Public Class ListLayoutTests
     Private Shared Function GridRows(f As Form) As List(Of Dictionary(Of String, String))
         Dim g As DataGridView = Ctl(f, "DG")
         Return g.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(
-            Function(r) g.Columns.Cast(Of DataGridViewColumn).ToDictionary(Function(c) c.DataPropertyName & "#" & c.Index, Function(c) CStr(If(r.Cells(c.Index).Value, "").ToString()))).ToList()
+            Function(r) g.Columns.Cast(Of DataGridViewColumn).ToDictionary(Function(c) c.DataPropertyName & "#" & c.Index, Function(c) If(r.Cells(c.Index).Value, "").ToString())).ToList()
     End Function
 
     Private Shared Function Cell(row As Dictionary(Of String, String), field As String) As String

@@ -21,7 +21,7 @@ Partial Module MdlConnection
         On Error Resume Next
         ' Once set inside an upgrade block, this makes every block after it run too. One stored
         ' version therefore triggers all the steps from its own block to the end.
-        Dim NewVacation As Boolean = False
+        Dim UpgradeRunning As Boolean = False
         ' Codes -7 to -36 form pairs. Ordering by Num fixes the order only within one code, and
         ' when rows share Number and Num, whichever arrives last wins.
         Read_From_POS_To_DataSet("Select * From [ACC_T] Where [Number] <= -7 And [Number] >= -36 Order By [Num]", "ACC_T", DataPOSSet)
@@ -123,12 +123,12 @@ Partial Module MdlConnection
             Data_POS_UpDate("Constants", "[Note0] = 'معلومات حساب WhatsApp', [Note1] = 'WhatsApp Informations'", " Where [Number] = 1 And [NumP] = 80")
             Data_POS_UpDate("Constants", "[Note0] = 'WhatsApp Token', [Note1] = 'WhatsApp Token'", " Where [Number] = 1 And [NumP] = 81")
             Data_POS_UpDate("Constants", "[Note0] = 'WhatsApp Instance ID', [Note1] = 'WhatsApp Instance ID'", " Where [Number] = 1 And [NumP] = 82")
-            NewVacation = True
+            UpgradeRunning = True
         End If
         ' Labels are compared as exact text in dd-MM-yyyy form, not as dates. A block runs when
         ' the stored version equals its label, and the flag carries the run forward. New blocks
         ' therefore go at the end, in release order.
-        If LVerNumber = "15-03-2023" Or NewVacation = True Then
+        If LVerNumber = "15-03-2023" Or UpgradeRunning = True Then
             Data_POS_UpDate("Constants", "[Note0] = 'الفواتير', [Note1] = 'Invoices'", " Where [Number] = 1 And [NumP] = 83")
             Data_POS_UpDate("Constants", "[Note0] = 'إضافية', [Note1] = 'More'", " Where [Number] = 1 And [NumP] = 84")
 
@@ -149,24 +149,24 @@ Partial Module MdlConnection
             ' one literal ampersand instead of marking a mnemonic key.
             Data_POS_Insert("Constants", "[Number], [NumP], [Type], [Note0], [Note1]", "1, 143, 'الثوابت العامة', 'كود وسبب الإعفاء من الضريبة', 'Code && Reason For Tax Exemption'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
-        If LVerNumber = "20-03-2023" Or NewVacation = True Then
+        If LVerNumber = "20-03-2023" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Additionals", "[Number], [NumP], [Type], [Note0], [Note1]", "5, 129, 'تسجيل الدخول', 'إسم الجدول', 'Table Name'")
             Data_POS_Insert("Additionals", "[Number], [NumP], [Type], [Note0], [Note1]", "5, 130, 'تسجيل الدخول', 'شرح العملية', 'Operation'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "05-05-2023" Or NewVacation = True Then
+        If LVerNumber = "05-05-2023" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Constants", "[Number], [NumP], [Type], [Note0], [Note1]", "1, 144, 'الثوابت العامة', 'ملئ القوائم المنسدلة في الفواتير', 'Fill Out The Drop-down Menus In Invoices'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "19-10-2023" Or NewVacation = True Then
+        If LVerNumber = "19-10-2023" Or UpgradeRunning = True Then
             ' Each caption is inserted twice: Arabic under one table number and English under that
             ' number plus 100 (26/126, 27/127, and later 70/170).
             Data_POS_Insert("List", "[Table_Number], [Serial_Number], [Field_Name], [Field_Caption1], [Field_Caption2], [Field_Width], [Def_Field_Caption2], [Def_Field_Width], [Field_Type], [Def_Serial_Number]",
@@ -178,34 +178,34 @@ Partial Module MdlConnection
             Data_POS_Insert("List", "[Table_Number], [Serial_Number], [Field_Name], [Field_Caption1], [Field_Caption2], [Field_Width], [Def_Field_Caption2], [Def_Field_Width], [Field_Type], [Def_Serial_Number]",
                             "127, 16, 'NumOrder', 'Loading Note', 'Loading Note', 0, 'Loading Note', 0, 'S', 16")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "27-11-2023" Or NewVacation = True Then
+        If LVerNumber = "27-11-2023" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Translate", "[Number], [NumP], [Type], [Note0], [Note1]", "2, 238, 'رسائل', 'إما الرقم المدخل غير موجود أو تم إفراغ المذكرة سابقا', 'Either The Entered Number Does Not Exist Or The Card Has Been Previously Emptied'")
             Data_POS_Insert("Translate", "[Number], [NumP], [Type], [Note0], [Note1]", "2, 239, 'رسائل', 'تم تصنيع البطاقة سابقاً ببطاقة رقم', 'The Card Was Previously Manufactured With Card No'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "01-12-2023" Or NewVacation = True Then
+        If LVerNumber = "01-12-2023" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Accounts", "[Number], [NumP], [Type], [Note0], [Note1]", "8, 37, 'ميزان المراجعة', 'احتساب وإظهار فروقات العملات', 'View Currencies Gains && Losses'")
             Data_POS_Insert("Accounts", "[Number], [NumP], [Type], [Note0], [Note1]", "8, 38, 'ميزان المراجعة', 'أرباح فروقات عملات', 'Currencies Gains'")
             Data_POS_Insert("Accounts", "[Number], [NumP], [Type], [Note0], [Note1]", "8, 39, 'ميزان المراجعة', 'خسائر فروقات عملات', 'Currencies Losses'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "01-01-2024" Or NewVacation = True Then
+        If LVerNumber = "01-01-2024" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Constants", "[Number], [NumP], [Type], [Note0], [Note1]", "1, 145, 'الثوابت العامة', 'قائمة الفروع', 'Department List'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "03-03-2024" Or NewVacation = True Then
+        If LVerNumber = "03-03-2024" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Additionals", "[Number], [NumP], [Type], [Note0], [Note1]", "11, 38, 'قواعد البيانات', 'FTP Options', 'FTP Options'")
             Data_POS_Insert("Additionals", "[Number], [NumP], [Type], [Note0], [Note1]", "11, 39, 'قواعد البيانات', 'Server Port No. :', 'Server Port No. :'")
@@ -220,10 +220,10 @@ Partial Module MdlConnection
             Data_POS_UpDate("Additionals", "[Note0] = 'ربط التصدير مع المزامنة الآلية', [Note1] = 'Link Export With Auto Sync'", " Where [Number] = 5 And [NumP] = 55")
             Data_POS_UpDate("Additionals", "[Note0] = 'تصدير إلى الخادم بشكل مباشر', [Note1] = 'Export To Server Directly'", " Where [Number] = 5 And [NumP] = 57")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "01-05-2024" Or NewVacation = True Then
+        If LVerNumber = "01-05-2024" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Translate", "[Number], [NumP], [Type], [Note0], [Note1]", "3, 137, 'قوائم', 'جدول زيارات البائعين', 'Salesmen Visits Table'")
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 25, 'كشوف المبيعات', 'جدول زيارات البائعين', 'Salesmen Visits Table'")
@@ -239,33 +239,33 @@ Partial Module MdlConnection
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 35, 'كشوف المبيعات', 'رمز الحساب', 'Account Code'")
             Data_POS_Insert("Warehouses", "[Number], [NumP], [Type], [Note0], [Note1]", "10, 36, 'كشوف المبيعات', 'إسم الحساب', 'Account Name'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "06-05-2024" Or NewVacation = True Then
+        If LVerNumber = "06-05-2024" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Constants", "[Number], [NumP], [Type], [Note0], [Note1]", "1, 146, 'الثوابت العامة', 'عدد الساعات لليوم التالي', 'No Of Hours For Next Day'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "11-05-2024" Or NewVacation = True Then
+        If LVerNumber = "11-05-2024" Or UpgradeRunning = True Then
 
             ' Relabels entry 142, which the 15-03-2023 block inserts. In a full cascade that
             ' insert runs first, so the row is there to update.
             Data_POS_UpDate("Constants", "[Note0] = 'إسم المحافظة', [Note1] = 'State Name'", " Where [Number] = 1 And [NumP] = 142")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "08-06-2024" Or NewVacation = True Then
+        If LVerNumber = "08-06-2024" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Constants", "[Number], [NumP], [Type], [Note0], [Note1]", "2, 70, 'إدارة مستخدمين', 'المرتجع', 'Return POS'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "01-08-2024" Or NewVacation = True Then
+        If LVerNumber = "01-08-2024" Or UpgradeRunning = True Then
 
             Data_POS_Insert("List", "[Table_Number], [Serial_Number], [Field_Name], [Field_Caption1], [Field_Caption2], [Field_Width], [Def_Field_Caption2], [Def_Field_Width], [Field_Type], [Def_Serial_Number]",
                             "70, 21, 'NumOrder', 'رقم الطلبية', 'رقم الطلبية', 0, 'رقم الطلبية', 0, 'S', 21")
@@ -276,10 +276,10 @@ Partial Module MdlConnection
             Data_POS_Insert("List", "[Table_Number], [Serial_Number], [Field_Name], [Field_Caption1], [Field_Caption2], [Field_Width], [Def_Field_Caption2], [Def_Field_Width], [Field_Type], [Def_Serial_Number]",
                             "170, 22, 'Identity', 'VAT No', 'VAT No', 0, 'VAT No', 0, 'S', 22")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "24-08-2024" Or NewVacation = True Then
+        If LVerNumber = "24-08-2024" Or UpgradeRunning = True Then
 
             ' These -13 and -14 rows are added after the lookup read at the top. ListType1 and
             ' ListType2 include Num 3 and 4 only from the next call.
@@ -289,14 +289,14 @@ Partial Module MdlConnection
             Data_POS_Insert("ACC_T", "[Number], [Num], [NumK], [NumDoc], [Amount], [Note]", "-14, 3, 0, 'نوع القائمة', 0, 'Cash Boxs'")
             Data_POS_Insert("ACC_T", "[Number], [Num], [NumK], [NumDoc], [Amount], [Note]", "-14, 4, 0, 'نوع القائمة', 0, 'Banks'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
-        If LVerNumber = "01-09-2024" Or NewVacation = True Then
+        If LVerNumber = "01-09-2024" Or UpgradeRunning = True Then
 
             Data_POS_Insert("Constants", "[Number], [NumP], [Type], [Note0], [Note1]", "1, 147, 'الثوابت العامة', 'فك ارتباط السعر بمعامل التحويل', 'De-Linking Unit Price With Packing Rate'")
 
-            NewVacation = True
+            UpgradeRunning = True
         End If
 
         ' Skipped when the stored version already matches, so the blocks run once per upgrade. A

@@ -28,7 +28,7 @@ Public Class FrmCMA1
     ''' Runs one statement with its values as parameters on the open company database.
     ''' </summary>
     Private Sub Run_Command(ByVal SCommand As String, ByVal ParamArray Values() As Object)
-        If DatabaseType = 1 Then
+        If DatabaseType = DatabaseTypeEnum.Access Then
             Using C As New OleDb.OleDbCommand(SCommand, AccessConnection)
                 For I As Integer = 0 To Values.Length - 1
                     C.Parameters.AddWithValue("@P" & I, Values(I))

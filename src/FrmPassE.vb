@@ -111,7 +111,7 @@ Public Class FrmPassE
             If (Add = 7 Or Add = 19 Or Add = 26 Or Add = 36 Or Add = 46 Or Add = 56 Or Add = 66 Or Add = 76 Or Add = 86 Or Add = 96 Or Add = 106 Or Add = 116 Or Add = 126) And Users_CheckL(Add) = True Then
                 SSP(NN) = "" : NN += 1
             ElseIf (Add = 7 Or Add = 19 Or Add = 26 Or Add = 36 Or Add = 46 Or Add = 56 Or Add = 66 Or Add = 76 Or Add = 86 Or Add = 96 Or Add = 106 Or Add = 116 Or Add = 126) And Users_CheckL(Add) = False Then
-                If DatabaseType = 1 Then
+                If DatabaseType = DatabaseTypeEnum.Access Then
                     SSP(NN) = " And [SP] = False"
                 Else
                     SSP(NN) = " And [SP] = 'False'"
@@ -123,7 +123,7 @@ Public Class FrmPassE
             If (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_EmpChk(I) = True Then
                 SSP(NN) = "" : NN += 1
             ElseIf (I = 7 Or I = 57 Or I = 67 Or I = 77 Or I = 86) And Users_EmpChk(I) = False Then
-                If DatabaseType = 1 Then
+                If DatabaseType = DatabaseTypeEnum.Access Then
                     SSP(NN) = " And [SP] = False"
                 Else
                     SSP(NN) = " And [SP] = 'False'"
@@ -131,14 +131,14 @@ Public Class FrmPassE
                 NN += 1
             End If
         Next I
-        If DatabaseType = 1 And Users_EmpChk(19) = False Then
+        If DatabaseType = DatabaseTypeEnum.Access And Users_EmpChk(19) = False Then
             SSP(1) = SSP(1) & " And [DefType] = False"
-        ElseIf DatabaseType <> 1 And Users_EmpChk(19) = False Then
+        ElseIf DatabaseType <> DatabaseTypeEnum.Access And Users_EmpChk(19) = False Then
             SSP(1) = SSP(1) & " And [DefType] = 'False'"
         End If
-        If DatabaseType = 1 And Users_EmpChk(96) = False Then
+        If DatabaseType = DatabaseTypeEnum.Access And Users_EmpChk(96) = False Then
             SSP(18) = " And ACC_D_E.SP = False"
-        ElseIf DatabaseType <> 1 And Users_EmpChk(96) = False Then
+        ElseIf DatabaseType <> DatabaseTypeEnum.Access And Users_EmpChk(96) = False Then
             SSP(18) = " And ACC_D_E.SP = 'False'"
         Else
             SSP(18) = ""

@@ -60,7 +60,7 @@ Public Class FrmQNA4
     Private Sub Code3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Code3.TextChanged
         On Error Resume Next
         If Code3.Text <> "" Then
-            If DatabaseType = 1 Then
+            If DatabaseType = DatabaseTypeEnum.Access Then
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Code3.Text, "'", "''") & "' And [NoName] = False", "ACC_A", DS)
             Else
                 Read_To_DataSet("SELECT * FROM [ACC_A] Where [Code] = '" & Replace(Code3.Text, "'", "''") & "' And [NoName] = 'False'", "ACC_A", DS)

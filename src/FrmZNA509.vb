@@ -34,7 +34,7 @@ Public Class FrmZNA509
     ''' Runs one statement on the company database with its values as parameters ("?" in order).
     ''' </summary>
     Private Sub Run_Command(ByVal SCommand As String, ByVal ParamArray Values() As Object)
-        If DatabaseType = 1 Then
+        If DatabaseType = DatabaseTypeEnum.Access Then
             Using C As New OleDb.OleDbCommand(SCommand, AccessConnection)
                 For I As Integer = 0 To Values.Length - 1
                     C.Parameters.AddWithValue("@P" & I, Values(I))
@@ -56,7 +56,7 @@ Public Class FrmZNA509
     ''' </summary>
     Private Sub Read_Command(ByVal SCommand As String, ByVal STable As String, ByVal ParamArray Values() As Object)
         If DS.Tables(STable) IsNot Nothing Then DS.Tables(STable).Clear()
-        If DatabaseType = 1 Then
+        If DatabaseType = DatabaseTypeEnum.Access Then
             Using C As New OleDb.OleDbCommand(SCommand, AccessConnection)
                 For I As Integer = 0 To Values.Length - 1
                     C.Parameters.AddWithValue("@P" & I, Values(I))

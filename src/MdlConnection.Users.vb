@@ -16,7 +16,7 @@ Partial Module MdlConnection
     Private Function Setting_Row(ByVal SQL As String, ByVal Value As String) As DataRow
         Try
             Dim DT As New DataTable
-            If DatabaseType = 1 Then
+            If DatabaseType = DatabaseTypeEnum.Access Then
                 Using A As New OleDbDataAdapter(SQL, AccessConnection)
                     A.SelectCommand.Parameters.AddWithValue("?", Value)
                     A.Fill(DT)

@@ -253,7 +253,7 @@ Module MdlGeneral
     End Function
 
     Private Sub Insert_Stock_B(ByVal UUID As String)
-        If DatabaseType = 1 Then
+        If DatabaseType = DatabaseTypeEnum.Access Then
             Using C As New OleDbCommand("Insert Into [Stock_B] ([B_UUID]) Values (?)", If(OpenHistory, His_AccessConnection, AccessConnection))
                 C.Parameters.AddWithValue("?", UUID)
                 C.ExecuteNonQuery()
@@ -296,7 +296,7 @@ Module MdlGeneral
         Count_Check_Connection = 0
         While (RunLoop)
             Try
-                If DatabaseType = 1 Then
+                If DatabaseType = DatabaseTypeEnum.Access Then
                     Dim Cn As OleDbConnection = If(OpenHistory, His_AccessConnection, AccessConnection)
                     Dim Marks As String = "?"
                     For I As Integer = 1 To Fields.Length
@@ -382,7 +382,7 @@ Module MdlGeneral
     ''' it, reopening it silently when it was closed.
     ''' </summary>
     Public Sub Connect_Database()
-        If DatabaseType = 1 Then
+        If DatabaseType = DatabaseTypeEnum.Access Then
             If AccessConnection.State <> ConnectionState.Open Then GeneralConnection(DataName, False)
         Else
             If GSQLConnection.State <> ConnectionState.Open Then GeneralConnection(DataName, False)

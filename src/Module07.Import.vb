@@ -162,7 +162,7 @@ Partial Module Module07
             End Select
         Next
         If Names.Count = 0 Then Exit Sub
-        If DatabaseType = 1 Then
+        If DatabaseType = DatabaseTypeEnum.Access Then
             Using C As New OleDbCommand("Update [" & STable & "] Set " & String.Join(", ", Names.Select(Function(N) "[" & N & "] = ?")) & " Where [Number] = ?", AccessConnection)
                 C.CommandTimeout = 1000
                 For Each V As Object In Values

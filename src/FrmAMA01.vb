@@ -195,13 +195,13 @@ Public Class FrmAMA01
         Dim BT As Integer
         If CmdSave.Enabled = True And Users_Check(3) = True Then
             BT = MsgBox(LMessage(17), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, STitle)
-            ' 2 is Cancel: the form stays open.
-            If BT = 2 Then Exit Sub
+            ' Cancel: the form stays open.
+            If BT = MsgBoxResult.Cancel Then Exit Sub
             ' Ok starts True so that answering No (7) closes without saving; with Yes, a failed
             ' validation sets Ok False and keeps the form open.
             Ok = True
             Cursor = Cursors.WaitCursor
-            If BT = 6 Then S_Save()
+            If BT = MsgBoxResult.Yes Then S_Save()
             Cursor = Cursors.Default
             SExit = Ok
             If Ok = True Then Close()

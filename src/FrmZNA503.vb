@@ -160,9 +160,9 @@ Public Class FrmZNA503
             ' Rebuilds the column list in display order: ItemsSerial holds 1-based positions. The
             ' item whose serial is I + 1 is added at index I. Serials must run 1..Count with no
             ' gap, or SetItemChecked(I) no longer matches the item just added.
-            For I = 0 To CInt(Order_Rec.ItemsSerial.Count) - 1
+            For I = 0 To Order_Rec.ItemsSerial.Count - 1
                 Dim K As Integer
-                For K = 0 To CInt(Order_Rec.ItemsSerial.Count) - 1
+                For K = 0 To Order_Rec.ItemsSerial.Count - 1
                     If I + 1 = Order_Rec.ItemsSerial(K) Then
                         Note13_32.Items.Add(Order_Rec.ItemsText(K))
                         Note13_32.SetItemChecked(I, Order_Rec.Items(K))
@@ -176,7 +176,7 @@ Public Class FrmZNA503
             For L = 0 To Note34_41.Items.Count - 2
                 Note34_41.SetItemChecked(L, Order_Rec.Check(L))
             Next
-            For L = 0 To CInt(Note42_45.Items.Count) - 1
+            For L = 0 To Note42_45.Items.Count - 1
                 Note42_45.SetItemChecked(L, Order_Rec.Check(L + 8))
             Next
             For L = 0 To Note46_50.Items.Count - 1
@@ -344,7 +344,7 @@ Public Class FrmZNA503
         End If
         ' An unchecked column is stored with width 0. A checked column that has width 0 takes the
         ' default Field_Width from List row I. Row Num is I + 113.
-        For I As Integer = 0 To CInt(Order_Rec.ItemsSerial.Count) - 2
+        For I As Integer = 0 To Order_Rec.ItemsSerial.Count - 2
             Order_Rec.ItemsText(I) = Note13_32.Items(Order_Rec.ItemsSerial(I) - 1)
             Order_Rec.Items(I) = Note13_32.GetItemChecked(Order_Rec.ItemsSerial(I) - 1)
             If Not Note13_32.GetItemChecked(Order_Rec.ItemsSerial(I) - 1) Then
@@ -425,8 +425,8 @@ Public Class FrmZNA503
                 Order_Rec.Items(10) = False : Order_Rec.ItemsWidth(10) = 0
             End If
             Dim J1 As Integer
-            For I As Integer = 0 To CInt(Order_Rec.ItemsSerial.Count) - 1
-                For J1 = 0 To CInt(Order_Rec.ItemsSerial.Count) - 1
+            For I As Integer = 0 To Order_Rec.ItemsSerial.Count - 1
+                For J1 = 0 To Order_Rec.ItemsSerial.Count - 1
                     If I + 1 = Order_Rec.ItemsSerial(J1) Then
                         Note13_32.Items.Add(Order_Rec.ItemsText(J1))
                         Note13_32.SetItemChecked(I, Order_Rec.Items(J1))

@@ -430,13 +430,13 @@ Public Class FrmZNA508
     Private Sub Code_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Note105.TextChanged, Note106.TextChanged, Note110.TextChanged
         On Error Resume Next
         Dim Box As TextBox = CType(sender, TextBox)
-        Dim X As Control = Controls.Find("Name" & Mid(Box.Name, 5), True).FirstOrDefault()
-        If X Is Nothing Then Exit Sub
-        X.Text = ""
+        Dim NameLabel As Control = Controls.Find("Name" & Mid(Box.Name, 5), True).FirstOrDefault()
+        If NameLabel Is Nothing Then Exit Sub
+        NameLabel.Text = ""
         If Box.Text.Trim = "" Then Exit Sub
         Dim STable As String = If(Box Is Note110, "ACC_B", "ACC_A")
         Read_Command("SELECT [Name] FROM [" & STable & "] Where [Code] = ?", STable, Box.Text.Trim)
-        If DS.Tables(STable).Rows.Count > 0 Then X.Text = DS.Tables(STable).Rows(0)("Name").ToString
+        If DS.Tables(STable).Rows.Count > 0 Then NameLabel.Text = DS.Tables(STable).Rows(0)("Name").ToString
         DS.Tables(STable).Clear()
     End Sub
 

@@ -38,7 +38,7 @@ Namespace Calc
 
         Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
             If "0123456789.+-*/=Cc".Contains(e.KeyChar) Then Press(Char.ToUpper(e.KeyChar)) : e.Handled = True
-            If e.KeyChar = ChrW(13) Then Press("="c) : e.Handled = True
+            If e.KeyChar = ControlChars.Cr Then Press("="c) : e.Handled = True
             MyBase.OnKeyPress(e)
         End Sub
 

@@ -249,6 +249,58 @@ Public Class FilesConstantsJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuC1 (FrmCNA1/FrmCNE1) with an apostrophe: a partner name, a welcome text and the first price list's name
+    ' saved land in the company file and are read back; a new user (MenuC2) takes that welcome text; put back.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SettingsWithAnApostropheAreSavedAndCopiedToANewUser(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim partner = "O'Brien " & language, welcome = "O'Brien's welcome " & language, price = "O'Brien's price " & language
+        Dim name = "H8 welcomed clerk " & language, col = language ' the first price list: column 0 in Arabic, 1 in English
+        Dim old As String() = Nothing, readBack = "", userWelcome = ""
+        Dim settings = Sub(values As String(), keep As Boolean)
+                           DialogActions("FrmCN" & Lang() & "1") = Sub(f)
+                                                                       Dim g As DataGridView = Ctl(f, "DG1")
+                                                                       If keep Then old = {Ctl(f, "PartName").Text, Ctl(f, "WelcomeText").Text, CStr(g.Item(col, 0).Value)} Else readBack = Ctl(f, "PartName").Text & "|" & Ctl(f, "WelcomeText").Text & "|" & CStr(g.Item(col, 0).Value)
+                                                                       Ctl(f, "PartName").Text = values(0)
+                                                                       Ctl(f, "WelcomeText").Text = values(1)
+                                                                       g.Item(col, 0).Value = values(2)
+                                                                       Ctl(f, "CmdSave").PerformClick()
+                                                                       Ctl(f, "CmdExit").PerformClick()
+                                                                       If f.Visible Then f.Close()
+                                                                   End Sub
+                           Click(Main.MenuC1)
+                       End Sub
+        settings({partner, welcome, price}, True)
+        Dim saved = CStr(Rows(CompanyPath, "SELECT [Note] FROM [ACC_T] WHERE [T_UUID] = '-110'").Rows(0)(0) & "") & "|" &
+                    CStr(Rows(CompanyPath, "SELECT [Text06] FROM [Others] ORDER BY [Number]").Rows(0)(0) & "") & "|" &
+                    CStr(Rows(CompanyPath, "SELECT [Note] FROM [ACC_T] WHERE [T_UUID] = '-3' AND [Num] = 1").Rows(0)(0) & "")
+        DialogActions("FrmCN" & Lang() & "2") = Sub(f)
+                                                    Try
+                                                        Ctl(f, "CmdNew").PerformClick()
+                                                        Ctl(f, "UserName").Text = name
+                                                        Ctl(f, "NewPass").Text = "pw8"
+                                                        Ctl(f, "CmdSave").PerformClick()
+                                                        userWelcome = CStr(Rows(CompanyPath, "SELECT o.[Text06] FROM [Others] o, [Users] u WHERE o.[Number] = u.[Number] AND u.[UserName] = @p0", name).Rows(0)(0) & "")
+                                                        Dim l As ListBox = Ctl(f, "Users_List")
+                                                        l.SelectedIndex = l.Items.IndexOf(name)
+                                                        Ctl(f, "CmdDel").PerformClick()
+                                                        Ctl(f, "CmdExit").PerformClick()
+                                                    Finally
+                                                        If f.Visible Then Discard(f)
+                                                    End Try
+                                                End Sub
+        Click(Main.MenuC2)
+        If old IsNot Nothing Then settings(old, False)
+        CloseScreens()
+        Assert.True(saved = partner & "|" & welcome & "|" & price, saved & "; " & Report())
+        Assert.Equal(partner & "|" & welcome & "|" & price, readBack)
+        Assert.Equal(welcome, userWelcome)
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuC2 (FrmCNA2/FrmCNE2, the users): New → a name, a password, no administrator, the second right of the
     ' first group taken away → saved: its Users row with that password and those rights; then deleted there.
     <Theory>

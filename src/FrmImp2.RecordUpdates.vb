@@ -6,147 +6,147 @@ Partial Public Class FrmImp2
         Dim J As Integer, JJ As Integer, JJk As Integer, JJt As Integer
         Select Case S
             Case "ACC_A"
-                Data_UpDate("ACC_A", "[Code] = '" & TDataRc1.Fields("Code").Value & "', " & _
-                                     "[Name] = '" & TDataRc1.Fields("Name").Value & "', " & _
-                                     "[CodeR] = '" & TDataRc1.Fields("CodeR").Value & "', " & _
-                                     "[NameR] = '" & TDataRc1.Fields("NameR").Value & "', " & _
+                Data_UpDate("ACC_A", "[Code] = '" & Replace(TDataRc1.Fields("Code").Value & "", "'", "''") & "', " & _
+                                     "[Name] = '" & Replace(TDataRc1.Fields("Name").Value & "", "'", "''") & "', " & _
+                                     "[CodeR] = '" & Replace(TDataRc1.Fields("CodeR").Value & "", "'", "''") & "', " & _
+                                     "[NameR] = '" & Replace(TDataRc1.Fields("NameR").Value & "", "'", "''") & "', " & _
                                      "[Mos] = " & TDataRc1.Fields("Mos").Value & ", " & _
                                      "[NoName] = " & Change_To_String(TDataRc1.Fields("NoName").Value) & ", " & _
-                                     "[SNoName] = '" & TDataRc1.Fields("SNoName").Value & "', " & _
-                                     "[SNoNameE] = '" & TDataRc1.Fields("SNoNameE").Value & "', " & _
-                                     "[NameKh] = '" & TDataRc1.Fields("NameKh").Value & "', " & _
-                                     "[NameKhE] = '" & TDataRc1.Fields("NameKhE").Value & "', " & _
+                                     "[SNoName] = '" & Replace(TDataRc1.Fields("SNoName").Value & "", "'", "''") & "', " & _
+                                     "[SNoNameE] = '" & Replace(TDataRc1.Fields("SNoNameE").Value & "", "'", "''") & "', " & _
+                                     "[NameKh] = '" & Replace(TDataRc1.Fields("NameKh").Value & "", "'", "''") & "', " & _
+                                     "[NameKhE] = '" & Replace(TDataRc1.Fields("NameKhE").Value & "", "'", "''") & "', " & _
                                      "[Maden] = " & TDataRc1.Fields("Maden").Value & ", " & _
                                      "[Daen] = " & TDataRc1.Fields("Daen").Value & ", " & _
                                      "[Sol] = " & TDataRc1.Fields("Sol").Value & ", " & _
                                      "[Bak] = " & TDataRc1.Fields("Bak").Value & ", " & _
                                      "[Rased] = " & TDataRc1.Fields("Rased").Value & ", " & _
-                                     "[SRased] = '" & TDataRc1.Fields("SRased").Value & "', " & _
-                                     "[SRasedE] = '" & TDataRc1.Fields("SRasedE").Value & "', " & _
-                                     "[Money] = '" & TDataRc1.Fields("Money").Value & "', " & _
-                                     "[RMoney] = '" & TDataRc1.Fields("RMoney").Value & "', " & _
-                                     "[Kind] = '" & TDataRc1.Fields("Kind").Value & "', " & _
-                                     "[KindE] = '" & TDataRc1.Fields("KindE").Value & "', " & _
-                                     "[KindR] = '" & TDataRc1.Fields("KindR").Value & "', " & _
+                                     "[SRased] = '" & Replace(TDataRc1.Fields("SRased").Value & "", "'", "''") & "', " & _
+                                     "[SRasedE] = '" & Replace(TDataRc1.Fields("SRasedE").Value & "", "'", "''") & "', " & _
+                                     "[Money] = '" & Replace(TDataRc1.Fields("Money").Value & "", "'", "''") & "', " & _
+                                     "[RMoney] = '" & Replace(TDataRc1.Fields("RMoney").Value & "", "'", "''") & "', " & _
+                                     "[Kind] = '" & Replace(TDataRc1.Fields("Kind").Value & "", "'", "''") & "', " & _
+                                     "[KindE] = '" & Replace(TDataRc1.Fields("KindE").Value & "", "'", "''") & "', " & _
+                                     "[KindR] = '" & Replace(TDataRc1.Fields("KindR").Value & "", "'", "''") & "', " & _
                                      "[Date] = '" & Format(TDataRc1.Fields("Date").Value, S_Date) & "', " & _
-                                     "[Note] = '" & TDataRc1.Fields("Note").Value & "', " & _
-                                     "[Nationality] = '" & TDataRc1.Fields("Nationality").Value & "', " & _
-                                     "[Phone1] = '" & TDataRc1.Fields("Phone1").Value & "', " & _
-                                     "[Phone2] = '" & TDataRc1.Fields("Phone2").Value & "', " & _
-                                     "[Phone3] = '" & TDataRc1.Fields("Phone3").Value & "', " & _
-                                     "[Fax] = '" & TDataRc1.Fields("Fax").Value & "', " & _
-                                     "[Identity] = '" & TDataRc1.Fields("Identity").Value & "', " & _
-                                     "[EMail] = '" & TDataRc1.Fields("EMail").Value & "', " & _
-                                     "[Web] = '" & TDataRc1.Fields("Web").Value & "', " & _
-                                     "[Addr1] = '" & TDataRc1.Fields("Addr1").Value & "', " & _
-                                     "[Addr2] = '" & TDataRc1.Fields("Addr2").Value & "', " & _
-                                     "[Addr3] = '" & TDataRc1.Fields("Addr3").Value & "', " & _
-                                     "[Addr4] = '" & TDataRc1.Fields("Addr4").Value & "', " & _
-                                     "[Addr5] = '" & TDataRc1.Fields("Addr5").Value & "', " & _
-                                     "[Addr6] = '" & TDataRc1.Fields("Addr6").Value & "', " & _
-                                     "[TSale] = '" & TDataRc1.Fields("TSale").Value & "', " & _
-                                     "[TSaleE] = '" & TDataRc1.Fields("TSaleE").Value & "', " & _
+                                     "[Note] = '" & Replace(TDataRc1.Fields("Note").Value & "", "'", "''") & "', " & _
+                                     "[Nationality] = '" & Replace(TDataRc1.Fields("Nationality").Value & "", "'", "''") & "', " & _
+                                     "[Phone1] = '" & Replace(TDataRc1.Fields("Phone1").Value & "", "'", "''") & "', " & _
+                                     "[Phone2] = '" & Replace(TDataRc1.Fields("Phone2").Value & "", "'", "''") & "', " & _
+                                     "[Phone3] = '" & Replace(TDataRc1.Fields("Phone3").Value & "", "'", "''") & "', " & _
+                                     "[Fax] = '" & Replace(TDataRc1.Fields("Fax").Value & "", "'", "''") & "', " & _
+                                     "[Identity] = '" & Replace(TDataRc1.Fields("Identity").Value & "", "'", "''") & "', " & _
+                                     "[EMail] = '" & Replace(TDataRc1.Fields("EMail").Value & "", "'", "''") & "', " & _
+                                     "[Web] = '" & Replace(TDataRc1.Fields("Web").Value & "", "'", "''") & "', " & _
+                                     "[Addr1] = '" & Replace(TDataRc1.Fields("Addr1").Value & "", "'", "''") & "', " & _
+                                     "[Addr2] = '" & Replace(TDataRc1.Fields("Addr2").Value & "", "'", "''") & "', " & _
+                                     "[Addr3] = '" & Replace(TDataRc1.Fields("Addr3").Value & "", "'", "''") & "', " & _
+                                     "[Addr4] = '" & Replace(TDataRc1.Fields("Addr4").Value & "", "'", "''") & "', " & _
+                                     "[Addr5] = '" & Replace(TDataRc1.Fields("Addr5").Value & "", "'", "''") & "', " & _
+                                     "[Addr6] = '" & Replace(TDataRc1.Fields("Addr6").Value & "", "'", "''") & "', " & _
+                                     "[TSale] = '" & Replace(TDataRc1.Fields("TSale").Value & "", "'", "''") & "', " & _
+                                     "[TSaleE] = '" & Replace(TDataRc1.Fields("TSaleE").Value & "", "'", "''") & "', " & _
                                      "[Discount] = " & TDataRc1.Fields("Discount").Value & ", " & _
                                      "[Gift] = " & Change_To_String(TDataRc1.Fields("Gift").Value) & ", " & _
-                                     "[TPay] = '" & TDataRc1.Fields("TPay").Value & "', " & _
-                                     "[TPayE] = '" & TDataRc1.Fields("TPayE").Value & "', " & _
-                                     "[Day] = '" & TDataRc1.Fields("Day").Value & "', " & _
+                                     "[TPay] = '" & Replace(TDataRc1.Fields("TPay").Value & "", "'", "''") & "', " & _
+                                     "[TPayE] = '" & Replace(TDataRc1.Fields("TPayE").Value & "", "'", "''") & "', " & _
+                                     "[Day] = '" & Replace(TDataRc1.Fields("Day").Value & "", "'", "''") & "', " & _
                                      "[PayPer] = " & TDataRc1.Fields("PayPer").Value & ", " & _
                                      "[SP] = " & Change_To_String(TDataRc1.Fields("SP").Value) & ", " & _
                                      "[Tools] = " & Change_To_String(TDataRc1.Fields("Tools").Value) & ", " & _
-                                     "[Select] = '" & TDataRc1.Fields("Select").Value & "', " & _
-                                     "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                                     "[Select] = '" & Replace(TDataRc1.Fields("Select").Value & "", "'", "''") & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
             Case "ACC_B"
                 Data_UpDate("ACC_B", "[FRased] = " & MSolM & ", " & _
-                                    "[Code] = '" & TDataRc1.Fields("Code").Value & "', " & _
-                                    "[Name] = '" & TDataRc1.Fields("Name").Value & "', " & _
-                                    "[CodeR] = '" & TDataRc1.Fields("CodeR").Value & "', " & _
-                                    "[NameR] = '" & TDataRc1.Fields("NameR").Value & "', " & _
+                                    "[Code] = '" & Replace(TDataRc1.Fields("Code").Value & "", "'", "''") & "', " & _
+                                    "[Name] = '" & Replace(TDataRc1.Fields("Name").Value & "", "'", "''") & "', " & _
+                                    "[CodeR] = '" & Replace(TDataRc1.Fields("CodeR").Value & "", "'", "''") & "', " & _
+                                    "[NameR] = '" & Replace(TDataRc1.Fields("NameR").Value & "", "'", "''") & "', " & _
                                     "[Mos] = " & TDataRc1.Fields("Mos").Value & ", " & _
                                     "[NoName] = " & Change_To_String(TDataRc1.Fields("NoName").Value) & ", " & _
-                                    "[SNoName] = '" & TDataRc1.Fields("SNoName").Value & "', " & _
-                                    "[SNoNameE] = '" & TDataRc1.Fields("SNoNameE").Value & "', " & _
+                                    "[SNoName] = '" & Replace(TDataRc1.Fields("SNoName").Value & "", "'", "''") & "', " & _
+                                    "[SNoNameE] = '" & Replace(TDataRc1.Fields("SNoNameE").Value & "", "'", "''") & "', " & _
                                     "[Maden] = " & TDataRc1.Fields("Maden").Value & ", " & _
                                     "[Daen] = " & TDataRc1.Fields("Daen").Value & ", " & _
                                     "[Rased] = " & TDataRc1.Fields("Rased").Value & ", " & _
-                                    "[SRased] = '" & TDataRc1.Fields("SRased").Value & "', " & _
-                                    "[SRasedE] = '" & TDataRc1.Fields("SRasedE").Value & "', " & _
-                                    "[Money] = '" & TDataRc1.Fields("Money").Value & "', " & _
-                                    "[RMoney] = '" & TDataRc1.Fields("RMoney").Value & "', " & _
-                                    "[KindR] = '" & TDataRc1.Fields("KindR").Value & "', " & _
-                                    "[Note] = '" & TDataRc1.Fields("Note").Value & "', " & _
-                                    "[Nationality] = '" & TDataRc1.Fields("Nationality").Value & "', " & _
-                                    "[Phone1] = '" & TDataRc1.Fields("Phone1").Value & "', " & _
-                                    "[Phone2] = '" & TDataRc1.Fields("Phone2").Value & "', " & _
-                                    "[Phone3] = '" & TDataRc1.Fields("Phone3").Value & "', " & _
-                                    "[Fax] = '" & TDataRc1.Fields("Fax").Value & "', " & _
-                                    "[Identity] = '" & TDataRc1.Fields("Identity").Value & "', " & _
-                                    "[Addr1] = '" & TDataRc1.Fields("Addr1").Value & "', " & _
-                                    "[Addr2] = '" & TDataRc1.Fields("Addr2").Value & "', " & _
-                                    "[Addr3] = '" & TDataRc1.Fields("Addr3").Value & "', " & _
-                                    "[Addr4] = '" & TDataRc1.Fields("Addr4").Value & "', " & _
-                                    "[Addr5] = '" & TDataRc1.Fields("Addr5").Value & "', " & _
-                                    "[Addr6] = '" & TDataRc1.Fields("Addr6").Value & "', " & _
+                                    "[SRased] = '" & Replace(TDataRc1.Fields("SRased").Value & "", "'", "''") & "', " & _
+                                    "[SRasedE] = '" & Replace(TDataRc1.Fields("SRasedE").Value & "", "'", "''") & "', " & _
+                                    "[Money] = '" & Replace(TDataRc1.Fields("Money").Value & "", "'", "''") & "', " & _
+                                    "[RMoney] = '" & Replace(TDataRc1.Fields("RMoney").Value & "", "'", "''") & "', " & _
+                                    "[KindR] = '" & Replace(TDataRc1.Fields("KindR").Value & "", "'", "''") & "', " & _
+                                    "[Note] = '" & Replace(TDataRc1.Fields("Note").Value & "", "'", "''") & "', " & _
+                                    "[Nationality] = '" & Replace(TDataRc1.Fields("Nationality").Value & "", "'", "''") & "', " & _
+                                    "[Phone1] = '" & Replace(TDataRc1.Fields("Phone1").Value & "", "'", "''") & "', " & _
+                                    "[Phone2] = '" & Replace(TDataRc1.Fields("Phone2").Value & "", "'", "''") & "', " & _
+                                    "[Phone3] = '" & Replace(TDataRc1.Fields("Phone3").Value & "", "'", "''") & "', " & _
+                                    "[Fax] = '" & Replace(TDataRc1.Fields("Fax").Value & "", "'", "''") & "', " & _
+                                    "[Identity] = '" & Replace(TDataRc1.Fields("Identity").Value & "", "'", "''") & "', " & _
+                                    "[Addr1] = '" & Replace(TDataRc1.Fields("Addr1").Value & "", "'", "''") & "', " & _
+                                    "[Addr2] = '" & Replace(TDataRc1.Fields("Addr2").Value & "", "'", "''") & "', " & _
+                                    "[Addr3] = '" & Replace(TDataRc1.Fields("Addr3").Value & "", "'", "''") & "', " & _
+                                    "[Addr4] = '" & Replace(TDataRc1.Fields("Addr4").Value & "", "'", "''") & "', " & _
+                                    "[Addr5] = '" & Replace(TDataRc1.Fields("Addr5").Value & "", "'", "''") & "', " & _
+                                    "[Addr6] = '" & Replace(TDataRc1.Fields("Addr6").Value & "", "'", "''") & "', " & _
                                     "[Allow] = " & TDataRc1.Fields("Allow").Value & ", " & _
                                     "[SP] = " & Change_To_String(TDataRc1.Fields("SP").Value) & ", " & _
-                                    "[Select] = '" & TDataRc1.Fields("Select").Value & "', " & _
-                                    "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                                    "[Select] = '" & Replace(TDataRc1.Fields("Select").Value & "", "'", "''") & "', " & _
+                                    "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                     "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                     " Where [Number] = " & X)
 
             Case "ACC_D"
                 Data_UpDate("ACC_D", "[Date] = '" & Format(TDataRc1.Fields("Date").Value, S_Date) & "', " & _
                                      "[NumB] = " & TDataRc1.Fields("NumB").Value & ", " & _
-                                     "[NumRec] = '" & TDataRc1.Fields("NumRec").Value & "', " & _
+                                     "[NumRec] = '" & Replace(TDataRc1.Fields("NumRec").Value & "", "'", "''") & "', " & _
                                      "[NumInv] = " & tNumInv & ", [Code] = " & InvCode & ", " & _
-                                     "[NoInv] = '" & TDataRc1.Fields("NoInv").Value & "', " & _
+                                     "[NoInv] = '" & Replace(TDataRc1.Fields("NoInv").Value & "", "'", "''") & "', " & _
                                      "[NoInvE] = '" & To_English(TDataRc1.Fields("NoInv").Value) & "', " & _
                                      "[Maden] = " & TDataRc1.Fields("Maden").Value & ", " & _
                                      "[Daen] = " & TDataRc1.Fields("Daen").Value & ", " & _
                                      "[Betwen] = " & TDataRc1.Fields("Betwen").Value & ", " & _
-                                     "[Money] = '" & TDataRc1.Fields("Money").Value & "', " & _
-                                     "[RMoney] = '" & TDataRc1.Fields("RMoney").Value & "', " & _
+                                     "[Money] = '" & Replace(TDataRc1.Fields("Money").Value & "", "'", "''") & "', " & _
+                                     "[RMoney] = '" & Replace(TDataRc1.Fields("RMoney").Value & "", "'", "''") & "', " & _
                                      "[SolM] = " & TDataRc1.Fields("SolM").Value & ", " & _
                                      "[NumCodeD] = " & TDataRc1.Fields("NumCodeD").Value & ", " & _
-                                     "[CodeD] = '" & TDataRc1.Fields("CodeD").Value & "', " & _
-                                     "[NameD] = '" & TDataRc1.Fields("NameD").Value & "', " & _
-                                     "[Note] = '" & TDataRc1.Fields("Note").Value & "', " & _
+                                     "[CodeD] = '" & Replace(TDataRc1.Fields("CodeD").Value & "", "'", "''") & "', " & _
+                                     "[NameD] = '" & Replace(TDataRc1.Fields("NameD").Value & "", "'", "''") & "', " & _
+                                     "[Note] = '" & Replace(TDataRc1.Fields("Note").Value & "", "'", "''") & "', " & _
                                      "[Abeer] = " & Change_To_String(TDataRc1.Fields("Abeer").Value) & ", " & _
                                      "[SP] = " & Change_To_String(TDataRc1.Fields("SP").Value) & ", " & _
                                      "[Audit] = " & Change_To_String(TDataRc1.Fields("Audit").Value) & ", " & _
                                      "[Send] = " & Change_To_String(TDataRc1.Fields("Send").Value) & ", " & _
-                                     "[SSend] = '" & TDataRc1.Fields("SSend").Value & "', " & _
-                                     "[SSendE] = '" & TDataRc1.Fields("SSendE").Value & "', " & _
-                                     "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                                     "[SSend] = '" & Replace(TDataRc1.Fields("SSend").Value & "", "'", "''") & "', " & _
+                                     "[SSendE] = '" & Replace(TDataRc1.Fields("SSendE").Value & "", "'", "''") & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
             Case "ACC_E"
                 Data_Insert("ACC_E", "[Number], [Num], [Money], [RMoney], [SolM], [NumCode], [Code], [Name], [Maden], [Daen], " & _
                             "[Note], [Abeer], [SNumInv], [NumInv], [SNumDoc], [NumDoc], [Type], [NCustomer], [CCode], [Customer], " & _
-                            "[Date]", X & ", " & TDataRc2.Fields("Num").Value & ", '" & TDataRc2.Fields("Money").Value & "', " & _
-                            "'" & TDataRc2.Fields("RMoney").Value & "', " & TDataRc2.Fields("SolM").Value & ", " & TDataRc2.Fields("NumCode").Value & ", '" & TDataRc2.Fields("Code").Value & "', " & _
-                            "'" & TDataRc2.Fields("Name").Value & "', " & TDataRc2.Fields("Maden").Value & ", " & TDataRc2.Fields("Daen").Value & ", '" & TDataRc2.Fields("Note").Value & "', " & _
-                            Change_To_String(TDataRc2.Fields("Abeer").Value) & ", '" & TDataRc2.Fields("SNumInv").Value & "', " & TDataRc2.Fields("NumInv").Value & ", '" & TDataRc2.Fields("SNumDoc").Value & "', " & _
+                            "[Date]", X & ", " & TDataRc2.Fields("Num").Value & ", '" & Replace(TDataRc2.Fields("Money").Value & "", "'", "''") & "', " & _
+                            "'" & Replace(TDataRc2.Fields("RMoney").Value & "", "'", "''") & "', " & TDataRc2.Fields("SolM").Value & ", " & TDataRc2.Fields("NumCode").Value & ", '" & Replace(TDataRc2.Fields("Code").Value & "", "'", "''") & "', " & _
+                            "'" & Replace(TDataRc2.Fields("Name").Value & "", "'", "''") & "', " & TDataRc2.Fields("Maden").Value & ", " & TDataRc2.Fields("Daen").Value & ", '" & Replace(TDataRc2.Fields("Note").Value & "", "'", "''") & "', " & _
+                            Change_To_String(TDataRc2.Fields("Abeer").Value) & ", '" & Replace(TDataRc2.Fields("SNumInv").Value & "", "'", "''") & "', " & TDataRc2.Fields("NumInv").Value & ", '" & Replace(TDataRc2.Fields("SNumDoc").Value & "", "'", "''") & "', " & _
                             TDataRc2.Fields("NumDoc").Value & ", " & TDataRc2.Fields("Type").Value & ", " & _
-                            TDataRc2.Fields("NCustomer").Value & ", '" & TDataRc2.Fields("CCode").Value & "', '" & TDataRc2.Fields("Customer").Value & "', '" & _
+                            TDataRc2.Fields("NCustomer").Value & ", '" & Replace(TDataRc2.Fields("CCode").Value & "", "'", "''") & "', '" & Replace(TDataRc2.Fields("Customer").Value & "", "'", "''") & "', '" & _
                             Format(TDataRc2.Fields("Date").Value, S_Date) & "'")
 
             Case "ACC_K"
                 Data_UpDate("ACC_K", "[NumRec1] = " & NumQ & ", [NumB] = " & TDataRc.Fields("NumB").Value & ", " & _
-                                        "[NumDoc] = '" & TDataRc.Fields("NumDoc").Value & "', " & _
-                                        "[Type] = '" & TDataRc.Fields("Type").Value & "', " & _
-                                        "[NoInv] = '" & TDataRc.Fields("NoInv").Value & "', " & _
+                                        "[NumDoc] = '" & Replace(TDataRc.Fields("NumDoc").Value & "", "'", "''") & "', " & _
+                                        "[Type] = '" & Replace(TDataRc.Fields("Type").Value & "", "'", "''") & "', " & _
+                                        "[NoInv] = '" & Replace(TDataRc.Fields("NoInv").Value & "", "'", "''") & "', " & _
                                         "[NoInvE] = '" & To_English(TDataRc.Fields("NoInv").Value) & "', " & _
                                         "[FDate] = '" & Format(TDataRc.Fields("FDate").Value, S_Date) & "', " & _
                                         "[TDate] = '" & Format(TDataRc.Fields("TDate").Value, S_Date) & "', " & _
-                                        "[PDate] = '" & TDataRc.Fields("PDate").Value & "', " & _
-                                        "[RDate] = '" & TDataRc.Fields("RDate").Value & "', " & _
-                                        "[EnDate] = '" & TDataRc.Fields("EnDate").Value & "', " & _
-                                        "[EmDate] = '" & TDataRc.Fields("EmDate").Value & "', " & _
+                                        "[PDate] = '" & Replace(TDataRc.Fields("PDate").Value & "", "'", "''") & "', " & _
+                                        "[RDate] = '" & Replace(TDataRc.Fields("RDate").Value & "", "'", "''") & "', " & _
+                                        "[EnDate] = '" & Replace(TDataRc.Fields("EnDate").Value & "", "'", "''") & "', " & _
+                                        "[EmDate] = '" & Replace(TDataRc.Fields("EmDate").Value & "", "'", "''") & "', " & _
                                         "[NumRec2] = " & TDataRc.Fields("NumRec2").Value & ", " & _
                                         "[NumRec3] = " & TDataRc.Fields("NumRec3").Value & ", " & _
                                         "[NumRec4] = " & TDataRc.Fields("NumRec4").Value & ", " & _
@@ -154,88 +154,88 @@ Partial Public Class FrmImp2
                                         "[Part1] = " & Change_To_String(TDataRc.Fields("Part1").Value) & ", " & _
                                         "[Amount] = " & TDataRc.Fields("Amount").Value & ", " & _
                                         "[SolPay] = " & TDataRc.Fields("SolPay").Value & ", " & _
-                                        "[Money] = '" & TDataRc.Fields("Money").Value & "', " & _
-                                        "[RMoney] = '" & TDataRc.Fields("RMoney").Value & "', " & _
+                                        "[Money] = '" & Replace(TDataRc.Fields("Money").Value & "", "'", "''") & "', " & _
+                                        "[RMoney] = '" & Replace(TDataRc.Fields("RMoney").Value & "", "'", "''") & "', " & _
                                         "[SolM] = " & TDataRc.Fields("SolM").Value & ", " & _
                                         "[NumCode1] = " & TDataRc.Fields("NumCode1").Value & ", " & _
-                                        "[Code1] = '" & TDataRc.Fields("Code1").Value & "', " & _
-                                        "[Name1] = '" & TDataRc.Fields("Name1").Value & "', " & _
+                                        "[Code1] = '" & Replace(TDataRc.Fields("Code1").Value & "", "'", "''") & "', " & _
+                                        "[Name1] = '" & Replace(TDataRc.Fields("Name1").Value & "", "'", "''") & "', " & _
                                         "[NumCode2] = " & TDataRc.Fields("NumCode2").Value & ", " & _
-                                        "[Code2] = '" & TDataRc.Fields("Code2").Value & "', " & _
-                                        "[Name2] = '" & TDataRc.Fields("Name2").Value & "', " & _
+                                        "[Code2] = '" & Replace(TDataRc.Fields("Code2").Value & "", "'", "''") & "', " & _
+                                        "[Name2] = '" & Replace(TDataRc.Fields("Name2").Value & "", "'", "''") & "', " & _
                                         "[NumCode3] = " & TDataRc.Fields("NumCode3").Value & ", " & _
-                                        "[Code3] = '" & TDataRc.Fields("Code3").Value & "', " & _
-                                        "[Name3] = '" & TDataRc.Fields("Name3").Value & "', " & _
+                                        "[Code3] = '" & Replace(TDataRc.Fields("Code3").Value & "", "'", "''") & "', " & _
+                                        "[Name3] = '" & Replace(TDataRc.Fields("Name3").Value & "", "'", "''") & "', " & _
                                         "[NCustomer] = " & TDataRc.Fields("NCustomer").Value & ", " & _
-                                        "[CCode] = '" & TDataRc.Fields("CCode").Value & "', " & _
-                                        "[Customer] = '" & TDataRc.Fields("Customer").Value & "', " & _
-                                        "[Note] = '" & TDataRc.Fields("Note").Value & "', " & _
+                                        "[CCode] = '" & Replace(TDataRc.Fields("CCode").Value & "", "'", "''") & "', " & _
+                                        "[Customer] = '" & Replace(TDataRc.Fields("Customer").Value & "", "'", "''") & "', " & _
+                                        "[Note] = '" & Replace(TDataRc.Fields("Note").Value & "", "'", "''") & "', " & _
                                         "[TypeInv] = " & TDataRc.Fields("TypeInv").Value & ", " & _
                                         "[NumInv] = " & TDataRc.Fields("NumInv").Value & ", " & _
-                                        "[SNumInv] = '" & TDataRc.Fields("SNumInv").Value & "', " & _
+                                        "[SNumInv] = '" & Replace(TDataRc.Fields("SNumInv").Value & "", "'", "''") & "', " & _
                                         "[Audit] = " & Change_To_String(TDataRc.Fields("Audit").Value) & ", " & _
                                         "[SP] = " & Change_To_String(TDataRc.Fields("SP").Value) & ", " & _
                                         "[Send] = " & Change_To_String(TDataRc.Fields("Send").Value) & ", " & _
-                                        "[SSend] = '" & TDataRc.Fields("SSend").Value & "', " & _
-                                        "[SSendE] = '" & TDataRc.Fields("SSendE").Value & "', " & _
-                                        "[SPay] = '" & TDataRc.Fields("SPay").Value & "', " & _
-                                        "[SPayE] = '" & TDataRc.Fields("SPayE").Value & "', " & _
-                                        "[UserName] = '" & TDataRc.Fields("UserName").Value & "', " & _
+                                        "[SSend] = '" & Replace(TDataRc.Fields("SSend").Value & "", "'", "''") & "', " & _
+                                        "[SSendE] = '" & Replace(TDataRc.Fields("SSendE").Value & "", "'", "''") & "', " & _
+                                        "[SPay] = '" & Replace(TDataRc.Fields("SPay").Value & "", "'", "''") & "', " & _
+                                        "[SPayE] = '" & Replace(TDataRc.Fields("SPayE").Value & "", "'", "''") & "', " & _
+                                        "[UserName] = '" & Replace(TDataRc.Fields("UserName").Value & "", "'", "''") & "', " & _
                                         "[LastDate] = '" & Format(TDataRc.Fields("LastDate").Value, S_Date) & "'", _
                                         " Where [Number] = " & X)
 
             Case "ACC_S"
                 Data_UpDate("ACC_S", "[NumRec] = " & NumQ & ", [Date] = '" & Format(TDataRc.Fields("Date").Value, S_Date) & "', " & _
                                      "[NumB] = " & TDataRc.Fields("NumB").Value & ", " & _
-                                     "[NumInv] = '" & TDataRc.Fields("NumInv").Value & "', " & _
+                                     "[NumInv] = '" & Replace(TDataRc.Fields("NumInv").Value & "", "'", "''") & "', " & _
                                      "[CodeInv] = " & TDataRc.Fields("CodeInv").Value & ", " & _
-                                     "[NoInv] = '" & TDataRc.Fields("NoInv").Value & "', " & _
+                                     "[NoInv] = '" & Replace(TDataRc.Fields("NoInv").Value & "", "'", "''") & "', " & _
                                      "[NoInvE] = '" & To_English(TDataRc.Fields("NoInv").Value) & "', " & _
                                      "[Total] = " & TDataRc.Fields("Total").Value & ", " & _
                                      "[NDoc] = " & TDataRc.Fields("NDoc").Value & ", " & _
-                                     "[Money] = '" & TDataRc.Fields("Money").Value & "', " & _
-                                     "[RMoney] = '" & TDataRc.Fields("RMoney").Value & "', " & _
+                                     "[Money] = '" & Replace(TDataRc.Fields("Money").Value & "", "'", "''") & "', " & _
+                                     "[RMoney] = '" & Replace(TDataRc.Fields("RMoney").Value & "", "'", "''") & "', " & _
                                      "[SolM] = " & TDataRc.Fields("SolM").Value & ", " & _
                                      "[NumCode1] = " & TDataRc.Fields("NumCode1").Value & ", " & _
-                                     "[Code1] = '" & TDataRc.Fields("Code1").Value & "', " & _
-                                     "[Name1] = '" & TDataRc.Fields("Name1").Value & "', " & _
+                                     "[Code1] = '" & Replace(TDataRc.Fields("Code1").Value & "", "'", "''") & "', " & _
+                                     "[Name1] = '" & Replace(TDataRc.Fields("Name1").Value & "", "'", "''") & "', " & _
                                      "[NumCode2] = " & TDataRc.Fields("NumCode2").Value & ", " & _
-                                     "[Code2] = '" & TDataRc.Fields("Code2").Value & "', " & _
-                                     "[Name2] = '" & TDataRc.Fields("Name2").Value & "', " & _
-                                     "[Note] = '" & TDataRc.Fields("Note").Value & "', " & _
+                                     "[Code2] = '" & Replace(TDataRc.Fields("Code2").Value & "", "'", "''") & "', " & _
+                                     "[Name2] = '" & Replace(TDataRc.Fields("Name2").Value & "", "'", "''") & "', " & _
+                                     "[Note] = '" & Replace(TDataRc.Fields("Note").Value & "", "'", "''") & "', " & _
                                      "[Audit] = " & Change_To_String(TDataRc.Fields("Audit").Value) & ", " & _
                                      "[SP] = " & Change_To_String(TDataRc.Fields("SP").Value) & ", " & _
                                      "[Send] = " & Change_To_String(TDataRc.Fields("Send").Value) & ", " & _
-                                     "[SSend] = '" & TDataRc.Fields("SSend").Value & "', " & _
-                                     "[SSendE] = '" & TDataRc.Fields("SSendE").Value & "', " & _
-                                     "[UserName] = '" & TDataRc.Fields("UserName").Value & "', " & _
+                                     "[SSend] = '" & Replace(TDataRc.Fields("SSend").Value & "", "'", "''") & "', " & _
+                                     "[SSendE] = '" & Replace(TDataRc.Fields("SSendE").Value & "", "'", "''") & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
             Case "ACC_T"
                 Data_Insert("ACC_T", "[Number], [Num], [NumK], [NumDoc], [Amount], [Note]", X & ", " & TDataRc2.Fields("Num").Value & ", " & TDataRc2.Fields("NumK").Value & ", '" & _
-                            TDataRc2.Fields("NumDoc").Value & "', " & TDataRc2.Fields("Amount").Value & ", '" & TDataRc2.Fields("Note").Value & "'")
+                            Replace(TDataRc2.Fields("NumDoc").Value & "", "'", "''") & "', " & TDataRc2.Fields("Amount").Value & ", '" & Replace(TDataRc2.Fields("Note").Value & "", "'", "''") & "'")
 
             Case "ACC_X"
-                Data_UpDate("ACC_X", "[Note] = '" & TDataRc1.Fields("Note").Value & "', " & _
-                                     "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                Data_UpDate("ACC_X", "[Note] = '" & Replace(TDataRc1.Fields("Note").Value & "", "'", "''") & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
             Case "ACC_Y"
-                Data_UpDate("ACC_Y", "[Money] = '" & TDataRc1.Fields("Money").Value & "', " & _
-                                     "[RMoney] = '" & TDataRc1.Fields("RMoney").Value & "', " & _
-                                     "[PMoney] = '" & TDataRc1.Fields("PMoney").Value & "', " & _
+                Data_UpDate("ACC_Y", "[Money] = '" & Replace(TDataRc1.Fields("Money").Value & "", "'", "''") & "', " & _
+                                     "[RMoney] = '" & Replace(TDataRc1.Fields("RMoney").Value & "", "'", "''") & "', " & _
+                                     "[PMoney] = '" & Replace(TDataRc1.Fields("PMoney").Value & "", "'", "''") & "', " & _
                                      "[SolM] = " & TDataRc1.Fields("SolM").Value & ", " & _
                                      "[SolN] = " & TDataRc1.Fields("SolN").Value & ", " & _
                                      "[SolO] = " & TDataRc1.Fields("SolO").Value & ", " & _
-                                     "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
             Case "ACC_Z"
-                Data_UpDate("ACC_Z", "[Ras] = '" & TDataRc1.Fields("Ras").Value & "', " & _
-                                     "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                Data_UpDate("ACC_Z", "[Ras] = '" & Replace(TDataRc1.Fields("Ras").Value & "", "'", "''") & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
@@ -245,78 +245,78 @@ Partial Public Class FrmImp2
                     gStr = gStr & "[Check" & J & "] = " & Change_To_String(TDataRc1.Fields("Check" & J).Value) & ", "
                 Next J
                 For J = 1 To 14
-                    gStr = gStr & "[Code" & J & "] = '" & TDataRc1.Fields("Code" & J).Value & "', "
-                    gStr = gStr & "[Name" & J & "] = '" & TDataRc1.Fields("Name" & J).Value & "', "
+                    gStr = gStr & "[Code" & J & "] = '" & Replace(TDataRc1.Fields("Code" & J).Value & "", "'", "''") & "', "
+                    gStr = gStr & "[Name" & J & "] = '" & Replace(TDataRc1.Fields("Name" & J).Value & "", "'", "''") & "', "
                     gStr = gStr & "[NumCode" & J & "] = " & TDataRc1.Fields("NumCode" & J).Value & ", "
                 Next J
                 Data_UpDate("Constants", gStr & _
-                                     "[Group] = '" & TDataRc1.Fields("Group").Value & "', " & _
-                                     "[Stock] = '" & TDataRc1.Fields("Stock").Value & "', " & _
-                                     "[Kind] = '" & TDataRc1.Fields("Kind").Value & "', " & _
-                                     "[Money] = '" & TDataRc1.Fields("Money").Value & "', " & _
-                                     "[SalePrice] = '" & TDataRc1.Fields("SalePrice").Value & "', " & _
-                                     "[SalePriceE] = '" & TDataRc1.Fields("SalePriceE").Value & "', " & _
-                                     "[PurPrice] = '" & TDataRc1.Fields("PurPrice").Value & "', " & _
-                                     "[PurPriceE] = '" & TDataRc1.Fields("PurPriceE").Value & "', " & _
-                                     "[Title1] = '" & TDataRc1.Fields("Title1").Value & "', " & _
-                                     "[Title2] = '" & TDataRc1.Fields("Title2").Value & "', " & _
-                                     "[Title3] = '" & TDataRc1.Fields("Title3").Value & "'", _
+                                     "[Group] = '" & Replace(TDataRc1.Fields("Group").Value & "", "'", "''") & "', " & _
+                                     "[Stock] = '" & Replace(TDataRc1.Fields("Stock").Value & "", "'", "''") & "', " & _
+                                     "[Kind] = '" & Replace(TDataRc1.Fields("Kind").Value & "", "'", "''") & "', " & _
+                                     "[Money] = '" & Replace(TDataRc1.Fields("Money").Value & "", "'", "''") & "', " & _
+                                     "[SalePrice] = '" & Replace(TDataRc1.Fields("SalePrice").Value & "", "'", "''") & "', " & _
+                                     "[SalePriceE] = '" & Replace(TDataRc1.Fields("SalePriceE").Value & "", "'", "''") & "', " & _
+                                     "[PurPrice] = '" & Replace(TDataRc1.Fields("PurPrice").Value & "", "'", "''") & "', " & _
+                                     "[PurPriceE] = '" & Replace(TDataRc1.Fields("PurPriceE").Value & "", "'", "''") & "', " & _
+                                     "[Title1] = '" & Replace(TDataRc1.Fields("Title1").Value & "", "'", "''") & "', " & _
+                                     "[Title2] = '" & Replace(TDataRc1.Fields("Title2").Value & "", "'", "''") & "', " & _
+                                     "[Title3] = '" & Replace(TDataRc1.Fields("Title3").Value & "", "'", "''") & "'", _
                                      " Where [Number] = " & X)
 
             Case "Phones"
-                Data_UpDate("Phones", "[Code] = '" & TDataRc1.Fields("Code").Value & "', " & _
-                                     "[FirstName] = '" & TDataRc1.Fields("FirstName").Value & "', " & _
-                                     "[LastName] = '" & TDataRc1.Fields("LastName").Value & "', " & _
-                                     "[Father] = '" & TDataRc1.Fields("Father").Value & "', " & _
-                                     "[Mother] = '" & TDataRc1.Fields("Mother").Value & "', " & _
-                                     "[Palce] = '" & TDataRc1.Fields("Palce").Value & "', " & _
-                                     "[Birthday] = '" & TDataRc1.Fields("Birthday").Value & "', " & _
-                                     "[DateBegin] = '" & TDataRc1.Fields("DateBegin").Value & "', " & _
-                                     "[DateEnd] = '" & TDataRc1.Fields("DateEnd").Value & "', " & _
-                                     "[Nationality] = '" & TDataRc1.Fields("Nationality").Value & "', " & _
-                                     "[Phone1] = '" & TDataRc1.Fields("Phone1").Value & "', " & _
-                                     "[Phone2] = '" & TDataRc1.Fields("Phone2").Value & "', " & _
-                                     "[Phone3] = '" & TDataRc1.Fields("Phone3").Value & "', " & _
-                                     "[Fax] = '" & TDataRc1.Fields("Fax").Value & "', " & _
-                                     "[EMail] = '" & TDataRc1.Fields("EMail").Value & "', " & _
-                                     "[Web] = '" & TDataRc1.Fields("Web").Value & "', " & _
-                                     "[Addr1] = '" & TDataRc1.Fields("Addr1").Value & "', " & _
-                                     "[Addr2] = '" & TDataRc1.Fields("Addr2").Value & "', " & _
-                                     "[Addr3] = '" & TDataRc1.Fields("Addr3").Value & "', " & _
-                                     "[Addr4] = '" & TDataRc1.Fields("Addr4").Value & "', " & _
-                                     "[Addr5] = '" & TDataRc1.Fields("Addr5").Value & "', " & _
-                                     "[Addr6] = '" & TDataRc1.Fields("Addr6").Value & "', " & _
-                                     "[Job] = '" & TDataRc1.Fields("Job").Value & "', " & _
-                                     "[Mark] = '" & TDataRc1.Fields("Mark").Value & "', " & _
-                                     "[ByName] = '" & TDataRc1.Fields("ByName").Value & "', " & _
-                                     "[Note] = '" & TDataRc1.Fields("Note").Value & "', " & _
-                                     "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                Data_UpDate("Phones", "[Code] = '" & Replace(TDataRc1.Fields("Code").Value & "", "'", "''") & "', " & _
+                                     "[FirstName] = '" & Replace(TDataRc1.Fields("FirstName").Value & "", "'", "''") & "', " & _
+                                     "[LastName] = '" & Replace(TDataRc1.Fields("LastName").Value & "", "'", "''") & "', " & _
+                                     "[Father] = '" & Replace(TDataRc1.Fields("Father").Value & "", "'", "''") & "', " & _
+                                     "[Mother] = '" & Replace(TDataRc1.Fields("Mother").Value & "", "'", "''") & "', " & _
+                                     "[Palce] = '" & Replace(TDataRc1.Fields("Palce").Value & "", "'", "''") & "', " & _
+                                     "[Birthday] = '" & Replace(TDataRc1.Fields("Birthday").Value & "", "'", "''") & "', " & _
+                                     "[DateBegin] = '" & Replace(TDataRc1.Fields("DateBegin").Value & "", "'", "''") & "', " & _
+                                     "[DateEnd] = '" & Replace(TDataRc1.Fields("DateEnd").Value & "", "'", "''") & "', " & _
+                                     "[Nationality] = '" & Replace(TDataRc1.Fields("Nationality").Value & "", "'", "''") & "', " & _
+                                     "[Phone1] = '" & Replace(TDataRc1.Fields("Phone1").Value & "", "'", "''") & "', " & _
+                                     "[Phone2] = '" & Replace(TDataRc1.Fields("Phone2").Value & "", "'", "''") & "', " & _
+                                     "[Phone3] = '" & Replace(TDataRc1.Fields("Phone3").Value & "", "'", "''") & "', " & _
+                                     "[Fax] = '" & Replace(TDataRc1.Fields("Fax").Value & "", "'", "''") & "', " & _
+                                     "[EMail] = '" & Replace(TDataRc1.Fields("EMail").Value & "", "'", "''") & "', " & _
+                                     "[Web] = '" & Replace(TDataRc1.Fields("Web").Value & "", "'", "''") & "', " & _
+                                     "[Addr1] = '" & Replace(TDataRc1.Fields("Addr1").Value & "", "'", "''") & "', " & _
+                                     "[Addr2] = '" & Replace(TDataRc1.Fields("Addr2").Value & "", "'", "''") & "', " & _
+                                     "[Addr3] = '" & Replace(TDataRc1.Fields("Addr3").Value & "", "'", "''") & "', " & _
+                                     "[Addr4] = '" & Replace(TDataRc1.Fields("Addr4").Value & "", "'", "''") & "', " & _
+                                     "[Addr5] = '" & Replace(TDataRc1.Fields("Addr5").Value & "", "'", "''") & "', " & _
+                                     "[Addr6] = '" & Replace(TDataRc1.Fields("Addr6").Value & "", "'", "''") & "', " & _
+                                     "[Job] = '" & Replace(TDataRc1.Fields("Job").Value & "", "'", "''") & "', " & _
+                                     "[Mark] = '" & Replace(TDataRc1.Fields("Mark").Value & "", "'", "''") & "', " & _
+                                     "[ByName] = '" & Replace(TDataRc1.Fields("ByName").Value & "", "'", "''") & "', " & _
+                                     "[Note] = '" & Replace(TDataRc1.Fields("Note").Value & "", "'", "''") & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
             Case "Stock_A"
-                Data_UpDate("Stock_A", "[Code] = '" & TDataRc1.Fields("Code").Value & "', " & _
-                                        "[NameA] = '" & TDataRc1.Fields("NameA").Value & "', " & _
-                                        "[NameE] = '" & TDataRc1.Fields("NameE").Value & "', " & _
-                                        "[NoPec] = '" & TDataRc1.Fields("NoPec").Value & "', " & _
-                                        "[NoPecE] = '" & TDataRc1.Fields("NoPecE").Value & "', " & _
+                Data_UpDate("Stock_A", "[Code] = '" & Replace(TDataRc1.Fields("Code").Value & "", "'", "''") & "', " & _
+                                        "[NameA] = '" & Replace(TDataRc1.Fields("NameA").Value & "", "'", "''") & "', " & _
+                                        "[NameE] = '" & Replace(TDataRc1.Fields("NameE").Value & "", "'", "''") & "', " & _
+                                        "[NoPec] = '" & Replace(TDataRc1.Fields("NoPec").Value & "", "'", "''") & "', " & _
+                                        "[NoPecE] = '" & Replace(TDataRc1.Fields("NoPecE").Value & "", "'", "''") & "', " & _
                                         "[Gather] = " & Change_To_String(TDataRc1.Fields("Gather").Value) & ", " & _
-                                        "[FileName] = '" & TDataRc1.Fields("FileName").Value & "', " & _
+                                        "[FileName] = '" & Replace(TDataRc1.Fields("FileName").Value & "", "'", "''") & "', " & _
                                         "[GNum] = " & TDataRc1.Fields("GNum").Value & ", " & _
-                                        "[GCode] = '" & TDataRc1.Fields("GCode").Value & "', " & _
-                                        "[Group] = '" & TDataRc1.Fields("Group").Value & "', " & _
-                                        "[Quality] = '" & TDataRc1.Fields("Quality").Value & "', " & _
-                                        "[Mensure] = '" & TDataRc1.Fields("Mensure").Value & "', " & _
-                                        "[Source] = '" & TDataRc1.Fields("Source").Value & "', " & _
-                                        "[Place] = '" & TDataRc1.Fields("Place").Value & "', " & _
-                                        "[Maker] = '" & TDataRc1.Fields("Maker").Value & "', " & _
-                                        "[Color] = '" & TDataRc1.Fields("Color").Value & "', " & _
-                                        "[Origin] = '" & TDataRc1.Fields("Origin").Value & "', " & _
-                                        "[Style] = '" & TDataRc1.Fields("Style").Value & "', " & _
-                                        "[Type1] = '" & TDataRc1.Fields("Type1").Value & "', " & _
-                                        "[Type2] = '" & TDataRc1.Fields("Type2").Value & "', " & _
-                                        "[Serial1] = '" & TDataRc1.Fields("Serial1").Value & "', " & _
-                                        "[Serial2] = '" & TDataRc1.Fields("Serial2").Value & "', " & _
+                                        "[GCode] = '" & Replace(TDataRc1.Fields("GCode").Value & "", "'", "''") & "', " & _
+                                        "[Group] = '" & Replace(TDataRc1.Fields("Group").Value & "", "'", "''") & "', " & _
+                                        "[Quality] = '" & Replace(TDataRc1.Fields("Quality").Value & "", "'", "''") & "', " & _
+                                        "[Mensure] = '" & Replace(TDataRc1.Fields("Mensure").Value & "", "'", "''") & "', " & _
+                                        "[Source] = '" & Replace(TDataRc1.Fields("Source").Value & "", "'", "''") & "', " & _
+                                        "[Place] = '" & Replace(TDataRc1.Fields("Place").Value & "", "'", "''") & "', " & _
+                                        "[Maker] = '" & Replace(TDataRc1.Fields("Maker").Value & "", "'", "''") & "', " & _
+                                        "[Color] = '" & Replace(TDataRc1.Fields("Color").Value & "", "'", "''") & "', " & _
+                                        "[Origin] = '" & Replace(TDataRc1.Fields("Origin").Value & "", "'", "''") & "', " & _
+                                        "[Style] = '" & Replace(TDataRc1.Fields("Style").Value & "", "'", "''") & "', " & _
+                                        "[Type1] = '" & Replace(TDataRc1.Fields("Type1").Value & "", "'", "''") & "', " & _
+                                        "[Type2] = '" & Replace(TDataRc1.Fields("Type2").Value & "", "'", "''") & "', " & _
+                                        "[Serial1] = '" & Replace(TDataRc1.Fields("Serial1").Value & "", "'", "''") & "', " & _
+                                        "[Serial2] = '" & Replace(TDataRc1.Fields("Serial2").Value & "", "'", "''") & "', " & _
                                         "[NumType] = " & TDataRc1.Fields("NumType").Value & ", " & _
                                         "[DefType] = " & Change_To_String(TDataRc1.Fields("DefType").Value) & ", " & _
                                         "[NumLow] = " & TDataRc1.Fields("NumLow").Value & ", " & _
@@ -341,13 +341,13 @@ Partial Public Class FrmImp2
                                         "[VAT] = " & TDataRc1.Fields("VAT").Value & ", " & _
                                         "[Gift] = " & TDataRc1.Fields("Gift").Value & ", " & _
                                         "[NumG] = " & TDataRc1.Fields("NumG").Value & ", " & _
-                                        "[CodeG] = '" & TDataRc1.Fields("CodeG").Value & "', " & _
-                                        "[TypeG1] = '" & TDataRc1.Fields("TypeG1").Value & "', " & _
+                                        "[CodeG] = '" & Replace(TDataRc1.Fields("CodeG").Value & "", "'", "''") & "', " & _
+                                        "[TypeG1] = '" & Replace(TDataRc1.Fields("TypeG1").Value & "", "'", "''") & "', " & _
                                         "[NumT] = " & TDataRc1.Fields("NumT").Value & ", " & _
-                                        "[TypeG2] = '" & TDataRc1.Fields("TypeG2").Value & "', " & _
-                                        "[Money] = '" & TDataRc1.Fields("Money").Value & "', " & _
-                                        "[RMoney] = '" & TDataRc1.Fields("RMoney").Value & "', " & _
-                                        "[NoTK] = '" & TDataRc1.Fields("NoTK").Value & "', " & _
+                                        "[TypeG2] = '" & Replace(TDataRc1.Fields("TypeG2").Value & "", "'", "''") & "', " & _
+                                        "[Money] = '" & Replace(TDataRc1.Fields("Money").Value & "", "'", "''") & "', " & _
+                                        "[RMoney] = '" & Replace(TDataRc1.Fields("RMoney").Value & "", "'", "''") & "', " & _
+                                        "[NoTK] = '" & Replace(TDataRc1.Fields("NoTK").Value & "", "'", "''") & "', " & _
                                         "[NoTKE] = '" & To_English(TDataRc1.Fields("NoTKE").Value) & "', " & _
                                         "[Pur01] = " & TDataRc1.Fields("Pur01").Value & ", " & _
                                         "[Pur02] = " & TDataRc1.Fields("Pur02").Value & ", " & _
@@ -388,24 +388,24 @@ Partial Public Class FrmImp2
                                         "[Rased1] = " & TDataRc1.Fields("Rased1").Value & ", " & _
                                         "[Rased2] = " & TDataRc1.Fields("Rased2").Value & ", " & _
                                         "[SolRet] = " & TDataRc1.Fields("SolRet").Value & ", " & _
-                                        "[Note] = '" & TDataRc1.Fields("Note").Value & "', " & _
+                                        "[Note] = '" & Replace(TDataRc1.Fields("Note").Value & "", "'", "''") & "', " & _
                                         "[SP] = " & Change_To_String(TDataRc1.Fields("SP").Value) & ", " & _
-                                        "[Select] = '" & TDataRc1.Fields("Select").Value & "', " & _
-                                        "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                                        "[Select] = '" & Replace(TDataRc1.Fields("Select").Value & "", "'", "''") & "', " & _
+                                        "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                         "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                         " Where [Number] = " & X)
 
             Case "Stock_C"
                 Data_Insert("Stock_C", "[Number], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], " & _
-                            "[UPrice], [Total]", X & ", " & TDataRc2.Fields("NumCode").Value & ", '" & TDataRc2.Fields("Code").Value & "', " & _
-                            "'" & TDataRc2.Fields("Name").Value & "', '" & TDataRc2.Fields("Mensure").Value & "', '" & TDataRc2.Fields("Color").Value & "', " & _
-                            "'" & TDataRc2.Fields("Type").Value & "', " & TDataRc2.Fields("Qty").Value & ", " & _
-                            "'" & TDataRc2.Fields("TPrice").Value & "', " & TDataRc2.Fields("UPrice").Value & ", " & TDataRc2.Fields("Total").Value)
+                            "[UPrice], [Total]", X & ", " & TDataRc2.Fields("NumCode").Value & ", '" & Replace(TDataRc2.Fields("Code").Value & "", "'", "''") & "', " & _
+                            "'" & Replace(TDataRc2.Fields("Name").Value & "", "'", "''") & "', '" & Replace(TDataRc2.Fields("Mensure").Value & "", "'", "''") & "', '" & Replace(TDataRc2.Fields("Color").Value & "", "'", "''") & "', " & _
+                            "'" & Replace(TDataRc2.Fields("Type").Value & "", "'", "''") & "', " & TDataRc2.Fields("Qty").Value & ", " & _
+                            "'" & Replace(TDataRc2.Fields("TPrice").Value & "", "'", "''") & "', " & TDataRc2.Fields("UPrice").Value & ", " & TDataRc2.Fields("Total").Value)
 
             Case "Stock_D"
                 Data_Insert("Stock_D", "[NumInv], [CodeA], [CodeB], [Date], [UPrice], [Money], [SolM], [Type]", X & ", '" & _
-                            TDataRc.Fields("Code").Value & "', '" & TDataRc3.Fields("Code").Value & "', '" & Format(TDataRc.Fields("Date").Value, S_Date) & "', " & _
-                            TDataRc3.Fields("UPrice").Value & ", '" & TDataRc.Fields("Money").Value & "', " & TDataRc.Fields("SolM").Value & ", '" & TDataRc3.Fields("Type").Value & "'")
+                            Replace(TDataRc.Fields("Code").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Code").Value & "", "'", "''") & "', '" & Format(TDataRc.Fields("Date").Value, S_Date) & "', " & _
+                            TDataRc3.Fields("UPrice").Value & ", '" & Replace(TDataRc.Fields("Money").Value & "", "'", "''") & "', " & TDataRc.Fields("SolM").Value & ", '" & Replace(TDataRc3.Fields("Type").Value & "", "'", "''") & "'")
 
             Case "Stock_F"
                 If TDataRc.Fields("NoInv").Value = "مبيعات" Or _
@@ -449,11 +449,11 @@ Partial Public Class FrmImp2
                 End If
                 Data_UpDate("Stock_F", "[Date] = '" & Format(TDataRc.Fields("Date").Value, S_Date) & "', " & _
                                         "[NumB] = " & TDataRc.Fields("NumB").Value & ", " & _
-                                        "[NumInv] = '" & TDataRc.Fields("NumInv").Value & "', " & _
-                                        "[NumOrder] = '" & TDataRc.Fields("NumOrder").Value & "', " & _
+                                        "[NumInv] = '" & Replace(TDataRc.Fields("NumInv").Value & "", "'", "''") & "', " & _
+                                        "[NumOrder] = '" & Replace(TDataRc.Fields("NumOrder").Value & "", "'", "''") & "', " & _
                                         "[NumRec] = " & NumQ & ", " & _
                                         "[CodeInv] = " & CodeInv & ", " & _
-                                        "[NoInv] = '" & TDataRc.Fields("NoInv").Value & "', " & _
+                                        "[NoInv] = '" & Replace(TDataRc.Fields("NoInv").Value & "", "'", "''") & "', " & _
                                         "[NoInvE] = '" & To_English(TDataRc.Fields("NoInv").Value) & "', " & _
                                         "[Total] = " & TDataRc.Fields("Total").Value & ", " & _
                                         "[SolNet] = " & TDataRc.Fields("SolNet").Value & ", " & _
@@ -464,180 +464,180 @@ Partial Public Class FrmImp2
                                         "[SolRet] = " & TDataRc.Fields("SolRet").Value & ", " & _
                                         "[MVAT] = " & TDataRc.Fields("MVAT").Value & ", " & _
                                         "[Discount] = " & TDataRc.Fields("Discount").Value & ", " & _
-                                        "[Money] = '" & TDataRc.Fields("Money").Value & "', " & _
-                                        "[RMoney] = '" & TDataRc.Fields("RMoney").Value & "', " & _
+                                        "[Money] = '" & Replace(TDataRc.Fields("Money").Value & "", "'", "''") & "', " & _
+                                        "[RMoney] = '" & Replace(TDataRc.Fields("RMoney").Value & "", "'", "''") & "', " & _
                                         "[SolM] = " & TDataRc.Fields("SolM").Value & ", " & _
                                         "[NumCode] = " & TDataRc.Fields("NumCode").Value & ", " & _
-                                        "[Code] = '" & TDataRc.Fields("Code").Value & "', " & _
-                                        "[Name] = '" & TDataRc.Fields("Name").Value & "', " & _
+                                        "[Code] = '" & Replace(TDataRc.Fields("Code").Value & "", "'", "''") & "', " & _
+                                        "[Name] = '" & Replace(TDataRc.Fields("Name").Value & "", "'", "''") & "', " & _
                                         "[NCustomer] = " & TDataRc.Fields("NCustomer").Value & ", " & _
-                                        "[CCode] = '" & TDataRc.Fields("CCode").Value & "', " & _
-                                        "[Customer] = '" & TDataRc.Fields("Customer").Value & "', " & _
-                                        "[TSale] = '" & TDataRc.Fields("TSale").Value & "', " & _
+                                        "[CCode] = '" & Replace(TDataRc.Fields("CCode").Value & "", "'", "''") & "', " & _
+                                        "[Customer] = '" & Replace(TDataRc.Fields("Customer").Value & "", "'", "''") & "', " & _
+                                        "[TSale] = '" & Replace(TDataRc.Fields("TSale").Value & "", "'", "''") & "', " & _
                                         "[TSaleE] = '" & To_English(TDataRc.Fields("TSale").Value) & "', " & _
-                                        "[TPay] = '" & TDataRc.Fields("TPay").Value & "', " & _
+                                        "[TPay] = '" & Replace(TDataRc.Fields("TPay").Value & "", "'", "''") & "', " & _
                                         "[TPayE] = '" & To_English(TDataRc.Fields("TPay").Value) & "', " & _
                                         "[PayTime] = " & TDataRc.Fields("PayTime").Value & ", " & _
-                                        "[Note] = '" & TDataRc.Fields("Note").Value & "', " & _
-                                        "[SalesMan] = '" & TDataRc.Fields("SalesMan").Value & "', " & _
+                                        "[Note] = '" & Replace(TDataRc.Fields("Note").Value & "", "'", "''") & "', " & _
+                                        "[SalesMan] = '" & Replace(TDataRc.Fields("SalesMan").Value & "", "'", "''") & "', " & _
                                         "[Audit] = " & Change_To_String(TDataRc.Fields("Audit").Value) & ", " & _
                                         "[SP] = " & Change_To_String(TDataRc.Fields("SP").Value) & ", " & _
                                         "[Send] = " & Change_To_String(TDataRc.Fields("Send").Value) & ", " & _
-                                        "[SSend] = '" & TDataRc.Fields("SSend").Value & "', " & _
-                                        "[SSendE] = '" & TDataRc.Fields("SSendE").Value & "', " & _
-                                        "[Pay] = '" & TDataRc.Fields("Pay").Value & "', " & _
+                                        "[SSend] = '" & Replace(TDataRc.Fields("SSend").Value & "", "'", "''") & "', " & _
+                                        "[SSendE] = '" & Replace(TDataRc.Fields("SSendE").Value & "", "'", "''") & "', " & _
+                                        "[Pay] = '" & Replace(TDataRc.Fields("Pay").Value & "", "'", "''") & "', " & _
                                         "[PayE] = '" & To_English(TDataRc.Fields("Pay").Value) & "', " & _
                                         "[Payment] = " & TDataRc.Fields("Payment").Value & ", " & _
                                         "[CPay] = " & TDataRc.Fields("CPay").Value & ", " & _
                                         "[FPay] = '" & Format(TDataRc.Fields("FPay").Value, S_Date) & "', " & _
-                                        "[UserName] = '" & TDataRc.Fields("UserName").Value & "', " & _
+                                        "[UserName] = '" & Replace(TDataRc.Fields("UserName").Value & "", "'", "''") & "', " & _
                                         "[LastDate] = '" & Format(TDataRc.Fields("LastDate").Value, S_Date) & "'", _
                                         " Where [Number] = " & X)
 
             Case "Stock_G"
                 Data_Insert("Stock_G", "[Number], [Num], [Stock], [Group], [NumCode], [Code], [Name], [Serial], [BarCode], " & _
                             "[Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], " & _
-                            "[Total], [TVAT], [SolRet], [Gather]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & TDataRc3.Fields("Stock").Value & "', " & _
-                            "'" & TDataRc3.Fields("Group").Value & "', " & TDataRc3.Fields("NumCode").Value & ", '" & TDataRc3.Fields("Code").Value & "', '" & _
-                            TDataRc3.Fields("Name").Value & "', '" & TDataRc3.Fields("Serial").Value & "', '" & _
-                            TDataRc3.Fields("BarCode").Value & "', '" & TDataRc3.Fields("Note").Value & "', '" & _
-                            TDataRc3.Fields("Mensure").Value & "', '" & TDataRc3.Fields("Color").Value & "', '" & _
+                            "[Total], [TVAT], [SolRet], [Gather]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & Replace(TDataRc3.Fields("Stock").Value & "", "'", "''") & "', " & _
+                            "'" & Replace(TDataRc3.Fields("Group").Value & "", "'", "''") & "', " & TDataRc3.Fields("NumCode").Value & ", '" & Replace(TDataRc3.Fields("Code").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("Name").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Serial").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("BarCode").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Note").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("Mensure").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Color").Value & "", "'", "''") & "', '" & _
                             Format(TDataRc3.Fields("Date1").Value, S_Date) & "', '" & Format(TDataRc3.Fields("Date2").Value, S_Date) & "', " & _
-                            "'" & TDataRc3.Fields("Type").Value & "', '" & SS & "', " & TDataRc3.Fields("Discount").Value & ", " & _
+                            "'" & Replace(TDataRc3.Fields("Type").Value & "", "'", "''") & "', '" & Replace(SS, "'", "''") & "', " & TDataRc3.Fields("Discount").Value & ", " & _
                             TDataRc3.Fields("VAT").Value & ", " & TDataRc3.Fields("Qty").Value & ", " & TDataRc3.Fields("UPrice").Value & ", " & _
                             TDataRc3.Fields("Total").Value & ", " & TDataRc3.Fields("TVAT").Value & ", " & TDataRc3.Fields("SolRet").Value & ", " & _
                             Change_To_String(TDataRc3.Fields("Gather").Value))
 
             Case "Stock_I"
                 Data_Insert("Stock_I", "[Number], [Num], [Desc], [Amount], [Note]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & _
-                            TDataRc3.Fields("Desc").Value & "', " & TDataRc3.Fields("Amount").Value & ", '" & TDataRc3.Fields("Note").Value & "'")
+                            Replace(TDataRc3.Fields("Desc").Value & "", "'", "''") & "', " & TDataRc3.Fields("Amount").Value & ", '" & Replace(TDataRc3.Fields("Note").Value & "", "'", "''") & "'")
 
             Case "Stock_J"
                 Data_Insert("Stock_J", "[NumInv], [NumDoc], [NumCode], [Code], [CCode], [Date], [Payment], [Note]", X & _
                             ", " & TDataRc3.Fields("NumDoc").Value & ", " & TDataRc3.Fields("NumCode").Value & _
-                            ", '" & TDataRc3.Fields("Code").Value & "', '" & TDataRc3.Fields("CCode").Value & "', '" & _
-                            Format(TDataRc3.Fields("Date").Value, S_Date) & "', " & TDataRc3.Fields("Payment").Value & ", '" & TDataRc3.Fields("Note").Value & "'")
+                            ", '" & Replace(TDataRc3.Fields("Code").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("CCode").Value & "", "'", "''") & "', '" & _
+                            Format(TDataRc3.Fields("Date").Value, S_Date) & "', " & TDataRc3.Fields("Payment").Value & ", '" & Replace(TDataRc3.Fields("Note").Value & "", "'", "''") & "'")
 
             Case "Stock_L"
                 Data_UpDate("Stock_L", "[NumRec] = " & NumQ & ", [Date] = '" & Format(TDataRc.Fields("Date").Value, S_Date) & "', " & _
                                     "[NumB] = " & TDataRc.Fields("NumB").Value & ", " & _
-                                    "[NumInv] = '" & TDataRc.Fields("NumInv").Value & "', " & _
-                                    "[NoInv] = '" & TDataRc.Fields("NoInv").Value & "', " & _
+                                    "[NumInv] = '" & Replace(TDataRc.Fields("NumInv").Value & "", "'", "''") & "', " & _
+                                    "[NoInv] = '" & Replace(TDataRc.Fields("NoInv").Value & "", "'", "''") & "', " & _
                                     "[NoInvE] = '" & To_English(TDataRc.Fields("NoInv").Value) & "', " & _
                                     "[Total] = " & TDataRc.Fields("Total").Value & ", " & _
                                     "[SolNet] = " & TDataRc.Fields("SolNet").Value & ", " & _
                                     "[SolH] = " & TDataRc.Fields("SolH").Value & ", " & _
                                     "[SolD] = " & TDataRc.Fields("SolD").Value & ", " & _
                                     "[Discount] = " & TDataRc.Fields("Discount").Value & ", " & _
-                                    "[Money] = '" & TDataRc.Fields("Money").Value & "', " & _
-                                    "[RMoney] = '" & TDataRc.Fields("RMoney").Value & "', " & _
+                                    "[Money] = '" & Replace(TDataRc.Fields("Money").Value & "", "'", "''") & "', " & _
+                                    "[RMoney] = '" & Replace(TDataRc.Fields("RMoney").Value & "", "'", "''") & "', " & _
                                     "[SolM] = " & TDataRc.Fields("SolM").Value & ", " & _
                                     "[NumCode] = " & TDataRc.Fields("NumCode").Value & ", " & _
-                                    "[Code] = '" & TDataRc.Fields("Code").Value & "', " & _
-                                    "[Name] = '" & TDataRc.Fields("Name").Value & "', " & _
+                                    "[Code] = '" & Replace(TDataRc.Fields("Code").Value & "", "'", "''") & "', " & _
+                                    "[Name] = '" & Replace(TDataRc.Fields("Name").Value & "", "'", "''") & "', " & _
                                     "[NCustomer] = " & TDataRc.Fields("NCustomer").Value & ", " & _
-                                    "[CCode] = '" & TDataRc.Fields("CCode").Value & "', " & _
-                                    "[Customer] = '" & TDataRc.Fields("Customer").Value & "', " & _
-                                    "[Note] = '" & TDataRc.Fields("Note").Value & "', " & _
-                                    "[SalesMan] = '" & TDataRc.Fields("SalesMan").Value & "', " & _
+                                    "[CCode] = '" & Replace(TDataRc.Fields("CCode").Value & "", "'", "''") & "', " & _
+                                    "[Customer] = '" & Replace(TDataRc.Fields("Customer").Value & "", "'", "''") & "', " & _
+                                    "[Note] = '" & Replace(TDataRc.Fields("Note").Value & "", "'", "''") & "', " & _
+                                    "[SalesMan] = '" & Replace(TDataRc.Fields("SalesMan").Value & "", "'", "''") & "', " & _
                                     "[Audit] = " & Change_To_String(TDataRc.Fields("Audit").Value) & ", " & _
                                     "[SP] = " & Change_To_String(TDataRc.Fields("SP").Value) & ", " & _
                                     "[Send] = " & Change_To_String(TDataRc.Fields("Send").Value) & ", " & _
-                                    "[SSend] = '" & TDataRc.Fields("SSend").Value & "', " & _
-                                    "[SSendE] = '" & TDataRc.Fields("SSendE").Value & "', " & _
-                                    "[UserName] = '" & TDataRc.Fields("UserName").Value & "', " & _
+                                    "[SSend] = '" & Replace(TDataRc.Fields("SSend").Value & "", "'", "''") & "', " & _
+                                    "[SSendE] = '" & Replace(TDataRc.Fields("SSendE").Value & "", "'", "''") & "', " & _
+                                    "[UserName] = '" & Replace(TDataRc.Fields("UserName").Value & "", "'", "''") & "', " & _
                                     "[LastDate] = '" & Format(TDataRc.Fields("LastDate").Value, S_Date) & "'", _
                                     " Where [Number] = " & X)
 
             Case "Stock_M"
                 Data_Insert("Stock_M", "[Number], [Num], [Name], [Qty], [UPrice], [Total], [Note]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & _
-                            TDataRc3.Fields("Name").Value & "', " & TDataRc3.Fields("Qty").Value & ", " & TDataRc3.Fields("UPrice").Value & ", " & _
-                            TDataRc3.Fields("Total").Value & ", '" & TDataRc3.Fields("Note").Value & "'")
+                            Replace(TDataRc3.Fields("Name").Value & "", "'", "''") & "', " & TDataRc3.Fields("Qty").Value & ", " & TDataRc3.Fields("UPrice").Value & ", " & _
+                            TDataRc3.Fields("Total").Value & ", '" & Replace(TDataRc3.Fields("Note").Value & "", "'", "''") & "'")
 
             Case "Stock_N"
                 Data_UpDate("Stock_F", "[CodeInv] = 6, [Date] = '" & Format(TDataRc.Fields("Date").Value, S_Date) & "', " & _
                                     "[NumB] = " & TDataRc.Fields("NumB").Value & ", " & _
-                                    "[NumInv] = '" & TDataRc.Fields("NumInv").Value & "', " & _
-                                    "[NoInv] = '" & TDataRc.Fields("NoInv").Value & "', " & _
+                                    "[NumInv] = '" & Replace(TDataRc.Fields("NumInv").Value & "", "'", "''") & "', " & _
+                                    "[NoInv] = '" & Replace(TDataRc.Fields("NoInv").Value & "", "'", "''") & "', " & _
                                     "[NoInvE] = '" & To_English(TDataRc.Fields("NoInv").Value) & "', " & _
                                     "[Total] = " & TDataRc.Fields("Total1").Value & ", " & _
                                     "[SolNet] = " & TDataRc.Fields("Total2").Value & ", " & _
                                     "[SolOther] = " & TDataRc.Fields("SolOther").Value & ", " & _
-                                    "[TSale] = '" & TDataRc.Fields("TSale").Value & "', " & _
+                                    "[TSale] = '" & Replace(TDataRc.Fields("TSale").Value & "", "'", "''") & "', " & _
                                     "[TSaleE] = '" & To_English(TDataRc.Fields("TSale").Value) & "', " & _
-                                    "[Note] = '" & TDataRc.Fields("Note").Value & "', " & _
+                                    "[Note] = '" & Replace(TDataRc.Fields("Note").Value & "", "'", "''") & "', " & _
                                     "[Audit] = " & Change_To_String(TDataRc.Fields("Audit").Value) & ", " & _
                                     "[SP] = " & Change_To_String(TDataRc.Fields("SP").Value) & ", " & _
                                     "[Send] = " & Change_To_String(TDataRc.Fields("Send").Value) & ", " & _
-                                    "[SSend] = '" & TDataRc.Fields("SSend").Value & "', " & _
-                                    "[SSendE] = '" & TDataRc.Fields("SSendE").Value & "', " & _
-                                    "[UserName] = '" & TDataRc.Fields("UserName").Value & "', " & _
+                                    "[SSend] = '" & Replace(TDataRc.Fields("SSend").Value & "", "'", "''") & "', " & _
+                                    "[SSendE] = '" & Replace(TDataRc.Fields("SSendE").Value & "", "'", "''") & "', " & _
+                                    "[UserName] = '" & Replace(TDataRc.Fields("UserName").Value & "", "'", "''") & "', " & _
                                     "[LastDate] = '" & Format(TDataRc.Fields("LastDate").Value, S_Date) & "'", _
                                     " Where [Number] = " & X)
 
             Case "Stock_O"
                 Data_Insert("Stock_G", "[Number], [Num], [Stock], [Group], [NumCode], [Code], [Name], [Serial], [BarCode], " & _
                             "[Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], " & _
-                            "[Total], [TVAT], [SolRet], [Gather]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & TDataRc3.Fields("Stock").Value & "', " & _
-                            "'" & TDataRc3.Fields("Group").Value & "', " & TDataRc3.Fields("NumCode").Value & ", '" & TDataRc3.Fields("Code").Value & "', '" & _
-                            TDataRc3.Fields("Name").Value & "', '" & TDataRc3.Fields("Serial").Value & "', '" & _
-                            TDataRc3.Fields("BarCode").Value & "', '" & TDataRc3.Fields("Note").Value & "', '" & _
-                            TDataRc3.Fields("Mensure").Value & "', '" & TDataRc3.Fields("Color").Value & "', '" & _
+                            "[Total], [TVAT], [SolRet], [Gather]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & Replace(TDataRc3.Fields("Stock").Value & "", "'", "''") & "', " & _
+                            "'" & Replace(TDataRc3.Fields("Group").Value & "", "'", "''") & "', " & TDataRc3.Fields("NumCode").Value & ", '" & Replace(TDataRc3.Fields("Code").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("Name").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Serial").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("BarCode").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Note").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("Mensure").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Color").Value & "", "'", "''") & "', '" & _
                             Format(TDataRc3.Fields("Date1").Value, S_Date) & "', '" & Format(TDataRc3.Fields("Date2").Value, S_Date) & "', " & _
-                            "'" & TDataRc3.Fields("Type").Value & "', '" & SS & "', 0, " & VAT & ", " & _
+                            "'" & Replace(TDataRc3.Fields("Type").Value & "", "'", "''") & "', '" & Replace(SS, "'", "''") & "', 0, " & VAT & ", " & _
                             TDataRc3.Fields("Qty").Value & ", " & TDataRc3.Fields("UPrice").Value & ", " & _
                             TDataRc3.Fields("Total").Value & ", 0, 0, " & Change_To_String(TDataRc3.Fields("Gather").Value))
 
             Case "Stock_Q"
                 Data_UpDate("Stock_F", "[CodeInv] = 7, [Date] = '" & Format(TDataRc.Fields("Date").Value, S_Date) & "', " & _
                                     "[NumB] = " & TDataRc.Fields("NumB").Value & ", " & _
-                                    "[NumInv] = '" & TDataRc.Fields("NumInv").Value & "', " & _
-                                    "[NoInv] = '" & TDataRc.Fields("NoInv").Value & "', " & _
+                                    "[NumInv] = '" & Replace(TDataRc.Fields("NumInv").Value & "", "'", "''") & "', " & _
+                                    "[NoInv] = '" & Replace(TDataRc.Fields("NoInv").Value & "", "'", "''") & "', " & _
                                     "[NoInvE] = '" & To_English(TDataRc.Fields("NoInv").Value) & "', " & _
                                     "[Total] = " & TDataRc.Fields("Total").Value & ", " & _
-                                    "[Note] = '" & TDataRc.Fields("Note").Value & "', " & _
+                                    "[Note] = '" & Replace(TDataRc.Fields("Note").Value & "", "'", "''") & "', " & _
                                     "[Audit] = " & Change_To_String(TDataRc.Fields("Audit").Value) & ", " & _
                                     "[SP] = " & Change_To_String(TDataRc.Fields("SP").Value) & ", " & _
                                     "[Send] = " & Change_To_String(TDataRc.Fields("Send").Value) & ", " & _
-                                    "[SSend] = '" & TDataRc.Fields("SSend").Value & "', " & _
-                                    "[SSendE] = '" & TDataRc.Fields("SSendE").Value & "', " & _
-                                    "[UserName] = '" & TDataRc.Fields("UserName").Value & "', " & _
+                                    "[SSend] = '" & Replace(TDataRc.Fields("SSend").Value & "", "'", "''") & "', " & _
+                                    "[SSendE] = '" & Replace(TDataRc.Fields("SSendE").Value & "", "'", "''") & "', " & _
+                                    "[UserName] = '" & Replace(TDataRc.Fields("UserName").Value & "", "'", "''") & "', " & _
                                     "[LastDate] = '" & Format(TDataRc.Fields("LastDate").Value, S_Date) & "'", _
                                     " Where [Number] = " & X)
 
             Case "Stock_R"
                 Data_Insert("Stock_G", "[Number], [Num], [Stock], [Group], [NumCode], [Code], [Name], [Serial], [BarCode], " & _
                             "[Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], " & _
-                            "[Total], [TVAT], [SolRet], [Gather]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & TDataRc3.Fields("Stock1").Value & "', " & _
-                            "'" & TDataRc3.Fields("Group").Value & "', " & TDataRc3.Fields("NumCode").Value & ", '" & TDataRc3.Fields("Code").Value & "', '" & _
-                            TDataRc3.Fields("Name").Value & "', '" & TDataRc3.Fields("Serial").Value & "', '" & _
-                            TDataRc3.Fields("BarCode").Value & "', '" & TDataRc3.Fields("Note").Value & "', '" & _
-                            TDataRc3.Fields("Mensure").Value & "', '" & TDataRc3.Fields("Color").Value & "', '" & _
+                            "[Total], [TVAT], [SolRet], [Gather]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & Replace(TDataRc3.Fields("Stock1").Value & "", "'", "''") & "', " & _
+                            "'" & Replace(TDataRc3.Fields("Group").Value & "", "'", "''") & "', " & TDataRc3.Fields("NumCode").Value & ", '" & Replace(TDataRc3.Fields("Code").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("Name").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Serial").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("BarCode").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Note").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("Mensure").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Color").Value & "", "'", "''") & "', '" & _
                             Format(TDataRc3.Fields("Date1").Value, S_Date) & "', '" & Format(TDataRc3.Fields("Date2").Value, S_Date) & "', " & _
-                            "'" & TDataRc3.Fields("Type").Value & "', '', 0, 0, " & TDataRc3.Fields("Qty").Value & ", 0, 0, 0, 0, " & Change_To_String(False))
+                            "'" & Replace(TDataRc3.Fields("Type").Value & "", "'", "''") & "', '', 0, 0, " & TDataRc3.Fields("Qty").Value & ", 0, 0, 0, 0, " & Change_To_String(False))
                 Data_Insert("Stock_G", "[Number], [Num], [Stock], [Group], [NumCode], [Code], [Name], [Serial], [BarCode], " & _
                             "[Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], " & _
-                            "[Total], [TVAT], [SolRet], [Gather]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & TDataRc3.Fields("Stock2").Value & "', " & _
-                            "'" & TDataRc3.Fields("Group").Value & "', " & TDataRc3.Fields("NumCode").Value & ", '" & TDataRc3.Fields("Code").Value & "', '" & _
-                            TDataRc3.Fields("Name").Value & "', '" & TDataRc3.Fields("Serial").Value & "', '" & _
-                            TDataRc3.Fields("BarCode").Value & "', '" & TDataRc3.Fields("Note").Value & "', '" & _
-                            TDataRc3.Fields("Mensure").Value & "', '" & TDataRc3.Fields("Color").Value & "', '" & _
+                            "[Total], [TVAT], [SolRet], [Gather]", X & ", " & TDataRc3.Fields("Num").Value & ", '" & Replace(TDataRc3.Fields("Stock2").Value & "", "'", "''") & "', " & _
+                            "'" & Replace(TDataRc3.Fields("Group").Value & "", "'", "''") & "', " & TDataRc3.Fields("NumCode").Value & ", '" & Replace(TDataRc3.Fields("Code").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("Name").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Serial").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("BarCode").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Note").Value & "", "'", "''") & "', '" & _
+                            Replace(TDataRc3.Fields("Mensure").Value & "", "'", "''") & "', '" & Replace(TDataRc3.Fields("Color").Value & "", "'", "''") & "', '" & _
                             Format(TDataRc3.Fields("Date1").Value, S_Date) & "', '" & Format(TDataRc3.Fields("Date2").Value, S_Date) & "', " & _
-                            "'" & TDataRc3.Fields("Type").Value & "', '', 0, 0, " & TDataRc3.Fields("Qty").Value & ", 0, 0, 0, 0, " & Change_To_String(False))
+                            "'" & Replace(TDataRc3.Fields("Type").Value & "", "'", "''") & "', '', 0, 0, " & TDataRc3.Fields("Qty").Value & ", 0, 0, 0, 0, " & Change_To_String(False))
 
             Case "Stock_V"
-                Data_UpDate("Stock_V", "[Code] = '" & TDataRc1.Fields("Code").Value & "', " & _
-                                     "[Name] = '" & TDataRc1.Fields("Name").Value & "', " & _
-                                     "[Note] = '" & TDataRc1.Fields("Note").Value & "', " & _
-                                     "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                Data_UpDate("Stock_V", "[Code] = '" & Replace(TDataRc1.Fields("Code").Value & "", "'", "''") & "', " & _
+                                     "[Name] = '" & Replace(TDataRc1.Fields("Name").Value & "", "'", "''") & "', " & _
+                                     "[Note] = '" & Replace(TDataRc1.Fields("Note").Value & "", "'", "''") & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
             Case "Stock_W"
-                Data_UpDate("Stock_W", "[Code] = '" & TDataRc1.Fields("Code").Value & "', " & _
-                                     "[Name] = '" & TDataRc1.Fields("Name").Value & "', " & _
-                                     "[Note] = '" & TDataRc1.Fields("Note").Value & "', " & _
-                                     "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
+                Data_UpDate("Stock_W", "[Code] = '" & Replace(TDataRc1.Fields("Code").Value & "", "'", "''") & "', " & _
+                                     "[Name] = '" & Replace(TDataRc1.Fields("Name").Value & "", "'", "''") & "', " & _
+                                     "[Note] = '" & Replace(TDataRc1.Fields("Note").Value & "", "'", "''") & "', " & _
+                                     "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
                                      "[LastDate] = '" & Format(TDataRc1.Fields("LastDate").Value, S_Date) & "'", _
                                      " Where [Number] = " & X)
 
@@ -646,8 +646,8 @@ Partial Public Class FrmImp2
                 For J = 1 To 84
                     gStr = gStr & "[" & Trim(Str(J)) & "] = " & Change_To_String(TDataRc1.Fields(Trim(Str(J))).Value) & ", "
                 Next J
-                Data_UpDate("Users", "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
-                                        "[PassWord] = '" & TDataRc1.Fields("PassWord").Value & "', " & _
+                Data_UpDate("Users", "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
+                                        "[PassWord] = '" & Replace(TDataRc1.Fields("PassWord").Value & "", "'", "''") & "', " & _
                                         "[Code] = " & Change_To_String(TDataRc1.Fields("Code").Value) & ", " & gStr & _
                                         "[169] = " & Change_To_String(TDataRc1.Fields("169").Value), _
                                         " Where [Number] = " & X)
@@ -655,8 +655,8 @@ Partial Public Class FrmImp2
                 For J = 85 To 168
                     gStr = gStr & "[" & Trim(Str(J)) & "] = " & Change_To_String(TDataRc1.Fields(Trim(Str(J))).Value) & ", "
                 Next J
-                Data_UpDate("Users", "[UserName] = '" & TDataRc1.Fields("UserName").Value & "', " & _
-                                        "[PassWord] = '" & TDataRc1.Fields("PassWord").Value & "', " & _
+                Data_UpDate("Users", "[UserName] = '" & Replace(TDataRc1.Fields("UserName").Value & "", "'", "''") & "', " & _
+                                        "[PassWord] = '" & Replace(TDataRc1.Fields("PassWord").Value & "", "'", "''") & "', " & _
                                         "[Code] = " & Change_To_String(TDataRc1.Fields("Code").Value) & ", " & gStr & _
                                         "[169] = " & Change_To_String(TDataRc1.Fields("169").Value), _
                                         " Where [Number] = " & X)

@@ -88,7 +88,7 @@ Partial Public Class FrmCNE1
                 RS_Others_Temp.Close()
                 Open_Rec(dbTemp, RS_Temp, "Select * From [ACC_T] Order By [Amount], [NumK], [Num]")
                 While RS_Temp.EOF = False
-                    InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]", "'" & SqlText(RS_Temp.Fields(0).Value) & "', " & RS_Temp.Fields(1).Value & ", " & RS_Temp.Fields(2).Value & ", '" & SqlText(RS_Temp.Fields(3).Value) & "', " & RS_Temp.Fields(4).Value & ", '" & SqlText(RS_Temp.Fields(5).Value) & "'")
+                    InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]", "'" & SqlText(RS_Temp.Fields("T_UUID").Value) & "', " & RS_Temp.Fields("Num").Value & ", " & RS_Temp.Fields("NumK").Value & ", '" & SqlText(RS_Temp.Fields("NumDoc").Value) & "', " & RS_Temp.Fields("Amount").Value & ", '" & SqlText(RS_Temp.Fields("Note").Value) & "'")
                     RS_Temp.MoveNext()
                     Application.DoEvents()
                 End While

@@ -125,9 +125,8 @@ Partial Public Class FrmCNA1
                 ' The copy runs in Amount, NumK, Num order, so rows are inserted in that order.
                 Open_Rec(dbTemp, RSP, "Select * From [ACC_T] Order By [Amount], [NumK], [Num]")
                 While Not RSP.EOF
-                    ' The fields are read by position, so the backup's ACC_T columns must come in
-                    ' the order T_UUID, Num, NumK, NumDoc, Amount, Note.
-                    InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]", "'" & SqlText(RSP(0).Value) & "', " & SqlNumber(RSP(1).Value) & ", " & SqlNumber(RSP(2).Value) & ", '" & SqlText(RSP(3).Value) & "', " & SqlNumber(RSP(4).Value) & ", '" & SqlText(RSP(5).Value) & "'")
+                    ' The fields are read by name, since the backup's ACC_T starts with its Id.
+                    InsertData("ACC_T", "[T_UUID], [Num], [NumK], [NumDoc], [Amount], [Note]", "'" & SqlText(RSP("T_UUID").Value) & "', " & SqlNumber(RSP("Num").Value) & ", " & SqlNumber(RSP("NumK").Value) & ", '" & SqlText(RSP("NumDoc").Value) & "', " & SqlNumber(RSP("Amount").Value) & ", '" & SqlText(RSP("Note").Value) & "'")
                     RSP.MoveNext()
                     Application.DoEvents()
                 End While

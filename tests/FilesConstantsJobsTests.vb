@@ -301,6 +301,50 @@ Public Class FilesConstantsJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuC1 (FrmCNA1/FrmCNE1, the settings) → Restore from an Access file, a copy of this company file whose welcome
+    ' text and report title hold an apostrophe → both restored as they were written, the document types' settings
+    ' (ACC_T) as many as they were.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SettingsRestoreTakesAnApostrophe(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim tables = {"Users", "Emp_Users", "Constants", "Others"}
+        Dim numbers = tables.Select(Function(t) Rows(CompanyPath, "SELECT [Number] FROM [" & t & "] ORDER BY [Number]")).ToList()
+        Dim texts = Function() CStr(Rows(CompanyPath, "SELECT [Text06] FROM [Others] ORDER BY [Number]").Rows(0)(0) & "") & "|" &
+                               CStr(Rows(CompanyPath, "SELECT [Title3] FROM [Constants] ORDER BY [Number]").Rows(0)(0) & "")
+        Dim typesBefore = Rows(CompanyPath, "SELECT * FROM [ACC_T]").Rows.Count, texts0 = texts()
+        Dim restore = Sub(change As String)
+                          Dim bak = Path.Combine(Path.GetTempPath(), "Restore" & CompanyFile & ".MDB")
+                          IO.File.Copy(CompanyPath, bak, True)
+                          Rows(bak, change)
+                          AnswerFileDialogs(bak)
+                          DialogActions("FrmCN" & Lang() & "1") = Sub(f)
+                                                                      Ctl(f, "CmdRestore").PerformClick()
+                                                                      Ctl(f, "CmdExit").PerformClick()
+                                                                      If f.Visible Then f.Close()
+                                                                  End Sub
+                          Click(Main.MenuC1)
+                          CloseScreens()
+                          IO.File.Delete(bak)
+                      End Sub
+        restore("UPDATE [Others] SET [Text06] = 'O''Brien''s shop'; UPDATE [Constants] SET [Title3] = 'O''Brien''s title'")
+        Dim restored = texts(), typesAfter = Rows(CompanyPath, "SELECT * FROM [ACC_T]").Rows.Count
+        ' the rows' numbers (the signed-in user's among them) and the texts put back
+        For i = 0 To tables.Length - 1
+            Dim got = Rows(CompanyPath, "SELECT [Number] FROM [" & tables(i) & "] ORDER BY [Number]")
+            For r = 0 To Math.Min(got.Rows.Count, numbers(i).Rows.Count) - 1
+                Rows(CompanyPath, "UPDATE [" & tables(i) & "] SET [Number] = @p0 WHERE [Number] = @p1", numbers(i).Rows(r)(0), got.Rows(r)(0))
+            Next
+        Next
+        Rows(CompanyPath, "UPDATE [Others] SET [Text06] = @p0 WHERE [Number] = @p1", texts0.Split("|"c)(0), numbers(3).Rows(0)(0))
+        Rows(CompanyPath, "UPDATE [Constants] SET [Title3] = @p0 WHERE [Number] = @p1", texts0.Split("|"c)(1), numbers(2).Rows(0)(0))
+        Assert.True(typesAfter = typesBefore, typesAfter & " ACC_T rows, not " & typesBefore & "; " & Report())
+        Assert.True(restored = "O'Brien's shop|O'Brien's title", restored & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuC2 (FrmCNA2/FrmCNE2, the users): New → a name, a password, no administrator, the second right of the
     ' first group taken away → saved: its Users row with that password and those rights; then deleted there.
     <Theory>

@@ -42,14 +42,14 @@ Partial Module Module04
             Dim UnitPrice As Double, Totla As Double, STT As Double, [CType] As String
             For I = 0 To DS.Tables("Stock_C").Rows.Count - 1
                 [CType] = DS.Tables("Stock_C").Rows(I).Item("Type").ToString
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & DS.Tables("Stock_C").Rows(I).Item("Code").ToString & "'", "StockAB", DS)
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DS.Tables("Stock_C").Rows(I).Item("Code").ToString, "'", "''") & "'", "StockAB", DS)
                 If DS.Tables("StockAB").Rows.Count > 0 Then
                     Read_StockAB(DS)
                     MSolM = SolM
                     If DS.Tables("StockAB").Rows(0).Item("Money").ToString <> Money Then
                         Add_Money_To_Stock_D(Money, SDate, UUID, DS.Tables("StockAB").Rows(0).Item("Money").ToString, True)
                         Read_To_DataSet("SELECT * FROM [Stock_D] Where [CodeB] = 'AA' And [Money] = '" &
-                                        DS.Tables("StockAB").Rows(0).Item("Money").ToString & "' And [NumInv] = '" & UUID & "'",
+                                        Replace(DS.Tables("StockAB").Rows(0).Item("Money").ToString, "'", "''") & "' And [NumInv] = '" & UUID & "'",
                                         "Stock_D", DS)
                         If DS.Tables("Stock_D").Rows.Count > 0 Then
                             MSolM = DS.Tables("Stock_D").Rows(0).Item("SolM").ToString
@@ -72,7 +72,7 @@ Partial Module Module04
                     Totla = Math.Round(UnitPrice * STT, Users_Digits)
                     TTotal = Math.Round(TTotal + Totla, Users_Digits)
                     'Add Items for Send Not Gather
-                    DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Stock & "', '" & DS.Tables("StockAB").Rows(0).Item("SGroup").ToString & "', " & BPay & ", '" & DS.Tables("StockAB").Rows(0).Item("Code").ToString & "', '" & DS.Tables("StockAB").Rows(0).Item("NameA").ToString & "', '', '', '" & Names & "', '" & DS.Tables("Stock_C").Rows(I).Item("Mensure").ToString & "', '" & DS.Tables("Stock_C").Rows(I).Item("Color").ToString & "', '" & Date1 & "', '" & Date2 & "', '" & [CType] & "', 'X', 0, 0, " & STT & ", " & UnitPrice & ", " & Totla & ", 0, " & CostPrice & ", " & Change_To_String(False), NumInv, NoInv, CodeInv, Send)
+                    DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Replace(Stock, "'", "''") & "', '" & Replace(DS.Tables("StockAB").Rows(0).Item("SGroup").ToString, "'", "''") & "', " & BPay & ", '" & Replace(DS.Tables("StockAB").Rows(0).Item("Code").ToString, "'", "''") & "', '" & Replace(DS.Tables("StockAB").Rows(0).Item("NameA").ToString, "'", "''") & "', '', '', '" & Replace(Names, "'", "''") & "', '" & Replace(DS.Tables("Stock_C").Rows(I).Item("Mensure").ToString, "'", "''") & "', '" & Replace(DS.Tables("Stock_C").Rows(I).Item("Color").ToString, "'", "''") & "', '" & Date1 & "', '" & Date2 & "', '" & Replace([CType], "'", "''") & "', 'X', 0, 0, " & STT & ", " & UnitPrice & ", " & Totla & ", 0, " & CostPrice & ", " & Change_To_String(False), NumInv, NoInv, CodeInv, Send)
                     Select Case CodeInv
                         Case 1, 5, 7, 16, 39
                             If Send Then
@@ -150,7 +150,7 @@ Partial Module Module04
                     If DS.Tables("StockAB").Rows(0).Item("Money").ToString <> Money Then
                         Add_Money_To_Stock_D(Money, SDate, UUID, DS.Tables("StockAB").Rows(0).Item("Money").ToString, True)
                         Read_To_DataSet("SELECT * FROM [Stock_D] Where [CodeB] = 'AA' And [Money] = '" &
-                                        DS.Tables("StockAB").Rows(0).Item("Money").ToString & "' And [NumInv] = '" & UUID & "'",
+                                        Replace(DS.Tables("StockAB").Rows(0).Item("Money").ToString, "'", "''") & "' And [NumInv] = '" & UUID & "'",
                                         "Stock_D", DS)
                         If DS.Tables("Stock_D").Rows.Count > 0 Then
                             MSolM = DS.Tables("Stock_D").Rows(0).Item("SolM").ToString
@@ -236,7 +236,7 @@ Partial Module Module04
                     If DS.Tables("StockAB").Rows(0).Item("Money").ToString <> Money Then
                         Add_Money_To_Stock_D(Money, SDate, UUID, DS.Tables("StockAB").Rows(0).Item("Money").ToString, True)
                         Read_To_DataSet("SELECT * FROM [Stock_D] Where [CodeB] = 'AA' And [Money] = '" &
-                                        DS.Tables("StockAB").Rows(0).Item("Money").ToString & "' And [NumInv] = '" & UUID & "'",
+                                        Replace(DS.Tables("StockAB").Rows(0).Item("Money").ToString, "'", "''") & "' And [NumInv] = '" & UUID & "'",
                                         "Stock_D", DS)
                         If DS.Tables("Stock_D").Rows.Count > 0 Then
                             MSolM = DS.Tables("Stock_D").Rows(0).Item("SolM").ToString

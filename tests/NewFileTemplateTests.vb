@@ -84,6 +84,40 @@ Public Class NewFileTemplateTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuF1 → FrmNewA/FrmNewE with a currency, a warehouse and a branch named with an apostrophe (typed, not picked):
+    ' each name is found again in the new file, in its currency row, its warehouse, the settings, the branch marker,
+    ' the document types' currency and warehouse rows and the accounts.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub NewFileKeepsNamesWithAnApostrophe(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim name = "H4 apostrophe " & language, file = "H4Apos" & language & CompanyFile
+        Dim p = Path.Combine(Application.StartupPath, "Data", file & ".DAT")
+        Rows(DataFile("DataBase.Mdb"), "DELETE FROM [Files] WHERE [DataName] = @p0", name)
+        DialogActions("FrmNew" & Lang()) = Sub(f)
+                                               Ctl(f, "SName").Text = name : Ctl(f, "SFile").Text = file
+                                               Ctl(f, "Money").Text = "O'Neill pound" : Ctl(f, "RMoney").Text = "O'Penny" : Ctl(f, "PMoney").Text = "O'N"
+                                               Ctl(f, "LMoney").Text = "O'Neill pound" : Ctl(f, "LRMoney").Text = "O'Penny" : Ctl(f, "LPMoney").Text = "O'N"
+                                               Ctl(f, "PartCode").Text = "1" : Ctl(f, "PartName").Text = "O'Brien branch"
+                                               Ctl(f, "SYear").Text = "2026" : Ctl(f, "Stock").Text = "O'Hara store"
+                                               Ctl(f, "OK_Button").PerformClick()
+                                           End Sub
+        Click(Main.MenuF1)
+        Rows(DataFile("DataBase.Mdb"), "DELETE FROM [Files] WHERE [DataName] = @p0", name)
+        Assert.True(IO.File.Exists(p), "no " & p & "; " & Report())
+        Dim one = Function(sql As String) String.Join(",", Rows(p, sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) v.ToString()))).Distinct())
+        Assert.Equal("O'Neill pound|O'Penny|O'N", one("SELECT [Money], [RMoney], [PMoney] FROM [ACC_Y]"))
+        Assert.Equal("O'Hara store", one("SELECT [Name] FROM [Stock_V]"))
+        Assert.Equal("O'Neill pound|O'Neill pound|O'Hara store", one("SELECT [Money], [SalePrice], [Name6] FROM [Constants]"))
+        Assert.Equal("O'Brien branch", one("SELECT [Note] FROM [ACC_T] WHERE [T_UUID] = '-110'"))
+        Assert.Equal("O'Neill pound", one("SELECT DISTINCT [Note] FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumDoc] = 'نوع العملة'"))
+        Assert.Equal("O'Hara store", one("SELECT DISTINCT [Note] FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumDoc] IN ('المستودع', 'مستودع الإخراج', 'مستودع الإدخال', 'مستودع المصدر', 'مستودع الهدف')"))
+        Assert.Equal("O'Neill pound|O'Brien branch", one("SELECT [Money], [Kind] FROM [ACC_A]"))
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuB61, MenuB63 to MenuB66 (FrmBAA61, FrmBAA63-66), the sales totals, after a purchase and a sale of the
     ' template's types, with the number format the template gives (Replace_Format takes it out of the totals
     ' query; a blank one cut the query's end off): each screen shows its rows, and its sales, cost and profit totals

@@ -26,6 +26,36 @@ Public Class NewFileTemplateTests
         End Try
     End Sub
 
+    ' MenuI11 → the template's sales type → the sales card (FrmSNA11): 3 of an assembled item (its Gather box set,
+    ' 2 of a part in it) sold, the part named with an apostrophe → the invoice keeps the part's line: 6 of it, under
+    ' its name.
+    <Fact>
+    Public Sub SaleOfAnAssembledItemKeepsItsPartNamedWithAnApostrophe()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        NewGroup("363", "H4 Group")
+        NewItem("3603", "H4 kit", "H4 Group", 10)
+        NewItem("3604", "H4 part", "H4 Group", 1)
+        Dim kit = Rows(CompanyPath, "SELECT [UUID] FROM [Stock_A] WHERE [Code] = '3603'").Rows(0)(0).ToString()
+        Rows(CompanyPath, "UPDATE [Stock_A] SET [Gather] = 1 WHERE [Code] = '3603'")
+        Rows(CompanyPath, "UPDATE [Stock_A] SET [NameA] = @p0 WHERE [Code] = '3604'", "H4 O'Brien bolt")
+        Rows(CompanyPath, "DELETE FROM [Stock_C] WHERE [C_UUID] = @p0", kit)
+        Rows(CompanyPath, "INSERT INTO [Stock_C] ([C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice]) " &
+             "SELECT @p0, 1, [Code], [NameA], '', '', [Type1], 2, '0' FROM [Stock_A] WHERE [Code] = '3604'", kit)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] = 'فم' AND [Code] = '11'")
+        Messages.Clear()
+        Dim sold = Invoice(Main.MenuI11, "فاتورة مبيعات", "11", "فم", "3603", 3, 10)
+        Try
+            Dim part = Rows(CompanyPath, "SELECT [Name], [Qty] FROM [Stock_G] WHERE [G_UUID] = @p0 AND [Code] = '3604'", sold("UUID").ToString())
+            Assert.Equal("H4 O'Brien bolt|6", String.Join(",", part.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & "|" & Val(r(1).ToString()))))
+        Finally
+            Drop(sold)
+            Rows(CompanyPath, "DELETE FROM [Stock_C] WHERE [C_UUID] = @p0", kit)
+        End Try
+        Assert.Empty(Messages)
+        Assert.Empty(Errors)
+    End Sub
+
     Private Sub BoughtAndSold(money As String, item As String, bought As DataRow, sold As DataRow)
         For Each inv In {bought, sold}
             Assert.Equal(money, inv("Money").ToString())

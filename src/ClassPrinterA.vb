@@ -210,7 +210,7 @@ Public Class ClassPrinterA
     Private Shared Sub DrawFooter(e As PrintPageEventArgs, RowsPerPage As Int32)
         Dim RowCount As Int32
         If PrintAllRows Then
-            RowCount = If(dgv.Rows(dgv.Rows.Count - 1).IsNewRow, dgv.Rows.Count - 2, dgv.Rows.Count - 1)
+            RowCount = If(dgv.Rows(dgv.Rows.Count - 1).IsNewRow, dgv.Rows.Count - 1, dgv.Rows.Count)
         Else
             RowCount = dgv.SelectedRows.Count
         End If

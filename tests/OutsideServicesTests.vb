@@ -102,6 +102,59 @@ Public Class OutsideServicesTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuA01 → the account list, an account picked with as many parts that its rows (the account and its parts) fill
+    ' two pages of grid print (P06, PrintOptionsA/E, OK) and one row more → the preview shows three pages, and the
+    ' closing footer (the list's totals, below the bottom margin) is drawn on the third, not on the second.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub GridPrintPutsTheFooterOnTheLastPage(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "961"
+        NewAccount(code, "H6 Paged")
+        Dim pages As New List(Of Drawing.Bitmap)
+        Dim print = Sub(parts As Integer)
+                        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [CodeR] = @p0", code)
+                        Rows(CompanyPath, "WITH RECURSIVE n(i) AS (SELECT 100 UNION ALL SELECT i + 1 FROM n WHERE i < @p1) INSERT INTO [ACC_A] ([Code], [Name], [CodeR], [NameR], [Mos], [Money], [Kind], [UUID]) SELECT [Code] || i, [Name] || ' ' || i, [Code], [Name], 2, [Money], [Kind], [UUID] || i FROM [ACC_A], n WHERE [Code] = @p0", code, 99 + parts)
+                        pages.Clear()
+                        DialogActions("FrmAA" & Lang() & "01") = Sub(f)
+                                                                     Dim tree As TreeView = Ctl(f, "Tree1")
+                                                                     tree.SelectedNode = Nodes(tree.Nodes).First(Function(n) n.Text.StartsWith(code & " "))
+                                                                     Ctl(f, "P06").PerformClick()
+                                                                     f.Close()
+                                                                 End Sub
+                        DialogActions("PrintOptions" & Lang()) = Sub(f)
+                                                                     AnyForm = Sub(x)
+                                                                                   If Not TypeOf x Is PrintPreviewDialog Then Exit Sub
+                                                                                   Dim control = x.Controls.OfType(Of PrintPreviewControl).First()
+                                                                                   Dim infos = Function() CType(control.GetType().GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control), Drawing.Printing.PreviewPageInfo())
+                                                                                   ' Mono's preview leaves the document printing into the pages of the first preview it was in, so
+                                                                                   ' a later preview shows none: the document is given back its own controller and previewed again
+                                                                                   control.Document.PrintController = New Drawing.Printing.StandardPrintController()
+                                                                                   control.InvalidatePreview()
+                                                                                   WaitFor(Function() infos() IsNot Nothing, 10)
+                                                                                   pages.AddRange(infos().Select(Function(i) New Drawing.Bitmap(i.Image)))
+                                                                                   control.Document.PrintController = New Drawing.Printing.StandardPrintController()
+                                                                                   x.Close()
+                                                                               End Sub
+                                                                     Ctl(f, "BtnOK").PerformClick()
+                                                                 End Sub
+                        Click(Main.MenuA01)
+                        AnyForm = Nothing
+                    End Sub
+        ' a first print over several pages tells how many rows a page takes
+        print(100)
+        Dim perPage = CInt(GetType(ACCOUNT.FrmMain).Assembly.GetType("ACCOUNT.ClassPrinter" & Lang()).GetField("RowsPerPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing))
+        Assert.True(perPage > 5 AndAlso pages.Count > 1, "a page took " & perPage & " rows; " & Report())
+        print(2 * perPage)
+        Assert.True(pages.Count = 3, pages.Count & " pages; " & Report())
+        ' the footer: ink in its band, 45 units below the bottom margin (100 above the page's bottom edge)
+        Dim footed = pages.Select(Function(p) Enumerable.Range(p.Height - 52, 24).Any(Function(y) Enumerable.Range(0, p.Width).Any(Function(x) p.GetPixel(x, y).R < 128))).ToList()
+        Assert.True(footed.SequenceEqual({False, False, True}), "footer on the pages: " & String.Join(",", footed))
+        Assert.Empty(Errors)
+    End Sub
+
     ' The messaging service's stand-in (stubs/WhatsApp), built if need be and started on a free loopback port for
     ' one instance and its token; it keeps what it receives in store.
     Private Shared Function StartService(instance As String, token As String, ByRef port As Integer, ByRef store As String) As Process

@@ -405,6 +405,34 @@ Public Class ListLayoutTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The customers' pick list (FrmALA02/FrmALE02, as the vouchers open it) for a user without the all-parts right
+    ' (Users_EmpChk(60)) and no list of parts, whose own branch is named with an apostrophe: a customer of that
+    ' branch is listed.
+    <Theory>
+    <InlineData("FrmALA02")>
+    <InlineData("FrmALE02")>
+    Public Sub CustomerPickerListsTheOwnBranchNamedWithAnApostrophe(screen As String)
+        SignedIn()
+        Dim language = If(screen.StartsWith("FrmALE"), 1, 0)
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "9463" & language
+        NewAccount(code, "H4 customer " & code)
+        ' a customer as the customer card saves one, of the branch St John's
+        Rows(CompanyPath, "UPDATE [ACC_A] SET [SNoNameE] = '1', [Kind] = 'St John''s', [KindR] = '', [NameKhE] = '', [Identity] = '', [Phone1] = '', [Phone2] = '', [Phone3] = '' WHERE [Code] = @p0", code)
+        Dim part = ACCOUNT.MdlConnection.Users_PartName, right = ACCOUNT.MdlConnection.Users_EmpChk(60), parts = ACCOUNT.MdlConnection.Filter_Parts(0)
+        Dim shown As New List(Of String)
+        ACCOUNT.MdlConnection.tCode = "" : ACCOUNT.MdlConnection.tName = ""
+        Try
+            ACCOUNT.MdlConnection.Users_PartName = "St John's" : ACCOUNT.MdlConnection.Users_EmpChk(60) = False : ACCOUNT.MdlConnection.Filter_Parts(0) = ""
+            OpenScreen(screen, Sub(f) shown.AddRange(CType(Ctl(f, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value))))
+        Finally
+            ACCOUNT.MdlConnection.Users_PartName = part : ACCOUNT.MdlConnection.Users_EmpChk(60) = right : ACCOUNT.MdlConnection.Filter_Parts(0) = parts
+        End Try
+        Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
+        Assert.True(shown.Contains(code), String.Join(",", shown) & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' Every list layout gives the Arabic screen and its English twin (Table_Number + 100) the same fields at the
     ' same places, except a field's own English form (NoInvE for NoInv...).
     <Fact>

@@ -926,7 +926,7 @@ Module Module09
         Dim Added As Boolean = False, UUID5 As String = ""
         Add_To_ACC_A = 0
         If SCode <> "" Then
-            Read_To_DataSet("Select [Number], [Name] From [ACC_A] Where [Code] = '" & SCode & "'", "ACC_A", DS)
+            Read_To_DataSet("Select [Number], [Name] From [ACC_A] Where [Code] = '" & Replace(SCode, "'", "''") & "'", "ACC_A", DS)
             If DS.Tables("ACC_A").Rows.Count = 0 Then
                 If DatabaseType = 1 Then
                     Read_To_DataSet("SELECT * FROM [ACC_A] Where [NoName] = True Order By [Code] DESC", "ACC_A", DS)
@@ -939,7 +939,7 @@ Module Module09
                             Dim Last_UUID_History2 As String = Last_UUID_History
                             SName = Mid(SName, 1, 50)
                             Add_To_ACC_A = Add_Empty_Rec(10, "ACC_A", 0, SCode, "", UUID5)
-                            DataUpDate("ACC_A", "[TPay] = '" & PaymentType1(5) & "', [TPayE] = '" & PaymentType2(5) & "', [NoName] = " & Change_To_String(False) & ", [TSale] = '" & UnitPrice1(Users_CusPrice + 1) & "', [TSaleE] = '" & UnitPrice2(Users_CusPrice + 1) & "', [SNoNameE] = '0', [Kind] = '" & Users_PartName & "', [Name] = '" & SName.Trim & "', [Money] = '" & Money & "', [CodeR] = '" & DS.Tables("ACC_A").Rows(X)("Code").ToString & "', [Mos] = " & DS.Tables("ACC_A").Rows(X)("Mos").ToString + 1 & ", [SNoName] = '" & DS.Tables("ACC_A").Rows(X)("SNoName").ToString & "'", " Where [UUID] = '" & UUID5 & "'", SCode, "", 0, False)
+                            DataUpDate("ACC_A", "[TPay] = '" & PaymentType1(5) & "', [TPayE] = '" & PaymentType2(5) & "', [NoName] = " & Change_To_String(False) & ", [TSale] = '" & UnitPrice1(Users_CusPrice + 1) & "', [TSaleE] = '" & UnitPrice2(Users_CusPrice + 1) & "', [SNoNameE] = '0', [Kind] = '" & Replace(Users_PartName, "'", "''") & "', [Name] = '" & Replace(SName.Trim, "'", "''") & "', [Money] = '" & Replace(Money, "'", "''") & "', [CodeR] = '" & Replace(DS.Tables("ACC_A").Rows(X)("Code").ToString, "'", "''") & "', [Mos] = " & DS.Tables("ACC_A").Rows(X)("Mos").ToString + 1 & ", [SNoName] = '" & DS.Tables("ACC_A").Rows(X)("SNoName").ToString & "'", " Where [UUID] = '" & UUID5 & "'", SCode, "", 0, False)
                             Last_UUID_History = Last_UUID_History2
                             If SycVer And LastHistoryNumber > 0 Then
                                 OpenHistory = True
@@ -972,7 +972,7 @@ Module Module09
         Dim Added As Boolean = False, UUID8 As String = ""
         Add_To_ACC_B = 0
         If SCode <> "" Then
-            Read_To_DataSet("Select [Number], [Name] From [ACC_B] Where [Code] = '" & SCode & "'", "ACC_B", DS)
+            Read_To_DataSet("Select [Number], [Name] From [ACC_B] Where [Code] = '" & Replace(SCode, "'", "''") & "'", "ACC_B", DS)
             If DS.Tables("ACC_B").Rows.Count = 0 Then
                 If DatabaseType = 1 Then
                     Read_To_DataSet("SELECT * FROM [ACC_B] Where [NoName] = True Order By [Code] DESC", "ACC_B", DS)
@@ -985,7 +985,7 @@ Module Module09
                             Dim Last_UUID_History2 As String = Last_UUID_History
                             SName = Mid(SName, 1, 50)
                             Add_To_ACC_B = Add_Empty_Rec(19, "ACC_B", 0, SCode, "", UUID8)
-                            DataUpDate("ACC_B", "[Addr6] = '" & Users_PartName & "', [NoName] = " & Change_To_String(False) & ", [Name] = '" & SName.Trim & "', [Money] = '" & Money & "', [CodeR] = '" & DS.Tables("ACC_B").Rows(X)("Code").ToString & "', Mos = " & DS.Tables("ACC_B").Rows(X)("Mos").ToString + 1, " Where [UUID] = '" & UUID8 & "'", SCode, "", 0, False)
+                            DataUpDate("ACC_B", "[Addr6] = '" & Replace(Users_PartName, "'", "''") & "', [NoName] = " & Change_To_String(False) & ", [Name] = '" & Replace(SName.Trim, "'", "''") & "', [Money] = '" & Replace(Money, "'", "''") & "', [CodeR] = '" & Replace(DS.Tables("ACC_B").Rows(X)("Code").ToString, "'", "''") & "', Mos = " & DS.Tables("ACC_B").Rows(X)("Mos").ToString + 1, " Where [UUID] = '" & UUID8 & "'", SCode, "", 0, False)
                             Last_UUID_History = Last_UUID_History2
                             If SycVer And LastHistoryNumber > 0 Then
                                 OpenHistory = True
@@ -1111,7 +1111,7 @@ Module Module09
                 NumInv = 0
             End If
             If NumACC_A > 0 Then    'Impact on account numbers
-                DataInsert("ACC_E", "[E_UUID], [Num], [Money], [RMoney], [SolM], [NumCode], [Code], [Name], [Maden], [Daen], [Note], [Abeer], [SNumInv], [NumInv], [SNumDoc], [NumDoc], [Type], [NCustomer], [CCode], [Customer], [Date]", "'" & UUID & "', " & NumP & ", '" & E_Money & "', '" & E_Rmoney & "', " & E_SolM & ", '" & INumCode & "', '" & SCode & "', '" & SName & "', " & Maden & ", " & Daen & ", '" & Note & "', " & Change_To_String(False) & ", '" & SNumInv & "', " & NumInv & ", '" & SNumDoc & "', '" & NumDoc & "', " & SType & ", " & NCustomer & ", '" & Ccode & "', '" & Customer & "', '" & Format(E_Date, S_Date) & "'", SNumRec, NoInv, 0, Send)
+                DataInsert("ACC_E", "[E_UUID], [Num], [Money], [RMoney], [SolM], [NumCode], [Code], [Name], [Maden], [Daen], [Note], [Abeer], [SNumInv], [NumInv], [SNumDoc], [NumDoc], [Type], [NCustomer], [CCode], [Customer], [Date]", "'" & UUID & "', " & NumP & ", '" & Replace(E_Money, "'", "''") & "', '" & E_Rmoney & "', " & E_SolM & ", '" & Replace(INumCode, "'", "''") & "', '" & Replace(SCode, "'", "''") & "', '" & Replace(SName, "'", "''") & "', " & Maden & ", " & Daen & ", '" & Replace(Note, "'", "''") & "', " & Change_To_String(False) & ", '" & Replace(SNumInv, "'", "''") & "', " & NumInv & ", '" & Replace(SNumDoc, "'", "''") & "', '" & Replace(NumDoc, "'", "''") & "', " & SType & ", " & NCustomer & ", '" & Replace(Ccode, "'", "''") & "', '" & Replace(Customer, "'", "''") & "', '" & Format(E_Date, S_Date) & "'", SNumRec, NoInv, 0, Send)
                 If Send Then
                     If NumACC_B <> 0 And (NCustomer = 0 Or NCustomer = 2) Then
                         If Maden <> 0 Then

@@ -1023,25 +1023,25 @@ Module Module09
         Dim UUID2B As String = ""
         Add_To_Stock_A = 0
         If SCode <> "" Then
-            Read_To_DataSet("Select [Number] From [Stock_A] Where [Code] = '" & SCode & "'", "Stock_A", DS)
+            Read_To_DataSet("Select [Number] From [Stock_A] Where [Code] = '" & Replace(SCode, "'", "''") & "'", "Stock_A", DS)
             If DS.Tables("Stock_A").Rows.Count = 0 Then
                 Dim Last_UUID_History2 As String = Last_UUID_History
                 '*****************Stock_V*****************
-                Read_To_DataSet("SELECT * FROM [Stock_V] Where [Name] = '" & Stock & "'", "Stock_V", DS)
+                Read_To_DataSet("SELECT * FROM [Stock_V] Where [Name] = '" & Replace(Stock, "'", "''") & "'", "Stock_V", DS)
                 If DS.Tables("Stock_V").Rows.Count = 0 Then
                     Stock = Mid(Stock, 1, 50)
                     Dim SCode2 As String = Read_SCode_Stock("Stock_V")
                     Add_To_Stock_A = Add_Empty_Rec(17, "Stock_V", 0, SCode2, "", UUID2B)
-                    DataUpDate("Stock_V", "[Code] = '" & SCode2 & "', [Name] = '" & Stock.Trim & "'", " Where [UUID] = '" & UUID2B & "'", "", "", 0, False)
+                    DataUpDate("Stock_V", "[Code] = '" & SCode2 & "', [Name] = '" & Replace(Stock.Trim, "'", "''") & "'", " Where [UUID] = '" & UUID2B & "'", "", "", 0, False)
                 End If
                 DS.Tables("Stock_V").Clear()
                 '*****************Stock_W*****************
-                Read_To_DataSet("SELECT * FROM [Stock_W] Where [Name] = '" & SGroup & "'", "Stock_W", DS)
+                Read_To_DataSet("SELECT * FROM [Stock_W] Where [Name] = '" & Replace(SGroup, "'", "''") & "'", "Stock_W", DS)
                 If DS.Tables("Stock_W").Rows.Count = 0 Then
                     SGroup = Mid(SGroup, 1, 50)
                     Dim SCode2 As String = Read_SCode_Stock("Stock_W")
                     Add_To_Stock_A = Add_Empty_Rec(17, "Stock_W", 0, SCode2, "", UUID2B)
-                    DataUpDate("Stock_W", "[Code] = '" & SCode2 & "', [Name] = '" & SGroup.Trim & "'", " Where [UUID] = '" & UUID2B & "'", "", "", 0, False)
+                    DataUpDate("Stock_W", "[Code] = '" & SCode2 & "', [Name] = '" & Replace(SGroup.Trim, "'", "''") & "'", " Where [UUID] = '" & UUID2B & "'", "", "", 0, False)
                 End If
                 DS.Tables("Stock_W").Clear()
                 '*****************Stock_A*****************
@@ -1051,7 +1051,7 @@ Module Module09
                 If SColor Is Nothing Then SColor = ""
                 If Serial1 Is Nothing Then Serial1 = ""
                 Add_To_Stock_A = Add_Empty_Rec(1, "Stock_A", 0, SCode, "", UUID2B)
-                DataUpDate("Stock_A", "[Code] = '" & SCode & "', [NameA] = '" & NameA.Trim & "', [SGroup] = '" & SGroup.Trim & "', [Mensure] = '" & SSize.Trim & "', [Color] = '" & SColor.Trim & "', [NoTK] = '" & PartName.Trim & "', [Money] = '" & Money.Trim & "', [Type1] = '" & Type1.Trim & "', [Serial1] = '" & Serial1 & "'", " Where [UUID] = '" & UUID2B & "'", SCode, "", 0, False)
+                DataUpDate("Stock_A", "[Code] = '" & Replace(SCode, "'", "''") & "', [NameA] = '" & Replace(NameA.Trim, "'", "''") & "', [SGroup] = '" & Replace(SGroup.Trim, "'", "''") & "', [Mensure] = '" & Replace(SSize.Trim, "'", "''") & "', [Color] = '" & Replace(SColor.Trim, "'", "''") & "', [NoTK] = '" & Replace(PartName.Trim, "'", "''") & "', [Money] = '" & Replace(Money.Trim, "'", "''") & "', [Type1] = '" & Replace(Type1.Trim, "'", "''") & "', [Serial1] = '" & Replace(Serial1, "'", "''") & "'", " Where [UUID] = '" & UUID2B & "'", SCode, "", 0, False)
                 Last_UUID_History = Last_UUID_History2
                 If SycVer And LastHistoryNumber > 0 Then
                     OpenHistory = True
@@ -1212,7 +1212,7 @@ Module Module09
             If SCode <> "" Then
                 Add_To_Stock_A(SCode, SName, Stock, SGroup, PartName, SType, BarCode, SMoney, Mensure, SColor)
                 If Not Users_Check(11) Then CSerial = Val(Serial) & "*" & NumType
-                Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & SCode & "'", "StockAB", DS)
+                Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(SCode, "'", "''") & "'", "StockAB", DS)
                 If SGroup <> "*" Then SName = DS.Tables("StockAB").Rows(0)("NameA").ToString
                 SGroup = DS.Tables("StockAB").Rows(0)("SGroup").ToString
                 If SType <> DS.Tables("StockAB").Rows(0)("Type1").ToString And SType <> DS.Tables("StockAB").Rows(0)("Type2").ToString And SType <> DS.Tables("StockAB").Rows(0)("GCode").ToString Then
@@ -1246,7 +1246,7 @@ Module Module09
                     Else
                         Save_Items_To_Invoices = 0
                     End If
-                    DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Stock & "', '" & SGroup & "', " & BPay & ", '" & SCode & "', '" & SName & "', '" & CSerial & "', '" & BarCode & "', '" & Note & "', '" & Mensure & "', '" & SColor & "', '" & Date1 & "', '" & Date2 & "', '" & SType & "', 'X', 0, 0, " & Qty & ", " & Save_Items_To_Invoices & ", " & Math.Round(Qty * Save_Items_To_Invoices, Users_Digits) & ", 0, 0, " & Change_To_String(True), NumInv, NoInv, CodeInv, Send)
+                    DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Replace(Stock, "'", "''") & "', '" & Replace(SGroup, "'", "''") & "', " & BPay & ", '" & Replace(SCode, "'", "''") & "', '" & Replace(SName, "'", "''") & "', '" & Replace(CSerial, "'", "''") & "', '" & Replace(BarCode, "'", "''") & "', '" & Replace(Note, "'", "''") & "', '" & Replace(Mensure, "'", "''") & "', '" & Replace(SColor, "'", "''") & "', '" & Date1 & "', '" & Date2 & "', '" & Replace(SType, "'", "''") & "', 'X', 0, 0, " & Qty & ", " & Save_Items_To_Invoices & ", " & Math.Round(Qty * Save_Items_To_Invoices, Users_Digits) & ", 0, 0, " & Change_To_String(True), NumInv, NoInv, CodeInv, Send)
                     If Users_Check(11) Then
                         Add_Items_Gather(UUID, CodeInv, NoInv, NumInv, SMoney, SolM, RMoney, Send, DS.Tables("StockAB").Rows(0)("UUID").ToString, Stock, SType, Qty, True, Save_Items_To_Invoices, True, SDate, BPay, Date1, Date2)
                     Else
@@ -1261,7 +1261,7 @@ Module Module09
                 End If
                 If Uprice = 0 Then CostPrice = Cost
             End If
-            DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Stock & "', '" & SGroup & "', " & BPay & ", '" & SCode & "', '" & SName & "', '" & CSerial & "', '" & BarCode & "', '" & Note & "', '" & Mensure & "', '" & SColor & "', '" & Date1 & "', '" & Date2 & "', '" & SType & "', '" & TypeE & "', " & Discount & ", " & VAT & ", " & Qty & ", " & Uprice & ", " & Total & ", " & TVAT & ", " & CostPrice & ", " & Change_To_String(Gather), NumInv, NoInv, CodeInv, Send)
+            DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Replace(Stock, "'", "''") & "', '" & Replace(SGroup, "'", "''") & "', " & BPay & ", '" & Replace(SCode, "'", "''") & "', '" & Replace(SName, "'", "''") & "', '" & Replace(CSerial, "'", "''") & "', '" & Replace(BarCode, "'", "''") & "', '" & Replace(Note, "'", "''") & "', '" & Replace(Mensure, "'", "''") & "', '" & Replace(SColor, "'", "''") & "', '" & Date1 & "', '" & Date2 & "', '" & Replace(SType, "'", "''") & "', '" & Replace(TypeE, "'", "''") & "', " & Discount & ", " & VAT & ", " & Qty & ", " & Uprice & ", " & Total & ", " & TVAT & ", " & CostPrice & ", " & Change_To_String(Gather), NumInv, NoInv, CodeInv, Send)
             If Users_Check(11) And CodeInv = 18 Then    'Exchange
                 If SType = DS.Tables("StockAB").Rows(0)("Type1").ToString Then
                     SType = DS.Tables("StockAB").Rows(0)("Type2").ToString
@@ -1274,50 +1274,50 @@ Module Module09
                     NumP += 1
                     Qty = -Math.Round(Qty * TVAT, 3)
                     Total = -Total
-                    DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Stock & "', '" & SGroup & "', " & BPay & ", '" & SCode & "', '" & SName & "', '" & CSerial & "', '" & BarCode & "', '" & Note & "', '" & Mensure & "', '" & SColor & "', '" & Date1 & "', '" & Date2 & "', '" & SType & "', 'X', " & Discount & ", " & VAT & ", " & Qty & ", " & Uprice & ", " & Total & ", 0, " & CostPrice & ", " & Change_To_String(Gather), NumInv, NoInv, CodeInv, Send)
+                    DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Replace(Stock, "'", "''") & "', '" & Replace(SGroup, "'", "''") & "', " & BPay & ", '" & Replace(SCode, "'", "''") & "', '" & Replace(SName, "'", "''") & "', '" & Replace(CSerial, "'", "''") & "', '" & Replace(BarCode, "'", "''") & "', '" & Replace(Note, "'", "''") & "', '" & Replace(Mensure, "'", "''") & "', '" & Replace(SColor, "'", "''") & "', '" & Date1 & "', '" & Date2 & "', '" & Replace(SType, "'", "''") & "', 'X', " & Discount & ", " & VAT & ", " & Qty & ", " & Uprice & ", " & Total & ", 0, " & CostPrice & ", " & Change_To_String(Gather), NumInv, NoInv, CodeInv, Send)
                     Add_Items_Balance(CodeInv, SMoney, SolM, RMoney, Send, SCode, SType, Qty, Uprice, Without, Save_Items_To_Invoices, UUID, SDate, STotal, SolOther, SolH, MVAT)
                 End If
             ElseIf CodeInv = 20 Or CodeInv = 21 Or CodeInv = 22 Then
                 NumP += 1
-                DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & CodeA & "', '" & SGroup & "', " & BPay & ", '" & SCode & "', '" & SName & "', '" & CSerial & "', '" & BarCode & "', '" & Note & "', '" & Mensure & "', '" & SColor & "', '" & Date1 & "', '" & Date2 & "', '" & SType & "', 'X', " & Discount & ", " & VAT & ", " & Qty & ", " & Uprice & ", " & Total & ", 0, " & CostPrice & ", " & Change_To_String(Gather), NumInv, NoInv, CodeInv, Send)
+                DataInsert("Stock_G", "[G_UUID], [Num], [Stock], SGroup , [NumCode], [Code], [Name], [Serial], [BarCode], [Note], [Mensure], [Color], [Date1], [Date2], [Type], [TypeE], [Discount], [VAT], [Qty], [UPrice], [Total], [TVAT], [SolRet], [Gather]", "'" & UUID & "', " & NumP & ", '" & Replace(CodeA, "'", "''") & "', '" & Replace(SGroup, "'", "''") & "', " & BPay & ", '" & Replace(SCode, "'", "''") & "', '" & Replace(SName, "'", "''") & "', '" & Replace(CSerial, "'", "''") & "', '" & Replace(BarCode, "'", "''") & "', '" & Replace(Note, "'", "''") & "', '" & Replace(Mensure, "'", "''") & "', '" & Replace(SColor, "'", "''") & "', '" & Date1 & "', '" & Date2 & "', '" & Replace(SType, "'", "''") & "', 'X', " & Discount & ", " & VAT & ", " & Qty & ", " & Uprice & ", " & Total & ", 0, " & CostPrice & ", " & Change_To_String(Gather), NumInv, NoInv, CodeInv, Send)
             End If
-            If Uprice <> 0 And IsSaveUPrice And TypeE <> "G" Then DataInsert("Stock_D", "[NumInv], [CodeA], [CodeB], [Date], [UPrice], [Money], [SolM], [Type]", "'" & UUID & "', '" & CodeA & "', '" & SCode & "', '" & Format(SDate, S_Date) & "', " & Uprice & ", '" & SMoney & "', " & SolM & ", '" & SType & "'", NumInv, NoInv, 0, False)
+            If Uprice <> 0 And IsSaveUPrice And TypeE <> "G" Then DataInsert("Stock_D", "[NumInv], [CodeA], [CodeB], [Date], [UPrice], [Money], [SolM], [Type]", "'" & UUID & "', '" & Replace(CodeA, "'", "''") & "', '" & Replace(SCode, "'", "''") & "', '" & Format(SDate, S_Date) & "', " & Uprice & ", '" & Replace(SMoney, "'", "''") & "', " & SolM & ", '" & Replace(SType, "'", "''") & "'", NumInv, NoInv, 0, False)
             If CodeInv = 0 Or CodeInv = 4 Or CodeInv = 38 Then   'Lists 4 Codes Serial Numbers
                 If BarCode <> "" And BarCode <> DS.Tables("StockAB").Rows(0)("Serial1").ToString And BarCode <> DS.Tables("StockAB").Rows(0)("Serial2").ToString And BarCode <> DS.Tables("StockAB").Rows(0)("NoTKE").ToString Then    '***Enter the code in the List
-                    Read_To_DataSet("SELECT * FROM [Stock_C] Where [Color] = '" & BarCode & "' And [Code] = '" & SCode & "'", "Stock_C", DS)
+                    Read_To_DataSet("SELECT * FROM [Stock_C] Where [Color] = '" & Replace(BarCode, "'", "''") & "' And [Code] = '" & Replace(SCode, "'", "''") & "'", "Stock_C", DS)
                     If DS.Tables("Stock_C").Rows.Count = 0 Then
                         If DS.Tables("StockAB").Rows(0)("Type1").ToString = SType Then
-                            DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & SCode & "', '" & SName & "', '', '" & BarCode & "', '0', 0, '', 0, 0", SCode, "", 0, False)
+                            DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & Replace(SCode, "'", "''") & "', '" & Replace(SName, "'", "''") & "', '', '" & Replace(BarCode, "'", "''") & "', '0', 0, '', 0, 0", SCode, "", 0, False)
                         ElseIf DS.Tables("StockAB").Rows(0)("Type2").ToString = SType Then
-                            DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & SCode & "', '" & SName & "', '', '" & BarCode & "', '1', 0, '', 0, 0", SCode, "", 0, False)
+                            DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & Replace(SCode, "'", "''") & "', '" & Replace(SName, "'", "''") & "', '', '" & Replace(BarCode, "'", "''") & "', '1', 0, '', 0, 0", SCode, "", 0, False)
                         ElseIf DS.Tables("StockAB").Rows(0)("GCode").ToString = SType Then
-                            DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & SCode & "', '" & SName & "', '', '" & BarCode & "', '2', 0, '', 0, 0", SCode, "", 0, False)
+                            DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & Replace(SCode, "'", "''") & "', '" & Replace(SName, "'", "''") & "', '', '" & Replace(BarCode, "'", "''") & "', '2', 0, '', 0, 0", SCode, "", 0, False)
                         End If
                     End If
                     DS.Tables("Stock_C").Clear()
                 End If
             ElseIf CodeInv = 14 And BarCode <> "" Then
-                Read_To_DataSet("SELECT * FROM [Stock_C] Where [Color] = '" & BarCode & "' And [Code] = '" & SCode & "' And [Mensure] = '" & CodeA & "'", "Stock_C", DS)
+                Read_To_DataSet("SELECT * FROM [Stock_C] Where [Color] = '" & Replace(BarCode, "'", "''") & "' And [Code] = '" & Replace(SCode, "'", "''") & "' And [Mensure] = '" & Replace(CodeA, "'", "''") & "'", "Stock_C", DS)
                 If DS.Tables("Stock_C").Rows.Count = 0 Then
                     If DS.Tables("StockAB").Rows(0)("Type1").ToString = SType Then
-                        DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & SCode & "', '" & NameA & "', '" & CodeA & "', '" & BarCode & "', '0', 0, '', " & Uprice & ", 0", SCode, "", 0, False)
+                        DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & Replace(SCode, "'", "''") & "', '" & Replace(NameA, "'", "''") & "', '" & Replace(CodeA, "'", "''") & "', '" & Replace(BarCode, "'", "''") & "', '0', 0, '', " & Uprice & ", 0", SCode, "", 0, False)
                     ElseIf DS.Tables("StockAB").Rows(0)("Type2").ToString = SType Then
-                        DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & SCode & "', '" & NameA & "', '" & CodeA & "', '" & BarCode & "', '1', 0, '', " & Uprice & ", 0", SCode, "", 0, False)
+                        DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & Replace(SCode, "'", "''") & "', '" & Replace(NameA, "'", "''") & "', '" & Replace(CodeA, "'", "''") & "', '" & Replace(BarCode, "'", "''") & "', '1', 0, '', " & Uprice & ", 0", SCode, "", 0, False)
                     ElseIf DS.Tables("StockAB").Rows(0)("GCode").ToString = SType Then
-                        DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & SCode & "', '" & NameA & "', '" & CodeA & "', '" & BarCode & "', '2', 0, '', " & Uprice & ", 0", SCode, "", 0, False)
+                        DataInsert("Stock_C", "[C_UUID], [NumCode], [Code], [Name], [Mensure], [Color], [Type], [Qty], [TPrice], [UPrice], [Total]", "'" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "', 0, '" & Replace(SCode, "'", "''") & "', '" & Replace(NameA, "'", "''") & "', '" & Replace(CodeA, "'", "''") & "', '" & Replace(BarCode, "'", "''") & "', '2', 0, '', " & Uprice & ", 0", SCode, "", 0, False)
                     End If
                 Else 'To update the selling price
                     If DS.Tables("StockAB").Rows(0)("Type1").ToString = SType Then
-                        DataUpDate("Stock_C", "[UPrice] = " & Uprice, " Where [Color] = '" & BarCode & "' And [Code] = '" & SCode & "' And [Mensure] = '" & CodeA & "' And [Type] = '0'", SCode, "", 0, False)
+                        DataUpDate("Stock_C", "[UPrice] = " & Uprice, " Where [Color] = '" & Replace(BarCode, "'", "''") & "' And [Code] = '" & Replace(SCode, "'", "''") & "' And [Mensure] = '" & Replace(CodeA, "'", "''") & "' And [Type] = '0'", SCode, "", 0, False)
                     ElseIf DS.Tables("StockAB").Rows(0)("Type2").ToString = SType Then
-                        DataUpDate("Stock_C", "[UPrice] = " & Uprice, " Where [Color] = '" & BarCode & "' And [Code] = '" & SCode & "' And [Mensure] = '" & CodeA & "' And [Type] = '1'", SCode, "", 0, False)
+                        DataUpDate("Stock_C", "[UPrice] = " & Uprice, " Where [Color] = '" & Replace(BarCode, "'", "''") & "' And [Code] = '" & Replace(SCode, "'", "''") & "' And [Mensure] = '" & Replace(CodeA, "'", "''") & "' And [Type] = '1'", SCode, "", 0, False)
                     ElseIf DS.Tables("StockAB").Rows(0)("GCode").ToString = SType Then
-                        DataUpDate("Stock_C", "[UPrice] = " & Uprice, " Where [Color] = '" & BarCode & "' And [Code] = '" & SCode & "' And [Mensure] = '" & CodeA & "' And [Type] = '2'", SCode, "", 0, False)
+                        DataUpDate("Stock_C", "[UPrice] = " & Uprice, " Where [Color] = '" & Replace(BarCode, "'", "''") & "' And [Code] = '" & Replace(SCode, "'", "''") & "' And [Mensure] = '" & Replace(CodeA, "'", "''") & "' And [Type] = '2'", SCode, "", 0, False)
                     End If
                 End If
                 DS.Tables("Stock_C").Clear()
             ElseIf CodeInv = 10 Then
-                DataUpDate("Stock_B", "[Color] = '" & CodeA & "'", " Where [Code] = '" & SCode & "'", "", "", 0, False)
+                DataUpDate("Stock_B", "[Color] = '" & Replace(CodeA, "'", "''") & "'", " Where [Code] = '" & Replace(SCode, "'", "''") & "'", "", "", 0, False)
             End If
             DS.Clear()
             NumP += 1

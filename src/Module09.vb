@@ -631,7 +631,7 @@ Module Module09
         On Error Resume Next
         If BCode <> "" Then
             Dim K As Integer = -1, UPrice As Double, TPrice As Double, TVAT1 As Double
-            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & BCode & "'", "StockAB", DS)
+            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(BCode, "'", "''") & "'", "StockAB", DS)
             Read_To_DataSet("SELECT * FROM [Stock_C] Where C_UUID = '" & DS.Tables("StockAB").Rows(0)("UUID").ToString & "' And [NumCode] > 0 Order By [Code]", "Stock_C", DS)
             Dim DefUnits As Byte
             If Users_DefUnits > 0 Then
@@ -668,7 +668,7 @@ Module Module09
                     AddNewLine = True
                     Q1 = Math.Round(Val(DS.Tables("Stock_C").Rows(X)("Qty").ToString) * Qty, 3)
                     If Not Users_Check(11) Or Not RemoveLine Then
-                        Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & DS.Tables("Stock_C").Rows(X)("Code").ToString & "'", "StockAB", DS)
+                        Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DS.Tables("Stock_C").Rows(X)("Code").ToString, "'", "''") & "'", "StockAB", DS)
                     End If
                     If Not Users_Check(11) Then
                         If DS.Tables("StockAB").Rows(0)("Type1").ToString = SType2 Then

@@ -159,6 +159,55 @@ Public Class InvoiceJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' A sale (a type made in MenuZ501, through the sales card) to a customer named O'Brien of an item named Baker's
+    ' Tea, its line noted "O'Brien's gift": its Stock_G line keeps the item's name and the note, and its ACC_E entries
+    ' the customer's name.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SalesInvoiceKeepsNamesWithAnApostrophe(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "99" & language, cust = grp & "7", sales = grp & "9", item = "99" & language & "3", sc = "H9Q" & language
+        NewAccount(grp, "H9 Funds " & grp)
+        NewAccount(cust, "H9 O'Brien " & cust, grp)
+        NewAccount(sales, "H9 Sales " & sales, grp)
+        NewGroup("99" & language, "H9 Group " & language)
+        NewItem(item, "H9 Baker's Tea " & item, "H9 Group " & language, 5)
+        Rows(CompanyPath, "DELETE FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Dim entry = NewType(Main.MenuZ501, "501", 1, sc, "H9 Sale Q" & language, Main.MenuI11, sales)
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "11") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        AnyForm = Sub(f)
+                      If f.Name = "FrmSNA11" OrElse f.Name = "FrmVELLANO11" Then
+                          Ctl(f, "SMoney").SelectedIndex = 0
+                          Ctl(f, "SCode").Text = cust
+                          Cell(f, 2, 0, item)
+                          Cell(f, 8, 0, "2")
+                          Cell(f, 11, 0, "5")
+                          Cell(f, 16, 0, "O'Brien's gift")
+                          Ctl(f, "Send").Checked = True
+                          Ctl(f, "CmdSave").PerformClick()
+                          Ctl(f, "CmdExit").PerformClick()
+                          If f.Visible Then f.Close()
+                      End If
+                  End Sub
+        Click(entry)
+        AnyForm = Nothing
+        CloseScreens()
+        Dim head = Rows(CompanyPath, "SELECT [UUID] FROM [Stock_F] WHERE [NoInv] = @p0", sc)
+        Assert.True(head.Rows.Count = 1, head.Rows.Count & " invoices; " & Report())
+        Dim uuid = head.Rows(0)("UUID").ToString()
+        Dim line = String.Join(" ", Rows(CompanyPath, "SELECT [Code], [Name], [Note] FROM [Stock_G] WHERE [G_UUID] = @p0", uuid).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+        Dim entries = String.Join(" ", Rows(CompanyPath, "SELECT [Code], [Name] FROM [ACC_E] WHERE [E_UUID] = @p0 ORDER BY [Code]", uuid).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & r(1).ToString()))
+        Assert.Equal(item & "|H9 Baker's Tea " & item & "|O'Brien's gift", line)
+        Assert.Equal(cust & ":H9 O'Brien " & cust & " " & sales & ":H9 Sales " & sales, entries)
+        Assert.Empty(Errors)
+    End Sub
+
     ' A sales order type (MenuZ503, kind 1) → MenuI51 → its list (FrmSAA50/FrmSAE50) → New → the order card: 3 of an
     ' item at 10 for a customer, saved; then Change → the options dialog (OptionsA/OptionsE): into a sales invoice of
     ' a sales type, from another warehouse → the order's Stock_F row is now that invoice (CodeInv 1, its shortcut, the

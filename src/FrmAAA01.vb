@@ -97,7 +97,7 @@ Public Class FrmAAA01
         ' Without right 10 the user sees only accounts of their own Kind plus those with no Kind,
         ' unless Filter_Parts(0) supplies a clause, which is used instead.
         If Filter_Parts(0) = "" And Not Users_CheckL(10) Then
-            S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         Else
             If Not Users_CheckL(10) Then S1 = S1 & Filter_Parts(0)
         End If

@@ -84,7 +84,7 @@ Public Class FrmAAA02
         If Kind.Text <> "" Then S1 += " And [Kind] = '" & Sql_Text(Kind.Text) & "'"
         If RMoney.SelectedIndex > 0 Then S1 += " And [RMoney] = '" & RMoney.SelectedIndex - 1 & "'"
         If Filter_Parts(0) = "" And Not Users_EmpChk(60) Then
-            S1 += " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 += " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         Else
             If Not Users_EmpChk(60) Then S1 += Filter_Parts(0)
         End If

@@ -65,7 +65,7 @@ Public Class FrmAAA03
         ' Without permission 70, the list is limited to the user's part name or accounts with a
         ' blank Kind, or to Filter_Parts(0) when that is set.
         If Filter_Parts(0) = "" And Users_EmpChk(70) = False Then
-            S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         Else
             If Users_EmpChk(70) = False Then
                 S1 = S1 & Filter_Parts(0)

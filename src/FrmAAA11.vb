@@ -665,7 +665,7 @@ Public Class FrmAAA11
         End If
         '----------------------------------------------------------
         If Filter_Parts(2) = "" And Check04.Checked = False Then
-            S3 = S3 & " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S3 = S3 & " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If Check04.Checked = False Then S3 = S3 & Filter_Parts(2)
         End If

@@ -645,7 +645,7 @@ Public Class FrmAAA12
         ' When Filter_Parts(2) is empty and Check04 is off, only rows of the user's own part or
         ' rows with no part are kept.
         If Filter_Parts(2) = "" And Not Check04.Checked Then
-            S3 &= " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S3 &= " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If Not Check04.Checked Then S3 &= Filter_Parts(2)
         End If

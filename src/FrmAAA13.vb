@@ -62,7 +62,7 @@ Public Class FrmAAA13
         ' Kind, unless Filter_Parts(0) holds a clause, which is then applied instead. Users with
         ' Users_CheckL(10) get neither restriction.
         If Filter_Parts(0) = "" And Not Users_CheckL(10) Then
-            S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         Else
             If Not Users_CheckL(10) Then S1 = S1 & Filter_Parts(0)
         End If
@@ -576,7 +576,7 @@ Public Class FrmAAA13
         ' With no Filter_Parts(2) clause, only the user's own part or entries with no part are
         ' read. CheckBox4 drops the part restriction entirely.
         If Filter_Parts(2) = "" And Not CheckBox4.Checked Then
-            SWhere = SWhere & " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            SWhere = SWhere & " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If Not CheckBox4.Checked Then SWhere = SWhere & Filter_Parts(2)
         End If
@@ -777,7 +777,7 @@ Public Class FrmAAA13
             S1 = S1 & " And [TPayE] = '" & Kind.Text.Replace("'", "''") & "'"
         End If
         If Filter_Parts(7) = "" And Not CheckBox4.Checked Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not CheckBox4.Checked Then S1 = S1 & Filter_Parts(7)
         End If
@@ -888,7 +888,7 @@ Public Class FrmAAA13
             S1 = S1 & " And [TPayE] = '" & Kind.Text.Replace("'", "''") & "'"
         End If
         If Filter_Parts(7) = "" And Not CheckBox4.Checked Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not CheckBox4.Checked Then S1 = S1 & Filter_Parts(7)
         End If

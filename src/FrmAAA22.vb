@@ -230,7 +230,7 @@ Public Class FrmAAA22
         ' If Check02 is off and there is no part filter, only the user's part or blank parts are
         ' taken. If a part filter exists, it is appended instead. If Check02 is on, no part
         ' restriction applies.
-        If Filter_Parts(2) = "" And Check02.Checked = False Then S2 = S2 + " And (NameD = '" + Users_PartName + "' Or NameD = '')" Else If Check02.Checked = False Then S2 = S2 + Filter_Parts(2)
+        If Filter_Parts(2) = "" And Check02.Checked = False Then S2 = S2 + " And (NameD = '" + Replace(Users_PartName, "'", "''") + "' Or NameD = '')" Else If Check02.Checked = False Then S2 = S2 + Filter_Parts(2)
         If Check06.Checked = False Then
             If DatabaseType = 1 Then
                 S2 = S2 + " And [Send] = True"

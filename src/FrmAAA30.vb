@@ -497,7 +497,7 @@ Public Class FrmAAA30
         ' no part count. When it is not empty, that filter text is appended instead. Item 1 drops
         ' the part filter entirely.
         If Filter_Parts(7) = "" And Not Checks(1) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Not Checks(1) Then
             S1 = S1 & Filter_Parts(7)
         End If
@@ -632,7 +632,7 @@ Public Class FrmAAA30
 
         ' Same part rule as in Make_Jared, using Filter_Parts(2) and NameD.
         If Filter_Parts(2) = "" And Not Checks(1) Then
-            S2 = S2 & " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S2 = S2 & " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         ElseIf Not Checks(1) Then
             S2 = S2 & Filter_Parts(2)
         End If

@@ -64,7 +64,7 @@ Public Class FrmAAA41
             S1 = S1 & " And [RMoney] = '" & (RMoney.SelectedIndex - 1) & "'"
         End If
         If Filter_Parts(0) = "" And Users_EmpChk(60) = False Then
-            S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         Else
             If Users_EmpChk(60) = False Then
                 S1 = S1 & Filter_Parts(0)

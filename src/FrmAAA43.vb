@@ -189,7 +189,7 @@ Public Class FrmAAA43
         ' Check02 unchecked limits rows to the user's branch or rows with no branch, unless
         ' Filter_Parts(2) supplies its own clause.
         If Filter_Parts(2) = "" And Not Check02.Checked Then
-            S2 = S2 & " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S2 = S2 & " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If Not Check02.Checked Then S2 = S2 & Filter_Parts(2)
         End If

@@ -51,7 +51,7 @@ Public Class FrmAAE01
         If Kind.Text <> "" Then S1 += " And [Kind] = '" + Replace(Kind.Text, "'", "''") + "'"
         If SNoNameE.Text <> "" Then S1 += " And [SNoNameE] = '" + (SNoNameE.SelectedIndex - 1).ToString + "'"
         If Filter_Parts(0) = "" And Not Users_CheckL(10) Then
-            S1 += " And ([Kind] = '" + Users_PartName + "' Or Kind = '')"
+            S1 += " And ([Kind] = '" + Replace(Users_PartName, "'", "''") + "' Or Kind = '')"
         Else
             If Not Users_CheckL(10) Then S1 = S1 + Filter_Parts(0)
         End If

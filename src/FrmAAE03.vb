@@ -55,7 +55,7 @@ Public Class FrmAAE03
             S1 = S1 & " And [Kind] = '" & Replace(Kind.Text, "'", "''") & "'"
         End If
         If Filter_Parts(0) = "" And Users_EmpChk(70) = False Then
-            S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         Else
             If Users_EmpChk(70) = False Then
                 S1 = S1 & Filter_Parts(0)

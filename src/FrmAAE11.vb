@@ -743,7 +743,7 @@ Public Class FrmAAE11
         ' Unless Check04 is on, rows are limited to the user's branch or rows with no branch.
         ' Filter_Parts(2) replaces that rule when it is not empty.
         If Filter_Parts(2) = "" And Check04.Checked = False Then
-            S3 &= " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S3 &= " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         ElseIf Check04.Checked = False Then
             S3 += Filter_Parts(2)
         End If

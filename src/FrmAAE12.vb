@@ -658,7 +658,7 @@ Public Class FrmAAE12
         ' With no Filter_Parts(2) value and Check04 unchecked, only entries of the user's part, or
         ' with no part, are kept. Check04 removes the part limit entirely.
         If Filter_Parts(2) = "" And Check04.Checked = False Then
-            S3 = S3 & " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            S3 = S3 & " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         ElseIf Check04.Checked = False Then
             S3 = S3 & Filter_Parts(2)
         End If

@@ -120,7 +120,7 @@ Public Class FrmAAE13
         ' Without Users_CheckL(10), rows are limited to the user's part or a blank Kind, or to
         ' Filter_Parts(0) when that is set. With it, no part condition is added.
         If Filter_Parts(0) = "" And Users_CheckL(10) = False Then
-            S1 = S1 + " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 + " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         Else
             If Users_CheckL(10) = False Then
                 S1 = S1 + Filter_Parts(0)
@@ -715,7 +715,7 @@ Public Class FrmAAE13
         ' Unless CheckBox4 is checked, entries are limited to the user's part or a blank NameD, or
         ' to Filter_Parts(2) when that is set.
         If Filter_Parts(2) = "" And CheckBox4.Checked = False Then
-            SFilter = SFilter + " And (NameD = '" & Users_PartName & "' Or NameD = '')"
+            SFilter = SFilter + " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')"
         Else
             If CheckBox4.Checked = False Then
                 SFilter = SFilter + Filter_Parts(2)
@@ -966,7 +966,7 @@ Public Class FrmAAE13
         End If
 
         If Filter_Parts(7) = "" And CheckBox4.Checked = False Then
-            S3 = S3 + " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S3 = S3 + " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If CheckBox4.Checked = False Then
                 S3 = S3 + Filter_Parts(7)
@@ -1105,7 +1105,7 @@ Public Class FrmAAE13
         End If
 
         If Filter_Parts(7) = "" And CheckBox4.Checked = False Then
-            S = S + " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S = S + " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If CheckBox4.Checked = False Then
                 S = S + Filter_Parts(7)

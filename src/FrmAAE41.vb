@@ -87,7 +87,7 @@ Public Class FrmAAE41
         S1 &= " And [RMoney] = '" & RMoney.SelectedIndex - 1 & "'"
         '-------------------------------*****------------------------
         If Filter_Parts(0) = "" And Users_EmpChk(60) = False Then _
-        S1 &= " And ([Kind] = '" & Users_PartName & "' Or Kind = '')" _
+        S1 &= " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')" _
         Else If Users_EmpChk(60) = False Then S1 &= Filter_Parts(0)
         '----------------------------------------------------
         If CheckBox2.Checked Then S1 &= " And [SSelect] = 'X'"

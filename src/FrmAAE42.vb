@@ -66,7 +66,7 @@ Public Class FrmAAE42
         If RMoney.SelectedIndex > 0 Then S1 = S1 & " And [RMoney] = '" & RMoney.SelectedIndex - 1 & "'"
 
         If Filter_Parts(0) = "" And Not Users_EmpChk(60) Then
-            S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         ElseIf Not Users_EmpChk(60) Then
             S1 = S1 & Filter_Parts(0)
         End If

@@ -199,7 +199,7 @@ Public Class FrmAAE43
         If NameD.Text <> "" Then S2 &= " And [NameD] = '" & Replace(NameD.Text, "'", "''") & "'"
         ' With Check02 unchecked, entries are limited to the user's part name or a blank one,
         ' unless Filter_Parts(2) supplies its own clause.
-        If Filter_Parts(2) = "" And Check02.Checked = False Then S2 &= " And (NameD = '" & Users_PartName & "' Or NameD = '')" Else If Check02.Checked = False Then S2 += Filter_Parts(2)
+        If Filter_Parts(2) = "" And Check02.Checked = False Then S2 &= " And (NameD = '" & Replace(Users_PartName, "'", "''") & "' Or NameD = '')" Else If Check02.Checked = False Then S2 += Filter_Parts(2)
         If Check06.Checked = False Then
             If DatabaseType = 1 Then S2 &= " And [Send] = True" Else S2 &= " And [Send] = 'True'"
         End If

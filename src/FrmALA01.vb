@@ -91,7 +91,7 @@ Public Class FrmALA01
         If SNoNameE.Text <> "" Then S1 = S1 & " And [SNoNameE] = '" & SNoNameE.SelectedIndex - 1 & "'"
         '------------------------------------------------
         If Filter_Parts(0) = "" And Users_CheckL(10) = False Then
-            S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         ElseIf Users_CheckL(10) = False Then
             S1 = S1 & Filter_Parts(0)
         End If

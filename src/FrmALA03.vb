@@ -104,7 +104,7 @@ Public Class FrmALA03
         ' Unless Users_EmpChk(70) is set, rows are limited to the clause in Filter_Parts(0), or to
         ' the user's part name or a blank Kind when that clause is empty.
         If Filter_Parts(0) = "" And Users_EmpChk(70) = False Then
-            S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         Else
             If Users_EmpChk(70) = False Then S1 = S1 & Filter_Parts(0)
         End If

@@ -77,7 +77,7 @@ Public Class FrmALA04
              " And [KindR] Like '%" + QKind + "%' And Allow = 0" + SSP(16)
         If Addr6.Text <> "" Then S1 += " And [Addr6] = '" + Replace(Addr6.Text, "'", "''") + "'"
 
-        If Filter_Parts(1) = "" And Not Users_EmpChk(80) Then S1 += " And ([Addr6] = '" + Users_PartName + "' Or Addr6 = '')" Else If Not Users_EmpChk(80) Then S1 += Filter_Parts(1)
+        If Filter_Parts(1) = "" And Not Users_EmpChk(80) Then S1 += " And ([Addr6] = '" + Replace(Users_PartName, "'", "''") + "' Or Addr6 = '')" Else If Not Users_EmpChk(80) Then S1 += Filter_Parts(1)
         If CheckBox1.Checked And DatabaseType = 1 Then S1 += " And [SP] = True"
         If CheckBox1.Checked And Not DatabaseType = 1 Then S1 += " And [SP] = 'True'"
         If CheckBox2.Checked Then S1 += " And [Rased] <> 0"

@@ -93,7 +93,7 @@ Public Class FrmALE01
         If Not SNoNameE.Text = "" Then S1 = S1 & " And [SNoNameE] = '" & SNoNameE.SelectedIndex - 1 & "'"
         ' Without Users_CheckL(10), rows are limited to the user's part or a blank Kind, or to
         ' Filter_Parts(0) when that is set. With it, no part limit applies.
-        If Filter_Parts(0) = "" And Users_CheckL(10) = False Then S1 = S1 & " And ([Kind] = '" & Users_PartName & "' Or Kind = '')" Else If Users_CheckL(10) = False Then S1 = S1 & Filter_Parts(0)
+        If Filter_Parts(0) = "" And Users_CheckL(10) = False Then S1 = S1 & " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')" Else If Users_CheckL(10) = False Then S1 = S1 & Filter_Parts(0)
         ' The SP literal depends on the database: True when DatabaseType is 1, the string 'True'
         ' otherwise.
         If CheckBox1.Checked And DatabaseType = 1 Then S1 = S1 & " And [SP] = True"

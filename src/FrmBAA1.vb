@@ -111,7 +111,7 @@ Public Class FrmBAA1
         ' Unless Users_EmpChk(20) is set, rows are limited to the user's branch or to rows with no
         ' branch. A non-empty Filter_Parts(6) replaces that default.
         If Filter_Parts(6) = "" And Users_EmpChk(20) = False Then
-            S1 = S1 & " And ([NoTK] = '" & Users_PartName & "' Or NoTK = '')"
+            S1 = S1 & " And ([NoTK] = '" & Replace(Users_PartName, "'", "''") & "' Or NoTK = '')"
         Else
             If Users_EmpChk(20) = False Then
                 S1 = S1 & Filter_Parts(6)

@@ -59,7 +59,7 @@ Public Class FrmBAA51
         End If
         '----------------------------------------------- 
         If Filter_Parts(6) = "" And Users_EmpChk(20) = False Then
-            S1 = S1 & " And ([NoTK] = '" & Users_PartName & "' Or NoTK = '')"
+            S1 = S1 & " And ([NoTK] = '" & Replace(Users_PartName, "'", "''") & "' Or NoTK = '')"
         Else
             If Users_EmpChk(20) = False Then S1 = S1 + Filter_Parts(6)
         End If

@@ -70,7 +70,7 @@ Public Class FrmBAA52
         ' part name or a blank TPayE. If Filter_Parts(7) is set, it is appended instead, unless
         ' Users_Check(17) is on.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         End If

@@ -69,7 +69,7 @@ Public Class FrmBAA54
         ' Without right 17 and without a stored part filter, only rows of the user's own part or
         ' with a blank part are listed.
         If Filter_Parts(7) = "" And Not Users_Check(17) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Not Users_Check(17) Then
             S1 = S1 & Filter_Parts(7)
         End If

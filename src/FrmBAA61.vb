@@ -73,7 +73,7 @@ Public Class FrmBAA61
         ' Users without check 17 and without a Filter_Parts(7) entry see only their own branch or
         ' rows with a blank branch. When Users_Check(17) is set, no branch condition is added.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not Users_Check(17) = True Then SS = SS & Filter_Parts(7)
         End If

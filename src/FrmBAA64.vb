@@ -94,7 +94,7 @@ Public Class FrmBAA64
         ' Users_Check(17) false limits rows to the user's own part name or a blank one. If
         ' Filter_Parts(7) is set, it supplies that restriction instead.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_Check(17) = False Then
             SS &= Filter_Parts(7)
         End If

@@ -88,7 +88,7 @@ Public Class FrmBAA65
         ' name or a blank TPayE are shown. With right 17 nothing is added. Otherwise
         ' Filter_Parts(7) is appended as it stands.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Users_Check(17) = False Then SS = SS & Filter_Parts(7)
         End If

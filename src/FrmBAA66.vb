@@ -85,7 +85,7 @@ Public Class FrmBAA66
         ' With no part filter and without right 17, rows are limited to the user's own part plus
         ' rows with a blank part. With a part filter, that filter replaces this limit.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS = SS & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_Check(17) = False Then
             SS = SS & Filter_Parts(7)
         End If

@@ -110,7 +110,7 @@ Public Class FrmBAA71
         ' Without Users_Check(17) the user sees only their own branch or unassigned rows. If
         ' Filter_Parts(7) holds a filter, it is appended as is, so it must begin with " And".
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_Check(17) = False Then
             S1 = S1 & Filter_Parts(7)
         End If

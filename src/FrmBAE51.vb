@@ -73,7 +73,7 @@ Public Class FrmBAE51
         ' Without Users_EmpChk(20), the rows are limited by Filter_Parts(6). If that is empty,
         ' they are limited to the user's part name or rows with an empty NoTK.
         If Filter_Parts(6) = "" And Not Users_EmpChk(20) Then
-            S1 = S1 + " And ([NoTK] = '" + Users_PartName + "' Or NoTK = '')"
+            S1 = S1 + " And ([NoTK] = '" + Replace(Users_PartName, "'", "''") + "' Or NoTK = '')"
         ElseIf Not Users_EmpChk(20) Then
             S1 = S1 + Filter_Parts(6)
         End If

@@ -150,7 +150,7 @@ Public Class FrmBAE71
         ' Without permission 17, rows are limited to the user's own branch or rows with no branch.
         ' A non-empty Filter_Parts(7) replaces that limit.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            S1 &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_Check(17) = False Then
             S1 &= Filter_Parts(7)
         End If
@@ -582,7 +582,7 @@ Public Class FrmBAE71
             DataUpDate("ACC_D", "[NumRec] = '" & ST & "', [NumCodeD] = " & NumCodeD & ", [Date] = '" & Format(SDate.Value, S_Date) & "'" &
                 ", [NoInvE] = '" & OperationType2(0) & "', [SSendE] = ''" & ", [NumB] = " & NumB & ", [Code] = 0" &
                 ", [Maden] = " & Cash & ", [Daen] = " & Cash & ", [Money] = '" & Replace(OptionsE.SMoney.Text, "'", "''") & "'" &
-                ", [SolM] = " & Val(OptionsE.SolM.Text) & ", [NameD] = '" & Users_PartName & "', [Send] = " & Change_To_String(Users_Check(12)) & "" &
+                ", [SolM] = " & Val(OptionsE.SolM.Text) & ", [NameD] = '" & Replace(Users_PartName, "'", "''") & "', [Send] = " & Change_To_String(Users_Check(12)) & "" &
                 ", [UserName] = '" & Users_UserName & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'",
                 " Where [UUID] = '" & T_UUID & "'", ST, Dr, 0, False)
 

@@ -84,7 +84,7 @@ Public Class FrmBAE73
         ' Without Users_Check(17), rows are limited to the user's own branch or blank, or else to
         ' the branch filter from Filter_Parts(7).
         If Filter_Parts(7) = "" And Not Users_Check(17) Then
-            S1 &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Not Users_Check(17) Then
             S1 &= Filter_Parts(7)
         End If

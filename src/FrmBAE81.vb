@@ -78,7 +78,7 @@ Public Class FrmBAE81
         ' Without a part filter and without Users_Check(17), only rows for the user's own part
         ' name or a blank part are shown.
         If Filter_Parts(7) = "" And Users_Check(17) = False Then
-            S1 = S1 & " And (Stock_F.TPayE = '" & Users_PartName & "' Or Stock_F.TPayE = '')"
+            S1 = S1 & " And (Stock_F.TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or Stock_F.TPayE = '')"
         Else
             If Users_Check(17) = False Then S1 = S1 & Filter_Parts(7)
         End If

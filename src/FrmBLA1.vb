@@ -139,7 +139,7 @@ Public Class FrmBLA1
         ' Without Users_EmpChk(20), the user sees only their own branch plus items with no branch,
         ' unless Filter_Parts(6) supplies its own clause.
         If Filter_Parts(6) = "" And Not Users_EmpChk(20) Then
-            S1 = S1 & " And ([NoTK] = '" & Users_PartName & "' Or NoTK = '')"
+            S1 = S1 & " And ([NoTK] = '" & Replace(Users_PartName, "'", "''") & "' Or NoTK = '')"
         ElseIf Not Users_EmpChk(20) Then
             S1 = S1 & Filter_Parts(6)
         End If

@@ -423,7 +423,7 @@ Public Class FrmBLA2
         ' Users_EmpChk(20) True drops the part filter entirely. Filter_Parts(6) must itself start
         ' with " And".
         If Filter_Parts(6) = "" And Users_EmpChk(20) = False Then
-            S1 &= " And ([NoTK] = '" & Users_PartName & "' Or NoTK = '')"
+            S1 &= " And ([NoTK] = '" & Replace(Users_PartName, "'", "''") & "' Or NoTK = '')"
         Else
             If Users_EmpChk(20) = False Then
                 S1 &= Filter_Parts(6)

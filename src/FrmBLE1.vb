@@ -135,7 +135,7 @@ Public Class FrmBLE1
         End If
 
         If Filter_Parts(6) = "" And Not Users_EmpChk(20) Then
-            S1 &= " And ([NoTK] = '" & Users_PartName & "' Or NoTk = '')"
+            S1 &= " And ([NoTK] = '" & Replace(Users_PartName, "'", "''") & "' Or NoTk = '')"
         Else
             If Not Users_EmpChk(20) Then
                 S1 &= Filter_Parts(6)

@@ -495,7 +495,7 @@ Public Class FrmBLE2
         ' Every clause added from here on starts with " And", so S1 must already contain a Where.
         If Users_Check(20) Then S1 &= " And B_Mensure = ''"
         If Filter_Parts(6) = "" And Not Users_EmpChk(20) Then
-            S1 &= " And ([NoTK] = '" & Users_PartName & "' Or NoTK = '')"
+            S1 &= " And ([NoTK] = '" & Replace(Users_PartName, "'", "''") & "' Or NoTK = '')"
         Else
             If Not Users_EmpChk(20) Then S1 &= Filter_Parts(6)
         End If

@@ -55,7 +55,7 @@ Public Class FrmEAA1
         ' Users without Users_EmpChk(10) see only their own branch and accounts with no branch,
         ' unless Filter_Parts(1) supplies its own branch clause.
         If Filter_Parts(1) = "" And Users_EmpChk(10) = False Then
-            S1 &= " And (ACC_B.Addr6 = '" & Users_PartName & "' Or ACC_B.Addr6 = '')"
+            S1 &= " And (ACC_B.Addr6 = '" & Replace(Users_PartName, "'", "''") & "' Or ACC_B.Addr6 = '')"
         ElseIf Users_EmpChk(10) = False Then
             S1 &= Filter_Parts(1)
         End If

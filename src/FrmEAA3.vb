@@ -65,7 +65,7 @@ Public Class FrmEAA3
         ' Without right 28, a user sees only their own records and records with no user. This
         ' applies unless Filter_Parts(9) supplies its own clause.
         If Filter_Parts(9) = "" And Not Users_EmpChk(28) Then
-            S1 = S1 + " And ([UserName] = '" + Users_PartName + "' Or [UserName] = '')"
+            S1 = S1 + " And ([UserName] = '" + Replace(Users_PartName, "'", "''") + "' Or [UserName] = '')"
         Else
             If Not Users_EmpChk(28) Then S1 = S1 + Filter_Parts(9)
         End If
@@ -493,7 +493,7 @@ Public Class FrmEAA3
                                             "', [Shift] = '" & Sql_Text(LShift.Trim) & "', [CCode] = '" & Sql_Text(CardG_Code) &
                                             "', [Customer] = '" & Sql_Text(CardG_Name) &
                                             "', [Date] = '" & Format(CardG_Date1, S_Date) &
-                                            "', [UserName] = '" & Users_PartName &
+                                            "', [UserName] = '" & Replace(Users_PartName, "'", "''") &
                                             "', [LastDate] = '" & Format(Now.Date, S_Date) & "'",
                                             " Where [UUID] = '" + T_UUID + "'", CardG_Code, Format(CardG_Date1, R_Date), 0, False)
                         Else
@@ -553,7 +553,7 @@ Public Class FrmEAA3
                                     Call DataUpDate("Emp_A", "[Hour1] = '" + Sql_Text(TS1) + "', [Shift] = '" + Sql_Text(LShift.Trim) + "', [CCode] = '" + Sql_Text(CardG_Code) +
                                                     "', [Customer] = '" + Sql_Text(CardG_Name) +
                                                     "', [Date] = '" + Format(CardG_Date1, S_Date) +
-                                                    "', [UserName] = '" + Users_PartName +
+                                                    "', [UserName] = '" + Replace(Users_PartName, "'", "''") +
                                                     "', [LastDate] = '" + Format(Now.Date, S_Date) + "'",
                                                     " Where [UUID] = '" + T_UUID + "'", CardG_Code, Format(CardG_Date1, R_Date), 0, False)
                                 End If

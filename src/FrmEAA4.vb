@@ -47,7 +47,7 @@ Public Class FrmEAA4
         ' Without a part filter or the all-parts permission, the list is limited to the user's own
         ' part name plus entries with no part.
         If Filter_Parts(10) = "" And Users_EmpChk(29) = False Then
-            S1 = S1 & " And ([NoInv] = '" & Users_PartName & "' Or [NoInv] = '')"
+            S1 = S1 & " And ([NoInv] = '" & Replace(Users_PartName, "'", "''") & "' Or [NoInv] = '')"
         Else
             If Users_EmpChk(29) = False Then S1 = S1 & Filter_Parts(10)
         End If

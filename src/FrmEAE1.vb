@@ -76,7 +76,7 @@ Public Class FrmEAE1
         If Addr6.Text <> "" Then S1 = S1 & " And ACC_B.Addr6 = '" & Sql_Str(Addr6.Text) & "'"
         '===================================================================================
         If Filter_Parts(1) = "" And Not Users_EmpChk(10) Then
-            S1 = S1 & " And (ACC_B.Addr6 = '" & Users_PartName & "' Or ACC_B.Addr6 = '')"
+            S1 = S1 & " And (ACC_B.Addr6 = '" & Replace(Users_PartName, "'", "''") & "' Or ACC_B.Addr6 = '')"
         Else
             If Not Users_EmpChk(10) Then
                 S1 = S1 & Filter_Parts(1)

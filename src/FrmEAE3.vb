@@ -65,7 +65,7 @@ Public Class FrmEAE3
         ' Without a part filter and without right 28, the user sees only their own records and
         ' records with no user.
         If Filter_Parts(9) = "" And Users_EmpChk(28) = False Then
-            S1 = S1 & " And ([UserName] = '" & Users_PartName & "' Or [UserName] = '')"
+            S1 = S1 & " And ([UserName] = '" & Replace(Users_PartName, "'", "''") & "' Or [UserName] = '')"
         Else
             If Users_EmpChk(28) = False Then S1 = S1 & Filter_Parts(9)
         End If
@@ -485,7 +485,7 @@ Public Class FrmEAE3
                                                 "[Shift] = '" & CardG_MaxW.Trim.Replace("'", "''") & "', " & _
                                                 "[CCode] = '" & CardG_Code.Replace("'", "''") & "', [Customer] = '" & CardG_Name.Replace("'", "''") & "', " & _
                                                 "[Date] = '" & Format$(CardG_Date1, S_Date) & "', " & _
-                                                "[UserName] = '" & Users_PartName & "', " & _
+                                                "[UserName] = '" & Replace(Users_PartName, "'", "''") & "', " & _
                                                 "[LastDate] = '" & Format$(Now.Date, S_Date) & "'", _
                                         " Where [UUID] = '" & T_UUID & "'", CardG_Code, _
                                         Format$(CardG_Date1, R_Date), 0, False)
@@ -554,7 +554,7 @@ Public Class FrmEAE3
                                                         "[Shift] = '" & CardG_MaxW.Trim.Replace("'", "''") & "', " & _
                                                         "[CCode] = '" & CardG_Code.Replace("'", "''") & "', [Customer] = '" & CardG_Name.Replace("'", "''") & "', " & _
                                                         "[Date] = '" & Format$(CardG_Date1, S_Date) & "', " & _
-                                                        "[UserName] = '" & Users_PartName & "', " & _
+                                                        "[UserName] = '" & Replace(Users_PartName, "'", "''") & "', " & _
                                                         "[LastDate] = '" & Format$(Now.Date, S_Date) & "'", _
                                             " Where [UUID] = '" & T_UUID & "'", CardG_Code, _
                                             Format$(CardG_Date1, R_Date), 0, False)

@@ -67,7 +67,7 @@ Public Class FrmEAE4
         ' Users without right 29 see only their own part name and untagged rows, unless
         ' Filter_Parts(10) supplies a different restriction.
         If Filter_Parts(10) = "" And Not Users_EmpChk(29) Then
-            S1 = S1 & " And ([NoInv] = '" & Users_PartName & "' Or [NoInv] = '')"
+            S1 = S1 & " And ([NoInv] = '" & Replace(Users_PartName, "'", "''") & "' Or [NoInv] = '')"
         Else
             If Not Users_EmpChk(29) Then
                 S1 = S1 & Filter_Parts(10)

@@ -70,7 +70,7 @@ Public Class FrmEAE5
         ' Without the Users_EmpChk(30) right and with no Filter_Parts(10) clause, the user sees
         ' only their own branch plus entries with a blank branch.
         If Filter_Parts(10) = "" And Not Users_EmpChk(30) Then
-            S1 = S1 & " And ([NoInv] = '" & Users_PartName & "' Or [NoInv] = '')"
+            S1 = S1 & " And ([NoInv] = '" & Replace(Users_PartName, "'", "''") & "' Or [NoInv] = '')"
         Else
             If Not Users_EmpChk(30) Then S1 = S1 & Filter_Parts(10)
         End If

@@ -50,7 +50,7 @@ Public Class FrmEAE6
         ' Filter_Parts(10) is empty, and is limited by Filter_Parts(10) otherwise. With right 50
         ' there is no branch limit.
         If Filter_Parts(10) = "" And Users_EmpChk(50) = False Then
-            S1 &= " And (Emp_B.NoInv = '" & Users_PartName & "' Or Emp_B.NoInv = '')"
+            S1 &= " And (Emp_B.NoInv = '" & Replace(Users_PartName, "'", "''") & "' Or Emp_B.NoInv = '')"
         Else
             If Users_EmpChk(50) = False Then S1 &= Filter_Parts(10)
         End If

@@ -155,7 +155,7 @@ Public Class FrmEIA3
                                 ' A new record gets a new UUID (T_UUID still holds the last one), which the
                                 ' update below targets.
                                 T_UUID = "" : T_NumRec = Add_Empty_Rec(7, "Emp_A", 0, CardG_Code, Format(CardG_Date1, S_Date), T_UUID)
-                                Call DataUpDate("Emp_A", "[Hour1] = '" & Replace(S_Code, "'", "''") & "', [Shift] = '" & Replace(T_Shift.Trim, "'", "''") & "', " & "[CCode] = '" & CardG_Code & "', [Customer] = '" & Replace(CardG_Name, "'", "''") & "', " & "[Date] = '" & Format(CardG_Date1, S_Date) & "', " & "[UserName] = '" & Users_PartName & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & T_UUID & "'", CardG_Code, Format(CardG_Date1, R_Date), 0, False)
+                                Call DataUpDate("Emp_A", "[Hour1] = '" & Replace(S_Code, "'", "''") & "', [Shift] = '" & Replace(T_Shift.Trim, "'", "''") & "', " & "[CCode] = '" & CardG_Code & "', [Customer] = '" & Replace(CardG_Name, "'", "''") & "', " & "[Date] = '" & Format(CardG_Date1, S_Date) & "', " & "[UserName] = '" & Replace(Users_PartName, "'", "''") & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [UUID] = '" & T_UUID & "'", CardG_Code, Format(CardG_Date1, R_Date), 0, False)
                             End If
                         End If
                     End If

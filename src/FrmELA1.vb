@@ -100,7 +100,7 @@ Public Class FrmELA1
         ' Users without Users_EmpChk(10) are limited to a branch: their own branch or unassigned
         ' rows by default, or the Filter_Parts(1) clause when one is set.
         If Filter_Parts(1) = "" And Users_EmpChk(10) = False Then
-            S1 += " And (ACC_B.Addr6 = '" + Users_PartName + "' Or ACC_B.Addr6 = '')"
+            S1 += " And (ACC_B.Addr6 = '" + Replace(Users_PartName, "'", "''") + "' Or ACC_B.Addr6 = '')"
         ElseIf Users_EmpChk(10) = False Then
             S1 += Filter_Parts(1)
         End If

@@ -127,7 +127,7 @@ Public Class FrmQLA5
         ' Without permission 50 the user sees vouchers of their own payment point or with none,
         ' unless Filter_Parts(3) supplies its own clause.
         If Filter_Parts(3) = "" And Users_CheckL(50) = False Then
-            S1 = S1 & " And (SPay = '" & Users_PartName & "' Or SPay = '')"
+            S1 = S1 & " And (SPay = '" & Replace(Users_PartName, "'", "''") & "' Or SPay = '')"
         ElseIf Users_CheckL(50) = False Then : S1 = S1 & Filter_Parts(3)
         End If
         ' Without permission 47 only unsent vouchers show, and without 48 only sent ones. With

@@ -165,7 +165,7 @@ Public Class FrmQLE5
         ' Filter_Parts(3) supplies its own restriction. That restriction is appended as-is, so it
         ' must begin with " And".
         If Filter_Parts(3) = "" And Not Users_CheckL(50) Then
-            S1 = S1 & " And (SPay = '" & Users_PartName & "' Or SPay = '')"
+            S1 = S1 & " And (SPay = '" & Replace(Users_PartName, "'", "''") & "' Or SPay = '')"
         Else
             If Not Users_CheckL(50) Then S1 = S1 & Filter_Parts(3)
         End If

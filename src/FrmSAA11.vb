@@ -80,7 +80,7 @@ Public Class FrmSAA11
         If Me.SSend.SelectedIndex > 0 Then S1 = S1 & " And [SSend] = '" & Me.SSend.SelectedIndex - 1 & "'"
         If Me.TPayE.Text <> "" Then S1 = S1 & " And [TPayE] = '" & Replace(Me.TPayE.Text, "'", "''") & "'"
         If Filter_Parts(7) = "" And Users_CheckL(70) = False Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Users_CheckL(70) = False Then S1 = S1 & Filter_Parts(7)
         End If
@@ -467,9 +467,9 @@ Public Class FrmSAA11
         Open_Net()
         Try
         If Inv_Rec.NumInv = "" Then
-            Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+            Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
         Else
-            Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+            Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
         End If
         For I As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1
             T_UUID = DS.Tables("Stock_F").Rows(I)("UUID").ToString

@@ -80,7 +80,7 @@ Public Class FrmSAA12
         End If
 
         If Filter_Parts(7) = "" And Users_CheckL(60) = False Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_CheckL(60) = False Then
             S1 = S1 & Filter_Parts(7)
         End If
@@ -375,9 +375,9 @@ Public Class FrmSAA12
             Cursor = Cursors.WaitCursor
             Call Open_Net()
             If Inv_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 0 Or [CodeInv] = 2 Or [CodeInv] = 23 Or [CodeInv] = 25 Or [CodeInv] = 33 Or [CodeInv] = 36) And [TPayE] = '" + Users_PartName + "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 0 Or [CodeInv] = 2 Or [CodeInv] = 23 Or [CodeInv] = 25 Or [CodeInv] = 33 Or [CodeInv] = 36) And [TPayE] = '" + Replace(Users_PartName, "'", "''") + "' Order by [Date], [Number]", "Stock_F", DS)
             Else
-                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" + Users_PartName + "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" + Replace(Users_PartName, "'", "''") + "' Order by [Date], [Number]", "Stock_F", DS)
             End If
             For R As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1
                 Err.Clear()

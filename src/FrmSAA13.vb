@@ -74,7 +74,7 @@ Public Class FrmSAA13
         If SSend.SelectedIndex > 0 Then S1 = S1 & " And [SSend] = '" & (SSend.SelectedIndex - 1) & "'"
         If TPayE.Text <> "" Then S1 = S1 + " And [TPayE] = '" + Replace(TPayE.Text, "'", "''") + "'" '// Filter Products by TPayE
         If Filter_Parts(7) = "" And Not Users_CheckL(80) Then
-            S1 = S1 + " And (TPayE = '" + Users_PartName + "' Or TPayE = '')"
+            S1 = S1 + " And (TPayE = '" + Replace(Users_PartName, "'", "''") + "' Or TPayE = '')"
         Else
             If Not Users_CheckL(80) Then S1 = S1 + Filter_Parts(7)
         End If
@@ -479,9 +479,9 @@ Delete_Error:
         '.................
 
         If Inv_Rec.NumInv = "" Then
-            Call Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" + Users_PartName + "' Order by [Date], [Number]", "Stock_F", DS)
+            Call Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" + Replace(Users_PartName, "'", "''") + "' Order by [Date], [Number]", "Stock_F", DS)
         Else
-            Call Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" + NoInv + "' Or [NoInvE] = '" + NoInv + "') And [TPayE] = '" + Users_PartName + "' Order by [Date], [Number]", "Stock_F", DS)
+            Call Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" + NoInv + "' Or [NoInvE] = '" + NoInv + "') And [TPayE] = '" + Replace(Users_PartName, "'", "''") + "' Order by [Date], [Number]", "Stock_F", DS)
         End If
 
         '...........................

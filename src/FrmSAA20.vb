@@ -63,7 +63,7 @@ Public Class FrmSAA20
         S1 = S1 & " And [Code] Like '%" & Sql_Text(SCode.Text) & "%' And [Name] Like '%" & Sql_Text(SName.Text) & "%' And [Note] Like '%" & Sql_Text(Note.Text) & "%' And [CCode] Like '%" & Sql_Text(CCode.Text) & "%' And [Customer] Like '%" & Sql_Text(Customer.Text) & "%' And [SalesMan] Like '%" & Sql_Text(SalesMan.Text) & "%' And ([NumInv] Like '%" & Sql_Text(NumInv.Text) & "%' Or [PayTime] Like '%" & Sql_Text(NumInv.Text) & "%') And [NoInv] = '" & NoInv & "' And [CodeInv] = " & CodeInv & SSP(10)
         If NumCode.SelectedIndex > 0 Then S1 = S1 & " And [NumCode] = " & CStr(NumCode.SelectedIndex)
         If TPayE.Text <> "" Then S1 = S1 & " And [TPayE] = '" & Sql_Text(TPayE.Text) & "'"
-        If Filter_Parts(7) = "" And Not Users_CheckL(110) Then S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')" Else If Not Users_CheckL(110) Then S1 = S1 & Filter_Parts(7)
+        If Filter_Parts(7) = "" And Not Users_CheckL(110) Then S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')" Else If Not Users_CheckL(110) Then S1 = S1 & Filter_Parts(7)
         If Not Users_CheckL(107) And DatabaseType <> 1 Then S1 = S1 & " And [Send] = 'False'"
         If Not Users_CheckL(107) And DatabaseType = 1 Then S1 = S1 & " And [Send] = False"
         If Not Users_CheckL(108) And DatabaseType <> 1 Then S1 = S1 & " And [Send] = 'True'"
@@ -340,7 +340,7 @@ Public Class FrmSAA20
             Dim Number As Integer : History_Check(83, "", "", "") : SIR = 1 : Dim CountRec As Integer = 0 : Dim I As Integer
             Cursor = Cursors.WaitCursor : Open_Net()
             Dim SInvN, SInv, NumInv As String
-            If POS_Rec.NumInv = "" Then Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS) Else Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+            If POS_Rec.NumInv = "" Then Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS) Else Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             For I = 0 To DS.Tables("Stock_F").Rows.Count - 1
                 T_UUID = DS.Tables("Stock_F").Rows(I).Item("UUID").ToString
                 SInvN = DS.Tables("Stock_F").Rows(I).Item("NoInv").ToString : NumInv = DS.Tables("Stock_F").Rows(I).Item("NumInv").ToString : T_NumRec = CInt(DS.Tables("Stock_F").Rows(I).Item("Number").ToString)

@@ -33,7 +33,7 @@ Public Class FrmSAA30
         '--------------------------------------------------------------------------------------------
         S1 = S1 & " And [Code] Like '%" & Replace(SCode.Text, "'", "''") & "%' And [Name] Like '%" & Replace(SName.Text, "'", "''") & "%' And [Note] Like '%" & Replace(Note.Text, "'", "''") & "%' And [CCode] Like '%" & Replace(CCode.Text, "'", "''") & "%' And [Customer] Like '%" & Replace(Customer.Text, "'", "''") & "%' And [SalesMan] Like '%" & Replace(SalesMan.Text, "'", "''") & "%' And [NumInv] Like '%" & Replace(NumInv.Text, "'", "''") & "%' And [NoInv] = '" & NoInv & "' And [CodeInv] = " & CodeInv & SSP(8)
         If TPayE.Text <> "" Then S1 = S1 & " And [TPayE] = '" & Replace(TPayE.Text, "'", "''") & "'"
-        If Filter_Parts(7) = "" And Users_CheckL(70) = False Then S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')" Else If Not Users_CheckL(70) Then S1 = S1 & Filter_Parts(7)
+        If Filter_Parts(7) = "" And Users_CheckL(70) = False Then S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')" Else If Not Users_CheckL(70) Then S1 = S1 & Filter_Parts(7)
         If Not Users_CheckL(87) And Not DatabaseType = 1 Then S1 = S1 & " And [Send] = 'False'" ' ÔÇ„… »«·›Ê« Ì— «·„—”·…
         If Not Users_CheckL(87) And DatabaseType = 1 Then S1 = S1 & " And [Send] = False"
         If Not Users_CheckL(88) And Not DatabaseType = 1 Then S1 = S1 & " And [Send] = 'True'" ' ÔÇ„… »«·›Ê« Ì— €Ì— «·„—”·…
@@ -286,9 +286,9 @@ Public Class FrmSAA30
             '----------------------------------------------------------------- Ê ÕÊÌ· ›« Ê—… „« ﬂ…   Õ—Ìﬂ ﬂ„Ì… «·„«œ… -------------------------------------------------------------------------------------------------------------------- 
             History_Check(88, "", "", "") : NumB = 1 : Cursor = Cursors.WaitCursor : Open_Net() ' „Ê«ﬁ›…
             If Coll_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             Else ' ÂÊÌ… ≈÷«›Ì…
-                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
             Dim NewN As String, DocNo As String, DocNumInv As String
             For i As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1

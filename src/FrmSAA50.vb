@@ -87,7 +87,7 @@ Public Class FrmSAA50
         ' set, to the user's own part plus rows with an empty TPayE. With permission 118 there is
         ' no part restriction.
         If Filter_Parts(7) = "" And Not Users_CheckL(118) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not Users_CheckL(118) Then S1 = S1 & Filter_Parts(7)
         End If
@@ -429,11 +429,11 @@ Public Class FrmSAA50
             ' Both branches select only the current user's part, whatever permission 118 allows.
             ' An empty Order_Rec.NumInv selects by CodeInv, and otherwise by NoInv or NoInvE.
             If Order_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]",
+                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]",
                                 "Stock_F", DS)
             Else
                 Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv &
-                            "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                            "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
             For i = 0 To DS.Tables("Stock_F").Rows.Count - 1
                 T_UUID = DS.Tables("Stock_F").Rows(i).Item("UUID").ToString

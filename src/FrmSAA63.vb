@@ -83,7 +83,7 @@ Public Class FrmSAA63
         ' unless Filter_Parts(7) supplies its own clause. With right 130, no branch limit is
         ' added.
         If Filter_Parts(7) = "" And Users_CheckL(130) = False Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Not Users_CheckL(130) Then
             S1 = S1 & Filter_Parts(7)
         End If
@@ -383,9 +383,9 @@ Public Class FrmSAA63
             ' An empty Sum_Rec.NumInv selects by CodeInv. Otherwise it takes rows whose NoInv or
             ' NoInvE equals this screen's NoInv.
             If Sum_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             Else
-                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
             For X As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1
                 T_UUID = DS.Tables("Stock_F").Rows(X).Item("UUID").ToString

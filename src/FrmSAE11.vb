@@ -89,7 +89,7 @@ Public Class FrmSAE11
         If TPayE.Text <> "" Then S1 = S1 & " And [TPayE] = '" & TPayE.Text.Replace("'", "''") & "'"
 
         If Filter_Parts(7) = "" And Not Users_CheckL(70) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not Users_CheckL(70) Then S1 = S1 & Filter_Parts(7)
         End If
@@ -485,9 +485,9 @@ NEXTI:
             On Error GoTo Renumber_Error
 
             If Inv_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             Else
-                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
 
             For i1 = 0 To DS.Tables("Stock_F").Rows.Count - 1

@@ -74,7 +74,7 @@ Public Class FrmSAE20
         ' A user without right 110 is limited to their own part (or rows with a blank TPayE)
         ' unless Filter_Parts(7) supplies the restriction. A user with 110 gets no part
         ' restriction at all.
-        If Filter_Parts(7) = "" And Users_CheckL(110) = False Then S1 &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')" Else If Users_CheckL(110) = False Then S1 &= Filter_Parts(7)
+        If Filter_Parts(7) = "" And Users_CheckL(110) = False Then S1 &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')" Else If Users_CheckL(110) = False Then S1 &= Filter_Parts(7)
         ' Rights 107 and 108 each hide one Send state. If a user lacks both, both conditions are
         ' added and no row can match.
         If Users_CheckL(107) = False And DatabaseType <> 1 Then S1 &= " And [Send] = 'False'"
@@ -336,9 +336,9 @@ Public Class FrmSAE20
             ' With no number prefix in POS_Rec, every listed invoice type of the part is
             ' renumbered together in one sequence. Otherwise only rows whose NoInv or NoInvE match
             ' this register are renumbered.
-            Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+            Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or [CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or [CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
         Else
-            Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+            Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
         End If
         For X = 0 To DS.Tables("Stock_F").Rows.Count - 1
             Dim NumInv As String, NoInvE As String, NumBE As Integer, NumRecE As Integer : T_UUID = DS.Tables("Stock_F").Rows(X).Item("UUID").ToString()

@@ -106,7 +106,7 @@ Public Class FrmSAE30
         ' Filter_Parts(7) supplies a part filter instead. Users with right 70 get no part
         ' restriction here.
         If Filter_Parts(7) = "" And Not Users_CheckL(70) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not Users_CheckL(70) Then S1 = S1 & Filter_Parts(7)
         End If
@@ -556,10 +556,10 @@ Public Class FrmSAE30
             Open_Net()
 
             If Coll_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             Else
                 Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv &
-                "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
 
             For I2 As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1

@@ -90,7 +90,7 @@ Public Class FrmSAE40
         If TPayE.Text <> "" Then S1 = S1 & " And [TPayE] = '" & Sql_Text(TPayE.Text) & "'"
         If CodeInv = 20 Then
             If Filter_Parts(7) = "" And Users_CheckL(100) = False Then
-                S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+                S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
             Else
                 If Not Users_CheckL(100) Then S1 = S1 & Filter_Parts(7)
             End If
@@ -506,9 +506,9 @@ Public Class FrmSAE40
             Open_Net()
 
             If Transfer_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             Else
-                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
 
             For As_1 As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1

@@ -101,7 +101,7 @@ Public Class FrmSAE50
         If TPayE.Text <> "" Then S1 = S1 & " And [TPayE] = '" & Sql_Quote(TPayE.Text) & "'"
         '
         If Filter_Parts(7) = "" And Users_CheckL(118) = False Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_CheckL(118) = False Then
             S1 = S1 & Filter_Parts(7)
         End If
@@ -438,9 +438,9 @@ Public Class FrmSAE50
             ' Open net if it close
             Open_Net()
             If Order_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             Else
-                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
             For R = 0 To DS.Tables("Stock_F").Rows.Count - 1
                 T_UUID = DS.Tables("Stock_F").Rows(R).Item("UUID").ToString

@@ -77,7 +77,7 @@ Public Class FrmSAE63
         ' Unless Users_CheckL(130) is True, rows are limited either to Filter_Parts(7) or to the
         ' user's own branch plus blank ones.
         If Filter_Parts(7) = "" And Users_CheckL(130) = False Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Users_CheckL(130) = False Then S1 = S1 & Filter_Parts(7)
         End If
@@ -401,9 +401,9 @@ Public Class FrmSAE63
             ' Renumbering ignores the screen filters and always covers only the user's own branch.
             ' Rows are ordered by Date then Number, and numbering starts at 1.
             If Sum_Rec.NumInv = "" Then
-                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv & " And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             Else
-                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or [NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             End If
             For i As Integer = 0 To DS.Tables("Stock_F").Rows.Count - 1
                 Dim SNumInv, SNoInv, SNewNumInv As String

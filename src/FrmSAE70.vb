@@ -74,7 +74,7 @@ Public Class FrmSAE70
 
         If Filter_Parts(7) = "" And
             Not Users_CheckL(130) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not Users_CheckL(130) Then S1 = S1 & Filter_Parts(7)
         End If
@@ -381,18 +381,18 @@ Public Class FrmSAE70
             If Hor_Rec.NumInv = "" And (CodeInv = 33 Or CodeInv = 36) Then
                 Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 0 Or [CodeInv] = 2 Or " &
                     "[CodeInv] = 23 Or [CodeInv] = 25 Or [CodeInv] = 33 Or [CodeInv] = 36) " &
-                    "And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                    "And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             ElseIf Hor_Rec.NumInv = "" And (CodeInv = 35 Or CodeInv = 37) Then
                 Read_To_DataSet("Select * From [Stock_F] Where ([CodeInv] = 1 Or [CodeInv] = 3 Or " &
                     "[CodeInv] = 7 Or [CodeInv] = 8 Or [CodeInv] = 24 Or [CodeInv] = 26 Or " &
-                    "[CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Users_PartName &
+                    "[CodeInv] = 35 Or [CodeInv] = 37) And [TPayE] = '" & Replace(Users_PartName, "'", "''") &
                     "' Order by [Date], [Number]", "Stock_F", DS)
             ElseIf Hor_Rec.NumInv = "" Then
                 Read_To_DataSet("Select * From [Stock_F] Where [CodeInv] = " & CodeInv &
-                    " And [TPayE] = '" & Users_PartName & "' Order by [Date], [Number]", "Stock_F", DS)
+                    " And [TPayE] = '" & Replace(Users_PartName, "'", "''") & "' Order by [Date], [Number]", "Stock_F", DS)
             Else
                 Read_To_DataSet("Select * From [Stock_F] Where ([NoInv] = '" & NoInv & "' Or " &
-                    "[NoInvE] = '" & NoInv & "') And [TPayE] = '" & Users_PartName &
+                    "[NoInvE] = '" & NoInv & "') And [TPayE] = '" & Replace(Users_PartName, "'", "''") &
                     "' Order by [Date], [Number]", "Stock_F", DS)
             End If
 

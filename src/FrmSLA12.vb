@@ -151,7 +151,7 @@ Public Class FrmSLA12
         ' Without right 60, rows are limited to Filter_Parts(7), or to the user's department or a
         ' blank one when that filter is empty. With right 60 there is no department limit.
         If Filter_Parts(7) = "" And Not Users_CheckL(60) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not Users_CheckL(60) Then S1 = S1 & Filter_Parts(7)
         End If

@@ -105,7 +105,7 @@ Public Class FrmSLA13
         If TPayE.Text <> "" Then S1 &= " And " & ChrW(91) & "TPayE" & ChrW(93) & " = '" & Replace(TPayE.Text, "'", "''") & "'"
         ' Without right 80, rows are limited to the user's own payment party or a blank one,
         ' unless Filter_Parts(7) supplies the condition.
-        If Filter_Parts(7) = "" And Users_CheckL(80) = False Then S1 &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')" Else If Users_CheckL(80) = False Then S1 &= Filter_Parts(7)
+        If Filter_Parts(7) = "" And Users_CheckL(80) = False Then S1 &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')" Else If Users_CheckL(80) = False Then S1 &= Filter_Parts(7)
         If Users_CheckL(77) = False And DatabaseType <> 1 Then S1 &= " And " & ChrW(91) & "Send" & ChrW(93) & " = 'False'"
         If Users_CheckL(77) = False And DatabaseType = 1 Then S1 &= " And " & ChrW(91) & "Send" & ChrW(93) & " = False"
         If Users_CheckL(78) = False And DatabaseType <> 1 Then S1 &= " And " & ChrW(91) & "Send" & ChrW(93) & " = 'True'"

@@ -136,7 +136,7 @@ Public Class FrmSLA61
         ' With no party filter and without right 130, the user sees only their own party or
         ' documents with an empty party.
         If Filter_Parts(7) = "" And Not Users_CheckL(130) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not Users_CheckL(130) Then S1 = S1 & Filter_Parts(7)
         End If

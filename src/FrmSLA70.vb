@@ -145,7 +145,7 @@ Public Class FrmSLA70
         End If
         ''-------------------------------------------------------------------------------
         If Filter_Parts(7) = "" And (Users_CheckL(130) = False) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Users_CheckL(130) = False Then
                 S1 = S1 & Filter_Parts(7)

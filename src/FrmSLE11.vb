@@ -169,7 +169,7 @@ Public Class FrmSLE11
         ' Without permission 70, rows are limited by Filter_Parts(7). If that is empty, rows are
         ' limited to the user's own part name or a blank one.
         If Filter_Parts(7) = "" And Users_CheckL(70) = False Then
-            S1 &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_CheckL(70) = False Then
             S1 &= Filter_Parts(7)
         End If

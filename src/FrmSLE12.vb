@@ -159,7 +159,7 @@ Public Class FrmSLE12
         ' Without right 60, rows are limited by Filter_Parts(7). If that is empty, they are
         ' limited to the user's own party or a blank party.
         If Filter_Parts(7) = "" And Not Users_CheckL(60) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         Else
             If Not Users_CheckL(60) Then S1 = S1 + Filter_Parts(7)
         End If

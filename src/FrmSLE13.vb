@@ -109,7 +109,7 @@ Public Class FrmSLE13
         If SSend.SelectedIndex > 0 Then S1 = S1 & " And [SSend] = '" & (SSend.SelectedIndex - 1) & "'"
         If TPayE.Text <> "" Then S1 = S1 & " And [TPayE] = '" & TPayE.Text.Replace("'", "''") & "'"
         If Filter_Parts(7) = "" And Users_CheckL(80) = False Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Users_CheckL(80) = False Then
             S1 = S1 & Filter_Parts(7)
         End If

@@ -177,7 +177,7 @@ Public Class FrmSLE61
         ' ones are listed. Right 130 lifts the restriction.
         If Filter_Parts(7) = "" And Users_CheckL(130) = False Then
 #Disable Warning IDE1005 ' استخدم الدالة الموسعة
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
 #Enable Warning IDE1005 ' استخدم الدالة الموسعة
         Else
             If Users_CheckL(130) = False Then

@@ -145,7 +145,7 @@ Public Class FrmSLE70
         ' Users without permission 130 are limited to their own part or blank parts, unless
         ' Filter_Parts(7) supplies a ready-made fragment.
         If Filter_Parts(7) = "" And Not Users_CheckL(130) Then
-            S1 = S1 & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            S1 = S1 & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Not Users_CheckL(130) Then
             S1 = S1 & Filter_Parts(7)
         End If

@@ -24,7 +24,7 @@ Public Class FrmSMA01
         ' Without right 110 and with no Filter_Parts(7), only rows whose TPayE is this user's or
         ' blank are listed; with right 110 no restriction is added.
         If Filter_Parts(7) = "" And Users_CheckL(110) = False Then
-            SS &= " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+            SS &= " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
         ElseIf Not Users_CheckL(110) Then
             SS &= Filter_Parts(7)
         End If

@@ -18,7 +18,7 @@ Public Class FrmSMA02
             Dim SearchText As String = Replace(Note.Text, "'", "''")
             Dim InvType As String = Replace(NoInv, "'", "''")
             SS = " And ([NumInv] Like '%" & SearchText & "%' Or [Name] Like '%" & SearchText & "%' Or [Customer] Like '%" & SearchText & "%' Or [Note] Like '%" & SearchText & "%' Or [SalesMan] Like '%" & SearchText & "%'" & If(IsNumeric(Note.Text), " Or [SolNet] Like '%" & Val(Note.Text) & "%' Or [PayTime] Like '%" & Val(Note.Text) & "%'", "") & ")"
-            If Filter_Parts(7) = "" And Users_CheckL(110) = False Then SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')" Else If Users_CheckL(110) = False Then SS = SS & Filter_Parts(7)
+            If Filter_Parts(7) = "" And Users_CheckL(110) = False Then SS = SS & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')" Else If Users_CheckL(110) = False Then SS = SS & Filter_Parts(7)
             If DatabaseType = 1 Then Read_To_DataTable("SELECT * FROM [Stock_F] Where [Date] >= #" & Format(FDate.Value, R_Date) & "# And [Date] <= #" & Format(TDate.Value, R_Date) & "# And [NoInv] = '" & InvType & "' And [NCustomer] = 2" & SS & " Order By [Date], [NumB]", DT) Else Read_To_DataTable("SELECT * FROM [Stock_F] Where [Date] >= '" & Format(FDate.Value, R_Date) & "' And [Date] <= '" & Format(TDate.Value, R_Date) & "' And [NoInv] = '" & InvType & "' And [NCustomer] = 2" & SS & " Order By [Date], [NumB]", DT)
             MaxColums = Panel1.Width - 27
             MaxColums = MaxColums \ 115

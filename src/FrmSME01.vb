@@ -21,7 +21,7 @@ Public Class FrmSME01
             SS = " And ([NumInv] Like '%" & Txt & "%' Or [Name] Like '%" & Txt & "%' Or [Customer] Like '%" & Txt & "%' Or [Note] Like '%" & Txt & "%' Or [SalesMan] Like '%" & Txt & "%'" & If(IsNumeric(Note.Text), " Or [SolNet] Like '%" & Val(Note.Text) & "%' Or [PayTime] Like '%" & Val(Note.Text) & "%'", "") & ")"
             ' Without right 110, rows are limited to the user's part or blank TPayE, unless part
             ' filter 7 is set, which is appended instead.
-            If Filter_Parts(7) = "" And Not Users_CheckL(110) Then SS += " And (TPayE = '" & Users_PartName & "' Or TPayE = '')" Else If Not Users_CheckL(110) Then SS += Filter_Parts(7)
+            If Filter_Parts(7) = "" And Not Users_CheckL(110) Then SS += " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')" Else If Not Users_CheckL(110) Then SS += Filter_Parts(7)
             If DatabaseType = 1 Then
                 Read_To_DataTable("SELECT * FROM [Stock_F] Where [Date] >= #" & Format(FDate.Value, R_Date) & "# And [Date] <= #" & Format(TDate.Value, R_Date) & "# And [NoInv] = '" & Inv & "' And [NCustomer] = 1" & SS & " Order By [Date], [NumB]", DT)
             Else

@@ -23,7 +23,7 @@ Public Class FrmSME02
             ' Without right 110, users see only their own branch or unassigned invoices, or the
             ' Filter_Parts(7) clause when it is set.
             If Filter_Parts(7) = "" And Users_CheckL(110) = False Then
-                SS = SS & " And (TPayE = '" & Users_PartName & "' Or TPayE = '')"
+                SS = SS & " And (TPayE = '" & Replace(Users_PartName, "'", "''") & "' Or TPayE = '')"
             ElseIf Users_CheckL(110) = False Then
                 SS = SS & Filter_Parts(7)
             End If

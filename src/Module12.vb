@@ -92,7 +92,7 @@ Module Module12
         & "[Daen] = " & SDaen & ", " _
         & "[Money] = '" & Users_LMoney & "', " _
         & "[SolM] = 1, " _
-        & "[NameD] = '" & Users_PartName & "', " _
+        & "[NameD] = '" & Replace(Users_PartName, "'", "''") & "', " _
         & "[Send] = " & Change_To_String(True) & ", " _
         & "[UserName] = '" & Users_UserName & "', " _
         & "[LastDate] = '" & Format(Now.Date, S_Date) & "'",
@@ -124,7 +124,7 @@ Module Module12
         & "[Name] = '" & SName & "', " _
         & "[NumCode] = 1, " _
         & "[TSale] = '" & UnitPrice1(POS_Rec.MethodOfPrice1 + 1) & "', " _
-        & "[TPayE] = '" & Users_PartName & "', " _
+        & "[TPayE] = '" & Replace(Users_PartName, "'", "''") & "', " _
         & "[PayTime] = " & PayTime & ", " _
         & "[Note] = '" & Status & "', " _
         & "[SalesMan] = 'Till', " _

@@ -57,7 +57,7 @@ Public Class OptionsA
         ' part filter is used, or else only their own part and accounts with a blank Kind. S1 is
         ' used only by the account queries of Tags 18 to 20.
         If Filter_Parts(0) = "" And Users_CheckL(10) = False Then
-            S1 = " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         ElseIf Users_CheckL(10) = False Then
             S1 = Filter_Parts(0)
         End If

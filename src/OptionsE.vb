@@ -63,7 +63,7 @@ Public Class OptionsE
         ' S1 is appended to the ACC_A queries for Tags 18 to 20, so it must begin with " And".
         ' When Users_CheckL(10) is True, S1 stays empty and there is no Kind filter.
         If Filter_Parts(0) = "" And Users_CheckL(10) = False Then
-            S1 = " And ([Kind] = '" & Users_PartName & "' Or Kind = '')"
+            S1 = " And ([Kind] = '" & Replace(Users_PartName, "'", "''") & "' Or Kind = '')"
         ElseIf Users_CheckL(10) = False Then
             S1 = Filter_Parts(0)
         End If

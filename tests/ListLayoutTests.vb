@@ -405,12 +405,13 @@ Public Class ListLayoutTests
         Assert.Empty(Errors)
     End Sub
 
-    ' The customers' pick list (FrmALA02/FrmALE02, as the vouchers open it) for a user without the all-parts right
-    ' (Users_EmpChk(60)) and no list of parts, whose own branch is named with an apostrophe: a customer of that
-    ' branch is listed.
+    ' The customers' pick list (FrmALA02/FrmALE02, as the vouchers open it) and the accounts' (FrmALA01) for a user
+    ' without the all-parts rights (Users_EmpChk(60), Users_CheckL(10)) and no list of parts, whose own branch is
+    ' named with an apostrophe: a customer of that branch is listed.
     <Theory>
     <InlineData("FrmALA02")>
     <InlineData("FrmALE02")>
+    <InlineData("FrmALA01")>
     Public Sub CustomerPickerListsTheOwnBranchNamedWithAnApostrophe(screen As String)
         SignedIn()
         Dim language = If(screen.StartsWith("FrmALE"), 1, 0)
@@ -419,14 +420,14 @@ Public Class ListLayoutTests
         NewAccount(code, "H4 customer " & code)
         ' a customer as the customer card saves one, of the branch St John's
         Rows(CompanyPath, "UPDATE [ACC_A] SET [SNoNameE] = '1', [Kind] = 'St John''s', [KindR] = '', [NameKhE] = '', [Identity] = '', [Phone1] = '', [Phone2] = '', [Phone3] = '' WHERE [Code] = @p0", code)
-        Dim part = ACCOUNT.MdlConnection.Users_PartName, right = ACCOUNT.MdlConnection.Users_EmpChk(60), parts = ACCOUNT.MdlConnection.Filter_Parts(0)
+        Dim part = ACCOUNT.MdlConnection.Users_PartName, right = ACCOUNT.MdlConnection.Users_EmpChk(60), listRight = ACCOUNT.MdlConnection.Users_CheckL(10), parts = ACCOUNT.MdlConnection.Filter_Parts(0)
         Dim shown As New List(Of String)
         ACCOUNT.MdlConnection.tCode = "" : ACCOUNT.MdlConnection.tName = ""
         Try
-            ACCOUNT.MdlConnection.Users_PartName = "St John's" : ACCOUNT.MdlConnection.Users_EmpChk(60) = False : ACCOUNT.MdlConnection.Filter_Parts(0) = ""
+            ACCOUNT.MdlConnection.Users_PartName = "St John's" : ACCOUNT.MdlConnection.Users_EmpChk(60) = False : ACCOUNT.MdlConnection.Users_CheckL(10) = False : ACCOUNT.MdlConnection.Filter_Parts(0) = ""
             OpenScreen(screen, Sub(f) shown.AddRange(CType(Ctl(f, "DG"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value))))
         Finally
-            ACCOUNT.MdlConnection.Users_PartName = part : ACCOUNT.MdlConnection.Users_EmpChk(60) = right : ACCOUNT.MdlConnection.Filter_Parts(0) = parts
+            ACCOUNT.MdlConnection.Users_PartName = part : ACCOUNT.MdlConnection.Users_EmpChk(60) = right : ACCOUNT.MdlConnection.Users_CheckL(10) = listRight : ACCOUNT.MdlConnection.Filter_Parts(0) = parts
         End Try
         Rows(CompanyPath, "DELETE FROM [ACC_A] WHERE [Code] = @p0", code)
         Assert.True(shown.Contains(code), String.Join(",", shown) & "; " & Report())

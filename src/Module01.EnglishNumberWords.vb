@@ -6,10 +6,10 @@ Partial Module Module01
         StrWord = ""
         ' Nothing also compares equal to "" in Visual Basic, so it returns the empty string too.
         If TNumber = "" Then Return StrWord
-        ' Int floors the parsed value and Abs drops the sign, so only the whole-number part is
-        ' spelled. For example, "1234.56" gives the words for 1234. A string that does not parse
-        ' as a number throws an InvalidCastException.
-        LngNumber = CLng(Math.Abs(Int(TNumber)))
+        ' Fix drops the fraction toward zero and Abs drops the sign, so only the whole-number part
+        ' is spelled. For example, "1234.56" and "-1234.56" both give the words for 1234. A string
+        ' that does not parse as a number throws an InvalidCastException.
+        LngNumber = CLng(Math.Abs(Fix(TNumber)))
         ' Str puts a leading space before non-negative numbers; Trim removes it so Len below
         ' counts digits only.
         strNumber = Trim(Str(LngNumber))

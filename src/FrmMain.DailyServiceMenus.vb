@@ -298,7 +298,7 @@ Partial Public Class FrmMain
         tCodeInv = sender.Tag.CodeInv
 
         If xLang = 0 Then
-            ' Users_EmpChk(99) picks which query form opens: FrmQAA8 when true, FrmQNA3 otherwise;
+            ' Users_EmpChk(99) picks which query form opens: FrmQAA8 when true, FrmQNA8 otherwise;
             ' only the second path sets New_Edit(32).
             If Users_EmpChk(99) Then
                 Dim x As New FrmQAA8
@@ -309,7 +309,7 @@ Partial Public Class FrmMain
                 End If
 
             Else
-                Dim x As New FrmQNA3
+                Dim x As New FrmQNA8
                 ' New_Edit(32) is assigned before Show, so the form sees the right value in both
                 ' modal and modeless modes.
                 New_Edit(32) = Users_EmpChk(93)

@@ -67,4 +67,34 @@ Public Class MenuTests
         Dim real = failed.Where(Function(x) Not Pending.ContainsKey(x.Key)).ToList()
         Assert.True(real.Count = 0, String.Join(vbLf, real.Select(Function(x) x.Key & " " & x.Value)))
     End Sub
+
+    ' MenuQ8's settlement type for a user without the right to its list (Users_EmpChk(99)) opens the settlement card
+    ' (FrmQNA8/FrmQNE8) straight away, in either language.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub SettlementTypeWithoutItsListOpensItsCard(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim right = ACCOUNT.MdlConnection.Users_EmpChk(99)
+        Dim opened As New List(Of String)
+        AnyForm = Sub(f)
+                      opened.Add(f.Name)
+                      f.Close()
+                  End Sub
+        Try
+            ACCOUNT.MdlConnection.Users_EmpChk(99) = False
+            Click(Main.MenuQ8.DropDownItems(0), 20)
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If f IsNot Main AndAlso f.Visible Then opened.Add(f.Name) : f.Close()
+            Next
+        Finally
+            ACCOUNT.MdlConnection.Users_EmpChk(99) = right
+            AnyForm = Nothing
+        End Try
+        Pump(100)
+        DisposeClosed()
+        Assert.Equal("FrmQN" & Lang() & "8", String.Join(",", opened.Distinct()))
+        Assert.Empty(Errors)
+    End Sub
 End Class

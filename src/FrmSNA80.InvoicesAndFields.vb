@@ -378,7 +378,7 @@ Partial Public Class FrmSNA80
             Customer.Text = ""
             NCustomer = ""
         End If
-        If Con_Rec.Check(4) And Not IsChanged Then Call Ins_To_Flex2(0, "", "", SDate.Value)
+        If Con_Rec.Check(4) And IsChanged Then Call Ins_To_Flex2(0, "", "", SDate.Value)
     End Sub
 
     Private Sub Customer_TextChanged(sender As Object, e As EventArgs) Handles Customer.TextChanged

@@ -363,7 +363,7 @@ Partial Public Class FrmVELLANO80
             Customer.Text = ""
             NCustomer = ""
         End If
-        If Con_Rec.Check(4) And IsChanged = 0 Then Ins_To_Flex2(0, "", "", SDate.Value)
+        If Con_Rec.Check(4) And IsChanged Then Ins_To_Flex2(0, "", "", SDate.Value)
     End Sub
     Private Sub Customer_TextChanged(sender As Object, e As EventArgs) Handles Customer.TextChanged
         On Error Resume Next

@@ -169,6 +169,59 @@ Public Class ContractGoodsInJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' A contract type of the second kind with options 5 and 6 (entries made from the contract, the main pair posted)
+    ' and 9 (the customer as cost centre on the account's lines) → a contract for the customers account 13 of 1×100,
+    ' then a customer typed → the card's entries put the customer on the account's line. (The customer's handler
+    ' remade the entries only before the first edit, so the customer typed later never reached them.)
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ContractCustomerTypedReachesItsEntries(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim sc = "H1C" & language, name = "H1 Contract " & language, centre = "H1C" & language
+        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumK] IN (SELECT [NumK] FROM [ACC_T] WHERE [Num] = 101 AND [NumDoc] = @p0)", sc)
+        Rows(CompanyPath, "DELETE FROM [ACC_B] WHERE [Code] = @p0", centre)
+        Rows(CompanyPath, "INSERT INTO [ACC_B] ([Code], [Name], [CodeR], [NoName], [Money], [FRased], [Allow], [SP], [Addr6], [Mos], [UserName], [LastDate], [UUID]) VALUES (@p0, 'H1 Customer', '', 0, '', 0, 0, 0, '', 0, '', '2026-03-01 00:00:00', @p0)", centre)
+        DialogActions("FrmZN" & Lang() & "510") = Sub(f)
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = 1
+                                                      Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = name
+                                                      Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = name
+                                                      Ctl(f, "Note105").Text = "31"
+                                                      Ctl(f, "Note110").SelectedIndex = 0
+                                                      For Each i In {3, 4, 7} : Ctl(f, "ListChecks").SetItemChecked(i, True) : Next
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                      If f.Visible Then f.Close()
+                                                  End Sub
+        Click(Main.MenuZ510)
+        CloseScreens()
+        Dim entry = Main.MenuI80.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(entry IsNot Nothing, "MenuI80 lists no '" & name & "'; " & Report())
+        Dim line As String = Nothing
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "80") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(If(language = 0, "FrmSNA80", "FrmVELLANO80")) =
+            Sub(f)
+                f.Height = 900
+                Ctl(f, "SCode").Text = "13"
+                Cell(f, 0, 0, "H1 rent") : Cell(f, 1, 0, "1") : Cell(f, 2, 0, "100")
+                Ctl(f, "CCode").Text = centre
+                line = String.Join(" ", CType(Ctl(f, "DG2"), DataGridView).Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells(2).Value & "") = "13").Select(Function(r) r.Cells(2).Value & ":" & r.Cells(4).Value))
+                Ctl(f, "CmdSave").PerformClick()
+                Ctl(f, "CmdExit").PerformClick()
+                If f.Visible Then f.Close()
+            End Sub
+        Click(entry)
+        CloseScreens()
+        Assert.Equal("13:" & centre, line)
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuI13 → the template's goods-received type (سند إدخال / Goods Received, the goods account 14, stores moved by
     ' themselves) → its list (FrmSAA13/FrmSAE13) → New → the card (FrmSNA13/FrmVELLANO13): the cash box 11, 5 of an
     ' item at 6 into the type's store → one Stock_F note of 30 (34.5 with the type's VAT of 15%) with its Stock_G line

@@ -11,11 +11,11 @@ Partial Public Class FrmNewA
 
     ''' <summary>
     ''' Creates and registers a new company file once the user confirms, seeding it from templates
-    ''' only when the file is newly created. With On Error Resume Next, any failing statement is
-    ''' skipped and the next one still runs.
+    ''' only when the file is newly created. A failing statement (such as the template copy) is
+    ''' shown and stops the creation.
     ''' </summary>
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        On Error Resume Next
+        On Error GoTo ErrHandler
         Dim CreateTables As Boolean
         Dim UnitPriceInOut As String
         Dim UnitPriceInOutE As String
@@ -373,6 +373,11 @@ Partial Public Class FrmNewA
             Me.Close()
         End If
 
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Close_DataBaseAccess(OCn)
     End Sub
 
 End Class

@@ -6,7 +6,7 @@ Partial Public Class FrmNewE
 
     Private Sub OK_Button_Click(sender As System.Object, e As System.EventArgs) Handles OK_Button.Click
 
-        On Error Resume Next
+        On Error GoTo ErrHandler
 
         Dim IsCreated As Boolean = False
 
@@ -293,6 +293,11 @@ Partial Public Class FrmNewE
 
         Me.Close()
 
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Close_DataBaseAccess(OCn)
     End Sub
 
 End Class

@@ -26,6 +26,28 @@ Public Class FilesTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuF1 → FrmNewA/E with a folder picked that is gone by the time of OK: the template can't be copied there,
+    ' so its error is shown and the creation stops (no endless Retry on a file that can never open); none registered.
+    <Fact>
+    Public Sub NewFileInAFolderThatIsGoneStopsWithTheError()
+        SignedIn()
+        Dim name = "Gone folder test", gone = Path.Combine(Application.StartupPath, "Gone" & CompanyFile) & "\"
+        Messages.Clear()
+        DialogActions("FrmNew" & Lang()) = Sub(f)
+                                               Ctl(f, "SName").Text = name : Ctl(f, "SFile").Text = "G" & CompanyFile
+                                               Ctl(f, "Money").SelectedIndex = 0 : Ctl(f, "LMoney").SelectedIndex = 0
+                                               Ctl(f, "PartCode").Text = "1" : Ctl(f, "PartName").Text = "Main branch"
+                                               Ctl(f, "SYear").Text = "2026" : Ctl(f, "Stock").Text = "Main store"
+                                               Ctl(f, "Folder").Text = gone
+                                               Ctl(f, "OK_Button").PerformClick()
+                                               If f.Visible Then f.Close()
+                                           End Sub
+        Click(Main.MenuF1)
+        Assert.Contains(Messages, Function(m) m.Contains("CompactDatabase"))
+        Assert.Empty(Rows(DataFile("DataBase.Mdb"), "SELECT * FROM [Files] WHERE [DataName] = @p0", name).Rows)
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuF2 → FrmOpenA/E → FrmPassA/E: a wrong password is refused (PassGo False, the login stays), the right
     ' one signs in and opens the ledger menus; MenuF3 closes the file and the menus go back.
     <Fact>

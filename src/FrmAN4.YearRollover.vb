@@ -27,7 +27,7 @@ Partial Public Class FrmAN4
     Inherits System.Windows.Forms.Form
 
     Private Sub P03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P03.Click
-        On Error Resume Next
+        On Error GoTo ErrHandler
 
         Dim AccCode2, AccName2, AccNum2 As String
         Dim AccCode3, AccName3, AccNum3 As String
@@ -45,6 +45,7 @@ Partial Public Class FrmAN4
         Dim OleDbAdapter As OleDbDataAdapter
         Dim OleDbOpen As OleDbConnection
         Dim oCmd As OleDbCommand
+        Dim DataB As String = DataName
 
 
         PassGo = True
@@ -125,7 +126,6 @@ Partial Public Class FrmAN4
             gDAdapter = New SqlDataAdapter()
             OleDbAdapter = New OleDbDataAdapter()
 
-            Dim DataB As String = DataName
             Dim gConn1 As New SqlConnection
             OleDbOpen = New OleDbConnection
             gCmd = gConn1.CreateCommand
@@ -1757,5 +1757,16 @@ Partial Public Class FrmAN4
             Bar1.Visible = False
             MessageBox.Show("تمت عملية تدوير القيود بنجاح", STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        ToolText.Text = ""
+        Bar1.Visible = False
+        Betwen.Visible = True
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        ' Back to the file that was open, as at the end of the rollover.
+        Close_DataBaseAccess(OleDbOpen)
+        DataName = DataB
+        GeneralConnection(DataName, False)
     End Sub
 End Class

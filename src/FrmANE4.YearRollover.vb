@@ -2,7 +2,8 @@ Partial Public Class FrmANE4
     Inherits System.Windows.Forms.Form
 
     Private Sub P03_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles P03.Click
-        On Error Resume Next
+        On Error GoTo ErrHandler
+        Dim UG As String = DataName
 
         PassGo = True
         If PassGo = True Then
@@ -103,7 +104,6 @@ Partial Public Class FrmANE4
             Dim Tempf1, TempCodA, TempCodB As String
             Dim DSMH As New DataSet
             Dim Temp1, Temp2, Temp3, NumA, NumB, NumC As String
-            Dim UG As String = DataName
             Cursor = Cursors.WaitCursor
             Bar1.Visible = True
             Betwen.Visible = False
@@ -906,5 +906,16 @@ Partial Public Class FrmANE4
             Bar1.Visible = False
             MessageBox.Show(LMessage(29), STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        Exit Sub
+ErrHandler:
+        Cursor = Cursors.Default
+        ToolText.Text = ""
+        Bar1.Visible = False
+        Betwen.Visible = True
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        ' Back to the file that was open, as at the end of the rollover.
+        OldGSQLConnection.Close() : OldAccessConnection.Close() : OldMySQLConnection.Close()
+        DataName = UG
+        GeneralConnection(DataName, False)
     End Sub
 End Class

@@ -2,7 +2,7 @@ Partial Public Class FrmImp2
     Inherits System.Windows.Forms.Form
 
     Private Sub Add_To_Data(ByVal X As Integer, ByVal S As String)
-        On Error Resume Next
+        On Error GoTo ErrHandler
         Dim J As Integer, JJ As Integer, JJk As Integer, JJt As Integer
         Select Case S
             Case "ACC_A"
@@ -662,5 +662,8 @@ Partial Public Class FrmImp2
                                         " Where [Number] = " & X)
 
         End Select
+        Exit Sub
+ErrHandler:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 End Class

@@ -700,6 +700,15 @@ Public Class FrmSMA00
                 ' is rewritten. NumBB is passed in here and later written to ACC_D.
                 Call RemoveItemsAndAccountsBalance(UUID, NumBB, 0, False)
             Else
+                ' Ref empties DS once it has loaded the invoice, so the stored header is read again
+                ' here for the reversal below.
+                If DatabaseType = 1 Then
+                    Dim HAdapt As New OleDb.OleDbDataAdapter("SELECT * FROM [Stock_F] Where [UUID] = ?", AccessConnection)
+                    HAdapt.SelectCommand.Parameters.AddWithValue("@UUID", UUID) : HAdapt.Fill(DS, "Stock_F")
+                Else
+                    Dim HAdapt As New SqlClient.SqlDataAdapter("SELECT * FROM [Stock_F] Where [UUID] = @UUID", GSQLConnection)
+                    HAdapt.SelectCommand.Parameters.AddWithValue("@UUID", UUID) : HAdapt.Fill(DS, "Stock_F")
+                End If
                 Call Read_To_DataSet("SELECT * FROM [Stock_G] Where G_UUID = '" & Replace(UUID, "'", "''") & "' Order By [Num]", "Stock_G", DS)
                 For Row = 0 To DS.Tables("Stock_G").Rows.Count - 1
                     ' Lines not marked "X" always go through the balance reversal. "X" lines go

@@ -147,6 +147,76 @@ Public Class PosSaleTests
         Assert.Empty(Errors)
     End Sub
 
+    ' An uploaded sale (a Stock_H row for it) reopened from the POS list → the card's search key opens the payments
+    ' screen (FrmSMA00) → closed with Yes at its exit prompt → the old lines are reversed before they are written
+    ' again: the item's stock is what the one sale left, not taken twice.
+    <Fact>
+    Public Sub UploadedSaveAtExitLeavesTheStockOfOneSale()
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> 0 Then Click(Main.xLangMenu)
+        Dim code = "95001"
+        NewGroup("950", "H7 Sweets")
+        NewItem(code, "H7 Toffee", "H7 Sweets", 4)
+        DialogActions("FrmCNA1") = Sub(f)
+                                       Ctl(f, "Code10").Text = "13"
+                                       Ctl(f, "CmdSave").PerformClick()
+                                       Ctl(f, "CmdExit").PerformClick()
+                                       If f.Visible Then f.Close()
+                                   End Sub
+        Click(Main.MenuC1)
+        Dim item = Main.MenuI20.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "نقطة بيع")
+        DialogActions("FrmSAA20") = Sub(f)
+                                        Ctl(f, "P05").PerformClick()
+                                        f.Close()
+                                    End Sub
+        DialogActions("FrmSNA20") = Sub(f)
+                                        Dim t As New System.Windows.Forms.Timer With {.Interval = 1500}
+                                        AddHandler t.Tick, Sub()
+                                                               t.Stop() : t.Dispose()
+                                                               PayCash(f, {code})
+                                                           End Sub
+                                        t.Start()
+                                    End Sub
+        Click(item)
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = "FrmSNA20" AndAlso f.Visible), 30)
+        CloseScreens()
+        Dim uuid = Rows(CompanyPath, "SELECT [G_UUID] FROM [Stock_G] WHERE [Code] = @p0", code).Rows(0)(0).ToString()
+        Dim stock = Function() String.Join("|", Rows(CompanyPath, "SELECT [NumIn1], [NumOut1], [NumNow1], [UNumIn1], [UNumOut1] FROM [Stock_A] WHERE [Code] = @p0", code).Rows(0).ItemArray.Select(Function(v) Val(v.ToString())))
+        Dim sold = stock()
+        Assert.True(sold <> "0|0|0|0|0", "the sale moved no stock; " & Report())
+        Rows(CompanyPath, "INSERT INTO [Stock_H] ([H_UUID], [InvTypeName], [QRCode]) VALUES (@p0, @p1, 'QR')", uuid, ACCOUNT.MdlConnection.Users_PartName)
+        Dim opened = False
+        DialogActions("FrmSAA20") = Sub(f)
+                                        Dim g As DataGridView = Ctl(f, "DG")
+                                        Dim r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(0).Value) = uuid)
+                                        g.CurrentCell = r.Cells(g.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index)
+                                        Ctl(f, "P04").PerformClick()
+                                        f.Close()
+                                    End Sub
+        ' the payments screen closed as a user does: its exit prompt is answered Yes (the first button)
+        DialogActions("FrmSMA00") = Sub(d)
+                                        opened = True
+                                        d.Close()
+                                    End Sub
+        DialogActions("FrmSNA20") = Sub(f)
+                                        Dim t As New System.Windows.Forms.Timer With {.Interval = 1500}
+                                        AddHandler t.Tick, Sub()
+                                                               t.Stop() : t.Dispose()
+                                                               Ctl(f, "CmdSearch").GetType().GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(f, "CmdSearch"), {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                                                               Pump(500)
+                                                               f.Close()
+                                                           End Sub
+                                        t.Start()
+                                    End Sub
+        Click(item)
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = "FrmSNA20" AndAlso f.Visible), 30)
+        CloseScreens()
+        Rows(CompanyPath, "DELETE FROM [Stock_H] WHERE [H_UUID] = @p0", uuid)
+        Assert.True(opened, "FrmSMA00 did not open; " & Report())
+        Assert.True(stock() = sold, "stock " & stock() & ", after the sale " & sold & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuZ502 (the style manager) → its key layout (CmdButtons → FrmButtonA/FrmButtonE): a shown key selected, then a
     ' hidden one, and a shortcut picked → the hidden key takes the shortcut and the shown key keeps its own.
     <Theory>

@@ -19,10 +19,11 @@ Public Class FrmCollE
 
     ''' <summary>
     ''' Merges every invoice matching the kept invoice T_UUID into it and deletes the merged
-    ''' invoices. Returns True if at least one was merged.
+    ''' invoices. Returns True if at least one was merged. A runtime error stops the merge before
+    ''' the invoice being merged is deleted; it is reported and False is returned.
     ''' </summary>
     Private Function Collecting(ByVal i As Integer) As Boolean
-        On Error Resume Next
+        On Error GoTo CollectFailed
         Dim Temp_Collect As Boolean = False
         ' These are the grouping keys. Another invoice is merged only if it has the same NoInv,
         ' money, SolM, code, customer, payment terms, salesman and PayE, plus the same date, SP
@@ -190,6 +191,9 @@ Public Class FrmCollE
         ' Clears every table in DS1 so the next call starts with no leftover rows.
         DS1.Clear()
         Return Temp_Collect
+CollectFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        Return False
     End Function
     Private Sub CmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         On Error Resume Next

@@ -41,9 +41,9 @@ Public Class FrmCollA
     ''' Returns True only if at least one invoice was merged and deleted.
     ''' </summary>
     Private Function Collecting(ByVal i As Integer) As Boolean
-        ' A failing statement is skipped and the next one runs, so a failed read or update does
-        ' not stop the merge.
-        On Error Resume Next
+        ' A runtime error stops the merge before the invoice being merged is deleted; it is
+        ' reported and False is returned.
+        On Error GoTo CollectFailed
         Dim W1 As String
         Collecting = False
         ' The match key: same invoice type, customer, currency, payment terms, salesman and SolM,
@@ -172,6 +172,10 @@ Public Class FrmCollA
             System.Windows.Forms.Application.DoEvents()
         Next
         DS1.Clear()
+        Exit Function
+CollectFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        Collecting = False
     End Function
 
     ''' <summary>

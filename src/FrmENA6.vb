@@ -153,7 +153,8 @@ Public Class FrmENA6
 
     End Sub
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A failing step raises its error to S_Save, which reports it and leaves the card unsaved.
+        On Error GoTo 0
         Last_UUID_History = UUID
         Cursor = Cursors.WaitCursor
         NumP = 1
@@ -209,7 +210,7 @@ Public Class FrmENA6
     End Sub
 
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         ' Each exit after Open_Net calls Close_Net. Ok = False tells CmdNew and Sub_Exit that the
         ' save did not happen. Callers set Ok = True before calling, and this method never does.
         If Check_Sync(True) Then
@@ -235,7 +236,10 @@ Public Class FrmENA6
         SPaid.Focus()
         IsChanged = False : Majed()
         Close_Net()
-
+        Exit Sub
+SaveFailed:
+        Ok = False : Cursor = Cursors.Default : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Sub Majed()

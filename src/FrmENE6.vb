@@ -165,7 +165,8 @@ Public Class FrmENE6
     ''' the empty records are created.
     ''' </summary>
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A failing step raises its error to S_Save, which reports it and leaves the card unsaved.
+        On Error GoTo 0
         Last_UUID_History = UUID
         Cursor = Cursors.WaitCursor
         NumP = 1
@@ -204,7 +205,7 @@ Public Class FrmENE6
     ''' lookups, so a typed code with no match fails here.
     ''' </summary>
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         If Check_Sync(True) Then
             Ok = False
         Else
@@ -231,6 +232,10 @@ Public Class FrmENE6
             End If
             Call Close_Net()
         End If
+        Exit Sub
+SaveFailed:
+        Ok = False : Cursor = Cursors.Default : Call Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     ''' <summary>
     ''' The last three tests override the permission settings above, so they must stay at the end.

@@ -3,7 +3,9 @@ Partial Public Class FrmSN1
 
     '///////////////////////////////// معالج الحفظ ///////////////////////////////////////////////
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A runtime error in any step stops the save at SaveFailed: it is reported and Ok is False,
+        ' so S_Save does not mark the invoice saved.
+        On Error GoTo SaveFailed
         Dim sNumB As String
         Dim sSNumInv As String
         Dim CMoney As String = ""
@@ -394,6 +396,10 @@ Partial Public Class FrmSN1
         Close_Net()
         Call Garsarex()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net() : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Function SqlText(ByVal Value As Object) As String

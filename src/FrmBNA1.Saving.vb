@@ -2,9 +2,9 @@ Partial Public Class FrmBNA1
     Inherits Form
 
     Private Sub S_Save()
-        ' Any runtime error continues at the next statement, so a failing write does not stop the
-        ' writes after it.
-        On Error Resume Next
+        ' A runtime error in the save's own steps stops it at SaveFailed: it is reported, Ok is
+        ' False and the card is not marked saved.
+        On Error GoTo SaveFailed
         Dim Last As Boolean
         Dim NumX As Integer = 0
         ' A failed sync check ends the save before Open_Net, so no connection is open to close.
@@ -324,6 +324,10 @@ Partial Public Class FrmBNA1
         End If
 Skip1:
         Close_Net()
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     ''' <summary>

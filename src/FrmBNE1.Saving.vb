@@ -2,9 +2,9 @@ Partial Public Class FrmBNE1
     Inherits System.Windows.Forms.Form
 
     Private Sub S_Save()
-        ' With Resume Next a failing statement is skipped and the next one runs, so a failed write
-        ' does not stop the later writes, and Close_Net is still reached.
-        On Error Resume Next
+        ' A runtime error in the save's own steps stops it at SaveFailed: it is reported, Ok is
+        ' False and the card is not marked saved.
+        On Error GoTo SaveFailed
         Dim S_DefType As Integer
         Dim Is_LType As Boolean
 
@@ -407,6 +407,10 @@ Partial Public Class FrmBNE1
         End If
         ' Reached on every path that called Open_Net, including refused saves.
         Close_Net()
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     ''' <summary>

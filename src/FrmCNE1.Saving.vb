@@ -29,9 +29,9 @@ Partial Public Class FrmCNE1
     End Function
 
     Private Sub S_Save()
-        ' With On Error Resume Next, a failing statement is skipped and the later updates still
-        ' run. A single failed write does not stop the save.
-        On Error Resume Next
+        ' A runtime error in the save's own steps stops it at SaveFailed: it is reported and Ok is
+        ' False, so leaving the screen after Yes keeps it open.
+        On Error GoTo SaveFailed
         Dim ScaleType As Integer = 0, Access As String = "", Customer As String = "", Others As String = "", Parts As String = ""
         ' When Check_Sync(True) returns True, Ok is set to False and the sub leaves before
         ' Open_Net, so nothing on this screen is written.
@@ -146,5 +146,9 @@ Partial Public Class FrmCNE1
         ' The connection is closed before the settings are read back, so the in-memory values
         ' match what was just saved.
         Call Close_Net() : Call Read_Constants() : Call His_GeneralConnection(True)
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 End Class

@@ -26,7 +26,9 @@ Partial Public Class FrmCNA1
 #End Region
 
     Private Sub S_Save()
-        On Error Resume Next
+        ' A runtime error in the save's own steps stops it at SaveFailed: it is reported and Ok is
+        ' False, so leaving the screen after Yes keeps it open.
+        On Error GoTo SaveFailed
         Dim k As Integer = 0
         Dim S0 As String = ""
         Dim S1 As String = ""
@@ -89,6 +91,10 @@ Partial Public Class FrmCNA1
         Call Close_Net() : Call Read_Constants()
 
         Call His_GeneralConnection(True)
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
 

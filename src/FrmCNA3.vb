@@ -248,6 +248,7 @@ Public Class FrmCNA3
     End Sub
 
     Private Sub Cmd_Del_Click(sender As System.Object, e As System.EventArgs) Handles Cmd_Del.Click
+        SomethingChanged()
         FileName = ""
         Cmd_Del.Enabled = False
         Picx1.ImageLocation = ""

@@ -258,6 +258,7 @@ Public Class FrmCNE3
     End Sub
 
     Private Sub Cmd_Del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Del.Click
+        SomethingChanged()
         FileName = ""
         Cmd_Del.Enabled = False
         Picx1.ImageLocation = ""

@@ -157,6 +157,43 @@ Public Class FilesConstantsJobsTests
         Assert.True(afterRename = 1, afterRename & " warehouses of that name after the rename; " & Report())
         Assert.Empty(Errors)
     End Sub
+    ' MenuC3 (FrmCAA3/FrmCAE3 → FrmCNA3/FrmCNE3): a group whose card shows a picture, opened again from the list,
+    ' its picture deleted and saved → the group keeps no picture.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub GroupPictureRemovedIsSaved(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "97G" & language, picture = "group picture " & language & ".png"
+        Dim file = ACCOUNT.MdlConnection.Users_ImageFolder & picture
+        NewGroup(code, "pictured group " & language)
+        Using b As New Drawing.Bitmap(4, 4)
+            b.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Rows(CompanyPath, "UPDATE [Stock_W] SET [Note] = @p0 WHERE [Code] = @p1", picture, code)
+        DialogActions("FrmCA" & Lang() & "3") =
+            Sub(list)
+                Dim g As DataGridView = Ctl(list, "DG")
+                For Each r As DataGridViewRow In g.Rows
+                    If CStr(r.Cells(1).Value & "") = code Then g.CurrentCell = r.Cells(1)
+                Next
+                DialogActions("FrmCN" & Lang() & "3") = Sub(f)
+                                                            Ctl(f, "Cmd_Del").PerformClick()
+                                                            Ctl(f, "CmdSave").PerformClick()
+                                                            Discard(f)
+                                                        End Sub
+                Ctl(list, "P04").PerformClick()
+                list.Close()
+            End Sub
+        Click(Main.MenuC3)
+        CloseScreens()
+        Dim kept = CStr(Rows(CompanyPath, "SELECT [Note] FROM [Stock_W] WHERE [Code] = @p0", code).Rows(0)(0) & "")
+        Rows(CompanyPath, "DELETE FROM [Stock_W] WHERE [Code] = @p0", code)
+        IO.File.Delete(file)
+        Assert.True(kept = "", "the group still keeps its picture " & kept & "; " & Report())
+        Assert.Empty(Errors)
+    End Sub
     ' The next file dialog that FrmMain shows (Mono's dialog form, reused from one showing to the next and so
     ' not always listed in OpenForms) answered as a user would: the file name typed, the first file type
     ' chosen, then Save/Open.

@@ -267,10 +267,9 @@ lstep:
                             Exit Do
                         End If
                     Loop
-                    ' i ends on the last column index both when no later column is visible and
-                    ' when the last column is the one just selected. In either case the cursor
-                    ' moves to column 0 of the next row.
-                    If i = DG1.ColumnCount - 1 Then
+                    ' When no later column is visible, the cursor moves to column 0 of the next
+                    ' row.
+                    If i = DG1.ColumnCount - 1 AndAlso DG1.Columns(i).Visible = False Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
                         gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
@@ -321,7 +320,7 @@ lstep:
                             Exit Do
                         End If
                     Loop
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 AndAlso DG1.Columns(i).Visible = False Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
                         gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
@@ -358,7 +357,7 @@ lstep:
                             Exit Do
                         End If
                     Loop
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 AndAlso DG1.Columns(i).Visible = False Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
                         gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)

@@ -292,7 +292,7 @@ Partial Public Class FrmBN3
                         End If
                     End While
                     ' Unlike DG1, no stock or group is carried into the next row.
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 AndAlso DG2.Columns.Item(i).Visible = False Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 ElseIf DG2.CurrentRow.Index + 1 <> DG2.RowCount Then
                     DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 End If
@@ -330,7 +330,7 @@ Partial Public Class FrmBN3
                             Exit While
                         End If
                     End While
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 AndAlso DG2.Columns.Item(i).Visible = False Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 ElseIf DG2.CurrentRow.Index + 1 <> DG2.RowCount Then
                     DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 End If

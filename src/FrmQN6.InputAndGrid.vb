@@ -324,7 +324,7 @@ Partial Public Class FrmQN6
                         i = i + 1
                         If DG2.Columns(i).Visible Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index).Cells(i) : Exit While
                     End While
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 And Not DG2.Columns(i).Visible Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 Else
                     If Not DG2.CurrentRow.Index + 1 = DG2.RowCount Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 End If
@@ -344,7 +344,7 @@ Partial Public Class FrmQN6
                         i = i + 1
                         If DG2.Columns(i).Visible Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index).Cells(i) : Exit While
                     End While
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 And Not DG2.Columns(i).Visible Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 Else
                     If Not DG2.CurrentRow.Index + 1 = DG2.RowCount Then DG2.CurrentCell = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 End If

@@ -323,10 +323,10 @@ Partial Public Class FrmSN1
                             Exit While
                         End If
                     End While
-                    ' When the scan reaches the last column index, the cursor wraps to column 0 of
-                    ' the next row. That row takes columns 0 and 1 from the row just left,
+                    ' When the scan finds no visible column to the right, the cursor wraps to column
+                    ' 0 of the next row. That row takes columns 0 and 1 from the row just left,
                     ' wherever its own cells are empty.
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 And Not DG1.Columns(i).Visible Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
                         gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
@@ -383,7 +383,7 @@ Partial Public Class FrmSN1
                             Exit While
                         End If
                     End While
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 And Not DG1.Columns(i).Visible Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
                         gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)
@@ -427,7 +427,7 @@ Partial Public Class FrmSN1
                             Exit While
                         End If
                     End While
-                    If i = DG1.ColumnCount - 1 Then
+                    If i = DG1.ColumnCount - 1 And Not DG1.Columns(i).Visible Then
                         gStr = DG1.Item(0, DG1.CurrentRow.Index).Value
                         gStr1 = DG1.Item(1, DG1.CurrentRow.Index).Value
                         DG1.CurrentCell = DG1.Rows(DG1.CurrentRow.Index + 1).Cells(0)

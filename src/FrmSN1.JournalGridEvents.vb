@@ -72,7 +72,7 @@ Partial Public Class FrmSN1
                             Exit Do
                         End If
                     Loop
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 And Not DG2.Columns(i).Visible Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 Else
                     If DG2.CurrentRow.Index + 1 <> DG2.RowCount Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 End If
@@ -109,7 +109,7 @@ Partial Public Class FrmSN1
                             Exit Do
                         End If
                     Loop
-                    If i = DG2.ColumnCount - 1 Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
+                    If i = DG2.ColumnCount - 1 And Not DG2.Columns(i).Visible Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 Else
                     If DG2.CurrentRow.Index + 1 <> DG2.RowCount Then DG2.CurrentCell() = DG2.Rows(DG2.CurrentRow.Index + 1).Cells(0)
                 End If

@@ -304,7 +304,7 @@ Partial Public Class FrmSN3
                         i = i + 1
                         If DG3.Columns(i).Visible Then DG3.CurrentCell = DG3.Rows(DG3.CurrentRow.Index).Cells(i) : Exit Do
                     Loop
-                    If i = DG3.ColumnCount - 1 Then
+                    If i = DG3.ColumnCount - 1 And Not DG3.Columns(i).Visible Then
                         gStr = DG3.Item(0, DG3.CurrentRow.Index).Value
                         gStr1 = DG3.Item(1, DG3.CurrentRow.Index).Value
                         DG3.CurrentCell = DG3.Rows(DG3.CurrentRow.Index + 1).Cells(0)

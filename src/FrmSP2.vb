@@ -825,7 +825,7 @@ Public Class FrmSP2
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                 Else
                     If Not DG.CurrentRow.Index + 1 = DG.RowCount Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                 End If
@@ -860,7 +860,7 @@ Public Class FrmSP2
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                 Else
                     If Not DG.CurrentRow.Index + 1 = DG.RowCount Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                 End If
@@ -887,7 +887,7 @@ Public Class FrmSP2
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                 Else
                     If Not DG.CurrentRow.Index + 1 = DG.RowCount Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                 End If
@@ -941,7 +941,7 @@ Public Class FrmSP2
                                 Exit Do
                             End If
                         Loop
-                        If i = DG.ColumnCount - 1 Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
+                        If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                     Else
                         If Not DG.CurrentRow.Index + 1 = DG.RowCount Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                     End If

@@ -292,9 +292,9 @@ Partial Public Class FrmSPE2
                         End If
                     Loop
 
-                    ' When the scan reaches the last column, the cursor goes to column 0 of the
-                    ' next row.
-                    If i = DG.ColumnCount - 1 Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
+                    ' When the scan finds no visible column to the right, the cursor goes to column
+                    ' 0 of the next row.
+                    If i = DG.ColumnCount - 1 And Not DG.Columns.Item(i).Visible Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
 
                 ElseIf DG.CurrentRow.Index + 1 <> DG.RowCount Then
                     DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
@@ -332,7 +332,7 @@ Partial Public Class FrmSPE2
                         End If
                     Loop
 
-                    If i = DG.ColumnCount - 1 Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
+                    If i = DG.ColumnCount - 1 And Not DG.Columns.Item(i).Visible Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
 
                 ElseIf DG.CurrentRow.Index + 1 <> DG.RowCount Then
                     DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
@@ -360,7 +360,7 @@ Partial Public Class FrmSPE2
                         End If
                     Loop
 
-                    If i = DG.ColumnCount - 1 Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
+                    If i = DG.ColumnCount - 1 And Not DG.Columns.Item(i).Visible Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
 
                 ElseIf DG.CurrentRow.Index + 1 <> DG.RowCount Then
                     DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
@@ -415,7 +415,7 @@ Partial Public Class FrmSPE2
                         End If
                     Loop
 
-                    If i = DG.ColumnCount - 1 Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
+                    If i = DG.ColumnCount - 1 And Not DG.Columns.Item(i).Visible Then DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
 
                 ElseIf DG.CurrentRow.Index + 1 <> DG.RowCount Then
                     DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)

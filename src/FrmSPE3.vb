@@ -916,7 +916,7 @@ Public Class FrmSPE3
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                     End If
                 Else
@@ -953,7 +953,7 @@ Public Class FrmSPE3
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                     End If
                 Else
@@ -982,7 +982,7 @@ Public Class FrmSPE3
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                     End If
                 Else
@@ -1037,7 +1037,7 @@ Public Class FrmSPE3
                             Exit Do
                         End If
                     Loop
-                    If i = DG.ColumnCount - 1 Then
+                    If i = DG.ColumnCount - 1 And DG.Columns(i).Visible = False Then
                         DG.CurrentCell = DG.Rows(DG.CurrentRow.Index + 1).Cells(0)
                     End If
                 Else

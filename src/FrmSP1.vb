@@ -837,7 +837,7 @@ Public Class FrmSP1
                                 Exit While
                             End If
                         End While
-                        If i = .ColumnCount - 1 Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
+                        If i = .ColumnCount - 1 And .Columns(i).Visible = False Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
                     Else
                         If .CurrentRow.Index + 1 <> .RowCount Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
                     End If
@@ -873,7 +873,7 @@ Public Class FrmSP1
                                 Exit While
                             End If
                         End While
-                        If i = .ColumnCount - 1 Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
+                        If i = .ColumnCount - 1 And .Columns(i).Visible = False Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
                     Else
                         If .CurrentRow.Index + 1 <> .RowCount Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
                     End If
@@ -901,7 +901,7 @@ Public Class FrmSP1
                                 Exit While
                             End If
                         End While
-                        If i = .ColumnCount - 1 Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
+                        If i = .ColumnCount - 1 And .Columns(i).Visible = False Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
                     Else
                         If .CurrentRow.Index + 1 <> .RowCount Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
                     End If
@@ -956,7 +956,7 @@ Public Class FrmSP1
                                 Exit While
                             End If
                         End While
-                        If i = .ColumnCount - 1 Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
+                        If i = .ColumnCount - 1 And .Columns(i).Visible = False Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
                     Else
                         If .CurrentRow.Index + 1 <> .RowCount Then .CurrentCell = .Rows(.CurrentRow.Index + 1).Cells(0)
                     End If

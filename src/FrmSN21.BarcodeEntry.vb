@@ -374,10 +374,10 @@ Partial Public Class FrmSN21
                             Exit While
                         End If
                     End While
-                    ' This test is also true when the last column was the one just selected, so in
-                    ' that case the cursor goes straight on to the next row. The warehouse and
-                    ' group carry over to the new row when its cells are empty.
-                    If Me.i = DG1.ColumnCount - 1 Then
+                    ' When no visible column was found to the right, the cursor goes on to the next
+                    ' row. The warehouse and group carry over to the new row when its cells are
+                    ' empty.
+                    If Me.i = DG1.ColumnCount - 1 And Not Me.DG1.Columns.Item(Me.i).Visible Then
                         gStr = Me.DG1.Item(0, Me.DG1.CurrentRow.Index).Value
                         gStr1 = Me.DG1.Item(1, Me.DG1.CurrentRow.Index).Value
                         Me.DG1.CurrentCell = Me.DG1.Rows(Me.DG1.CurrentRow.Index + 1).Cells(0)
@@ -432,7 +432,7 @@ Partial Public Class FrmSN21
                             Exit While
                         End If
                     End While
-                    If Me.i = DG1.ColumnCount - 1 Then
+                    If Me.i = DG1.ColumnCount - 1 And Not Me.DG1.Columns.Item(Me.i).Visible Then
                         gStr = Me.DG1.Item(0, Me.DG1.CurrentRow.Index).Value
                         gStr1 = Me.DG1.Item(1, Me.DG1.CurrentRow.Index).Value
                         Me.DG1.CurrentCell = Me.DG1.Rows(Me.DG1.CurrentRow.Index + 1).Cells(0)

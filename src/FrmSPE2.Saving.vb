@@ -7,7 +7,9 @@ Partial Public Class FrmSPE2
     Inherits Form
 
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A runtime error in any step stops the save at SaveFailed: it is reported and Ok is False,
+        ' so leaving the screen after Yes keeps it open and the invoice is not marked saved.
+        On Error GoTo SaveFailed
         Me.Cursor = Cursors.WaitCursor
 
         '... Start Open Conection
@@ -288,5 +290,9 @@ Partial Public Class FrmSPE2
 
         Close_Net()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net() : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 End Class

@@ -375,7 +375,8 @@ Public Class FrmSP2
     End Sub
 
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A failing step stops the save at SaveFailed: it is reported and Ok is False, the invoice not marked saved.
+        On Error GoTo SaveFailed
         Dim k, m, p, r As Integer
         Me.Cursor = Cursors.WaitCursor
         Dim NumB, NoInvE As String
@@ -599,6 +600,10 @@ Public Class FrmSP2
         Ref()
         Close_Net()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net() : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Sub S_Save()

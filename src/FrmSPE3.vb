@@ -407,7 +407,8 @@ Public Class FrmSPE3
 
     '_________________________________SS Save Button_______________________________________________
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A failing step stops the save at SaveFailed: it is reported and Ok is False, the invoice not marked saved.
+        On Error GoTo SaveFailed
         Dim DStr2, STemp1, STemp2 As String
         Dim V, Row, Zx, W As Integer
         '-------------------------------------------------------------------------------------------------------------------
@@ -676,6 +677,10 @@ Public Class FrmSPE3
         Ref()
         Close_Net()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net() : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     '_________________________________Save Button___________________________________________________

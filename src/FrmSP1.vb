@@ -362,7 +362,8 @@ Public Class FrmSP1
     Private Sub SS_Save()
         Dim ttpDate, pDate, sAmount, sPart As String
         Dim x, y, k, r As Integer
-        On Error Resume Next
+        ' A failing step stops the save at SaveFailed: it is reported and Ok is False, the invoice not marked saved.
+        On Error GoTo SaveFailed
         Me.Cursor = Cursors.WaitCursor
         Call Open_Net()
         If DatabaseType = True Then
@@ -593,6 +594,10 @@ Public Class FrmSP1
         Call Ref()
         Call Close_Net()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveFailed:
+        Ok = False : Call Close_Net() : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Sub S_Save()

@@ -230,6 +230,9 @@ Public Class FrmBME2
                     Err.Clear()
                     DataInsert("Stock_D", "[NumInv], [CodeA], [CodeB], [Date], [UPrice], [Money], [SolM], [Type]", "'" & T_UUID & "', 'BB', '" & tCode & "', '" & Format(CDate(.Item(1, I).Value), S_Date) & "', 0, '" & SqlText(.Item(0, I).Value) & "', " & Val(.Item(2, I).Value) & ", ''", tCode, "", 0, False)
                     If Err.Number <> 0 Then
+                        ' A row whose values can't be read (such as its date) is reported and stops
+                        ' the save: Ok stays False and IsChanged is kept.
+                        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
                         Ok = False
                         Close_Net()
                         Me.Cursor = Cursors.Default

@@ -247,6 +247,9 @@ Public Class FrmBMA2
                     Err.Clear()
                     DataInsert("Stock_D", "[NumInv], [CodeA], [CodeB], [Date], [UPrice], [Money], [SolM], [Type]", "'" & T_UUID & "', 'BB', '" & tCode & "', '" & Format(CType(.Item(1, i).Value, Date), S_Date) & "', 0, '" & CStr(.Item(0, i).Value).Replace("'", "''") & "', " & Val(.Item(2, i).Value) & ", ''", tCode, "", 0, False)
                     If Err.Number <> 0 Then
+                        ' A row whose values can't be read (such as its date) is reported and stops
+                        ' the save: Ok stays False and IsChanged is kept.
+                        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
                         Ok = False
                         Close_Net()
                         Me.Cursor = Cursors.Default

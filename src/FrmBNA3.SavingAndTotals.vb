@@ -2,10 +2,11 @@ Partial Public Class FrmBNA3
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' On Error Resume Next means a failing step does not stop the later writes.
+    ''' A failing step stops the save at SaveFailed: it is reported and Ok is False, so S_Save
+    ''' does not mark the invoice saved.
     ''' </summary>
     Private Sub SS_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         ' The flags string keeps nine fixed characters. A tenth, set from RMoney10, is appended.
         Dim RMoney1 As String = "000001000"
         History_Check(34, NumInv.Text, OperationType1(13), SName.Text & " - " & Total.Text & " " & SMoney.Text)
@@ -83,6 +84,10 @@ Partial Public Class FrmBNA3
         Majed()
         Cursor = Cursors.Default
         Text = TWarehouses03(0) & " / " & Users_UserName & " - " & NumB
+        Exit Sub
+SaveFailed:
+        Ok = False : Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     ''' <summary>
@@ -137,6 +142,7 @@ Partial Public Class FrmBNA3
         End If
 
         SS_Save()
+        If Not Ok Then Close_Net() : Exit Sub
 
         ' Records the rate the invoice was saved at, so CmdCMoney later rescales prices from this
         ' rate.

@@ -2,7 +2,9 @@ Partial Public Class FrmBNE3
     Inherits System.Windows.Forms.Form
 
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A failing step stops the save at SaveFailed: it is reported and Ok is False, so S_Save
+        ' does not mark the invoice saved.
+        On Error GoTo SaveFailed
 
         Dim RMoney As String = "000001000"
 
@@ -65,7 +67,10 @@ Partial Public Class FrmBNE3
         Cursor = Cursors.Default
 
         Text = TWarehouses03(0) & " / " & Users_UserName & " - " & NumB
-
+        Exit Sub
+SaveFailed:
+        Ok = False : Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Sub S_Save(ByVal IsRef As Boolean)
@@ -112,6 +117,7 @@ Partial Public Class FrmBNE3
         Is_Older()
         If Ok Then
             SS_Save()
+            If Not Ok Then Close_Net() : Exit Sub
             ' Keeps the saved rate as the base that the currency conversion starts from.
             MSolM = Val(SolM.Text)
             Is_Save(2) = True

@@ -235,6 +235,42 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuB3 → the opening-stock card (FrmBNA3/FrmBNE3): an item and its journal as above, the rate typed with a
+    ' stray second point (1.5.) → Save: the rate's error is shown and the card stays unsaved (Save still on), not
+    ' marked saved without its lines.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub OpeningStockWithAMistypedRateStaysUnsaved(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewAccount("95", "H5 Funds")
+        NewAccount("951", "H5 Stock", "95")
+        NewAccount("952", "H5 Capital", "95")
+        NewGroup("95", "H5 Group")
+        NewItem("95B0" & language, "H5 Item " & language, "H5 Group")
+        Messages.Clear()
+        Dim unsaved As Boolean = False
+        DialogActions("FrmBN" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "SCode").Text = "951"
+                                                    TypeIn(f, "DG1", "Text1", 2, 0, "95B0" & language)
+                                                    TypeIn(f, "DG1", "Text1", 8, 0, "4")
+                                                    TypeIn(f, "DG1", "Text1", 10, 0, "3")
+                                                    Dim page = CType(Ctl(f, "DG2"), Control).Parent
+                                                    If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
+                                                    TypeIn(f, "DG2", "Text2", 2, 1, "952")
+                                                    Ctl(f, "SolM").Text = "1.5."
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    unsaved = Ctl(f, "CmdSave").Enabled
+                                                    f.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, True)
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuB3)
+        CloseScreens()
+        Assert.True(unsaved And Messages.Count = 1, "the card was marked saved; " & Report())
+        Assert.Empty(Errors)
+    End Sub
+
     ' MenuI12 (a purchase-invoice type "91P" made in the style manager) → its list (FrmSAA12) → New → the invoice
     ' card (FrmSNA12): the items with their quantities and prices from the supplier 931, its journal against the
     ' purchases account 932, posted and saved. The style manager's New keeps the settings of the type it shows

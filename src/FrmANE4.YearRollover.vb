@@ -754,7 +754,8 @@ Partial Public Class FrmANE4
                                 If CardG_Type = DS1.Tables("Stock_A").Rows(0).Item("Type1").ToString Then
                                     CanCount = Math.Abs(CardG_Qty) * Val(DS1.Tables("Stock_A").Rows(0).Item("NumType").ToString)
                                     If Val(DT1.Rows(I + 1).Item("QtyNow").ToString) >= CanCount Then
-                                        CardG_Qty = Math.Round(Math.Abs(CardG_Qty), Users_Digits)
+                                        CanCount = Math.Abs(CardG_Qty)
+                                        CardG_Qty = 0
                                     Else
                                         CanCount = Math.Round(Val(DT1.Rows(I + 1).Item("QtyNow").ToString) \ Val(DS1.Tables("Stock_A").Rows(0).Item("NumType").ToString), Users_Digits)
                                         CardG_Qty = Math.Round(CardG_Qty + CanCount, Users_Digits)

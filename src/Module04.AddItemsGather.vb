@@ -6,7 +6,8 @@ Partial Module Module04
                          Money As String, SolM As Double, RMoney As String, Send As Boolean, C_UUID As String, Stock As String,
                          SType As String, Qty As Double, Gather As Boolean, ByRef TTotal As Double, Ok As Boolean, SDate As Date,
                          BPay As String, Date1 As String, Date2 As String)
-        On Error Resume Next
+        ' A failing statement raises its error to the caller, and no totals are written after it.
+        On Error GoTo 0
         Dim G As Byte, X As Double, X1 As Double
         Dim Names As String
         Dim I As Integer

@@ -21,10 +21,8 @@ Partial Module Module04
                                                        , ByVal SType As String, ByVal Qty As Double _
                                                        , ByVal Gather As Boolean, ByRef TTotal As Double, ByVal Ok As Boolean, ByVal SDate As Date _
                                                        , ByVal BPay As String, ByVal Serial As Double, Date1 As String, Date2 As String)
-        ' Any statement that raises is skipped and the next one runs. A missing row or a failed
-        ' read does not stop the sub: values that would have come from it keep their earlier
-        ' contents, and later steps, including UpDate_Stock_A_B, still run.
-        On Error Resume Next
+        ' A failing statement raises its error to the caller, and no totals are written after it.
+        On Error GoTo 0
 
         Dim NumG As Byte
         Dim Type1 As String
@@ -35,8 +33,7 @@ Partial Module Module04
         ' posts it to the in counters and updates purchase prices, and Ok is not checked.
         If Gather = False And Ok = True Then
             Read_To_DataSet("SELECT * FROM [StockAB] Where UUID = '" & Replace(C_UUID, "'", "''") & "'", "StockAB", DS)
-            ' Without a matching row each of these reads raises and is skipped, leaving NumG,
-            ' NumType and NoPecE at 0.
+            ' Without a matching row each of these reads raises, and the error ends the sub.
             NumG = DS.Tables("StockAB").Rows(0)("NumG").ToString
             Type1 = DS.Tables("StockAB").Rows(0)("NameA").ToString
             NumType = DS.Tables("StockAB").Rows(0)("NumType").ToString

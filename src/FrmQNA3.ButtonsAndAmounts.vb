@@ -327,9 +327,10 @@ Partial Public Class FrmQNA3
         On Error Resume Next
         If Amount.Text.Contains(".") Then
             Label9.Text = NumberToArWord(Val(Amount.Text.Substring(0, Amount.Text.IndexOf("."))), True) & " ، "
-            ' The fraction is spoken from the digits as typed, at most 9 of them. "12.50" gives
-            ' the words for 12, then " ، ", then the words for 50, but "12.5" gives 5.
-            Label9.Text = Label9.Text & NumberToArWord(Val(Mid(Amount.Text.Substring(Amount.Text.IndexOf(".")), 2, 9)), True)
+            ' The fraction is spoken from the digits as typed, at most 9 of them, filled with
+            ' zeros to Users_Digits places. With 2 places, "12.5" and "12.50" both give the words
+            ' for 12, then " ، ", then the words for 50.
+            Label9.Text = Label9.Text & NumberToArWord(Val(Mid(Amount.Text.Substring(Amount.Text.IndexOf(".")), 2, 9).PadRight(Users_Digits, "0"c)), True)
         Else
             Label9.Text = NumberToArWord(Val(Amount.Text), True)
         End If
@@ -347,7 +348,7 @@ Partial Public Class FrmQNA3
         On Error Resume Next
         If Advance.Text.Contains(".") Then
             Label19.Text = NumberToArWord(Val(Advance.Text.Substring(0, Advance.Text.IndexOf("."))), True) & " ، "
-            Label19.Text = Label19.Text & NumberToArWord(Val(Mid(Advance.Text.Substring(Advance.Text.IndexOf(".")), 2, 9)), True)
+            Label19.Text = Label19.Text & NumberToArWord(Val(Mid(Advance.Text.Substring(Advance.Text.IndexOf(".")), 2, 9).PadRight(Users_Digits, "0"c)), True)
         Else
             Label19.Text = NumberToArWord(Val(Advance.Text), True)
         End If
@@ -357,7 +358,7 @@ Partial Public Class FrmQNA3
         On Error Resume Next
         If Discount.Text.Contains(".") Then
             Label23.Text = NumberToArWord(Val(Discount.Text.Substring(0, Discount.Text.IndexOf("."))), True) & " ، "
-            Label23.Text = Label23.Text & NumberToArWord(Val(Mid(Discount.Text.Substring(Discount.Text.IndexOf(".")), 2, 9)), True)
+            Label23.Text = Label23.Text & NumberToArWord(Val(Mid(Discount.Text.Substring(Discount.Text.IndexOf(".")), 2, 9).PadRight(Users_Digits, "0"c)), True)
         Else
             Label23.Text = NumberToArWord(Val(Discount.Text), True)
         End If

@@ -285,11 +285,11 @@ Partial Public Class FrmQNE3
     Private Sub Amount_TextChanged(sender As Object, e As EventArgs) Handles Amount.TextChanged
         On Error Resume Next
         If Amount.Text.Contains(".") Then
-            ' The whole part and the decimal digits are spelled separately. For example, "12.50"
-            ' gives the words for 12, then " , ", then the words for 50. "12.5" gives 5, not 50,
-            ' and at most 9 decimal digits are read.
+            ' The whole part and the decimal digits are spelled separately, the digits filled with
+            ' zeros to Users_Digits places. With 2 places, "12.5" and "12.50" both give the words
+            ' for 12, then " , ", then the words for 50. At most 9 decimal digits are read.
             Label9.Text = NumberToEnWord(Val(Amount.Text.Substring(0, Amount.Text.IndexOf("."))), True) & " , "
-            Label9.Text += NumberToEnWord(Val(Mid(Amount.Text.Substring(Amount.Text.IndexOf(".")), 2, 9)), True)
+            Label9.Text += NumberToEnWord(Val(Mid(Amount.Text.Substring(Amount.Text.IndexOf(".")), 2, 9).PadRight(Users_Digits, "0"c)), True)
         Else
             Label9.Text = NumberToEnWord(Val(Amount.Text), True)
         End If
@@ -307,7 +307,7 @@ Partial Public Class FrmQNE3
         On Error Resume Next
         If Advance.Text.Contains(".") Then
             Label19.Text = NumberToEnWord(Val(Advance.Text.Substring(0, Advance.Text.IndexOf("."))), True) & " , "
-            Label19.Text += NumberToEnWord(Val(Mid(Advance.Text.Substring(Advance.Text.IndexOf(".")), 2, 9)), True)
+            Label19.Text += NumberToEnWord(Val(Mid(Advance.Text.Substring(Advance.Text.IndexOf(".")), 2, 9).PadRight(Users_Digits, "0"c)), True)
         Else
             Label19.Text = NumberToEnWord(Val(Advance.Text), True)
         End If
@@ -317,7 +317,7 @@ Partial Public Class FrmQNE3
         On Error Resume Next
         If Discount.Text.Contains(".") Then
             Label23.Text = NumberToEnWord(Val(Discount.Text.Substring(0, Discount.Text.IndexOf("."))), True) & " , "
-            Label23.Text += NumberToEnWord(Val(Mid(Discount.Text.Substring(Discount.Text.IndexOf(".")), 2, 9)), True)
+            Label23.Text += NumberToEnWord(Val(Mid(Discount.Text.Substring(Discount.Text.IndexOf(".")), 2, 9).PadRight(Users_Digits, "0"c)), True)
         Else
             Label23.Text = NumberToEnWord(Val(Discount.Text), True)
         End If

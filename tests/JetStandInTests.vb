@@ -230,6 +230,27 @@ Public Class JetStandInTests
         Assert.Equal(counts(CompanyPath), counts(file))
     End Sub
 
+    ' MenuF8 with a current employee, one with no leaving date (as a company file whose column has no default keeps a
+    ' vehicle card's, MenuZ60) → the copy holds every employee, the leaving date left empty, and the only box shown
+    ' says the copy is done.
+    <Fact>
+    Public Sub CopyToSqliteFileTakesAnEmployeeWithNoLeavingDate()
+        SignedIn()
+        Rows(CompanyPath, "DELETE FROM [Employee] WHERE [Code] = 'H3E'")
+        Rows(CompanyPath, "INSERT INTO [Employee] ([Mos], [Code], [NameA], [JoiningDate], [LeavingDate], [LastDate], [UUID]) VALUES (0, 'H3E', 'H3 Employee', '2026-03-01 00:00:00', NULL, '2026-03-01 00:00:00', 'H3-E')")
+        Dim file = Path.Combine(Path.GetTempPath(), "H3copy" & CompanyFile & ".db")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Messages.Clear()
+        SaveAs(file)
+        Click(Main.MenuF8)
+        Dim employees = Rows(CompanyPath, "SELECT Count(*) FROM [Employee]").Rows(0)(0).ToString()
+        Rows(CompanyPath, "DELETE FROM [Employee] WHERE [Code] = 'H3E'")
+        Assert.True(IO.File.Exists(file), "no copy; " & Report())
+        Assert.Equal({ACCOUNT.MdlConnection.LMessage(12)}, Messages)
+        Assert.Equal(employees, Rows(file, "SELECT Count(*) FROM [Employee]").Rows(0)(0).ToString())
+        Assert.Equal("", Rows(file, "SELECT [LeavingDate] FROM [Employee] WHERE [Code] = 'H3E'").Rows(0)(0).ToString())
+    End Sub
+
     ' MenuF7 → FrmImpA2/FrmImpE2, export tab, Save (CmdExport12): the accounts exported to an Access file.
     <Fact>
     Public Sub ExportToFileWritesTheAccounts()

@@ -224,6 +224,49 @@ Public Class VoucherJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The receipt card (FrmQNA3/FrmQNE3) of a receipt type: an amount typed with one decimal digit, 12.5, is spelled
+    ' out as 12.50 is (fifty parts), not as 12.05 (five); the card is then left unsaved.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub ReceiptAmountWithOneDecimalDigitIsSpelledAsTens(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim sc1 = "H3W" & language, sc2 = "H3WE" & language, name = "H3 Receipt words " & language
+        DialogActions("FrmZN" & Lang() & "509") = Sub(f)
+                                                      Ctl(f, "CmdNew").PerformClick()
+                                                      Ctl(f, "NoInv").SelectedIndex = 3
+                                                      Ctl(f, "NumDoc01").Text = sc1 : Ctl(f, "Note01").Text = name
+                                                      Ctl(f, "NumDoc02").Text = sc2 : Ctl(f, "Note02").Text = name
+                                                      Ctl(f, "CmdSave").PerformClick()
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                  End Sub
+        Click(Main.MenuZ509)
+        Dim item = Main.MenuQ3.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = name)
+        Assert.True(item IsNot Nothing, "MenuQ3 lists no '" & name & "'; " & Report())
+        Dim words As New List(Of String)
+        DialogActions("FrmQA" & Lang() & "3") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "3") = Sub(f)
+                                                    For Each a In {"12.5", "12.50", "12.05"}
+                                                        Ctl(f, "Amount").Text = a
+                                                        words.Add(CStr(Ctl(f, "Label9").Text))
+                                                    Next
+                                                    ' left unsaved: Save off, so Exit asks nothing
+                                                    Ctl(f, "CmdSave").Enabled = False
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(item)
+        CloseScreens()
+        Assert.True(words.Count = 3, "the card was not shown; " & Report())
+        Assert.Equal(words(1), words(0))
+        Assert.NotEqual(words(2), words(0))
+        Assert.Empty(Errors)
+    End Sub
+
     ' A journal leaves 100 on a debit account; MenuQ7 (FrmQAA7/FrmQAE7) lists it with its balance: 40 typed as its
     ' adjustment against an offset account → 60 shown as its new balance; saved → a voucher of 40 from the account
     ' to the offset account; a second adjustment in the same session (the credit account by 30) makes its own.

@@ -3,10 +3,10 @@ Partial Module Module08
     ''' Copies the current row of DG into the shared CardG values, using the B3 grid's column order.
     ''' </summary>
     Public Function Cmd_Copy_B3(ByRef DG As DataGridView, SDate As DateTimePicker) As Boolean
-        ' With On Error Resume Next, a failing read is skipped. This covers a column index past
-        ' the grid's end or a missing current row. The shared value then keeps what an earlier
-        ' copy left in it, so the shared values can end up holding parts of different rows.
-        On Error Resume Next
+        ' A failing read, such as a column index past the grid's end or a missing current row,
+        ' stops the copy at CopyFailed and False is returned: the shared values may then hold
+        ' parts of different rows.
+        On Error GoTo CopyFailed
         ' An empty grid leaves the function here with False, before any shared value is changed.
         If DG.RowCount = 0 Then Exit Function
         ' Each index is a grid column position, so adding, removing or moving a column shifts
@@ -26,26 +26,25 @@ Partial Module Module08
         CardG_UPrice = Val(DG(10, DG.CurrentRow.Index).Value)
         CardG_Total = Val(DG(11, DG.CurrentRow.Index).Value)
         CardG_Note = DG(12, DG.CurrentRow.Index).Value
-        ' A blank cell takes SDate's value instead. Both branches pass through R_Date, so a date
-        ' copied from the row and a fallback date end up in the same format.
-        If DG(13, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date1 = Format(SDate.Value, R_Date)
+        ' A blank cell takes SDate's day instead. A filled one is read as a date, whether it
+        ' holds the text the card writes or a date a paste left.
+        If CStr(DG(13, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date1 = SDate.Value.Date
         Else
-            CardG_Date1 = Format(DG(13, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date1 = CDate(DG(13, DG.CurrentRow.Index).Value)
         End If
-        If DG(14, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date2 = Format(SDate.Value, R_Date)
+        If CStr(DG(14, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date2 = SDate.Value.Date
         Else
-            CardG_Date2 = Format(DG(14, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date2 = CDate(DG(14, DG.CurrentRow.Index).Value)
         End If
         CardG_Stock1 = DG(15, DG.CurrentRow.Index).Value
         CardG_Kg = Val(DG(16, DG.CurrentRow.Index).Value)
         CardG_TypeE = DG(17, DG.CurrentRow.Index).Value
         CardG_NumType = Val(DG(18, DG.CurrentRow.Index).Value)
-        ' True is returned even when some cells failed to copy, so it only tells the caller that
-        ' the grid had rows.
+        ' True tells the caller that every cell was copied.
         Return True
-
+CopyFailed:
     End Function
     ''' <summary>
     ''' Copies the current row of the E4 grid into the shared CardG values. This grid has no date

@@ -198,6 +198,36 @@ Public Class NullColumnsTests
         Assert.True(typed = "q", "the editor holds '" & typed & "'; " & Report())
     End Sub
 
+    ' MenuB3 → the opening-stock card (FrmBNA3/FrmBNE3): a line with its own dates (10 and 11 March 2026) copied (Copy)
+    ' and pasted over the next line (F7) → the next line takes those dates, not ones left by an earlier copy; the card
+    ' is then left unsaved.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub OpeningStockLinePastedKeepsItsDates(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim pasted As Object() = Nothing
+        DialogActions("FrmBN" & Lang() & "3") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG1")
+                                                    g(13, 0).Value = "2026/03/10" : g(14, 0).Value = "2026/03/11"
+                                                    g.CurrentCell = g(2, 0)
+                                                    Ctl(f, "CmdCopy").PerformClick()
+                                                    g.CurrentCell = g(2, 1)
+                                                    Key(g, Keys.F7)
+                                                    pasted = {g(13, 1).Value, g(14, 1).Value}
+                                                    ' left unsaved: Save off, so Exit asks nothing
+                                                    Ctl(f, "CmdSave").Enabled = False
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuB3)
+        CloseScreens()
+        Assert.True(pasted IsNot Nothing, "the card was not shown; " & Report())
+        Assert.Equal({#3/10/2026#, #3/11/2026#}, pasted.Select(Function(v) CDate(v)).ToArray())
+        Assert.Empty(Errors)
+    End Sub
+
     ' In Arabic, an opening-stock card saved (MenuB3, as above) → MenuB41 (FrmBAA41), the kinds ticked as it opens:
     ' the document's opening line, 7 in (the document kept its kind, NoInv).
     <Fact>

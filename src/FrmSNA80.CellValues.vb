@@ -3,9 +3,9 @@ Partial Public Class FrmSNA80
     Inherits System.Windows.Forms.Form
 
     Private Sub Check_Wafa(Index As Integer, TextValue As String, ByVal Col As Integer, ByVal Row As Integer)
-        ' Any failing statement is skipped and execution continues. For example, text that CDate
-        ' cannot parse leaves columns 17 and 18 unchanged.
-        On Error Resume Next
+        ' A runtime error, such as a failed lookup or text that CDate cannot parse in column 17 or
+        ' 18, stops the routine at LookupFailed: it is shown and the typed value is not taken.
+        On Error GoTo LookupFailed
         Dim TDG1 As DataGridView
         Dim TDG2 As DataGridView
         ' Single quotes are doubled because every lookup below builds its SQL by concatenating the
@@ -238,6 +238,10 @@ Partial Public Class FrmSNA80
             End If
             TDG2 = Nothing
         End If
+        Exit Sub
+LookupFailed:
+        DS.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     ''' <summary>
     ''' Writes the visible editor's value into the cell, hides the editor and recalculates. DG1_Type

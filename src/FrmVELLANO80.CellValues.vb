@@ -2,9 +2,9 @@ Partial Public Class FrmVELLANO80
     Inherits System.Windows.Forms.Form
 
     Private Sub Check_Wafa(Index As Integer, TextValue As String, Col As Integer, Row As Integer)
-        ' Any runtime error in this routine is skipped and the next statement runs, so a failed
-        ' lookup or conversion can leave a row partly updated.
-        On Error Resume Next
+        ' A runtime error, such as a failed lookup or text that CDate cannot parse in column 17 or
+        ' 18, stops the routine at LookupFailed: it is shown and the typed value is not taken.
+        On Error GoTo LookupFailed
         If Index = 1 Then
             With DG1
                 If DG1_Type = 1 Then
@@ -111,7 +111,8 @@ Partial Public Class FrmVELLANO80
                         Sum_Qty(Col, Row)
                     ElseIf (Col = 17 Or Col = 18) And TextValue <> "" And InvCodeInv = 0 Then
                         ' CDate parses with the current culture, and the date is stored as
-                        ' dd/MM/yyyy text. If parsing fails, the cell is left unchanged.
+                        ' dd/MM/yyyy text. If parsing fails, the error is shown and the cell is
+                        ' left unchanged.
                         .Item(Col, Row).Value = Format(CDate(TextValue), "dd/MM/yyyy")
                     Else
                         .Item(Col, Row).Value = TextValue.Trim
@@ -186,6 +187,10 @@ Partial Public Class FrmVELLANO80
                 End If
             End With
         End If
+        Exit Sub
+LookupFailed:
+        DS.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     Private Sub PSetCellValue(Index As Integer, Col As Integer, Row As Integer)
         On Error Resume Next

@@ -26,8 +26,8 @@ Partial Public Class FrmVELLANO20
     End Sub
 
     Private Sub SS_Save()
-        ' Any failing step is skipped and the save continues with the next statement.
-        On Error Resume Next
+        ' A failing step raises its error to S_Save, which reports it and leaves Ok False.
+        On Error GoTo 0
 
         Dim RMoney0 As String = ""
 
@@ -231,7 +231,9 @@ Partial Public Class FrmVELLANO20
     End Sub
 
     Private Sub S_Save(IsRef As Boolean)
-        On Error Resume Next
+        ' A runtime error, in SS_Save too, stops the save at SaveFailed: it is reported and Ok is
+        ' False, so the caller does not take the sale as saved.
+        On Error GoTo SaveFailed
 
         ' While Check_Sync reports True nothing is saved and Ok stays False.
         If Check_Sync(True) Then
@@ -336,5 +338,9 @@ Partial Public Class FrmVELLANO20
         If IsRef Then Ref(1)
 
         BBarCode.Focus()
+        Exit Sub
+SaveFailed:
+        Ok = False : Cursor = Cursors.Default : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 End Class

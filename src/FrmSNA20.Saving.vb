@@ -33,7 +33,8 @@ Partial Public Class FrmSNA20
     End Sub
     Private Sub SS_Save()
 
-        On Error Resume Next
+        ' A failing step raises its error to S_Save, which reports it and leaves Ok False.
+        On Error GoTo 0
         Dim RMoney As String
         RMoney = ""
 
@@ -274,7 +275,9 @@ Partial Public Class FrmSNA20
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub S_Save(ByVal IsRef As Boolean)
-        On Error Resume Next
+        ' A runtime error, in SS_Save too, stops the save at SaveFailed: it is reported and Ok is
+        ' False, so the caller does not take the sale as saved.
+        On Error GoTo SaveFailed
         ' A pending sync aborts the save and leaves Ok = False for the caller.
         If Check_Sync(True) = True Then
             Ok = False
@@ -374,7 +377,10 @@ Partial Public Class FrmSNA20
             Ref(1)
         End If
         BBarCode.Focus()
-
+        Exit Sub
+SaveFailed:
+        Ok = False : Me.Cursor = Cursors.Default : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
 End Class

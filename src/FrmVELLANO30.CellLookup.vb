@@ -2,9 +2,9 @@ Partial Public Class FrmVELLANO30
     Inherits System.Windows.Forms.Form
 
     Private Sub Check_Wafa(Index As Integer, TextValue As String, Col As Integer, Row As Integer)
-        ' A failing statement does not stop the routine; execution continues with the next
-        ' statement.
-        On Error Resume Next
+        ' A runtime error, such as a failed lookup or text that CDate cannot parse, stops the
+        ' routine at LookupFailed: it is shown and the typed value is not taken.
+        On Error GoTo LookupFailed
         ' Quotes are doubled so the typed text stays inside the SQL string literals. LIKE with %
         ' on both sides matches codes or names containing the text.
         Dim SqlText As String = Replace(TextValue, "'", "''")
@@ -194,6 +194,10 @@ Partial Public Class FrmVELLANO30
                 End If
             End With
         End If
+        Exit Sub
+LookupFailed:
+        DS.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
 End Class

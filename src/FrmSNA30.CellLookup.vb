@@ -2,9 +2,9 @@ Partial Public Class FrmSNA30
     Inherits System.Windows.Forms.Form
 
     Private Sub Check_Wafa(Index As Integer, TextValue As String, Col As Integer, Row As Integer)
-        ' Any runtime error skips only the failing statement and carries on. A bad CBool or CDate
-        ' then leaves the cell as it was, with no message.
-        On Error Resume Next
+        ' A runtime error, such as a failed lookup or text that CDate cannot parse, stops the
+        ' routine at LookupFailed: it is shown and the typed value is not taken.
+        On Error GoTo LookupFailed
         If Index = 0 Then
             With DG0
                 If (Col = 2 Or Col = 3) And TextValue <> "" Then
@@ -210,6 +210,10 @@ Partial Public Class FrmSNA30
 
         End If
 
+        Exit Sub
+LookupFailed:
+        DS.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
 End Class

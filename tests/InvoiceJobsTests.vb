@@ -511,6 +511,42 @@ Public Class InvoiceJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' The count card (FrmSNA30/FrmVELLANO30), its one page (DG3): a line's first date (column 14) typed as text that
+    ' is no date → the error is shown and the cell stays empty. (It was passed over with no word.)
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub CountCardDateThatIsNoDateIsShown(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim entry = NewType(Main.MenuZ504, "504", 2, "H1K" & language, "H1 Count " & language, Main.MenuI30)
+        Dim cell As Object = "unread"
+        Messages.Clear()
+        DialogActions("FrmSA" & Lang() & "30") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        AnyForm = Sub(f)
+                      If f.Name = "FrmSNA30" OrElse f.Name = "FrmVELLANO30" Then
+                          Dim g As DataGridView = Ctl(f, "DG3")
+                          g.CurrentCell = g(14, 0)
+                          Key(g, Keys.F2)
+                          Dim t As Control = If(CType(Ctl(f, "Text3"), Control).Visible, Ctl(f, "Text3"), Ctl(f, "ACombo3"))
+                          t.Text = "no date"
+                          Key(t, Keys.Enter)
+                          cell = g(14, 0).Value
+                          Ctl(f, "CmdExit").PerformClick()
+                          If f.Visible Then f.Close()
+                      End If
+                  End Sub
+        Click(entry)
+        AnyForm = Nothing
+        CloseScreens()
+        Assert.True(Messages.Any(Function(m) m.Contains("no date")), "no message; " & Report())
+        Assert.True(Convert.ToString(cell) = "", "the cell holds '" & Convert.ToString(cell) & "'")
+        Assert.Empty(Errors)
+    End Sub
+
     ' A type of kind 16 (MenuZ504) → MenuI30 → New → the card (FrmSNA30), its rates dividing (Check33 off): a voucher
     ' line (DG0) of 100 in another currency with no rate of its own, against 100 credit: the card's rate stands in, so
     ' both sides show 100; a double-click on the line's date (column 9) opens the picker over that grid (TDate0).

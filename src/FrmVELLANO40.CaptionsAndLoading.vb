@@ -117,7 +117,9 @@ Partial Public Class FrmVELLANO40
     End Sub
     Private Sub Ref()
 
-        On Error Resume Next
+        ' A runtime error, such as a failed read or a stored date that CDate cannot parse,
+        ' stops the loading at LoadFailed, where it is shown.
+        On Error GoTo LoadFailed
 
         Dim L As Integer = -1
         With DG1
@@ -242,6 +244,9 @@ Partial Public Class FrmVELLANO40
             End If
 
         End With
+        Exit Sub
+LoadFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
 End Class

@@ -122,7 +122,9 @@ Partial Public Class FrmSNA40
 
     End Sub
     Private Sub Ref()
-        On Error Resume Next
+        ' A runtime error, such as a failed read or a stored date that CDate cannot parse,
+        ' stops the loading at LoadFailed, where it is shown.
+        On Error GoTo LoadFailed
         Dim NRows As Integer
         NRows = -1
 
@@ -245,6 +247,9 @@ Partial Public Class FrmSNA40
             End If
 
         End With
+        Exit Sub
+LoadFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
 
     End Sub
 

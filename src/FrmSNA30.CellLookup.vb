@@ -141,7 +141,7 @@ Partial Public Class FrmSNA30
                         ' points to the item code, which is then read from StockAB.
                         Read_To_DataSet("SELECT * FROM [Stock_C] Where [Color] = '" & Replace(TextValue, "'", "''") & "' And [NumCode] = 0 And [Mensure] = ''", "Stock_C", DS)
                         If DS.Tables("Stock_C").Rows.Count > 0 Then
-                            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & DS.Tables("Stock_C").Rows(0).Item("Code").ToString & "'" & SSP(1), "StockAB", DS)
+                            Read_To_DataSet("SELECT * FROM [StockAB] Where [Code] = '" & Replace(DS.Tables("Stock_C").Rows(0).Item("Code").ToString, "'", "''") & "'" & SSP(1), "StockAB", DS)
                         End If
                     End If
                     If DS.Tables("StockAB").Rows.Count > 0 Then

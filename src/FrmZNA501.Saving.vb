@@ -4,11 +4,11 @@ Partial Public Class FrmZNA501
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' On Error Resume Next means a failing query or control access does not stop the save;
-    ''' execution carries on with the next statement.
+    ''' A runtime error in any step stops the save at SaveFailed: it is reported and Ok is False,
+    ''' so the form is not marked saved and Exit after Yes keeps it open.
     ''' </summary>
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         Dim ISort As Integer
         ' When Check_Sync reports true, nothing is written and Ok is set False.
         If Check_Sync(True) Then
@@ -251,5 +251,9 @@ Partial Public Class FrmZNA501
         IsChanged = False
 
         Majed()
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 End Class

@@ -12,10 +12,10 @@ Partial Public Class FrmZNE501
 
     Private Sub S_Save()
 
-        ' With this setting, any statement that raises an error is skipped and the save goes on.
-        ' For example, a List table with fewer than 20 rows makes the matching seed insert fail
-        ' silently.
-        On Error Resume Next
+        ' A runtime error in any step stops the save at SaveFailed: it is reported and Ok is False,
+        ' and IsChanged stays set. For example, a List table with fewer than 20 rows makes the
+        ' matching seed insert fail there.
+        On Error GoTo SaveFailed
         ' A True result aborts the save with Ok set to False before anything is read or written.
         If Check_Sync(True) Then
             Ok = False : Exit Sub
@@ -287,6 +287,10 @@ Partial Public Class FrmZNE501
             ShowPosition() : IsChanged = False : Majed()
         End If
 
+        Exit Sub
+SaveFailed:
+        Ok = False : Call Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 #End Region
 

@@ -23,9 +23,9 @@ Partial Public Class FrmZNA502
 
     Private Sub S_Save()
 
-        ' Any runtime error from here on moves on to the next statement, so a failing query does
-        ' not stop the save, and Ok keeps whatever value it last had.
-        On Error Resume Next
+        ' A runtime error in any step stops the save at SaveFailed: it is reported and Ok is False,
+        ' so the caller does not take the profile as saved.
+        On Error GoTo SaveFailed
 
         Dim LS As String
         Dim Li As String
@@ -336,6 +336,10 @@ Partial Public Class FrmZNA502
         IsChanged = False
         Garsarex()
 
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
 End Class

@@ -5,10 +5,11 @@ Partial Public Class FrmZNE502
     ''' <summary>
     ''' Saves invoice profile NumRec as a set of ACC_T rows with Num 101 to 217, all sharing NumK =
     ''' NumRec and T_UUID '0'. Callers read Ok for the result: every early exit sets it to False.
-    ''' Under On Error Resume Next, a failing statement does not stop the statements after it.
+    ''' A runtime error in any step stops the save at SaveFailed, where it is reported and Ok is
+    ''' set to False.
     ''' </summary>
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         ' Check_Sync(True) is tested before validation or any database work. When it returns True,
         ' nothing is saved.
         If Check_Sync(True) Then
@@ -284,6 +285,10 @@ Partial Public Class FrmZNE502
         ' Cleared only after every write, so the screen no longer reports unsaved changes.
         IsChanged = False
         Garsarex()
+        Exit Sub
+SaveFailed:
+        Ok = False : Call Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 #End Region
 

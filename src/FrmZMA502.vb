@@ -212,7 +212,9 @@ Public Class FrmZMA502
 
     '========================================================================================'
     Private Sub BtnOK_Click(sender As Object, e As EventArgs) Handles BtnOK.Click
-        On Error Resume Next
+        ' A runtime error in any step stops at SaveFailed: it is reported and the dialog stays
+        ' open instead of closing as if saved.
+        On Error GoTo SaveFailed
         '=======================================================================================================================================================================================' 
         If CodeInv >= 0 And CodeInv <= 6 Then
             ' Deleting the nine rows for this NumK first means pressing OK again replaces them
@@ -300,6 +302,9 @@ Public Class FrmZMA502
         '=======================================================================================================================================================================================' 
         Me.Close()
         '=======================================================================================================================================================================================' 
+        Exit Sub
+SaveFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     '========================================================================================'

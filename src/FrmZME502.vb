@@ -169,7 +169,9 @@ Public Class FrmZME502
     End Sub
     '############################################################################################################
     Private Sub BtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOK.Click
-        On Error Resume Next
+        ' A runtime error in any step stops at SaveFailed: it is reported and the dialog stays
+        ' open instead of closing as if saved.
+        On Error GoTo SaveFailed
         If CodeInv >= 0 And CodeInv <= 6 Then
             ' Rows 185 to 193 for this NumK are deleted before being inserted again. This keeps
             ' one row per Num however many times OK is pressed. Without the delete, each save
@@ -276,6 +278,9 @@ Public Class FrmZME502
         ' DialogResult is never set, so a modal caller gets Cancel from both buttons. What was
         ' saved is held in the temp record and in ACC_T.
         Me.Close()
+        Exit Sub
+SaveFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     '############################################################################################################
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click

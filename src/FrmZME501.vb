@@ -130,7 +130,9 @@ Public Class FrmZME501
     ''' value saves nothing and only closes the form.
     ''' </summary>
     Private Sub BtnOK_Click(sender As Object, e As EventArgs) Handles BtnOK.Click
-        On Error Resume Next
+        ' A runtime error in any step stops at SaveFailed: it is reported and the dialog stays
+        ' open instead of closing as if saved.
+        On Error GoTo SaveFailed
         If CodeInv >= 0 And CodeInv <= 6 Then
 
             ' Clears the old rows for this NumK first, so pressing OK again replaces the five rows
@@ -201,6 +203,9 @@ Public Class FrmZME501
 
         Me.Close()
 
+        Exit Sub
+SaveFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     ''' <summary>

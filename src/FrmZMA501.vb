@@ -117,7 +117,9 @@ Public Class FrmZMA501
     End Sub
 
     Private Sub BtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOK.Click
-        On Error Resume Next
+        ' A runtime error in any step stops at SaveFailed: it is reported and the dialog stays
+        ' open instead of closing as if saved.
+        On Error GoTo SaveFailed
 
         If CodeInv >= 0 And CodeInv <= 6 Then
             ' Rows 180 to 184 for this NumK are deleted and then inserted again as a set, so
@@ -175,6 +177,9 @@ Public Class FrmZMA501
             Temp_POS_Rec.ComTax = Val(ComTax.Text)
         End If
         Close()
+        Exit Sub
+SaveFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click

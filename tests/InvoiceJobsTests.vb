@@ -45,6 +45,46 @@ Public Class InvoiceJobsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuZ501 and MenuZ502 (FrmZNA501/FrmZNE501, FrmZNA502/FrmZNE502): a new type saved while the second column
+    ' list (List 108 of POS.dat) holds only 5 rows, so that seeding its 20 column rows fails: the failure is shown
+    ' and the type's first shortcut is not written as if it were saved.
+    <Theory>
+    <InlineData("501", 0)>
+    <InlineData("501", 1)>
+    <InlineData("502", 0)>
+    <InlineData("502", 1)>
+    Public Sub StyleManagerReportsAFailedSave(form As String, language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim pos = Path.Combine(Application.StartupPath, "POS.dat"), sc = "H9F" & form & language
+        Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [NumK] IN (SELECT [NumK] FROM [ACC_T] WHERE [Num] = 101 AND [NumDoc] = @p0)", sc)
+        Dim top = Rows(CompanyPath, "SELECT MAX([NumK]) AS [M] FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] = 101").Rows(0)("M")
+        Dim saved = -1, shown = 0
+        Try
+            DialogActions("FrmZN" & Lang() & form) = Sub(f)
+                                                         Ctl(f, "CmdNew").PerformClick()
+                                                         Ctl(f, "NoInv").SelectedIndex = 1
+                                                         Ctl(f, "NumDoc01").Text = sc : Ctl(f, "Note01").Text = "H9 Failed " & form
+                                                         Ctl(f, "NumDoc02").Text = sc & "E" : Ctl(f, "Note02").Text = "H9 Failed " & form
+                                                         Rows(pos, "UPDATE [List] SET [Table_Number] = -108 WHERE [Table_Number] = 108 AND [Id] NOT IN (SELECT [Id] FROM [List] WHERE [Table_Number] = 108 ORDER BY [Def_Serial_Number] LIMIT 5)")
+                                                         Messages.Clear()
+                                                         Ctl(f, "CmdSave").PerformClick()
+                                                         shown = Messages.Count
+                                                         saved = Rows(CompanyPath, "SELECT * FROM [ACC_T] WHERE [Num] = 101 AND [NumDoc] = @p0", sc).Rows.Count
+                                                         Rows(pos, "UPDATE [List] SET [Table_Number] = 108 WHERE [Table_Number] = -108")
+                                                         Ctl(f, "CmdExit").PerformClick()
+                                                         If f.Visible Then f.Close()
+                                                     End Sub
+            Click(If(form = "501", Main.MenuZ501, Main.MenuZ502))
+            CloseScreens()
+        Finally
+            Rows(pos, "UPDATE [List] SET [Table_Number] = 108 WHERE [Table_Number] = -108")
+            Rows(CompanyPath, "DELETE FROM [ACC_T] WHERE [T_UUID] = '0' AND [Num] >= 101 AND [Num] <= 217 AND [NumK] > @p0", If(IsDBNull(top), 0, top))
+        End Try
+        Assert.Equal(0, saved)
+        Assert.True(shown >= 1, "no message; " & Report())
+    End Sub
+
     ' A document type made in a style manager (MenuZ501–Z510: form number, kind index), returned as the item that
     ' its menu lists.
     Private Function NewType(manager As ToolStripMenuItem, form As String, kind As Integer, shortcut As String, name As String, menu As ToolStripMenuItem, Optional goods As String = "", Optional more As Action(Of Form) = Nothing) As ToolStripMenuItem

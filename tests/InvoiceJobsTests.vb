@@ -85,6 +85,41 @@ Public Class InvoiceJobsTests
         Assert.True(shown >= 1, "no message; " & Report())
     End Sub
 
+    ' MenuZ501 → a saved type's commission and other-tax dialogs (Label06 → FrmZMA501/FrmZME501, Label10 →
+    ' FrmZMA502/FrmZME502): a rate too large for a number (1e400) is reported and the dialog stays open; a plain
+    ' rate then is saved and closes it.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub TaxDialogsReportARateTooLarge(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        NewType(Main.MenuZ501, "501", 1, "H9R" & language, "H9 Rates " & language, Main.MenuI11)
+        Dim log As New List(Of String)
+        For Each d In {"501|Comm1|Label06", "502|TAX1|Label10"}
+            Dim p = d.Split("|"c)
+            DialogActions("FrmZM" & Lang() & p(0)) = Sub(g)
+                                                         Messages.Clear()
+                                                         Ctl(g, p(1)).Text = "1e400"
+                                                         Ctl(g, "BtnOK").PerformClick()
+                                                         log.Add(p(0) & ": " & Messages.Count & " " & g.Visible)
+                                                         Ctl(g, p(1)).Text = "5"
+                                                         Ctl(g, "BtnOK").PerformClick()
+                                                         log.Add(p(0) & ": " & g.Visible)
+                                                     End Sub
+        Next
+        DialogActions("FrmZN" & Lang() & "501") = Sub(f)
+                                                      Dim click = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                      click.Invoke(Ctl(f, "Label06"), {EventArgs.Empty})
+                                                      click.Invoke(Ctl(f, "Label10"), {EventArgs.Empty})
+                                                      Ctl(f, "CmdExit").PerformClick()
+                                                      If f.Visible Then f.Close()
+                                                  End Sub
+        Click(Main.MenuZ501)
+        CloseScreens()
+        Assert.Equal("501: 1 True|501: False|502: 1 True|502: False", String.Join("|", log))
+    End Sub
+
     ' A document type made in a style manager (MenuZ501–Z510: form number, kind index), returned as the item that
     ' its menu lists.
     Private Function NewType(manager As ToolStripMenuItem, form As String, kind As Integer, shortcut As String, name As String, menu As ToolStripMenuItem, Optional goods As String = "", Optional more As Action(Of Form) = Nothing) As ToolStripMenuItem

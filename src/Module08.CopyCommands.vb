@@ -51,7 +51,7 @@ CopyFailed:
     ''' columns, so no fallback date is taken.
     ''' </summary>
     Public Function Cmd_Copy_E4(ByRef DG As DataGridView) As Boolean
-        On Error Resume Next
+        On Error GoTo CopyFailed
         If DG.RowCount = 0 Then Exit Function
         CardG_Code = DG(0, DG.CurrentRow.Index).Value
         CardG_Name = DG(1, DG.CurrentRow.Index).Value
@@ -65,7 +65,7 @@ CopyFailed:
         CardG_Note = DG(9, DG.CurrentRow.Index).Value
         CardG_RMoney = DG(10, DG.CurrentRow.Index).Value
         Return True
-
+CopyFailed:
     End Function
 
     ''' <summary>
@@ -73,7 +73,7 @@ CopyFailed:
     ''' CardG_Daen, and only one date column is used.
     ''' </summary>
     Public Function Cmd_Copy_Q1(ByRef DG As DataGridView, SDate As DateTimePicker) As Boolean
-        On Error Resume Next
+        On Error GoTo CopyFailed
         If DG.RowCount = 0 Then Exit Function
         CardG_Maden = Val(DG(0, DG.CurrentRow.Index).Value)
         CardG_Daen = Val(DG(1, DG.CurrentRow.Index).Value)
@@ -87,10 +87,10 @@ CopyFailed:
         CardG_Color = DG(9, DG.CurrentRow.Index).Value
         CardG_Mensure = DG(10, DG.CurrentRow.Index).Value
         CardG_RMoney = DG(11, DG.CurrentRow.Index).Value
-        If DG(12, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date1 = Format(SDate.Value, R_Date)
+        If CStr(DG(12, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date1 = SDate.Value.Date
         Else
-            CardG_Date1 = Format(DG(12, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date1 = CDate(DG(12, DG.CurrentRow.Index).Value)
         End If
         CardG_UPrice = Val(DG(13, DG.CurrentRow.Index).Value)
         CardG_TypeE = DG(14, DG.CurrentRow.Index).Value
@@ -98,13 +98,13 @@ CopyFailed:
         CardG_Cost = Val(DG(16, DG.CurrentRow.Index).Value)
         CardG_Status = DG(17, DG.CurrentRow.Index).Value
         Return True
-
+CopyFailed:
     End Function
     ''' <summary>
     ''' Copies the current row of the Q3 grid. This layout holds no date, so SDate is not read.
     ''' </summary>
     Public Function Cmd_Copy_Q3(ByRef DG As DataGridView, SDate As DateTimePicker) As Boolean
-        On Error Resume Next
+        On Error GoTo CopyFailed
         If DG.RowCount = 0 Then Exit Function
         CardG_Mensure = DG(0, DG.CurrentRow.Index).Value
         CardG_RMoney = DG(1, DG.CurrentRow.Index).Value
@@ -117,14 +117,14 @@ CopyFailed:
         CardG_Cost = Val(DG(8, DG.CurrentRow.Index).Value)
         CardG_Status = DG(9, DG.CurrentRow.Index).Value
         Return True
-
+CopyFailed:
     End Function
 
     ''' <summary>
     ''' Copies the current row of the Q6 grid, where column 0 also carries a value in its Tag.
     ''' </summary>
     Public Function Cmd_Copy_Q6(ByRef DG As DataGridView, SDate As DateTimePicker) As Boolean
-        On Error Resume Next
+        On Error GoTo CopyFailed
         If DG.RowCount = 0 Then Exit Function
         ' Column 0 is read twice: its Tag becomes CardG_Status and its Value becomes
         ' CardG_Mensure.
@@ -135,15 +135,15 @@ CopyFailed:
         CardG_Code = DG(3, DG.CurrentRow.Index).Value
         CardG_Name = DG(4, DG.CurrentRow.Index).Value
         CardG_SolM = Val(DG(5, DG.CurrentRow.Index).Value)
-        If DG(6, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date1 = Format(SDate.Value, R_Date)
+        If CStr(DG(6, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date1 = SDate.Value.Date
         Else
-            CardG_Date1 = Format(DG(6, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date1 = CDate(DG(6, DG.CurrentRow.Index).Value)
         End If
-        If DG(7, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date2 = Format(SDate.Value, R_Date)
+        If CStr(DG(7, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date2 = SDate.Value.Date
         Else
-            CardG_Date2 = Format(DG(7, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date2 = CDate(DG(7, DG.CurrentRow.Index).Value)
         End If
         CardG_UPrice = Val(DG(8, DG.CurrentRow.Index).Value)
         CardG_Money = DG(9, DG.CurrentRow.Index).Value
@@ -154,14 +154,14 @@ CopyFailed:
         CardG_TypeE = DG(14, DG.CurrentRow.Index).Value
         CardG_Color = DG(15, DG.CurrentRow.Index).Value
         Return True
-
+CopyFailed:
     End Function
     ''' <summary>
     ''' Copies the current row of the S1 grid. This is the widest layout, with 25 columns from 0 to
     ''' 24.
     ''' </summary>
     Public Function Cmd_Copy_S1(ByRef DG As DataGridView, SDate As DateTimePicker) As Boolean
-        On Error Resume Next
+        On Error GoTo CopyFailed
         If DG.RowCount = 0 Then Exit Function
         CardG_Stock = DG(0, DG.CurrentRow.Index).Value
         CardG_Group = DG(1, DG.CurrentRow.Index).Value
@@ -180,15 +180,15 @@ CopyFailed:
         CardG_Without = Val(DG(14, DG.CurrentRow.Index).Value)
         CardG_Total = Val(DG(15, DG.CurrentRow.Index).Value)
         CardG_Note = DG(16, DG.CurrentRow.Index).Value
-        If DG(17, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date1 = Format(SDate.Value, R_Date)
+        If CStr(DG(17, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date1 = SDate.Value.Date
         Else
-            CardG_Date1 = Format(DG(17, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date1 = CDate(DG(17, DG.CurrentRow.Index).Value)
         End If
-        If DG(18, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date2 = Format(SDate.Value, R_Date)
+        If CStr(DG(18, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date2 = SDate.Value.Date
         Else
-            CardG_Date2 = Format(DG(18, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date2 = CDate(DG(18, DG.CurrentRow.Index).Value)
         End If
         CardG_NumNow = Val(DG(19, DG.CurrentRow.Index).Value)
         CardG_Stock1 = DG(20, DG.CurrentRow.Index).Value
@@ -197,14 +197,14 @@ CopyFailed:
         CardG_TypeE = DG(23, DG.CurrentRow.Index).Value
         CardG_NumType = Val(DG(24, DG.CurrentRow.Index).Value)
         Return True
-
+CopyFailed:
     End Function
     ''' <summary>
     ''' Copies the current row of the S3 grid. It matches S1 for columns 0 to 9, after which the
     ''' order differs.
     ''' </summary>
     Public Function Cmd_Copy_S3(ByRef DG As DataGridView, SDate As DateTimePicker) As Boolean
-        On Error Resume Next
+        On Error GoTo CopyFailed
         If DG.RowCount = 0 Then Exit Function
         CardG_Stock = DG(0, DG.CurrentRow.Index).Value
         CardG_Group = DG(1, DG.CurrentRow.Index).Value
@@ -220,15 +220,15 @@ CopyFailed:
         CardG_Total = Val(DG(11, DG.CurrentRow.Index).Value)
         CardG_Note = DG(12, DG.CurrentRow.Index).Value
         CardG_Status = DG(13, DG.CurrentRow.Index).Value
-        If DG(14, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date1 = Format(SDate.Value, R_Date)
+        If CStr(DG(14, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date1 = SDate.Value.Date
         Else
-            CardG_Date1 = Format(DG(14, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date1 = CDate(DG(14, DG.CurrentRow.Index).Value)
         End If
-        If DG(15, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date2 = Format(SDate.Value, R_Date)
+        If CStr(DG(15, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date2 = SDate.Value.Date
         Else
-            CardG_Date2 = Format(DG(15, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date2 = CDate(DG(15, DG.CurrentRow.Index).Value)
         End If
         CardG_NumNow = Val(DG(16, DG.CurrentRow.Index).Value)
         CardG_Stock1 = DG(17, DG.CurrentRow.Index).Value
@@ -238,7 +238,7 @@ CopyFailed:
         CardG_SolM = Val(DG(21, DG.CurrentRow.Index).Value)
         CardG_NumType = Val(DG(22, DG.CurrentRow.Index).Value)
         Return True
-
+CopyFailed:
     End Function
 
 

@@ -7,10 +7,9 @@ Partial Module Module08
     ''' </summary>
     Public Function Cmd_Copy_S4(ByRef DG As DataGridView, ByVal SDate As DateTimePicker) As Boolean
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
-        ' With On Error Resume Next, a read that fails is skipped and its field keeps the value
-        ' from an earlier copy, and the function still returns True. Only an empty grid returns
-        ' False.
-        On Error Resume Next
+        ' A read that fails stops the copy at CopyFailed and False is returned: the fields may
+        ' then hold parts of different rows. An empty grid returns False too.
+        On Error GoTo CopyFailed
         ' An empty grid leaves every CardG_ field unchanged.
         If DG.RowCount = 0 Then Exit Function
 
@@ -30,17 +29,17 @@ Partial Module Module08
         CardG_Total = Val(DG(11, DG.CurrentRow.Index).Value)
         CardG_Note = DG(12, DG.CurrentRow.Index).Value
         CardG_Status = DG(13, DG.CurrentRow.Index).Value
-        ' An empty date cell takes its date from SDate, so both dates are held as text formatted
-        ' with R_Date.
-        If DG(14, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date1 = Format(SDate.Value, R_Date)
+        ' An empty date cell takes SDate's day instead. A filled one is read as a date, whether it
+        ' holds the text the card writes or a date a paste left.
+        If CStr(DG(14, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date1 = SDate.Value.Date
         Else
-            CardG_Date1 = Format(DG(14, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date1 = CDate(DG(14, DG.CurrentRow.Index).Value)
         End If
-        If DG(15, DG.CurrentRow.Index).Value = "" Then
-            CardG_Date2 = Format(SDate.Value, R_Date)
+        If CStr(DG(15, DG.CurrentRow.Index).Value) = "" Then
+            CardG_Date2 = SDate.Value.Date
         Else
-            CardG_Date2 = Format(DG(15, DG.CurrentRow.Index).Value, R_Date)
+            CardG_Date2 = CDate(DG(15, DG.CurrentRow.Index).Value)
         End If
         CardG_Stock1 = DG(16, DG.CurrentRow.Index).Value
         CardG_NumNow = Val(DG(17, DG.CurrentRow.Index).Value)
@@ -49,6 +48,7 @@ Partial Module Module08
         CardG_SolM = Val(DG(20, DG.CurrentRow.Index).Value)
         CardG_NumType = Val(DG(21, DG.CurrentRow.Index).Value)
         Return True
+CopyFailed:
 #Enable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
     End Function
     ''' <summary>
@@ -57,7 +57,7 @@ Partial Module Module08
     ''' </summary>
     Public Function Cmd_Copy_S6(ByRef DG As DataGridView) As Boolean
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
-        On Error Resume Next
+        On Error GoTo CopyFailed
         If DG.RowCount = 0 Then Exit Function
 
         ' CardG_ fields that this copy does not set keep whatever the last copy put in them, and a
@@ -76,6 +76,7 @@ Partial Module Module08
         CardG_Note = DG(10, DG.CurrentRow.Index).Value
 
         Return True
+CopyFailed:
 #Enable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
     End Function
     ''' <summary>
@@ -84,7 +85,7 @@ Partial Module Module08
     ''' </summary>
     Public Function Cmd_Copy_S8(ByRef DG As DataGridView) As Boolean
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
-        On Error Resume Next
+        On Error GoTo CopyFailed
         If DG.RowCount = 0 Then Exit Function
 
         CardG_Name = DG(0, DG.CurrentRow.Index).Value
@@ -94,6 +95,7 @@ Partial Module Module08
         CardG_Note = DG(4, DG.CurrentRow.Index).Value
 
         Return True
+CopyFailed:
 #Enable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
     End Function
     ''' <summary>

@@ -100,12 +100,13 @@ CopyFailed:
     End Function
     ''' <summary>
     ''' A cut is a copy followed by blanking the row's cells. The row itself is never removed.
+    ''' A copy that fails ends the cut with False, and the row keeps its cells.
     ''' </summary>
     Public Function Cmd_Cut_B3(ByRef DG As DataGridView, ByVal SDate As DateTimePicker) As Boolean
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Function
-        Cmd_Copy_B3(DG, SDate)
+        If Not Cmd_Copy_B3(DG, SDate) Then Exit Function
         ' This clears columns 0 to 18, the range Cmd_Past_B3 writes. The row stays in the grid
         ' with empty text in each cell.
         For i = 0 To 18
@@ -118,7 +119,7 @@ CopyFailed:
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Function
-        Cmd_Copy_E4(DG)
+        If Not Cmd_Copy_E4(DG) Then Exit Function
         For i = 0 To 10
             DG(i, DG.CurrentRow.Index).Value = ""
         Next
@@ -129,7 +130,7 @@ CopyFailed:
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Function
-        Cmd_Copy_Q1(DG, SDate)
+        If Not Cmd_Copy_Q1(DG, SDate) Then Exit Function
         For i = 0 To 17
             DG(i, DG.CurrentRow.Index).Value = ""
         Next
@@ -140,7 +141,7 @@ CopyFailed:
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Function
-        Cmd_Copy_Q3(DG, SDate)
+        If Not Cmd_Copy_Q3(DG, SDate) Then Exit Function
         For i = 0 To 9
             DG(i, DG.CurrentRow.Index).Value = ""
         Next
@@ -151,7 +152,7 @@ CopyFailed:
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Function
-        Cmd_Copy_Q6(DG, SDate)
+        If Not Cmd_Copy_Q6(DG, SDate) Then Exit Function
         For i = 0 To 15
             DG(i, DG.CurrentRow.Index).Value = ""
         Next
@@ -165,7 +166,7 @@ CopyFailed:
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Function
-        Cmd_Copy_S1(DG, SDate)
+        If Not Cmd_Copy_S1(DG, SDate) Then Exit Function
         For i = 0 To 24
             DG(i, DG.CurrentRow.Index).Value = ""
         Next
@@ -176,7 +177,7 @@ CopyFailed:
 #Disable Warning BC42016 ' تحويل ضمني من "Double" إلى "String".
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Function
-        Cmd_Copy_S3(DG, SDate)
+        If Not Cmd_Copy_S3(DG, SDate) Then Exit Function
         For i = 0 To 22
             DG(i, DG.CurrentRow.Index).Value = ""
         Next
@@ -189,7 +190,7 @@ CopyFailed:
         If DG.RowCount = 0 Then Exit Function
         ' The copy must run before the clearing loop, because the loop blanks the same columns 0
         ' to 21 that Cmd_Copy_S4 reads.
-        Cmd_Copy_S4(DG, SDate)
+        If Not Cmd_Copy_S4(DG, SDate) Then Exit Function
         For i = 0 To 21
             DG(i, DG.CurrentRow.Index).Value = ""
         Next
@@ -202,7 +203,7 @@ CopyFailed:
         If DG.RowCount = 0 Then Exit Function
         ' The copy must come first, because the loop below empties columns 0 to 10, the cells
         ' Cmd_Copy_S6 reads.
-        Cmd_Copy_S6(DG)
+        If Not Cmd_Copy_S6(DG) Then Exit Function
 
         For i = 0 To 10
             DG(i, DG.CurrentRow.Index).Value = ""
@@ -216,7 +217,7 @@ CopyFailed:
         If DG.RowCount = 0 Then Exit Function
         ' The copy must come first, because the loop below empties columns 0 to 4, the cells
         ' Cmd_Copy_S8 reads.
-        Cmd_Copy_S8(DG)
+        If Not Cmd_Copy_S8(DG) Then Exit Function
 
         For i = 0 To 4
             DG(i, DG.CurrentRow.Index).Value = ""

@@ -228,6 +228,39 @@ Public Class NullColumnsTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuQ1 → the journal list (FrmQAA1/FrmQAE1) → New (P05) → the journal voucher card (FrmQNA1/FrmQNE1): a line dated
+    ' 20 April 2026 copied (Copy) and pasted over the next line (F7) → the next line takes that date, not one left by an
+    ' earlier copy; the card is then left unsaved.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub JournalLinePastedKeepsItsDate(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim pasted As Object = Nothing
+        DialogActions("FrmQA" & Lang() & "1") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "1") = Sub(f)
+                                                    Dim g As DataGridView = Ctl(f, "DG")
+                                                    g(12, 0).Value = "2026/04/20"
+                                                    g.CurrentCell = g(2, 0)
+                                                    Ctl(f, "CmdCopy").PerformClick()
+                                                    g.CurrentCell = g(2, 1)
+                                                    Key(g, Keys.F7)
+                                                    pasted = g(12, 1).Value
+                                                    Ctl(f, "CmdSave").Enabled = False
+                                                    Ctl(f, "CmdExit").PerformClick()
+                                                    If f.Visible Then f.Close()
+                                                End Sub
+        Click(Main.MenuQ1)
+        CloseScreens()
+        Assert.True(pasted IsNot Nothing, "the card was not shown; " & Report())
+        Assert.Equal(#4/20/2026#, CDate(pasted))
+        Assert.Empty(Errors)
+    End Sub
+
     ' In Arabic, an opening-stock card saved (MenuB3, as above) → MenuB41 (FrmBAA41), the kinds ticked as it opens:
     ' the document's opening line, 7 in (the document kept its kind, NoInv).
     <Fact>

@@ -83,6 +83,9 @@ Public Class FrmNewH
         If MsgBox(LMessage(8), vbQuestion + vbYesNo, STitle) = vbNo Then Exit Sub
         Cursor = Cursors.WaitCursor
 
+        ' Mode 0's fixed name "History" has no folder or extension; the database is then made in
+        ' the program's Data folder, the folder FrmNewE offers by default.
+        If DatabaseType = 0 And Folder.Text = "History" Then Folder.Text = Application.StartupPath & "\Data\History.MDF"
         S_File = Safe_Datafile(Folder.Text)
         ' The 4 assumes a three-letter extension plus its dot. For example, "C:\Data\History.MDF"
         ' has 19 characters; removing 7 for the name and 4 gives "C:\DATA\".

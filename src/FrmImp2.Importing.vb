@@ -6,9 +6,10 @@ Partial Public Class FrmImp2
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-        ' Any failing statement is skipped and the next one runs. A row that fails to copy does
-        ' not stop the import, and the closing message shows either way.
-        On Error Resume Next
+        ' A failing statement stops the import and is shown at Import_Failed, so no success
+        ' message follows it. A row that fails inside Add_To_Data is shown there and the import
+        ' goes on.
+        On Error GoTo Import_Failed
 
         If RadioButton1.Checked = True Then
             If MsgBox("هل أنت متأكد من الاستيراد ؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
@@ -109,9 +110,11 @@ Partial Public Class FrmImp2
                     If DS.Tables("ACC_B").Rows.Count = 0 Then
                         ' The customer's FRased is placed in MSolM just before the add and applies
                         ' only to that customer. A non-numeric FRased raises an error in CDbl,
-                        ' which is skipped.
+                        ' which is skipped and leaves 0.
                         MSolM = 0
+                        On Error Resume Next
                         MSolM = CDbl(TDataRc1.Fields("FRased").Value)
+                        On Error GoTo Import_Failed
                         T_NumRec = Add_Rec_Empty(19, "ACC_B")
                         Add_To_Data(T_NumRec, "ACC_B")
                     End If
@@ -897,6 +900,7 @@ Partial Public Class FrmImp2
                 ' Only an Access target is compacted. Compaction needs the file closed, so the
                 ' shared connection is closed first and reopened by GeneralConnection afterwards.
                 If DatabaseType = False Then
+                    On Error Resume Next
                     AccessConnection.Close()
 
                     JE = CreateObject("JRO.JetEngine")
@@ -907,17 +911,20 @@ Partial Public Class FrmImp2
 
                     ' The data file is compacted into Compact_db1.mdb, the original is deleted,
                     ' and the result is compacted back under the original name. The file keeps its
-                    ' path.
+                    ' path. A first compaction that fails is skipped and the file is kept as it is; a
+                    ' failure once the file is deleted stops at Import_Failed, keeping Compact_db1.mdb.
                     Err.Clear()
                     JE.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName, _
                     "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb")
 
                     If Err.Number = 0 Then
+                        On Error GoTo Import_Failed
                         File.Delete(DataName)
 
                         JE.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb", _
                         "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName)
                     End If
+                    On Error GoTo Import_Failed
 
                     File.Delete(Application.StartupPath & "\Compact_db1.mdb")
 
@@ -1666,6 +1673,14 @@ Partial Public Class FrmImp2
                 Me.Close()
             End If
         End If
+        Exit Sub
+Import_Failed:
+        Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        If dbTemp.State = ADODB.ObjectStateEnum.adStateOpen Then dbTemp.Close()
+        CmdOk.Enabled = True
+        CmdCancel.Enabled = True
+        CmdEdit.Enabled = True
     End Sub
 
 End Class

@@ -62,9 +62,8 @@ Partial Public Class FrmZNA501
     End Sub
 
     Private Sub CmdBackup_Click(sender As Object, e As EventArgs) Handles CmdBackup.Click
-        ' With Resume Next, a failing delete or insert is passed over and the loop goes on with
-        ' the next row.
-        On Error Resume Next
+        ' A failing delete or insert stops the backup and is shown at Backup_Failed.
+        On Error GoTo Backup_Failed
         If MsgBox(LMessage(38), 36, STitle) = MsgBoxResult.Yes Then
             Cursor = Cursors.WaitCursor
             ' Existing point-of-sale rows are deleted first so the copy does not duplicate them.
@@ -78,6 +77,12 @@ Partial Public Class FrmZNA501
             DS.Clear()
             Cursor = Cursors.Default
         End If
+        Exit Sub
+Backup_Failed:
+        ' The rows read are dropped so a later restore does not add its rows to them.
+        DS.Clear()
+        Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Sub CmdRestore_Click(sender As Object, e As EventArgs) Handles CmdRestore.Click

@@ -69,7 +69,8 @@ Partial Public Class FrmZNE501
     End Sub
 
     Private Sub CmdBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdBackup.Click
-        On Error Resume Next
+        ' A failing delete or insert stops the backup and is shown at Backup_Failed.
+        On Error GoTo Backup_Failed
         If MsgBox(LMessage(38), MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
 
@@ -88,6 +89,12 @@ Partial Public Class FrmZNE501
 
             Me.Cursor = Cursors.Default
         End If
+        Exit Sub
+Backup_Failed:
+        ' The rows read are dropped so a later restore does not add its rows to them.
+        DS.Clear()
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Sub CmdRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdRestore.Click

@@ -49,11 +49,11 @@ Module Module06
             Read_TAdditional(5)
             ' Set back to Default on both the success path and the Catch.
             FrmMain.Cursor = Cursors.WaitCursor
-            ' Sits outside the Try, so a missing template or an unwritable target raises out of
-            ' this sub before the connection opens or Bar1 appears. Every insert below relies on
-            ' the tables and columns this template already holds.
-            File.Copy(Application.StartupPath & "\Backup.db", FrmMain.SaveFileDialog1.FileName)
             Try
+                ' Inside the Try, so a missing template or an unwritable target is shown by the
+                ' Catch before the connection opens. Every insert below relies on the tables and
+                ' columns this template already holds.
+                File.Copy(Application.StartupPath & "\Backup.db", FrmMain.SaveFileDialog1.FileName)
                 ' Points the shared connection at the new copy. It must be closed on entry, and
                 ' both the success path and the Catch close it again.
                 tSQLiteConnection.ConnectionString = "Data Source=" & FrmMain.SaveFileDialog1.FileName & ";Version=3;"

@@ -251,6 +251,24 @@ Public Class JetStandInTests
         Assert.Equal("", Rows(file, "SELECT [LeavingDate] FROM [Employee] WHERE [Code] = 'H3E'").Rows(0)(0).ToString())
     End Sub
 
+    ' MenuF8 with the Backup.db template gone from the program folder → the copy's error is the only box shown and
+    ' the wait cursor is back.
+    <Fact>
+    Public Sub CopyToSqliteFileWithNoTemplateShowsTheError()
+        SignedIn()
+        Dim template = Path.Combine(Application.StartupPath, "Backup.db"), file = Path.Combine(Path.GetTempPath(), "H98copy" & CompanyFile & ".db")
+        IO.File.Move(template, template & ".h98")
+        Try
+            Messages.Clear()
+            SaveAs(file)
+            Click(Main.MenuF8)
+        Finally
+            IO.File.Move(template & ".h98", template)
+        End Try
+        Assert.True(Messages.Count = 1 AndAlso Messages(0) <> ACCOUNT.MdlConnection.LMessage(12), Report())
+        Assert.Equal(Cursors.Default, Main.Cursor)
+    End Sub
+
     ' MenuF7 → FrmImpA2/FrmImpE2, export tab, Save (CmdExport12): the accounts exported to an Access file.
     <Fact>
     Public Sub ExportToFileWritesTheAccounts()

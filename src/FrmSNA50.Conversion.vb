@@ -16,8 +16,6 @@ Partial Public Class FrmSNA50
         ' Only header codes 11 and above can be converted. For any lower code the form keeps its
         ' data, and Change and Save are disabled with nothing written.
         If DS.Tables("Stock_F").Rows(0).Item("CodeInv").ToString >= 11 Then
-            ' Past the header check a failing step is skipped and the rest still runs.
-            On Error Resume Next
             ' The loaded header is only used for the code check, and the dataset is cleared before
             ' totals are recalculated.
             DS.Clear()
@@ -465,6 +463,7 @@ Partial Public Class FrmSNA50
         Exit Sub
 
 ConvertError:
+        Cursor = Cursors.Default : Close_Net()
         MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 

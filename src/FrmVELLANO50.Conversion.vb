@@ -22,9 +22,6 @@ Partial Public Class FrmVELLANO50
             CmdChange.Enabled = False : CmdSave.Enabled = False : NewEdit = False
             Exit Sub
         End If
-        ' Past the header check a failing statement does not stop the method. The next statement
-        ' runs, so later writes still happen after an earlier one fails.
-        On Error Resume Next
         SumNumbers(1, False)
         If NumCode = "" Then
             MsgBox(LMessage(150), MsgBoxStyle.Exclamation, STitle)
@@ -425,6 +422,7 @@ Partial Public Class FrmVELLANO50
         Exit Sub
 
 ConvertError:
+        Cursor = Cursors.Default : Close_Net()
         MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 

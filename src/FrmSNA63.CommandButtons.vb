@@ -126,8 +126,6 @@ Partial Public Class FrmSNA63
         If Check_Sync(True) Then Exit Sub
         Read_To_DataSet("SELECT * FROM [Stock_F] Where [UUID] = '" & UUID & "'", "Stock_F", DS)
         If CDbl(DS.Tables("Stock_F").Rows(0)("CodeInv").ToString) >= 27 Then
-            ' Past the header check a failing step is skipped and the rest still runs.
-            On Error Resume Next
             Dim NumA As Integer
             Dim OnlyChange As Boolean
             DS.Clear()
@@ -338,6 +336,7 @@ Partial Public Class FrmSNA63
         Exit Sub
 
 ConvertError:
+        Cursor = Cursors.Default : Close_Net()
         MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 

@@ -109,8 +109,6 @@ Partial Public Class FrmVELLANO63
         ' Only a record stored with CodeInv 27 or above can be converted. Any other record falls
         ' to the Else branch, which disables change and save.
         If DS.Tables("Stock_F").Rows(0).Item("CodeInv").ToString() >= 27 Then
-            ' Past the header check a failing step is skipped and the rest still runs.
-            On Error Resume Next
             DS.Clear()
             SumNumbers(1, False)
             If NumCode = "" Then
@@ -239,6 +237,7 @@ Partial Public Class FrmVELLANO63
         Exit Sub
 
 ConvertError:
+        Cursor = Cursors.Default : Close_Net()
         MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
     Private Sub CmdExp_Click(sender As Object, e As EventArgs) Handles CmdExp.Click

@@ -32,7 +32,7 @@ Module Module12
     End Function
 
     Private Sub Save_Invoice(NumInv As String, SDate As Date, NumOrder As String, SolNet As Double, Cash As Double, Bank As Double, Discount As Double, Status As String)
-        On Error Resume Next
+        On Error GoTo SaveFailed
         Dim SolM As String
         Dim SDaen, SMaden As Double
         Dim TPay As String = ""
@@ -136,6 +136,9 @@ Module Module12
         & "[UserName] = '" & Users_UserName & "', " _
         & "[LastDate] = '" & Format(Now.Date, S_Date) & "'",
         " Where [UUID] = '" & UUID & "'", NumInv, NoInv, 0, False)
+        Exit Sub
+SaveFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Public Sub Import_From_Text_File(FileName As String)

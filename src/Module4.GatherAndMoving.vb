@@ -124,8 +124,8 @@ Partial Module Module4
 
     Public Sub Add_Moving_Items(ByVal Send As Boolean, ByVal BCode As String, ByVal FStock As String, ByVal TStock As String, ByVal Mensure As String, ByVal SColor As String, ByVal SType As String, ByVal Qty As Double)
 
-        ' Errors never stop this routine: a failing statement is skipped and the next line runs.
-        On Error Resume Next
+        ' A failing statement stops the move and is reported, so no later step runs after it.
+        On Error GoTo MoveFailed
         If DatabaseType Then
             Adapt = New SqlDataAdapter("SELECT * FROM [Stock_A] Where [Code] = @Code", GSQLConnection)
             Adapt.SelectCommand.Parameters.AddWithValue("@Code", If(BCode, String.Empty))
@@ -246,6 +246,10 @@ Partial Module Module4
             UpDate_Stock_A_B(BCode, TStock, Mensure, SColor)
         End If
         ' This clears every table, so the next call's Rows(0) is its own item and not a leftover.
+        DS.Clear()
+        Exit Sub
+MoveFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
         DS.Clear()
     End Sub
 

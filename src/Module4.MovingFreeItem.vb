@@ -7,7 +7,8 @@ Partial Module Module4
     ''' </summary>
     Public Sub Remove_Moving_Items(ByVal Send As Boolean, ByVal BCode As String, ByVal FStock As String, ByVal TStock As String, ByVal Mensure As String, ByVal SColor As String, ByVal SType As String, ByVal Qty As Double)
 
-        On Error Resume Next
+        ' A failing statement stops the reversal and is reported, so no later step runs after it.
+        On Error GoTo MoveFailed
         ' DatabaseType True uses the SQL Server connection with named parameters. Otherwise Access
         ' is used, where parameters bind by position and the name passed is ignored.
         If DatabaseType = True Then
@@ -123,7 +124,10 @@ Partial Module Module4
         ' Fill appends to existing tables, so the module-level DS is emptied after each call.
         ' Without this, Rows(0) on the next call could be a stale row.
         DS.Clear()
-
+        Exit Sub
+MoveFailed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        DS.Clear()
     End Sub
 
     ''' <summary>

@@ -214,7 +214,10 @@ Public Class FrmZNA503
     ''' the card.
     ''' </summary>
     Private Sub S_Save()
-        On Error Resume Next
+        ' A runtime error in any step stops the save at SaveFailed: it is reported and Ok is False,
+        ' and IsChanged stays set. For example, a List table with fewer than 20 rows makes the
+        ' matching column row insert fail there.
+        On Error GoTo SaveFailed
         If Check_Sync(True) Then
             Ok = False : Exit Sub
         End If
@@ -407,6 +410,10 @@ Public Class FrmZNA503
         ShowPosition()
         IsChanged = False
         Majed()
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     ''' <summary>

@@ -45,14 +45,16 @@ Public Class InvoiceJobsTests
         Assert.Empty(Errors)
     End Sub
 
-    ' MenuZ501 and MenuZ502 (FrmZNA501/FrmZNE501, FrmZNA502/FrmZNE502): a new type saved while the second column
-    ' list (List 108 of POS.dat) holds only 5 rows, so that seeding its 20 column rows fails: the failure is shown
-    ' and the type's first shortcut is not written as if it were saved.
+    ' MenuZ501, MenuZ502 and MenuZ503 (FrmZNA501/FrmZNE501, FrmZNA502/FrmZNE502, FrmZNA503/FrmZNE503): a new type
+    ' saved while the second column list (List 108 of POS.dat) holds only 5 rows, so that seeding its 20 column rows
+    ' fails: the failure is shown and the type's first shortcut is not written as if it were saved.
     <Theory>
     <InlineData("501", 0)>
     <InlineData("501", 1)>
     <InlineData("502", 0)>
     <InlineData("502", 1)>
+    <InlineData("503", 0)>
+    <InlineData("503", 1)>
     Public Sub StyleManagerReportsAFailedSave(form As String, language As Integer)
         SignedIn()
         If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
@@ -75,7 +77,7 @@ Public Class InvoiceJobsTests
                                                          Ctl(f, "CmdExit").PerformClick()
                                                          If f.Visible Then f.Close()
                                                      End Sub
-            Click(If(form = "501", Main.MenuZ501, Main.MenuZ502))
+            Click(If(form = "501", Main.MenuZ501, If(form = "502", Main.MenuZ502, Main.MenuZ503)))
             CloseScreens()
         Finally
             Rows(pos, "UPDATE [List] SET [Table_Number] = 108 WHERE [Table_Number] = -108")

@@ -132,10 +132,12 @@ Partial Public Class FrmSNA20
                     Discount = -Val(FrmCalc.Text1.Text)
                 End If
                 ' A positive percentage is a discount on TotalToDis, e.g. 200 at 5% gives SolH 10.
-                ' A negative one becomes a charge on Total in SolOther, e.g. 200 at -3% gives 6.
+                ' A negative one becomes a charge on Total in SolOther, e.g. 200 at -3% gives 6, and
+                ' clears the discount in SolH.
                 If Discount > 0 Then
                     SolH.Text = Math.Round(TotalToDis * Discount / 100, Users_Digits)
                 ElseIf Discount < 0 Then
+                    SolH.Text = 0
                     SolOther.Text = Math.Round(Total * Math.Abs(Discount) / 100, Users_Digits)
                 End If
             End If

@@ -95,11 +95,12 @@ Partial Public Class FrmVELLANO20
          Else
             ' Label1 set means a percent was entered. A positive percent is a discount on
             ' TotalToDis, and a negative percent becomes a charge on Total in SolOther. Example:
-            ' TotalToDis 200 at 10 gives SolH 20.
+            ' TotalToDis 200 at 10 gives SolH 20. A negative percent also clears the discount in SolH.
             If FC.Label2.Text = "" Then Discount = Val(FC.Text1.Text) Else Discount = -Val(FC.Text1.Text)
             If Discount > 0 Then
                SolH.Text = Math.Round(TotalToDis * Discount / 100, Users_Digits)
             ElseIf Discount < 0 Then
+               SolH.Text = 0
                SolOther.Text = Math.Round(Total * Math.Abs(Discount) / 100, Users_Digits)
             End If
          End If

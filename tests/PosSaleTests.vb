@@ -147,6 +147,54 @@ Public Class PosSaleTests
         Assert.Empty(Errors)
     End Sub
 
+    ' MenuI20 → the template POS type → the POS card: an item at 4, a 10% discount through the discount's keypad
+    ' (Label20 → FrmCalc), then -5% there → the discount (SolH) is cleared and the 5% charge (0.2) is in SolOther,
+    ' so the net does not keep the old discount.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub NegativePercentReplacesTheDiscount(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim code = "94" & language & "01"
+        NewGroup("94" & language, "H7 Nuts " & language)
+        NewItem(code, "H7 Almonds " & language, "H7 Nuts " & language, 4)
+        Dim item = Main.MenuI20.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = If(language = 0, "نقطة بيع", "Point of Sale"))
+        Dim card = If(language = 0, "FrmSNA20", "FrmVELLANO20"), got = ""
+        DialogActions("FrmSA" & Lang() & "20") = Sub(f)
+                                                     Ctl(f, "P05").PerformClick()
+                                                     f.Close()
+                                                 End Sub
+        DialogActions(card) = Sub(f)
+                                  Dim t As New System.Windows.Forms.Timer With {.Interval = 1500}
+                                  AddHandler t.Tick, Sub()
+                                                         t.Stop() : t.Dispose()
+                                                         Ctl(f, "Option2").Checked = True
+                                                         Ctl(f, "BBarCode").Text = code
+                                                         Key(Ctl(f, "BBarCode"), Keys.Enter)
+                                                         For Each pc In {"10", "-5"}
+                                                             DialogActions("FrmCalc") = Sub(c)
+                                                                                            Ctl(c, "BtnClear").PerformClick()
+                                                                                            Ctl(c, "Text1").Text = pc.TrimStart("-"c)
+                                                                                            Ctl(c, "BtnPercent").PerformClick()
+                                                                                            If pc.StartsWith("-") Then Ctl(c, "BtnSign").PerformClick()
+                                                                                            Ctl(c, "BtnOK").PerformClick()
+                                                                                        End Sub
+                                                             GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(f, "Label20"), {EventArgs.Empty})
+                                                             got &= pc & ": " & Val(Ctl(f, "SolH").Text) & "|" & Val(Ctl(f, "SolOther").Text) & " "
+                                                         Next
+                                                         ' closed unsaved
+                                                         f.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, True)
+                                                         f.Close()
+                                                     End Sub
+                                  t.Start()
+                              End Sub
+        Click(item)
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = card AndAlso f.Visible), 30)
+        CloseScreens()
+        Assert.Equal("10: 0.4|0 -5: 0|0.2 ", got)
+    End Sub
+
     ' An uploaded sale (a Stock_H row for it) reopened from the POS list → the card's search key opens the payments
     ' screen (FrmSMA00) → closed with Yes at its exit prompt → the old lines are reversed before they are written
     ' again: the item's stock is what the one sale left, not taken twice.

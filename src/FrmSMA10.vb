@@ -353,7 +353,8 @@ Public Class FrmSMA10
         End If
     End Sub
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A failing step raises its error to S_Save, which reports it and leaves Ok False.
+        On Error GoTo 0
         Dim i As Integer, Tim As String, IsDocS As Boolean, NumRec As Integer, NumB As Integer
         Dim TNumB As Integer, tNoInv As String, tTTPay As String
         IsDocS = Doc_Rec.Check(0)
@@ -458,6 +459,9 @@ Public Class FrmSMA10
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub S_Save()
+        ' A runtime error, in SS_Save too, stops the save at SaveFailed: it is reported, Ok is False
+        ' and the form stays unsaved and changed.
+        On Error GoTo SaveFailed
         If Check_Sync(True) Then
             Ok = False
         Else
@@ -472,6 +476,10 @@ Public Class FrmSMA10
             Call Majed()
             Call Close_Net()
         End If
+        Exit Sub
+SaveFailed:
+        Ok = False : Me.Cursor = Cursors.Default : Call Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     Private Sub Majed()
         If IsChanged Then

@@ -365,7 +365,8 @@ Public Class FrmSME10
         End If
     End Sub
     Private Sub SS_Save()
-        On Error Resume Next
+        ' A failing step raises its error to S_Save, which reports it and leaves Ok False.
+        On Error GoTo 0
         Dim i As Integer
         Dim Date1 As String
         Dim Send As Boolean = Doc_Rec.Check(0)
@@ -476,6 +477,9 @@ Public Class FrmSME10
         Cursor = Cursors.Default
     End Sub
     Private Sub S_Save()
+        ' A runtime error, in SS_Save too, stops the save at SaveFailed: it is reported, Ok is False
+        ' and the form stays unsaved and changed.
+        On Error GoTo SaveFailed
         If Check_Sync(True) Then
             Ok = False
             Exit Sub
@@ -490,6 +494,10 @@ Public Class FrmSME10
         IsChanged = False
         Majed()
         Close_Net()
+        Exit Sub
+SaveFailed:
+        Ok = False : Cursor = Cursors.Default : Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     Private Sub Majed()
         If IsChanged Then

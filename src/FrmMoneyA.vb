@@ -209,7 +209,9 @@ Public Class FrmMoneyA
     End Sub
 
     Private Sub S_Save()
-        On Error Resume Next
+        ' A runtime error in any step stops the save at SaveFailed: it is reported, Ok is False and
+        ' IsChanged stays set, so the form is not taken as saved and Exit after Yes keeps it open.
+        On Error GoTo SaveFailed
         ' When Check_Sync reports true, nothing is saved and Ok is cleared, which keeps the form
         ' open when the save was asked from Sub_Exit.
         If Check_Sync(True) Then
@@ -256,6 +258,10 @@ Public Class FrmMoneyA
             Close_Net()
             Cursor = Cursors.Default
         End If
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net() : Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Sub Majed()

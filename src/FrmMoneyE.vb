@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class FrmMoneyE
     ''' <summary>
-    ''' Set to False by S_Save when Check_Sync stops the save, so Sub_Exit leaves the form open.
+    ''' Set to False by S_Save when Check_Sync stops the save or a step fails, so Sub_Exit leaves the form open.
     ''' </summary>
     Dim Ok As Boolean
     Dim SExit As Boolean
@@ -207,7 +207,9 @@ Public Class FrmMoneyE
     ''' removed with F8 disappear from the database only here.
     ''' </summary>
     Private Sub S_Save()
-        On Error Resume Next
+        ' A runtime error in any step stops the save at SaveFailed: it is reported, Ok is False and
+        ' IsChanged stays set, so the form is not taken as saved and Exit after Yes keeps it open.
+        On Error GoTo SaveFailed
         ' When Check_Sync returns True nothing is written, and Ok tells Sub_Exit to keep the form
         ' open.
         If Check_Sync(True) = True Then
@@ -261,7 +263,10 @@ Public Class FrmMoneyE
             Close_Net()
             Me.Cursor = Cursors.Default
         End If
-
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net() : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     ''' <summary>
     ''' Save is on only after a change, with permission 140, and never in history mode.

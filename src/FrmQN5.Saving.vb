@@ -13,9 +13,9 @@ Partial Public Class FrmQN5
     ''' state.
     ''' </summary>
     Private Sub SS_Save()
-        ' With On Error Resume Next a failing statement is skipped and the following ones still
-        ' run.
-        On Error Resume Next
+        ' A failing statement stops the save at SaveFailed: it is reported and Ok is False, so
+        ' S_Save does not mark the document saved.
+        On Error GoTo SaveFailed
 
         Dim SM, SL, SPer As String
         Dim X As Integer
@@ -215,6 +215,10 @@ Partial Public Class FrmQN5
         Close_Net()
         Call Majed()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveFailed:
+        Ok = False : Close_Net() : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, vbExclamation, STitle)
     End Sub
 
     ''' <summary>
@@ -255,7 +259,7 @@ Partial Public Class FrmQN5
             End If
 
             If Ok Then
-                Call SS_Save() : Call Majed() : Is_Save(14) = True
+                Call SS_Save() : If Ok Then Call Majed() : Is_Save(14) = True
                 NumDoc.Focus()
             End If
 

@@ -348,7 +348,7 @@ Partial Public Class FrmQNA5
     ''' headers are updated.
     ''' </summary>
     Private Sub SS_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         Dim ST As String
         ST = ""
         Last_UUID_History = UUID
@@ -486,6 +486,11 @@ Partial Public Class FrmQNA5
 
         Cursor = Cursors.Default
         Me.Text = Doc_Rec.Shortcut1 & " / " & Users_UserName & " - " & DocumentStatus1(tNumCode3)
+        Exit Sub
+SaveFailed:
+        ' A failing step is reported and leaves Ok False, so S_Save does not mark the document saved.
+        Ok = False : Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     ''' <summary>
@@ -527,6 +532,7 @@ Partial Public Class FrmQNA5
             Is_Older()
             If Ok Then
                 SS_Save()
+                If Not Ok Then Close_Net() : Exit Sub
                 Ref()
                 Is_Save(14) = True
                 NumDoc.Focus()

@@ -234,7 +234,7 @@ Partial Class FrmQNE5
         M = Nothing
     End Sub
     Private Sub SS_Save()
-        On Error Resume Next
+        On Error GoTo SaveFailed
         Dim LCase As String = ""
         Last_UUID_History = UUID
         SAmount = ""
@@ -327,6 +327,11 @@ Partial Class FrmQNE5
         LNumDoc = NumDoc.Text
         Me.Cursor = Cursors.Default
         Me.Text = Doc_Rec.Shortcut2 & " / " & Users_UserName & " - " & DocumentStatus2(tNumCode3)
+        Exit Sub
+SaveFailed:
+        ' A failing step is reported and leaves Ok False, so S_Save does not mark the document saved.
+        Ok = False : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     Private Sub S_Save()
         On Error Resume Next
@@ -360,6 +365,7 @@ Partial Class FrmQNE5
             Is_Older()
             If Ok = True Then
                 SS_Save()
+                If Not Ok Then Close_Net() : Exit Sub
                 Ref()
                 Is_Save(14) = True
                 NumDoc.Focus()

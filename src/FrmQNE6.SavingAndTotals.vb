@@ -2,9 +2,9 @@ Partial Public Class FrmQNE6
     Inherits System.Windows.Forms.Form
 
     Private Sub SS_Save()
-        ' With Resume Next, a failing statement does not stop the save, and the later statements
-        ' still run.
-        On Error Resume Next
+        ' A failing statement stops the save at SaveFailed, where it is reported and Ok is set
+        ' False. What was written before it stays written.
+        On Error GoTo SaveFailed
         Cursor = Cursors.WaitCursor
         History_Check(53, NumInv.Text, Doc_Rec.Shortcut2, Name1.Text & " " & SName2.Text)
         Last_UUID_History = UUID
@@ -94,6 +94,11 @@ Partial Public Class FrmQNE6
 
         Cursor = Cursors.Default
         Text = Doc_Rec.Shortcut2 & " / " & Users_UserName & " - " & NumB
+        Exit Sub
+SaveFailed:
+        ' A failing step is reported and leaves Ok False, so S_Save does not mark the voucher saved.
+        Ok = False : Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
 
@@ -130,6 +135,7 @@ Partial Public Class FrmQNE6
             Is_Older()
             If Ok Then
                 SS_Save()
+                If Not Ok Then Close_Net() : Return
                 Is_Save(21) = True
                 NumInv.Focus()
                 If IsRef Then

@@ -5,9 +5,9 @@ Partial Public Class FrmQN6
     Inherits System.Windows.Forms.Form
 
     Private Sub SS_Save()
-        ' With this, a failing statement is skipped and the next one runs. For example, Rows(0) on
-        ' an empty lookup table does not stop the save partway.
-        On Error Resume Next
+        ' A failing statement, for example Rows(0) on an empty lookup table, stops the save at
+        ' SaveFailed, where it is reported and Ok is set False.
+        On Error GoTo SaveFailed
 
         Dim Money1, RMoney1, Code As String
 
@@ -236,6 +236,11 @@ Partial Public Class FrmQN6
         Close_Net() : Garsarex()
 
         Cursor = Cursors.Default
+        Exit Sub
+SaveFailed:
+        ' A failing step is reported and leaves Ok False, so S_Save does not mark the voucher saved.
+        Ok = False : Close_Net() : Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
 
     Private Sub S_Save(ByVal IsRef As Boolean)
@@ -284,6 +289,7 @@ Partial Public Class FrmQN6
 
                 If Ok Then
                     SS_Save() : Garsarex()
+                    If Not Ok Then Exit Sub
 
                     Is_Save(21) = True
                     NumInv.Focus()

@@ -9,9 +9,9 @@ Partial Public Class FrmQNA6
 
 #Region " * Save and Search Procedures "
     Private Sub SS_Save()
-        ' With On Error Resume Next a failing call does not stop the later steps, and nothing
-        ' already written is undone.
-        On Error Resume Next
+        ' A failing call stops the later steps at SaveFailed, where it is reported and Ok is set
+        ' False. Nothing already written is undone.
+        On Error GoTo SaveFailed
         ' اضافة حركة دفترية جديده
         '-----------------------------------------------------------------------------------
         Me.Cursor = Cursors.WaitCursor
@@ -82,7 +82,11 @@ Partial Public Class FrmQNA6
         DataUpDate("ACC_S", "[NumInv] = '" & NumInv.Text.Trim.Replace("'", "''") & "', [Date] = '" & Format(SDate.Value, MdlConnection.S_Date) & "', [NumB] = " & NumB & ", [NumRec] = " & NumQ & ", [CodeInv] = " & CodeInv & ", [SSendE] = '', [NoInv] = '" & NoInv.Replace("'", "''") & "', [NoInvE] = '" & Doc_Rec.Shortcut2.Replace("'", "''") & "', [Total] = " & Val(Total.Text) & ", [NDoc] = " & Val(SumNum.Text) & ", [Money] = '" & SMoney.Text.Replace("'", "''") & "', [SolM] = " & Val(SolM.Text) & ", [Code1] = '" & Code1.Text.Trim.Replace("'", "''") & "', [Name1] = '" & Name1.Text.Trim.Replace("'", "''") & "', [Code2] = '" & Code2.Text.Trim.Replace("'", "''") & "', [Note] = '" & Note.Text.Trim.Replace("'", "''") & "', [Audit] = " & Change_To_String(Audit.Checked) & ", [SP] = " & Change_To_String(SP.Checked) & ", [Send] = " & Change_To_String(Send.Checked) & ", [UserName] = '" & Users_UserName.Replace("'", "''") & "', [LastDate] = '" & Format(Now.Date, MdlConnection.S_Date) & "'", " Where [UUID] = '" & UUID.Replace("'", "''") & "'", NumInv.Text, NoInv, 0, False)
         Me.Cursor = Cursors.Default
         Me.Text = Doc_Rec.Shortcut1 & " / " & Users_UserName & " - " & NumB
-
+        Exit Sub
+SaveFailed:
+        ' A failing step is reported and leaves Ok False, so S_Save does not mark the voucher saved.
+        Ok = False : Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
     End Sub
     Private Sub S_Save(ByVal IsRef As Boolean)
         On Error Resume Next
@@ -121,6 +125,7 @@ Partial Public Class FrmQNA6
         Is_Older()
         If Ok Then
             SS_Save()
+            If Not Ok Then GoTo Y
             MdlConnection.Is_Save(21) = True
             NumInv.Focus()
             If IsRef Then Ref(1) : Ref(2)

@@ -11,9 +11,9 @@ Partial Public Class FrmSN3
         On Error Resume Next
         If Index = 1 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' Code 113 opens the editor holding the cell's current value; any other key opens
+                ' Code 0 (F2 from the KeyDown handlers) opens the editor holding the cell's current value; any other key opens
                 ' it empty and forwards that key.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         ' The second argument of Activation_Item follows the editor used: 1 with
                         ' the combo, 2 with the text box, 3 with the date picker.
@@ -70,7 +70,7 @@ Partial Public Class FrmSN3
             End If
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Read_Stock(ACombo2) : Activation_Item(2, 1) : ACombo2.Text = DG2.Item(Col, Row).Value
                     ElseIf Col = 1 Then
@@ -120,7 +120,7 @@ Partial Public Class FrmSN3
             ' list.
             If Col = 9 Then Exit Sub
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Read_Stock(ACombo3) : Activation_Item(3, 1) : ACombo3.Text = DG3.Item(Col, Row).Value
                     ElseIf Col = 1 Then

@@ -11,8 +11,8 @@ Partial Public Class FrmSN3
         On Error Resume Next
         If DG2.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                ' F2 sends the key's character to the same editor that KeyPress uses.
-                pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+                ' F2 sends Chr(0), which no typed key gives, to the same editor that KeyPress uses.
+                pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
                 Exit Sub
             ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
                 DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value = DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value

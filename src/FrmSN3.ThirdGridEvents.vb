@@ -102,8 +102,8 @@ Partial Public Class FrmSN3
         On Error Resume Next
         If DG3.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                ' Chr of the key code, so F2 (113) reaches pEditGrid as the character "q".
-                pEditGrid(3, Chr(e.KeyCode), DG3.CurrentCell.ColumnIndex, DG3.CurrentCell.RowIndex)
+                ' F2 reaches pEditGrid as Chr(0), so it is told from a typed "q" (113).
+                pEditGrid(3, Chr(0), DG3.CurrentCell.ColumnIndex, DG3.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG3.CurrentCell.RowIndex > 0 Then
                 ' F3 copies only the current cell from the row above. The RowIndex > 0 test keeps
                 ' row 0 out.

@@ -174,7 +174,7 @@ Partial Public Class FrmQN6
         ' With no rows there is no current cell, so all keys are ignored.
         If DG1.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
                 ' F3 repeats the value from the row above. It does nothing on the first row.
                 DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value = DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value

@@ -15,9 +15,9 @@ Partial Public Class FrmSN1
         If Index = 1 Then
             ' Enter and Escape never open an editor.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' Key code 113 starts the editor from the cell's current value. Any other key
+                ' Code 0 (F2 from DG1_KeyDown) starts the editor from the cell's current value. Any other key
                 ' starts it empty and types that key into it.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Call Read_Stock(ACombo1)
                         Call Activation_Item(1, 1)
@@ -114,7 +114,7 @@ Partial Public Class FrmSN1
             ' DG2 follows the same rules. Only columns 4 and 6 use ACombo2, and every other column
             ' uses Text2.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 4 Then
                         Call Read_Text(ACombo2, "ACC_X", "Note")
                         Call Activation_Item(2, 1)

@@ -12,7 +12,7 @@ Partial Public Class FrmSN1
         On Error Resume Next
         If DG1.RowCount <= 0 Then Exit Sub
         If e.KeyCode = Keys.F2 Then
-            pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            pEditGrid(1, Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
             Exit Sub
         End If
 
@@ -309,7 +309,7 @@ Partial Public Class FrmSN1
 
     Private Sub DG1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG1.KeyPress
         ' Every typed character goes to pEditGrid with the current cell position. F2 in
-        ' DG1_KeyDown takes the same path with Chr of its key code.
+        ' DG1_KeyDown takes the same path with Chr(0).
         pEditGrid(1, e.KeyChar, DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
     End Sub
 

@@ -124,10 +124,10 @@ Partial Public Class FrmSN1
         On Error Resume Next
         ' This guard covers every key below. DG2_CellDoubleClick has no such guard.
         If DG2.RowCount <= 0 Then Exit Sub
-        ' Key code 113 is F2. It opens the cell editor just as typing a character does through
-        ' DG2_KeyPress.
+        ' Key code 113 is F2. It opens the cell editor through pEditGrid with Chr(0), which no
+        ' typed character in DG2_KeyPress gives.
         If e.KeyCode = 113 Then
-            Call pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+            Call pEditGrid(2, Chr(0), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
             Exit Sub
         End If
         ' F3 copies the value of the same column from the row above. It does nothing on the first

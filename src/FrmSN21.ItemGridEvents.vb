@@ -13,9 +13,9 @@ Partial Public Class FrmSN21
         If DG1.RowCount <= 0 Then Exit Sub
 
         If e.KeyCode = Keys.F2 Then
-            ' F2 sends the key code, as a character, into the same edit routine that KeyPress
-            ' uses.
-            pEditGrid(Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+            ' F2 sends Chr(0), which no typed key gives, into the same edit routine that
+            ' KeyPress uses.
+            pEditGrid(Chr(0), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
         ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
             ' F3 copies the cell above in the same column; the RowIndex > 0 test keeps row 0 from
             ' reading index -1.

@@ -147,7 +147,7 @@ Partial Public Class FrmSN4
         ' Every branch reads the current row, so nothing runs on an empty grid.
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                Call pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 ' Reached only below the first row; copies the cell above into the current cell.
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value

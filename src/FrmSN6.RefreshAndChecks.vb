@@ -454,10 +454,10 @@ Partial Public Class FrmSN6
         On Error Resume Next
         If Index = 1 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' When the key equals Keys.F2, the editor opens with the cell's current value. Any
+                ' When the key is Chr(0) (F2 from the KeyDown handlers), the editor opens with the cell's current value. Any
                 ' other key opens it empty, and the key is replayed with SendKeys so the first
                 ' keystroke lands in the editor.
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         ' The combo's list is filled before it is shown.
                         Read_Text(ACombo1, "Stock_M", "Name")
@@ -494,7 +494,7 @@ Partial Public Class FrmSN6
             End If
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                If Asc(KeyCode) = Keys.F2 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 4 Then
                         Read_Text(ACombo2, "ACC_X", "Note")
                         Activation_Item(2, 1)

@@ -122,6 +122,47 @@ Public Class VoucherJobsTests
         Assert.Equal({100.0, 0.0}, {Val(typed), Val(left)})
     End Sub
 
+    ' MenuQ6 → its first type's list → New → the card (FrmQNA6/FrmQNE6): 100 debit against 100 credit saved at rate 1
+    ' → its two ACC_E lines; the rate then mistyped "1..5" and saved again → the failure is reported, not taken as saved.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub PapersVoucherWithAMistypedRateIsNotSavedSilently(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "96" & language, dr = grp & "1", cr = grp & "2"
+        NewAccount(grp, "H3 Papers " & grp)
+        NewAccount(dr, "H3 Debit " & dr, grp)
+        NewAccount(cr, "H3 Credit " & cr, grp)
+        Dim first As String = Nothing, lines As String = Nothing, second As String = Nothing
+        DialogActions("FrmQA" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "Code1").Text = dr : Ctl(f, "Code2").Text = cr
+                                                    Ctl(f, "SolM").Text = "1"
+                                                    Dim g As DataGridView = Ctl(f, "DG2")
+                                                    g(2, 0).Value = dr : g(3, 0).Value = "H3 Debit " & dr : g(0, 0).Value = "100"
+                                                    g(2, 1).Value = cr : g(3, 1).Value = "H3 Credit " & cr : g(1, 1).Value = "100"
+                                                    Messages.Clear()
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    first = String.Join(" / ", Messages)
+                                                    lines = Rows(CompanyPath, "SELECT COUNT(*) FROM [ACC_E] WHERE [Code] IN (@p0, @p1)", dr, cr).Rows(0)(0).ToString()
+                                                    Messages.Clear()
+                                                    Ctl(f, "SolM").Text = "1..5"
+                                                    Ctl(f, "CmdSave").PerformClick()
+                                                    second = String.Join(" / ", Messages)
+                                                    f.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, True)
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuQ6.DropDownItems.OfType(Of ToolStripMenuItem).First())
+        CloseScreens()
+        Assert.True(first IsNot Nothing, "the card did not open; " & Report())
+        Assert.True(first = "" AndAlso lines = "2", "first save: " & first & "; " & lines & " lines; " & Report())
+        Assert.True(second <> "", "the failed save was not reported; " & Report())
+    End Sub
+
     ' MenuQ1 → New → the journal card: with a search text set, F11 goes to the first note holding it and F11 again to
     ' the next one, not to the same note once more.
     <Theory>

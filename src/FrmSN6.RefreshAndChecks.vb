@@ -150,8 +150,8 @@ Partial Public Class FrmSN6
                         P2(2, Row).Value = DS.Tables("ACC_A").Rows(0)("Code").ToString
                         P2(3, Row).Value = DS.Tables("ACC_A").Rows(0)("Name").ToString
                         ' Currency columns 6 to 8 are filled only when the account's currency
-                        ' differs from the form's currency. For a same-currency account they keep
-                        ' whatever they held before.
+                        ' differs from the form's currency. For a same-currency account the
+                        ' currency and rate are emptied, as a loaded line in that currency shows.
                         If DS.Tables("ACC_A").Rows(0)("Money").ToString <> SMoney.Text Then
                             If DatabaseType Then
                                 Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_Y] Where [Money] = @Money", GSQLConnection)
@@ -167,6 +167,8 @@ Partial Public Class FrmSN6
                                 P2(7, Row).Value = DS.Tables("ACC_Y").Rows(0)("SolM").ToString
                                 P2(8, Row).Value = DS.Tables("ACC_Y").Rows(0)("RMoney").ToString
                             End If
+                        Else
+                            P2(6, Row).Value = "" : P2(7, Row).Value = ""
                         End If
                         SumNumbers(2, False)
                     End If
@@ -210,6 +212,8 @@ Partial Public Class FrmSN6
                                 P2(7, Row).Value = DS.Tables("ACC_Y").Rows(0)("SolM").ToString
                                 P2(8, Row).Value = DS.Tables("ACC_Y").Rows(0)("RMoney").ToString
                             End If
+                        Else
+                            P2(6, Row).Value = "" : P2(7, Row).Value = ""
                         End If
                         SumNumbers(2, False)
                     End If
@@ -436,6 +440,8 @@ Partial Public Class FrmSN6
                                 DG2(8, Row).Value = DS.Tables("ACC_Y").Rows(0)("RMoney").ToString
                             End If
                             DS.Tables("ACC_Y").Clear()
+                        Else
+                            DG2(6, Row).Value = "" : DG2(7, Row).Value = ""
                         End If
                     End If
                 End If

@@ -32,8 +32,8 @@ Partial Public Class FrmQN6
                         DG2.Item(2, Row).Value = DS.Tables("ACC_A").Rows(0)("Code").ToString
                         DG2.Item(3, Row).Value = DS.Tables("ACC_A").Rows(0)("Name").ToString
                         ' The currency row is looked up only when the account's currency differs
-                        ' from the statement's currency. Otherwise columns 6 to 8 keep their
-                        ' values.
+                        ' from the statement's currency. Otherwise the currency and rate columns
+                        ' 6 and 7 are emptied.
                         If DS.Tables("ACC_A").Rows(0)("Money").ToString <> SMoney.Text Then
                             If DatabaseType = True Then
                                 Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_Y] Where [Money] = @Money", GSQLConnection)
@@ -52,6 +52,8 @@ Partial Public Class FrmQN6
                             ' Clearing ACC_Y drops this result so a later lookup does not read a
                             ' stale Rows(0).
                             DS.Tables("ACC_Y").Clear()
+                        Else
+                            DG2.Item(6, Row).Value = "" : DG2.Item(7, Row).Value = ""
                         End If
                     End If
                 End If

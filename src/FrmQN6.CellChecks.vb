@@ -190,7 +190,7 @@ Partial Public Class FrmQN6
                                 If DS.Tables("ACC_A").Rows(0).Item("Money").ToString <> SMoney.Text Then
                                     ' This only runs when the account's currency differs from the
                                     ' working currency in SMoney. For a same-currency account,
-                                    ' columns 6 to 8 keep whatever they already held.
+                                    ' the currency and rate in columns 6 and 7 are emptied.
                                     If DatabaseType Then
                                         Adapt = New SqlDataAdapter("SELECT * FROM [ACC_Y] Where [Money] = @Value", GSQLConnection)
                                         Adapt.SelectCommand.Parameters.AddWithValue("@Value", DS.Tables("ACC_A").Rows(0).Item("Money").ToString)
@@ -205,6 +205,8 @@ Partial Public Class FrmQN6
                                         .Item(7, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("SolM").ToString
                                         .Item(8, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("RMoney").ToString
                                     End If
+                                Else
+                                    .Item(6, Row).Value = "" : .Item(7, Row).Value = ""
                                 End If
                                 SumNumbers(2, False)
                             End If
@@ -250,6 +252,8 @@ Partial Public Class FrmQN6
                                             .Item(7, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("SolM").ToString
                                             .Item(8, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("RMoney").ToString
                                         End If
+                                    Else
+                                        .Item(6, Row).Value = "" : .Item(7, Row).Value = ""
                                     End If
                                     SumNumbers(2, False)
                                 End If

@@ -295,7 +295,7 @@ Partial Public Class FrmSN1
                         DG2.Item(2, Row).Value = DS.Tables("ACC_A").Rows(0).Item("Code").ToString
                         DG2.Item(3, Row).Value = DS.Tables("ACC_A").Rows(0).Item("Name").ToString
                         ' Only an account in another currency fills columns 6 to 8 from ACC_Y; an
-                        ' account in the invoice currency leaves those cells as they were.
+                        ' account in the invoice currency empties the currency and rate cells.
                         If DS.Tables("ACC_A").Rows(0).Item("Money").ToString <> SMoney.Text Then
                             If DatabaseType = True Then
                                 Adapt = New SqlDataAdapter("SELECT * FROM [ACC_Y] Where [Money] = @Money", GSQLConnection)
@@ -312,6 +312,8 @@ Partial Public Class FrmSN1
                                 DG2.Item(8, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("RMoney").ToString
                             End If
                             DS.Tables("ACC_Y").Clear()
+                        Else
+                            DG2.Item(6, Row).Value = "" : DG2.Item(7, Row).Value = ""
                         End If
                     End If
                 End If

@@ -343,6 +343,8 @@ Partial Public Class FrmSN1
                                     .Item(7, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("SolM").ToString
                                     .Item(8, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("RMoney").ToString
                                 End If
+                            Else
+                                .Item(6, Row).Value = "" : .Item(7, Row).Value = ""
                             End If
                             SumNumbers(2, False)
                         End If
@@ -385,6 +387,8 @@ Partial Public Class FrmSN1
                                     .Item(7, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("SolM").ToString
                                     .Item(8, Row).Value = DS.Tables("ACC_Y").Rows(0).Item("RMoney").ToString
                                 End If
+                            Else
+                                .Item(6, Row).Value = "" : .Item(7, Row).Value = ""
                             End If
                             SumNumbers(2, False)
                         End If

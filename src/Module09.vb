@@ -41,6 +41,8 @@ Module Module09
                         .Item(8, Row).Value = tDS.Tables("ACC_Y").Rows(0)("SolM").ToString  'Currency Price
                     End If
                     tDS.Tables("ACC_Y").Clear()
+                Else
+                    .Item(7, Row).Value = "" : .Item(8, Row).Value = ""
                 End If
             ElseIf Index = 1 Then
                 .Item(7, Row).Value = tDS.Tables("ACC_A").Rows(X)("Discount").ToString  'Discount percentage

@@ -122,6 +122,40 @@ Public Class VoucherJobsTests
         Assert.Equal({100.0, 0.0}, {Val(typed), Val(left)})
     End Sub
 
+    ' MenuQ6 → its first type's list → New → the card (FrmQNA6/FrmQNE6): a line in another currency at rate 4 whose
+    ' account is changed to one in the card's own currency drops that currency and rate.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub PapersVoucherLineChangedToAnOwnCurrencyAccountDropsTheOldRate(language As Integer)
+        SignedIn()
+        If ACCOUNT.MdlConnection.xLang <> language Then Click(Main.xLangMenu)
+        Dim grp = "97" & language, acct = grp & "1"
+        NewAccount(grp, "H3 Rates " & grp)
+        NewAccount(acct, "H3 Own " & acct, grp)
+        Dim left As String = Nothing
+        DialogActions("FrmQA" & Lang() & "6") = Sub(f)
+                                                    Ctl(f, "P05").PerformClick()
+                                                    f.Close()
+                                                End Sub
+        DialogActions("FrmQN" & Lang() & "6") = Sub(f)
+                                                    CType(Ctl(f, "TabControl1"), TabControl).SelectedIndex = 1
+                                                    Dim g As DataGridView = Ctl(f, "DG2")
+                                                    g(2, 0).Value = "H9" : g(7, 0).Value = "H9 Money" : g(8, 0).Value = 4 : g(0, 0).Value = 100
+                                                    g.CurrentCell = g(2, 0)
+                                                    Key(g, Keys.F2)
+                                                    Ctl(f, "Text2").Text = acct
+                                                    Key(Ctl(f, "Text2"), Keys.Enter)
+                                                    left = CStr(g(2, 0).Value) & "|" & CStr(g(7, 0).Value) & "|" & CStr(g(8, 0).Value)
+                                                    f.GetType().GetField("SExit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, True)
+                                                    f.Close()
+                                                End Sub
+        Click(Main.MenuQ6.DropDownItems.OfType(Of ToolStripMenuItem).First())
+        CloseScreens()
+        Assert.True(left IsNot Nothing, "the card did not open; " & Report())
+        Assert.Equal(acct & "||", left)
+    End Sub
+
     ' MenuQ6 → its first type's list → New → the card (FrmQNA6/FrmQNE6): 100 debit against 100 credit saved at rate 1
     ' → its two ACC_E lines; the rate then mistyped "1..5" and saved again → the failure is reported, not taken as saved.
     <Theory>

@@ -5,7 +5,8 @@
 ''' </summary>
 Public Class FrmMoneyE
     ''' <summary>
-    ''' Set to False by S_Save when Check_Sync stops the save or a step fails, so Sub_Exit leaves the form open.
+    ''' Set to False by S_Save when Check_Sync stops the save or a step fails, so Sub_Exit leaves
+    ''' the form open.
     ''' </summary>
     Dim Ok As Boolean
     Dim SExit As Boolean

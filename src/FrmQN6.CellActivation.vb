@@ -149,8 +149,8 @@ Partial Public Class FrmQN6
             ' Keys 13 and 27 never open an editor.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
 
-                ' Code 0 (F2 from the KeyDown handlers) opens the editor holding the cell's value. Any other key opens it empty
-                ' and replays that key into it.
+                ' Code 0 (F2 from the KeyDown handlers) opens the editor holding the cell's value.
+                ' Any other key opens it empty and replays that key into it.
                 If Asc(KeyCode) = 0 Then
                     Activation_Item(1, 2)
                     Text1.Text = DG1.Item(Col, Row).Value

@@ -15,8 +15,8 @@ Partial Public Class FrmSN1
         If Index = 1 Then
             ' Enter and Escape never open an editor.
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' Code 0 (F2 from DG1_KeyDown) starts the editor from the cell's current value. Any other key
-                ' starts it empty and types that key into it.
+                ' Code 0 (F2 from DG1_KeyDown) starts the editor from the cell's current value. Any
+                ' other key starts it empty and types that key into it.
                 If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Call Read_Stock(ACombo1)

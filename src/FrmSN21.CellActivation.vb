@@ -120,8 +120,8 @@ Partial Public Class FrmSN21
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' Code 0 (F2 from DG1_KeyDown) opens the editor holding the cell's current value, with the caret
-            ' at the end. Any other key opens it empty.
+            ' Code 0 (F2 from DG1_KeyDown) opens the editor holding the cell's current value, with
+            ' the caret at the end. Any other key opens it empty.
             If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_Stock(ACombo1)

@@ -11,8 +11,8 @@ Partial Public Class FrmSN3
         On Error Resume Next
         If Index = 1 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' Code 0 (F2 from the KeyDown handlers) opens the editor holding the cell's current value; any other key opens
-                ' it empty and forwards that key.
+                ' Code 0 (F2 from the KeyDown handlers) opens the editor holding the cell's current
+                ' value; any other key opens it empty and forwards that key.
                 If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         ' The second argument of Activation_Item follows the editor used: 1 with

@@ -188,8 +188,8 @@ Partial Public Class FrmSN4
 
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
-        ' Enter and Escape open no editor. Code 0 (F2 from DG_KeyDown) opens it with the cell's current value; any
-        ' other key opens an empty editor and replays that key into it.
+        ' Enter and Escape open no editor. Code 0 (F2 from DG_KeyDown) opens it with the cell's
+        ' current value; any other key opens an empty editor and replays that key into it.
         If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
             If Asc(KeyCode) = 0 Then
                 If Col = 0 Then

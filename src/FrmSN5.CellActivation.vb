@@ -300,8 +300,8 @@ Partial Public Class FrmSN5
 
         ' Enter (13) and Escape (27) open no editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            ' Code 0 (F2 from DG_KeyDown) opens the editor with the cell's current text and moves the caret to the
-            ' end. Any other key opens it empty and replays that key into it.
+            ' Code 0 (F2 from DG_KeyDown) opens the editor with the cell's current text and moves
+            ' the caret to the end. Any other key opens it empty and replays that key into it.
             If Asc(KeyCode) = 0 Then
                 If Col = 0 Then
                     Read_Stock(ACombo1)

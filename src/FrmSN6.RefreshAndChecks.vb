@@ -460,9 +460,9 @@ Partial Public Class FrmSN6
         On Error Resume Next
         If Index = 1 Then
             If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-                ' When the key is Chr(0) (F2 from the KeyDown handlers), the editor opens with the cell's current value. Any
-                ' other key opens it empty, and the key is replayed with SendKeys so the first
-                ' keystroke lands in the editor.
+                ' When the key is Chr(0) (F2 from the KeyDown handlers), the editor opens with the
+                ' cell's current value. Any other key opens it empty, and the key is replayed with
+                ' SendKeys so the first keystroke lands in the editor.
                 If Asc(KeyCode) = 0 Then
                     If Col = 1 Then
                         ' The combo's list is filled before it is shown.

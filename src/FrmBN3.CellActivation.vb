@@ -307,10 +307,10 @@ Partial Public Class FrmBN3
         On Error Resume Next
         If Index = 1 Then
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                ' Key code 113 opens the editor with the cell's current text. Any other key opens
-                ' it empty and replays the key through SendKeys, so the keystroke starts the new
-                ' text.
-                If Asc(KeyCode) = 113 Then
+                ' Code 0 (F2 from the KeyDown handlers) opens the editor with the cell's current
+                ' text. Any other key opens it empty and replays the key through SendKeys, so the
+                ' keystroke starts the new text.
+                If Asc(KeyCode) = 0 Then
                     If Col = 0 Then
                         Read_Stock(ACombo1) : Activation_Item(1, 1)
                         ACombo1.Text = DG1(Col, Row).Value
@@ -387,7 +387,7 @@ Partial Public Class FrmBN3
             End If
         ElseIf Index = 2 Then
             If Not Asc(KeyCode) = 13 And Not Asc(KeyCode) = 27 Then
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 0 Then
                     If Col = 4 Then
                         Read_Text(ACombo2, "ACC_X", "Note") : Activation_Item(2, 1)
                         ACombo2.Text = DG2(Col, Row).Value
